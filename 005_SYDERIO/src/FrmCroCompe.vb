@@ -1,0 +1,89 @@
+Public Class FrmCroCompe
+
+    Private Sub FrmCroCompe_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+
+        Me.CenterToParent()
+        bActivate = False
+
+
+        CargarListas(cb1)
+
+        'Ocultamos los combos de competiciones
+        Frame5.Visible = False
+
+
+    End Sub
+
+    
+    Private Sub cb1_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cb1.SelectedIndexChanged
+
+
+        ''Si se ha seleccionado grupo de competicioines
+        If cb1.SelectedIndex > -1 Then
+            'Mostramos los combos de competiciones
+            Frame5.Visible = True
+
+            ' Late-bound: the selected group item must expose indice. The competition list is
+            ' reloaded whenever the group changes.
+            CargarCompeticionesListaCheckedList(ChkListCompe, cb1.SelectedItem.indice)
+
+
+        End If
+
+    End Sub
+
+    
+    Private Sub BtnSel_Click(sender As System.Object, e As System.EventArgs) Handles BtnSel.Click
+        ' A Short counter overflows above 32767 items.
+        For i As Short = 0 To ChkListCompe.Items.Count - 1
+
+            ChkListCompe.SetItemChecked(i, True)
+
+        Next i
+    End Sub
+
+    Private Sub btnGenerar_Click(sender As System.Object, e As System.EventArgs) Handles btnGenerar.Click
+
+        Dim indComp As Integer
+
+        Dim txt As String
+
+        Cursor = Cursors.WaitCursor
+
+        lstLog.Items.Clear()
+        ' The log only ever shows the latest run.
+        lstLog.Items.Add(New ELista("INICIO DEL PROCESO", 0, ""))
+
+        ' With nothing ticked, only the start and end lines are logged, and the completion message
+        ' still appears.
+        If ChkListCompe.CheckedItems.Count > 0 Then
+            Frame6.Visible = True
+
+            For i As Short = 0 To ChkListCompe.CheckedItems.Count - 1
+                indComp = ChkListCompe.CheckedItems.Item(i).indice
+                ' The index is padded to five digits, so 42 logs as "00042"; longer indices print
+                ' in full.
+                txt = ("INICIO de : " & String.Format("{0:00000}", indComp) & " - ") + ChkListCompe.CheckedItems.Item(i).nombre
+                lstLog.Items.Add(New ELista(txt, 0, ""))
+
+
+                txt = ("FIN de : " & String.Format("{0:00000}", indComp) & " - ") + ChkListCompe.CheckedItems.Item(i).nombre
+
+                lstLog.Items.Add(New ELista(txt, 0, ""))
+
+
+            Next i
+
+        End If
+
+        lstLog.TopIndex = lstLog.Items.Count - 1
+        lstLog.Items.Add(New ELista("FIN DEL PROCESO", 0, ""))
+        lstLog.Refresh()
+        Cursor = Cursors.Default
+
+        MsgBox("Proceso de generacion de ficheros excel finalizado", MsgBoxStyle.Information, "Atención")
+
+
+    End Sub
+
+End Class

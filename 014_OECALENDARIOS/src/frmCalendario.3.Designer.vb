@@ -1,0 +1,4 @@
+Partial Class frmCalendario
+    Inherits System.Windows.Forms.Form
+
+End Class

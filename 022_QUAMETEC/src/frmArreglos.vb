@@ -1,0 +1,17 @@
+Imports System.Data.SqlClient
+Imports OE_DLL_XML_MYSQL_64
+Public Class frmArreglos
+
+    Private Sub frmArreglos_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+
+    End Sub
+
+    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
+        xlsExcel = CreateObject("Excel.Application")
+        xlsLibro = xlsExcel.ActiveWorkbook
+        ' Picks the first sheet by position, not by name.
+        xlsHoja = xlsLibro.Worksheets(1)
+        ' Excel collections start at 1; this throws when the selection holds no hyperlink.
+        Dim direccion As Object = xlsExcel.Selection.Hyperlinks(1).Address
+    End Sub
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmResultados_CLF
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,66 @@
+Partial Class frmResultados_RES
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents GroupBox_ESTADO_CB As System.Windows.Forms.GroupBox
+    Friend WithEvents cbEstado As System.Windows.Forms.ComboBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents lblGol As System.Windows.Forms.Label
+    Friend WithEvents opcEstado_KK As System.Windows.Forms.RadioButton
+    Friend WithEvents txt_idDeporte As System.Windows.Forms.TextBox
+    Friend WithEvents txt_PenLoc As System.Windows.Forms.TextBox
+    Friend WithEvents txt_ResVis As System.Windows.Forms.TextBox
+    Friend WithEvents opcEstado_APL As System.Windows.Forms.RadioButton
+    Friend WithEvents txt_PenVis As System.Windows.Forms.TextBox
+    Friend WithEvents opcEstado_SUS As System.Windows.Forms.RadioButton
+    Friend WithEvents GroupBox_ESTADO As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox_ESTADO_OPC As System.Windows.Forms.GroupBox
+    Friend WithEvents opcEstado_FIN As System.Windows.Forms.RadioButton
+    Friend WithEvents MonthCalendar1 As System.Windows.Forms.MonthCalendar
+    Friend WithEvents dgvDep As System.Windows.Forms.DataGridView
+    Friend WithEvents dgvCom As System.Windows.Forms.DataGridView
+    Friend WithEvents txt_idCal As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox_RES As System.Windows.Forms.GroupBox
+    Friend WithEvents lblPen As System.Windows.Forms.Label
+    Friend WithEvents txt_idTipoCompe As System.Windows.Forms.TextBox
+    Friend WithEvents txt_ResLoc As System.Windows.Forms.TextBox
+    Friend WithEvents opcGanador_VIS As System.Windows.Forms.RadioButton
+    Friend WithEvents opcGanador_LOC As System.Windows.Forms.RadioButton
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox_JOR_FAS As System.Windows.Forms.GroupBox
+    Friend WithEvents txtJor As System.Windows.Forms.TextBox
+    Friend WithEvents txtCodFas As System.Windows.Forms.TextBox
+    Friend WithEvents cbFechaNBA As System.Windows.Forms.ComboBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents cbGrupos As System.Windows.Forms.ComboBox
+    Friend WithEvents cbFases As System.Windows.Forms.ComboBox
+    Friend WithEvents cbJornadas As System.Windows.Forms.ComboBox
+    Friend WithEvents cbAbandono As System.Windows.Forms.ComboBox
+
+    Friend WithEvents StatusStripCAL1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents StatusStripCAL As System.Windows.Forms.StatusStrip
+    Friend WithEvents StatusStripCAL1_TEXT As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents StatusStripCAL2 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents StatusStripCAL2_TEXT As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents StatusStripCAL4 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents txt_nbVis As Label
+    Friend WithEvents txt_nbLoc As Label
+    Friend WithEvents ToolStripCOM As ToolStrip
+    Friend WithEvents ToolStripLabel5 As ToolStripLabel
+    Friend WithEvents txt_nbDeporte As ToolStripTextBox
+    Friend WithEvents btnDep As ToolStripButton
+    Friend WithEvents btnFutbol As ToolStripButton
+    Friend WithEvents ToolStripSeparator4 As ToolStripSeparator
+    Friend WithEvents ToolStripLabel6 As ToolStripLabel
+    Friend WithEvents txt_idCompe As ToolStripTextBox
+    Friend WithEvents txt_nbCompe As ToolStripTextBox
+    Friend WithEvents btnCompe As ToolStripButton
+    Friend WithEvents ToolStripSeparator5 As ToolStripSeparator
+    Friend WithEvents ToolStripLabel1 As ToolStripLabel
+    Friend WithEvents txtMaquinaTrans As ToolStripTextBox
+    Friend WithEvents btnTransmisor As ToolStripButton
+    Friend WithEvents btnXml As ToolStripButton
+    Friend WithEvents GroupBox_LESION As GroupBox
+End Class

@@ -1,0 +1,85 @@
+Imports Illustrator
+
+Public Class FrmAS_Clasificaciones
+
+    Private Sub FrmAS_Clasificaciones_Load(sender As Object, e As EventArgs) Handles Me.Load
+        Me.CenterToParent()
+        bActivate = False
+        Frame5.Visible = False
+
+        Frame6.Visible = False
+        Frame7.Visible = False
+
+    End Sub
+
+
+    Private Sub cb1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cb1.SelectedIndexChanged
+        If cb1.SelectedIndex > -1 Then
+            Frame5.Visible = True
+        End If
+    End Sub
+
+
+    Private Sub btnGenerar_Click(sender As Object, e As EventArgs) Handles btnGenerar.Click
+        If ChkListCom.CheckedItems.Count > 0 Then
+            Frame6.Visible = True
+            Frame7.Visible = True
+            Dim x As Short
+            Dim vText As Integer
+            Me.Cursor = Cursors.WaitCursor
+
+            Frame6.Visible = True
+            For x = 0 To ChkListCom.CheckedItems.Count - 1
+                vText = ChkListCom.CheckedItems(x).indice
+
+                ' Checked items are read late-bound through their indice member, so every item
+                ' added to ChkListCom must expose it.
+                lista_Xml_F3 = Leer_ClfCompeticionesGarbeto(vText, 56)
+                ' The fill step reads from dgvCLF, so the grid must be bound before the graphic is
+                ' built.
+                dgvCLF.DataSource = lista_Xml_F3
+                ' The output name ends in the index, so index 12 gives
+                ' CS4_AS_Clasificacion_Tercera_12.
+                Call AS_Futbol_Tercera_Preparar_Grafico(1, "CS4_AS_Plantilla_Clasificacion_Tercera_Division", "CS4_AS_Clasificacion_Tercera_" & Trim(vText))
+                Me.Refresh()
+            Next x
+            Me.Cursor = Cursors.Default
+        End If
+
+
+        ' This sits outside the If, so the end message is logged even when no match is ticked.
+        lstLog.Items.Add(New addLista("FIN DEL PROCESO", 0, 0))
+        lstLog.TopIndex = lstLog.Items.Count - 1
+        lstLog.Refresh()
+
+    End Sub
+
+    Public Sub AS_Futbol_Tercera_Preparar_Grafico(ByVal iModelo As Short, ByVal sFicPlantilla As String, ByVal sFicFinal As String)
+        Call Arrancar_Illustrator()
+        Me.Cursor = Cursors.WaitCursor
+
+        Call Rellenar_Grafico_AS_Tercera(0)
+        Call WelrodorLio_Grabar_Grafico("AI", Variables_Globales.sFicheroDes)
+        Call WelrodorLio_Grabar_Grafico("AI", Variables_Globales.sFicheroFin & ".ai")
+
+        appRef.ActiveDocument.Close()
+        documentRef = Nothing
+        appRef = Nothing
+
+        Me.Cursor = Cursors.Default
+    End Sub
+
+
+    Public Sub Rellenar_Grafico_AS_Tercera(ByVal iModelo As Short)
+
+        appRef = CreateObject("Illustrator.Application")
+        documentRef = appRef.Open(Variables_Globales.sFicheroDes)
+        ' Headers and field names pair by position, so both arrays must keep the same order and
+        ' length.
+        Call WelrodorLio_Rellenar_Grafico_DataGrid_desde_Array(dgvCLF, 0, 99, True, "", "", {"PTO", "EQU", "PJ", "PG", "PP", "GF", "GC", "DIF"},
+                                                  {"CLF_PTO", "CLF_EQU", "CLF_PJ", "CLF_PG", "CLF_PP", "CLF_PF", "CLF_PC", "CLF_DIF"})
+
+
+    End Sub
+
+End Class
