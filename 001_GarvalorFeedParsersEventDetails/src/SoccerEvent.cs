@@ -240,11 +240,50 @@ namespace Garvalor.Feed.Parsers.EventDetails
             ShotFaced = 58,
             Deleted = 43
         }
+
+        /// <summary>
+        /// The feed event type ids as the Garbeto layer names them (same numbers as EEventTypes).
+        /// </summary>
+        public enum ETypeId
+        {
+            Offside = 2,
+            TakeOn = 3,
+            FreeKick = 4,
+            Tackle = 7,
+            Save = 10,
+            BallTouchedPost = 14,
+            SavedShot = 15,
+            EndCaution = 17,
+            SubstitutionOff = 18,
+            SubstitutionOn = 19,
+            PlayerBecomesGoalkeeper = 22,
+            SpecialEvent = 27,
+            Challenge = 45,
+            DispossessedTheOtherPlayer = 50
+        }
+
+        /// <summary>
+        /// Event type ids as int constants, compared directly with TypeId.
+        /// </summary>
+        public static class EEventType
+        {
+            public const int Save = 10;
+            public const int MissOffTarget = 13;
+            public const int MissOnTarget = 14;
+            public const int MissSaved = 15;
+            public const int Goal = 16;
+            public const int PlayerOn = 19;
+        }
         #endregion
         #region Public Interfaces
         public bool HasQualifier(int qualifiertype_id)
         {
             return this.Qualifiers.ContainsKey(qualifiertype_id);
+        }
+
+        public bool HasQualifier(uint qualifiertype_id)
+        {
+            return HasQualifier((int)qualifiertype_id);
         }
 
         /// <summary>

@@ -95,7 +95,26 @@ namespace Garvalor.Feed.Parsers.EventDetails
         ProfessionalFoul = 165,
         HandlingOnTheLine = 166,
         OffTheBallFoul = 191,
-        Dissent = 184
+        Dissent = 184,
+        // The names the Garbeto card mapping reads: the same ids where the reason is one above,
+        // ids of their own (900 on) for the reasons this list has no id for.
+        ForFoul = Foul,
+        FightViolentConduct = Fight,
+        HandBalloFault = HandBall,
+        ExcesiveCelebration = ExcessiveCelebration,
+        SimulatesFall = Simulation,
+        Protest = Dissent,
+        InapropiateLanguage = FoulAndAbusiveLanguage,
+        HandBallBoneRelated = 900,
+        ObsceneGestures = 901,
+        FakesFall = 902,
+        SimulatesInjury = 903,
+        SaysWhistlesToDisrupt = 904,
+        UnsportingBehavior = 905,
+        Obstruction = 906,
+        RemovesOpponentsTradeMark = 907,
+        Careless = 908,
+        UnsortsmanlikeConductC = 909
     }
     public enum EAttemptPattern
     {

@@ -242,8 +242,8 @@ Public Class FrmMain
         End If
 
         If CommandLineModel = "" Then
-            ' Default command-line template. {dbpath} and {xmlpath} are placeholders.
-            CommandLineModel = "--database=""{dbpath}"" --feed = ""{xmlpath}"""
+            ' Default command-line template. dbpath and xmlpath are placeholders.
+            CommandLineModel = "--database=""dbpath"" --feed=""xmlpath"""
         End If
 
         Dim Fr As FrmConfiguracion

@@ -653,7 +653,8 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto {
             DedicatedTable = 3,
             ActionStart = 4,
             ActionEnd = 5,
-            OutEvent = 6
+            OutEvent = 6,
+            DoNotProcess = 7
         }
     }
 }

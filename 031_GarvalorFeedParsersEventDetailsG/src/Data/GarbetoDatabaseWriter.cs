@@ -3,7 +3,12 @@ using System.Collections;
 using System.Collections.Generic;
 using System.Linq;
 using System.Data;
-using System.Data.OleDb;
+using System.IO;
+// Jet is not to be had here: the match database is the MariaDB database named after the .mdb
+// file, reached through ODBC under the OleDb names the writer uses.
+using OleDbConnection = System.Data.Odbc.OdbcConnection;
+using OleDbCommand = System.Data.Odbc.OdbcCommand;
+using OleDbDataReader = System.Data.Odbc.OdbcDataReader;
 using System.Reflection;
 using Garvalor.Feed.Parsers.EventDetails.Garbeto.Data.Attributes;
 using log4net;
@@ -11,8 +16,8 @@ using log4net;
 namespace Garvalor.Feed.Parsers.EventDetails.Garbeto.Data
 {
     /// <summary>
-    /// Writes attribute-tagged collections to a Jet database over OleDb; Open must be called before
-    /// any write.
+    /// Writes attribute-tagged collections to the match database; Open must be called before any
+    /// write.
     /// </summary>
     public class GarbetoDatabaseWriter
     {
@@ -32,8 +37,9 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto.Data
 
         public void Open()
         {
-            // Jet 4.0 provider, so the file must be an Access database.
-            _connection = new OleDbConnection(string.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0}", _fileName));
+            // "C:\Drasara\Partidos\00012\X.Mdb" is the database x.
+            _connection = new OleDbConnection(string.Format("DRIVER={{MariaDB Unicode}};SERVER=localhost;DATABASE={0};UID=drasara;PWD=drasara",
+                Path.GetFileNameWithoutExtension(_fileName.Replace('\\', '/')).ToLowerInvariant()));
             _connection.Open();
             
             // Team names and ids are only loaded when the connection opened; otherwise they stay

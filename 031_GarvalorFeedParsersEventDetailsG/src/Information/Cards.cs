@@ -3,6 +3,7 @@ using System.Collections.Generic;
 using System.Linq;
 using Garvalor.Feed.Parsers.EventDetails.Garbeto.Data.Attributes;
 using log4net;
+using GarbetoActionStatus = Garvalor.Feed.Parsers.EventDetails.Garbeto.Information.GarbetoAction.EActionResult;
 
 namespace Garvalor.Feed.Parsers.EventDetails.Garbeto.Information
 {

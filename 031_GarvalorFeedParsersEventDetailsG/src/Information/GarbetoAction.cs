@@ -170,7 +170,8 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto.Information
             CornerKickThanShot = 10,
             ThrowInThanShot = 11,
             GoalkeeperKickThanShot = 12,
-            BallComingFromPost = 13
+            BallComingFromPost = 13,
+            OwnGoal = ShotOverOwnGoal
         }
         #endregion
 

@@ -382,7 +382,33 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto.Information
             PenaltyKick = 6,
             GoalkeeperKickAfterCaught = 7,
             KickOff = 8,
-            Other =  9
+            Other =  9,
+            GoalKick = KickOffAfterOut,
+            Corner = CornerKick
+        }
+
+        /// <summary>
+        /// The result codes (GarbetoAction.EActionResult) under the names the move logic reads.
+        /// </summary>
+        public enum EMoveEndType
+        {
+            Clearance = GarbetoAction.EActionResult.Ok,
+            MissedPass = GarbetoAction.EActionResult.Bad,
+            Out = GarbetoAction.EActionResult.OutEndLine,
+            Offside = GarbetoAction.EActionResult.Offside,
+            Goal = GarbetoAction.EActionResult.Goal,
+            Recovery = GarbetoAction.EActionResult.LostOrRecovery,
+            SaveShot = GarbetoAction.EActionResult.GoalkeeperCatch,
+            Foul = GarbetoAction.EActionResult.FoulSuffered,
+            FoulPenalty = GarbetoAction.EActionResult.PenaltySuffered,
+            FoulRedCard = GarbetoAction.EActionResult.FoulCommitted,
+            RedCardPenalty = GarbetoAction.EActionResult.PenaltyCommitted,
+            GoalDisallowed = GarbetoAction.EActionResult.OwnGoalTeamInPossession
+        }
+
+        public enum EPeriodType
+        {
+            Penalties = 5
         }
 
         private log4net.ILog _logger;

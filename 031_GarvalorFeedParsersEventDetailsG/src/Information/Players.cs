@@ -3,7 +3,7 @@ using System.Collections.Generic;
 using System.Linq;
 using log4net;
 using Garvalor.Feed.Parsers.EventDetails.Garbeto.Data.Attributes;
-using Garvalor.Feed.Parsers.EventDetails.Garbeto.Information.Substitutions;
+using static Garvalor.Feed.Parsers.EventDetails.Garbeto.Information.Substitutions;
 
 namespace Garvalor.Feed.Parsers.EventDetails.Garbeto.Information
 {
