@@ -9,9 +9,15 @@ Public Class ELista  'recordar poner todas las listas en el siguiente formato
 
     Private myName As String
     Private myClave As Int32
+    Private myClaveAlfa As String
     Public Sub New(ByVal strName As String, ByVal lMyClave As Int32)
         myName = strName
         myClave = lMyClave
+    End Sub
+    ' ELista( nombre, indice, clave alfanumérica), la forma que usan las demás partes.
+    Public Sub New(ByVal strName As String, ByVal lMyClave As Int32, ByVal sMyClaveAlfa As String)
+        Me.New(strName, lMyClave)
+        myClaveAlfa = sMyClaveAlfa
     End Sub
 
     Public ReadOnly Property Nombre() As String
@@ -23,6 +29,12 @@ Public Class ELista  'recordar poner todas las listas en el siguiente formato
     Public ReadOnly Property Indice() As Int32
         Get
             Return myClave
+        End Get
+    End Property
+
+    Public ReadOnly Property IndiceAlfa() As String
+        Get
+            Return myClaveAlfa
         End Get
     End Property
 
