@@ -97,10 +97,6 @@ Namespace ADODB
             ElseIf Not sSql.Trim().Contains(" ") Then
                 _tablaBase = sSql.Trim().Replace("`", "")
             End If
-            Filtrar()
-        End Sub
-
-        Private Sub Filtrar()
             _filas = New List(Of DataRow)(_tabla.Select())
             _pos = 0
             _nueva = Nothing

@@ -364,7 +364,7 @@ Namespace DAO
             _rs.MoveFirst()
         End Sub
 
-        Public Sub MoveLast()
+        Public Sub MoveLast(Optional ByVal Options As Integer = 0)
             _rs.MoveLast()
         End Sub
 
