@@ -12,6 +12,7 @@ export MONO_IOMAP=all
 
 need_packages() {
   command -v mono >/dev/null && command -v xvfb-run >/dev/null && command -v mariadbd >/dev/null \
+    && python3 -c "import pyftpdlib, aiosmtpd" 2>/dev/null \
     && [ -f /etc/odbcinst.ini ] && grep -q "MariaDB Unicode" /etc/odbcinst.ini && return 1 || return 0
 }
 
@@ -30,6 +31,10 @@ start_db() {
 lay_files() {
   mkdir -p /Drasara/Config /Drasara/log /Drasara/TMP /Drasara/Online /Drasara/BasesDatos /Drasara/Flash "$OUT/Pgm"
   [ -e /drasara ] || ln -s /Drasara /drasara
+  [ -e /Drasara/config ] || ln -s Config /Drasara/config
+  # The menu's updates go to the first GsDrasara folder it finds (GetDiscoFromMaquina): make it out/.
+  ln -sfn "$OUT" /GsDrasara
+  ln -sfn /GsDrasara "$OUT/c:\\GsDrasara\\"
   cp "$ROOT/config/CFG_MYSQL_CONNECTION.Xml" /Drasara/Config/
   for d in "$OUT" "$OUT/Pgm"; do
     for c in C: c:; do [ -e "$d/$c" ] || ln -s / "$d/$c"; done
@@ -50,7 +55,8 @@ case "${1:-}" in
   setup)
     if need_packages; then
       apt-get update -q
-      DEBIAN_FRONTEND=noninteractive apt-get install -y -q mono-complete xvfb mariadb-server odbc-mariadb unixodbc
+      DEBIAN_FRONTEND=noninteractive apt-get install -y -q mono-complete xvfb mariadb-server odbc-mariadb unixodbc \
+        python3-pyftpdlib python3-aiosmtpd openssl
     fi
     start_db
     lay_files ;;
@@ -60,10 +66,12 @@ case "${1:-}" in
     "$0" setup
     "$0" build
     cd "$OUT"
-    xvfb-run -a dotnet test "$ROOT/Suite.slnx" --no-build -nologo ;;
+    # one test project at a time: they share MariaDB and the local servers' ports
+    xvfb-run -a dotnet test "$ROOT/Suite.slnx" --no-build -nologo -m:1 ;;
   menu|029)
+    shift
     "$0" setup >/dev/null
-    cd "$OUT" && exec xvfb-run -a mono OE_MENU_PROGRAMAS.exe ;;
+    cd "$OUT" && exec xvfb-run -a mono OE_MENU_PROGRAMAS.exe "$@" ;;
   [0-9][0-9][0-9])
     part=$1; shift
     "$0" setup >/dev/null

@@ -297,7 +297,7 @@ Module Modulos_sql
             fecha = DateSerial(iYear, iMonth, iDay + 7)
             ' The date is stored back as zero-padded yyyyMMdd so the string comparison in the loop
             ' condition keeps date order.
-            fecha = String.Format("{0:0000}", Year(fecha)) & String.Format("{0:00}", Month(fecha)) & String.Format("{0:00}", Day(fecha))
+            fecha = String.Format("{0:0000}", Year(fecha)) & String.Format("{0:00}", Month(fecha)) & String.Format("{0:00}", DateAndTime.Day(fecha))
         Loop
 
 

@@ -3,6 +3,16 @@ Public Class frmCambio_MYSQL_Lista
         Me.Top = 0
         Me.Left = (Screen.PrimaryScreen.WorkingArea.Width - Me.Width) / 2
 
+        ' Arranque: fecha y hora del alta (usrAlta = AAAAMMDD-HHmm-AUTO), log del día, letras de grupos
+        ' de los cuadros, y la conexión MySQL del modo de trabajo del fichero de configuración.
+        sFechaHoy = String.Format("{0:yyyyMMdd}", My.Computer.Clock.LocalTime)
+        sHoraHoy = String.Format("{0:HH}", My.Computer.Clock.LocalTime)
+        FicheroLogGeneral = "c:\Drasara\log\CambioCodigosCompeticion_" & sFechaHoy & ".log"
+        T_LETRAS = {"", "A", "B", "C", "D", "E", "F", "G", "H", "I", "J", "K", "L", "M", "N", "O", "P", "Q", "R", "S", "T", "U", "V", "W", "X", "Y", "Z"}
+        iModoTrabajo = Leer_ModoTrabajo_XML()
+        bX64 = Environment.Is64BitProcess
+        Modulos_Connection_String_odbc.bMySQLAbierta = Abrir_BBDD_MySQL_ODBC("W", bX64)
+
         cbOpc.Items.Clear()
         ' The second value is indice: 1 enables btnCambiar and 2 enables btnAnular. The third
         ' value is indice2, the state btnAnular writes: 7 to finish, 100 to cancel.

@@ -7,7 +7,7 @@ Module Mdl_Arrancar
     ''' "MENU-&lt;MACHINE NAME&gt;" gets the current time in InicioCopia. Runs only when this
     ''' machine's IP contains the configured prefix.
     ''' </summary>
-    Public Sub RegistrarActividad(ByVal odbcMySqlTmp As OdbcConnection)
+    Public Sub RegistrarActividad(ByVal odbcMySqlTmp As Odbc.OdbcConnection)
         If InStr(Mdl_Correos.dameIP, variables_globales.paramGenerales.Prefijo_IP) > 0 Then
             Dim MySql As String
             Dim MyOdbcCmd As OdbcCommand

@@ -661,7 +661,12 @@ Module Modulos_Funciones_MIRARIX
             Comprobar_Proceso_Ejecutandose = -1
             For Each proc In System.Diagnostics.Process.GetProcesses
                 If proc IsNot Nothing Then
-                    nbProceso = UCase(proc.ProcessName)
+                    ' A process that ends while the list is read has no name any more: skip it.
+                    Try
+                        nbProceso = UCase(proc.ProcessName)
+                    Catch ex As InvalidOperationException
+                        Continue For
+                    End Try
                     If nbProceso = UCase(sProceso) OrElse nbProceso = UCase(sProceso) & ".exe" Then
                         Comprobar_Proceso_Ejecutandose = proc.Id
                         Exit For

@@ -30,6 +30,7 @@ Public Class frmFTP
         txt_Envio_ftp_Host.Text = "ftp.servidor.example"
         txt_Envio_ftp_Usuario.Text = "ftp.servidor.example"
         txt_Envio_ftp_Password.Text = "<FTP_PASSWORD>"
+        Leer_Servidor_FTP_Config()
         txt_Envio_ftp_Directorio.Text = "Html/garbeto/config"
         txt_Envio_ftp_Puerto.Text = "21"
         txt_Envio_ftp_Cuenta.Text = ""
@@ -100,6 +101,26 @@ Public Class frmFTP
 #End Region
 
 #Region "FUNCIONES"
+    ''' <summary>
+    ''' Servidor, usuario y contraseña del nodo Configuracion/OE_FTP_LOG (el que usa 024 para subir la
+    ''' configuración), cuando el fichero de configuración lo tiene.
+    ''' </summary>
+    Sub Leer_Servidor_FTP_Config()
+        Dim xmlConfig As New Xml.XmlDocument
+        Dim nodo As Xml.XmlNode
+
+        Try
+            xmlConfig.Load("C:\Drasara\Config\CFG_MYSQL_CONNECTION.Xml")
+            nodo = xmlConfig.SelectSingleNode("Configuracion/OE_FTP_LOG")
+            If nodo IsNot Nothing Then
+                txt_Envio_ftp_Host.Text = nodo.Attributes("Add").Value
+                txt_Envio_ftp_Usuario.Text = nodo.Attributes("User").Value
+                txt_Envio_ftp_Password.Text = nodo.Attributes("Password").Value
+            End If
+        Catch ex As Exception
+        End Try
+    End Sub
+
     ''' <summary>
     ''' Builds the address only to write it to the log; nothing is returned or connected.
     ''' </summary>

@@ -5,8 +5,8 @@ Module Modulos_sql_Calendario
     ''' <summary>
     ''' Loads the matches of competition iCom into dgv. The filter depends on
     ''' Datos_Compe.idTipoCompe, not on iCom, so Datos_Compe must already hold this competition.
-    ''' Types 4, 10, 12 and 13 filter by phase and matchday and ignore sFecha. Every other type
-    ''' filters by date and ignores iFas and iJor.
+    ''' Types 1, 2, 6, 10, 11, 12 and 13 filter by phase and matchday and ignore sFecha. Every other
+    ''' type (4 and 5, the date ones) filters by date and ignores iFas and iJor.
     ''' </summary>
     Public Sub Sacar_Calendario_Datagrid(ByVal dgv As DataGridView, ByVal iCom As Short, iFas As Short, iJor As Short, sFecha As String)
 
@@ -41,7 +41,7 @@ Module Modulos_sql_Calendario
         sqltmp = sqltmp & " LEFT OUTER JOIN Equipos OPTAVIS ON OPTAVIS.idEquipo = CAL.idVis"
 
         Select Case Datos_Compe.idTipoCompe
-            Case 4, 10, 12, 13 ' liga
+            Case 1, 2, 6, 10, 11, 12, 13 ' liga
                 sqltmp = sqltmp & " WHERE idCompe = " & Trim(iCom)
                 sqltmp = sqltmp & "   AND CodFase = " & Trim(iFas)
                 sqltmp = sqltmp & "   AND Jornada = " & Trim(iJor)

@@ -35,6 +35,11 @@ Public Class frmQuiniela
 
     End Sub
 
+    Private Sub frmQuiniela_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+        ' El MdiClient tapa todo el formulario: en Mono el Paint del formulario MDI no llega, la carga se hace aquí
+        frmQuiniela_Paint(sender, Nothing)
+    End Sub
+
 
     Private Sub frmQuiniela_Paint(sender As Object, e As PaintEventArgs) Handles MyBase.Paint
         Dim sTemp1 As String = ""     ' Para sacar la opción del path  del programa
@@ -195,7 +200,7 @@ Public Class frmQuiniela
         iJornadaActiva = Sacar_Jornada_Quiniela_Jornada(Datos_Compe_Quiniela.idCompe, sFechaHoy, iEstado)
 
         If iJornadaActiva > 0 Then
-            For iJornada = 1 To 99
+            For iJornada = 0 To 99
                 If iJornadaActiva = cb_JornadaQuiniela.Items(iJornada).indice Then
                     cb_JornadaQuiniela.SelectedIndex = iJornada
                     Exit For
@@ -369,7 +374,7 @@ Public Class frmQuiniela
         txt_idCompe.Text = Me.dgvQUI.Item("idCompe", iRowQUI).Value
         txt_idCal.Text = Me.dgvQUI.Item("idCal", iRowQUI).Value
         txt_idCalElvitra.Text = Me.dgvQUI.Item("game_id", iRowQUI).Value
-        txt_CodFas.Text = Me.dgvQUI.Item("codFase", iRowQUI).Value
+        txt_CodFas.Text = Me.dgvQUI.Item("CodFase", iRowQUI).Value
         txt_Jornada.Text = Me.dgvQUI.Item("Jornada", iRowQUI).Value
 
         txt_nbLoc.Text = Me.dgvQUI.Item("nbLoc", iRowQUI).Value         '-- Para saber los partidos que hay que jugar manualmente

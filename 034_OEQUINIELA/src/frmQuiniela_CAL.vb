@@ -337,7 +337,7 @@ Public Class frmQuiniela_CAL
 
         frmQuiniela.txt_idCalElvitra.Text = dgvCAL.Item("game_id", iRowCAL).Value
 
-        frmQuiniela.txt_CodFas.Text = dgvCAL.Item("codFase", iRowCAL).Value
+        frmQuiniela.txt_CodFas.Text = dgvCAL.Item("CodFase", iRowCAL).Value
         frmQuiniela.txt_Jornada.Text = dgvCAL.Item("Jornada", iRowCAL).Value
 
         ' The sign defaults to a single space, so a fixture without a result selects an item whose

@@ -1,0 +1,108 @@
+Imports System.Data.Odbc
+Imports OE_QUINIELA
+
+''' <summary>
+''' What the tests share: the pools opened once as the menu starts it (main form frmQuiniela, the menu's command
+''' line, out/Pgm as working folder laid by ./run.sh setup), the data of db/034 reloaded before each test, and the
+''' answers to the message boxes it opens. The form is never closed: its FormClosing ends the process.
+''' </summary>
+Friend Module Entorno
+    Friend ReadOnly Raiz As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
+    Private Const CADENA As String = "DRIVER={MariaDB Unicode};SERVER=localhost;DATABASE=rallalin_allsports;UID=drasara;PWD=drasara"
+
+    Friend Function Quiniela() As frmQuiniela
+        Dim frm = OE_QUINIELA.My.MyProject.Forms.frmQuiniela
+        If Not frm.Visible Then
+            Environment.CurrentDirectory = IO.Path.Combine(Raiz, "out", "Pgm")
+            AddHandler frm.Load, Sub() LineaComandos = "SERVIDOR=localhost&MODOTRABAJO=2&IDUSER=1&NIVELUSER=99"
+            frm.Show()
+            For i = 1 To 20
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
+            Next
+        End If
+        Return frm
+    End Function
+
+    ''' <summary>Puts back the rows of db/034 (league 3401, pools 34016 round 1) and shows round 1 again.</summary>
+    Friend Function Recargar() As frmQuiniela
+        Dim frm = Quiniela()
+        For Each s In {"DELETE FROM Quiniela_Calendario WHERE idCompeQuiniela IN (34016, 34017)",
+                       "DELETE FROM Quiniela_Jornadas WHERE idCompeQuiniela IN (34016, 34017)",
+                       "DELETE FROM Quiniela_Cantidades WHERE idCompeQuiniela IN (34016, 34017)",
+                       "DELETE FROM Quiniela_Equipos WHERE idEquipo BETWEEN 34101 AND 34106",
+                       "DELETE FROM Competiciones WHERE idCompe IN (3401, 34016, 34017)",
+                       "DELETE FROM CompeticionesUID_Detalle WHERE idCompe IN (34016, 34017)",
+                       "DELETE FROM Calendario WHERE idCompe = 3401",
+                       "DELETE FROM Servicios WHERE idServicio = 34001"}
+            Sql(s)
+        Next
+        Using p = Process.Start(New ProcessStartInfo("sh", "-c ""mariadb < '" & IO.Path.Combine(Raiz, "db", "034_OEQUINIELA.sql") & "'""") With {.UseShellExecute = False})
+            p.WaitForExit()
+        End Using
+        frm.cbTrans.SelectedIndex = -1
+        frm.cb_JornadaQuiniela.SelectedIndex = -1
+        frm.cb_JornadaQuiniela.SelectedIndex = 0
+        Return frm
+    End Function
+
+    Friend Sub Sql(texto As String)
+        Using cn As New Odbc.OdbcConnection(CADENA)
+            cn.Open()
+            Using cmd As New OdbcCommand(texto, cn)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    Friend Function Valor(texto As String) As Object
+        Using cn As New Odbc.OdbcConnection(CADENA)
+            cn.Open()
+            Using cmd As New OdbcCommand(texto, cn)
+                Return cmd.ExecuteScalar()
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>Runs accion; each message box it opens is answered Yes and its texts are given back.</summary>
+    Friend Function Responder(accion As Action) As String
+        Dim textos As New List(Of String)
+        Dim tmr As New Timer With {.Interval = 200}
+        AddHandler tmr.Tick, Sub()
+                                 For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                     If f.GetType().Name.Contains("MessageBox") Then
+                                         textos.Add(String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+                                                    Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f)))))
+                                         f.DialogResult = DialogResult.Yes
+                                     End If
+                                 Next
+                             End Sub
+        tmr.Start()
+        Try
+            accion()
+        Finally
+            tmr.Stop()
+        End Try
+        Return String.Join(" | ", textos)
+    End Function
+
+    ''' <summary>A click on a cell of the grid's row, as the user gives it (its CellClick handler runs).</summary>
+    Friend Sub Clic(dgv As DataGridView, fila As Integer)
+        GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+            Invoke(dgv, {New DataGridViewCellEventArgs(0, fila)})
+    End Sub
+
+    Friend Function Fila(dgv As DataGridView, columna As String, valor As Object) As Integer
+        For i = 0 To dgv.RowCount - 1
+            If CStr(dgv.Item(columna, i).Value) = CStr(valor) Then Return i
+        Next
+        Return -1
+    End Function
+
+    Friend Sub Elegir(cb As ComboBox, indice As Object)
+        For i = 0 To cb.Items.Count - 1
+            If CStr(cb.Items(i).indice) = CStr(indice) Then cb.SelectedIndex = i : Exit Sub
+        Next
+        Throw New ArgumentException("no item " & CStr(indice))
+    End Sub
+End Module
