@@ -31,6 +31,7 @@ start_db() {
 lay_files() {
   mkdir -p /Drasara/Config /Drasara/log /Drasara/TMP /Drasara/Online /Drasara/BasesDatos /Drasara/Flash "$OUT/Pgm"
   [ -e /drasara ] || ln -s /Drasara /drasara
+  mkdir -p /Drasara/Clf; [ -e /Drasara/clf ] || ln -s Clf /Drasara/clf   # 010 writes to both c:\Drasara\Clf and c:\drasara\clf
   [ -e /Drasara/config ] || ln -s Config /Drasara/config
   # The menu's updates go to the first GsDrasara folder it finds (GetDiscoFromMaquina): make it out/.
   ln -sfn "$OUT" /GsDrasara

@@ -180,6 +180,8 @@ Module Mdl_Stats_NBA
         StatsAccess.url = "http://api.stats.com/v1/stats/DEPORTE/COMPE/?accept=xml&api_key=STATSKEY&sig=CRIPTOSECRET"
         StatsAccess.key = "YOUR_STATS_API_KEY"
         StatsAccess.secret = "YOUR_STATS_API_SECRET"
+        ' El nodo Configuracion/STATS del fichero de configuración (URL, KEY, SECRET), si está, manda.
+        Call STATS_Configuracion()
         ' The signature hashes key, secret and the current second, so the URL must be built just
         ' before the request is made.
         CRIPTOSECRET1970 = SHA.GenerateSHA256String(StatsAccess.key + StatsAccess.secret + SecondsFrom1970)
@@ -194,6 +196,24 @@ Module Mdl_Stats_NBA
         UrlReal = Replace(UrlReal, "CRIPTOSECRET", CRIPTOSECRET1970, 1)
         StatsCrearURLDescarga = (UrlReal)
     End Function
+
+    Public Sub STATS_Configuracion()
+        Dim XmlDoc As New XmlDocument
+        Dim XmlList As XmlNodeList
+
+        Try
+            XmlDoc.XmlResolver = Nothing
+            XmlDoc.Load(DiscoLocal & DIR_CONFIG & FICHERO_CONFIG)
+            XmlList = XmlDoc.SelectNodes("Configuracion/STATS")
+            If XmlList.Count > 0 Then
+                StatsAccess.url = Trim(XmlList.Item(0).SelectSingleNode("@URL").Value)
+                StatsAccess.key = Trim(XmlList.Item(0).SelectSingleNode("@KEY").Value)
+                StatsAccess.secret = Trim(XmlList.Item(0).SelectSingleNode("@SECRET").Value)
+            End If
+        Catch ex As Exception
+            WriteLog("Error, STATS_Configuracion, Err: " & ex.Message)
+        End Try
+    End Sub
 
     Public Function SecondsFrom1970() As String
         Dim origin As DateTime = New DateTime(1970, 1, 1, 0, 0, 0)

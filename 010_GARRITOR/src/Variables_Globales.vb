@@ -152,6 +152,13 @@ Module Variables_Globales
     Public Const DEP_VOP_MAS As Short = 18
     Public Const DEP_VOP_FEM As Short = 118
 
+    ' Deportes cuyo nbEquipo se deja como está al ordenar (OrdenarPorOrdenAlfabetico).
+    Public Enum Deporte As Short
+        Futsal = DEP_FUTSALA_MAS
+        BSK = DEP_BC_MAS
+        Voleibol = DEP_VOL_MAS
+    End Enum
+
 
     ''' <summary>
     ''' The iTipoClf dispatch tests the literal numbers, not these constants.
