@@ -2,6 +2,11 @@ Partial Public Class frmCalendario
     Inherits System.Windows.Forms.Form
 
 #Region "EVENTOS Formularios MDI CHILD"
+    Private Sub frmCalendario_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+        ' El MdiClient tapa todo el formulario: en Mono el Paint del formulario MDI no llega, la carga se hace aquí
+        frmCalendario_Paint(sender, Nothing)
+    End Sub
+
     Private Sub frmCalendario_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         Dim pasoVariable As Integer
         Dim TLinea() As String
