@@ -9,9 +9,11 @@ set -euo pipefail
 ROOT="$(cd "$(dirname "$0")" && pwd)"
 OUT="$ROOT/out"
 export MONO_IOMAP=all
+WINPATHS="$OUT/winpaths.so"   # stubs/winpaths: Windows path names for Mono, preloaded for every mono run and the tests
 
 need_packages() {
   command -v mono >/dev/null && command -v xvfb-run >/dev/null && command -v mariadbd >/dev/null \
+    && command -v gcc >/dev/null && [ -f /usr/include/dlfcn.h ] \
     && python3 -c "import pyftpdlib, aiosmtpd" 2>/dev/null \
     && [ -f /etc/odbcinst.ini ] && grep -q "MariaDB Unicode" /etc/odbcinst.ini && return 1 || return 0
 }
@@ -25,24 +27,20 @@ start_db() {
   for f in "$ROOT"/db/*.sql; do mariadb < "$f"; done
 }
 
-# Lays the tree the code reaches by "\Drasara\..." and "C:\Drasara\..." paths: /Drasara, the folder
-# the programs start in (out/) with C: and c: pointing at /, and the literal backslash names that
-# File.Exists asks for under Mono.
+# Lays the tree the code reaches by "\Drasara\..." and "C:\Drasara\..." paths (the winpaths shim maps them
+# to /Drasara, in any letter case) and the folder the programs start in (out/).
 lay_files() {
   mkdir -p /Drasara/Config /Drasara/log /Drasara/TMP /Drasara/Online /Drasara/BasesDatos /Drasara/Flash "$OUT/Pgm"
-  [ -e /drasara ] || ln -s /Drasara /drasara
-  mkdir -p /Drasara/Clf; [ -e /Drasara/clf ] || ln -s Clf /Drasara/clf   # 010 writes to both c:\Drasara\Clf and c:\drasara\clf
-  [ -e /Drasara/config ] || ln -s Config /Drasara/config
+  mkdir -p /Drasara/Clf   # 010 writes to c:\Drasara\Clf (and c:\drasara\clf, the same folder)
+  mkdir -p /Drasara/Carrusel/OnLine /Drasara/Carrusel/Log   # 002: the CRR files it polls, their copies
   # The menu's updates go to the first GsDrasara folder it finds (GetDiscoFromMaquina): make it out/.
   ln -sfn "$OUT" /GsDrasara
-  ln -sfn /GsDrasara "$OUT/c:\\GsDrasara\\"
   cp "$ROOT/config/CFG_MYSQL_CONNECTION.Xml" /Drasara/Config/
-  for d in "$OUT" "$OUT/Pgm"; do
-    for c in C: c:; do [ -e "$d/$c" ] || ln -s / "$d/$c"; done
-    while read -r name; do
-      [ -n "$name" ] && ln -sf "/${name//\\//}" "$d/C:\\${name}" && ln -sf "/${name//\\//}" "$d/c:\\${name}"
-    done < "$ROOT/config/literal-paths.txt"
-  done
+  cp "$ROOT/config/GSP_CNF_00112.Xml" /Drasara/Config/   # 006: its machines/transmitters configuration
+  # 013: the IRPF letter template, its output folder (c:\Drasara\Doc) and the file the menu copies before it starts it
+  mkdir -p /Drasara/Doc /Drasara/Flash/09999
+  cp "$ROOT/config/013_DORBEREL/carta_colaboradores_irpf.rtf" /Drasara/BasesDatos/
+  cp "$ROOT/config/013_DORBEREL/TCMT_09999.Xml" /Drasara/Flash/09999/
 }
 
 exe_of() {
@@ -57,10 +55,12 @@ case "${1:-}" in
     if need_packages; then
       apt-get update -q
       DEBIAN_FRONTEND=noninteractive apt-get install -y -q mono-complete xvfb mariadb-server odbc-mariadb unixodbc \
-        python3-pyftpdlib python3-aiosmtpd openssl
+        python3-pyftpdlib python3-aiosmtpd openssl gcc libc6-dev
     fi
     start_db
-    lay_files ;;
+    lay_files
+    [ "$WINPATHS" -nt "$ROOT/stubs/winpaths/winpaths.c" ] \
+      || gcc -shared -fPIC -O2 -o "$WINPATHS" "$ROOT/stubs/winpaths/winpaths.c" -ldl ;;
   build)
     dotnet build "$ROOT/Suite.slnx" -nologo -v q -clp:ErrorsOnly ;;
   test)
@@ -68,18 +68,18 @@ case "${1:-}" in
     "$0" build
     cd "$OUT"
     # one test project at a time: they share MariaDB and the local servers' ports
-    xvfb-run -a dotnet test "$ROOT/Suite.slnx" --no-build -nologo -m:1 ;;
+    xvfb-run -a env LD_PRELOAD="$WINPATHS" dotnet test "$ROOT/Suite.slnx" --no-build -nologo -m:1 ;;
   menu|029)
     shift
     "$0" setup >/dev/null
-    cd "$OUT" && exec xvfb-run -a mono OE_MENU_PROGRAMAS.exe "$@" ;;
+    cd "$OUT" && exec xvfb-run -a env LD_PRELOAD="$WINPATHS" mono OE_MENU_PROGRAMAS.exe "$@" ;;
   [0-9][0-9][0-9])
     part=$1; shift
     "$0" setup >/dev/null
     exe=$(exe_of "$part")
     cd "$OUT/Pgm"
-    [ $# -gt 0 ] || set -- "SERVIDOR=localhost&MODOTRABAJO=2&IDUSER=1&NIVELUSER=99"
-    exec xvfb-run -a mono "$exe.exe" "$@" ;;
+    [ $# -gt 0 ] || set -- "SERVIDOR=c:&MODOTRABAJO=2&IDUSER=1&NIVELUSER=99"
+    exec xvfb-run -a env LD_PRELOAD="$WINPATHS" mono "$exe.exe" "$@" ;;
   *)
     sed -n '2,8p' "$0"; exit 2 ;;
 esac

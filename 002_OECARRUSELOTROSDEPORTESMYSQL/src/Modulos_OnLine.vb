@@ -326,7 +326,16 @@ Module Modulos_OnLine
 
 
             ' Classification is only considered when the stored state is 7, which the code treats
-            ' as finished. The branch depends on iTipoFase, which is not set in this function.
+            ' as finished. The branch depends on iTipoFase, the phase type (and NRO_VICTORIAS, the
+            ' play-off wins) of this match's row in the carousel grid.
+            iTipoFase = 0
+            For i = 0 To frmCRR_BC_CRR.dgvPartidos.RowCount - 1
+                If Trim(frmCRR_BC_CRR.dgvPartidos.Item(COL_CRR_BC_IDCOMPE, i).Value) = Trim(CRR_BC.iCompe) AndAlso Trim(frmCRR_BC_CRR.dgvPartidos.Item(COL_CRR_BC_IDCAL, i).Value) = Trim(CRR_BC.idCal) Then
+                    iTipoFase = frmCRR_BC_CRR.dgvPartidos.Item(COL_CRR_BC_IDTIPOFAS, i).Value
+                    NRO_VICTORIAS = frmCRR_BC_CRR.dgvPartidos.Item(COL_CRR_BC_NVICTORIAS, i).Value
+                    Exit For
+                End If
+            Next
             Select Case rsTmp.Fields("idEstado").Value
 
                 Case 7

@@ -60,11 +60,13 @@ Module Modulos_Resultados
 
             '10.04.2018
             ' Se añade la comprobacion de goles fuera siempre y cuando no sea el ultimo partido
+            ' iResultadoJornadaIdaLoc + iResVis is the visitor's aggregate: more than the home
+            ' side's gives "V".
             Select Case iResultadoJornadaIdaLoc + iResVis
                 Case Is > iResultadoJornadaIdaVis + iResLoc
-                    sResultado = "L"
-                Case Is < iResultadoJornadaIdaVis + iResLoc
                     sResultado = "V"
+                Case Is < iResultadoJornadaIdaVis + iResLoc
+                    sResultado = "L"
 
                 Case Else
                     'Empate en el global---> Comprobar goles fuera

@@ -19,7 +19,9 @@ Module Modulos_sql_Compe
         sql = "SELECT DISTINCT CAL.idCompe as idCompe"
         sql = sql & ", nbCompe"
         sql = sql & ", Jornada"
-        sql = sql & ", CodFase"
+        ' The alias gives the grid column the name the code reads it by ("codFase"): Mono's
+        ' DataGridView finds columns by name case-sensitively.
+        sql = sql & ", CodFase as codFase"
         sql = sql & ", DEP.abrConcepto as abrDeporte"
         sql = sql & ", COM.idDeporte "
         sql = sql & " FROM Calendario CAL"

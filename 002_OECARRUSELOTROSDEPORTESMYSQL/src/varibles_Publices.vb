@@ -44,8 +44,6 @@ Module varibles_Publices
     Public bdADO As ADOconnection
     Public bdMySQL As ADODB.Connection          'Conexión a las bases MySQL
     Public bMySQLAbierta As Boolean             'Control si la base se ha abierto
-    Public bdODBC As ODBCconnection
-    Public odbcMySQL As System.Data.Odbc.OdbcConnection
     Public odbcAdapter As System.Data.Odbc.OdbcDataAdapter
 
     Public Unidad_Servidor As String        'Donde está el Servidor
@@ -63,6 +61,9 @@ Module varibles_Publices
     Public Const MODO_TRABAJO_EN_SERVIDOR As Short = 2
 
     Public Usuario_Win As String
+    Public DirApp As String
+    Public Maquina_Origen_Pgm As String, Maquina_Destino_Pgm As String, Path_Arranque_Pgm As String
+    Public USUARIO_NIVEL_DESARROLLADOR As Integer = 100
     Public Maquina As String
     Public bActivate As Boolean
     Public bActivateMain As Boolean

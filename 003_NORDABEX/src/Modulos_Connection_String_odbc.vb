@@ -13,7 +13,7 @@ Module Modulos_Connection_String_odbc
     Public bMySqlConnection As Boolean
 
     Public bdODBC As NORDABEX.ODBCconnection
-    Public odbcMysql As OdbcConnection
+    Public odbcMysql As Odbc.OdbcConnection
 
     Public Const BBDD_ACCESS_2003 = 1
     Public Const BBDD_ACCESS_97 = 2

@@ -47,7 +47,7 @@ Module Modulos_sql_Compe
 
         If bTodas = True Then
             '//......Cargamos todas las opciones del combo
-            controlCombo.Items.Add(New addLista("[TODAS]", -99))
+            controlCombo.Items.Add(New addLista("[TODAS]", -99, 0))
         End If
 
         While Not R.EOF
@@ -60,7 +60,7 @@ Module Modulos_sql_Compe
                     ' Sport headers are shown only when iDep is negative. A header's value is the
                     ' sport id negated (sport 3 gives -3), so callers can tell headers from
                     ' competitions by a negative value.
-                    controlCombo.Items.Add(New addLista("----------- " & Trim(R!nbDeporte) & " -------------", -1 * R!idDeporte))
+                    controlCombo.Items.Add(New addLista("----------- " & Trim(R!nbDeporte) & " -------------", -1 * R!idDeporte, 0))
                 End If
             End If
 
@@ -440,7 +440,7 @@ Module Modulos_sql_Compe
         cb1.Items.Clear()
 
         While Not R.EOF
-            cb1.Items.Add(New addLista(Trim(R!nbCompe), R!idCompeUnico))
+            cb1.Items.Add(New addLista(Trim(R!nbCompe), R!idCompeUnico, 0))
             R.MoveNext()
         End While
         R.Close()
@@ -541,7 +541,7 @@ Module Modulos_sql_Compe
         cb1.Items.Clear()
 
         While Not R.EOF
-            cb1.Items.Add(New addLista(Trim(R!Jornada), R!Jornada))
+            cb1.Items.Add(New addLista(Trim(R!Jornada), R!Jornada, 0))
             R.MoveNext()
         End While
         R.Close()
@@ -566,7 +566,7 @@ Module Modulos_sql_Compe
         cb1.Items.Clear()
 
         While Not R.EOF
-            cb1.Items.Add(New addLista(Trim(R!Jornada), R!Jornada))
+            cb1.Items.Add(New addLista(Trim(R!Jornada), R!Jornada, 0))
             R.MoveNext()
         End While
         R.Close()
@@ -594,7 +594,7 @@ Module Modulos_sql_Compe
         cb1.Items.Clear()
 
         While Not R.EOF
-            cb1.Items.Add(New addLista(Trim(R!nbConcepto), R!CodFase))
+            cb1.Items.Add(New addLista(Trim(R!nbConcepto), R!CodFase, 0))
             R.MoveNext()
         End While
         R.Close()

@@ -56,6 +56,21 @@ Module Modulos_sql_Servidores
         rsMaquinas.Close()
 
     End Sub
+    ''' <summary>
+    ''' Unidades (DiscoDat) de las máquinas con transmisor, como texto, para FrmTransmisor.
+    ''' </summary>
+    Public Sub Sacar_Maquinas_Transmisor(ByVal controlCombo As System.Windows.Forms.ComboBox)
+        Dim rsMaquinas As New ADODB.Recordset
+
+        rsMaquinas.Open("SELECT DiscoDat FROM Maquinas WHERE Servidor <> -1 AND Transmisor = 1 ORDER BY nbMaquina", bdMySQL)
+        controlCombo.Items.Clear()
+        Do While rsMaquinas.EOF = False
+            controlCombo.Items.Add(Trim(rsMaquinas.Fields("DiscoDat").Value))
+            rsMaquinas.MoveNext()
+        Loop
+        rsMaquinas.Close()
+
+    End Sub
     Public Function Sacar_Unidad_Servidor() As String
         Dim unidadServidor As String
 

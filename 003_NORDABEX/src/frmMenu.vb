@@ -91,6 +91,9 @@ Public Class frmMenu
                 End Select
         End Select
 
+        ' The list loaders read odbcMysql: it is opened on the same mode, and FormClosing closes both.
+        bMySQLAbierta = Abrir_BBDD_MySQL_ODBC("W", Environment.Is64BitProcess, User_MySQL)
+
         StatusStripCAL.Items.Item(0).Text = "Servidor MySQL"
         StatusStripCAL.Items.Item(1).Text = User_MySQL
 

@@ -64,10 +64,8 @@ Public Class frmXml_Alineaciones
         Sacar_Plantilla(dgvReservas_Loc, CInt(frmCompe.txt_idCompe.Text), CInt(frmPartidos.dgvPar.Item("idLoc", iRowPartido).Value), "0,10", 10, txtReservas_Loc, idFormato)
 
         '-- visitante
-        Sacar_Plantilla(dgvTitulares_Vis, CInt(frmCompe.txt_idCompe.Text), CInt(frmPartidos.dgvPar.Item("idvis", iRowPartido).Value), "0,1", 1, txtTitulares_Vis, idFormato)
-        ' "idvis" finds the "idVis" column because DataGridView looks up columns by name ignoring
-        ' case.
-        Sacar_Plantilla(dgvReservas_Vis, CInt(frmCompe.txt_idCompe.Text), CInt(frmPartidos.dgvPar.Item("idvis", iRowPartido).Value), "0,10", 10, txtReservas_Vis, idFormato)
+        Sacar_Plantilla(dgvTitulares_Vis, CInt(frmCompe.txt_idCompe.Text), CInt(frmPartidos.dgvPar.Item("idVis", iRowPartido).Value), "0,1", 1, txtTitulares_Vis, idFormato)
+        Sacar_Plantilla(dgvReservas_Vis, CInt(frmCompe.txt_idCompe.Text), CInt(frmPartidos.dgvPar.Item("idVis", iRowPartido).Value), "0,10", 10, txtReservas_Vis, idFormato)
     End Sub
 
     Private Sub dgvTitulares_Loc_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvTitulares_Loc.CellContentClick
@@ -316,7 +314,7 @@ Public Class frmXml_Alineaciones
                 ' Example: Jornada 5 with codfase 2 gives 205, and Jornada 12 with codfase 0 gives
                 ' 12. Sacar_Convocatoria builds the same value, so both formulas must change
                 ' together.
-                dJornadaFase = CInt(frmPartidos.dgvPar.Item("Jornada", iRowPartido).Value) + CInt(frmPartidos.dgvPar.Item("codfase", iRowPartido).Value) * 100
+                dJornadaFase = CInt(frmPartidos.dgvPar.Item("Jornada", iRowPartido).Value) + CInt(frmPartidos.dgvPar.Item("codFase", iRowPartido).Value) * 100
         End Select
 
         sql = "UPDATE EquiposTemporadas"
@@ -486,7 +484,7 @@ Public Class frmXml_Alineaciones
     Sub Sacar_Convocatoria(ByVal cb As ComboBox, ByVal iCom As Integer, ByVal iEqu As Integer)
         Dim dJornadaFase As Integer
 
-        dJornadaFase = CInt(frmPartidos.dgvPar.Item("Jornada", iRowPartido).Value) + CInt(frmPartidos.dgvPar.Item("codfase", iRowPartido).Value) * 100
+        dJornadaFase = CInt(frmPartidos.dgvPar.Item("Jornada", iRowPartido).Value) + CInt(frmPartidos.dgvPar.Item("codFase", iRowPartido).Value) * 100
 
         sql = "SELECT * FROM EquiposTemporadas"
         sql = sql & " WHERE idCompe = " & Trim(iCom)

@@ -7,6 +7,8 @@ Public Class frmXml_Clientes_TCM
         Me.Top = frmMenu.Top
         Me.Left = frmMenu.Left
 
+        ' The flag is shared with frmXml_Compe, which leaves it True: a new grid needs its check column.
+        bCheckCom = False
         iNroCheckCom = 0
         txtChkCom.Text = Trim(CStr(iNroCheckCom))
 

@@ -284,7 +284,7 @@ Public Class frmXml_Compe_Partidos
                         ' shown and nothing is produced.
                         If dgvPar.Item("idEstado", f).Value = "7" Then ' Directo
                             bSacados = True
-                            If dgvPar.Item("GsDirecto", f).Value = "0" Then
+                            If dgvPar.Item("GSDirecto", f).Value = "0" Then
                                 Call Generar_Xml_POP_MySQL(CInt(frmCompe.txt_idCompe.Text), CInt(frmPartidos.dgvPar.Item("idCal", f).Value), frmPartidos.cbDirectos.SelectedItem.indice)
                             Else
                                 sHoraPar = dgvPar.Item("Día", f).Value + " - " + dgvPar.Item("nbLoc", f).Value + " - " + dgvPar.Item("nbVis", f).Value

@@ -26,7 +26,7 @@ Public Class frmXml_Sistemas
         ' The grids must be filled before the systems are selected below, because
         ' Colocar_Jugadores reads their rows when SelectedIndex changes.
         Sacar_Plantilla(dgvTitulares_Loc, frmCompe.txt_idCompe.Text, frmPartidos.dgvPar.Item("idLoc", iRowPartido).Value, "1", 1, txtTitulares_Loc, tip)
-        Sacar_Plantilla(dgvTitulares_Vis, frmCompe.txt_idCompe.Text, frmPartidos.dgvPar.Item("idvis", iRowPartido).Value, "1", 1, txtTitulares_Vis, tip)
+        Sacar_Plantilla(dgvTitulares_Vis, frmCompe.txt_idCompe.Text, frmPartidos.dgvPar.Item("idVis", iRowPartido).Value, "1", 1, txtTitulares_Vis, tip)
 
 
         '' Combos con los sistemas

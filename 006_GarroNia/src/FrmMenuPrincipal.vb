@@ -80,6 +80,11 @@ Public Class FrmMenuPrincipal
         Me.Label1.Visible = False
     End Sub
 
+    Private Sub FrmMenuPrincipal_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+        ' El MdiClient tapa todo el formulario: en Mono el Paint del formulario MDI no llega, el arranque se hace aquí
+        FrmMenuPrincipal_Paint(sender, Nothing)
+    End Sub
+
     ''' <summary>
     ''' Startup runs in Paint rather than Load so the main window is already on screen when
     ''' FrmSelMaquina is shown as a dialog.

@@ -516,6 +516,11 @@ Module FuncionesComunes
 
     End Sub
 
+    ' Texto de la actividad del temporizador: queda en el log general
+    Public Sub AddTextoTimerAct(ByVal Texto As String)
+        WriteLog(Texto)
+    End Sub
+
     ''' <summary>
     ''' Same behaviour as WriteLog, but it writes to the basket log file.
     ''' </summary>
@@ -1073,6 +1078,7 @@ Salir:
         Try
             XmlParams = XMLCNF.SelectNodes("Configuracion/SDAPI")
             If XmlParams.Count > 0 Then Usuario_SDAPI = Trim(XmlParams.Item(0).SelectSingleNode("@USER").Value)
+            If XmlParams.Count > 0 AndAlso XmlParams.Item(0).SelectSingleNode("@URL") IsNot Nothing Then Servidor_SDAPI = Trim(XmlParams.Item(0).SelectSingleNode("@URL").Value)
             XmlParams = Nothing
             XMLCNF = Nothing
         Catch ex As Exception

@@ -634,7 +634,7 @@ LABEL_FIN:
         Dim szFicheroLimpio As String
         Dim systime As String
         Dim szFecha As String
-        index = InStrRev(szFile, "\")
+        index = InStrRev(Replace(szFile, "/", "\"), "\") ' GetFiles da la ruta con "/" en Mono
         If index Then
             szFicheroLimpio = Mid(szFile, index + 1)
             szDir = Mid(szFile, 1, index)
@@ -672,7 +672,7 @@ LABEL_FIN:
         Dim szFicheroLimpio As String
         Dim systime As String
         Dim szFecha As String
-        index = InStrRev(szFile, "\")
+        index = InStrRev(Replace(szFile, "/", "\"), "\") ' GetFiles da la ruta con "/" en Mono
         If index Then
             szFicheroLimpio = Mid(szFile, index + 1)
             szDir = Mid(szFile, 1, index)

@@ -1,5 +1,4 @@
 Imports System.Xml
-Imports System.String
 Imports Microsoft.VisualBasic.MsgBoxResult
 Imports Microsoft.VisualBasic.Interaction
 Imports System.IO

@@ -407,7 +407,7 @@ Module Mdl_FuncionesLog
                 sFecha = My.Computer.FileSystem.GetFileInfo(fichero).LastWriteTime
                 sAno = String.Format("{0:0000}", Year(CDate(sFecha)))
                 sMes = String.Format("{0:00}", Month(CDate(sFecha)))
-                sDia = String.Format("{0:00}", Day(CDate(sFecha)))
+                sDia = String.Format("{0:00}", DateAndTime.Day(CDate(sFecha)))
                 sHoras = String.Format("{0:00}", Hour(CDate(sFecha)))
                 sMinutos = String.Format("{0:00}", Minute(CDate(sFecha)))
                 sSegundos = String.Format("{0:00}", Second(CDate(sFecha)))

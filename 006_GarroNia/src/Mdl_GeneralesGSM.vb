@@ -178,9 +178,9 @@ Module Mdl_GeneralesGSM
             ' DateSerial rolls overflowing day counts into other months and years, so Day - 365
             ' and Day + 365 give valid dates about a year either side. Both bounds take the form
             ' yyyy-MM-ddT00:00:00.
-            dateAux = DateSerial(Year(Today), Month(Today), Day(Today) - 365)
+            dateAux = DateSerial(Year(Today), Month(Today), DateAndTime.Day(Today) - 365)
             FechaDesde = String.Format("{0:0000}", dateAux.Year) & "-" & String.Format("{0:00}", dateAux.Month) & "-" & String.Format("{0:00}", dateAux.Day) & "T" & "00:00:00"
-            dateAux = DateSerial(Year(Today), Month(Today), Day(Today) + 365)
+            dateAux = DateSerial(Year(Today), Month(Today), DateAndTime.Day(Today) + 365)
             FechaHasta = String.Format("{0:0000}", dateAux.Year) & "-" & String.Format("{0:00}", dateAux.Month) & "-" & String.Format("{0:00}", dateAux.Day) & "T" & "00:00:00"
             Gsm_ActualizarResultados(szFile, FechaDesde, FechaHasta)
             Mdb_Basket_GSM.MoverArchivoDirectorioProcesadosPerform("baseballdata", Trim(strNBA.idCompe), "resultados", szFile)
@@ -219,9 +219,9 @@ Module Mdl_GeneralesGSM
 
             ' The window runs from yesterday 00:00:00 to tomorrow 00:00:00. On the 1st, Day - 1
             ' rolls back to the last day of the previous month.
-            dateAux = DateSerial(Year(Today), Month(Today), Day(Today) - 1)
+            dateAux = DateSerial(Year(Today), Month(Today), DateAndTime.Day(Today) - 1)
             FechaIni = String.Format("{0:0000}", dateAux.Year) & "-" & String.Format("{0:00}", dateAux.Month) & "-" & String.Format("{0:00}", dateAux.Day) & "T" & "00:00:00"
-            dateAux = DateSerial(Year(Today), Month(Today), Day(Today) + 1)
+            dateAux = DateSerial(Year(Today), Month(Today), DateAndTime.Day(Today) + 1)
             FechaFin = String.Format("{0:0000}", dateAux.Year) & "-" & String.Format("{0:00}", dateAux.Month) & "-" & String.Format("{0:00}", dateAux.Day) & "T" & "00:00:00"
 
             Gsm_ActualizarResultados(szFile, FechaIni, FechaFin)

@@ -792,6 +792,8 @@ Module Mdl_Globales
     Public Const USER_SDAPI As String = "SDAPI_OUTLET_KEY"
     Public Const USER_SDAPI_AS As String = "SDAPI_OUTLET_KEY_AS"
     Public Usuario_SDAPI As String
+    ' Servidor de los feeds SDAPI: Configuracion/SDAPI/@URL (SDAPI_Configuracion)
+    Public Servidor_SDAPI As String = "http://api.performfeeds.com"
 
     Public Const DIR_CONFIG = "\Drasara\Config\"
     ''' <summary>
@@ -1164,5 +1166,31 @@ Module Mdl_Globales
     Public URL_COMPETICIONES As String = "http://api.core.garvalor.com/DEPORTE_GSM/get_seasons?&authorized=yes&username=API_USERNAME&authkey=API_AUTHKEY"
     Public URL_PARTIDOS As String = "http://api.core.garvalor.com/DEPORTE_GSM/get_matches?id=SEASON_GSM&type=season&username=API_USERNAME&authkey=API_AUTHKEY"
     Public URL_ROUNDS As String = "http://api.core.garvalor.com/DEPORTE_GSM/get_rounds?season_id=SEASON_GSM&username=API_USERNAME&authkey=API_AUTHKEY"
+
+    Public bEnviadoCalendarioOnMobile As Boolean
+
+    ' Estados de Calendario.idEstado: 0 por jugar, 7 finalizado (los "< 7" de las consultas)
+    Public Enum DBEstadoCalendario As Short
+        PorJugar = 0
+        Finalizado = 7
+    End Enum
+
+    ' Partido cancelado: el mismo idEstado 100 (CANCELLED) que pone la carga SDAPI
+    Public Enum EstadoQuiniela As Short
+        CanceladoUEFA = 100
+    End Enum
+
+    ' idDeporte de Garbeto (Conceptos tipo 50) de los deportes de STATS
+    Public Enum enumDeportes As Short
+        football = 1
+        basket = 3
+        tennis = 12
+        baseball = 20
+    End Enum
+
+    ' Competiciones.opcResultados: 4 = resultados por ELVITRA (F1/F26), como comprueba CheckIFCompeticionActualizable
+    Public Enum enumFutModosTrabajoDatos As Short
+        MFTD_ELVITRA = 4
+    End Enum
 
 End Module

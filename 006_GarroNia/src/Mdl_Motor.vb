@@ -412,7 +412,7 @@ Module Mdl_Motor
     Public Sub ActualizarCompeticionesMotor()
         ' DateSerial rolls day 0 back to the last day of the previous month, so this stays valid
         ' on the first of a month or year.
-        Dim btime As String = Format(DateSerial(Year(Today), Month(Today), Day(Today) - 1), "yyyyMMdd")
+        Dim btime As String = Format(DateSerial(Year(Today), Month(Today), DateAndTime.Day(Today) - 1), "yyyyMMdd")
         Dim fAct As String = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year)
         fAct = fAct & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month)
         fAct = fAct & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)

@@ -459,7 +459,7 @@ Module Mdl_SDAPI
         SDAPI_CompeticionesCambiadas = ""
         SDAPI_CompeticionesPartidosAnadidos = ""
 
-        url = "http://api.performfeeds.com/SPORT/match/USUARIO/?tmcl=SDAPI_IDCOMPETICION&_rt=b&_fmt=xml&live=yes"
+        url = Servidor_SDAPI & "/SPORT/match/USUARIO/?tmcl=SDAPI_IDCOMPETICION&_rt=b&_fmt=xml&live=yes"
 
 
         url = Replace(url, "USUARIO", Usuario_SDAPI)

@@ -1,5 +1,4 @@
 Imports ADODB
-Imports System.IO.File
 Imports ProcesarXML
 Imports System.Xml
 Imports System.Net.Mime.MediaTypeNames
@@ -73,7 +72,7 @@ Module Mdl_SDAPI2
 
         szFic = szDiscoLocal & "\" & "file_" & szFechaYYYYMMDD & ".xml"
 
-        URL = "http://api.performfeeds.com/SPORT/tournamentcalendar/USUARIO?_rt=b"
+        URL = Servidor_SDAPI & "/SPORT/tournamentcalendar/USUARIO?_rt=b"
         URL = Replace(URL, "USUARIO", Usuario_SDAPI)
         URL = Replace(URL, "SPORT", idDeporte)
         Try
@@ -309,7 +308,7 @@ Module Mdl_SDAPI2
         SDAPI_CompeticionesCambiadas = ""
         SDAPI_CompeticionesPartidosAnadidos = ""
 
-        URLgc = "http://api.performfeeds.com/SPORT/match/USUARIO/?tmcl=SDAPI_IDCOMPETICION&_rt=b&_fmt=xml&live=yes"
+        URLgc = Servidor_SDAPI & "/SPORT/match/USUARIO/?tmcl=SDAPI_IDCOMPETICION&_rt=b&_fmt=xml&live=yes"
 
         URLgc = Replace(URLgc, "USUARIO", Usuario_SDAPI)
         URLgc = Replace(URLgc, "SDAPI_IDCOMPETICION", idCompeSDAPI)
@@ -510,7 +509,7 @@ Module Mdl_SDAPI2
         SDAPI_CompeticionesCambiadas = ""
         SDAPI_CompeticionesPartidosAnadidos = ""
 
-        URLgc = "http://api.performfeeds.com/SPORT/match/USUARIO/?tmcl=SDAPI_IDCOMPETICION&_rt=b&_fmt=xml&live=yes"
+        URLgc = Servidor_SDAPI & "/SPORT/match/USUARIO/?tmcl=SDAPI_IDCOMPETICION&_rt=b&_fmt=xml&live=yes"
 
         URLgc = Replace(URLgc, "USUARIO", Usuario_SDAPI)
         URLgc = Replace(URLgc, "SDAPI_IDCOMPETICION", idCompeSDAPI)
@@ -554,13 +553,13 @@ Module Mdl_SDAPI2
         Dim ob As Process
         Select Case Proveedor
             Case 101
-                URL = "http://api.performfeeds.com/SPORT/tournamentcalendar/USUARIO?_rt=b"
+                URL = Servidor_SDAPI & "/SPORT/tournamentcalendar/USUARIO?_rt=b"
                 URL = Replace(URL, "USUARIO", Usuario_SDAPI)
                 URL = Replace(URL, "SPORT", idDeporte)
             Case 100
                 URL = StatsCrearURLDescarga(idDeporte, strSTATS.idCompeSTATS, "leagues", "")
             Case Else
-                URL = "http://api.performfeeds.com/SPORT/tournamentcalendar/USUARIO?_rt=b"
+                URL = Servidor_SDAPI & "/SPORT/tournamentcalendar/USUARIO?_rt=b"
                 URL = Replace(URL, "USUARIO", Usuario_SDAPI)
                 URL = Replace(URL, "SPORT", idDeporte)
         End Select
@@ -892,7 +891,7 @@ Module Mdl_SDAPI2
         SDAPI_CompeticionesCambiadas = ""
         SDAPI_CompeticionesPartidosAnadidos = ""
 
-        URLgc = "http://api.performfeeds.com/SPORT/match/USUARIO/?tmcl=SDAPI_IDCOMPETICION&_rt=b&_fmt=xml&live=yes"
+        URLgc = Servidor_SDAPI & "/SPORT/match/USUARIO/?tmcl=SDAPI_IDCOMPETICION&_rt=b&_fmt=xml&live=yes"
 
         URLgc = Replace(URLgc, "USUARIO", Usuario_SDAPI)
         URLgc = Replace(URLgc, "SDAPI_IDCOMPETICION", idCompeSDAPI)
@@ -1534,7 +1533,7 @@ Module Mdl_SDAPI2
         SDAPI_CompeticionesCambiadas = ""
         SDAPI_CompeticionesPartidosAnadidos = ""
 
-        URLgc = "http://api.performfeeds.com/SPORT/match/USUARIO/?tmcl=SDAPI_IDCOMPETICION&_rt=b&_fmt=xml&live=yes"
+        URLgc = Servidor_SDAPI & "/SPORT/match/USUARIO/?tmcl=SDAPI_IDCOMPETICION&_rt=b&_fmt=xml&live=yes"
 
         URLgc = Replace(URLgc, "USUARIO", Usuario_SDAPI)
         URLgc = Replace(URLgc, "SDAPI_IDCOMPETICION", idCompeSDAPI)

@@ -47,7 +47,7 @@ Module Mdl_SDAPI_Clfs
         End If
         Jornada = AdivinarJoranadaClf(idCompe)
 
-        FicheroOrigenSuperDeporte = "http://api.performfeeds.com/SPORT/standings/USUARIO/?tmcl=SDAPI_IDCOMPETICION&_rt=b&_fmt=xml"
+        FicheroOrigenSuperDeporte = Servidor_SDAPI & "/SPORT/standings/USUARIO/?tmcl=SDAPI_IDCOMPETICION&_rt=b&_fmt=xml"
         ' Placeholders are replaced in order. If a substituted value contains the text of a later
         ' placeholder, that text is replaced too.
         FicheroOrigenSuperDeporte = Replace(FicheroOrigenSuperDeporte, "USUARIO", Usuario_SDAPI)

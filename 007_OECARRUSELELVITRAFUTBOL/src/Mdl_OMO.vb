@@ -3,7 +3,7 @@ Module Mdl_OMO
     ''' The template has five tokens: CCC, SSSS, TT, OMO_USER and OMO_PASSWORD. The downloader
     ''' matches the first three with their leading "=", so only the query values are changed.
     ''' </summary>
-    Public Const ElvitraURLCompeticion As String = "http://omo.akamai.elvitra.net/competition.php?competition=CCC&season_id=SSSS&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
+    Public ElvitraURLCompeticion As String = "http://omo.akamai.elvitra.net/competition.php?competition=CCC&season_id=SSSS&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
     Public Const F1_NAME As String = "srml-CCC-SSSS-results.xml"
     Public Const F1A_NAME As String = "f1a-srml-CCC-SSSS-results.xml"
     Public Const F3_NAME As String = "srml-CCC-SSSS-standings.xml"
@@ -39,9 +39,9 @@ Module Mdl_OMO
     Dim xmlItem As Xml.XmlNodeList
 
     ''' <summary>
-    ''' Reads the credentials from the OMO nodes of the config file. If there are several nodes, the
-    ''' last one wins. If there are none, the current values stay. If the file fails to load, a
-    ''' message box is shown and nothing changes.
+    ''' Reads the credentials and the feed URL template (child URL_COMPETICION) from the OMO nodes of
+    ''' the config file. If there are several nodes, the last one wins. If there are none, the current
+    ''' values stay. If the file fails to load, a message box is shown and nothing changes.
     ''' </summary>
     Public Sub OMO_Sacar_Configuracion()
         Dim xmlDatosConexion As New Xml.XmlDocument
@@ -64,6 +64,10 @@ Module Mdl_OMO
             OMO_USER = Trim(xmlNodeList_CR.Item(i).SelectSingleNode("@USER").Value)
             OMO_PASSWORD = Trim(xmlNodeList_CR.Item(i).SelectSingleNode("@PWD").Value)
             xmlParConfig = xmlNodeList_CR.Item(i).ChildNodes
+            ' <URL_COMPETICION> lleva la plantilla de la URL del feed (a qué servidor se pide)
+            For Each xmlPar As Xml.XmlNode In xmlParConfig
+                If xmlPar.Name = "URL_COMPETICION" Then ElvitraURLCompeticion = Trim(xmlPar.InnerText)
+            Next
         Next
         xmlNodeList_CR = Nothing
 

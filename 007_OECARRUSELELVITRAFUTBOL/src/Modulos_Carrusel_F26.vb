@@ -12,14 +12,14 @@ Module Modulos_Carrusel_F26
     End Sub
     Public Sub Crear_Directorios_Carrusel_Local()
         Dim NewArray
-        NewArray = Array("Carrusel", _
+        NewArray = New String() {"Carrusel", _
                          "Carrusel\" & variables_globales.sFeed_XmlOrigen, _
                          "Carrusel\" & variables_globales.sFeed_XmlOrigen & "\Procesados", _
                          "Carrusel\" & variables_globales.sFeed_XmlOrigen & "\NoProcesados", _
                          "Carrusel\" & variables_globales.sFeed_XmlOrigen & "\Descartados", _
                          "Carrusel\" & variables_globales.sFeed_XmlOrigen & "\Erroneos", _
                          "Carrusel\" & variables_globales.sFeed_XmlOrigen & "\idElvitraDesconocido", _
-                         "Carrusel\" & variables_globales.sFeed_XmlOrigen & "\Desconocido")
+                         "Carrusel\" & variables_globales.sFeed_XmlOrigen & "\Desconocido"}
 
         ' Parents are listed before their children because MkDir creates one level at a time.
         ' Drasara itself must already exist.

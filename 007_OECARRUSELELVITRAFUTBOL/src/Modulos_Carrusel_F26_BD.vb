@@ -48,8 +48,9 @@ Module Modulos_Carrusel_F26_BD
                         Call Grabar_Log_Pruebas(i, sMensaje)
                         Select Case datos_Partido(i).idEstado
                             ' State 7 in the calendar is final. Later feed changes are not
-                            ' applied, and a differing score only raises alert 108.
-                            Case 7
+                            ' applied, and a differing score only raises alert 108. With
+                            ' frmCarrusel.chkNoActualizar unticked a finished match is updated as any other.
+                            Case If(bNoActualizarFinalizados, 7, -1)
                                 Call Grabar_Log_Pruebas(i, vbTab & "FINALIZADO GS. No actualizo")
                                 If datos_Partido(i).ResLoc <> estr_F26(i).game_teams(1).team_score Or datos_Partido(i).ResVis <> estr_F26(i).game_teams(2).team_score Then
                                     Call Grabar_Log_Pruebas(i, vbTab & "EL RESULTADO ES DISTINTO PERO EL PARTIDO ESTÁ FINALIZADO. No actualizo ")

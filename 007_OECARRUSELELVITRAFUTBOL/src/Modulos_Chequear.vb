@@ -54,7 +54,7 @@ Module Modulos_Chequear
         'Borramos las cabeceras existentes
         If dataGrid.ColumnCount > 0 Then
             For iColumna As Integer = 0 To dataGrid.ColumnCount - 1
-                dataGrid.Columns.Remove("C" & Trim(iColumna))
+                dataGrid.Columns.Remove("c" & Trim(iColumna))
             Next
         End If
 

@@ -129,5 +129,93 @@ Module Modulos_Xml
 
     End Sub
 
+    '****************************************************************************************************
+    'Llamadas a las librerías de XML para la competición de Array_Xml: OE_DLL_XML_MYSQL (carrusel CRF,
+    'goleadores DCG, calendario CAL, quiniela) y GARRITOR (clasificación CSF). Apuntan en lstXmlGen el
+    'fichero o el error, y devuelven el código de la librería (0 = OK).
+    '****************************************************************************************************
+    Public Function Preparar_Llamada_Carrusel_MySQL(lstXmlGen As ListBox, i As Integer) As Int16
+        Return Llamar_Generar_Xml(lstXmlGen, "CRF", "COM=" & Trim(Array_Xml(i).iCom) & Parametros_Jornada_Compe(Array_Xml(i).iCom) & "&FEC=" & Trim(Fecha_Compe(Array_Xml(i).iCom)))
+    End Function
+
+    Public Function Preparar_Llamada_Pichichi_MySQL(lstXmlGen As ListBox, iCom As Integer) As Int16
+        Return Llamar_Generar_Xml(lstXmlGen, "DCG", "COM=" & Trim(iCom))
+    End Function
+
+    Public Function Preparar_Llamada_Calendario_MySQL(lstXmlGen As ListBox, iCom As Integer) As Int16
+        Return Llamar_Generar_Xml(lstXmlGen, "CAL", "COM=" & Trim(iCom))
+    End Function
+
+    Public Function Preparar_Llamada_Quiniela_MySQL(lstXmlGen As ListBox) As Int16
+        Return Llamar_Generar_Xml(lstXmlGen, "ACTUALIZA_QUI", "COM=0&JOR=0")
+    End Function
+
+    Public Function Preparar_Llamada_Clasificacion_MySQL(lstXmlGen As ListBox, i As Integer) As Int16
+        Dim sMensaje As String = ""
+        Dim sParam As String
+        Dim iRes As Int16
+
+        sParam = "COM=" & Trim(Array_Xml(i).iCom) & Parametros_Jornada_Compe(Array_Xml(i).iCom)
+        sParam = Replace(sParam, "&JOR=", "&JORINI=1&JORFIN=") & "&XMLCODUNICO=0&XML=1&CLFFIN=0"
+
+        GARRITOR = New GARRITOR.GARRITOR
+        Try
+            iRes = GARRITOR.Generar_Clasificacion(bdMySQL, Unidad_Servidor, Unidad_Servidor, "\Drasara\Flash\", Unidad_OnLine, DirectorioOnline, sParam, sMensaje)
+        Catch ex As Exception
+            iRes = Global.OE_DLL_XML_MYSQL.Codigo_Resultado.Error_XML
+            sMensaje = ex.Message
+        End Try
+        GARRITOR = Nothing
+
+        Apuntar_Xml_Generado(lstXmlGen, "CSF", sParam, iRes, sMensaje)
+        Return iRes
+    End Function
+
+    Private Function Llamar_Generar_Xml(lstXmlGen As ListBox, sTipo As String, sParam As String) As Int16
+        Dim sMensaje As String = ""
+        Dim iRes As Int16
+
+        Try
+            iRes = OE_DLL_XML_MYSQL.Generar_Xml(bdMySQL, sTipo, Unidad_Servidor, Unidad_Servidor, "\Drasara\Flash\", Unidad_OnLine, DirectorioOnline, sParam, sMensaje)
+        Catch ex As Exception
+            iRes = Global.OE_DLL_XML_MYSQL.Codigo_Resultado.Error_XML
+            sMensaje = ex.Message
+        End Try
+
+        Apuntar_Xml_Generado(lstXmlGen, sTipo, sParam, iRes, sMensaje)
+        Return iRes
+    End Function
+
+    Private Sub Apuntar_Xml_Generado(lstXmlGen As ListBox, sTipo As String, sParam As String, iRes As Int16, sMensaje As String)
+        Dim sTexto As String = ">>>> " & Format(Now, "HH:mm:ss") & "-" & sTipo & " " & sParam
+
+        If iRes = 0 Then
+            sTexto = sTexto & " OK " & sMensaje
+        Else
+            sTexto = sTexto & " ERROR " & Trim(iRes) & " " & sMensaje
+        End If
+        lstXmlGen.Items.Add(sTexto)
+        lstXmlGen.TopIndex = lstXmlGen.Items.Count - 1
+        Grabar_Log_Errores(sTexto)
+    End Sub
+
+    'Fase y jornada de la competición en Array_Compe ("&FAS=f&JOR=j"), o "" si aún no se conoce la jornada.
+    Private Function Parametros_Jornada_Compe(iCom As Integer) As String
+        If Array_Compe IsNot Nothing Then
+            For Each compe As t_array In Array_Compe
+                If compe.iCom = iCom AndAlso compe.iJor > 0 Then Return "&FAS=" & Trim(compe.iFas) & "&JOR=" & Trim(compe.iJor)
+            Next
+        End If
+        Return ""
+    End Function
+
+    Private Function Fecha_Compe(iCom As Integer) As String
+        If Array_Compe IsNot Nothing Then
+            For Each compe As t_array In Array_Compe
+                If compe.iCom = iCom AndAlso Trim(compe.sFec) <> "" Then Return compe.sFec
+            Next
+        End If
+        Return sFechaCarrusel
+    End Function
 
 End Module

@@ -148,6 +148,19 @@ Public Class frmCarrusel
         F26_Recorrer_Directorio_XmlOrigen()
     End Sub
 
+    Private Sub btnXmlCarrusel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnXmlCarrusel.Click
+        ' Saca el CRF de las competiciones con servicio de carrusel, como tras una pasada con cambios
+        For i = 0 To UBound(Array_Xml)
+            If Array_Xml(i).iCom = 0 Then Exit For
+            If Array_Xml(i).bCrf Then Array_Xml(i).iCrr += 1
+        Next
+        Sacar_Ficheros_Xml(lstXmlGen)
+    End Sub
+
+    Private Sub chkNoActualizar_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkNoActualizar.CheckedChanged
+        bNoActualizarFinalizados = chkNoActualizar.Checked
+    End Sub
+
     Sub Boton_Comenzar_Pulsado()
 
         Grabar_Log_Goleadores("............................................ BOTÓN ACTUALIZAR PULSADO")
@@ -539,7 +552,8 @@ Public Class frmCarrusel
             End If
 
             ' The moved name is built as F26_<six-digit competition>_<date
-            ' field>_FR<prefix>_FC<carousel date>_T<hhmmss>_football_results.Xml.
+            ' field>_FR<prefix>_FC<carousel date>_T<hhmmss>_football_results.xml, in lower case as the
+            ' "*.xml" that F26_Recorrer_Directorio_A_Procesar lists.
             ' F26_Recorrer_Directorio_A_Procesar reads the competition back from the second "_"
             ' field, so that field must stay first after "F26_" and must contain no underscore.
             sFechaF26_Codificada = "F26_" & iCompeElvitra & "_" & T_PARAM(2)
@@ -552,7 +566,7 @@ Public Class frmCarrusel
             sFechaF26_Codificada = sFechaF26_Codificada & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute)
             sFechaF26_Codificada = sFechaF26_Codificada & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second)
             sFechaF26_Codificada = sFechaF26_Codificada & "_football_results"
-            sFechaF26_Codificada = sFechaF26_Codificada & ".Xml"
+            sFechaF26_Codificada = sFechaF26_Codificada & ".xml"
 
             If bGrabar = False Then
 
@@ -674,7 +688,7 @@ Public Class frmCarrusel
         If dataGrid.ColumnCount > 0 Then
 
             For i = 0 To dataGrid.ColumnCount - 1
-                dataGrid.Columns.Remove("C" & Trim(i))
+                dataGrid.Columns.Remove("c" & Trim(i))
             Next
 
         End If

@@ -11,6 +11,7 @@ Module variables_globales
     'Booleanas 
     Public bPrimeraD As Boolean
     Public bActualizarRojas As Boolean
+    Public bNoActualizarFinalizados As Boolean = True     'frmCarrusel.chkNoActualizar: los partidos finalizados (7) no se actualizan
 
     'Formulario de menu activo
     Public frmMenuActivo As Form
@@ -54,13 +55,9 @@ Module variables_globales
     '*********************************************************************************************************************** 
     '************************************  DECLARACION DE VARIABLES CLASES ODBC ********************************************
 
-    'Accedemos a la BBDD general de Drasara
-    Public bdODBC As ODBCconnection
-
-    'Accedemos a la BBDD MySQL
-    Public odbcMySQL As ODBC.ODBCConnection = Nothing
     ''' <summary>
-    ''' odbcMySQL and odbcAdapter start as Nothing and must be created before use. bMySQLAbierta is
+    ''' bdODBC and odbcMySQL are those of Modulos_Connection_String_odbc. odbcMySQL and odbcAdapter
+    ''' start as Nothing and must be created before use. bMySQLAbierta is
     ''' False until it is set.
     ''' </summary>
     Public odbcAdapter As ODBC.ODBCDataAdapter = Nothing
@@ -166,6 +163,9 @@ Module variables_globales
     '********************************************************************************************************************** 
     Public Usuario_Win As String
     Public Maquina As String
+    Public DirApp As String
+    Public Maquina_Origen_Pgm As String, Maquina_Destino_Pgm As String, Path_Arranque_Pgm As String
+    Public USUARIO_NIVEL_DESARROLLADOR As Integer = 100
 
     Public bActivate As Boolean
     Public bActivateMain As Boolean
@@ -566,6 +566,43 @@ Module variables_globales
     ''' </summary>
     Public Const FECHAS_UN_DIA As Integer = 1
     Public Const FECHAS_MAS_DIAS As Integer = 2
+    Public Enum FECHAS_PARTIDOS As Short
+        FECHA = FECHAS_UN_DIA
+        FECHA_FECHA_MAS_UNO = FECHAS_MAS_DIAS
+    End Enum
+
+    'Procedencia de frmGoles (iProcedencia), de frmEstado (iProcedenciaEstado) y de frmConfiguracion (iFormatoProcedencia)
+    Public Enum PROCEDENCIA As Short
+        PARTI = OPC_PARTIDO
+        COMPE = OPC_JORNADA
+    End Enum
+    Public Const COD_PANTALLA_CARRUSEL_GRID_PARTIDOS As Short = PROCEDENCIA.PARTI
+    Public Const COD_PANTALLA_CARRUSEL_GRID_JORNADA As Short = PROCEDENCIA.COMPE
+    Public Enum PROCEDENCIA_ESTADO As Short
+        PARTIDOS = OPC_ESTADO_PARTIDO
+        CARRUSEL_MANUAL = OPC_ESTADO_MASIVO
+    End Enum
+    Public Enum FORMATO_PROCEDENCIA As Short
+        MODIFICACION_TRANSMISOR = FORMATO_TRANSMISOR
+        MODIFICACION_FECHA = FORMATO_FECHA
+    End Enum
+
+    'Acciones del Carrusel que se graban y se marcan (Marcar_Ficheros_Xml) desde frmGoles
+    Public Const COD_ACCION_GOL_NORMAL As Integer = ACCION_GOL
+    Public Const COD_ACCION_TARJETA_ROJA As Integer = ACCION_TARJETA_ROJA
+    Public Const COD_ACCION_GOL_PROPIA_PUERTA As Integer = ACCION_GOL_PP
+    Public Const COD_ACCION_GOL_PENALTY As Integer = ACCION_GOL_PENALTY
+    Public Const COD_ACCION_GOL_TANDA_PENALTIES As Integer = ACCION_GOL_TANDA_PENALTIS
+    Public Const COD_ACCION_ELIMINAR_ACCION_GOL As Integer = ACCION_DELETE     'cambia el resultado: carrusel, calendario, clasificación, goleadores
+    Public Const COD_ACCION_ELIMINAR_ACCION_ROJA As Integer = 1005             'quitar tarjetas: sólo carrusel
+    Public Const COD_ACCION_BORRADO_NO_MARCA_RESULTADO As Integer = 2          'quitar goles sin tocar el resultado: sólo carrusel
+
+    'Tipo de equipo de la competición (Competiciones.idTipoEquipo)
+    Public Const ID_TIPO_EQUI_COMP As Short = 1
+    Public Const ID_TIPO_EQUI_SELC As Short = 2
+
+    'Sacar_Xml_Carrusel_MySQL no ha sacado ningún XML
+    Public Const NO_XML As Short = -1
 
     Public sParametrosLog As String
 

@@ -32,7 +32,7 @@ Public Class frmArbitros_MNTO
             End Try
             ''---------------------------------------------------------------------------------------------------------------------
             '''Grabamos el Historico del Cambios
-            Registrar_Cambios_Bajas(Nothing, "Arbitros", "idArbitro=" & txt_idArbitro.Text)
+            Registrar_Cambios_Bajas("Arbitros", "idArbitro=" & txt_idArbitro.Text)
             ''---------------------------------------------------------------------------------------------------------------------
             MsgBox("ÁRBITRO ELIMINADO", vbInformation, "")
             Refrescar_Formulario("B", "ÁRBITRO")
@@ -420,7 +420,7 @@ Public Class frmArbitros_MNTO
 
             ''---------------------------------------------------------------------------------------------------------------------
             ''Grabamos el Historico del Cambios
-            Registrar_Cambios(dgvMnto, Nothing, iRowItem, "Arbitros", "idArbitro=" & idArbitro.ToString)
+            Registrar_Cambios(dgvMnto, tbl_tmp.Rows(0), iRowItem, "Arbitros", "idArbitro=" & idArbitro.ToString)
             ''---------------------------------------------------------------------------------------------------------------------
 
             sSql = sSql & " WHERE idArbitro = " & txt_idArbitro.Text

@@ -766,6 +766,18 @@ Public Class frmServicios_UTIL
 
     End Sub
 
+    Private Sub btnCopiarXml_Click(sender As Object, e As EventArgs) Handles btnCopiarXml.Click
+        'Copia a \OnLine\ los xml de \Flash\ de cada servicio de la lista; los que no tienen fichero van a lstFaltan
+        Dim iTot As Integer = 0
+        lstFaltan.Items.Clear()
+        For I As Integer = 0 To dgvSer.RowCount - 1
+            Dim iFicheros As Short = Recorrer_Directorio_Flash(Trim(CStr(dgvSer.Item("SiglasProducto", I).Value)), dgvSer.Item("idCompe", I).Value, dgvSer.Item("idEquipo", I).Value)
+            If iFicheros = 0 Then lstFaltan.Items.Add(Trim(CStr(dgvSer.Item("SiglasProducto", I).Value)) & " " & Trim(CStr(dgvSer.Item("idCompe", I).Value)))
+            iTot = iTot + iFicheros
+        Next
+        MsgBox("PROCESO TERMINADO" & Chr(13) & Chr(13) & "TOTAL FICHEROS COPIADOS: " & Trim(CStr(iTot)), MsgBoxStyle.Information, "")
+    End Sub
+
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
 
         Servicios_Copiar_EntreCompeticiones(30294, 30316)

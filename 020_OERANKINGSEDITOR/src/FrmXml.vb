@@ -151,7 +151,7 @@ Public Class frmXml
 
     End Sub
 
-    Private Sub btnXml_Click(sender As System.Object, e As System.EventArgs) Handles btnXml.Click
+    Private Sub btnXml_Click(sender As System.Object, e As System.EventArgs) Handles btnXml.Click, Button1.Click
         Dim sValores As String = ""
         Dim scadena As String = ""
         Dim i As Short = 0

@@ -940,6 +940,25 @@ Public Class frmEditor
     End Sub
     Private Sub btnEliminar_Click(sender As Object, e As EventArgs) Handles btnEliminar.Click
 
+        ' Borra la tabla elegida en dgvTablas (txt_idTabla) y sus columnas de ClasificacionesXmlDetalle
+        If Trim(txt_idTabla.Text) = "" Then Exit Sub
+        If MsgBox("¿ELIMINAR LA TABLA DE RANKING " & Trim(txt_nbTabla.Text) & "?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "") <> MsgBoxResult.Yes Then Exit Sub
+
+        For Each sTabla As String In {"ClasificacionesXmlDetalle", "ClasificacionesXml"}
+            sqltmp = "DELETE FROM " & sTabla & " WHERE idTabla = ?"
+            Try
+                Dim cmd As New OdbcCommand(sqltmp, odbcMysql)
+                cmd.Parameters.AddWithValue("idTabla", Trim(txt_idTabla.Text))
+                cmd.ExecuteNonQuery()
+            Catch ex As Exception
+                MsgBox("sql = " & Trim(sqltmp) & ", Err: " & ex.ToString)
+                Exit Sub
+            End Try
+        Next
+
+        MsgBox("TABLA DE RANKING ELIMINADA", MsgBoxStyle.Information, "")
+        Call Sacar_Tablas_Deporte()
+
     End Sub
     Private Sub dgvCampos_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvCampos.CellClick
         Dim Col As Integer

@@ -35,7 +35,6 @@ Public Class frmItems
                                                    , "idConcepto" _
                                                    , "" _
                                                    , "-1" _
-                                                   , "" _
                                                    )
 
                 ' Setting the index raises cb_Division_SelectedIndexChanged, which fills lstItems

@@ -435,7 +435,7 @@ Module Modulos_Estadisticas
         ' Eliminar las columnas del grid para recrearlas
         If dataGrid.ColumnCount > 0 Then
             For iCol = 0 To dataGrid.ColumnCount - 1
-                dataGrid.Columns.Remove("C" + Trim(iCol))
+                dataGrid.Columns.Remove("c" + Trim(iCol))
             Next
         End If
         dataGrid.RowHeadersVisible = False
@@ -461,17 +461,18 @@ Module Modulos_Estadisticas
             column(iCol).SortMode = DataGridViewColumnSortMode.NotSortable
         Next
         dataGrid.Columns.AddRange(column)
+        ' Unused slots have width 0: .NET raises a width to the minimum (5), Mono throws, so it is raised here.
         ' Poner las cabeceras del datagrid con la descripcion de la estadistica
         For iCol = 0 To Cols
             ' Each slot writes to the column its ColumnaGRID names. Visible is only applied for
             ' the statistics layout, not the web layout.
             If Not bWeb Then
                 dataGrid.Columns(CInt(t_Columnas_Config(iCol, idTipoJugador).ColumnaGRID)).HeaderText = t_Columnas_Config(iCol, idTipoJugador).DescripcionCorta
-                dataGrid.Columns(CInt(t_Columnas_Config(iCol, idTipoJugador).ColumnaGRID)).Width = CInt(t_Columnas_Config(iCol, idTipoJugador).ColumnaAncho)
+                dataGrid.Columns(CInt(t_Columnas_Config(iCol, idTipoJugador).ColumnaGRID)).Width = Math.Max(CInt(t_Columnas_Config(iCol, idTipoJugador).ColumnaAncho), 5)
                 dataGrid.Columns(CInt(t_Columnas_Config(iCol, idTipoJugador).ColumnaGRID)).Visible = (t_Columnas_Config(iCol, idTipoJugador).Visible <> 0)
             Else
                 dataGrid.Columns(CInt(t_Columnas_WEB(iCol, idTipoJugador).ColumnaGRID_WEB)).HeaderText = t_Columnas_WEB(iCol, idTipoJugador).DescripcionCorta
-                dataGrid.Columns(CInt(t_Columnas_WEB(iCol, idTipoJugador).ColumnaGRID_WEB)).Width = CInt(t_Columnas_WEB(iCol, idTipoJugador).ColumnaAncho)
+                dataGrid.Columns(CInt(t_Columnas_WEB(iCol, idTipoJugador).ColumnaGRID_WEB)).Width = Math.Max(CInt(t_Columnas_WEB(iCol, idTipoJugador).ColumnaAncho), 5)
             End If
         Next
         ' Anchura de campos
@@ -1421,7 +1422,6 @@ Salir:
                                     Next
                                     sql = sql + " WHERE idCompe = " + Trim(iCom)
                                     sql = sql + "   AND idEquipo = " + Trim(iEqu)
-                                    sql = sql + "   AND idCal       = " + Trim(str_Partido.idCal)
                                     sql = sql + "   AND idJugador   = " + Parametro_Sql(Cmd, dgvEST_POR.Item(99, i).Value)
 
                                     Try

@@ -27,20 +27,20 @@ Module Modulos_sql_Calendario
 
         Select Case iTipoCompe
             Case 7
-                strquery += ", '' AS resLoc"
-                strquery += ", '' AS resVis"
+                strquery += ", '' AS ResLoc"
+                strquery += ", '' AS ResVis"
             Case Else
                 ' Rows with idEstado 0 show blank scores, so stored results only appear once the
                 ' fixture has a status.
                 strquery += ", CASE CAL.idEstado "
                 strquery += "    WHEN 0 THEN ''"
                 strquery += "    ELSE   resLoc"
-                strquery += "  END as resLoc"
+                strquery += "  END as ResLoc"
 
                 strquery += ", CASE CAL.idEstado "
                 strquery += "    WHEN 0 THEN ''"
                 strquery += "    ELSE   resVis"
-                strquery += "  END as resVis"
+                strquery += "  END as ResVis"
         End Select
 
         strquery += ", CASE idVis2 "
@@ -191,7 +191,7 @@ Module Modulos_sql_Calendario
         Next
 
         ' Each name here must match an alias in the query. Renaming an alias makes these lookups
-        ' throw. Name lookup ignores case, so "ResLoc" finds "resLoc".
+        ' throw.
         dgv.Columns("Jornada").Width = 50
         dgv.Columns("Grupo").Width = 50
         dgv.Columns("Día").Width = 80
@@ -205,8 +205,8 @@ Module Modulos_sql_Calendario
         dgv.Columns("nbLoc").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
         dgv.Columns("nbVis").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
 
-        dgv.Columns("resLoc").HeaderText = "Resultado Loc"
-        dgv.Columns("resVis").HeaderText = "Resultado Vis"
+        dgv.Columns("ResLoc").HeaderText = "Resultado Loc"
+        dgv.Columns("ResVis").HeaderText = "Resultado Vis"
 
         dgv.Columns("nbLoc").HeaderText = "Local"
         dgv.Columns("nbVis").HeaderText = "Visitante"
@@ -218,15 +218,15 @@ Module Modulos_sql_Calendario
                 dgv.Columns("nbLoc").Width = 270
                 dgv.Columns("nbLoc").HeaderText = "Etapa / G.Premio"
                 dgv.Columns("nbVis").Visible = False
-                dgv.Columns("resLoc").Visible = False
-                dgv.Columns("resVis").Visible = False
+                dgv.Columns("ResLoc").Visible = False
+                dgv.Columns("ResVis").Visible = False
 
             Case 8
                 dgv.Columns("nbLoc").Width = 270
                 dgv.Columns("nbLoc").HeaderText = "Etapa / G.Premio"
                 dgv.Columns("nbVis").Visible = False
-                dgv.Columns("resLoc").Visible = False
-                dgv.Columns("resVis").Visible = False
+                dgv.Columns("ResLoc").Visible = False
+                dgv.Columns("ResVis").Visible = False
             End Select
 
         ' Old button columns are removed first so a reload does not add them a second time.
@@ -288,8 +288,8 @@ Module Modulos_sql_Calendario
         dgv.Columns("nbLoc").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
         dgv.Columns("nbVis").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
 
-        dgv.Columns("resLoc").HeaderText = "Resultado Loc"
-        dgv.Columns("resVis").HeaderText = "Resultado Vis"
+        dgv.Columns("ResLoc").HeaderText = "Resultado Loc"
+        dgv.Columns("ResVis").HeaderText = "Resultado Vis"
 
         dgv.Columns("nbLoc").HeaderText = "Local"
         dgv.Columns("nbVis").HeaderText = "Visitante"
@@ -320,11 +320,11 @@ Module Modulos_sql_Calendario
         strquery += ", CASE CAL.idEstado "
         strquery += "    WHEN 0 THEN ''"
         strquery += "    ELSE   resLoc"
-        strquery += "  END as resLoc"
+        strquery += "  END as ResLoc"
         strquery += ", CASE CAL.idEstado "
         strquery += "    WHEN 0 THEN ''"
         strquery += "    ELSE   resVis"
-        strquery += "  END as resVis"
+        strquery += "  END as ResVis"
         strquery += ", CASE idVis2 "
         strquery += "    WHEN 0 THEN nbVis"
         strquery += "    ELSE    CONCAT( nbVis , ' # ' , nbVis2)"
@@ -406,8 +406,8 @@ Module Modulos_sql_Calendario
         strquery += ", nbLoc as nbLocAux"
 
         strquery += ", PRU.Fecha as FechaPrueba"
-        strquery += ", '' AS resLoc"
-        strquery += ", '' AS resVis"
+        strquery += ", '' AS ResLoc"
+        strquery += ", '' AS ResVis"
 
         strquery += " FROM Calendario CAL"
 

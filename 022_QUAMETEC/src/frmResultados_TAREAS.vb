@@ -302,11 +302,11 @@ Public Class frmResultados_TAREAS
         sqlCal += ", CASE CAL.idEstado " ' Oculto el resultado porque no esta marcado como finalizado
         sqlCal += "    WHEN 0 THEN ''"
         sqlCal += "    ELSE   resLoc"
-        sqlCal += "  END as resLoc"
+        sqlCal += "  END as ResLoc"
         sqlCal += ", CASE CAL.idEstado " ' Oculto el resultado porque no esta marcado como finalizado
         sqlCal += "    WHEN 0 THEN ''"
         sqlCal += "    ELSE   resVis"
-        sqlCal += "  END as resVis"
+        sqlCal += "  END as ResVis"
         sqlCal += ", nbCompe"
         sqlCal += ", DEP.abrConcepto as abrDeporte"
         sqlCal += ", EST.nbConcepto as Estado"
@@ -580,8 +580,8 @@ Public Class frmResultados_TAREAS
         sqlCal += ", CASE QUI.idEstado " ' Oculto el resultado porque no esta marcado como finalizado
         sqlCal += "    WHEN 0 THEN ''"
         sqlCal += "    ELSE   Signo"
-        sqlCal += "  END as resLoc"
-        sqlCal += ", '' as resVis"
+        sqlCal += "  END as ResLoc"
+        sqlCal += ", '' as ResVis"
         sqlCal += ", 'QUINIELA' as nbCompe"
         sqlCal += ", 'FU M' as abrDeporte"
         sqlCal += ", EST.nbConcepto as Estado"

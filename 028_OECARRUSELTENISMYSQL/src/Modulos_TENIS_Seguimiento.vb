@@ -198,7 +198,7 @@ Module Modulos_TENIS_Seguimiento
         '------------------------------------
         If dataGrid.ColumnCount > 0 Then
             For i As Int16 = 0 To dataGrid.ColumnCount - 1
-                dataGrid.Columns.Remove("C" & Trim(CStr(i)))
+                dataGrid.Columns.Remove("c" & Trim(CStr(i)))
             Next
         End If
         With dataGrid

@@ -18,7 +18,7 @@ Public Class frmCarrusel_TENIS
         If Trim(LineaComandos) <> "" Then
             'hay que buscar parametros servidor
             Dim Parametros() As String = Split(LineaComandos, "&")
-            For i As Integer = 1 To UBound(Parametros)
+            For i As Integer = 0 To UBound(Parametros)
                 Dim Ordenes() As String = Split(Parametros(i), "=")
                 Select Case UCase(Ordenes(0))
                     Case "SERVIDOR"
@@ -92,6 +92,9 @@ Public Class frmCarrusel_TENIS
         End If 'si no ha definiado usuario
 
         'aqui ya sabe usuario
+
+        'conexión ODBC (estados del partido, máquinas transmisor)
+        Abrir_BBDD_MySQL_ODBC("W", Environment.Is64BitProcess, User_MySQL)
 
 
         IsMdiContainer = True
@@ -174,7 +177,13 @@ Public Class frmCarrusel_TENIS
         Me.txtFecha.Text = Mid(sFechaCarrusel, 7, 2) & "-" & Mid(sFechaCarrusel, 5, 2) & "-" & Mid(sFechaCarrusel, 1, 4)
 
         bActivateMain = True 'ya puede carrusel activar el primer formulario
+        LineaComandos = Command()
 
+    End Sub
+
+    Private Sub frmCarrusel_TENIS_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
+        ' Sin gestor de ventanas (Xvfb) Mono no da el Activated: la carga se hace también aquí (bActivateMain la hace una vez)
+        frmCarrusel_TENIS_Activated(sender, e)
     End Sub
 
     Private Sub btnSeguimiento_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSeguimiento.Click

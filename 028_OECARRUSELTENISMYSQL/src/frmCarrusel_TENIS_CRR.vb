@@ -263,7 +263,7 @@ Public Class frmCarrusel_TENIS_CRR
 
         If dataGrid.ColumnCount > 0 Then
             For iCont = 0 To dataGrid.ColumnCount - 1
-                dataGrid.Columns.Remove("C" & Trim(iCont))
+                dataGrid.Columns.Remove("c" & Trim(iCont))
             Next
         End If
 

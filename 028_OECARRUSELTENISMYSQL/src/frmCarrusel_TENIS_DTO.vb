@@ -276,7 +276,7 @@ Public Class frmCarrusel_TENIS_DTO
         'borramos las columnas si existen o si cambia el documento directo.
         If (dataGrid.ColumnCount > 0) Then
             For iColum = 0 To dataGrid.ColumnCount - 1
-                dataGrid.Columns.Remove("C" & Trim(iColum))
+                dataGrid.Columns.Remove("c" & Trim(iColum))
             Next
         End If
 

@@ -54,8 +54,6 @@ Module varibles_Publices
     Public bdMySQL As ADODB.Connection
     Public bMySQLAbierta As Boolean
     '--------------
-    Public bdODBC As ODBCconnection
-    Public odbcMySQL As System.Data.Odbc.OdbcConnection
     Public odbcAdapter As System.Data.Odbc.OdbcDataAdapter
     '--------------------------
 
@@ -82,6 +80,9 @@ Module varibles_Publices
     'Datos del usuario logado y Deporte Activo
     '----------------------------------------------------
     Public Usuario_Win As String
+    Public DirApp As String
+    Public Maquina_Origen_Pgm As String, Maquina_Destino_Pgm As String, Path_Arranque_Pgm As String
+    Public USUARIO_NIVEL_DESARROLLADOR As Integer = 100
     Public Maquina As String
     Public bActivate As Boolean
     Public bActivateMain As Boolean

@@ -315,6 +315,8 @@ Module Mdl_Stats_NBA
 
         DatosGenerales.StatsAccess.key = "YOUR_STATS_API_KEY"
         DatosGenerales.StatsAccess.secret = "YOUR_STATS_API_SECRET"
+        ' El nodo Configuracion/STATS del fichero de configuración (URL, KEY, SECRET), si está, manda.
+        STATS_Configuracion()
 
         ' The signature is SHA-256 of key, secret and the current Unix second. The URL is
         ' therefore different every second and should be built just before it is used.
@@ -327,6 +329,21 @@ Module Mdl_Stats_NBA
 
         StatsCrearURLDescarga = newUrl
     End Function
+
+    Public Sub STATS_Configuracion()
+        Try
+            Dim XmlDoc As New Xml.XmlDocument
+            XmlDoc.Load(DatosGenerales.DiscoLocal & DIR_CONFIG & FICHERO_CONFIG)
+            Dim xmlNodo As Xml.XmlNode = XmlDoc.SelectSingleNode("Configuracion/STATS")
+            If xmlNodo IsNot Nothing Then
+                DatosGenerales.StatsAccess.url = Trim(xmlNodo.Attributes("URL").Value)
+                DatosGenerales.StatsAccess.key = Trim(xmlNodo.Attributes("KEY").Value)
+                DatosGenerales.StatsAccess.secret = Trim(xmlNodo.Attributes("SECRET").Value)
+            End If
+        Catch ex As Exception
+            WriteLog("Error, STATS_Configuracion, Err: " & ex.Message)
+        End Try
+    End Sub
 
     Public Function SecondsFrom1970() As String
         'Contamos los segunso que han pasado desde el 1-1-1970

@@ -1,0 +1,7 @@
+Public Class frmCompeticiones_CLASI
+
+    Public Sub Cambiar_de_Deporte()
+        Cargar_Competiciones_DataGrid(dgvCompe, CodigoDeporte)
+    End Sub
+
+End Class

@@ -1,0 +1,78 @@
+-- 007_OECARRUSELELVITRAFUTBOL (football results carousel fed by the Elvitra F26 feed): the columns its jobs read
+-- and write, the competition 7001 (Elvitra 7101) with three matches on today's date (each load moves them to
+-- today, unplayed, and their UTC kick-off 3 hours back, so the feed is asked for), its teams, players and products, the
+-- football match states and two transmitters.
+USE rallalin_allsports;
+
+CREATE TABLE IF NOT EXISTS Competiciones (idCompe INT NOT NULL PRIMARY KEY);
+ALTER TABLE Competiciones ADD COLUMN IF NOT EXISTS nbCompe VARCHAR(100) NOT NULL DEFAULT '',
+  ADD COLUMN IF NOT EXISTS idDeporte INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS idEstado INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS idCompeElvitra INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS idSeasonElvitra INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS idCompeUnico INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS idTipoEquipo INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS opcCarrusel INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS opcAgencia INT NOT NULL DEFAULT 0;
+CREATE TABLE IF NOT EXISTS CompeticionesFases (idCompe INT NOT NULL, CodFase INT NOT NULL, PRIMARY KEY (idCompe, CodFase));
+ALTER TABLE CompeticionesFases ADD COLUMN IF NOT EXISTS TFases INT NOT NULL DEFAULT 0;
+CREATE TABLE IF NOT EXISTS Calendario (idCompe INT NOT NULL, idCal INT NOT NULL, PRIMARY KEY (idCompe, idCal));
+ALTER TABLE Calendario ADD COLUMN IF NOT EXISTS CodFase INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS Jornada INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS Fecha VARCHAR(8) NOT NULL DEFAULT '', ADD COLUMN IF NOT EXISTS Hora VARCHAR(4) NOT NULL DEFAULT '',
+  ADD COLUMN IF NOT EXISTS FechaUTC VARCHAR(20) NOT NULL DEFAULT '',
+  ADD COLUMN IF NOT EXISTS idLoc INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS idVis INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS nbLoc VARCHAR(100) NOT NULL DEFAULT '', ADD COLUMN IF NOT EXISTS nbVis VARCHAR(100) NOT NULL DEFAULT '',
+  ADD COLUMN IF NOT EXISTS ResLoc INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS ResVis INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS PenLoc INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS PenVis INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS idEstado INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS Clf VARCHAR(2) NOT NULL DEFAULT '',
+  ADD COLUMN IF NOT EXISTS idCalElvitra INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS opcQuiniela INT NOT NULL DEFAULT 0;
+CREATE TABLE IF NOT EXISTS Equipos (idEquipo INT NOT NULL PRIMARY KEY);
+ALTER TABLE Equipos ADD COLUMN IF NOT EXISTS nbEquipo VARCHAR(100) NOT NULL DEFAULT '', ADD COLUMN IF NOT EXISTS idEquipoElvitra INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS idDeporte INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS Pais VARCHAR(10) NOT NULL DEFAULT '';
+CREATE TABLE IF NOT EXISTS EquiposTemporadas (idCompe INT NOT NULL, idEquipo INT NOT NULL, PRIMARY KEY (idCompe, idEquipo));
+CREATE TABLE IF NOT EXISTS Jugadores (idJugador INT NOT NULL PRIMARY KEY);
+ALTER TABLE Jugadores ADD COLUMN IF NOT EXISTS nbJugador VARCHAR(100), ADD COLUMN IF NOT EXISTS Dorsal VARCHAR(5) NOT NULL DEFAULT '',
+  ADD COLUMN IF NOT EXISTS idEquipo INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS idEquipoSeleccion INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS idJugadorElvitra INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS idDeporte INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS Pais VARCHAR(10) NOT NULL DEFAULT '';
+CREATE TABLE IF NOT EXISTS Servicios (idServicio INT NOT NULL PRIMARY KEY);
+ALTER TABLE Servicios ADD COLUMN IF NOT EXISTS idCompe INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS siglasProducto VARCHAR(10);
+CREATE TABLE IF NOT EXISTS Maquinas (nbMaquina VARCHAR(50) NOT NULL PRIMARY KEY);
+ALTER TABLE Maquinas ADD COLUMN IF NOT EXISTS DiscoDat VARCHAR(100) NOT NULL DEFAULT '',
+  ADD COLUMN IF NOT EXISTS Servidor INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS Transmisor INT NOT NULL DEFAULT 0;
+CREATE TABLE IF NOT EXISTS ConceptosDeportes (idDeporte INT NOT NULL, idTipo INT NOT NULL, idConcepto INT NOT NULL, PRIMARY KEY (idDeporte, idTipo, idConcepto));
+ALTER TABLE ConceptosDeportes ADD COLUMN IF NOT EXISTS nbConcepto VARCHAR(100) NOT NULL DEFAULT '';
+-- Carrusel: the match events (goals 1/3/4/30, red cards 2, state changes 1001-1008) with their Elvitra ids.
+CREATE TABLE IF NOT EXISTS Carrusel (idCarrusel INT NOT NULL AUTO_INCREMENT PRIMARY KEY);
+ALTER TABLE Carrusel ADD COLUMN IF NOT EXISTS idCompe INT, ADD COLUMN IF NOT EXISTS idCal INT, ADD COLUMN IF NOT EXISTS idAccion INT,
+  ADD COLUMN IF NOT EXISTS Parte INT, ADD COLUMN IF NOT EXISTS Minuto INT, ADD COLUMN IF NOT EXISTS Segundo INT,
+  ADD COLUMN IF NOT EXISTS idEquipo INT, ADD COLUMN IF NOT EXISTS idJugador INT, ADD COLUMN IF NOT EXISTS nbJugador VARCHAR(100),
+  ADD COLUMN IF NOT EXISTS Dorsal INT, ADD COLUMN IF NOT EXISTS iGolesLoc INT, ADD COLUMN IF NOT EXISTS iGolesVis INT,
+  ADD COLUMN IF NOT EXISTS idDeleted INT DEFAULT 0, ADD COLUMN IF NOT EXISTS Jornada INT, ADD COLUMN IF NOT EXISTS CodFase INT,
+  ADD COLUMN IF NOT EXISTS idCalElvitra INT, ADD COLUMN IF NOT EXISTS idEvento VARCHAR(50), ADD COLUMN IF NOT EXISTS idEstado INT DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS FechaReal VARCHAR(8), ADD COLUMN IF NOT EXISTS HoraReal VARCHAR(6),
+  ADD COLUMN IF NOT EXISTS UsrAlta VARCHAR(150), ADD COLUMN IF NOT EXISTS UsrBaja VARCHAR(150),
+  ADD COLUMN IF NOT EXISTS idEquipoElvitra INT, ADD COLUMN IF NOT EXISTS idJugadorElvitra INT, ADD COLUMN IF NOT EXISTS Identificador INT;
+
+-- Football match states (common ones, idDeporte 0, are loaded by other parts too).
+INSERT IGNORE INTO ConceptosDeportes (idDeporte, idTipo, idConcepto, nbConcepto) VALUES
+  (0, 8, 0, 'SIN COMENZAR'), (0, 8, 7, 'FINALIZADO'), (0, 8, 8, 'SUSPENDIDO'), (0, 8, 9, 'APLAZADO'),
+  (1, 8, 1, '1ª PARTE'), (1, 8, 2, 'DESCANSO'), (1, 8, 3, '2ª PARTE'), (1, 8, 4, '1ª PRÓRROGA'), (1, 8, 5, '2ª PRÓRROGA'),
+  (1, 8, 6, 'PENALTIS');
+INSERT IGNORE INTO Maquinas (nbMaquina, DiscoDat, Servidor, Transmisor) VALUES ('TRANSMISOR07', 'c:', 0, 1), ('REMOTO07', 'REMOTO', 0, 1);
+
+INSERT IGNORE INTO Competiciones (idCompe, nbCompe, idDeporte, idEstado, idCompeElvitra, idSeasonElvitra, idCompeUnico, idTipoEquipo,
+  opcCarrusel, opcAgencia) VALUES (7001, 'Liga Carrusel Fútbol', 1, 0, 7101, 2024, 7001, 1, -1, 0);
+INSERT IGNORE INTO CompeticionesFases (idCompe, CodFase, TFases) VALUES (7001, 1, 3);
+INSERT IGNORE INTO Equipos (idEquipo, nbEquipo, idEquipoElvitra, idDeporte, Pais) VALUES
+  (7001, 'Leones', 7301, 1, 'ESP'), (7002, 'Osos', 7302, 1, 'ESP'), (7003, 'Lobos', 7303, 1, 'ESP'), (7004, 'Linces', 7304, 1, 'ESP'),
+  (7005, 'Toros', 7305, 1, 'ESP'), (7006, 'Ciervos', 7306, 1, 'ESP');
+INSERT IGNORE INTO EquiposTemporadas (idCompe, idEquipo) VALUES (7001, 7001), (7001, 7002), (7001, 7003), (7001, 7004), (7001, 7005), (7001, 7006);
+INSERT IGNORE INTO Jugadores (idJugador, nbJugador, Dorsal, idEquipo, idJugadorElvitra, idDeporte, Pais) VALUES
+  (7001, 'Ruiz', '9', 7001, 7401, 1, 'ESP'), (7002, 'Gómez', '4', 7002, 7402, 1, 'ESP'),
+  (7003, 'Pardo', '10', 7003, 7403, 1, 'ESP'), (7004, 'Luna', '7', 7004, 7404, 1, 'ESP'), (7005, 'Sanz', '11', 7005, 7405, 1, 'ESP');
+INSERT IGNORE INTO Servicios (idServicio, idCompe, siglasProducto) VALUES (7001, 7001, 'CRF'), (7002, 7001, 'CNF');
+-- Round 5 today: 7201 and 7202 are in the F26 file made for the run (config/007_F26/competition.php); 7203 is not.
+-- Each load starts them again unplayed, without events.
+INSERT INTO Calendario (idCompe, idCal, CodFase, Jornada, Fecha, Hora, FechaUTC, idLoc, idVis, nbLoc, nbVis, idCalElvitra) VALUES
+  (7001, 7001, 1, 5, DATE_FORMAT(CURDATE(), '%Y%m%d'), '0001', DATE_FORMAT(UTC_TIMESTAMP() - INTERVAL 3 HOUR, '%Y-%m-%dT%H:%i:%s'), 7001, 7002, 'Leones', 'Osos', 7201),
+  (7001, 7002, 1, 5, DATE_FORMAT(CURDATE(), '%Y%m%d'), '0002', DATE_FORMAT(UTC_TIMESTAMP() - INTERVAL 3 HOUR, '%Y-%m-%dT%H:%i:%s'), 7003, 7004, 'Lobos', 'Linces', 7202),
+  (7001, 7003, 1, 5, DATE_FORMAT(CURDATE(), '%Y%m%d'), '2359', DATE_FORMAT(UTC_TIMESTAMP() - INTERVAL 3 HOUR, '%Y-%m-%dT%H:%i:%s'), 7005, 7006, 'Toros', 'Ciervos', 7203)
+  ON DUPLICATE KEY UPDATE Fecha = VALUES(Fecha), FechaUTC = VALUES(FechaUTC), ResLoc = 0, ResVis = 0, PenLoc = 0, PenVis = 0, idEstado = 0, Clf = '';
+DELETE FROM Carrusel WHERE idCompe = 7001;

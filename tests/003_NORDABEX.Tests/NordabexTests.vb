@@ -1,0 +1,172 @@
+Imports NORDABEX
+
+''' <summary>The jobs of NORDABEX.exe, each from the menu its start opens, on the data of db/003.</summary>
+Public Class NordabexTests
+
+    <Fact>
+    Public Sub Arranque_abre_las_conexiones_y_la_barra_de_estado()
+        Dim frm = Menu()
+        Assert.True(bMySQLAbierta)
+        Assert.Equal("drasara", frm.StatusStripCAL.Items(1).Text)
+        Assert.Equal("Local", frm.StatusStripCAL.Items(3).Text)
+        Assert.Equal("Final", Array_Titulos_Fases(1))
+    End Sub
+
+    <Fact>
+    Public Sub Clasificacion_calcula_con_GARRITOR_y_genera_CNC_y_CSF()
+        Dim frm = Menu()
+        IO.File.Delete("/Drasara/Flash/30001/CSF_30001.Xml")
+        Dim txt = Responder(Of frmXml_Compe)(Sub() frm.btn_CNC_CSF.PerformClick(),
+            Sub(f)
+                Marcar_Competicion(f, 30001)
+                Assert.Equal("1", f.txtChkCom.Text)
+                Assert.Contains("FICHEROS GENERADOS", Mensajes(Sub() f.btnXml.PerformClick()))
+                Assert.Equal({"CNC", "CSF"}, Enumerable.Range(1, 2).Select(Function(i) CStr(f.dgvXml.Item(1, i).Value)))
+            End Sub)
+        Assert.True(IO.File.Exists("/Drasara/Flash/30001/CNC_30001.Xml"))
+        Assert.Contains("Arga CF", IO.File.ReadAllText("/Drasara/Flash/30001/CSF_30001.Xml"))
+        Assert.Equal(6, CInt(Valor("SELECT NPuntos FROM Clasificacion WHERE idCompe = 30001 AND Jornada = 2 AND idEquipo = 30011")))
+    End Sub
+
+    <Fact>
+    Public Sub Clasificacion_se_recalcula_se_muestra_y_se_borra_la_ultima_jornada()
+        Dim frm = Menu()
+        Sql("DELETE FROM Clasificacion WHERE idCompe = 30001")
+        Dim txt = Responder(Of frmXml_Compe)(Sub() frm.btn_CHECK_CSF.PerformClick(),
+            Sub(f)
+                Marcar_Competicion(f, 30001)
+                f.btnAceptar.PerformClick()
+                f.cbFases.SelectedIndex = Enumerable.Range(0, f.cbFases.Items.Count).First(Function(i) f.cbFases.Items(i).Indice = 1)
+                Assert.Contains("CLASIFICACIÓN RECALCULADA", Mensajes(Sub() f.btnRecalcular.PerformClick()))
+                Assert.Equal("2", f.txt_Jornada.Text)
+                Assert.Equal(4, f.dgvClf.RowCount)
+                Assert.Equal("Arga CF", CStr(f.dgvClf.Item("nbEquipo", 0).Value))
+                Assert.Contains("ELIMINADA", Mensajes(Sub() f.BtnBorrar.PerformClick()))
+            End Sub)
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM Clasificacion WHERE idCompe = 30001 AND Jornada = 2")))
+    End Sub
+
+    ' Standings imported from London (type 1000): positions are saved by hand only as an unbroken 1..n.
+    <Fact>
+    Public Sub Clasificacion_importada_solo_acepta_puestos_seguidos()
+        Dim frm = Menu()
+        Responder(Of frmXml_Compe)(Sub() frm.btn_CHECK_CSF.PerformClick(),
+            Sub(f)
+                Marcar_Competicion(f, 30003)
+                f.btnAceptar.PerformClick()
+                Assert.True(f.btnModificar.Visible)
+                Assert.Contains("CLASIFICACIÓN MODIFICADA", Mensajes(Sub() f.btnModificar.PerformClick()))
+                f.dgvClf.Item("Puesto", Fila(f.dgvClf, "idEquipo", 30013)).Value = 1
+                Assert.Contains("CORREGIR LOS PUESTOS", Mensajes(Sub() f.btnModificar.PerformClick()))
+            End Sub)
+        Assert.Equal("30011:1,30012:2,30013:3", CStr(Valor("SELECT GROUP_CONCAT(idEquipo, ':', Puesto ORDER BY idEquipo) FROM Clasificacion WHERE idCompe = 30003")))
+    End Sub
+
+    ' Jobs 4 and 5: a match of the round to play, its line-ups saved, then the kits, then the systems dialog.
+    <Fact>
+    Public Sub Partido_alineaciones_y_equipaciones_se_graban()
+        Dim frm = Menu()
+        Dim sistema As String = Nothing
+        Responder(Of frmXml_Compe)(Sub() frm.btn_POP_PRF.PerformClick(),
+            Sub(f)
+                Marcar_Competicion(f, 30001)
+                Responder(Of frmXml_Compe_Partidos)(Sub() Clic(f.dgvCom, Fila(f.dgvCom, COL_COM_IDCOM, 30001), COL_COM_COM),
+                    Sub(p)
+                        Assert.Equal({"7", "8"}, Enumerable.Range(0, p.dgvPar.RowCount).Select(Function(i) CStr(p.dgvPar.Item("idCal", i).Value)))
+                        Clic(p.dgvPar, 0, p.dgvPar.Columns("chkPar").Index)
+                        Responder(Of frmXml_Alineaciones)(Sub() p.btnXml.PerformClick(),
+                            Sub(a)
+                                Assert.Equal("11", a.txtTitulares_Loc.Text)
+                                a.dgvReservas_Loc.Item(0, 1).Value = False
+                                Responder(Of frmXml_Equipaciones)(Sub() a.btnAceptar.PerformClick(),
+                                    Sub(e)
+                                        Responder(Of frmXml_Sistemas)(Sub() e.btnAceptar.PerformClick(),
+                                                                      Sub(s) sistema = s.cb_Sistemas_Loc.Text)
+                                    End Sub)
+                            End Sub)
+                    End Sub)
+            End Sub)
+        Assert.Equal("4-4-2", sistema)
+        Assert.Equal(11, CInt(Valor("SELECT COUNT(*) FROM JugadoresTemporadas WHERE idCompe = 30001 AND idEquipo = 30011 AND idPuesto = 1")))
+        Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM JugadoresTemporadas WHERE idCompe = 30001 AND idEquipo = 30011 AND idPuesto = 10")))
+        Assert.Equal(16711680, CInt(Valor("SELECT codColor FROM Equipaciones WHERE idEquipo = 30012 AND idEquipacion = 2 AND idPrenda = 2")))
+    End Sub
+
+    ' Job 12 with job 4: in mode 2 (OPCION=2) the automatic POP and PRF of a match with complete line-ups are queued.
+    <Fact>
+    Public Sub Modo_2_encola_POP_y_PRF_y_avisa_de_arbitros()
+        Dim frm = Menu()
+        iOpcionPrograma = 2
+        Sql("DELETE FROM Envios_Resultados WHERE Programa = 'OE_XMLTOOL'")
+        Dim txt As String = ""
+        Responder(Of frmXml_Compe)(Sub() frm.btn_POP_PRF.PerformClick(),
+            Sub(f)
+                Marcar_Competicion(f, 30001)
+                Responder(Of frmXml_Compe_Partidos)(Sub() Clic(f.dgvCom, Fila(f.dgvCom, COL_COM_IDCOM, 30001), COL_COM_COM),
+                    Sub(p)
+                        Clic(p.dgvPar, 1, p.dgvPar.Columns("chkPar").Index)
+                        txt = Mensajes(Sub() p.btnAuto.PerformClick())
+                    End Sub)
+            End Sub)
+        Assert.Contains("no tinen el primer ÁRBITRO", txt)
+        Assert.Equal("POP COM=30001&IDCAL=8&DIRECTO=1|PRF COM=30001&IDCAL=8",
+                     CStr(Valor("SELECT GROUP_CONCAT(TipoEnvio, ' ', Servicio ORDER BY idEnvio SEPARATOR '|') FROM Envios_Resultados WHERE Programa = 'OE_XMLTOOL'")))
+    End Sub
+
+    <Fact>
+    Public Sub Modo_2_encola_CSF_en_envios_pendientes()
+        Dim frm = Menu()
+        iOpcionPrograma = 2
+        Sql("DELETE FROM EnviosPendientes WHERE idCompe = 30001")
+        Responder(Of frmXml_Compe)(Sub() frm.btn_CNC_CSF.PerformClick(),
+            Sub(f)
+                Marcar_Competicion(f, 30001)
+                Mensajes(Sub() f.btnXml.PerformClick())
+            End Sub)
+        Assert.Equal("CAL,CSF", CStr(Valor("SELECT GROUP_CONCAT(Siglas ORDER BY idEnvioPendiente) FROM EnviosPendientes WHERE idCompe = 30001 AND Enviado = 0")))
+    End Sub
+
+    ' Jobs 6-8: the pools, TV and country feeds go to the transmitter chosen in FrmTransmisor.
+    <Fact>
+    Public Sub Television_TTV_tras_elegir_transmisor()
+        Dim frm = Menu()
+        Dim txt = Responder(Of FrmTransmisor)(Sub() frm.btn_TTV.PerformClick(),
+            Sub(t)
+                t.cbTra.SelectedIndex = 0
+                t.btnAceptar.PerformClick()
+            End Sub)
+        Assert.Equal("c:", Unidad_OnLine)
+        Assert.True(IO.File.Exists("/Drasara/Flash/09999/TTV_09999.Xml"))
+        Assert.Contains("TPA", txt)
+    End Sub
+
+    ' Jobs 9-11 in mode 2: the client list, the competition lists and an old season's calendar.
+    <Fact>
+    Public Sub Clientes_listas_y_temporadas_anteriores()
+        Dim frm = Menu()
+        iOpcionPrograma = 2
+        Sql("DELETE FROM Envios_Resultados WHERE Programa = 'OE_XMLTOOL'")
+        Sql("DELETE FROM EnviosPendientes WHERE idCompe = 30001")
+        Responder(Of frmXml_Clientes_TCM)(Sub() frm.btn_TCM.PerformClick(),
+            Sub(c)
+                Clic(c.dgvCLI, Fila(c.dgvCLI, "idCliente", 30001), c.dgvCLI.Columns("chkCLI").Index)
+                Mensajes(Sub() c.btnXml_TC1.PerformClick())
+            End Sub)
+        Responder(Of FrmXml_CCO)(Sub() frm.btn_CCO.PerformClick(),
+            Sub(c)
+                c.Lst1.SetItemChecked(Enumerable.Range(0, c.Lst1.Items.Count).First(Function(i) c.Lst1.Items(i).Indice = 30001), True)
+                Mensajes(Sub() c.btnXml.PerformClick())
+            End Sub)
+        Responder(Of FrmXml_Antiguos)(Sub() frm.Btn_XAN.PerformClick(),
+            Sub(a)
+                a.CbDep.SelectedIndex = Enumerable.Range(0, a.CbDep.Items.Count).First(Function(i) a.CbDep.Items(i).Indice = 1)
+                a.CbCompe.SelectedIndex = Enumerable.Range(0, a.CbCompe.Items.Count).First(Function(i) a.CbCompe.Items(i).Indice = 30000)
+                a.cbTemp.SelectedIndex = 0
+                a.cbPro.SelectedIndex = 0
+                Mensajes(Sub() a.Btn_Aceptar.PerformClick())
+            End Sub)
+        Assert.Equal("TC1 COM=9999&CLI=30001|CCO COM=9999&LISTA=30001&DES=Ligas NORDABEX",
+                     CStr(Valor("SELECT GROUP_CONCAT(TipoEnvio, ' ', Servicio ORDER BY idEnvio SEPARATOR '|') FROM Envios_Resultados WHERE Programa = 'OE_XMLTOOL'")))
+        Assert.Equal("CAL", CStr(Valor("SELECT GROUP_CONCAT(Siglas) FROM EnviosPendientes WHERE idCompe = 30001")))
+    End Sub
+End Class

@@ -1,0 +1,179 @@
+Imports System.Data.Odbc
+Imports GarroNia
+
+''' <summary>
+''' What the tests share: the importer opened once as its start opens it (main form FrmMenuPrincipal, out/Pgm as
+''' working folder laid by ./run.sh setup), its database optaesp_allsports, the STATS feed (feeds/ served by
+''' python3 -m http.server on the config's port 8093 while a job runs) and the answers to the dialogs it opens. The main form is
+''' never closed.
+''' </summary>
+Friend Module Entorno
+    Friend ReadOnly Raiz As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
+    Private Const CADENA As String = "DRIVER={MariaDB Unicode};SERVER=localhost;DATABASE=optaesp_allsports;UID=drasara;PWD=drasara"
+
+    Friend Function Menu() As FrmMenuPrincipal
+        Dim frm = GarroNia.My.MyProject.Forms.FrmMenuPrincipal
+        If Not frm.Visible Then
+            Environment.CurrentDirectory = IO.Path.Combine(Raiz, "out", "Pgm")
+            frm.Show()
+            Esperar(1500)
+        End If
+        Return frm
+    End Function
+
+    ''' <summary>Pumps the form messages for up to ms milliseconds, or until hasta holds.</summary>
+    Friend Sub Esperar(ms As Integer, Optional hasta As Func(Of Boolean) = Nothing)
+        Dim fin = Date.Now.AddMilliseconds(ms)
+        Do While Date.Now < fin AndAlso (hasta Is Nothing OrElse Not hasta())
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        Loop
+    End Sub
+
+    ''' <summary>
+    ''' Runs accion while a timer answers what it opens: message boxes are closed (their texts given back) and
+    ''' FrmConfig gets the transmitter TRANSMISOR06 and Aceptar.
+    ''' </summary>
+    Friend Function Dialogos(accion As Action) As String
+        Dim textos As New List(Of String)
+        Dim tmr As New Timer With {.Interval = 200}
+        AddHandler tmr.Tick, Sub()
+                                 For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                     If f.GetType().Name.Contains("MessageBox") Then
+                                         textos.Add(String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+                                                    Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f)))))
+                                         f.Close()
+                                     ElseIf TypeOf f Is FrmConfig AndAlso f.Visible Then
+                                         Dim cfg = DirectCast(f, FrmConfig)
+                                         For i = 0 To cfg.CbTrans.Items.Count - 1
+                                             If cfg.CbTrans.Items(i).nombre = "TRANSMISOR06" Then cfg.CbTrans.SelectedIndex = i
+                                         Next
+                                         cfg.BtnAceptar.PerformClick()
+                                     End If
+                                 Next
+                             End Sub
+        tmr.Start()
+        Try
+            accion()
+        Finally
+            tmr.Stop()
+        End Try
+        Return String.Join(" | ", textos)
+    End Function
+
+    Friend Sub Sql(texto As String, ParamArray valores() As Object)
+        Using cn As New OdbcConnection(CADENA)
+            cn.Open()
+            Using cmd As New OdbcCommand(texto, cn)
+                For Each v In valores
+                    cmd.Parameters.AddWithValue("?", v)
+                Next
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    Friend Function Valor(texto As String, ParamArray valores() As Object) As String
+        Using cn As New OdbcConnection(CADENA)
+            cn.Open()
+            Using cmd As New OdbcCommand(texto, cn)
+                For Each v In valores
+                    cmd.Parameters.AddWithValue("?", v)
+                Next
+                Return Convert.ToString(cmd.ExecuteScalar())
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>Puts back the rows of db/006 that the jobs change, and the STATS selection of a fresh start.</summary>
+    Friend Sub Recargar()
+        For Each s In {"DELETE FROM Calendario WHERE idCompe BETWEEN 6001 AND 6003", "DELETE FROM Jugadores WHERE idJugadorElvitra > 6000",
+                       "DELETE FROM EnviosPendientes", "DELETE FROM Clasificacion WHERE idCompe IN (6003, 30311)", "DELETE FROM Seguridad"}
+            Sql(s)
+        Next
+        Using p = Process.Start(New ProcessStartInfo("sh", "-c ""mariadb < '" & IO.Path.Combine(Raiz, "db", "006_GarroNia.sql") & "'""") With {.UseShellExecute = False})
+            p.WaitForExit()
+        End Using
+        Mdl_Stats2.ResetStrSTATS()
+        ' The import's timer closes the connection on each tick; it opens it again as the timer does.
+        If Not bConexionMySql Then AbrirBaseMySql()
+    End Sub
+
+    ''' <summary>Clicks a menu item of the main form (its Click handler runs).</summary>
+    Friend Sub Clic(item As ToolStripMenuItem)
+        item.PerformClick()
+        Esperar(300)
+    End Sub
+    Friend Sub Elegir(cb As ComboBox, indice As Object)
+        For i = 0 To cb.Items.Count - 1
+            If CStr(cb.Items(i).indice) = CStr(indice) Then cb.SelectedIndex = i : Exit Sub
+        Next
+        Throw New ArgumentException("no item " & CStr(indice))
+    End Sub
+    ''' <summary>Runs accion with the STATS feed (feeds/) served on the config's port 8093.</summary>
+    Friend Sub ConFeeds(accion As Action)
+        Using srv = Process.Start(New ProcessStartInfo("python3", "-m http.server 8093 --bind 127.0.0.1 --directory """ &
+                                  IO.Path.Combine(Raiz, "tests", "006_GarroNia.Tests", "feeds") & """") With {.UseShellExecute = False, .RedirectStandardError = True})
+            For i = 1 To 50
+                Try
+                    Using c As New Net.Sockets.TcpClient("127.0.0.1", 8093)
+                        Exit For
+                    End Using
+                Catch ex As Net.Sockets.SocketException
+                    Threading.Thread.Sleep(100)
+                End Try
+            Next
+            Try
+                accion()
+            Finally
+                srv.Kill()
+                srv.WaitForExit()
+            End Try
+        End Using
+    End Sub
+    ''' <summary>
+    ''' Runs accion with an SMTP server on localhost:25 (python3-aiosmtpd) with STARTTLS, as Enviarcorreo's SmtpClient
+    ''' asks (EnableSsl), and the user of ParametrosMail3; its certificate is put in Mono's trust store (cert-sync
+    ''' --user). Gives back the mails received.
+    ''' </summary>
+    Friend Function ConCorreo(accion As Action) As String
+        Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), "garronia_smtp")
+        IO.Directory.CreateDirectory(dir)
+        Dim buzon = IO.Path.Combine(dir, "buzon.txt")
+        IO.File.WriteAllText(buzon, "")
+        Dim ejecutar = Sub(prog As String, args As String)
+                           Using p = Process.Start(New ProcessStartInfo(prog, args) With {.UseShellExecute = False, .WorkingDirectory = dir})
+                               p.WaitForExit()
+                           End Using
+                       End Sub
+        If Not IO.File.Exists(IO.Path.Combine(dir, "smtp.pem")) Then
+            ejecutar("openssl", "req -x509 -newkey rsa:2048 -nodes -keyout smtp.key -out smtp.pem -days 3650 -subj /CN=localhost -addext subjectAltName=DNS:localhost")
+        End If
+        ejecutar("sh", "-c ""cert-sync --user smtp.pem > certsync.log 2>&1""")
+        IO.File.WriteAllText(IO.Path.Combine(dir, "smtp.py"),
+            "import ssl, sys, time" & vbLf &
+            "from aiosmtpd.controller import Controller" & vbLf &
+            "from aiosmtpd.smtp import AuthResult" & vbLf &
+            "class Buzon:" & vbLf &
+            "    async def handle_DATA(self, server, session, envelope):" & vbLf &
+            "        open(sys.argv[1], 'ab').write(envelope.content)" & vbLf &
+            "        return '250 OK'" & vbLf &
+            "def usuario(server, session, envelope, mechanism, data):" & vbLf &
+            "    return AuthResult(success=(data.login, data.password) == (b'drasara', b'drasara'))" & vbLf &
+            "ctx = ssl.create_default_context(ssl.Purpose.CLIENT_AUTH)" & vbLf &
+            "ctx.load_cert_chain('smtp.pem', 'smtp.key')" & vbLf &
+            "ctx.set_ciphers('DEFAULT:@SECLEVEL=0')" & vbLf &
+            "Controller(Buzon(), hostname='127.0.0.1', port=25, tls_context=ctx, authenticator=usuario).start()" & vbLf &
+            "time.sleep(600)" & vbLf)
+        Using srv = Process.Start(New ProcessStartInfo("/usr/bin/python3", "smtp.py " & buzon) With {.UseShellExecute = False, .WorkingDirectory = dir})
+            Esperar(1500)
+            Try
+                accion()
+            Finally
+                If Not srv.HasExited Then srv.Kill()
+                srv.WaitForExit()
+            End Try
+        End Using
+        Return IO.File.ReadAllText(buzon)
+    End Function
+End Module

@@ -1,0 +1,181 @@
+Imports GarroNia
+
+''' <summary>The jobs of GarroNia.exe, each from the menu of the main form its start opens, on the data of db/006.</summary>
+<Collection("GarroNia")>
+Public Class ImportadorTests
+
+    Private ReadOnly DATOS As String = IO.Path.Combine(Raiz, "tests", "006_GarroNia.Tests", "datos")
+
+    ''' <summary>Start: the MySQL connection and the folders; job 10: the matched STATS competitions of a sport.</summary>
+    <Fact>
+    Public Sub Arranque_y_competiciones_casadas()
+        Dim frm = Menu()
+        Recargar()
+        Assert.Equal("c:", Unidad_Almacen)
+        Assert.True(IO.Directory.Exists("/Drasara/Tenis"))
+
+        Clic(frm.VerCompeticionesCasadasToolStripMenuItem1)
+        Dim ver = frm.MdiChildren.OfType(Of Frm_SDAPI_Garbeto)().Single()
+        For i = 0 To ver.Cb1.Items.Count - 1
+            If ver.Cb1.Items(i).indice = 3 Then ver.Cb1.SelectedIndex = i
+        Next
+        Assert.Equal(2, ver.DG1.RowCount)
+        Assert.Equal({"6003", "Liga STATS 06", "nba6", "Regular Season@@1@@1@@0=1"},
+                     Enumerable.Range(0, 4).Select(Function(c) CStr(ver.DG1.Item(c, 0).Value)))
+        ver.Close()
+    End Sub
+
+    ''' <summary>Job 4: Tenis › Actualizar resultados loads each match file of c:\Drasara\Tenis\ into Calendario and deletes it.</summary>
+    <Fact>
+    Public Sub Tenis_actualizar_resultados_carga_los_partidos()
+        Dim frm = Menu()
+        Recargar()
+        IO.File.Copy(IO.Path.Combine(DATOS, "tenis_partido_6201.Xml"), "/Drasara/Tenis/tenis_partido_6201.Xml", True)
+        Dim textos = Dialogos(Sub() Clic(frm.TenisActualizarResultados))
+        Assert.Contains("procesados: 1", textos)
+        Assert.False(IO.File.Exists("/Drasara/Tenis/tenis_partido_6201.Xml"))
+        Assert.Equal("6201|7|2|0", Valor("SELECT CONCAT(idCalElvitra, '|', idEstado, '|', ResLoc, '|', ResVis) FROM Calendario WHERE idCompe = 6002 AND idCal = 1"))
+    End Sub
+
+    ''' <summary>
+    ''' Job 1: Importar Automaticamente (transmitter TRANSMISOR06 in FrmConfig); the 35-second pass loads the
+    ''' Elvitra results files of c:\Drasara\Elvitra\recibidos into Calendario and files them under Procesados\F1.
+    ''' </summary>
+    <Fact>
+    Public Sub Importar_carga_los_resultados_Elvitra()
+        Dim frm = Menu()
+        Recargar()
+        IO.Directory.CreateDirectory("/Drasara/Elvitra/recibidos")
+        IO.File.WriteAllText("/Drasara/Elvitra/recibidos/srml-8-2024-results.xml", F1(Date.UtcNow.AddHours(-2)))
+        Dialogos(Sub()
+                     Clic(frm.MnImportar)
+                     Esperar(3000, Function() Valor("SELECT COUNT(*) FROM Seguridad WHERE FinCopia LIKE 'IMP-%-Res'") = "1")
+                     ContadorTiempoCalendariosClasificaciones = 31
+                     Esperar(8000, Function() Valor("SELECT idEstado FROM Calendario WHERE idCompe = 6001 AND idCal = 1") = "7")
+                 End Sub)
+        Assert.Equal("6101|7|2|1", Valor("SELECT CONCAT(idCalElvitra, '|', idEstado, '|', ResLoc, '|', ResVis) FROM Calendario WHERE idCompe = 6001 AND idCal = 1"))
+        Assert.Empty(IO.Directory.GetFiles("/Drasara/Elvitra/recibidos", "srml*"))
+        Assert.NotEmpty(IO.Directory.GetFiles("/Drasara/Elvitra/procesados/F1/8", "srml-8-2024-results*"))
+        Assert.Equal("Transmisor: c:\Drasara\Online\", frm.MdiChildren.OfType(Of FrmImportar)().Single().LbTransmisor.Text)
+        ' Job 3: Detener Importación closes the import (timer and thread stopped) and gives the menus back.
+        Clic(frm.MnDetener)
+        Assert.Empty(frm.MdiChildren)
+        Assert.True(frm.MnImportar.Enabled)
+    End Sub
+
+    ''' <summary>
+    ''' Job 2: the import's background thread loads the tennis match files of c:\Drasara\Tenis\ and sends the queued
+    ''' EnviosPendientes rows through OE_DLL_XML_MYSQL (CAL: CNC_06001.Xml in c:\Drasara\Flash\06001\, copied to Online).
+    ''' </summary>
+    <Fact>
+    Public Sub Hilo_carga_tenis_y_envia_los_pendientes()
+        Dim frm = Menu()
+        Recargar()
+        IO.File.Delete("/Drasara/Online/CNC_06001.Xml")
+        Sql("INSERT INTO EnviosPendientes (idCompe, Siglas, parametros, Enviado) VALUES (6001, 'CAL', 'COM=6001', 0)")
+        IO.File.Copy(IO.Path.Combine(DATOS, "tenis_partido_6201.Xml"), "/Drasara/Tenis/tenis_partido_6201.Xml", True)
+        Dialogos(Sub()
+                     Clic(frm.MnImportar)
+                     Esperar(20000, Function() Valor("SELECT Enviado FROM EnviosPendientes") = "1")
+                 End Sub)
+        Clic(frm.MnDetener)
+        Assert.Equal("1", Valor("SELECT Enviado FROM EnviosPendientes"))
+        Assert.Contains("Alba 06", IO.File.ReadAllText("/Drasara/Flash/06001/CNC_06001.Xml"))
+        Assert.True(IO.File.Exists("/Drasara/Online/CNC_06001.Xml"))
+        Assert.Equal("6201|7", Valor("SELECT CONCAT(idCalElvitra, '|', idEstado) FROM Calendario WHERE idCompe = 6002 AND idCal = 1"))
+        Assert.Equal("1", Valor("SELECT COUNT(*) FROM Seguridad WHERE FinCopia LIKE 'IMP-%-Tenis'"))
+    End Sub
+
+    ''' <summary>
+    ''' Job 8: STATS › Actualizar Resultados for the ticked competition: the STATS box feed's final result goes into
+    ''' Calendario, GARRITOR recalculates Clasificacion, and the CAL and CSF sends are queued in EnviosPendientes.
+    ''' </summary>
+    <Fact>
+    Public Sub Stats_actualizar_resultados_calcula_y_encola()
+        Dim frm = Menu()
+        Recargar()
+        Clic(frm.ActualizarResultadosToolStripMenuItem1)
+        Dim res = frm.MdiChildren.OfType(Of FrmResultados)().Single()
+        Elegir(res.CbDep, 3)
+        For i = 0 To res.LstCompe.Items.Count - 1
+            res.LstCompe.SetItemChecked(i, res.LstCompe.Items(i).indice = 6003)
+        Next
+        Assert.Contains("Proceso finalizado", Dialogos(Sub() ConFeeds(Sub() res.BtnAceptar.PerformClick())))
+        Assert.Equal("7|101|99", Valor("SELECT CONCAT(idEstado, '|', ResLoc, '|', ResVis) FROM Calendario WHERE idCompe = 6003 AND idCal = 1"))
+        Assert.Equal("60031:3,60032:0", Valor("SELECT GROUP_CONCAT(idEquipo, ':', NPuntos ORDER BY idEquipo) FROM Clasificacion WHERE idCompe = 6003"))
+        Assert.Equal("CAL,CSF", Valor("SELECT GROUP_CONCAT(DISTINCT Siglas ORDER BY Siglas) FROM EnviosPendientes WHERE idCompe = 6003 AND Enviado = 0"))
+        res.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Job 7: STATS › Listar Competiciones por deporte: the sport's leagues from the feed, the rounds of the chosen
+    ''' league and season (Button2), saved as round concepts (Conceptos type 51, Button5).
+    ''' </summary>
+    <Fact>
+    Public Sub Stats_rondas_de_una_competicion_se_guardan()
+        Dim frm = Menu()
+        Recargar()
+        Sql("DELETE FROM Conceptos WHERE idTipo = 51")
+        Clic(frm.ListarCompeticionesPorDeporteToolStripMenuItem1)
+        Dim casar = frm.MdiChildren.OfType(Of FrmCasarMotor)().Single()
+        ConFeeds(Sub()
+                     Dialogos(Sub() Elegir(casar.Cb1, 3))
+                     Assert.Equal("Liga 06", CStr(casar.DG1.Item(0, 0).Value))
+                     casar.DG1.CurrentCell = casar.DG1.Item(0, 0)
+                     GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+                         Invoke(casar.DG1, {New DataGridViewCellEventArgs(0, 0)})
+                     casar.CbidSDAPI.SelectedIndex = 0
+                     Assert.Contains("Proceso finalizado", Dialogos(Sub() casar.Button2.PerformClick()))
+                 End Sub)
+        Assert.Equal("Regular Season@@--@@1@@0", CStr(casar.DGV2.Item(0, 0).Value))
+        Dialogos(Sub() casar.Button5.PerformClick())
+        Assert.Equal("Regular Season@@--@@1@@0", Valor("SELECT nbConcepto FROM Conceptos WHERE idTipo = 51"))
+        casar.Close()
+    End Sub
+
+    ''' <summary>Job 9: STATS › Clasificaciones puts the NBA conference and division ranks of the feed on the standings.</summary>
+    <Fact>
+    Public Sub Stats_clasificaciones_NBA_toma_los_puestos()
+        Dim frm = Menu()
+        Recargar()
+        ConFeeds(Sub() Dialogos(Sub() Clic(frm.ClasificacionesToolStripMenuItem)))
+        Assert.Equal("60301:1:2,60302:3:5", Valor("SELECT GROUP_CONCAT(idEquipo, ':', Puesto, ':', PuestoC ORDER BY idEquipo) FROM Clasificacion WHERE idCompe = 30311"))
+        Assert.NotEmpty(IO.Directory.GetFiles("/Drasara/stats/Clasificaciones/nba", "file_Compes_basketball_nba_*"))
+    End Sub
+
+    ''' <summary>Job 11: Prueba downloads the STATS basketball leagues to c:\Drasara\stats\competiciones (it lists them in no grid).</summary>
+    <Fact>
+    Public Sub Prueba_descarga_las_ligas_de_STATS()
+        Dim frm = Menu()
+        Recargar()
+        Clic(frm.MnDetener)
+        Dim antes = If(IO.Directory.Exists("/Drasara/stats/competiciones"), IO.Directory.GetFiles("/Drasara/stats/competiciones", "file_Compes_basketball_*").Length, 0)
+        ConFeeds(Sub() Dialogos(Sub() Clic(frm.PruebaToolStripMenuItem)))
+        Assert.Equal(antes + 1, IO.Directory.GetFiles("/Drasara/stats/competiciones", "file_Compes_basketball_*").Length)
+    End Sub
+
+    ''' <summary>Job 12: the error and notice mails (here the "fin de programa" of Detener Importación) go by SMTP with STARTTLS to ParametrosMail3's CORREOS.</summary>
+    <Fact>
+    Public Sub Detener_avisa_por_correo()
+        Dim frm = Menu()
+        Recargar()
+        Dim correo = ConCorreo(Sub()
+                                   Dialogos(Sub()
+                                                Clic(frm.MnImportar)
+                                                Esperar(2000)
+                                            End Sub)
+                                   Clic(frm.MnDetener)
+                               End Sub)
+        Assert.Contains("To: avisos@localhost", correo)
+        Assert.Contains("Subject: ATENCION!!! Importer de Tenis", correo)
+    End Sub
+
+    ''' <summary>An Elvitra F1 results file: match g6101 of matchday 1, Alba 06 (t6011) 2 - Bravo 06 (t6012) 1, full time.</summary>
+    Private Function F1(fecha As Date) As String
+        Return "<?xml version=""1.0"" encoding=""utf-8""?><SoccerFeed><SoccerDocument competition_id=""8"" season_id=""2024"" competition_name=""Liga 8"">" &
+               "<MatchData uID=""g6101""><MatchInfo MatchDay=""1"" Period=""FullTime""><Date>" & Format(fecha, "yyyy-MM-dd HH:mm:ss") &
+               "</Date><TZ>GMT</TZ></MatchInfo><Stat Type=""Venue"">Campo 06</Stat>" &
+               "<TeamData Side=""Home"" TeamRef=""t6011"" Score=""2"" PenaltyScore=""0"" /><TeamData Side=""Away"" TeamRef=""t6012"" Score=""1"" PenaltyScore=""0"" />" &
+               "</MatchData></SoccerDocument></SoccerFeed>"
+    End Function
+End Class

@@ -1,0 +1,171 @@
+Imports OE_CARRUSEL_ELVITRA_FUTBOL
+
+''' <summary>The jobs of OE_CARRUSEL_ELVITRA_FUTBOL.exe, from its start (frmMenu) as the menu opens it, on the data of db/007
+''' and the F26 file config/007_F26/competition.php served over HTTP.</summary>
+Public Class CarruselTests
+
+    Private Function Eventos(idCal As Integer) As String
+        Return CStr(Valor("SELECT GROUP_CONCAT(CONCAT(idAccion, ':', TRIM(IFNULL(nbJugador, ''))) ORDER BY idAccion) FROM Carrusel WHERE idCompe = 7001 AND idCal = " & idCal & " AND idEstado = 0"))
+    End Function
+
+    <Fact>
+    Public Sub Automatico_baja_el_F26_y_actualiza_carrusel_y_calendario()
+        Dim frm = DirectCast(Arrancar(True), frmCarrusel)
+        Assert.Same(frmCRR, frm)
+        Assert.Equal("Liga Carrusel Fútbol", frm.dgvCom.Item(COL_COM_DESCOMPE, 0).Value)
+        Assert.True(IO.Directory.Exists("/Drasara/Carrusel/F26/Erroneos"))
+
+        Dim servidor = Servidor_F26()
+        Try
+            Assert.Contains("DESEA SACAR LOS XML", Responder(Sub() frm.btnComenzar.PerformClick()))
+        Finally
+            servidor.Kill()
+        End Try
+        Assert.True(frm.TimerCal.Enabled)
+        Assert.Equal("1-0-3", CStr(Valor("SELECT CONCAT(ResLoc, '-', ResVis, '-', idEstado) FROM Calendario WHERE idCompe = 7001 AND idCal = 7001")))
+        Assert.Equal("1-1-7", CStr(Valor("SELECT CONCAT(ResLoc, '-', ResVis, '-', idEstado) FROM Calendario WHERE idCompe = 7001 AND idCal = 7002")))
+        Assert.Equal("1:Ruiz,2:Gómez,1003:", Eventos(7001))
+        Assert.Equal("1:Luna,4:Pardo,1007:", Eventos(7002))
+        Assert.Equal(1, IO.Directory.GetFiles("/Drasara/Carrusel/F26/Procesados/007101").Length)
+        Assert.Contains("Leones", IO.File.ReadAllText("/Drasara/Flash/07001/CRR_07001.Xml"))
+        Assert.Equal(2, frm.dgvPar.RowCount)
+        Assert.True(IO.File.Exists("/Drasara/Carrusel/Log/F26/GARBETO/07001/F26_07001_07001.log"))
+
+        ' The next pass on the same feed changes nothing; Detener stops the timer.
+        Dim sFic = IO.Directory.GetFiles("/Drasara/Carrusel/F26/Procesados/007101")(0)
+        IO.File.Copy(sFic, "/Drasara/Carrusel/F26/" & IO.Path.GetFileName(sFic))
+        frm.F26_Recorrer_Directorio_XmlOrigen()
+        Assert.Equal("1:Ruiz,2:Gómez,1003:", Eventos(7001))
+        frm.btnDetener.PerformClick()
+        Assert.False(frm.TimerCal.Enabled)
+    End Sub
+
+    ''' <summary>A finished match (7) is left alone while chkNoActualizar is ticked, updated when it is not.</summary>
+    <Fact>
+    Public Sub Partido_finalizado_solo_se_actualiza_sin_chkNoActualizar()
+        Dim frm = DirectCast(Arrancar(True), frmCarrusel)
+        Dim sFeed = IO.Path.Combine(Raiz, "config", "007_F26", "competition.php")
+        IO.Directory.CreateDirectory("/Drasara/Carrusel/F26")
+        Sql("UPDATE Calendario SET idEstado = 7 WHERE idCompe = 7001 AND idCal = 7002")
+        IO.File.Copy(sFeed, "/Drasara/Carrusel/F26/F26_007101_20240101_FRfootball_FC20240101_T000001_football_results.xml")
+        frm.F26_Recorrer_Directorio_A_Procesar()
+        Assert.Equal("0-0", CStr(Valor("SELECT CONCAT(ResLoc, '-', ResVis) FROM Calendario WHERE idCompe = 7001 AND idCal = 7002")))
+
+        frm.chkNoActualizar.Checked = False
+        IO.File.Copy(sFeed, "/Drasara/Carrusel/F26/F26_007101_20240101_FRfootball_FC20240101_T000002_football_results.xml")
+        frm.F26_Recorrer_Directorio_A_Procesar()
+        frm.chkNoActualizar.Checked = True
+        Assert.Equal("1-1", CStr(Valor("SELECT CONCAT(ResLoc, '-', ResVis) FROM Calendario WHERE idCompe = 7001 AND idCal = 7002")))
+
+        ' An unreadable file goes to Erroneos; a feed of a competition out of the carousel to Descartados.
+        IO.File.WriteAllText("/Drasara/Carrusel/F26/F26_007101_20240101_FRfootball_FC20240101_T000003_football_results.xml", "<feed>")
+        frm.F26_Recorrer_Directorio_A_Procesar()
+        Assert.True(IO.File.Exists("/Drasara/Carrusel/F26/Erroneos/007101/F26_007101_20240101_FRfootball_FC20240101_T000003_football_results.xml"))
+        IO.Directory.CreateDirectory("/Drasara/F26")
+        IO.File.Copy(sFeed, "/Drasara/F26/football_results.7999." & sFechaCarrusel & ".xml")
+        frm.F26_Recorrer_Directorio_Recepcion()
+        Assert.Single(IO.Directory.GetFiles("/Drasara/Carrusel/F26/Descartados/007999"))
+    End Sub
+
+    <Fact>
+    Public Sub Configuracion_cambia_transmisor_intervalo_y_fecha()
+        Dim frm = DirectCast(Arrancar(True), frmCarrusel)
+        Responder(Sub() frm.btnCambioTransmisor.PerformClick(),
+                  Sub(dlg)
+                      Dim cfg = DirectCast(dlg, frmConfiguracion)
+                      cfg.cbMaquinas.SelectedIndex = cfg.cbMaquinas.FindStringExact("REMOTO07")
+                      cfg.btnAceptar.PerformClick()
+                  End Sub)
+        Assert.Equal("REMOTO07", frm.btnCambioTransmisor.Text)
+        Assert.Equal("REMOTO", DirectorioOnline)
+        Responder(Sub() frm.btnCambioTiempo.PerformClick(),
+                  Sub(dlg)
+                      DirectCast(dlg, frmConfiguracion).nudSegundos.Value = 30
+                      DirectCast(dlg, frmConfiguracion).btnAceptar.PerformClick()
+                  End Sub)
+        Assert.Equal(30000, frm.TimerCal.Interval)
+
+        Dim chk = DirectCast(Arrancar(False), frmChequear)
+        Responder(Sub() chk.btnCambioFecha.PerformClick(),
+                  Sub(dlg)
+                      DirectCast(dlg, frmConfiguracion).dtpFecha.Value = New Date(2024, 2, 28)
+                      DirectCast(dlg, frmConfiguracion).btnAceptar.PerformClick()
+                  End Sub)
+        Assert.Equal("20240229", sFechaCarruselMasUno)
+        Assert.Equal("Día (28-02-2024)", chk.btnCambioFecha.Text)
+        Assert.Equal(0, chk.dgvCompe.RowCount)
+    End Sub
+
+    ''' <summary>Manual carousel: competitions of the day, their matches, the check against Calendario and the CRF.</summary>
+    <Fact>
+    Public Sub Manual_lista_partidos_comprueba_y_saca_el_CRF()
+        Dim frm = DirectCast(Arrancar(False), frmChequear)
+        Assert.Same(frmCHK, frm)
+        Assert.Equal("7001", CStr(frm.dgvCompe.Item(COL_COM_IDCOMPE, 0).Value))
+        frm.btnPartidos.PerformClick()
+        Assert.Equal(3, frm.dgvPar.RowCount)
+        Assert.Equal("Leones", frm.dgvPar.Item(COL_PAR_LOC, 0).Value)
+
+        Sql("UPDATE Calendario SET ResLoc = 1, idEstado = 1 WHERE idCompe = 7001 AND idCal = 7001")
+        frm.btnComprobar.PerformClick()
+        Assert.True(frm.TimerCheck.Enabled)
+        Assert.Equal(Color.GreenYellow, frm.dgvPar.Item(COL_PAR_CAMRES, 0).Style.BackColor)
+        Assert.Equal(Color.Yellow, frm.dgvPar.Item(COL_PAR_CAMEST, 0).Style.BackColor)
+        Assert.Contains(lista_de_alertas, Function(a) a.Alerta = "GOL del Leones" AndAlso a.Resultado = "1 - 0")
+        frm.btnDetener.PerformClick()
+
+        IO.File.Delete("/Drasara/Flash/07001/CRR_07001.Xml")
+        frm.btnXmlCarrusel.PerformClick()
+        Assert.Contains("Leones", IO.File.ReadAllText("/Drasara/Flash/07001/CRR_07001.Xml"))
+        Assert.StartsWith(">>>> ", CStr(frm.lstXmlGen.Items(0)))
+    End Sub
+
+    <Fact>
+    Public Sub Manual_cambia_el_estado_y_anade_un_gol()
+        Dim frm = DirectCast(Arrancar(False), frmChequear)
+        frm.btnPartidos.PerformClick()
+        Responder(Sub() Clic(frm.dgvPar, 0, COL_PAR_BTNEST, "OnCellContentClick"),
+                  Sub(dlg)
+                      Dim est = DirectCast(dlg, frmEstado)
+                      est.cbEst.SelectedIndex = 3
+                      est.btnAceptar.PerformClick()
+                  End Sub)
+        Assert.Equal(3, CInt(Valor("SELECT idEstado FROM Calendario WHERE idCompe = 7001 AND idCal = 7001")))
+        Assert.StartsWith(Format(Now, "yyyyMMdd") & "-", CStr(Valor("SELECT UsrAlta FROM Carrusel WHERE idCompe = 7001 AND idCal = 7001 AND idAccion = 1003")))
+        Assert.Contains("MANUAL-1-", CStr(Valor("SELECT UsrAlta FROM Carrusel WHERE idCompe = 7001 AND idCal = 7001 AND idAccion = 1003")))
+
+        Dim texto = Responder(Sub() Clic(frm.dgvPar, 0, COL_PAR_RES, "OnCellContentClick"),
+                              Sub(dlg)
+                                  Dim gol = DirectCast(dlg, frmGoles)
+                                  gol.dgvGoles.CurrentCell = gol.dgvGoles(COL_GOL_PAR_BTNMOD, 0)
+                                  Clic(gol.dgvGoles, 0, COL_GOL_PAR_BTNMOD)
+                                  gol.cbAcc.SelectedIndex = 0
+                                  gol.cbEqu.SelectedIndex = 0
+                                  gol.cbJug.SelectedIndex = 0
+                                  gol.cbPar.SelectedIndex = 1
+                                  gol.cbMin.Value = 20
+                                  gol.chkCAL.Checked = True
+                                  gol.btnAñadir.PerformClick()
+                              End Sub)
+        Assert.Contains("HA SIDO AÑADIDO", texto)
+        Assert.Equal("1:Ruiz,1003:", Eventos(7001))
+        Assert.Equal(1, CInt(Valor("SELECT ResLoc FROM Calendario WHERE idCompe = 7001 AND idCal = 7001")))
+
+        ' The colour legend.
+        Dim leyenda As String = ""
+        Responder(Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm.PictureBox3, {EventArgs.Empty}),
+                  Sub(dlg) leyenda = dlg.Text)
+        Assert.Equal("LEYENDA DE COLORES", leyenda)
+    End Sub
+
+    <Fact>
+    Public Sub Linea_de_comandos_y_fechas()
+        Leer_Linea_Comandos("SERVIDOR=x:&MODOTRABAJO=1&IDUSER=7&NIVELUSER=5")
+        Assert.Equal({"x:", "1", "7", "5", "1"}, {Unidad_Servidor, CStr(iModoTrabajo), Nid_Usuario, CStr(Nivel_Usuario), CStr(CodigoDeporte)})
+        Leer_Linea_Comandos("")
+        Assert.Equal({"c:", "2"}, {Unidad_Servidor, CStr(iModoTrabajo)})
+        Assert.Equal("20250101", Sumar_Restar_a_la_Fecha("20241231", 1))
+        Assert.Equal("20240228", Sumar_Restar_a_la_Fecha("20240302", -3))
+    End Sub
+
+End Class
