@@ -69,6 +69,10 @@ case "${1:-}" in
     cd "$OUT"
     # one test project at a time: they share MariaDB and the local servers' ports
     xvfb-run -a env LD_PRELOAD="$WINPATHS" dotnet test "$ROOT/Suite.slnx" --no-build -nologo -m:1 ;;
+  menu|029|[0-9][0-9][0-9])
+    # The programs run as on the Spanish desktops they were written for: dates and numbers in es-ES.
+    export LANG=es_ES.UTF-8
+    ;;&
   menu|029)
     shift
     "$0" setup >/dev/null

@@ -423,7 +423,7 @@ Module Modulos_Calendario
         If dataGrid.ColumnCount > 0 Then
             For j = 0 To dataGrid.ColumnCount - 1
                 ' Columns are removed one by one by name before all 71 are rebuilt.
-                dataGrid.Columns.Remove("C" & Trim(j))
+                dataGrid.Columns.Remove("c" & Trim(j))
             Next j
         End If
 
@@ -479,6 +479,64 @@ Module Modulos_Calendario
         ' Freezing column 3 also keeps columns 0 to 2 in place while scrolling sideways.
         dataGrid.Columns(3).Frozen = True
 
+    End Sub
+    ''' <summary>
+    ''' Código del partido: POB_ competición(5) _ fase(2) _ jornada(2) y, en tenis (12, 112, 212), el idCal(5);
+    ''' en los demás deportes el local(5) _ visitante(5).
+    ''' </summary>
+    Function GetCodigoPartido(ByVal lCodC As Long, ByVal iDep As Int16, ByVal iCodF As Short, ByVal iJor As Short, ByVal lCodL As Integer, ByVal lCodV As Integer, ByVal idCal As Integer) As String
+        Dim sCodigo As String
+
+        sCodigo = "POB_" & String.Format("{0:00000}", lCodC) & "_" & String.Format("{0:00}", iCodF) & "_" & String.Format("{0:00}", iJor) & "_"
+        Select Case iDep
+            Case 12, 112, 212
+                sCodigo = sCodigo & String.Format("{0:00000}", idCal)
+            Case Else
+                sCodigo = sCodigo & String.Format("{0:00000}", lCodL) & "_" & String.Format("{0:00000}", lCodV)
+        End Select
+
+        Return sCodigo
+    End Function
+    ''' <summary>
+    ''' Planificación de un partido (columna "Planificar" de dgvCal, fila iRowPartido).
+    ''' Paso 1, antes de abrir frmPlanificar_DOC_DOC: pasa el partido y sus documentadores a las variables _Doc
+    ''' y a array_*_partido. Paso 2, al cerrarlo: si se grabó (bOK_Doc), los devuelve a la fila.
+    ''' </summary>
+    Sub Preparar_Formulario_Planificacion_Doc(ByVal dgv As DataGridView, ByVal iPaso As Short)
+        Dim k As Short
+
+        Select Case iPaso
+            Case 1
+                idDep_Doc = dgv.Item(COL_CAL_IDDEP, iRowPartido).Value
+                idCom_Doc = dgv.Item(COL_CAL_IDCOM, iRowPartido).Value
+                idCal_Doc = dgv.Item(COL_CAL_IDCAL, iRowPartido).Value
+                iDto_Doc = dgv.Item(COL_CAL_GSDTO, iRowPartido).Value
+                sELoc_Doc = Trim(dgv.Item(COL_CAL_LOC, iRowPartido).Value)
+                sEVis_Doc = Trim(dgv.Item(COL_CAL_VIS, iRowPartido).Value)
+                sFecPARTI_Doc = Formatear_Fechas(Trim(dgv.Item(COL_CAL_FEC, iRowPartido).Value), "D-M-A", "AMD")
+                sFecDIFER_Doc = Formatear_Fechas(Trim(dgv.Item(COL_CAL_FECDIF, iRowPartido).Value), "D-M-A", "AMD")
+                ' Roles 1 a 6: nombre en las columnas 7 a 12, id en las 27 a 32
+                For k = 1 To 6
+                    array_nbDoc_partido(k) = Trim(dgv.Item(COL_CAL_DOC1 + k - 1, iRowPartido).Value)
+                    array_idDoc_partido(k) = dgv.Item(COL_CAL_IDDOC1 + k - 1, iRowPartido).Value
+                Next
+                bOK_Doc = False
+            Case 2
+                If bOK_Doc Then
+                    For k = 1 To 6
+                        dgv.Item(COL_CAL_DOC1 + k - 1, iRowPartido).Value = array_nbDoc_partido(k)
+                        dgv.Item(COL_CAL_IDDOC1 + k - 1, iRowPartido).Value = Trim(array_idDoc_partido(k))
+                    Next
+                    ' Como en Sacar_Partidos_Calendario: la fecha de diferido sólo si no es la del partido
+                    If Formatear_Fechas(sFecDIFER_Doc, "AMD", "D-M-A") <> Trim(dgv.Item(COL_CAL_FEC, iRowPartido).Value) Then
+                        dgv.Item(COL_CAL_FECDIF, iRowPartido).Value = Formatear_Fechas(sFecDIFER_Doc, "AMD", "D-M-A")
+                    Else
+                        dgv.Item(COL_CAL_FECDIF, iRowPartido).Value = ""
+                    End If
+                    ' Ya está grabado en Documentadores_Planificacion
+                    dgv.Item(COL_CAL_MARCA, iRowPartido).Value = ""
+                End If
+        End Select
     End Sub
 
 End Module

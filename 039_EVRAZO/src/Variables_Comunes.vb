@@ -21,9 +21,8 @@ Module Variables_Comunes
     Public bdADO As ADOconnection
     Public bdMySQL As ADODB.Connection
     Public bMySQLAbierta As Boolean
-    Public bdODBC As ODBCconnection
+    ' bdODBC y odbcMySQL son los de Modulos_Connection_String_odbc.
     '
-    Public odbcMySQL As System.Data.Odbc.OdbcConnection
     Public odbcAdapter As System.Data.Odbc.OdbcDataAdapter
     '
     Public Unidad_Servidor As String
@@ -59,6 +58,7 @@ Module Variables_Comunes
     ''' A value of 99 shows every column in the staff grid; any other value hides most of them.
     ''' </summary>
     Public Nivel_Usuario As Int16
+    Public USUARIO_NIVEL_DESARROLLADOR As Integer = 100
     Public Nid_Usuario As String
     Public Nom_Usuario As String
     Public Pwd_Usuario As String

@@ -80,8 +80,8 @@ Public Class frmPlanificar_DOC_CAL_FEC
         txtCom.Text = "0"
 
 
-        If Fecha_Correcta("FECHA DESDE", txtFechaDesde.Text, "DMA", 10, "-", True) = False Then Exit Sub
-        If Fecha_Correcta("FECHA HASTA", txtFechaHasta.Text, "DMA", 10, "-", True) = False Then Exit Sub
+        If Fecha_Correcta(False, "FECHA DESDE", txtFechaDesde.Text, "DMA", 10, "-", True) = False Then Exit Sub
+        If Fecha_Correcta(False, "FECHA HASTA", txtFechaHasta.Text, "DMA", 10, "-", True) = False Then Exit Sub
         ' Both dates passed the length-10 check, so their AMD forms have the same width and
         ' compare in date order as plain text.
         If Formatear_Fechas(txtFechaDesde.Text, "D-M-A", "AMD") > Formatear_Fechas(txtFechaHasta.Text, "D-M-A", "AMD") Then

@@ -68,21 +68,21 @@ Public Class frmPlanificar_DOC_DOC
             txt_FechaDIFER.Visible = True
         End If
 
-        ' Each combo gets its own new addLista objects carrying nombre, indice and indice2.
+        ' Each combo gets its own new addListaIntChar objects (the type of cbDoc1's items) carrying nombre, indice and indice2.
         For i = 0 To cbDoc1.Items.Count - 1
-            cbDoc2.Items.Add(New addLista(cbDoc1.Items.Item(i).nombre, cbDoc1.Items.Item(i).indice, cbDoc1.Items.Item(i).indice2))
+            cbDoc2.Items.Add(New addListaIntChar(cbDoc1.Items.Item(i).nombre, cbDoc1.Items.Item(i).indice, cbDoc1.Items.Item(i).indice2))
         Next
         For j = 0 To cbDoc1.Items.Count - 1
-            cbMan.Items.Add(New addLista(cbDoc1.Items.Item(j).nombre, cbDoc1.Items.Item(j).indice, cbDoc1.Items.Item(j).indice2))
+            cbMan.Items.Add(New addListaIntChar(cbDoc1.Items.Item(j).nombre, cbDoc1.Items.Item(j).indice, cbDoc1.Items.Item(j).indice2))
         Next
         For n = 0 To cbDoc1.Items.Count - 1
-            cbPostC.Items.Add(New addLista(cbDoc1.Items.Item(n).nombre, cbDoc1.Items.Item(n).indice, cbDoc1.Items.Item(n).indice2))
+            cbPostC.Items.Add(New addListaIntChar(cbDoc1.Items.Item(n).nombre, cbDoc1.Items.Item(n).indice, cbDoc1.Items.Item(n).indice2))
         Next
         For nn = 0 To cbDoc1.Items.Count - 1
-            cbPostL.Items.Add(New addLista(cbDoc1.Items.Item(nn).nombre, cbDoc1.Items.Item(nn).indice, cbDoc1.Items.Item(nn).indice2))
+            cbPostL.Items.Add(New addListaIntChar(cbDoc1.Items.Item(nn).nombre, cbDoc1.Items.Item(nn).indice, cbDoc1.Items.Item(nn).indice2))
         Next
         For k = 0 To cbDoc1.Items.Count - 1
-            cbFNar.Items.Add(New addLista(cbDoc1.Items.Item(k).nombre, cbDoc1.Items.Item(k).indice, cbDoc1.Items.Item(k).indice2))
+            cbFNar.Items.Add(New addListaIntChar(cbDoc1.Items.Item(k).nombre, cbDoc1.Items.Item(k).indice, cbDoc1.Items.Item(k).indice2))
         Next
 
         ' SELECCIONAR ANALISTAS ASIGNADOS '
@@ -176,7 +176,7 @@ Public Class frmPlanificar_DOC_DOC
                 Exit Sub
             End If
             '
-            If Not Fecha_Correcta("FECHA DIFERIDO", txt_FechaDIFER.Text, "DMA", 10, "-", True) Then Exit Sub
+            If Not Fecha_Correcta(False, "FECHA DIFERIDO", txt_FechaDIFER.Text, "DMA", 10, "-", True) Then Exit Sub
         End If
 
         ' LIMPIAR '

@@ -233,7 +233,7 @@ Public Class frmPlanificar_DOC_PLA
         'BUCLE BORRADO DE COLUMNAS EN EL DATAGRID
         If dataGrid.ColumnCount > 0 Then
             For i = 0 To dataGrid.ColumnCount - 1
-                dataGrid.Columns.Remove("C" & Trim(i))
+                dataGrid.Columns.Remove("c" & Trim(i))
             Next
         End If
 
@@ -276,7 +276,7 @@ Public Class frmPlanificar_DOC_PLA
         'BUCLE BORRADO DE COLUMNAS EN EL DATAGRID
         If dataGrid.ColumnCount > 0 Then
             For i = 0 To dataGrid.ColumnCount - 1
-                dataGrid.Columns.Remove("C" & Trim(i))
+                dataGrid.Columns.Remove("c" & Trim(i))
             Next
         End If
 
