@@ -24,7 +24,7 @@ Module Modulos_sql_Calendario
             Variables_Comunes.sql = Variables_Comunes.sql & " AND Fecha = ?"
         End If
 
-        Variables_Comunes.odbcAdapter = New OdbcDataAdapter(Variables_Comunes.sql, Variables_Comunes.odbcMySQL)
+        Variables_Comunes.odbcAdapter = New OdbcDataAdapter(Variables_Comunes.sql, odbcMySQL)
         If Trim(sFecha) <> "" Then
             Variables_Comunes.odbcAdapter.SelectCommand.Parameters.AddWithValue("Fecha", Formatear_Fechas(sFecha, "D-M-A", "AMD"))
         End If

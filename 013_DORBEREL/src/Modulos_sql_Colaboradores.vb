@@ -42,7 +42,7 @@ Module Modulos_sql_Colaboradores
 
         Variables_Comunes.sql = Variables_Comunes.sql & " ORDER BY nbColaborador"
 
-        Variables_Comunes.odbcAdapter = New OdbcDataAdapter(Variables_Comunes.sql, Variables_Comunes.odbcMySQL)
+        Variables_Comunes.odbcAdapter = New OdbcDataAdapter(Variables_Comunes.sql, odbcMySQL)
         Try
             Variables_Comunes.odbcAdapter.Fill(regPro)
             dgv.DataSource = regPro.Tables(0).DefaultView
@@ -82,7 +82,7 @@ Module Modulos_sql_Colaboradores
 
         cb.Items.Clear()
         Do While rsCol.EOF = False
-            cb.Items.Add(New addLista(rsCol.Fields("nbColaborador").Value, rsCol.Fields("idColaborador").Value))
+            cb.Items.Add(New addLista(rsCol.Fields("nbColaborador").Value, rsCol.Fields("idColaborador").Value, 0))
             rsCol.MoveNext()
         Loop
         rsCol.Close()

@@ -11,7 +11,7 @@ Module Modulos_sql_Servidores
         sql = sql & " WHERE Servidor <> -1"
         sql = sql & "   AND Transmisor = 1"
         sql = sql & " ORDER BY nbMaquina"
-        Variables_Comunes.odbcAdapter = New Odbc.OdbcDataAdapter(Variables_Comunes.sql, Variables_Comunes.odbcMySQL)
+        Variables_Comunes.odbcAdapter = New Odbc.OdbcDataAdapter(Variables_Comunes.sql, odbcMySQL)
         Try
             Variables_Comunes.odbcAdapter.Fill(ds)
 

@@ -33,7 +33,7 @@ Module Modulos_sql_clientes
         End If
         Variables_Comunes.sql = Variables_Comunes.sql & " ORDER BY nbCliente"
 
-        Variables_Comunes.odbcAdapter = New OdbcDataAdapter(Variables_Comunes.sql, Variables_Comunes.odbcMySQL)
+        Variables_Comunes.odbcAdapter = New OdbcDataAdapter(Variables_Comunes.sql, odbcMySQL)
         Try
             Variables_Comunes.odbcAdapter.Fill(regCli)
             dgv.DataSource = regCli.Tables(0).DefaultView
@@ -69,10 +69,10 @@ Module Modulos_sql_clientes
         rsCC.Open(Variables_Comunes.sql, Variables_Comunes.bdMySQL)
         cbCli.Items.Clear()
         If bTodos Then
-            cbCli.Items.Add(New addLista("[TODOS]", -1))
+            cbCli.Items.Add(New addLista("[TODOS]", -1, 0))
         End If
         Do While rsCC.EOF = False
-            cbCli.Items.Add(New addLista(Trim(rsCC.Fields(1).Value), rsCC.Fields(0).Value))
+            cbCli.Items.Add(New addLista(Trim(rsCC.Fields(1).Value), rsCC.Fields(0).Value, 0))
             rsCC.MoveNext()
         Loop
         rsCC.Close()

@@ -20,13 +20,9 @@ Module Variables_Comunes
     Public bdMySQLWriter As Connection
     Public bMySQLAbierta As Boolean
 
-    Public bdODBC As ODBCconnection
-
-    ''' <summary>
-    ''' odbcMySQL feeds the OdbcDataAdapter grid fills, while bdMySQL serves the ADODB recordsets.
-    ''' Both must be open before those routines run.
-    ''' </summary>
-    Public odbcMySQL As System.Data.Odbc.OdbcConnection
+    ' bdODBC and odbcMySQL are declared in Modulos_Connection_String_odbc. odbcMySQL feeds the
+    ' OdbcDataAdapter grid fills, while bdMySQL serves the ADODB recordsets. Both must be open
+    ' before those routines run.
 
     Public odbcAdapter As OdbcDataAdapter
 

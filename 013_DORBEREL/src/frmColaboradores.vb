@@ -99,7 +99,7 @@ Public Class frmColaboradores
         txt_Nombre.Text = dgvCOL.Item("Nombre", iFila).Value
         txt_Apellido1.Text = dgvCOL.Item("Apellido1", iFila).Value
         txt_Apellido2.Text = dgvCOL.Item("Apellido2", iFila).Value
-        txt_Nif.Text = dgvCOL.Item("Nif", iFila).Value
+        txt_Nif.Text = dgvCOL.Item("NIF", iFila).Value
         chk_Coordinador.Checked = Convert.ToBoolean(dgvCOL.Rows(iFila).Cells("Coordinador").Value)
         chk_Firma.Checked = Convert.ToBoolean(dgvCOL.Rows(iFila).Cells("Firma").Value)
 

@@ -83,7 +83,7 @@ Public Class frmEspeciales
         txt_idCal.Text = dgvCal.Item("idCal", e.RowIndex).Value
 
         txt_Jornada.Text = dgvCal.Item("Jornada", e.RowIndex).Value
-        txt_codFase.Text = dgvCal.Item("CodFase", e.RowIndex).Value
+        txt_codFase.Text = dgvCal.Item("codFase", e.RowIndex).Value
 
         txt_Loc.Text = dgvCal.Item("Localidad", e.RowIndex).Value
 
@@ -523,6 +523,10 @@ Public Class frmEspeciales
 
         MsgBox("SERVICIO ESPECIAL ELIMINADO", MsgBoxStyle.Information, "")
         bRefresPlanificar = True
+        Me.Close()
+    End Sub
+
+    Private Sub btnCancelar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancelar.Click
         Me.Close()
     End Sub
 

@@ -27,9 +27,8 @@ Partial Public Class frmFacturacion
 
 
         dgvFac.Rows.Clear()
-        ' Row 0 is kept for the grand totals. Its column 0 stays empty until after the sort, so
-        ' the ascending sort leaves it at index 0. Written earlier, "TOTAL" would sort among the
-        ' names.
+        ' Row 0 is kept for the grand totals. It is taken out for the sort and put back first
+        ' (Mono sorts empty cells last). Written earlier, "TOTAL" would sort among the names.
         dgvFac.Rows.Add()
 
         ' UBound of the two-dimensional array gives its first dimension. Index 0 is not used, and
@@ -94,7 +93,9 @@ Partial Public Class frmFacturacion
         StatusStrip_NO.Text = "No Cobran: " & Trim(iTotalNoPagar)
 
         ' ordenamos por la cuenta
+        dgvFac.Rows.RemoveAt(0)
         dgvFac.Sort(dgvFac.Columns(0), System.ComponentModel.ListSortDirection.Ascending)
+        dgvFac.Rows.Insert(0, 1)
 
         ' totales
         dgvFac.Item(0, 0).Value = "TOTAL"

@@ -143,7 +143,8 @@ Partial Public Class frmFacturacion
     Sub Facturacion_Clientes_Resumen()
 
         ' This blank first row keeps no client id, so it opens no subtotal. It becomes the TOTAL
-        ' row written at the end, which relies on it staying first after the sort.
+        ' row written at the end: it is taken out for the sort and put back first (Mono sorts
+        ' empty cells last).
         dgvAUX.Rows.Add()
 
         sql = "SELECT * FROM Agencia_Clientes"
@@ -224,7 +225,9 @@ Partial Public Class frmFacturacion
 
         ' Sorting on column 50 groups rows by client name and then by date, which the subtotal
         ' loop below depends on.
+        dgvAUX.Rows.RemoveAt(0)
         dgvAUX.Sort(dgvAUX.Columns(50), System.ComponentModel.ListSortDirection.Ascending)
+        dgvAUX.Rows.Insert(0, 1)
 
         Dim sCliente_ANT As String = ""
         Dim sFecha_ANT As String = ""

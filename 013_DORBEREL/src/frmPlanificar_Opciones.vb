@@ -123,7 +123,7 @@ Public Class frmPlanificar_Opciones
 
         ' The ? placeholders bind by position, so this order must match the WHERE clauses built in
         ' Excluir_Partido and Incluir_Partido.
-        For Each sColumna As String In New String() {"idcompe", "idCliente", "idCal", "idTipoProducto"}
+        For Each sColumna As String In New String() {"idCompe", "idCliente", "idCal", "idTipoProducto"}
             Dim sValor As String = Trim(frmPlan_MDI.dgvPla.Item(sColumna, iRowPla).Value)
             ' Size is kept at least 1 so an empty value does not give a zero-length varchar
             ' parameter.
