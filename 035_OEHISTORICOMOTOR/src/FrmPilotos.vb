@@ -36,7 +36,7 @@ Public Class FrmPilotos
                 'Cargamos tipo info
                 Modulos_sql_jugadores.CargarTipoInfo(cbTipoInf, 2)
 
-            Case FORMATO_PROCEDENCIA_PILOTO
+            Case FORMATO_PROCEDENCIA_PILOTOS
                 Label4.Text = "Piloto"
 
                 'Cargamos tipo info
@@ -52,7 +52,7 @@ Public Class FrmPilotos
                 Case FORMATO_PROCEDENCIA_EQUIPO
                     'Cargamos equipos
                     Modulos_sql_Equipos.Cargar_Equipos_Combo(cbPiloto, cbDep.SelectedItem.indice, "", True)
-                Case FORMATO_PROCEDENCIA_PILOTO
+                Case FORMATO_PROCEDENCIA_PILOTOS
                     'Cargamos jugadores
                     Modulos_sql_jugadores.Cargar_Jugadores_Combo(cbPiloto, cbDep.SelectedItem.indice, "", True)
             End Select
@@ -97,7 +97,7 @@ Public Class FrmPilotos
                 Select Case FormatoProcedencia
                     Case FORMATO_PROCEDENCIA_EQUIPO
                         ListarInfoRecordsEquipos()
-                    Case FORMATO_PROCEDENCIA_PILOTO
+                    Case FORMATO_PROCEDENCIA_PILOTOS
                         ListarInfoRecords()
                 End Select
             Else
@@ -107,7 +107,7 @@ Public Class FrmPilotos
                 Select Case FormatoProcedencia
                     Case FORMATO_PROCEDENCIA_EQUIPO
                         ListarInfoEquipos()
-                    Case FORMATO_PROCEDENCIA_PILOTO
+                    Case FORMATO_PROCEDENCIA_PILOTOS
                         ListarInfo()
                 End Select
             End If
@@ -345,7 +345,7 @@ Public Class FrmPilotos
                 Select Case FormatoProcedencia
                     Case FORMATO_PROCEDENCIA_EQUIPO
                         ListarInfoRecordsEquipos()
-                    Case FORMATO_PROCEDENCIA_PILOTO
+                    Case FORMATO_PROCEDENCIA_PILOTOS
                         ListarInfoRecords()
                 End Select
 
@@ -356,7 +356,7 @@ Public Class FrmPilotos
                 Select Case FormatoProcedencia
                     Case FORMATO_PROCEDENCIA_EQUIPO
                         ListarInfoEquipos()
-                    Case FORMATO_PROCEDENCIA_PILOTO
+                    Case FORMATO_PROCEDENCIA_PILOTOS
                         ListarInfo()
                 End Select
             End If
@@ -387,7 +387,7 @@ Public Class FrmPilotos
                 Select Case FormatoProcedencia
                     Case FORMATO_PROCEDENCIA_EQUIPO
                         ListarInfoRecordsEquipos()
-                    Case FORMATO_PROCEDENCIA_PILOTO
+                    Case FORMATO_PROCEDENCIA_PILOTOS
                         ListarInfoRecords()
                 End Select
             Else
@@ -397,7 +397,7 @@ Public Class FrmPilotos
                 Select Case FormatoProcedencia
                     Case FORMATO_PROCEDENCIA_EQUIPO
                         ListarInfoEquipos()
-                    Case FORMATO_PROCEDENCIA_PILOTO
+                    Case FORMATO_PROCEDENCIA_PILOTOS
                         ListarInfo()
                 End Select
             End If

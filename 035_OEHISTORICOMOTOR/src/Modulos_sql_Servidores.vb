@@ -14,7 +14,7 @@ Module Modulos_sql_Servidores
         sql += " ORDER BY nbMaquina"
 
         ' Replaces the shared adapter, so any adapter stored earlier is no longer reachable here.
-        Variables_Comunes.odbcAdapter = New System.Data.Odbc.OdbcDataAdapter(sql, Variables_Comunes.odbcMySQL)
+        Variables_Comunes.odbcAdapter = New System.Data.Odbc.OdbcDataAdapter(sql, odbcMySQL)
         Try
             Variables_Comunes.odbcAdapter.Fill(datos)
             dgv.DataSource = datos.Tables(0).DefaultView

@@ -20,8 +20,7 @@ Module Variables_Comunes
     Public bMySQLAbierta As Boolean
 
     'ODBC
-    Public bdODBC As ODBCconnection
-    Public odbcMySQL As System.Data.Odbc.OdbcConnection
+    ' bdODBC y odbcMySQL son los de Modulos_Connection_String_odbc.
     Public odbcAdapter As System.Data.Odbc.OdbcDataAdapter
     Public odbcACCESS As System.Data.Odbc.OdbcConnection
     Public Unidad_Servidor As String, Maquina_Servidor As String

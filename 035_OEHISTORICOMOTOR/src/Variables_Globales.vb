@@ -63,5 +63,24 @@ Module Variables_Globales
     Public INFO_ADICIONAL_CIRCUITOS As Integer = 20000
     Public INFO_ADICIONAL_VUELTA_RAPIDA As Integer = 20001
 
+    ' Deportes del histórico (idConcepto de Conceptos): F1 (competición 7303) y motociclismo (7300-7302).
+    Public Const C_F1 As Integer = DEP_AUT
+    Public Const C_MOTO As Integer = DEP_MOT
+    Public Const DEPORTE_MOTONAUTICA As Integer = DEP_AUT
+    Public Const DEPORTE_MOTOCICLISMO As Integer = DEP_MOT
+
+    ' Tipos de información de FrmPilotos: los códigos de CargarTipoInfo.
+    Public Enum varInfoAdi
+        INFO_NUMEROVICTORIAS = 1
+        INFO_NUMEROVICTORIAS_PRUEBAMASIVA = 2
+        INFO_NUMEROPODIUMS = 3
+        INFO_NUMEROPUNOS = 4
+        INFO_TOTAL = 5
+        INFO_INVICTO = 10
+        INFO_VUELTAS_MAS_RAPIDAS = 11
+        INFO_RECORTE_CLASIFICACION = 13
+        INFO_VUELTAS_MAS_RAPIDAS_CLASIFICACION = 14
+    End Enum
+
 
 End Module

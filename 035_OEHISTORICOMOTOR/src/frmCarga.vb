@@ -110,6 +110,8 @@ Public Class frmCarga
         sql = sql & " WHERE Temporada = " & Trim(cbTem.SelectedItem.indice)
         sql = sql & "   AND Modalidad = " & Trim(iDiv)
 
+        bdMySQL.Execute(sql)
+
         sql = "SELECT * FROM " & PREFIX_TABLA_HIS & "Calendario"
         sql = sql & " WHERE Temporada = " & Trim(cbTem.SelectedItem.indice)
 
@@ -869,7 +871,7 @@ Public Class frmCarga
 
         If dataGrid.ColumnCount > 0 Then
             For iCol = 0 To dataGrid.ColumnCount - 1
-                dataGrid.Columns.Remove("C" & Trim(iCol))
+                dataGrid.Columns.Remove("c" & Trim(iCol))
             Next
         End If
 

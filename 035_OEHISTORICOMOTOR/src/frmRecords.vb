@@ -441,8 +441,8 @@ Public Class frmRecords
 
     Private Sub cbJug_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cbJug.SelectedIndexChanged
         If cbJug.SelectedIndex < 0 Then Exit Sub
-        ' The rider item's second value is copied as the country.
-        txt_Pais.Text = cbJug.SelectedItem.indice2
+        ' The country is the "Pais" of the rider item's second value ("Pais"="ESP"##"PaisCOI"="...").
+        txt_Pais.Text = GetCampoResultado(cbJug.SelectedItem.indice2, "Pais")
     End Sub
 
     Private Sub btnAceptar_Click(sender As System.Object, e As System.EventArgs) Handles btnAceptar.Click

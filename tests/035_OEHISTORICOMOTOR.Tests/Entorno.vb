@@ -1,0 +1,87 @@
+Imports System.Data.Odbc
+Imports OE_HISTORICO_MOTOR
+
+''' <summary>
+''' Lo que comparten las pruebas: db/035 repuesto, el arranque del programa (Formulario_Inicio) con la línea del
+''' menú más la opción, cultura es-ES, out/Pgm de carpeta, y las respuestas a los MsgBox (sus textos vuelven).
+''' </summary>
+Friend Module Entorno
+    Private ReadOnly Raiz As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
+    Private Const CADENA As String = "DRIVER={MariaDB Unicode};SERVER=localhost;DATABASE=rallalin_allsports;UID=drasara;PWD=drasara"
+    Friend ReadOnly T As Integer = Today.Year - 1
+
+    Friend Function Arrancar(sOpcion As String) As Form
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-ES")
+        Environment.CurrentDirectory = IO.Path.Combine(Raiz, "out", "Pgm")
+        Sql("DELETE FROM Noticias WHERE idSeccion IN (20000, 20001) AND idAccion BETWEEN 35001 AND 35999")
+        For Each pre In {"F1", "Mt"}
+            For Each tabla In {"Calendario", "Resultados", "ClasificacionJugadores", "ClasificacionEquipos", "VueltaRapida"}
+                Sql("DELETE FROM His_" & pre & "_" & tabla & " WHERE Temporada = " & T)
+            Next
+        Next
+        Sql("DELETE FROM His_F1_Circuitos WHERE Nid_Estadio BETWEEN 35001 AND 35999")
+        Using p = Process.Start(New ProcessStartInfo("sh", "-c ""mariadb < '" & IO.Path.Combine(Raiz, "db", "035_OEHISTORICOMOTOR.sql") & "'""") With {.UseShellExecute = False})
+            p.WaitForExit()
+        End Using
+        Dim f = Formulario_Inicio("SERVIDOR=c:&MODOTRABAJO=2&IDUSER=1&NIVELUSER=99" & sOpcion)
+        Responder(Sub() f.Show())
+        Return f
+    End Function
+
+    Friend Sub Sql(texto As String)
+        Using cn As New System.Data.Odbc.OdbcConnection(CADENA)
+            cn.Open()
+            Using cmd As New OdbcCommand(texto, cn)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    Friend Function Valor(texto As String) As String
+        Using cn As New System.Data.Odbc.OdbcConnection(CADENA)
+            cn.Open()
+            Using cmd As New OdbcCommand(texto, cn)
+                Return CStr(cmd.ExecuteScalar())
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>Runs accion answering each message box with OK; gives back their texts.</summary>
+    Friend Function Responder(accion As Action) As String
+        Dim textos As New List(Of String)
+        Dim tmr As New Timer With {.Interval = 100}
+        AddHandler tmr.Tick, Sub()
+                                 For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                     If f.GetType().Name.Contains("MessageBox") Then
+                                         textos.Add(String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+                                                    Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f)))))
+                                         f.DialogResult = DialogResult.OK
+                                     End If
+                                 Next
+                             End Sub
+        tmr.Start()
+        Try
+            accion()
+            For i = 1 To 5
+                Application.DoEvents()
+            Next
+        Finally
+            tmr.Stop()
+        End Try
+        Return String.Join(" | ", textos)
+    End Function
+
+    Friend Sub Elegir(cb As ComboBox, indice As Object)
+        For i = 0 To cb.Items.Count - 1
+            If CStr(cb.Items(i).indice) = CStr(indice) Then cb.SelectedIndex = i : Exit Sub
+        Next
+        Throw New ArgumentException("no item " & CStr(indice))
+    End Sub
+
+    ''' <summary>A click on a grid cell as the user gives it (its CellClick handler runs).</summary>
+    Friend Sub Clic(dgv As DataGridView, fila As Integer, columna As Integer)
+        dgv.CurrentCell = dgv.Item(columna, fila)
+        GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+            Invoke(dgv, {New DataGridViewCellEventArgs(columna, fila)})
+    End Sub
+End Module
