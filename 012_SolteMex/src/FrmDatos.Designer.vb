@@ -133,7 +133,7 @@ Partial Class FrmDatos
         '
         Me.Optionequipo_1.AutoSize = True
         Me.Optionequipo_1.Location = New System.Drawing.Point(6, 42)
-        Me.Optionequipo_1.Name = "Optionequipo_1"
+        Me.Optionequipo_1.Name = "OptionEquipo_1"
         Me.Optionequipo_1.Size = New System.Drawing.Size(90, 17)
         Me.Optionequipo_1.TabIndex = 3
         Me.Optionequipo_1.TabStop = True

@@ -51,4 +51,12 @@ Public Class FrmLogEnvios
         Btn1.Visible = True
     End Sub
 
+    ' Volver: del log abierto a la lista de logs.
+    Private Sub Btn1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn1.Click
+        RichTextBox1.Visible = False
+        RichTextBox1.Enabled = False
+        List1.Visible = True
+        Btn1.Visible = False
+    End Sub
+
 End Class

@@ -358,8 +358,8 @@ Public TimeoutEnvio As Integer
 
 
     '# Traducciones al idioma seleccionado, para las pantallas
-    Public strIdiomasNorbetia() As STR_IDIOMAS
-    Public NIdiomasNorbeTia As Int16
+    Public strIdiomasGeomobile() As STR_IDIOMAS
+    Public NIdiomasGeoMobile As Int16
 
     ' Para el Control Electrónico
     Public idPeliculaSel As Integer

@@ -206,7 +206,7 @@ Module Mdl_Comunes
                         End If
 
                     Case "IDIOMA"
-                        lData = XmlNIdm.Item(i).Value
+                        lData = XmlNIdm.Item(i).InnerText
                         If IsNumeric(lData) Then
                             Idioma = CShort(lData)
                         End If
@@ -745,7 +745,7 @@ Module Mdl_Comunes
             ' Only the first node matching xmlNode is changed, and sParametro is a path relative
             ' to it, such as an attribute. A missing node or parameter throws before Save, so the
             ' file is left untouched.
-            XmlNIdm.Item(0).SelectSingleNode(sParametro).Value = sValue
+            XmlNIdm.Item(0).SelectSingleNode(sParametro).InnerText = sValue
 
             ' Save rewrites the whole file from the loaded document.
             XmlIdm.Save(szCNFFile)

@@ -36,7 +36,7 @@ Module Mdl_Func_MySql
             Rst1 = Nothing
 
         Catch ex As Exception
-            MsgBox("Error tratando de listar competiciones: " & ex.ToString, MsgBoxStyle.Critical, Mensajes.Item(14))
+            MsgBox("Error tratando de listar competiciones: " & ex.ToString, MsgBoxStyle.Critical, Mensajes(14))
         End Try
 
 
@@ -80,7 +80,7 @@ Module Mdl_Func_MySql
 
             MsgBox("Error tratando de listar los partidos de la competición seleccionada" & _
                    " de la fecha " & szFecha & ", ERR: " & ex.ToString, MsgBoxStyle.Critical, _
-                   Mensajes.Item(14))
+                   Mensajes(14))
 
         End Try
 
@@ -134,7 +134,7 @@ Module Mdl_Func_MySql
 
             MsgBox("Error tratando de listar los partidos de la competición seleccionada" & _
                     " de la fecha " & szFecha & ", ERR: " & ex.ToString, MsgBoxStyle.Critical, _
-                    Mensajes.Item(14))
+                    Mensajes(14))
 
         End Try
 
@@ -252,7 +252,7 @@ Module Mdl_Func_MySql
         Catch ex As Exception
 
             MsgBox("Error accediendo a los datos de partido en calendario: " & _
-                   ex.ToString, MsgBoxStyle.Critical, Mensajes.Item(14))
+                   ex.ToString, MsgBoxStyle.Critical, Mensajes(14))
 
         End Try
 
