@@ -40,7 +40,7 @@ Public Class FrmRecuperarCopia
 			
 			While Not Fichero = ""
 				
-                ListFiles.Items.Add(New Mdl_ClasesGs.ELista(Fichero, 0, Fichero))
+                ListFiles.Items.Add(New ELista(Fichero, 0, Fichero))
 
                 Fichero = Dir()
 				

@@ -755,6 +755,11 @@ Public Class FrmCiclismo
 
     End Sub
 
+    Private Sub MnIdiomasGeneran_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnIdiomasGeneran.Click
+        Dim Frm As New FrmIdmNarracion
+        Frm.ShowDialog()
+    End Sub
+
     Private Sub KmFaltan_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles KmFaltan.ValueChanged
         ' Zero or less remaining means the end, so the km reached jumps to the full stage
         ' distance.

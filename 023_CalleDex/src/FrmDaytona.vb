@@ -95,26 +95,27 @@ Public Class FrmDaytona
         DG1.ColumnCount = 16
 
         DG1.Columns(0).Width = 100
-        DG1.Columns(1).Width = 0
+        ' Ancho 0: .NET lo lleva a MinimumWidth y Mono lo rechaza; se pone ese mínimo.
+        DG1.Columns(1).Width = DG1.Columns(1).MinimumWidth
         DG1.Columns(1).Visible = False
 
         DG1.Columns(2).Width = 80
-        DG1.Columns(3).Width = 0
+        DG1.Columns(3).Width = DG1.Columns(3).MinimumWidth
         DG1.Columns(3).Visible = False
         DG1.Columns(4).Width = 80
-        DG1.Columns(5).Width = 0
+        DG1.Columns(5).Width = DG1.Columns(5).MinimumWidth
         DG1.Columns(5).Visible = False
         DG1.Columns(6).Width = 80
-        DG1.Columns(7).Width = 0
+        DG1.Columns(7).Width = DG1.Columns(7).MinimumWidth
         DG1.Columns(7).Visible = False
         DG1.Columns(8).Width = 80
-        DG1.Columns(9).Width = 0
+        DG1.Columns(9).Width = DG1.Columns(9).MinimumWidth
         DG1.Columns(9).Visible = False
         DG1.Columns(10).Width = 80
-        DG1.Columns(11).Width = 0
+        DG1.Columns(11).Width = DG1.Columns(11).MinimumWidth
         DG1.Columns(11).Visible = False
         DG1.Columns(12).Width = 80
-        DG1.Columns(13).Width = 0
+        DG1.Columns(13).Width = DG1.Columns(13).MinimumWidth
         DG1.Columns(13).Visible = False
 
         DG1.Columns(0).HeaderText = "Equipo"
@@ -522,5 +523,118 @@ fin:
         bGenerarPelicula = True
     End Sub
 
+    ' Menús que FrmDaytona comparte con FrmMain (allí están sus handlers de igual nombre), aquí sobre
+    ' los controles de este formulario: la rejilla de equipos DG1 en lugar de LstPilotos y sin las
+    ' casillas de vueltas. MnNombre y MnAnadir tampoco hacen nada en FrmMain.
+    Private Sub MnInit_Click(sender As Object, e As EventArgs) Handles MnInit.Click
+        If CodEstadoCarrera = 0 Then
+            iFormatoProcedencia = 201
+            Dim Frm As New FrmEspectadores
+            Frm.ShowDialog()
+        End If
+        GuardarEstado()
+        SalvarCopiaPartido()
+        iFormatoProcedencia = 200
+        Dim Frm2 As New FrmSelDir2
+        Frm2.ShowDialog()
+        iFormatoProcedencia = 0
+        MnSalir.Enabled = False
+    End Sub
+
+    Private Sub MnLog_Click(sender As Object, e As EventArgs) Handles MnLog.Click
+        Dim Frm As New FrmLogEnvios
+        Frm.ShowDialog()
+    End Sub
+
+    Private Sub MnParrilla_Click(sender As Object, e As EventArgs) Handles MnParrilla.Click
+        Select Case strPrueba.IdClf
+            Case 1
+                CargarPilotosDeClasificacionMySql(CodigoCompeticion, Nothing, 5)
+            Case 12
+                CargarClasificacionDeParrillaMysql(CodigoCompeticion, CShort(Jornada), 13)
+        End Select
+        SalvarCopiaPartido()
+        MnParrilla.Enabled = False
+        MnBase.Enabled = False
+        MnRecargar.Enabled = True
+        CargarEquiposPilotos(DG1)
+    End Sub
+
+    Private Sub MnRecargar_Click(sender As Object, e As EventArgs) Handles MnRecargar.Click
+        If MsgBox(MensajesMotor(67), vbYesNo, MensajesMotor(14)) = MsgBoxResult.Yes Then
+            MnParrilla.Enabled = True
+            MnBase.Enabled = True
+            MnRecargar.Enabled = False
+        End If
+    End Sub
+
+    Private Sub MnVueltas_Click(sender As Object, e As EventArgs) Handles MnVueltas.Click
+        Dim sVueltas As String
+        If (strPrueba.IdClf = 1) Or (strPrueba.IdClf = 12) Then
+            Do
+                sVueltas = InputBox(MensajesMotor(301), MensajesMotor(14), Trim(CStr(Vueltas)))
+            Loop Until IsNumeric(Trim(sVueltas))
+            Vueltas = CShort(sVueltas)
+            GuardarVueltasTotales(strPrueba.IdClf, Vueltas)
+            GuardarVueltaActual(strPrueba.IdClf, VueltaActual)
+            VueltasFaltan = Vueltas - VueltaActual
+            GuardarEstado()
+            SalvarCopiaPartido()
+        End If
+    End Sub
+
+    Private Sub MnUNombre_Click(sender As Object, e As EventArgs) Handles MnUNombre.Click, MnUApellido.Click, MnUAbr.Click
+        MnUNombre.Enabled = Not (sender Is MnUNombre)
+        MnUApellido.Enabled = Not (sender Is MnUApellido)
+        MnUAbr.Enabled = Not (sender Is MnUAbr)
+        If sender Is MnUNombre Then
+            TipoNombre = TIPO_NOMBRE_COMPLETO
+        ElseIf sender Is MnUApellido Then
+            TipoNombre = TIPO_APELLIDO
+        Else
+            TipoNombre = TIPO_ABREVIATURA
+        End If
+    End Sub
+
+    Private Sub MnClfParrilla_Click(sender As Object, e As EventArgs) Handles MnClfParrilla.Click
+        Select Case strPrueba.IdClf
+            Case 1
+                CargarClasificacionDeParrillaMysql(CodigoCompeticion, CShort(Jornada), 5)
+            Case 12
+                CargarClasificacionDeParrillaMysql(CodigoCompeticion, CShort(Jornada), 13)
+        End Select
+        MnClfParrilla.Enabled = False
+        SalvarCopiaPartido()
+        bGenerarClf = True
+    End Sub
+
+    Private Sub MnDirecto_Click(sender As Object, e As EventArgs) Handles MnDirecto.Click
+        If bTransmisionOnLine Then
+            MnDirecto.Text = MensajesMotor(69)
+            bTransmisionOnLine = False
+            LabelDirecto.Text = MensajesMotor(72)
+        Else
+            MnDirecto.Text = MensajesMotor(70)
+            LabelDirecto.Text = MensajesMotor(73)
+            bTransmisionOnLine = True
+        End If
+    End Sub
+
+    Private Sub MnIdm_Click(sender As Object, e As EventArgs) Handles MnIdm.Click
+        iFormatoProcedencia = 601
+        Dim FF As New FrmTipoPartido
+        FF.ShowDialog()
+        iFormatoProcedencia = 0
+    End Sub
+
+    Private Sub MnTN_Click(sender As Object, e As EventArgs) Handles MnTN.Click
+        If Not (strPrueba.IdClf = 1) And Not (strPrueba.IdClf = 12) And CodEstadoCarrera = 0 Then
+            MsgBox(MensajesMotor(489), MsgBoxStyle.Critical, MensajesMotor(14))
+        Else
+            Dim Formulario As New FrmTipoNeumatico
+            Formulario.ShowDialog()
+            bGenerarClf = True
+        End If
+    End Sub
 
 End Class

@@ -3,7 +3,7 @@ Partial Class FrmMain
 #Region "Código generado por el Diseñador de Windows Forms "
     Private components As System.ComponentModel.IContainer
     Private WithEvents LbComentar As System.Windows.Forms.Label
-    Private WithEvents UpVuelta As System.Windows.Forms.NumericUpDown
+    Friend WithEvents UpVuelta As System.Windows.Forms.NumericUpDown
     Private WithEvents LbBandera As System.Windows.Forms.Label
     Private WithEvents BtnFTurno As System.Windows.Forms.Button
     Private WithEvents ChkQ As System.Windows.Forms.CheckBox

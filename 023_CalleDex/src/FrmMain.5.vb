@@ -134,6 +134,20 @@ Partial Friend Class FrmMain
         CargarPilotosDeBaseCarrera(LstPilotos)
         PonerTextoAFrame1()
     End Sub
+
+    Public Sub MnUAbr_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MnUAbr.Click
+        MnUApellido.Enabled = True
+        MnUNombre.Enabled = True
+        MnUAbr.Enabled = False
+        TipoNombre = 3
+        CargarPilotosDeBaseCarrera(LstPilotos)
+        PonerTextoAFrame1()
+    End Sub
+
+    Private Sub MnIdiomasGenerados_Click(sender As System.Object, e As System.EventArgs) Handles MnIdiomasGenerados.Click
+        Dim Frm As New FrmIdmNarracion
+        Frm.ShowDialog()
+    End Sub
 #End Region
 
 #Region "Timer"

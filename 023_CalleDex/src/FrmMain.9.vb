@@ -158,10 +158,11 @@ Partial Friend Class FrmMain
         If DeporteElegido = 11 Then
             FlexClf1.Columns(4).Width = 55  'BTT
         Else
-            FlexClf1.Columns(4).Width = 0   'BTT
+            ' Ancho 0: .NET lo lleva a MinimumWidth y Mono lo rechaza; se pone ese mínimo.
+            FlexClf1.Columns(4).Width = FlexClf1.Columns(4).MinimumWidth   'BTT
         End If
         FlexClf1.Columns(5).Width = 50
-        FlexClf1.Columns(6).Width = 0
+        FlexClf1.Columns(6).Width = FlexClf1.Columns(6).MinimumWidth
         FlexClf1.Columns(6).Visible = False
         FlexClf1.Columns(7).Width = 20
         FlexClf1.Columns(8).Width = 50

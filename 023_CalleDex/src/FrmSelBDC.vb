@@ -128,6 +128,7 @@ Friend Class FrmSelBDC
                 NbArchivoPartido = "Xml_" & String.Format("{0:00000}", CodigoCompeticion) & "_00_" & szJornada & "_" & String.Format("{0:00000}", IDPartido) & ".Xml"
                 NombreBasePartido = DiscoBase & "\drasara\Partidos\" & String.Format("{0:00000}", CodigoCompeticion) & "\Xml_" & String.Format("{0:00000}", CodigoCompeticion) & "_00_" & szJornada & "_" & String.Format("{0:00000}", IDPartido) & ".Xml"
             End If
+            NombrePartido = Replace(Replace(NbArchivoPartido, ".Xml", ""), "Xml_", "POB_")
 
             ' The round number is re-padded to two digits, so both "7" and "07" give
             ' "POB_00042_07.Xml" for competition 42.

@@ -163,6 +163,7 @@ Module Funciones_BasesDatos
 
         NewRW("NombreCarrera") = szCarrera
         NewRW("idGranPremio") = Trim(idGranPremio)
+        NewRW("IDPAR") = IDPartido
 
         NewRW("CodCarrera") = 0
         ' CShort throws if szJornada is not numeric or is outside the Short range.

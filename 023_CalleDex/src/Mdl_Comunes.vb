@@ -1121,7 +1121,7 @@ Module Mdl_Comunes
             ' A chunk without "=" is ignored.
             If iPos Then
                 sParam = Trim(Mid$(chunks(i), 1, iPos - 1))
-                sParam = Replace$(sParam, Chr$(34), "", 1, -1)
+                sParam = Replace$(sParam, Chr(34), "", 1, -1)
                 sValor = Trim(Mid$(chunks(i), iPos + 1))
             Else
                 sParam = ""
@@ -1130,7 +1130,7 @@ Module Mdl_Comunes
 
 
             If UCase(sParam) = UCase(nbParam) Then
-                GetCampoResultado = Replace$(sValor, Chr$(34), "", 1, -1)
+                GetCampoResultado = Replace$(sValor, Chr(34), "", 1, -1)
                 Exit For
             End If
         Next

@@ -151,6 +151,7 @@ Module Mdl_Dataset
             Tabla.Columns.Add("bPruebas", Type.GetType("System.Int32"))
             Tabla.Columns.Add("FechaHoraUltimaActualizacion", Type.GetType("System.String"))
             Tabla.Columns.Add("idGranPremio", Type.GetType("System.String"))
+            Tabla.Columns.Add("IDPAR", Type.GetType("System.Int32")) ' la carrera (IDPartido), que busca FrmEspectadores
             DsBaseDatos.Tables.Add(Tabla)
 
             Tabla = New DataTable("ClfDaytona")

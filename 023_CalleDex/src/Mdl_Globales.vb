@@ -554,4 +554,36 @@ Module Mdl_Globales
         Public Coment As String
         Public idIdioma As String
     End Structure
+
+    ' Lo que leen las piezas enlazadas de DalmeNex (FrmEspectadores, FrmRecuperarCopia, Mdl_Envios).
+    ''' <summary>Textos de los formularios de DalmeNex: aquí son los de MensajesMotor.</summary>
+    Public ReadOnly Property Mensajes As String()
+        Get
+            Return MensajesMotor
+        End Get
+    End Property
+    ''' <summary>Estado de la carrera con el nombre que usan los formularios de DalmeNex.</summary>
+    Public ReadOnly Property CodEstadoPartido As Short
+        Get
+            Return CodEstadoCarrera
+        End Get
+    End Property
+    Public CapacidadEstadio As Integer
+    ''' <summary>Nombre "POB_..." de la carrera: con POB cambiado por Xml y ".Xml" da NbArchivoPartido.</summary>
+    Public NombrePartido As String
+
+    Public Enum eDeportes As Short
+        Futbol = 1
+        FutSala = 2
+    End Enum
+
+    Public Enum TipoDeporte As Short
+        mrcMX = DEP_MOTOR_MOTOS
+    End Enum
+
+    Public Class Estados
+        Public Enum EstadoPrueba As Short
+            Inicial = ESTADO_SINCOMENZAR
+        End Enum
+    End Class
 End Module

@@ -218,8 +218,8 @@ Partial Module Mdl_XML
         strDatosEnvio.FN = sNombreFN
         ' The two values are joined without padding, for example CodCompeticion 42 and Jornada 3
         ' give 423.
-        strDatosEnvio.EvtetiaGameId = Trim(sRows(0)("CodCompeticion")) & Trim(sRows(0)("Jornada"))
-        strDatosEnvio.EvtetiaMatchDay = Trim(sRows(0)("Jornada"))
+        strDatosEnvio.ValdeGameId = Trim(sRows(0)("CodCompeticion")) & Trim(sRows(0)("Jornada"))
+        strDatosEnvio.ValdeMatchDay = Trim(sRows(0)("Jornada"))
     End Sub
 
     

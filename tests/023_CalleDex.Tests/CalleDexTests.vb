@@ -1,0 +1,287 @@
+Imports CalleDex
+
+''' <summary>
+''' Los trabajos de CalleDex desde su arranque (FrmMenu) hasta lo que escriben: la copia de la carrera, los XML en
+''' el directorio online, la copia en Noticias, los comentarios bajados en Comentarios.
+''' </summary>
+Public Class CalleDexTests
+
+    ''' <summary>El menú arrancado como lo arranca el programa, con el deporte Automovilismo elegido.</summary>
+    Private Shared Function Menu() As FrmMenu
+        Dim frm = CalleDex.My.MyProject.Forms.FrmMenu
+        If Not frm.Visible Then
+            Preparar()
+            Guion(Sub()
+                      frm.Show()
+                      Esperar(40)
+                  End Sub, Paso(Of FrmSelDir2)(Sub(f)
+                                                  Marcar(f._CbMaquinas_0, "Automovilismo")
+                                                  f.Command1.PerformClick()
+                                              End Sub))
+        End If
+        Return frm
+    End Function
+
+    Private Shared Function Transmisor(nombre As String) As KeyValuePair(Of Type, Action(Of Form))
+        Return Paso(Of FrmSelDir2)(Sub(f)
+                                      Marcar(f._CbMaquinas_0, nombre)
+                                      f.Command1.PerformClick()
+                                  End Sub)
+    End Function
+
+    ''' <summary>Btn_Compe: elige competición, fecha y carrera; pasos da lo que se hace en las ventanas que siguen.</summary>
+    Private Shared Function Carrera(compe As String, ParamArray pasos() As KeyValuePair(Of Type, Action(Of Form))) As String
+        Dim frm = Menu()
+        ' Cada carrera se narra en una sesión del programa (sus menús Salir acaban con End): empieza sin tablas.
+        DsBaseDatos.Tables.Clear()
+        Dim todos As New List(Of KeyValuePair(Of Type, Action(Of Form)))
+        todos.Add(Paso(Of FrmSelBDC)(Sub(f)
+                                         Marcar(f.LstDescripcion, compe)
+                                         Marcar(f.CbFechas, "10-03-2024")
+                                         f.List1.SelectedIndex = 0
+                                         f.BtnActivar.PerformClick()
+                                     End Sub))
+        todos.AddRange(pasos)
+        Return Guion(Sub() frm.Btn_Compe.PerformClick(), todos.ToArray())
+    End Function
+
+    ''' <summary>Cierra la ventana de la carrera como la cierra Salir, sin el End que acaba el programa.</summary>
+    Private Shared Sub Terminar(f As Form)
+        If ThreadComentarios IsNot Nothing Then ThreadComentarios.Stopt()
+        ThreadComentarios = Nothing
+        f.Close()
+    End Sub
+
+    Private Shared Sub Limpiar(idCompe As Integer)
+        IO.Directory.CreateDirectory("/Drasara/partidos/" & idCompe)
+        For Each f In IO.Directory.GetFiles("/Drasara/partidos/" & idCompe).Concat(IO.Directory.GetFiles("/Drasara/Online", "*_" & idCompe & "_*"))
+            IO.File.Delete(f)
+        Next
+        IO.Directory.CreateDirectory("/Drasara/Comentarios")
+        For Each f In IO.Directory.GetFiles("/Drasara/Comentarios", "*_" & idCompe & "_*")
+            IO.File.Delete(f)
+        Next
+        Sql("DELETE FROM Noticias WHERE idSeccion = 10000 AND idCompe = " & idCompe)
+        Sql("DELETE FROM Comentarios WHERE idCompe = " & idCompe & " AND usrModif <> ''")
+    End Sub
+
+    <Fact>
+    Public Sub Arranque_LeeConfiguracionTextosYAbreMySql()
+        Dim frm = Menu()
+        Assert.Equal(11, DeporteElegido)
+        Assert.Equal(2, TipoEnvio)
+        Assert.Equal(2, TipoNarracion)
+        Assert.Equal("0", IdiomaDoc)
+        Assert.Equal("Aceptar", MensajesMotor(9))
+        Assert.True(bConexionMySql)
+        Assert.True(IO.Directory.Exists("/Drasara/Directo"))
+        Assert.Equal("Automovilismo", frm.LabelDeporte.Text)
+    End Sub
+
+    <Fact>
+    Public Sub Arranque_BajaLaConfiguracionPorHttpYSoloSiEsXmlBienFormado()
+        Menu()
+        Dim cfg = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(cfg, "<Configuracion><URLConfiguraciones><url>" & URL & "</url></URLConfiguraciones></Configuracion>")
+        Try
+            LeerConfiguracionGeneral(cfg)
+            IO.File.Delete("/Drasara/Config/GS_IDM_00025_00009.Xml")
+            ActualizarArchivoConfiguracionFromWebServer("GS_IDM_00025_00009.Xml")
+            Assert.True(IO.File.Exists("/Drasara/Config/GS_IDM_00025_00009.Xml"))
+            ' Lo que el servidor no tiene deja el fichero local como estaba.
+            ActualizarArchivoConfiguracionFromWebServer("GSP_CNF_99999.Xml")
+            Assert.False(IO.File.Exists("/Drasara/Config/GSP_CNF_99999.Xml"))
+        Finally
+            IO.File.Delete(cfg)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub BotonPruebas_PasaAlEntornoDePruebas()
+        Dim frm = Menu()
+        Dim antes = bEntornoPruebas
+        Try
+            frm.BtnPruebas.PerformClick()
+            Assert.Equal(100, bEntornoPruebas)
+            Assert.True(frm.BtnDisco.Visible)
+        Finally
+            bEntornoPruebas = antes
+            frm.BtnPruebas.Enabled = True
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CarreraF1_GuardaLaCarreraEnviaLosXmlYGuardaLosComentariosBajados()
+        Limpiar(23001)
+        Carrera("Formula 1 023",
+                Transmisor("TRANSMISOR23"),
+                Paso(Of FrmTipoPartido)(Sub(f)
+                                            Marcar(f.CbMaquinas, "Carrera")
+                                            f.CmdAceptar.PerformClick()
+                                        End Sub),
+                Paso(Of FrmMain)(Sub(f)
+                                     Dim n = 0
+                                     ' Paint prepara la carrera y arranca el hilo de comentarios, que baja el fichero.
+                                     Do Until (f.Timer1.Enabled AndAlso IO.File.Exists("/Drasara/Comentarios/comentarios_idm_0_23001_3.Xml")) Or n > 600
+                                         Esperar(1) : n += 1
+                                     Loop
+                                     f.CmdEnviar.PerformClick()
+                                     f.Timer1.Enabled = False
+                                     Terminar(f)
+                                 End Sub))
+        Assert.True(IO.File.Exists("/Drasara/partidos/23001/Xml_23001_00_03_23001.Xml"))
+        Assert.Contains("<NombreCarrera>GP 023</NombreCarrera>", IO.File.ReadAllText("/Drasara/partidos/23001/Xml_23001_00_03_23001.Xml"))
+        Assert.True(IO.File.Exists("/Drasara/Online/POB_23001_03.Xml"))
+        Assert.Contains("Comentario descargado de la redaccion", IO.File.ReadAllText("/Drasara/Online/PC1_23001_03.Xml"))
+        Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM Noticias WHERE idSeccion = 10000 AND idCompe = 23001 AND idAccion = 23001")))
+        Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM Comentarios WHERE idCompe = 23001 AND usrModif = '2300101'")))
+    End Sub
+    <Fact>
+    Public Sub Indycar_GuardaElComentarioYLoDejaEnLaColaDeEnvioRemoto()
+        Limpiar(23003)
+        ' La clave de cada envío acaba en el id de la máquina transmisora (REMOTO23 = 23002).
+        Sql("DELETE FROM Envios_Ficheros WHERE idFicheroEnviado LIKE '%23002'")
+        Sql("DELETE FROM Envios_Resultados WHERE TipoEnvio LIKE '%23002'")
+        Dim msgs = Carrera("Indycar 023",
+                Transmisor("REMOTO23"),
+                Paso(Of FrmTipoPartido)(Sub(f)
+                                            Marcar(f.CbMaquinas, "Carrera")
+                                            f.CmdAceptar.PerformClick()
+                                        End Sub),
+                Paso(Of FrmDaytona)(Sub(f)
+                                        Esperar(20)
+                                        f.TxtComentario.Text = "Salida en Indy 023"
+                                        f.BtnSalvar.PerformClick()
+                                        f.TimerDaytona.Interval = 50   ' el envío va en la vuelta 15 del reloj de la carrera
+                                        f.CmdEnviar.PerformClick()
+                                        Dim n = 0
+                                        Do Until sEnvios.NEnviosOK > 0 Or n > 200
+                                            Esperar(1) : n += 1
+                                        Loop
+                                        f.TimerDaytona.Enabled = False
+                                        Terminar(f)
+                                    End Sub))
+        Assert.Contains("Salida en Indy 023", IO.File.ReadAllText("/Drasara/partidos/23003/Xml_23003_00_02_23003.Xml"))
+        Assert.True(CInt(Valor("SELECT COUNT(*) FROM Envios_Resultados WHERE TipoEnvio LIKE '%23002'")) > 0, msgs)
+        Assert.True(CInt(Valor("SELECT COUNT(*) FROM Envios_Ficheros WHERE idFicheroEnviado LIKE '%23002' AND FicheroEnviado LIKE '%Salida en Indy 023%'")) > 0)
+    End Sub
+
+    <Fact>
+    Public Sub Ciclismo_NarraLaEtapaYLaEnviaAlDirectorioOnline()
+        Limpiar(23002)
+        Menu()
+        DeporteElegido = DEP_CICLISMO_MAS   ' el deporte que se elige al arrancar
+        Try
+            Carrera("Vuelta 023",
+                    Transmisor("TRANSMISOR23"),
+                    Paso(Of FrmTipoPartido)(Sub(f)
+                                                f._OptionSitio_2.Checked = True
+                                                f._OptionSitio_1.Checked = True
+                                                f.CmdAceptar.PerformClick()
+                                            End Sub),
+                    Paso(Of FrmCiclismo)(Sub(f)
+                                             Esperar(40)
+                                             f.G2_Enviar.PerformClick()
+                                             f.Timer1.Enabled = False
+                                             Terminar(f)
+                                         End Sub))
+        Finally
+            DeporteElegido = DEP_MOTOR_F1
+        End Try
+        Assert.Equal(1, iTipoCarrera)
+        Assert.Equal(50, NKMs)
+        Assert.NotEmpty(IO.Directory.GetFiles("/Drasara/Online", "*_23002*"))
+        Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM Noticias WHERE idSeccion = 10000 AND idCompe = 23002")))
+    End Sub
+
+    <Fact>
+    Public Sub GenerarTodosLosXml_RehaceLosDeLasCarrerasGuardadasEnNoticias()
+        Dim frm = Menu()
+        If CInt(Valor("SELECT COUNT(*) FROM Noticias WHERE idSeccion = 10000 AND idCompe = 23001")) = 0 Then
+            CarreraF1_GuardaLaCarreraEnviaLosXmlYGuardaLosComentariosBajados()   ' la carrera guardada que se rehace
+        End If
+        IO.File.Delete("/Drasara/Online/POB_23001_03.Xml")
+        Dim msgs = Guion(Sub() frm.Btn_Compe.PerformClick(),
+                         Paso(Of FrmSelBDC)(Sub(f)
+                                                Marcar(f.LstDescripcion, "Formula 1 023")
+                                                f.CmdDescargar.PerformClick()
+                                                f.Close()
+                                            End Sub),
+                         Transmisor("TRANSMISOR23"))
+        Assert.True(IO.File.Exists("/Drasara/Online/POB_23001_03.Xml"), msgs)
+    End Sub
+
+    <Fact>
+    Public Sub EliminarDePelicula_MarcaBorradoYModificarDevuelveElId()
+        Menu()
+        DsBaseDatos.Tables.Clear()
+        AnadirTablasMotor()
+        Dim t = DsBaseDatos.Tables("Pelicula")
+        For Each id In {1, 2}
+            Dim r = t.NewRow()
+            r("ID") = id : r("Vuelta") = id : r("IDEvento") = 6 : r("Borrado") = 0 : r("Comentario") = "Hecho " & id
+            t.Rows.Add(r)
+        Next
+        Dim frm As New FrmNJugada
+        Guion(Sub()
+                  frm.Show()
+                  Esperar(10)
+                  Assert.Equal(2, frm.DG1.Rows.Count)
+                  frm.DG1.CurrentCell = frm.DG1.Rows(1).Cells(0)   ' el hecho 1 (la lista va del último al primero)
+                  frm.CmdEdit.PerformClick()
+                  Esperar(10)
+              End Sub)
+        Assert.Equal(1, t.Rows(0)("Borrado"))
+        Assert.Equal(0, t.Rows(1)("Borrado"))
+
+        iFormatoProcedencia = FORMATO_EDITAR
+        frm = New FrmNJugada
+        frm.Show()
+        Esperar(10)
+        Assert.Equal(1, frm.DG1.Rows.Count)
+        frm.DG1.CurrentCell = frm.DG1.Rows(0).Cells(0)
+        frm.CmdModificar.PerformClick()
+        iFormatoProcedencia = 0
+        Assert.Equal(2, IdEditado)
+    End Sub
+
+    <Fact>
+    Public Sub RecuperarCopia_ListaLasCopiasAntiguasDeLaCarrera()
+        Menu()
+        CodigoCompeticion = 23001
+        DiscoBase = "c:"
+        NbArchivoPartido = "Xml_23001_00_03_23001.Xml"
+        NombrePartido = Replace(Replace(NbArchivoPartido, ".Xml", ""), "Xml_", "POB_")
+        IO.Directory.CreateDirectory("/Drasara/partidos/23001")
+        IO.File.WriteAllText("/Drasara/partidos/23001/Xml_23001_00_03_23001_2024_03_10_16_00_00.Xml", "<NewDataSet />")
+        Dim frm As New FrmRecuperarCopia
+        frm.Show()
+        Esperar(20)
+        Assert.Contains("Xml_23001_00_03_23001_2024_03_10_16_00_00.Xml", frm.ListFiles.Items.Cast(Of Object).Select(Function(x) x.ToString()))
+        frm.Close()
+    End Sub
+    <Fact>
+    Public Sub Espectadores_GuardaOcupacionYDeducenLaCapacidad()
+        Menu()
+        DsBaseDatos.Tables.Clear()
+        AnadirTablasMotor()
+        IDPartido = 23001
+        RellenarDatosGPFromMySql(23001, IDPartido)   ' lo que hace Activar antes de crear la carrera
+        InsertarDatosGenerales()
+        CapacidadEstadio = 0
+        Dim frm As New FrmEspectadores
+        Dim msgs = Guion(Sub()
+                             frm.Show()
+                             Esperar(10)
+                             frm.CbPorcentaje.SelectedItem = "40"   ' sin capacidad conocida: aviso y el número se escribe
+                             Esperar(10)
+                             frm.MaskEdNumero.Text = "12000"
+                             frm.CmdAceptar.PerformClick()
+                         End Sub)
+        Dim fila = DsBaseDatos.Tables("DatosGenerales").Rows(0)
+        Assert.Equal(40, fila("PorcentajeOcupacion"))
+        Assert.Equal(12000, fila("NumeroEspectadores"))
+        Assert.Equal(30000, fila("Capacidad"))
+        Assert.NotEmpty(msgs)
+    End Sub
+End Class
