@@ -33,8 +33,6 @@ Module Globales
     Public bMySQLAbierta As Boolean
     Public User_MySQL As String
 
-    Public bdODBC As ODBCconnection
-    Public odbcMySQL As System.Data.Odbc.OdbcConnection
     Public odbcAdapter As System.Data.Odbc.OdbcDataAdapter
 
     Public Unidad_Servidor As String
@@ -71,6 +69,8 @@ Module Globales
     Public Path_Arranque_Pgm As String
 
     Public Nivel_Usuario As Short       '0=Administrador, 1=Usuario
+    Public USUARIO_NIVEL_DESARROLLADOR As Integer = 100
+    Public CodigoDeporte As Int16
     Public Nid_Usuario As String        'nid del usuario
     Public Nom_Usuario As String        'nombre del usuario
     Public Pwd_Usuario As String        'Password del usuario

@@ -278,4 +278,22 @@ Module Mdl_Funciones
 
     End Sub
 
+    ''' <summary>
+    ''' Devuelve nbMaquina si la máquina está dada de alta en Maquinas y "SinIdentificar" si no.
+    ''' </summary>
+    Public Function CheckIfMaquinaDefinida(ByVal nbMaquina As String) As String
+        Dim Cmd As New ADODB.Command
+        Dim rs As ADODB.Recordset
+
+        CheckIfMaquinaDefinida = nbMaquina
+        Cmd.ActiveConnection = bdMySQL
+        Cmd.CommandText = "SELECT nbMaquina FROM Maquinas WHERE nbMaquina = ?"
+        Cmd.Parameters.Append(Cmd.CreateParameter("nbMaquina", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, 255, nbMaquina))
+        rs = Cmd.Execute()
+        If rs.EOF Then
+            CheckIfMaquinaDefinida = "SinIdentificar"
+        End If
+        rs.Close()
+        rs = Nothing
+    End Function
 End Module
