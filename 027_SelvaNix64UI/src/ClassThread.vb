@@ -409,7 +409,7 @@ Public Class ClassThread
                         mi_header = ""
                         postUrl = Nothing
                         WriteLogThread(FicheroLog, "Se transmite archivo: " & DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
-                        szFileString = EnviarAEvtetia(indiceElemento)
+                        szFileString = EnviarAValde(indiceElemento)
                         Dim buf() As Byte = System.Text.Encoding.Default.GetBytes(szFileString)
                         WriteLogThread(FicheroLog, "Datos a enviar: " & szFileString, 1, NivelTrace)
                         iResultado = HttpMethodPost(arrClientes(indiceCliente).HttpData.Url, buf, postUrl, arrClientes(indiceCliente).HttpData.User, arrClientes(indiceCliente).HttpData.Pwd, mi_header, sResultado)
@@ -495,7 +495,7 @@ Public Class ClassThread
                         mi_header = ""
                         postUrl = Nothing
                         WriteLogThread(FicheroLog, "Se transmite archivo: " & DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
-                        mi_header = HeaderParaEnviarComoEvtetia(indiceElemento)
+                        mi_header = HeaderParaEnviarComoValde(indiceElemento)
                         Dim buf() As Byte = GetFileInBytes(DirectorioTransmision & arrServicios(indiceElemento).nbServicio)
                         WriteLogThread(FicheroLog, "Datos a enviar: header = " & mi_header & "####" & szFileString, 1, NivelTrace)
                         iResultado = HttpMethodPost(arrClientes(indiceCliente).HttpData.Url, buf, postUrl, arrClientes(indiceCliente).HttpData.User, arrClientes(indiceCliente).HttpData.Pwd, mi_header, sResultado)

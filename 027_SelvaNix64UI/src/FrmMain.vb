@@ -42,6 +42,11 @@ Public Class FrmMain
 
     End Sub
 
+    Private Sub FrmMain_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+        ' En Mono el Paint del formulario MDI no llega (el MdiClient lo tapa): el arranque se hace aquí
+        FrmMain_Paint(sender, Nothing)
+    End Sub
+
     Private Sub FrmMain_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
 
         Dim v() As String

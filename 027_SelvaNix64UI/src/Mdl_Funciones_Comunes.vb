@@ -298,7 +298,7 @@ Module Mdl_Funciones_Comunes
 
     End Sub
 
-    Sub GuardarComoCorreo(ByVal odbcMySqlTmp As OdbcConnection, ByVal sTema As String, ByVal sTexto As String)
+    Sub GuardarComoCorreo(ByVal odbcMySqlTmp As Odbc.OdbcConnection, ByVal sTema As String, ByVal sTexto As String)
 
         Dim sTexto1 As String
 
@@ -318,7 +318,7 @@ Module Mdl_Funciones_Comunes
 
     End Sub
 
-    Sub ActualizarActividad(ByVal odbcMySqlTmp As OdbcConnection, ByVal miNb As String)
+    Sub ActualizarActividad(ByVal odbcMySqlTmp As Odbc.OdbcConnection, ByVal miNb As String)
 
         Dim sSQL As String
         Dim odbcComand As OdbcCommand
@@ -472,7 +472,7 @@ Module Mdl_Funciones_Comunes
 
     End Function
 
-    Sub GrabarVersionProgrma(odbcMysqlTmp As OdbcConnection)
+    Sub GrabarVersionProgrma(odbcMysqlTmp As Odbc.OdbcConnection)
 
         Dim sNbMaquina As String
         Dim sSQL As String

@@ -5,9 +5,6 @@ Option Explicit On
 ''' </summary>
 Module Mdl_UIs
 
-    Public Usuario_Win As String
-    Public LineaComandos As String
-    Public UsrModif As String
 
     Public Function Leer_Nombre_Usuario() As String
 

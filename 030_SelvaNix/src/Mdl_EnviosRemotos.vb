@@ -119,8 +119,8 @@ Module Mdl_EnviosRemotos
                         strArchivoEncontrado.idVis = CInt(Trim(GetCampoResultado(sCodigoElvitra, "idV")))
 
 
-                        strArchivoEncontrado.EvtetiaMatchDay = Trim(GetCampoResultado(sCodigoElvitra, "VD"))
-                        strArchivoEncontrado.EvtetiaGameId = Trim(GetCampoResultado(sCodigoElvitra, "VG"))
+                        strArchivoEncontrado.ValdeMatchDay = Trim(GetCampoResultado(sCodigoElvitra, "VD"))
+                        strArchivoEncontrado.ValdeGameId = Trim(GetCampoResultado(sCodigoElvitra, "VG"))
                         strArchivoEncontrado.FG = Trim(GetCampoResultado(sCodigoElvitra, "FG"))
                         strArchivoEncontrado.FN = Trim(GetCampoResultado(sCodigoElvitra, "FN"))
 

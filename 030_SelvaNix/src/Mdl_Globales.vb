@@ -108,7 +108,7 @@ Module Mdl_Globales
     ''' <summary>
     ''' 3 * 60 = 180.
     ''' </summary>
-    Public Const INTERVALO_LENTO_BUSQUEDA_TRANSMISIONES_REMOTAS As Short = 3 * 60
+    Public INTERVALO_LENTO_BUSQUEDA_TRANSMISIONES_REMOTAS As Short = 3 * 60
     ''' <summary>
     ''' Equal to 15 because it reuses the log retention constant, so changing that constant changes
     ''' this one too.
@@ -230,6 +230,7 @@ Module Mdl_Globales
         Dim Port As String
         Dim FtpPassive As Short
         Dim TLS As Short
+        Dim iKey As Short
     End Structure
     Public Structure DATOS_HTTP
         Dim Url As String
@@ -318,10 +319,10 @@ Module Mdl_Globales
         ''' </summary>
         Dim ClaveArchivo As String
         ''' <summary>
-        ''' For remote sends, filled from the VG field, and EvtetiaMatchDay from VD.
+        ''' For remote sends, filled from the VG field, and ValdeMatchDay from VD.
         ''' </summary>
-        Dim EvtetiaGameId As String
-        Dim EvtetiaMatchDay As String
+        Dim ValdeGameId As String
+        Dim ValdeMatchDay As String
     End Structure
 
     '--------------------------------------------------------------
