@@ -13,8 +13,8 @@ WINPATHS="$OUT/winpaths.so"   # stubs/winpaths: Windows path names for Mono, pre
 
 need_packages() {
   command -v mono >/dev/null && command -v xvfb-run >/dev/null && command -v mariadbd >/dev/null \
-    && command -v gcc >/dev/null && [ -f /usr/include/dlfcn.h ] \
-    && python3 -c "import pyftpdlib, aiosmtpd" 2>/dev/null \
+    && command -v gcc >/dev/null && [ -f /usr/include/dlfcn.h ] && command -v locale-gen >/dev/null \
+    && /usr/bin/python3 -c "import pyftpdlib, aiosmtpd" 2>/dev/null \
     && [ -f /etc/odbcinst.ini ] && grep -q "MariaDB Unicode" /etc/odbcinst.ini && return 1 || return 0
 }
 
@@ -43,6 +43,7 @@ lay_files() {
   mkdir -p /Drasara/Doc /Drasara/Flash/09999
   cp "$ROOT/config/013_DORBEREL/carta_colaboradores_irpf.rtf" /Drasara/BasesDatos/
   cp "$ROOT/config/013_DORBEREL/TCMT_09999.Xml" /Drasara/Flash/09999/
+  touch /Drasara/BasesDatos/DrasaraCentros.mdb   # 005 checks the file before it reads it (its data: MariaDB drasaracentros)
 }
 
 exe_of() {
@@ -57,8 +58,10 @@ case "${1:-}" in
     if need_packages; then
       apt-get update -q
       DEBIAN_FRONTEND=noninteractive apt-get install -y -q mono-complete xvfb mariadb-server odbc-mariadb unixodbc \
-        python3-pyftpdlib python3-aiosmtpd openssl gcc libc6-dev
+        python3-pyftpdlib python3-aiosmtpd openssl gcc libc6-dev locales
     fi
+    # the es_ES.UTF-8 locale the programs run in (Encoding.Default is its charset)
+    locale -a | grep -qi "^es_ES.utf8$" || { sed -i 's/^# *es_ES.UTF-8 UTF-8/es_ES.UTF-8 UTF-8/' /etc/locale.gen; locale-gen >/dev/null; }
     start_db
     lay_files
     [ "$WINPATHS" -nt "$ROOT/stubs/winpaths/winpaths.c" ] \

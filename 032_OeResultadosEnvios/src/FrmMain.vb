@@ -35,6 +35,11 @@ Public Class FrmMain
 
     End Sub
 
+    Private Sub FrmMain_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+        ' El MdiClient tapa todo el formulario: en Mono el Paint del formulario MDI no llega, la carga se hace aquí
+        FrmMain_Paint(sender, Nothing)
+    End Sub
+
     Private Sub FrmMain_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
         ' Startup runs on the first paint instead of in Load, so the window is already on screen
         ' while the user level is read and MySQL is opened.

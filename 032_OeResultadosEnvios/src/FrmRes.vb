@@ -100,7 +100,8 @@ Public Class FrmRes
         DG1.Columns(7).Width = 275
         DG1.Columns(8).Width = 50
         DG1.Columns(9).Width = 150
-        DG1.Columns(10).Width = 0
+        ' .NET sube un ancho menor que MinimumWidth a ese mínimo; Mono lanza una excepción: se da el mínimo
+        DG1.Columns(10).Width = DG1.Columns(10).MinimumWidth
         DG1.Columns(10).Visible = False
 
     End Sub
@@ -498,7 +499,7 @@ Public Class FrmRes
                     szFileOut = Trim(DG1(2, iCurrentRow).Value)
                     szFileTmp = "c:\drasara\Tmp\" & szFileOut
 
-                    If GetArchivoEnviado(idArchivo, szFileTmp) Then
+                    If RutaDentroDe("c:\drasara\Tmp\", szFileOut) AndAlso GetArchivoEnviado(idArchivo, szFileTmp) Then
                         Proceso = New System.Diagnostics.Process()
                         Proceso = Process.Start(szFileTmp)
                     End If
@@ -548,7 +549,7 @@ Public Class FrmRes
                             szFileOut = Trim(DG1(2, iCurrentRow).Value)
                             szFileOut = "c:\drasara\Tmp\" & szFileOut
 
-                            If GetArchivoEnviado(idArchivo, szFileOut) Then
+                            If RutaDentroDe("c:\drasara\Tmp\", Trim(DG1(2, iCurrentRow).Value)) AndAlso GetArchivoEnviado(idArchivo, szFileOut) Then
                                 Proceso = New System.Diagnostics.Process()
                                 Proceso = Process.Start(szFileOut)
                             End If
@@ -586,11 +587,27 @@ Public Class FrmRes
             szFileOut = Trim(DG1(2, i).Value)
             szFileOut = Replace(szFileOut, ".Xml", "_" & idArchivo & ".Xml")
 
-            GetArchivoEnviado(idArchivo, szPath & szFileOut)
+            If RutaDentroDe(szPath, szFileOut) Then GetArchivoEnviado(idArchivo, szPath & szFileOut)
         Next i
         Me.Cursor = Cursors.Default
         MsgBox("Archivos salvados en: " & szPath, MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Atención")
 
     End Sub
+
+    ''' <summary>
+    ''' True only when szNombre, combined onto szBase, resolves strictly inside it (from 026's FrmRes):
+    ''' "..\doc\x.xml" or an invalid name gives False, so no extracted file is written outside the folder.
+    ''' </summary>
+    Private Function RutaDentroDe(ByVal szBase As String, ByVal szNombre As String) As Boolean
+        Try
+            ' Con "." la carpeta se normaliza igual que la ruta de abajo (Mono con MONO_IOMAP solo cambia \ por / al normalizar)
+            Dim szRaiz As String = System.IO.Path.GetFullPath(System.IO.Path.Combine(szBase, "."))
+            If Not szRaiz.EndsWith(System.IO.Path.DirectorySeparatorChar.ToString()) Then szRaiz = szRaiz & System.IO.Path.DirectorySeparatorChar
+            Dim szRuta As String = System.IO.Path.GetFullPath(System.IO.Path.Combine(szRaiz, szNombre))
+            Return szRuta.StartsWith(szRaiz, StringComparison.OrdinalIgnoreCase) AndAlso szRuta.Length > szRaiz.Length
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
 
 End Class

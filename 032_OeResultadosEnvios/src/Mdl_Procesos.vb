@@ -242,6 +242,9 @@ Module Mdl_Procesos
         xmlNodes = xmlCnf.SelectNodes("Configuracion/URLConfiguraciones/dir-programas")
 
         If xmlNodes.Count > 0 Then paramGenerales.dirPgm = xmlNodes.Item(0).InnerText
+        ' Las descargas de programas (DescargarPrograma) leen strParam: servidor y carpeta salen de la configuración
+        strParam.url_descarga = paramGenerales.urlDescargaConfig
+        strParam.dir_pgm_origen = paramGenerales.dirPgm
 
         xmlNodes = Nothing
         xmlNodes = xmlCnf.SelectNodes("Configuracion/URLConfiguraciones/dir-plantillas")

@@ -8,7 +8,7 @@ Module Modulos_Connection_String_odbc
     Public bdODBC As ODBCconnection = Nothing
 
 
-    Public odbcMysql As OdbcConnection
+    Public odbcMysql As Odbc.OdbcConnection
 
     ' TIPOS DE BBDD
     Public Const BBDD_ACCESS_2003 As Integer = 1

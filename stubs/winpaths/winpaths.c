@@ -99,7 +99,16 @@ int lstat64(const char *path, struct stat64 *st) { REAL(int, lstat64, const char
 int fstatat(int fd, const char *path, struct stat *st, int fl) { REAL(int, fstatat, int, const char *, struct stat *, int); P(path); return real_fstatat(fd, path, st, fl); }
 int statfs(const char *path, struct statfs *st) { REAL(int, statfs, const char *, struct statfs *); P(path); return real_statfs(path, st); }
 int statvfs(const char *path, struct statvfs *st) { REAL(int, statvfs, const char *, struct statvfs *); P(path); return real_statvfs(path, st); }
-int access(const char *path, int m) { REAL(int, access, const char *, int); P(path); return real_access(path, m); }
+/* Windows starts any .exe: Mono asks X_OK of "C:\...\X.exe" before Process.Start runs it, so a readable .exe passes */
+int access(const char *path, int m) {
+  REAL(int, access, const char *, int);
+  const char *asked = path;
+  P(path);
+  int r = real_access(path, m);
+  size_t l = strlen(path);
+  if (r != 0 && (m & X_OK) && path != asked && l > 4 && !strcasecmp(path + l - 4, ".exe")) r = real_access(path, (m & ~X_OK) | R_OK);
+  return r;
+}
 int faccessat(int fd, const char *path, int m, int fl) { REAL(int, faccessat, int, const char *, int, int); P(path); return real_faccessat(fd, path, m, fl); }
 
 /* Windows' CreateDirectory callers (Directory.CreateDirectory) expect the missing parents made too. */
@@ -132,6 +141,16 @@ int utime(const char *path, const struct utimbuf *t) { REAL(int, utime, const ch
 int utimes(const char *path, const struct timeval t[2]) { REAL(int, utimes, const char *, const struct timeval *); P(path); return real_utimes(path, t); }
 int lutimes(const char *path, const struct timeval t[2]) { REAL(int, lutimes, const char *, const struct timeval *); P(path); return real_lutimes(path, t); }
 int utimensat(int fd, const char *path, const struct timespec t[2], int fl) { REAL(int, utimensat, int, const char *, const struct timespec *, int); P(path); return real_utimensat(fd, path, t, fl); }
-int execv(const char *path, char *const argv[]) { REAL(int, execv, const char *, char *const *); P(path); return real_execv(path, argv); }
-int execve(const char *path, char *const argv[], char *const envp[]) { REAL(int, execve, const char *, char *const *, char *const *); P(path); return real_execve(path, argv, envp); }
-int execvp(const char *path, char *const argv[]) { REAL(int, execvp, const char *, char *const *); P(path); return real_execvp(path, argv); }
+/* Mono starts a .exe as "mono <exe> args": the program's folder (its base directory) is taken from the exe path. */
+static char *const *mono_argv(const char *path, char *const argv[], char **copy, char *buf) {
+  const char *name = strrchr(path, '/'), *exe;
+  if (strncmp(name ? name + 1 : path, "mono", 4) || !argv || !argv[0] || !argv[1] || (exe = fix(argv[1], buf)) == argv[1]) return argv;
+  size_t i = 0;
+  for (; argv[i]; i++) copy[i] = argv[i];
+  copy[i] = NULL; copy[1] = (char *)exe;
+  return copy;
+}
+#define ARGV size_t c = 0; while (argv && argv[c]) c++; char *copy[c + 1], b_exe[PATH_MAX]; argv = mono_argv(path, argv, copy, b_exe)
+int execv(const char *path, char *const argv[]) { REAL(int, execv, const char *, char *const *); P(path); ARGV; return real_execv(path, argv); }
+int execve(const char *path, char *const argv[], char *const envp[]) { REAL(int, execve, const char *, char *const *, char *const *); P(path); ARGV; return real_execve(path, argv, envp); }
+int execvp(const char *path, char *const argv[]) { REAL(int, execvp, const char *, char *const *); P(path); ARGV; return real_execvp(path, argv); }
