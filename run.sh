@@ -24,6 +24,9 @@ start_db() {
     (mariadbd-safe --user=mysql >/dev/null 2>&1 &)
     for _ in $(seq 1 60); do mariadb-admin ping >/dev/null 2>&1 && break; sleep 1; done
   fi
+  # Parts add columns and rows to tables that other parts' files create: a first pass lays every table
+  # (errors ignored), the second must run clean.
+  for f in "$ROOT"/db/*.sql; do mariadb --force < "$f" >/dev/null 2>&1 || true; done
   for f in "$ROOT"/db/*.sql; do mariadb < "$f"; done
 }
 

@@ -45,6 +45,10 @@ INSERT IGNORE INTO ConceptosDeportes (idDeporte, idTipo, idConcepto, nbConcepto)
 INSERT IGNORE INTO Equipos (idEquipo, nbEquipo, idDeporte, Division) VALUES
   (20001, 'ATLETICO RANKING 20', 1, 20001), (20002, 'DEPORTIVO RANKING 20', 1, 20001);
 INSERT IGNORE INTO Jugadores (idJugador, nbJugador) VALUES (20001, 'DELANTERO UNO'), (20002, 'DELANTERO DOS'), (20003, 'MEDIO TRES');
+CREATE TABLE IF NOT EXISTS Estadisticas_OD_Jugadores_Acumuladas (idCompe INT NOT NULL, idEquipo INT NOT NULL, idJugador INT NOT NULL,
+  PRIMARY KEY (idCompe, idEquipo, idJugador));
+ALTER TABLE Estadisticas_OD_Jugadores_Acumuladas ADD COLUMN IF NOT EXISTS C001 INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS C002 INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS C020 INT NOT NULL DEFAULT 0;
 INSERT IGNORE INTO Estadisticas_OD_Jugadores_Acumuladas (idCompe, idEquipo, idJugador, C001, C002, C020) VALUES
   (20001, 20001, 20001, 7, 900, 1), (20001, 20001, 20002, 12, 870, 3), (20001, 20002, 20003, 2, 450, 0);
 INSERT IGNORE INTO Estadisticas_OD_Equipos_Acumuladas (idCompe, idEquipo, C001, C002, C020) VALUES

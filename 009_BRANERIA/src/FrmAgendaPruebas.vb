@@ -61,7 +61,7 @@ Public Class FrmAgendaPruebas
     COL_FLEXCAL_IDSERIE = 44
     COL_FLEXCAL_SERIE = 7
 
-    COL_FLEXCAL_ID_PARTICIAPNETE = 48
+    COL_FLEXCAL_ID_PARTICIPANTE = 48
 
     Cargar_Deportes(Nothing, cbDep, "C", "(1,2,3,5)")
     If cbDep.Items.Count = 1 Then cbDep.SelectedIndex = 0
@@ -168,11 +168,11 @@ Public Class FrmAgendaPruebas
     ' Where_in needs at least four "#" fields. Field 3 is the process type and field 2 feeds the
     ' modality list.
     array = Split(strWhereIn, "#")    'id, Abr, iIdElvitraModalidad, iTipoProceso
-    iTipoDeporte = array(3)
+    idTipoDeporte = array(3)
 
     ' Types 1 and 5 enable the prueba list, and type 4 disables it and shows "PARTIDO". Any other
     ' type leaves cbPru as it was.
-    Select Case iTipoDeporte
+    Select Case idTipoDeporte
       Case 1, 5
         cbPru.Enabled = True
       Case 4
@@ -556,9 +556,9 @@ Public Class FrmAgendaPruebas
 
         ' Rows written without position 5 show "0" as participant type.
         If UBound(arrayDto) >= 5 Then
-          DG1.Rows(DG1.RowCount - 1).Cells(COL_FLEXCAL_ID_PARTICIAPNETE).Value = Trim(arrayDto(5))  'Jugador-Equipo
+          DG1.Rows(DG1.RowCount - 1).Cells(COL_FLEXCAL_ID_PARTICIPANTE).Value = Trim(arrayDto(5))  'Jugador-Equipo
         Else
-          DG1.Rows(DG1.RowCount - 1).Cells(COL_FLEXCAL_ID_PARTICIAPNETE).Value = "0"  'Sin codigificar
+          DG1.Rows(DG1.RowCount - 1).Cells(COL_FLEXCAL_ID_PARTICIPANTE).Value = "0"  'Sin codigificar
         End If
 
         'DIRECTO
@@ -1372,9 +1372,9 @@ Salir:
 
     If cbMod.SelectedIndex < 0 Then  'SI NO TIENE MODALIDAD
       ' With no modality chosen, type 1 exports pruebas for modalities 1, 2 and 3. Type 3 exports
-      ' partidos for 1 and 2 and pruebas for 3, and type 2 exports nothing here. iTipoDeporte
+      ' partidos for 1 and 2 and pruebas for 3, and type 2 exports nothing here. idTipoDeporte
       ' comes from the last sport selected in cbDep.
-      Select Case iTipoDeporte
+      Select Case idTipoDeporte
         Case 1
           Xml_Resultados_Pruebas(0, cbDep.SelectedItem.indice, 1)
           Xml_Resultados_Pruebas(0, cbDep.SelectedItem.indice, 2)
@@ -1386,7 +1386,7 @@ Salir:
         Case 2
       End Select
     Else
-      Select Case iTipoDeporte
+      Select Case idTipoDeporte
         Case 1
           Xml_Resultados_Pruebas(0, cbDep.SelectedItem.indice, cbMod.SelectedItem.indice)
         Case 3
@@ -1482,7 +1482,7 @@ Salir:
     DG1.Columns(COL_FLEXCAL_IDESTADIO).HeaderText = "idEstadio"
     DG1.Columns(COL_FLEXCAL_ESTADIO).HeaderText = "Estadio"
 
-    DG1.Columns(COL_FLEXCAL_ID_PARTICIAPNETE).HeaderText = "T.de participante"
+    DG1.Columns(COL_FLEXCAL_ID_PARTICIPANTE).HeaderText = "T.de participante"
   End Sub
   Public Sub CargarSeriesGrupos()
     Dim Rs_NJ As ADODB.Recordset

@@ -376,18 +376,18 @@ Partial Public Class FrmAgendaPruebasStats
             For j = 0 To (nIdiomasConfigurados - 1)
 
                 'Carga los datos del fichero jsonIdioma_ de ese idioma
-                Funciones_DataSet.CargarXMLsIdioma(strIdiomas.Item(j).idIdioma)
+                Funciones_DataSet.CargarXMLsIdioma(strIdiomas(j).idIdioma)
                 ' Results files are made only for language 0, and only for sport types 1 and 3.
                 ' The Veldatro file is made for every configured language.
-                If strIdiomas.Item(j).idIdioma = 0 Then
+                If strIdiomas(j).idIdioma = 0 Then
                     Select Case iTipoDependencia
                         Case 1
-                            Xml_Resultados_Pruebas_Stats(strIdiomas.Item(j).idIdioma, cbDep.SelectedItem.indice, cbMod.SelectedItem.INDICE)
+                            Xml_Resultados_Pruebas_Stats(strIdiomas(j).idIdioma, cbDep.SelectedItem.indice, cbMod.SelectedItem.INDICE)
                         Case 3
-                            Xml_Resultados_Partidos_Stats(strIdiomas.Item(j).idIdioma, cbDep.SelectedItem.indice, cbMod.SelectedItem.INDICE)
+                            Xml_Resultados_Partidos_Stats(strIdiomas(j).idIdioma, cbDep.SelectedItem.indice, cbMod.SelectedItem.INDICE)
                     End Select
                 End If
-                Funciones_Xml_Veldatro.Sacar_Xml_Veldatro(strIdiomas.Item(j).idIdioma, cbDep.SelectedItem.indice, iTipoDependencia, cbDep.SelectedItem.nombre)
+                Funciones_Xml_Veldatro.Sacar_Xml_Veldatro(strIdiomas(j).idIdioma, cbDep.SelectedItem.indice, iTipoDependencia, cbDep.SelectedItem.nombre)
 
             Next
 

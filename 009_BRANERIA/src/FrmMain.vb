@@ -74,6 +74,7 @@ Public Class FrmMain
         ' Passed to the ODBC open in Paint.
         bX64 = Environment.Is64BitProcess
 
+        LeerConfiguracionGeneral("C:\Drasara\Config\CFG_MYSQL_CONNECTION.Xml")
         Maquina = Leer_Nombre_Maquina
         Usuario_Win = Leer_Nombre_Usuario()
         usuario = ""

@@ -9,7 +9,7 @@ Partial Public Class FrmResultados
 			SacarCabecerarDG()
 
 			Cargar_Deportes(Nothing, cbDep, "C", "(1,2,3)")
-			iTipoDeporte = GetTipoDeporteOlimpico(strPruebaSel.idDeporte)
+			idTipoDeporte = GetTipoDeporteOlimpico(strPruebaSel.idDeporte)
 			Dim i As Integer
 			For i = 0 To cbDep.Items.Count - 1
 				If strPruebaSel.idDeporte = cbDep.Items(i).indice Then
@@ -71,7 +71,7 @@ Partial Public Class FrmResultados
 			End If
 
 			TxtTexto.Text = TextoPrueba
-			If iTipoDeporte <> 1 Then
+			If idTipoDeporte <> 1 Then
 				btnCopyPaste.Visible = False
 			End If
 
@@ -107,9 +107,9 @@ Partial Public Class FrmResultados
 
 	Private Sub cbDep_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbDep.SelectedIndexChanged
 		If cbDep.SelectedIndex < 0 Then Exit Sub
-		' Selecting the sport during load sets iTipoDeporte again from the chosen item, replacing
+		' Selecting the sport during load sets idTipoDeporte again from the chosen item, replacing
 		' the value computed from strPruebaSel.
-		iTipoDeporte = GetTipoDeporteOlimpico(cbDep.Items(cbDep.SelectedIndex).indice)
+		idTipoDeporte = GetTipoDeporteOlimpico(cbDep.Items(cbDep.SelectedIndex).indice)
 		Dim iModalidad As Integer = GetModalidadDeporteOlimpico(cbDep.Items(cbDep.SelectedIndex).indice)
 	End Sub
 
@@ -143,7 +143,7 @@ Partial Public Class FrmResultados
 		Sacar_Resultados()
 
 
-		Select Case iTipoDeporte
+		Select Case idTipoDeporte
 			Case 1
 				'SOLO PUESTO
 				Me.cbLOC.SelectedIndex = -1
@@ -151,7 +151,7 @@ Partial Public Class FrmResultados
 				Me.cbClfLOC.SelectedIndex = -1
 				' The place moves on to the next position for the next entry. For example, "3"
 				' becomes "4". CInt cannot fail here because validation already required a numeric
-				' place when iTipoDeporte is 1.
+				' place when idTipoDeporte is 1.
 				Me.txtPTO.Text = Trim(CInt(Trim(Me.txtPTO.Text)) + 1)
 			Case 3
 				Limpiar_Campos()
@@ -194,13 +194,13 @@ Partial Public Class FrmResultados
 			Exit Function
 		End If
 		'VALIDACION DE DATOS
-		If (iTipoDeporte = 1 AndAlso (Trim(txtPTO.Text) = "" _
+		If (idTipoDeporte = 1 AndAlso (Trim(txtPTO.Text) = "" _
 					 OrElse Not IsNumeric(txtPTO.Text))) Then
 			MsgBox("EL PUESTO DEBE DE SER UN VALOR NUMÉRICO", MsgBoxStyle.Exclamation, "")
 			Exit Function
 		End If
 
-		Select Case iTipoDeporte
+		Select Case idTipoDeporte
 			Case 1
 				If Me.cbLOC.SelectedIndex = -1 Then
 					MsgBox("DEBE INDICAR EL NOMBRE DEL DEPORTISTA", MsgBoxStyle.Exclamation, "")

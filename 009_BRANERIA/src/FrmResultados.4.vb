@@ -17,7 +17,7 @@ Partial Public Class FrmResultados
         sql = sql & "  AND FechaCreacion = '" & Trim(strPruebaSel.idAgenda) & "'"
         ' Only sport types 1 and 3 add a phase filter and an ORDER BY. Any other type is filtered
         ' by section and agenda alone, with no ordering.
-        Select Case iTipoDeporte
+        Select Case idTipoDeporte
 
             Case 1
                 sql = sql & "   AND HoraCreacion     = '" & Trim(strPruebaSel.idFase) & "'"
@@ -61,9 +61,9 @@ Partial Public Class FrmResultados
 
             DG1.Rows(DG1.RowCount - 1).Cells(COL_FLEXRES_IDCLFLOC).Value = GetCampoResultado(c, "idClasificadoLoc")
             DG1.Rows(DG1.RowCount - 1).Cells(COL_FLEXRES_OBSERV).Value = GetCampoResultado(c, "Observaciones")
-            DG1.Rows(DG1.RowCount - 1).Cells(COL_FLEXRES_IDPAILOC_ISO).Value = GetCampoResultado(c, "idPaisLoc")
+            DG1.Rows(DG1.RowCount - 1).Cells(COL_FLEXRES_IDPAISLOC_ISO).Value = GetCampoResultado(c, "idPaisLoc")
             DG1.Rows(DG1.RowCount - 1).Cells(COL_FLEXRES_IDSERIE).Value = R1.Fields("FechaRevision").Value
-            DG1.Rows(DG1.RowCount - 1).Cells(COL_FLEXRES_IDPAIVIS_ISO).Value = GetCampoResultado(c, "idPaisVis")
+            DG1.Rows(DG1.RowCount - 1).Cells(COL_FLEXRES_IDPAISVIS_ISO).Value = GetCampoResultado(c, "idPaisVis")
 
 
             DG1.Rows(DG1.RowCount - 1).Cells(COL_FLEXRES_IDAGENDA).Value = R1.Fields("FechaCreacion").Value
@@ -105,13 +105,13 @@ Partial Public Class FrmResultados
             End Select
 
             ' Only type 3 fills the away columns. Type 1 rows keep them empty.
-            Select Case iTipoDeporte
+            Select Case idTipoDeporte
                 Case 1
 
                 Case 3
                     DG1.Rows(DG1.RowCount - 1).Cells(COL_FLEXRES_EQUVIS).Value = GetCampoResultado(c, "EquipoVis")
                     DG1.Rows(DG1.RowCount - 1).Cells(COL_FLEXRES_PAIVIS).Value = GetCampoResultado(c, "PaisVis")
-                    DG1.Rows(DG1.RowCount - 1).Cells(COL_FLEXRES_IDPAIVIS_ISO).Value = GetCampoResultado(c, "idPaisVis")
+                    DG1.Rows(DG1.RowCount - 1).Cells(COL_FLEXRES_IDPAISVIS_ISO).Value = GetCampoResultado(c, "idPaisVis")
                     DG1.Rows(DG1.RowCount - 1).Cells(COL_FLEXRES_IDCLFVIS).Value = GetCampoResultado(c, "idClasificadoVis")
                     DG1.Rows(DG1.RowCount - 1).Cells(COL_FLEXRES_IDVIS).Value = GetCampoResultado(c, "CodigoVis")
 
@@ -192,7 +192,7 @@ Partial Public Class FrmResultados
 
         End If
 
-        Select Case iTipoDeporte
+        Select Case idTipoDeporte
             Case 1
                 sql = sql & "   AND HoraCreacion     = '" & Trim(cbFas.Items(cbFas.SelectedIndex).indice) & "'"
             Case 3

@@ -54,7 +54,7 @@ Partial Public Class FrmResultados
         End If
 
         ' Only team sports show a visitor and its classification.
-        bTipoDeporte = iTipoDeporte
+        bTipoDeporte = idTipoDeporte
 
         Select Case bTipoDeporte
             Case eDeportes.Equipos
@@ -285,7 +285,7 @@ Partial Public Class FrmResultados
 
         ' Races write blank or zero visitor keys so the summary keeps the same keys; sport types
         ' other than races and teams get no visitor keys at all.
-        Select Case iTipoDeporte
+        Select Case idTipoDeporte
             Case eDeportes.Carreras
                 sRowTRANS = sRowTRANS & """" & "CodigoVis" & """" & "=" & """" & "0" & """" & "##"
                 sRowTRANS = sRowTRANS & """" & "EquipoVis" & """" & "=" & """" & " " & """" & "##"   'Nombre

@@ -178,7 +178,7 @@ Partial Public Class FrmResultados
             ' Type 1 writes blank or zero visitor pairs so the record still carries every
             ' visitor key. Type 3 fills them from the visitor combos. Any other type adds no
             ' visitor keys.
-            Select Case iTipoDeporte
+            Select Case idTipoDeporte
                 Case 1
                     cNoticiaNueva = cNoticiaNueva & """CodigoVis""=""0""##"
                     cNoticiaNueva = cNoticiaNueva & """EquipoVis""="" ""##"
@@ -317,7 +317,7 @@ Partial Public Class FrmResultados
 
         Dim intModoDirecto As Integer = 0
 
-        Select Case iTipoDeporte
+        Select Case idTipoDeporte
             Case 1
                 'XML de resultados
                 Xml_Resultados_Pruebas(intModoDirecto, cbDep.SelectedItem.indice, cbMod.SelectedItem.indice)

@@ -36,10 +36,10 @@ Partial Public Class FrmResultados
         COL_FLEXRES_ORDEN = 33
         COL_FLEXRES_IDSERIE = 34
         COL_FLEXRES_TIPORES = 35
-        COL_FLEXRES_IDPAILOC_ISO = 36
+        COL_FLEXRES_IDPAISLOC_ISO = 36
         COL_FLEXRES_PAILOC_GARBETO = 37
-        COL_FLEXRES_IDPAILOC_ISO = 38
-        COL_FLEXRES_IDPAIVIS_ISO = 39
+        COL_FLEXRES_IDPAISLOC_ISO = 38
+        COL_FLEXRES_IDPAISVIS_ISO = 39
 
         COL_FLEXRES_IDAGENDA = 40
 
@@ -63,7 +63,7 @@ Partial Public Class FrmResultados
 
         ' An Individual event has one participant per row, so the second participant's columns are
         ' hidden.
-        Select Case iTipoDeporte
+        Select Case idTipoDeporte
             Case eTipoDeporte.Individual
                 DG1.Columns(COL_FLEXRES_EQUVIS).Width = 100
                 DG1.Columns(COL_FLEXRES_PAIVIS).Width = 100
@@ -71,8 +71,8 @@ Partial Public Class FrmResultados
                 DG1.Columns(COL_FLEXRES_PAIVIS).Visible = False
         End Select
 
-        ' The headers depend on iTipoDeporte when this is called, so it must be set first.
-        Select Case iTipoDeporte
+        ' The headers depend on idTipoDeporte when this is called, so it must be set first.
+        Select Case idTipoDeporte
             Case eTipoDeporte.Individual  'ATLETISMO
                 DG1.Columns(COL_FLEXRES_NSERIE).HeaderText = "Serie/Grupo"
                 DG1.Columns(COL_FLEXRES_PUESTO).HeaderText = "Pto"
@@ -93,11 +93,11 @@ Partial Public Class FrmResultados
                 DG1.Columns(COL_FLEXRES_PUNTOS).HeaderText = "Puntos"
                 DG1.Columns(COL_FLEXRES_CLFLOC).HeaderText = "Metal G."
                 DG1.Columns(COL_FLEXRES_CLFVIS).HeaderText = "Metal P."
-                DG1.Columns(COL_FLEXRES_IDPAIVIS_ISO).HeaderText = "IdPaisIsoVis"
+                DG1.Columns(COL_FLEXRES_IDPAISVIS_ISO).HeaderText = "IdPaisIsoVis"
         End Select
 
         ' These identifier headers are set for every sport type.
-        DG1.Columns(COL_FLEXRES_IDPAILOC_ISO).HeaderText = "IdPaisLoc"
+        DG1.Columns(COL_FLEXRES_IDPAISLOC_ISO).HeaderText = "IdPaisLoc"
         DG1.Columns(COL_FLEXRES_IDRESULT).HeaderText = "IdResultLoc"
         DG1.Columns(COL_FLEXRES_IDAGENDA).HeaderText = "IdAgenda"
         DG1.Columns(COL_FLEXRES_IDLOC).HeaderText = "idDeportista"
@@ -118,7 +118,7 @@ Partial Public Class FrmResultados
 
         Select Case strPruebaSel.idTipoParticipante
             Case eTipoParticipante.Deportista
-                Select Case iTipoDeporte
+                Select Case idTipoDeporte
                     Case eTipoDeporte.Individual
                         lbLOC.Text = "Deportista"
                         DG1.Columns(COL_FLEXRES_EQUVIS).Visible = False
@@ -160,7 +160,7 @@ Partial Public Class FrmResultados
                 Rellenar_Combos_Deportistas()
 
             Case eTipoParticipante.Pais
-                Select Case iTipoDeporte
+                Select Case idTipoDeporte
                     Case eTipoDeporte.Individual
                         lbLOC.Text = "Pais"
                         DG1.Columns(COL_FLEXRES_EQUVIS).Visible = False
@@ -187,7 +187,7 @@ Partial Public Class FrmResultados
                 Cargar_Paises(Nothing, cbVIS, "C")
 
             Case eTipoParticipante.Equipos
-                Select Case iTipoDeporte
+                Select Case idTipoDeporte
                     Case eTipoDeporte.Individual
                         lbLOC.Text = "Deportistas"
                         DG1.Columns(COL_FLEXRES_EQUVIS).Visible = False
@@ -214,12 +214,12 @@ Partial Public Class FrmResultados
         End Select
 
         ' This runs after the layout above has been chosen. The labels and frames therefore follow
-        ' the earlier iTipoDeporte, and only later code sees the new value.
+        ' the earlier idTipoDeporte, and only later code sees the new value.
         If cbDep.SelectedItem.indice = 46 Then ' LANZAMIENTO
             If cbFas.SelectedItem.indice = 10 Then 'MARTILLO
-                iTipoDeporte = eTipoDeporte.Individual
+                idTipoDeporte = eTipoDeporte.Individual
             Else
-                iTipoDeporte = eTipoDeporte.Eliminaciones
+                idTipoDeporte = eTipoDeporte.Eliminaciones
             End If
         End If
 

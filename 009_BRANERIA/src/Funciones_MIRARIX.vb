@@ -22,10 +22,22 @@ Module Funciones_MIRARIX
     ''' <summary>
     ''' ANSI entry point. It returns 0 when no matching window exists.
     ''' </summary>
-    Public Declare Function FindWindow Lib "user32" _
-         Alias "FindWindowA" _
+    Private Declare Function FindWindowA Lib "user32" _
         (ByVal lpClassName As String, _
          ByVal lpWindowName As String) As Integer
+
+    ''' <summary>
+    ''' FindWindowA of user32; where user32 doesn't hold it (Mono on Linux) no such window exists: 0.
+    ''' </summary>
+    Public Function FindWindow(ByVal lpClassName As String, ByVal lpWindowName As String) As Integer
+        Try
+            Return FindWindowA(lpClassName, lpWindowName)
+        Catch ex As DllNotFoundException
+            Return 0
+        Catch ex As EntryPointNotFoundException
+            Return 0
+        End Try
+    End Function
 
     'DESARROLLO
     Public Function Sacar_Unidad_Servidor() As String
@@ -445,13 +457,13 @@ salir:
         ' configuration file is then kept.
         If sFicDown <> "" Then
             Try
-                My.Computer.FileSystem.CopyFile(sFicDown, "c:\drasara\config\" & nbArchivo, True)
+                IO.File.Copy(sFicDown, "c:\drasara\config\" & nbArchivo, True)
             Catch ex As Exception
                 MsgBox("NO SE HA PODIDO ACTULIZAR EL FICHERO DE CONFIGURACION: c:\drasara\config\" & nbArchivo & " Error: " & ex.ToString, vbCritical, Nothing)
             End Try
             ' The temporary copy is deleted whether or not the copy succeeded.
             Try
-                My.Computer.FileSystem.DeleteFile(sFicDown)
+                IO.File.Delete(sFicDown)
             Catch ex As Exception
 
             End Try

@@ -703,4 +703,54 @@ Module Globales
 
     Public strIdiomas(10) As S_IDIOMA
 
+    ' Used by FrmAgendaPruebas, FrmResultados and FrmPgmLondres (ADODB).
+    Public sql As String
+    Public bdMySQL As ADODB.Connection
+    Public frmRES As FrmResultados
+    Public iTipoParticipante As Int16
+
+    Public Enum PARAMETROS_DATABASE As Short
+        MODO_TRABAJO_LOCAL = MODO_TRABAJO_EN_LOCAL
+        MODO_TRABAJO_REMOTO = MODO_TRABAJO_EN_SERVIDOR
+    End Enum
+
+    ' Conceptos.idTipo of the Stats lists.
+    Public Enum TipoConceptos As Short
+        Deportes_Modalidades_Olimpicas = 36
+        Especialidades_ModalidadesStats = 53
+        FasesStats = 56
+        JornadasStats = 57
+    End Enum
+
+    Public Enum eTipoParticipante As Short
+        Deportista = 1
+        Pais = 2
+        Equipos = 3
+    End Enum
+
+    Public Enum eTipoDeporte As Short
+        Individual = TIPO_DEPORTE_PRUEBAS
+        Eliminaciones = TIPO_DEPORTE_PARTIDOS
+    End Enum
+
+    Public Enum eDeportes As Short
+        Carreras = TIPO_DEPORTE_PRUEBAS
+        Equipos = TIPO_DEPORTE_PARTIDOS
+    End Enum
+
+    ' Conceptos.idTipo: result types (Where_In idDeporte#idPrueba#idSubPrueba#idTipo#Tipo#Resultado) and medals.
+    Public Enum eTipoLista As Short
+        TiposResultado = 40
+        Clasificaciones = 52
+    End Enum
+
+    Public Enum eTipoBaseDatos As Short
+        Importar = 1
+    End Enum
+
+    Public Enum enumProcedencia As Short
+        Mirarix = PROCEDENCIA_TITULAR
+        Telrinor = PROCEDENCIA_AHORA
+    End Enum
+
 End Module

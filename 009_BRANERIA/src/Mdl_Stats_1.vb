@@ -28,6 +28,13 @@ Module Mdl_Stats_1
                 StatsAccess.url = Trim(xmlrecord.Item(0).SelectSingleNode("@URL").Value)
                 StatsAccess.key = Trim(xmlrecord.Item(0).SelectSingleNode("@KEY").Value)
                 StatsAccess.secret = Trim(xmlrecord.Item(0).SelectSingleNode("@SECRET").Value)
+                ' The download templates go to the server of the configured URL.
+                Dim sServidor As String = New Uri(StatsAccess.url).GetLeftPart(UriPartial.Authority)
+                url_decodes = Replace(url_decodes, "http://api.stats.com", sServidor)
+                url_schedule = Replace(url_schedule, "http://api.stats.com", sServidor)
+                url_result = Replace(url_result, "http://api.stats.com", sServidor)
+                url_result_Serie = Replace(url_result_Serie, "http://api.stats.com", sServidor)
+                url_result_Fase = Replace(url_result_Fase, "http://api.stats.com", sServidor)
             End If
 
             xmlrecord = Nothing

@@ -58,7 +58,7 @@ Partial Public Class FrmWelrodorLio2015_Euroliga
         ' makes the assignment throw.
         idCompe = txt_idCompe.Text
         WelrodorLio_Descargar_Datos_Resultados_GARBETO(dgvRES, idCompe, txt_Jor.Text, Txt_CodFase.Text, txt_Jor, True)
-        nPaginas = WelrodorLio_Sacar_Cabeceras_Datagrid_F1_Reducido(dgvRES, True, 18)
+        WelrodorLio_Sacar_Cabeceras_Datagrid_F1_Reducido(dgvRES, True, 18)
 
         'llevar a txt_prox  = txt_jor+1
         If IsNumeric(txt_Jor.Text) Then
@@ -110,12 +110,12 @@ Partial Public Class FrmWelrodorLio2015_Euroliga
         txt_Jor.Text = Trim(txt_JorCLF.Text)
         Rellenar_Resultados(dgvRES, txt_JorCLF.Text, txt_FasCLF.Text, 1)
 
-        nPaginas = WelrodorLio_Sacar_Cabeceras_Datagrid_F1_Reducido(dgvRES, True, 18)
+        WelrodorLio_Sacar_Cabeceras_Datagrid_F1_Reducido(dgvRES, True, 18)
 
         'llevar a txt_prox  = txt_jor+1
         txt_JorProx.Text = Trim(CShort(txt_JorCLF.Text) + 1)
         Rellenar_Proxima_Jornada(dgvPRO, txt_JorProx.Text, txt_FasCLF.Text, 1)
-        nPaginas = WelrodorLio_Sacar_Cabeceras_Datagrid_F1_PROX(dgvPRO, True, 18)
+        WelrodorLio_Sacar_Cabeceras_Datagrid_F1_PROX(dgvPRO, True, 18)
 
         If Not bGrupos Then
             Dim sAux As String = ""
@@ -263,7 +263,7 @@ Partial Public Class FrmWelrodorLio2015_Euroliga
 
         Cursor = Cursors.WaitCursor
         WelrodorLio_Descargar_Datos_Resultados_GARBETO(dgvRES, idCompe, txt_Jor.Text, Txt_CodFase.Text, txt_Jor, False)
-        nPaginas = WelrodorLio_Sacar_Cabeceras_Datagrid_F1_Reducido(dgvRES, True, 18)
+        WelrodorLio_Sacar_Cabeceras_Datagrid_F1_Reducido(dgvRES, True, 18)
         Cursor = Cursors.Default
     End Sub
 

@@ -126,12 +126,12 @@ Module Modulos_AS
         dgvDatos.Columns("TR_RIV").HeaderText = "Riv"
 
         dgvDatos.Columns("PJ_F24").HeaderText = "PJ F24"
-        dgvDatos.Columns("IDEQU").HeaderText = "idEquipoElvitra"
+        dgvDatos.Columns("idEqu").HeaderText = "idEquipoElvitra"
         dgvDatos.ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
 
         dgvDatos.Columns("EQU").Width = 150
         dgvDatos.Columns("PJ_F24").Width = 70
-        dgvDatos.Columns("IDEQU").Width = 70
+        dgvDatos.Columns("idEqu").Width = 70
 
         dgvDatos.Columns("SEPARA1").Width = 20
         dgvDatos.Columns("SEPARA2").Width = 20

@@ -2,7 +2,7 @@ Imports System.Data.Odbc
 
 Module Modulos_ClfValleren
 
-    Public Function Leer_ClfGarbeto(ByVal idCompe As Integer, ByVal indF1 As Short, ByVal idClienteAlias As Short) As List(Of lista_datos_F3)
+    Public Function Leer_ClfGarbeto(ByVal idCompe As Integer, Optional ByVal indF1 As Short = 1, Optional ByVal idClienteAlias As Short = 1) As List(Of lista_datos_F3)
 
         Dim lista_Partidos As New List(Of lista_datos_F3)
         Dim datos_Clasi As New lista_datos_F3

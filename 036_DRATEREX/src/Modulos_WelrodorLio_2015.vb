@@ -59,7 +59,7 @@ Module Modulos_WelrodorLio_2015
     ''' Column lstColumnDataGrid(k) goes to frame lstTextFrames(k), so both arrays need the same
     ''' length. Any error, such as a missing frame, silently stops the remaining columns.
     ''' </summary>
-    Sub WelrodorLio_Rellenar_Grafico_DataGrid_desde_Array(ByVal dgv As DataGridView, ByVal iRowInico As Short, ByVal iRowFinal As Short, ByVal bVertical As Boolean, ByVal sTitulo As String, ByVal sSeparados As String, ByVal lstColumnDataGrid As System.Array, ByVal lstTextFrames As System.Array)
+    Sub WelrodorLio_Rellenar_Grafico_DataGrid_desde_Array(ByVal dgv As DataGridView, ByVal iRowInico As Short, ByVal iRowFinal As Short, ByVal bVertical As Boolean, Optional ByVal sTitulo As String = "", Optional ByVal sSeparados As String = "", Optional ByVal lstColumnDataGrid As System.Array = Nothing, Optional ByVal lstTextFrames As System.Array = Nothing)
 
         Dim cLinea As String
         Dim i As Short

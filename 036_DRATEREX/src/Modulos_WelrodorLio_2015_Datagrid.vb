@@ -228,14 +228,14 @@ Module Modulos_WelrodorLio_2015_Datagrid
         dgv.Columns("TR_RIV").HeaderText = "Riv"
         dgv.Columns("PJ_F24").HeaderText = "PJ F24"
 
-        dgv.Columns("IDEQU").HeaderText = "idEquipoElvitra"
+        dgv.Columns("idEqu").HeaderText = "idEquipoElvitra"
 
         dgv.Columns("DIF").Visible = False
         dgv.ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
 
         dgv.Columns("EQU").Width = 150
         dgv.Columns("PJ_F24").Width = 70
-        dgv.Columns("IDEQU").Width = 70
+        dgv.Columns("idEqu").Width = 70
 
         dgv.Columns("SEPARA1").Width = 20
         dgv.Columns("SEPARA2").Width = 20

@@ -11,7 +11,7 @@ Module Modulos_WelrodorLio_2015_Ranking
             WelrodorLio_Descargar_Datos_Ranking = Nothing
             Exit Function
         End If
-        iRes = Leer_Xml_F15(iCom, iTem, sNom_Fich_Datos_xml)
+        Leer_Xml_F15(iCom, iTem, sNom_Fich_Datos_xml)
         WelrodorLio_Descargar_Datos_Ranking = WelrodorLio_Lista_Acciones_F15_Equipos_Jugadores()
     End Function
 
@@ -26,7 +26,7 @@ Module Modulos_WelrodorLio_2015_Ranking
             WelrodorLio_Descargar_Datos_Ranking_AS = Nothing
             Exit Function
         End If
-        iRes = Leer_Xml_F15(iCom, iTem, sNom_Fich_Datos_xml)
+        Leer_Xml_F15(iCom, iTem, sNom_Fich_Datos_xml)
         WelrodorLio_Descargar_Datos_Ranking_AS = WelrodorLio_Lista_Acciones_F15_Equipos_Jugadores_AS()
     End Function
 

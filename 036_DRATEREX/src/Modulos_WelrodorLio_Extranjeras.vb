@@ -379,11 +379,11 @@ Module Modulos_WelrodorLio_Extranjeras
     '' 0. TRATAR LA CLASIFICACIÓN DE LA BBDD ==> BB.DD. PARTIDOS Y RESULTADOS
     ' 1. Me evito coger de la tabla de la BBDD la clasificación de fin de carrusel. Ejecuto el ReCalculo de Clasificación desde el código
     ' 2. Actualizo la tabla de la BBDD con la clasificación recalculada
-    Variables_Globales.OE_DLL_Clasificacion = New GARRITOR.GARRITOR
+    OE_DLL_Clasificacion = New QUABEFEN.QUABEFEN
     ' The table is recalculated and written back to the database before it is read. The SELECT
     ' below must stay after this call or it reads stale standings.
     Calcular_Clasificacion_MySQL(iEquCompeticion, 0)
-    Variables_Globales.OE_DLL_Clasificacion = Nothing
+    OE_DLL_Clasificacion = Nothing
     ' 3. Leo la clasificación normal de la tabla de la BBDD
     sql = "SELECT Puesto "
     ' Teams without alias 1 fall back to their plain name.

@@ -125,6 +125,7 @@ Module Variables_Globales
 
     Public frmPagCom2015 As frmWelrodorLio2015_ESP_PaginaCompleta
     Public frmPagCom2024 As frmWelrodorLio2024_ESP_PaginaCompleta
+    Public frmWelrodorLioESP As frmWelrodorLio_ESP
     Public frmAsESP As frmAs_ESP
 
     ' Para los gráficos de Catalunya****************************
@@ -402,7 +403,7 @@ Module Variables_Globales
     ''' <summary>
     ''' Created once with the module and shared by every caller.
     ''' </summary>
-    Public clienteFTP As New clases_FTP
+    Public clienteFTP As New Class_FTP
 
     ' Base de Datos con las equivalencias de los equipos en Optas y Garbeto
     Public DsBaseTarjetas As New DataSet
@@ -435,6 +436,14 @@ Module Variables_Globales
     Public lista_Equipos_F9_Gra As List(Of lista_datos_F9_Eq_Graf)
 
     Public sUltimoDirectorio As String
+
+    ' Conexiones ADODB del código antiguo: MySQL, y las .mdb de estadísticas, partidos y récords.
+    Public bdMySQL As ADODB.Connection
+    Public bdADO As ADOconnection
+    Public bdEst As ADODB.Connection
+    Public bdPartido As ADODB.Connection
+    Public bdRecords As ADODB.Connection
+    Public rsDatGral As ADODB.Recordset
 
     ' KPIs *****************************************************
     Public Enum Images As Integer

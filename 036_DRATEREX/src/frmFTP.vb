@@ -38,7 +38,7 @@ Public Class frmFTP
 
 
     Private Sub cbCli_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbCli.SelectedIndexChanged
-        Dim oFTP As New clases_FTP
+        Dim oFTP As New Class_FTP
 
         If cbCli.SelectedIndex >= 0 Then
             lst_Log.Items.Clear()
@@ -111,7 +111,7 @@ Public Class frmFTP
 
     Private Sub btn_Enviar_Click(sender As Object, e As EventArgs) Handles btn_Enviar.Click
         Dim valorBoolean As Boolean = True
-        Dim oFTP As New clases_FTP
+        Dim oFTP As New Class_FTP
 
 
         Dim cAbsoluteUri As String = ""
@@ -205,7 +205,7 @@ Public Class frmFTP
     ''' </summary>
     Sub Sacar_Ficheros_FTP_Cliente(ByVal dirFTP As String, ByVal sFicheroEnvio As String)
         Dim lvItem1 As New ListViewItem
-        Dim objFTP As New clases_FTP
+        Dim objFTP As New Class_FTP
         Dim sResultado As String = ""
         ' LEER TODOS LOS FICHEROS DEL DIRECTORIO REMOTO FTP
         Dim listOfFiles As FtpDirectory = clienteFTP.listarDirectorio(dirFTP, txt_Envio_ftp_Usuario.Text, txt_Envio_ftp_Password.Text, chk_Envio_ftp_Passive.Checked, sResultado)

@@ -88,7 +88,7 @@ Public Class frmMenuWelrodorLio
 
     Private Sub btnVarios_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnVarios.Click
         ' VARIOS
-        Dim frmVarios As New frmVarios
+        Dim frmVarios As New frmVariosEps
 
         frmVarios.ShowDialog()
         frmVarios = Nothing

@@ -254,11 +254,7 @@ Partial Public Class frmWelrodorLio2015_ESP_PaginaCompleta
         '   quedarme los primeros tres
         '   poner los nombres bien
 
-        Dim items = (From reslist In lista_jugadores_F9 Where reslist.idDeporte = idDeporteGarbeto _
-                                                              And reslist.idCompeElvitra = idCompeElvitra _
-                                                              And reslist.idSeasonElvitra = idSeasonElvitra _
-                                                              And reslist.idPartidoElvitra = idPartidoElvitra _
-                                                              And reslist.idAccion = iAccion _
+        Dim items = (From reslist In lista_jugadores_F9 Where reslist.idAccion = iAccion _
                                                    Select reslist Order By reslist.numero Descending, reslist.numeroMin Ascending)
 
         For Each c As lista_datos_F9_Stat In items

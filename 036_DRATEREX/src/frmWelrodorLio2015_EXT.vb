@@ -559,7 +559,7 @@ Public Class frmWelrodorLio2015_EXT
         ' The standings artwork has 20 rows, and with fewer teams the backgrounds after the last
         ' row are removed. With 18 rows in dgvCLF1, backgrounds 19 to 20 go.
         If dgvCLF1.RowCount < 20 Then
-            ElPasis_Quitar_Fondos("CLF1_FONDO", dgvCLF1.RowCount + 1, 20)
+            PrivoTor_Quitar_Fondos("CLF1_FONDO", dgvCLF1.RowCount + 1, 20)
         End If
         If dgvCLF1.RowCount < 20 Then
             ' Under the same condition, the row lines are resized to the real row count only when
@@ -591,7 +591,7 @@ Public Class frmWelrodorLio2015_EXT
         WelrodorLio_Rellenar_Grafico_Datagrid_Textos(dgvRES2, 0, 99, "|", "RES2_SEP")
 
         If dgvCLF2.RowCount < 20 Then
-            ElPasis_Quitar_Fondos("CLF2_FONDO", dgvCLF2.RowCount + 1, 20)
+            PrivoTor_Quitar_Fondos("CLF2_FONDO", dgvCLF2.RowCount + 1, 20)
 
         End If
         If dgvCLF2.RowCount < 20 Then
@@ -622,7 +622,7 @@ Public Class frmWelrodorLio2015_EXT
 
         WelrodorLio_Rellenar_Grafico_Datagrid_Textos(dgvRES3, 0, 99, "|", "RES3_SEP")
         If dgvCLF3.RowCount < 20 Then
-            ElPasis_Quitar_Fondos("CLF3_FONDO", dgvCLF3.RowCount + 1, 20)
+            PrivoTor_Quitar_Fondos("CLF3_FONDO", dgvCLF3.RowCount + 1, 20)
 
         End If
         If dgvCLF3.RowCount < 20 Then
@@ -653,7 +653,7 @@ Public Class frmWelrodorLio2015_EXT
         WelrodorLio_Rellenar_Grafico_Datagrid_Textos(dgvRES4, 0, 99, "|", "RES4_SEP")
 
         If dgvCLF4.RowCount < 20 Then
-            ElPasis_Quitar_Fondos("CLF4_FONDO", dgvCLF4.RowCount + 1, 20)
+            PrivoTor_Quitar_Fondos("CLF4_FONDO", dgvCLF4.RowCount + 1, 20)
 
         End If
         If dgvCLF4.RowCount < 20 Then
@@ -928,7 +928,7 @@ Public Class frmWelrodorLio2015_EXT
                 WelrodorLio_Numericos_en_Negrita("RKG1_GOL", "BentonSansCond-Bold")
 
                 If dgvCLF1.RowCount < 20 Then
-                    ElPasis_Quitar_Fondos("CLF1_FONDO", dgvCLF1.RowCount + 1, 20)
+                    PrivoTor_Quitar_Fondos("CLF1_FONDO", dgvCLF1.RowCount + 1, 20)
                 End If
                 If dgvCLF1.RowCount < 20 Then
                     WelrodorLio_Cambia_Alto_Fondos_Lineas("CLF1_EQU", "CLF1_VERTICAL", CShort(dgvCLF1.RowCount), 1 + 0, 6)
@@ -961,7 +961,7 @@ Public Class frmWelrodorLio2015_EXT
                 WelrodorLio_Numericos_en_Negrita("RKG1_GOL", "BentonSansCond-Bold")
 
                 If dgvCLF2.RowCount < 20 Then
-                    ElPasis_Quitar_Fondos("CLF1_FONDO", dgvCLF2.RowCount + 1, 20)
+                    PrivoTor_Quitar_Fondos("CLF1_FONDO", dgvCLF2.RowCount + 1, 20)
                 End If
                 If dgvCLF2.RowCount < 20 Then
                     WelrodorLio_Cambia_Alto_Fondos_Lineas("CLF1_EQU", "CLF1_VERTICAL", CShort(dgvCLF2.RowCount), 1 + 0, 6)
@@ -991,7 +991,7 @@ Public Class frmWelrodorLio2015_EXT
                 WelrodorLio_Numericos_en_Negrita("RKG1_GOL", "BentonSansCond-Bold")
 
                 If dgvCLF3.RowCount < 20 Then
-                    ElPasis_Quitar_Fondos("CLF1_FONDO", dgvCLF3.RowCount + 1, 20)
+                    PrivoTor_Quitar_Fondos("CLF1_FONDO", dgvCLF3.RowCount + 1, 20)
                 End If
                 If dgvCLF3.RowCount < 20 Then
                     WelrodorLio_Cambia_Alto_Fondos_Lineas("CLF1_EQU", "CLF1_VERTICAL", CShort(dgvCLF3.RowCount), 1 + 0, 6)
@@ -1021,7 +1021,7 @@ Public Class frmWelrodorLio2015_EXT
                 WelrodorLio_Numericos_en_Negrita("RKG1_GOL", "BentonSansCond-Bold")
 
                 If dgvCLF4.RowCount < 20 Then
-                    ElPasis_Quitar_Fondos("CLF1_FONDO", dgvCLF4.RowCount + 1, 20)
+                    PrivoTor_Quitar_Fondos("CLF1_FONDO", dgvCLF4.RowCount + 1, 20)
                 End If
                 If dgvCLF4.RowCount < 20 Then
                     WelrodorLio_Cambia_Alto_Fondos_Lineas("CLF1_EQU", "CLF1_VERTICAL", CShort(dgvCLF4.RowCount), 1 + 0, 6)
@@ -1141,7 +1141,7 @@ Public Class frmWelrodorLio2015_EXT
         ' height change below still runs with a count of 0. With 18 rows, backgrounds 19 to 20 are
         ' removed.
         If grpCLF.RowCount > 0 And grpCLF.RowCount < 20 Then
-            ElPasis_Quitar_Fondos("CLF1_FONDO", grpCLF.RowCount + 1, 20)
+            PrivoTor_Quitar_Fondos("CLF1_FONDO", grpCLF.RowCount + 1, 20)
         End If
         If grpCLF.RowCount < 20 Then
             WelrodorLio_Cambia_Alto_Fondos_Lineas("CLF1_EQU", "CLF1_VERTICAL", CShort(grpCLF.RowCount), 1 + 0, 6)

@@ -240,7 +240,7 @@ Partial Public Class frmWelrodorLio2024_ESP_PaginaCompleta
     ''' </summary>
     Function WelrodorLio_Rellenar_Ranking_Jornada(iProtagonista As Int16, iAccion As Int16, sAccion As String, iNro As Int16) As List(Of lista_datos_ranking_F15)
         Dim newobjetos = (From reslist In Variables_Globales.lista_jugadores_F9
-                     Where reslist.idAccionGarbeto = iAccion
+                     Where reslist.idAccion = iAccion
                      Select reslist
                      Order By reslist.numero Descending, reslist.numeroMin)
         Dim lista_total As List(Of lista_datos_ranking_F15) = New List(Of lista_datos_ranking_F15)

@@ -7,7 +7,7 @@ Partial Public Class frmWelrodorLio2024_ESP_PaginaCompleta
 
     Private Sub btn_Prox2_Click(sender As Object, e As EventArgs)
         Rellenar_Resultados(dgvPRO2, txt_ProxJor2.Text, txt_FasCLF2.Text, 2)
-        WelrodorLio_Sacar_Cabeceras_Datagrid_F1(dgvPRO2)
+        WelrodorLio_Sacar_Cabeceras_Datagrid_F1(dgvPRO2, False)
         Reorganizar_Controles()
         Me.Refresh()
     End Sub
@@ -57,11 +57,11 @@ Partial Public Class frmWelrodorLio2024_ESP_PaginaCompleta
             dgvEST_REM_JUG_JOR.Rows.Clear()
         End If
         dgvEST_REM_JUG_JOR.DataSource = WelrodorLio_Rellenar_Ranking_Jornada(2, 2, "Remates", 6)    'REMATES
-        WelrodorLio_Sacar_Cabeceras_Datagrid_F15(dgvEST_REM_JUG_JOR, , 15)
+        WelrodorLio_Sacar_Cabeceras_Datagrid_F15(dgvEST_REM_JUG_JOR, 2, 15)
         dgvEST_ASI_JUG_JOR.DataSource = WelrodorLio_Rellenar_Ranking_Jornada(2, 3, "Asistencias", 6)
-        WelrodorLio_Sacar_Cabeceras_Datagrid_F15(dgvEST_ASI_JUG_JOR, , 15)
+        WelrodorLio_Sacar_Cabeceras_Datagrid_F15(dgvEST_ASI_JUG_JOR, 2, 15)
         dgvEST_PAR_JUG_JOR.DataSource = WelrodorLio_Rellenar_Ranking_Jornada(2, 4, "Paradas", 6)
-        WelrodorLio_Sacar_Cabeceras_Datagrid_F15(dgvEST_PAR_JUG_JOR, , 15)
+        WelrodorLio_Sacar_Cabeceras_Datagrid_F15(dgvEST_PAR_JUG_JOR, 2, 15)
 
     End Sub
 
@@ -309,7 +309,7 @@ Partial Public Class frmWelrodorLio2024_ESP_PaginaCompleta
                         If Trim(dgv.Item(iC, xf).Value) <> "" Then
                             ' Closed path of five points, the last equal to the first. E.g. the
                             ' first cell runs from (178, 374) to (189.5, 362.5).
-                            T_Array_Barras = {{xIni, yIni}, {xIni + xIncre, yIni}, {xIni + xIncre, yIni - yIncre}, {xIni, yIni - yIncre}, {xIni, yIni}}
+                            T_Array_Barras = {New Object() {xIni, yIni}, New Object() {xIni + xIncre, yIni}, New Object() {xIni + xIncre, yIni - yIncre}, New Object() {xIni, yIni - yIncre}, New Object() {xIni, yIni}}
                             eps_Crear_Fondo(1, 221, 234, 196, 0, 0, 0, 0, 1, 0)
 
                         End If
@@ -356,9 +356,9 @@ Partial Public Class frmWelrodorLio2024_ESP_PaginaCompleta
     End Sub
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
-        Dim xFrm As FrmWelrodorLio2024_DatosLigaX
+        Dim xFrm As FrmElraNex2024_DatosLigaX
 
-        xFrm = New FrmWelrodorLio2024_DatosLigaX()
+        xFrm = New FrmElraNex2024_DatosLigaX()
         xFrm.Show()
     End Sub
 

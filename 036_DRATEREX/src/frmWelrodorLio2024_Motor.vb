@@ -648,7 +648,7 @@ Salir:
                         ' Stretches the twelve standings row backgrounds to match the number of
                         ' races run.
                         WelrodorLio_Cambia_Tamaño_Fondos_Motor("CLF_LST_GP", "CLF_LIN", "CLF_LIN_FIJA", 1, 12)
-                        ElPasis_Quitar_Fondos("CLF_EQU_FONDO", dgvRES2.RowCount + 1, 11)
+                        PrivoTor_Quitar_Fondos("CLF_EQU_FONDO", dgvRES2.RowCount + 1, 11)
 
                     Case 3, 4
                         WelrodorLio_Motor_Rellenar_Grafico_DataGrid(dgvRES1, "RES1_", 0, 9, True)

@@ -1,0 +1,110 @@
+-- 009_BRANERIA (Campeonatos Especiales): the columns its jobs read and write, and the rows of championship 9001.
+USE rallalin_allsports;
+
+CREATE TABLE IF NOT EXISTS Conceptos (idTipo INT NOT NULL, idConcepto INT NOT NULL, nbConcepto VARCHAR(100) NOT NULL DEFAULT '',
+  abrConcepto VARCHAR(20) NOT NULL DEFAULT '', descripcion TEXT, PRIMARY KEY (idTipo, idConcepto));
+ALTER TABLE Conceptos ADD COLUMN IF NOT EXISTS idConceptoElvitra INT NOT NULL DEFAULT 0;
+ALTER TABLE Conceptos ADD COLUMN IF NOT EXISTS abrConceptoElvitra VARCHAR(50) NOT NULL DEFAULT '';
+ALTER TABLE Conceptos ADD COLUMN IF NOT EXISTS nbConceptoGsm VARCHAR(100) NOT NULL DEFAULT '';
+ALTER TABLE Conceptos ADD COLUMN IF NOT EXISTS nbConceptoING VARCHAR(200) NOT NULL DEFAULT '';
+ALTER TABLE Conceptos ADD COLUMN IF NOT EXISTS nbConceptoIMG VARCHAR(200) NOT NULL DEFAULT '';
+ALTER TABLE Conceptos ADD COLUMN IF NOT EXISTS HistoricoRes VARCHAR(50) NOT NULL DEFAULT '';
+ALTER TABLE Conceptos ADD COLUMN IF NOT EXISTS Where_In TEXT NOT NULL DEFAULT '';
+ALTER TABLE Conceptos ADD COLUMN IF NOT EXISTS idTipoParticipante INT NOT NULL DEFAULT 0;
+
+-- Noticias: headlines, results (idSeccion 5000, FechaCreacion = agenda id), records, bios, live text.
+CREATE TABLE IF NOT EXISTS Noticias (idNoticia INT AUTO_INCREMENT PRIMARY KEY);
+ALTER TABLE Noticias ADD COLUMN IF NOT EXISTS idSeccion INT;
+ALTER TABLE Noticias ADD COLUMN IF NOT EXISTS Noticia TEXT;
+ALTER TABLE Noticias ADD COLUMN IF NOT EXISTS Subtitulo VARCHAR(255) NOT NULL DEFAULT '';
+ALTER TABLE Noticias ADD COLUMN IF NOT EXISTS idCompe INT;
+ALTER TABLE Noticias ADD COLUMN IF NOT EXISTS FechaCreacion VARCHAR(25);
+-- 009 keys rows by FechaCreacion = yyyymmdd or the agenda id: a plain text column.
+ALTER TABLE Noticias MODIFY COLUMN FechaCreacion VARCHAR(25);
+ALTER TABLE Noticias ADD COLUMN IF NOT EXISTS Prioridad INT;
+ALTER TABLE Noticias ADD COLUMN IF NOT EXISTS idAccion INT NOT NULL DEFAULT 0;
+ALTER TABLE Noticias ADD COLUMN IF NOT EXISTS idDeporte INT NOT NULL DEFAULT 0;
+ALTER TABLE Noticias ADD COLUMN IF NOT EXISTS idRevision INT NOT NULL DEFAULT 0;
+ALTER TABLE Noticias ADD COLUMN IF NOT EXISTS FechaRevision VARCHAR(25) NOT NULL DEFAULT '';
+ALTER TABLE Noticias ADD COLUMN IF NOT EXISTS usrAlta VARCHAR(150) NOT NULL DEFAULT '';
+ALTER TABLE Noticias ADD COLUMN IF NOT EXISTS usrModif VARCHAR(150) NOT NULL DEFAULT '';
+ALTER TABLE Noticias ADD COLUMN IF NOT EXISTS Titulo TEXT;
+ALTER TABLE Noticias ADD COLUMN IF NOT EXISTS HoraCreacion VARCHAR(10) NOT NULL DEFAULT '';
+ALTER TABLE Noticias ADD COLUMN IF NOT EXISTS HoraRevision VARCHAR(10) NOT NULL DEFAULT '';
+ALTER TABLE Noticias ADD COLUMN IF NOT EXISTS idIdioma INT NOT NULL DEFAULT 0;
+ALTER TABLE Noticias ADD COLUMN IF NOT EXISTS TipoProtagonista INT NOT NULL DEFAULT 0;
+
+CREATE TABLE IF NOT EXISTS CalendarioPruebas (idCompe INT NOT NULL DEFAULT 0, idCal INT NOT NULL DEFAULT 0, idPrueba INT NOT NULL DEFAULT 0,
+  idPruebaUnico INT NOT NULL DEFAULT 0, nbPrueba VARCHAR(100) NOT NULL DEFAULT '', Jornada INT NOT NULL DEFAULT 0,
+  Fecha VARCHAR(8) NOT NULL DEFAULT '', Hora VARCHAR(5) NOT NULL DEFAULT '', idEstado INT NOT NULL DEFAULT 0);
+ALTER TABLE CalendarioPruebas MODIFY COLUMN nbPrueba TEXT NOT NULL DEFAULT '';
+ALTER TABLE CalendarioPruebas ADD COLUMN IF NOT EXISTS session_id_GSM VARCHAR(50) NOT NULL DEFAULT '';
+ALTER TABLE CalendarioPruebas ADD COLUMN IF NOT EXISTS Orden INT NOT NULL DEFAULT 0;
+ALTER TABLE CalendarioPruebas ADD COLUMN IF NOT EXISTS FechaUTC VARCHAR(20) NOT NULL DEFAULT '';
+ALTER TABLE CalendarioPruebas ADD COLUMN IF NOT EXISTS DesUTC VARCHAR(20) NOT NULL DEFAULT '';
+ALTER TABLE CalendarioPruebas ADD COLUMN IF NOT EXISTS abrPrueba TEXT NOT NULL DEFAULT '';
+ALTER TABLE CalendarioPruebas ADD COLUMN IF NOT EXISTS ChkPuntua INT NOT NULL DEFAULT 0;
+ALTER TABLE CalendarioPruebas ADD COLUMN IF NOT EXISTS idTV INT NOT NULL DEFAULT 0;
+ALTER TABLE CalendarioPruebas ADD COLUMN IF NOT EXISTS idTipoParticipante INT NOT NULL DEFAULT 0;
+
+-- The medal totals (idClf 10001) are inserted without Jornada and Puesto.
+CREATE TABLE IF NOT EXISTS ClasificacionPruebas (idCompe INT NOT NULL DEFAULT 0, KEY (idCompe));
+ALTER TABLE ClasificacionPruebas ADD COLUMN IF NOT EXISTS Jornada INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS Puesto INT NOT NULL DEFAULT 0;
+ALTER TABLE ClasificacionPruebas ALTER COLUMN Jornada SET DEFAULT 0, ALTER COLUMN Puesto SET DEFAULT 0;
+ALTER TABLE ClasificacionPruebas ADD COLUMN IF NOT EXISTS Difer_hor INT NOT NULL DEFAULT 0;
+ALTER TABLE ClasificacionPruebas ADD COLUMN IF NOT EXISTS Difer_min INT NOT NULL DEFAULT 0;
+ALTER TABLE ClasificacionPruebas ADD COLUMN IF NOT EXISTS Difer_seg INT NOT NULL DEFAULT 0;
+
+ALTER TABLE Paises ADD COLUMN IF NOT EXISTS idPaisISO INT NOT NULL DEFAULT 0;
+ALTER TABLE Paises ADD COLUMN IF NOT EXISTS AlfaISO3 VARCHAR(3) NOT NULL DEFAULT '';
+ALTER TABLE Paises ADD COLUMN IF NOT EXISTS PaisElvitra VARCHAR(50) NOT NULL DEFAULT '';
+ALTER TABLE Paises ADD COLUMN IF NOT EXISTS nbPaisING VARCHAR(100) NOT NULL DEFAULT '';
+ALTER TABLE Paises ADD COLUMN IF NOT EXISTS nbPaisPOR VARCHAR(100) NOT NULL DEFAULT '';
+ALTER TABLE Paises ADD COLUMN IF NOT EXISTS nbPaisITA VARCHAR(100) NOT NULL DEFAULT '';
+ALTER TABLE Paises ADD COLUMN IF NOT EXISTS nbPaisALM VARCHAR(100) NOT NULL DEFAULT '';
+ALTER TABLE Paises ADD COLUMN IF NOT EXISTS nbPaisFRA VARCHAR(100) NOT NULL DEFAULT '';
+
+ALTER TABLE Jugadores ADD COLUMN IF NOT EXISTS FechaNac VARCHAR(10) NOT NULL DEFAULT '';
+ALTER TABLE Jugadores ADD COLUMN IF NOT EXISTS Altura VARCHAR(10) NOT NULL DEFAULT '';
+ALTER TABLE Jugadores ADD COLUMN IF NOT EXISTS Peso VARCHAR(10) NOT NULL DEFAULT '';
+ALTER TABLE Jugadores ADD COLUMN IF NOT EXISTS Comunitario INT NOT NULL DEFAULT 0;
+ALTER TABLE Jugadores ADD COLUMN IF NOT EXISTS PaisNac VARCHAR(10) NOT NULL DEFAULT '';
+ALTER TABLE Jugadores ADD COLUMN IF NOT EXISTS usrAlta VARCHAR(150) NOT NULL DEFAULT '';
+ALTER TABLE Jugadores ADD COLUMN IF NOT EXISTS usrModif VARCHAR(150) NOT NULL DEFAULT '';
+ALTER TABLE Jugadores ADD COLUMN IF NOT EXISTS usrBaja VARCHAR(150) NOT NULL DEFAULT '';
+
+ALTER TABLE Equipos ADD COLUMN IF NOT EXISTS idTipoEquipo INT NOT NULL DEFAULT 0;
+ALTER TABLE Equipos ADD COLUMN IF NOT EXISTS usrAlta VARCHAR(150) NOT NULL DEFAULT '';
+
+ALTER TABLE Estadios ADD COLUMN IF NOT EXISTS idEstadioElvitra VARCHAR(50) NOT NULL DEFAULT '';
+ALTER TABLE Estadios ADD COLUMN IF NOT EXISTS idDeporte INT NOT NULL DEFAULT 0;
+ALTER TABLE Estadios ADD COLUMN IF NOT EXISTS Pais VARCHAR(10) NOT NULL DEFAULT '';
+CREATE TABLE IF NOT EXISTS EstadiosTemporadas (idDeporte INT NOT NULL DEFAULT 0, idCompe INT NOT NULL DEFAULT 0,
+  Temporada INT NOT NULL DEFAULT 0, idEstadio INT NOT NULL DEFAULT 0);
+
+-- Rows: the user of FrmAcceso, the languages to generate (Castellano = 0), championship 9001 (Tokio 2020).
+INSERT IGNORE INTO Usuarios (idUsuario, nbUsuario, Password, Nivel) VALUES (9001, 'braneria', 'braneria', 99);
+INSERT IGNORE INTO Conceptos (idTipo, idConcepto, nbConcepto, idTipoParticipante) VALUES (46, 0, 'Castellano', 1);
+REPLACE INTO Competiciones (idCompe, nbCompe, nbCompeOficial, idDeporte, Temporada, Division, idCompeUnico, idEstado,
+  FechaInicio, FechaFin, idCategoria, Pais, InfoAdicional)
+  VALUES (9001, 'JUEGOS OLIMPICOS TOKIO', 'TOKIO 2020', 999, 2020, 1, 9001, 0, '20200724', '20200808', 1, 'JPN', '9001#7#1');
+INSERT IGNORE INTO Maquinas (nbMaquina, DiscoDat, Servidor, Transmisor) VALUES ('TRANSMISOR 9001', 'REMOTO', 0, 1);
+-- Countries of the championship (idPaisISO in 9001-9003).
+INSERT IGNORE INTO Paises (Pais, nbPais, nbPaisINT, PaisINT, idPaisISO, AlfaISO3, PaisElvitra, nbPaisING) VALUES
+  ('JPN', 'Japón', 'Japan', 'JPN', 9001, 'JPN', 'JPN', 'Japan'),
+  ('USA', 'Estados Unidos', 'United States', 'USA', 9002, 'USA', 'USA', 'United States'),
+  ('CHN', 'China', 'China', 'CHN', 9003, 'CHN', 'CHN', 'China');
+-- Modalities (39: 1 men, 2 women, 3 mixed) and medals (52: 1 gold, 2 silver, 3 bronze) are codes the code compares with.
+INSERT IGNORE INTO Conceptos (idTipo, idConcepto, nbConcepto, abrConcepto, nbConceptoING) VALUES
+  (39, 1, 'Masculino', 'M', 'Men'), (39, 2, 'Femenino', 'F', 'Women'), (39, 3, 'Mixto', 'X', 'Mixed'),
+  (52, 0, 'Ninguna', '', 'None'), (52, 1, 'ORO', 'O', 'GOLD'), (52, 2, 'PLATA', 'P', 'SILVER'), (52, 3, 'BRONCE', 'B', 'BRONZE');
+-- Sport 9001 (swimming, Stats discipline 9001 "SWM", individual events, modalities 99 = men and women) of championship 9001.
+REPLACE INTO Conceptos (idTipo, idConcepto, nbConcepto, abrConcepto, nbConceptoING, idConceptoElvitra, abrConceptoElvitra,
+  HistoricoRes, idTipoParticipante, Where_In) VALUES
+  (36, 9001, 'Natación', 'NAT', 'Swimming', 9001, 'SWM', '99', 1, '"idTipo"="1"##"Deporte"="9001"##"Competicion"="9001"');
+-- Event 9001 (100 m libre, men), its final phase 9001 and heat 9001.
+REPLACE INTO Conceptos (idTipo, idConcepto, nbConcepto, abrConcepto, nbConceptoING, idConceptoElvitra, nbConceptoGsm,
+  HistoricoRes, idTipoParticipante, Where_In) VALUES
+  (53, 9001, '100 m libre', '100L', '100m Freestyle', 9001, '9001', '1', 1, ''),
+  (56, 9001, 'Final', 'F', 'Final', 9001, '9001', '3', 1, ''),
+  (57, 9001, 'Serie 1', 'S1', 'Heat 1', 9001, '9001', '', 0, '');

@@ -1,0 +1,54 @@
+-- 036_DRATEREX (DRATEREX.exe, the Illustrator graphics): the tables and columns its jobs read and write, and the
+-- rows they run on. LaLiga 2022-23 in Garbeto: competition 36023 (Elvitra 23, season 2022), four teams 36001-36004
+-- (Elvitra 3601-3604), round 1 played, round 2 on 2023-03-04 (played) and 2023-03-05 (to play).
+USE rallalin_allsports;
+
+ALTER TABLE Equipos ADD COLUMN IF NOT EXISTS Provincia VARCHAR(50) NOT NULL DEFAULT '';
+
+-- Per-match figures of each team (AS standings' extra columns, Leer_Clasificacion_Resto).
+CREATE TABLE IF NOT EXISTS PartidosFutbol (
+  idCalElvitra INT NOT NULL, idEquipoElvitra INT NOT NULL, idCompeElvitra INT, idSeasonElvitra INT,
+  GolesMarcados_1P INT, GolesMarcados_2P INT, GolesMarcados_Cabeza INT, GolesMarcados_Falta INT, GolesMarcados_Estrategia INT,
+  GolesEncajados_1P INT, GolesEncajados_2P INT, GolesEncajados_Cabeza INT, GolesEncajados_Falta INT, GolesEncajados_Estrategia INT,
+  PenaltisFavor_Lanzados INT, PenaltisFavor_Marcados INT, PenaltisContra_Lanzados INT, PenaltisContra_Marcados INT,
+  TarjetasAmarillas INT, TarjetasAmarillasRival INT, TarjetasRojas INT, TarjetasRojasRival INT,
+  PRIMARY KEY (idCalElvitra, idEquipoElvitra));
+
+INSERT IGNORE INTO Competiciones (idCompe, nbCompe, idCompeUnico, Temporada, idDeporte, idTipoCompe, idTipoEquipo, Division,
+  PuntosGanar, PuntosEmpatar, PuntosPerder, NJornadas, idTipoClasificacion, idCompeElvitra, idSeasonElvitra, idEstado) VALUES
+  (36023, 'Primera División', 36023, 2022, 1, 1, 1, 1, 3, 1, 0, 2, 1, 23, 2022, 0);
+INSERT IGNORE INTO CompeticionesFases (idCompe, CodFase, TFases, NJornadas) VALUES (36023, 1, 3, 2);
+INSERT IGNORE INTO Equipos (idEquipo, nbEquipo, Grupo, Pais, idEquipoElvitra, idDeporte, abrEquipo) VALUES
+  (36001, 'Club Atlético Arlanza', '', 'ESP', 3601, 1, 'ARL'), (36002, 'Real Bernesga', '', 'ESP', 3602, 1, 'BER'),
+  (36003, 'Cea Club de Fútbol', '', 'ESP', 3603, 1, 'CEA'), (36004, 'Deporte Duratón', '', 'ESP', 3604, 1, 'DUR');
+INSERT IGNORE INTO Calendario (idCompe, idCal, CodFase, Jornada, Grupo, idLoc, idVis, nbLoc, nbVis, ResLoc, ResVis, idEstado, idCalElvitra, Fecha, Hora) VALUES
+  (36023, 1, 1, 1, '', 36001, 36002, 'Arlanza', 'Bernesga', 2, 0, 7, 360011, '20230225', '1800'),
+  (36023, 2, 1, 1, '', 36003, 36004, 'Cea', 'Duratón', 1, 1, 7, 360012, '20230226', '2100'),
+  (36023, 3, 1, 2, '', 36002, 36003, 'Bernesga', 'Cea', 3, 1, 7, 360021, '20230304', '1615'),
+  (36023, 4, 1, 2, '', 36004, 36001, 'Duratón', 'Arlanza', 0, 0, 0, 360022, '20230305', '2100');
+INSERT IGNORE INTO PartidosFutbol (idCalElvitra, idEquipoElvitra, idCompeElvitra, idSeasonElvitra, GolesMarcados_1P, GolesMarcados_2P,
+  GolesEncajados_1P, GolesEncajados_2P, TarjetasAmarillas, TarjetasAmarillasRival, TarjetasRojas, TarjetasRojasRival) VALUES
+  (360011, 3601, 23, 2022, 1, 1, 0, 0, 2, 3, 0, 0), (360011, 3602, 23, 2022, 0, 0, 1, 1, 3, 2, 0, 0),
+  (360012, 3603, 23, 2022, 0, 1, 1, 0, 1, 1, 0, 1), (360012, 3604, 23, 2022, 1, 0, 0, 1, 1, 1, 1, 0),
+  (360021, 3602, 23, 2022, 2, 1, 0, 1, 0, 4, 0, 0), (360021, 3603, 23, 2022, 0, 1, 2, 1, 4, 0, 0, 0);
+-- Match states (ConceptosDeportes idTipo 8) that the menus load.
+INSERT IGNORE INTO ConceptosDeportes (idDeporte, idTipo, idConcepto, nbConcepto) VALUES
+  (0, 8, 0, 'Sin jugar'), (0, 8, 1, 'En juego'), (0, 8, 7, 'Finalizado');
+
+-- The client the AS standings go to by FTP (frmFTP, default 1396): the FTP server on this machine (pyftpdlib).
+ALTER TABLE Clientes ADD COLUMN IF NOT EXISTS Envio_ftp_Host VARCHAR(100) NOT NULL DEFAULT '',
+  ADD COLUMN IF NOT EXISTS Envio_ftp_Usuario VARCHAR(50) NOT NULL DEFAULT '', ADD COLUMN IF NOT EXISTS Envio_ftp_Password VARCHAR(50) NOT NULL DEFAULT '',
+  ADD COLUMN IF NOT EXISTS Envio_ftp_Directorio VARCHAR(100) NOT NULL DEFAULT '', ADD COLUMN IF NOT EXISTS Envio_ftp_Puerto VARCHAR(10) NOT NULL DEFAULT '',
+  ADD COLUMN IF NOT EXISTS Envio_ftp_Cuenta VARCHAR(50) NOT NULL DEFAULT '', ADD COLUMN IF NOT EXISTS Envio_ftp_Passive INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS emailErrorAdd VARCHAR(100) NOT NULL DEFAULT '';
+INSERT IGNORE INTO Clientes (idCliente, nbCliente, idTipoEnvio, Envio_ftp_Host, Envio_ftp_Usuario, Envio_ftp_Password, Envio_ftp_Directorio,
+  Envio_ftp_Puerto, Envio_ftp_Passive, emailErrorAdd) VALUES
+  (1396, 'Diario AS', 1, 'localhost:2136', 'drasara', 'drasara', 'as', '2136', 1, 'as@localhost');
+
+-- Which grid columns go to the AS standings' txt and graphic (frmAs_ESP; idGrafico 2, idPlantilla = the option, 4 = 1st division).
+CREATE TABLE IF NOT EXISTS Graficos_Equivalencias (idGrafico INT NOT NULL, idPlantilla INT NOT NULL, nbDataGrid VARCHAR(50) NOT NULL,
+  nbColumnDataGrid VARCHAR(50) NOT NULL, idColumnDataGrid INT, idGrabar INT, idEstado INT, nbColumnGrafico VARCHAR(50),
+  PRIMARY KEY (idGrafico, idPlantilla, nbDataGrid, nbColumnDataGrid));
+INSERT IGNORE INTO Graficos_Equivalencias (idGrafico, idPlantilla, nbDataGrid, nbColumnDataGrid, idColumnDataGrid, idGrabar, idEstado, nbColumnGrafico) VALUES
+  (2, 4, 'dgvCLF', 'PTO', 0, 0, 1, 'PTO'), (2, 4, 'dgvCLF', 'EQU', 1, 0, 1, 'EQU'), (2, 4, 'dgvCLF', 'PUN', 2, 0, 1, 'PUN'),
+  (2, 4, 'dgvCLF', 'PJ', 3, 0, 1, 'PJ'), (2, 4, 'dgvCLF', 'GF_TOT', 4, 0, 1, 'GF_TOT');

@@ -1,0 +1,155 @@
+Imports System.Data.Odbc
+Imports BRANERIA
+
+''' <summary>
+''' Lo que comparten los tests: el programa arrancado como lo arranca el menú (FrmMenu desde out/Pgm, que deja
+''' ./run.sh setup; FrmAcceso con el usuario braneria de db/009 y el campeonato 9001 en FrmMain) y un guion que
+''' contesta cada MsgBox (Sí) y maneja cada ventana que el programa abre mientras la tiene abierta.
+''' </summary>
+Friend Module Entorno
+    Friend ReadOnly Raiz As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
+    Private Const CADENA As String = "DRIVER={MariaDB Unicode};SERVER=localhost;DATABASE=rallalin_allsports;UID=drasara;PWD=drasara"
+    Friend ReadOnly Mensajes As New List(Of String)
+    Friend Respuesta As DialogResult = DialogResult.Yes
+    Private Arrancado As Boolean
+    Friend Const PUERTO As Integer = 8109
+    Friend MensajesArranque As String
+
+    ''' <summary>Paso de FrmTransmisor: elige el transmisor REMOTO de db/009 (los XML quedan en cola de envío).</summary>
+    Friend Function Transmisor() As KeyValuePair(Of Type, Func(Of Form, Boolean))
+        Return Paso(Of FrmTransmisor)(Function(f)
+                                          For i = 0 To f.cbTra.Items.Count - 1
+                                              If f.cbTra.Items(i).ToString() = "TRANSMISOR 9001" Then f.cbTra.SelectedIndex = i
+                                          Next
+                                          f.btnAceptar.PerformClick()
+                                          Return True
+                                      End Function)
+    End Function
+
+    ''' <summary>Filas de la cola de envíos (Envios_Resultados) del servicio dado, del campeonato 9001.</summary>
+    Friend Function Encolados(servicio As String) As Integer
+        Return CInt(Valor("SELECT COUNT(*) FROM Envios_Resultados WHERE Servicio LIKE '""SS""=""" & servicio & """###%""idC""=""9001""%'"))
+    End Function
+
+    ''' <summary>Un paso: en la ventana de tipo T, accion devuelve True cuando ha terminado (si no, se repite).</summary>
+    Friend Function Paso(Of T As Form)(accion As Func(Of T, Boolean)) As KeyValuePair(Of Type, Func(Of Form, Boolean))
+        Return New KeyValuePair(Of Type, Func(Of Form, Boolean))(GetType(T), Function(f) accion(DirectCast(f, T)))
+    End Function
+
+    ''' <summary>Ejecuta accion; los pasos se aplican en orden a las ventanas de su tipo según se abren.</summary>
+    Friend Function Guion(accion As Action, ParamArray pasos() As KeyValuePair(Of Type, Func(Of Form, Boolean))) As String
+        Mensajes.Clear()
+        Dim hechos As New HashSet(Of Integer)
+        Dim enCurso As New HashSet(Of Integer)
+        Dim fallo As Exception = Nothing
+        Dim tmr As New Timer With {.Interval = 150}
+        AddHandler tmr.Tick, Sub()
+                                 For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                     If f.GetType().Name.Contains("MessageBox") Then
+                                         Mensajes.Add(String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+                                                      Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f)))))
+                                         f.DialogResult = Respuesta
+                                     ElseIf f.Visible Then
+                                         ' The first step of the form's type not done yet; a step that opens a MsgBox or a
+                                         ' dialog runs a nested loop, where the later steps go on.
+                                         Dim i = -1
+                                         For k = pasos.Length - 1 To 0 Step -1
+                                             If Not hechos.Contains(k) AndAlso pasos(k).Key Is f.GetType() Then i = k
+                                         Next
+                                         If i >= 0 AndAlso Not enCurso.Contains(i) Then
+                                             ' Run from the message queue, not inside the tick (Mono's timer doesn't tick again
+                                             ' until its handler returns).
+                                             enCurso.Add(i)
+                                             Dim frm = f
+                                             f.BeginInvoke(New MethodInvoker(Sub()
+                                                                                 Try
+                                                                                     If pasos(i).Value.Invoke(frm) Then hechos.Add(i)
+                                                                                 Catch ex As Exception
+                                                                                     If fallo Is Nothing Then fallo = ex
+                                                                                     hechos.Add(i)
+                                                                                     frm.Close()
+                                                                                 Finally
+                                                                                     enCurso.Remove(i)
+                                                                                 End Try
+                                                                             End Sub))
+                                         End If
+                                     End If
+                                 Next
+                             End Sub
+        tmr.Start()
+        Try
+            accion()
+        Finally
+            tmr.Stop()
+        End Try
+        If fallo IsNot Nothing Then Throw New Exception("paso: " & fallo.Message, fallo)
+        Return String.Join(" | ", Mensajes)
+    End Function
+
+    Friend Sub Esperar(veces As Integer)
+        For i = 1 To veces
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        Next
+    End Sub
+
+    ''' <summary>El menú arrancado: usuario braneria en FrmAcceso y el campeonato 9001 en FrmMain.</summary>
+    Friend Function Menu() As FrmMenu
+        Dim frm = BRANERIA.My.MyProject.Forms.FrmMenu
+        If Not Arrancado Then
+            Arrancado = True
+            ' The language files and the Stats API, served as the program downloads them.
+            For Each f In IO.Directory.GetFiles("/Drasara/Config", "IDM_OLIMPICOS_*_00.Xml")
+                IO.File.Delete(f)
+            Next
+            Dim http = Process.Start(New ProcessStartInfo("sh", "-c ""exec timeout 900 python3 -m http.server " & PUERTO & " --bind 127.0.0.1 --directory '" &
+                                     IO.Path.Combine(Raiz, "config", "009_BRANERIA", "www") & "' 2>/dev/null""") With {.UseShellExecute = False})
+            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Not http.HasExited Then http.Kill()
+            Threading.Thread.Sleep(1000)
+            Environment.CurrentDirectory = IO.Path.Combine(Raiz, "out", "Pgm")
+            Guion(Sub()
+                      frm.Show()
+                      Esperar(60)
+                  End Sub,
+                  Paso(Of FrmAcceso)(Function(f)
+                                         f.TxtUsuario.Text = "braneria" : f.TxtPassword.Text = "braneria"
+                                         f.BtnAceptar.PerformClick()
+                                         Return True
+                                     End Function),
+                  Paso(Of FrmMain)(Function(f)
+                                       ' URLConfiguraciones/url names the suite's web server: the tests serve it here.
+                                       paramGenerales.urlDescargaConfig = "http://localhost:" & PUERTO
+                                       Dim b = f.FrameCamp.Controls.OfType(Of Button)().FirstOrDefault(Function(x) CStr(x.Tag) = "9001")
+                                       If b Is Nothing Then Return False
+                                       ' Job 3 (level 99): the DB texts exported to c:\drasara\config\<yyyymmdd>\.
+                                       f.BtnEspeciales.PerformClick()
+                                       b.PerformClick()
+                                       Return True
+                                   End Function),
+                  Paso(Of FrmEntornoReal)(Function(f)
+                                              f.BtnAceptar.PerformClick()
+                                              Return True
+                                          End Function))
+            MensajesArranque = String.Join(" | ", Mensajes)
+        End If
+        Return frm
+    End Function
+
+    Friend Sub Sql(texto As String)
+        Using cn As New Data.Odbc.OdbcConnection(CADENA)
+            cn.Open()
+            Using cmd As New OdbcCommand(texto, cn)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    Friend Function Valor(texto As String) As Object
+        Using cn As New Data.Odbc.OdbcConnection(CADENA)
+            cn.Open()
+            Using cmd As New OdbcCommand(texto, cn)
+                Return cmd.ExecuteScalar()
+            End Using
+        End Using
+    End Function
+End Module

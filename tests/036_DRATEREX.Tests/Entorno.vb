@@ -1,0 +1,128 @@
+Imports System.Data.Odbc
+Imports DRATEREX
+
+''' <summary>
+''' What the tests share: the program started as the menu starts it (main form frmMenu, the menu's command line,
+''' out/Pgm as working folder laid by ./run.sh setup), the OMO feeds and the templates served over HTTP from
+''' config/036_DRATEREX/www, and a script that answers each window the program opens as a dialog.
+''' The main form is never closed: its FormClosing ends the process.
+''' </summary>
+Friend Module Entorno
+    Friend ReadOnly Raiz As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
+    Private Const CADENA As String = "DRIVER={MariaDB Unicode};SERVER=localhost;DATABASE=rallalin_allsports;UID=drasara;PWD=drasara"
+    Private _http As Process
+
+    Friend Function Menu() As frmMenu
+        Dim frm = DRATEREX.My.MyProject.Forms.frmMenu
+        If Not frm.Visible Then
+            Environment.CurrentDirectory = IO.Path.Combine(Raiz, "out", "Pgm")
+            _http = Process.Start(New ProcessStartInfo("python3", "-m http.server 8089 --bind 127.0.0.1 --directory """ &
+                                  IO.Path.Combine(Raiz, "config", "036_DRATEREX", "www") & """") With {.UseShellExecute = False, .RedirectStandardError = True})
+            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Not _http.HasExited Then _http.Kill()
+            For i = 1 To 50
+                Try
+                    Using c As New Net.Sockets.TcpClient("127.0.0.1", 8089)
+                    End Using
+                    Exit For
+                Catch ex As Net.Sockets.SocketException
+                    Threading.Thread.Sleep(100)
+                End Try
+            Next
+            AddHandler frm.Load, Sub() LineaComandos = "SERVIDOR=c:&MODOTRABAJO=2&IDUSER=1&NIVELUSER=99"
+            frm.Show()
+            Esperar(20)
+        End If
+        Return frm
+    End Function
+
+    Friend Sub Esperar(veces As Integer)
+        For i = 1 To veces
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        Next
+    End Sub
+
+    ''' <summary>A step of a script: what to do on the window of type T when it opens.</summary>
+    Friend Function Paso(Of T As Form)(accion As Action(Of T)) As KeyValuePair(Of Type, Action(Of Form))
+        Return New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) accion(DirectCast(f, T)))
+    End Function
+
+    ''' <summary>
+    ''' Runs accion; each window it opens whose type has a step gets that step once, and each message box is
+    ''' answered Yes. Gives back the message boxes' texts; an exception of a step is thrown afterwards. A step
+    ''' runs under a watcher of its own, since the dialogs it opens block the one that started it.
+    ''' </summary>
+    Friend Function Guion(accion As Action, ParamArray pasos() As KeyValuePair(Of Type, Action(Of Form))) As String
+        Dim textos As New List(Of String)
+        Dim hechos As New HashSet(Of Form)
+        Dim vistos As New HashSet(Of Form)   ' a window gets its step on the tick after it is first seen, once its Load has run
+        Dim fallo As Exception = Nothing
+        Dim vigias As New List(Of Timer)
+        Dim vigilar As Func(Of Timer) = Nothing
+        vigilar = Function()
+                      Dim tmr As New Timer With {.Interval = 200}
+                      AddHandler tmr.Tick, Sub()
+                                               For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                                   If f.GetType().Name.Contains("MessageBox") Then
+                                                       textos.Add(String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+                                                                  Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f)))))
+                                                       f.DialogResult = DialogResult.Yes
+                                                   ElseIf f.Visible AndAlso Not vistos.Add(f) AndAlso Not hechos.Contains(f) Then
+                                                       For Each p In pasos.Where(Function(x) x.Key Is f.GetType())
+                                                           hechos.Add(f)
+                                                           vigilar()
+                                                           Try
+                                                               p.Value.Invoke(f)
+                                                           Catch ex As Exception
+                                                               If fallo Is Nothing Then fallo = ex
+                                                               f.Close()
+                                                           End Try
+                                                       Next
+                                                   End If
+                                               Next
+                                           End Sub
+                      vigias.Add(tmr)
+                      tmr.Start()
+                      Return tmr
+                  End Function
+        vigilar()
+        Try
+            accion()
+        Finally
+            vigias.ForEach(Sub(t) t.Stop())
+        End Try
+        If fallo IsNot Nothing Then Throw New Exception("paso: " & fallo.Message & " | " & String.Join(" | ", textos), fallo)
+        Return String.Join(" | ", textos)
+    End Function
+
+    ''' <summary>The date of the graphics chosen in frmFecha, as the user picks it.</summary>
+    Friend Function Fecha(dia As Date) As KeyValuePair(Of Type, Action(Of Form))
+        Return Paso(Of frmFecha)(Sub(f)
+                                     f.DateTimePicker1.Value = dia
+                                     f.btn_aceptar.PerformClick()
+                                 End Sub)
+    End Function
+
+    Friend Sub Sql(texto As String)
+        Using cn As New System.Data.Odbc.OdbcConnection(CADENA)
+            cn.Open()
+            Using cmd As New OdbcCommand(texto, cn)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    Friend Function Valor(texto As String) As Object
+        Using cn As New System.Data.Odbc.OdbcConnection(CADENA)
+            cn.Open()
+            Using cmd As New OdbcCommand(texto, cn)
+                Return cmd.ExecuteScalar()
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>The text frame of a document saved by the Illustrator stand-in.</summary>
+    Friend Function Texto(fichero As String, marco As String) As String
+        Return XElement.Load(fichero).Descendants("TextFrame").First(Function(x) CStr(x.Attribute("Name")) = marco).Attribute("Contents").Value
+    End Function
+End Module
