@@ -74,6 +74,8 @@ Module Modulos_EstadisticasF30
 
         If lidCompeElvitra <= 0 Then Exit Sub
 
+        Leer_URL_Equipo()
+
         szSQL = "SELECT idSeasonElvitra FROM Competiciones WHERE idCompe = " & Trim(lidCompe)
 
         rs = New ADODB.Recordset
@@ -106,7 +108,7 @@ Module Modulos_EstadisticasF30
             End If
 
             If ok = True Then
-                Dim szURL As String = "http://omo.akamai.elvitra.net/team_competition.php?season_id=SSSS&team_id=EE&competition=CCC&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
+                Dim szURL As String = ElvitraURLEquipo
                 Dim szFileName As String
                 Dim szDirectorioAcum As String
                 Dim szFicheroDest As String
@@ -174,6 +176,22 @@ Module Modulos_EstadisticasF30
 
         rsFX.Close()
         rsFX = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' La plantilla de la URL del feed F30 (Configuracion/OMO/URL_EQUIPO de CFG_MYSQL_CONNECTION.Xml);
+    ''' sin ese nodo queda la de ElvitraURLEquipo.
+    ''' </summary>
+    Private Sub Leer_URL_Equipo()
+        Dim xmlCfg As New XmlDocument
+        Dim xmlNodo As XmlNode
+        Try
+            xmlCfg.Load(Datos_DLL.Unidad_Servidor & DIR_CONFIG & FICHERO_CONFIG)
+            xmlNodo = xmlCfg.SelectSingleNode("Configuracion/OMO/URL_EQUIPO")
+            If Not xmlNodo Is Nothing Then ElvitraURLEquipo = Trim(xmlNodo.InnerText)
+        Catch ex As Exception
+            WriteLog("Leer_URL_Equipo: " & ex.Message)
+        End Try
     End Sub
 
     Public Sub CargarArchivoF30(ByVal bdMySqlTmp As ADODB.Connection _

@@ -946,6 +946,44 @@ Module Modulos_Fichas_FCE
 
     End Function
 
+    Public Function GetIdCompeUnico(ByVal bdMySqlTmp As ADODB.Connection, lidCompe As Integer) As Integer
+
+        Dim sSQL As String
+        Dim oRs As ADODB.Recordset
+
+        sSQL = "SELECT idCompeUnico FROM Competiciones WHERE idCompe = " & Trim(CStr(lidCompe))
+        oRs = New ADODB.Recordset
+        oRs.Open(sSQL, bdMySqlTmp)
+
+        If oRs.EOF = False Then
+            GetIdCompeUnico = oRs.Fields("idCompeUnico").Value
+        Else
+            GetIdCompeUnico = 0
+        End If
+        oRs.Close()
+        oRs = Nothing
+
+    End Function
+
+    Public Function GetNbCompeUnico(ByVal bdMySqlTmp As ADODB.Connection, lidCompeUnico As Integer) As String
+
+        Dim sSQL As String
+        Dim oRs As ADODB.Recordset
+
+        sSQL = "SELECT nbCompe FROM CompeticionesUID WHERE idCompeUnico = " & Trim(CStr(lidCompeUnico))
+        oRs = New ADODB.Recordset
+        oRs.Open(sSQL, bdMySqlTmp)
+
+        If oRs.EOF = False Then
+            GetNbCompeUnico = Trim(oRs.Fields("nbCompe").Value)
+        Else
+            GetNbCompeUnico = ""
+        End If
+        oRs.Close()
+        oRs = Nothing
+
+    End Function
+
 
 #Region "Fins gecaplay versión 099 y superior"
     ''' <summary>

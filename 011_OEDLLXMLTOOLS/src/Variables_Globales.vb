@@ -249,7 +249,7 @@ Module Variables_Globales
     ''' The tokens SSSS, EE, CCC, TT, OMO_USER and OMO_PASSWORD are literal text inside the string,
     ''' not the constants above, so every one must be replaced before the request is made.
     ''' </summary>
-    Public Const ElvitraURLEquipo As String = "http://omo.akamai.elvitra.net/team_competition.php?season_id=SSSS&team_id=EE&competition=CCC&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
+    Public ElvitraURLEquipo As String = "http://omo.akamai.elvitra.net/team_competition.php?season_id=SSSS&team_id=EE&competition=CCC&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
 
     ''' <summary>
     ''' The concatenation is folded at compile time; CCC, SSSS and EE are placeholders the caller

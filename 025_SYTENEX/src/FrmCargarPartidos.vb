@@ -119,7 +119,7 @@ Public Class FrmCargarPartidos
         CargarDatosPartidoF9Automaticamente = True
         NameFileEv = "srml-" & Trim(idCompeElvitraSel) & "-" & Trim(idSeasonElvitraSel) & "-f" & sDatos(9) & "-matchresults.xml"
 
-        urlF9 = "http://omo.akamai.elvitra.net/?game_id=GGG&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
+        urlF9 = ElvitraURLPartido
         urlF9 = Replace(urlF9, "GGG", sDatos(9))
         urlF9 = Replace(urlF9, "TT", "f9")
         urlF9 = Replace(urlF9, "OMO_USER", OMO_USER)

@@ -95,7 +95,7 @@ Public Class FrmHis
     ''' </summary>
     Public Sub PonerCabeceras2()
 
-        DG2.ColumnCount = 5
+        DG2.ColumnCount = 6
 
         DG2.Columns(0).HeaderText = "Alias"
         DG2.Columns(0).Width = 150
@@ -311,7 +311,7 @@ Public Class FrmHis
 
     ''' <summary>
     ''' Column order must match the cells that ListarTrayectoriaJugador adds row by row. Columns 11
-    ''' to 13 carry ids at width 1, and DG1_CellMouseClick reads idTrayectoria from column 12.
+    ''' to 13 carry ids at width 5 (the least a column takes: Windows raises a smaller width to it, Mono refuses it), and DG1_CellMouseClick reads idTrayectoria from column 12.
     ''' </summary>
     Public Sub PonerCabecerasTrayectoria()
 
@@ -367,15 +367,15 @@ Public Class FrmHis
 
 
         DG1.Columns(11).HeaderText = "NidJ"
-        DG1.Columns(11).Width = 1
+        DG1.Columns(11).Width = 5
         iCol = iCol + 1
 
         DG1.Columns(12).HeaderText = "idTrayectoria"
-        DG1.Columns(12).Width = 1
+        DG1.Columns(12).Width = 5
         iCol = iCol + 1
 
         DG1.Columns(13).HeaderText = "SiglasPais"
-        DG1.Columns(13).Width = 1
+        DG1.Columns(13).Width = 5
 
 
         DG1.AllowUserToAddRows = False

@@ -28,7 +28,7 @@ Public Class FrmListas
 
         Else
 
-            AddLista(TxtLista.Text, 3, 1)
+            Mdl_Funciones.AddLista(TxtLista.Text, 3, 1)
 
             ListarListasPalmares(Lst1)
 

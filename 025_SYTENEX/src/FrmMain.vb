@@ -36,6 +36,14 @@ Public Class FrmMain
         bActivated = False
     End Sub
 
+    ''' <summary>
+    ''' Under Mono an MDI parent gets no Paint (its MdiClient covers the whole client area): the start-up block
+    ''' runs from here then; bActivated keeps it to one run when Paint does come.
+    ''' </summary>
+    Private Sub FrmMain_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        FrmMain_Paint(sender, Nothing)
+    End Sub
+
     Private Sub MnPalJugadores_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnPalJugadores.Click
         Dim NewFrmPal As FrmPal
         Dim i As Int16

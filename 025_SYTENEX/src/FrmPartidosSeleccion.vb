@@ -386,6 +386,16 @@ Public Class FrmPartidosSeleccion
         Call LimpiarCampos()
     End Sub
 
+    ''' <summary>Descarta el partido elegido sin grabar: deja el formulario como tras elegir competición.</summary>
+    Private Sub BtnCancelar_Click(sender As Object, e As EventArgs) Handles BtnCancelar.Click
+        Me.cbPar.SelectedIndex = -1
+        Me.Frame2.Visible = False
+        Me.Frame4.Visible = False
+        Me.BtnActualizar.Visible = False
+        Me.BtnCancelar.Visible = False
+        Me.DG1.Rows.Clear()
+    End Sub
+
     Private Sub BtnActualizar_Click(sender As Object, e As EventArgs) Handles BtnActualizar.Click
         Dim i As Short
         Dim sSql As String
@@ -1027,7 +1037,7 @@ Public Class FrmPartidosSeleccion
         Dim url As String
         Dim sNomFileF9 As String
         sNomFileF9 = "srml-" & Trim(idCompeElvitraSel) & "-" & Trim(idSeasonElvitraSel) & "-" & "f" & sDatos(9) & "-matchresults.xml"
-        urlF9 = "http://omo.akamai.elvitra.net/?game_id=GGG&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
+        urlF9 = ElvitraURLPartido
         urlF9 = Replace(urlF9, "GGG", sDatos(9))
         urlF9 = Replace(urlF9, "TT", "f9")
         urlF9 = Replace(urlF9, "OMO_USER", OMO_USER)

@@ -70,7 +70,7 @@ Module Mdl_BajarXml
             End If
             If bOk Then
                 ' f30
-                szFichaFeedXml = "http://omo.akamai.elvitra.net/team_competition.php?season_id=SSSS&team_id=EE&competition=CCC&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
+                szFichaFeedXml = ElvitraURLEquipo
                 szFichaFeedXml = Replace(szFichaFeedXml, "CCC", Trim(lidCompeElvitra))
                 szFichaFeedXml = Replace(szFichaFeedXml, "SSSS", Trim(idSeasonElvitra))
                 szFichaFeedXml = Replace(szFichaFeedXml, "EE", Trim(rsT.Fields("idEquipoElvitra").Value))

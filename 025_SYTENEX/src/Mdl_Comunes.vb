@@ -420,6 +420,12 @@ Module Mdl_Comunes
                     strOMO.OMO_IDIOMA = Trim(xmlNodeList3.Item(i).SelectSingleNode("@URI").Value)
                 ElseIf sValor = "TGA" Then
                     strOMO.OMO_TEAM_GAME = Trim(xmlNodeList3.Item(i).SelectSingleNode("@URI").Value)
+                ElseIf sValor = "URL_EQUIPO" Then
+                    ElvitraURLEquipo = Trim(xmlNodeList3.Item(i).InnerText)
+                ElseIf sValor = "URL_COMPETICION" Then
+                    ElvitraURLCompeticion = Trim(xmlNodeList3.Item(i).InnerText)
+                ElseIf sValor = "URL_PARTIDO" Then
+                    ElvitraURLPartido = Trim(xmlNodeList3.Item(i).InnerText)
                 End If
             Next
         Next

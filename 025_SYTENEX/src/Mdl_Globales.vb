@@ -186,14 +186,14 @@ Module Mdl_Globales
     Public UnidadOnline As String
 
     'URLs ELVITRA online
-    Public Const ElvitraURLCompeticion As String = "http://omo.akamai.elvitra.net/competition.php?competition=CCC&season_id=SSSS&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
+    Public ElvitraURLCompeticion As String = "http://omo.akamai.elvitra.net/competition.php?competition=CCC&season_id=SSSS&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
     ''' <summary>
     ''' The uppercase runs CCC, SSSS, GGG, EE and TT, and the words OMO_USER and OMO_PASSWORD, are
     ''' literal markers in these URL templates. Any code that replaces them has to match that exact
     ''' text, so renaming a marker here means changing the replacement as well.
     ''' </summary>
-    Public Const ElvitraURLPartido As String = "http://omo.akamai.elvitra.net/?game_id=GGG&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
-    Public Const ElvitraURLEquipo As String = "http://omo.akamai.elvitra.net/team_competition.php?season_id=SSSS&team_id=EE&competition=CCC&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
+    Public ElvitraURLPartido As String = "http://omo.akamai.elvitra.net/?game_id=GGG&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
+    Public ElvitraURLEquipo As String = "http://omo.akamai.elvitra.net/team_competition.php?season_id=SSSS&team_id=EE&competition=CCC&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
 
     ''' <summary>
     ''' These fields share their names with the OMO_USER and OMO_PASSWORD markers in the URLs above.

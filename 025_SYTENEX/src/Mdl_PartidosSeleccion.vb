@@ -4,7 +4,7 @@ Module Mdl_PartidosSeleccion
     ''' season. All three are -1 when no row matches. With several matches, only the first row is
     ''' used.
     ''' </summary>
-    Function GetIdCompeUsandoUnico(ByVal bdMySqlTmp As ADODB.Connection, ByVal lidCompeUnico As Integer, ByVal idTemp As Short, ByRef idCompeElvitra As Integer, ByRef idSeasonElvitra As Integer) As Integer
+    Function GetIdCompeUsandoUnico(ByVal bdMySqlTmp As ADODB.Connection, ByVal lidCompeUnico As Integer, ByVal idTemp As Short, Optional ByRef idCompeElvitra As Integer = 0, Optional ByRef idSeasonElvitra As Integer = 0) As Integer
         Dim reg As ADODB.Recordset
         Dim sSql As String
 

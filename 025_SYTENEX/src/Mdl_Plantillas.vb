@@ -19,7 +19,7 @@ Module Mdl_Plantillas
 
         ' Placeholders are replaced in order and the credentials go in last, so no later Replace
         ' can alter the user or password values.
-        urlF40 = "http://omo.akamai.elvitra.net/competition.php?competition=CCC&season_id=SSSS&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
+        urlF40 = ElvitraURLCompeticion
 
         urlF40 = Replace(urlF40, "CCC", Trim(idCompeElvitra))
         urlF40 = Replace(urlF40, "SSSS", Trim(idSeasonElvitra))

@@ -107,7 +107,7 @@ Module MdlCalendarios
 
         Dim xmlDoc As System.Xml.XmlDocument = Nothing
 
-        URLF1 = "http://omo.akamai.elvitra.net/competition.php?competition=CCC&season_id=SSSS&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
+        URLF1 = ElvitraURLCompeticion
         URLF1 = Replace(URLF1, "CCC", Trim(lidCompeElvitra))
         URLF1 = Replace(URLF1, "SSSS", Trim(lidSeasonElvitra))
         URLF1 = Replace(URLF1, "TT", "F1")
@@ -1058,7 +1058,7 @@ Module MdlCalendarios
 
         strFileName_B = "srml-" & Trim(lidCompeElvitra) & "-" & Trim(lidSeasonElvitra) & "-f" & Trim(strPartidoF9.idCalElvitra) & "-matchresults.xml"
 
-        sURLF9 = "http://omo.akamai.elvitra.net/?game_id=GGG&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
+        sURLF9 = ElvitraURLPartido
         sURLF9 = Replace(sURLF9, "GGG", Trim(strPartidoF9.idCalElvitra))
         sURLF9 = Replace(sURLF9, "TT", "f9")
         sURLF9 = Replace(sURLF9, "OMO_USER", OMO_USER)

@@ -68,7 +68,9 @@ Namespace ADODB
         ''' <summary>An ODBC command on this connection, inside its transaction if one is open.</summary>
         Friend Function CrearOdbc(ByVal sSql As String, ByVal parametros As Parameters) As OdbcCommand
             Dim cmd As OdbcCommand = Abierta().CreateCommand()
-            cmd.CommandText = sSql
+            ' Jet takes "COUNT (x)"; MariaDB reads a name followed by a space as a user function.
+            cmd.CommandText = System.Text.RegularExpressions.Regex.Replace(sSql, "\b(COUNT|SUM|MAX|MIN|AVG)\s+\(", "$1(",
+                                                                           System.Text.RegularExpressions.RegexOptions.IgnoreCase)
             cmd.Transaction = _tx
             If parametros IsNot Nothing Then
                 For Each p As Parameter In parametros
