@@ -272,7 +272,7 @@ Public Class FrmLst
                     ' after "=" changes. E.g. match 803241 with feed F7 gives
                     ' game_id=803241&feed_type=F7. The user and password come from OMO_USER and
                     ' OMO_PASSWORD.
-                    sNbXmlElvitra = "http://omo.akamai.elvitra.net/?game_id=GGG&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
+                    sNbXmlElvitra = F07URL
                     sNbXmlElvitra = Replace(sNbXmlElvitra, "=GGG", "=" & Trim(idCalElvitra))
                     sNbXmlElvitra = Replace(sNbXmlElvitra, "=TT", "=" & Trim("F7"))
                     sNbXmlElvitra = Replace(sNbXmlElvitra, "OMO_USER", OMO_USER)
@@ -381,7 +381,7 @@ Public Class FrmLst
                     LbProcesando.Refresh()
                     '----------------------- cargamos el f24
                     idCalElvitra = LstPar.CheckedItems(i).indice
-                    sNbXmlElvitra = "http://omo.akamai.elvitra.net/?game_id=GGG&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
+                    sNbXmlElvitra = F24URL
                     sNbXmlElvitra = Replace(sNbXmlElvitra, "=GGG", "=" & Trim(idCalElvitra))
                     sNbXmlElvitra = Replace(sNbXmlElvitra, "=TT", "=" & Trim("F24"))
                     sNbXmlElvitra = Replace(sNbXmlElvitra, "OMO_USER", OMO_USER)

@@ -52,6 +52,7 @@ Public Class FrmMain
         bdADO = New ADOconnection
         ' Versión nueva de MYSQL 
         bdMySQL = bdADO.OpenDatabase(DiscoBase, "", "optaesp_allsports", BdEstaEnServidor.viendoElBosque)
+        bdMySQL_OPTAES = bdMySQL
 
 
         If iModoTrabajo = 2 Then

@@ -423,6 +423,12 @@ Module Globales
         Dim sLV As String
         Dim Sis As Short
         Dim kit As Short
+        Dim Posesion As Integer
+        Dim Jugadas As Integer
+        Dim Posesiones As Integer
+        Dim NG As Short
+        Dim NGLP As Short
+        Dim SisElvitra As Short
     End Structure
     Public Structure STR_EQUIPOS_CHECK
         Dim nidGs As Integer
@@ -439,6 +445,7 @@ Module Globales
 
 
     Public strEquipos(2) As STR_EQ_ACTIVO
+    Public bdMySQL_OPTAES As ADODB.Connection
     '--------------------------------------------------------------------------------------------------
     Public bdT As DaoBase
 

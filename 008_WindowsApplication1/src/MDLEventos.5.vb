@@ -292,6 +292,11 @@ Partial Module MdlEventos
     ''' At TraceLevel 0 only category 1 messages are written. Any other level writes every category.
     ''' Each line is stamped with the time of day only, without the date.
     ''' </summary>
+    Public Sub WriteLogPartido(ByVal FicheroLog As String, ByVal Texto As String, ByVal iCat As Short)
+        FicheroLogPartido = FicheroLog
+        WriteLogPartido(Texto, iCat)
+    End Sub
+
     Public Sub WriteLogPartido(ByVal Texto As String, ByVal iCat As Short)
 
         Dim SzFecha2 As Object

@@ -445,11 +445,7 @@ Partial Module MdlEventos
                 If bCalcularEstadisticas Then
                     Try
                         WriteLog("Info: Start process to Calculate stats " & sNbBaseParSel, 2)
-                        Dim tipoDllEvent As Type
-                        ' The statistics component is created through COM from its class id. If it
-                        ' is not registered, creation throws and is handled below.
-                        tipoDllEvent = Type.GetTypeFromCLSID(New Guid("5E7A6B5E-C2B1-11D7-B17D-0000865227CC"))
-                        DllCalcularEst = Activator.CreateInstance(tipoDllEvent)
+                        DllCalcularEst = New GsEstMix.EstMix
                         DllCalcularEst.DiscoBase = DiscoBase
                         DllCalcularEst.EstPart(sNbBaseParSel)
                         ' These steps read the database EstPart has just written, so they must

@@ -443,7 +443,7 @@ Partial Module Mdl_Funciones
         rs.Fields("EquipoVisitante").Value = Trim(rsCal.Fields("Visitante").Value)
         ' Fecha is expected as YYYYMMDD and is stored as YYYY/MM/DD.
         rs.Fields("Fecha").Value = Mid(Trim(rsCal.Fields("Fecha").Value), 1, 4) & "/" & Mid(Trim(rsCal.Fields("Fecha").Value), 5, 2) & "/" & Mid(Trim(rsCal.Fields("Fecha").Value), 7, 2)
-        rs.Fields("FechaDocumentacion").Value = String.Format("{0:0000}", Year(Today)) & "/" & String.Format("{0:00}", Month(Today)) & "/" & String.Format("{0:00}", Day(Today))
+        rs.Fields("FechaDocumentacion").Value = String.Format("{0:0000}", Year(Today)) & "/" & String.Format("{0:00}", Month(Today)) & "/" & String.Format("{0:00}", DateAndTime.Day(Today))
 
         ' A null or blank Grupo is stored as a single space, never as an empty string.
         If IsDBNull(rsCal.Fields("Grupo").Value) = False Then

@@ -46,6 +46,8 @@ Module Mdl_GraficosAs
             strF24.idVisElvitra = Trim(XmlEvents(0).SelectSingleNode("@away_team_id").Value)
             strF24.nbFicheroPar = nbF24
             strF24.elvitraAttendance = 0
+            ' Only EP1 competitions are listed for this job (ListaCompeticionesGraficoAs): GrabarDatosGrafico saves for EP1.
+            strF24.ServiciosFin = "EP1"
 
             strTiempoF24.idEstado = 7
 

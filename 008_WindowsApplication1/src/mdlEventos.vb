@@ -257,10 +257,7 @@ Partial Module MdlEventos
                 If bCalcularEstadisticas Then
                     Try
                         WriteLog("Info: Start process to Calculate stats" & Globales.DiscoBase & "\Drasara\BasesDatos\Partidos" & String.Format("{0:00000}", Globales.lCodCSel) & ".mdb", 2)
-                        Dim gstrGuid As New Guid("5E7A6B5E-C2B1-11D7-B17D-0000865227CC")
-                        ' The components are created late-bound from their CLSID, so they must be
-                        ' registered as COM classes on the machine.
-                        DllCalcularEst = Activator.CreateInstance(Type.GetTypeFromCLSID(gstrGuid))
+                        DllCalcularEst = New GsEstMix.EstMix
                         DllCalcularEst.DiscoBase = Globales.DiscoBase
                         DllCalcularEst.EstPart(sNbBaseParSel)
                         CheckFinalResults(Globales.sNbBaseParSel)
@@ -277,8 +274,7 @@ Partial Module MdlEventos
                     If iDirecto = 0 Then
                         Try
                             WriteLog("Info: Start process to create narration base" & Globales.DiscoBase & "\Drasara\BasesDatos\Partidos" & String.Format("{0:00000}", Globales.lCodCSel) & ".mdb", 2)
-                            Dim gstrGuid As New Guid("3708FD58-DC02-11D7-AA63-00105AF9D2E8")
-                            DllCrearPOL = Activator.CreateInstance(Type.GetTypeFromCLSID(gstrGuid))
+                            DllCrearPOL = New GsCrearPOL.CrearBasePol
                             ' The narration base NBasePol is built from the match base. The feed
                             ' export below reads NBasePol, so it depends on this step.
                             DllCrearPOL.POLObtenerBase(sNbBaseParSel, NBasePol)
@@ -301,8 +297,7 @@ Partial Module MdlEventos
                             ActualizarAtributoFichaEnCalendario(szBaseCompeticion, lIdParSel)
 
                             WriteLog("Info: Start process to create Xml feeds" & Globales.DiscoBase & "\Drasara\BasesDatos\Partidos" & String.Format("{0:00000}", Globales.lCodCSel) & ".mdb", 2)
-                            Dim gstrGuid As New Guid("5F8C3C5D-3528-4CF1-A7C1-64C16E7DDCAE")
-                            DllParXml = Activator.CreateInstance(Type.GetTypeFromCLSID(gstrGuid))
+                            DllParXml = New GsPartXml.PartXml
                             DllParXml.DiscoBase = Globales.DiscoBase
 
                             ' A comma list of result feed types to produce. Periods and phases are

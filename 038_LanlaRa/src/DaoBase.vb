@@ -82,11 +82,8 @@ Public Class DaoBase
     Public Function OpenDatabase(ByVal szBase As String) As DAO.Database
 
         Dim dbe As DAO.DBEngine
-        ' The engine is created late-bound from its COM class id, so this id must match a DAO
-        ' engine registered on the machine or CreateInstance fails.
-        Dim objTmp As New System.Guid("00000100-0000-0010-8000-00AA006D2EA4")
 
-        dbe = Activator.CreateInstance(System.Type.GetTypeFromCLSID(objTmp))
+        dbe = New DAO.DBEngine
 
         ' The password is looked up per database path and sent in the connect string; if it
         ' doesn't match the file's password, OpenDatabase throws.
@@ -101,9 +98,8 @@ Public Class DaoBase
     Public Function CreateDatabase(ByVal szBase As String) As DAO.Database
 
         Dim dbe As DAO.DBEngine
-        Dim objTmp As New System.Guid("00000100-0000-0010-8000-00AA006D2EA4")
 
-        dbe = Activator.CreateInstance(System.Type.GetTypeFromCLSID(objTmp))
+        dbe = New DAO.DBEngine
 
         Dim sContraseña As String = Funciones_MIRARIX.Sacar_Password(szBase)
 

@@ -1,0 +1,111 @@
+Imports WindowsApplication1
+
+''' <summary>The jobs of GSElvitra.exe, each from the form the start opens, on the data of db/008 and the served feed.</summary>
+Public Class ElvitraTests
+
+    <Fact>
+    Public Sub Arranque_abre_la_base_y_lee_el_feed_configurado()
+        Principal()
+        Assert.Equal("c:", DiscoBase)
+        Assert.Equal(ADODB.ObjectStateEnum.adStateOpen, CType(bdMySQL.State, ADODB.ObjectStateEnum))
+        Assert.Same(bdMySQL, bdMySQL_OPTAES)
+        Assert.Equal("omo", strOMO.OMO_User)
+    End Sub
+
+    ''' <summary>Casar calendarios (3010): the F1 feed of the competition gives each fixture its feed game id.</summary>
+    <Fact>
+    Public Sub Casar_calendario_pone_el_id_del_feed_en_el_partido()
+        Recargar()
+        Dim lst = Lista(3010, 8001)
+        ConFeed(Sub() Assert.Contains("realizado", Responder(Sub() lst.Btn1.PerformClick())))
+        lst.Close()
+        Assert.Equal(808001, CInt(Valor("SELECT idCalElvitra FROM Calendario WHERE idCompe = 8001 AND idCal = 1")))
+        Assert.True(IO.File.Exists("/Drasara/Elvitra/Xml/08023/srml-8023-2024-results.xml"))
+    End Sub
+
+    ''' <summary>Casar a mano (3013): FrmCasarPartidos lists the fixtures without feed id and the F1 games; Casar pairs them.</summary>
+    <Fact>
+    Public Sub Casar_a_mano_pone_el_id_del_partido_elegido()
+        Recargar()
+        Dim texto = ""
+        ConFeed(Sub() texto = Responder(Sub() EnDialogo(Of FrmCasarPartidos)(
+            Sub() Lista(3013, 8001).Close(),
+            Sub(f)
+                Application.DoEvents()
+                f.Lst1.SelectedIndex = 0
+                f.Lst2.SelectedIndex = 0
+                f.BtnCasar.PerformClick()
+            End Sub)))
+        Assert.Contains("Partido: 00-01 - Equipo Local 008 - Equipo Visitante 008 con", texto)
+        Assert.Equal(808001, CInt(Valor("SELECT idCalElvitra FROM Calendario WHERE idCompe = 8001 AND idCal = 1")))
+    End Sub
+
+    ''' <summary>Bajar archivos Xml (FrmBajarXml): match files of a competition's game, saved under its season and type.</summary>
+    <Fact>
+    Public Sub Bajar_xml_guarda_los_archivos_del_partido_elegido()
+        Dim frm = Recargar()
+        Dim fichero = "/Drasara/Elvitra/Xml/08023/2024/f7/f7-8023-2024-808001-matchresults.xml"
+        If IO.File.Exists(fichero) Then IO.File.Delete(fichero)
+        Dim texto = ""
+        ConFeed(Sub() texto = Responder(Sub() EnDialogo(Of FrmBajarXml)(
+            Sub() frm.BtnBajar.PerformClick(),
+            Sub(f)
+                f.CbTemp.SelectedIndex = 24
+                f.CbTipoAr.SelectedIndex = 1
+                f.Lst1.SelectedIndex = f.Lst1.Items.Cast(Of Object).ToList.FindIndex(Function(i) i.indice = 8023)
+                f.CbFases.SelectedIndex = 0
+                f.LstPar.SetItemChecked(0, True)
+                f.LstTipos.SetItemChecked(2, True)
+                f.BtnAceptar.PerformClick()
+            End Sub)))
+        Assert.Contains("Fin de proceso", texto)
+        Assert.Contains("808001", IO.File.ReadAllText(fichero))
+    End Sub
+
+    ''' <summary>Importar calendario (3120): FrmImportarCal loads the F1 games into its grid and writes them as the competition's calendar.</summary>
+    <Fact>
+    Public Sub Importar_calendario_da_de_alta_los_partidos_del_feed()
+        Recargar()
+        Dim texto = ""
+        ConFeed(Sub() texto = Responder(Sub() EnDialogo(Of FrmImportarCal)(
+            Sub() Lista(3120, 8002).Close(),
+            Sub(f)
+                f.cbTipoPartidos.SelectedIndex = f.cbTipoPartidos.Items.Cast(Of Object).ToList.FindIndex(Function(i) i.indice = 8001)
+                f.btnCargar.PerformClick()
+                f.btnCargarCal.PerformClick()
+            End Sub)))
+        Assert.Contains("número de partidos dados de alta 1", texto)
+        Assert.Equal("8001-8002-1", CStr(Valor("SELECT CONCAT(idLoc, '-', idVis, '-', Jornada) FROM Calendario WHERE idCompe = 8002 AND idCalElvitra = 808001")))
+    End Sub
+
+    ''' <summary>Datos gráfico (3141): the F24 of each checked match gives per-team figures in PartidosFutbol.</summary>
+    <Fact>
+    Public Sub Datos_grafico_graba_las_cifras_de_cada_equipo()
+        Recargar()
+        Sql("UPDATE Calendario SET idCalElvitra = 808001, idEstado = 7 WHERE idCompe = 8001 AND idCal = 1")
+        Dim lst = Lista(3141, 8001)
+        lst.CbJornada.SelectedIndex = lst.CbJornada.Items.Cast(Of Object).ToList.FindIndex(Function(i) i.indice = 1)
+        lst.LstPar.SetItemChecked(0, True)
+        Dim texto = ""
+        ConFeed(Sub() texto = Responder(Sub() lst.Btn1.PerformClick()))
+        Assert.Contains("ha finalizado", texto)
+        Assert.Equal("1-0-0", CStr(Valor("SELECT CONCAT(TarjetasAmarillas, '-', TarjetasAmarillasRival, '-', Paradas) FROM PartidosFutbol WHERE idCalElvitra = 808001 AND idEquipoElvitra = 8101")))
+        Assert.Equal("0-1-1", CStr(Valor("SELECT CONCAT(TarjetasAmarillas, '-', TarjetasAmarillasRival, '-', Paradas) FROM PartidosFutbol WHERE idCalElvitra = 808001 AND idEquipoElvitra = 8102")))
+    End Sub
+
+    ''' <summary>Actualizar plantillas (3100): frmActPlantillas adds the F40 players that MySQL lacks and lists the competition's teams.</summary>
+    <Fact>
+    Public Sub Plantillas_dan_de_alta_los_jugadores_nuevos_del_F40()
+        Recargar()
+        Dim equipos = 0
+        ConFeed(Sub() Responder(Sub() EnDialogo(Of frmActPlantillas)(
+            Sub() Lista(3100, 8001).Close(),
+            Sub(f)
+                Application.DoEvents()
+                equipos = f.dgvEqu.Rows.Count
+            End Sub)))
+        Assert.Equal(2, equipos)
+        Assert.Equal("Juan Portero-8001-1-1", CStr(Valor("SELECT CONCAT(nbJugador, '-', idEquipo, '-', Dorsal, '-', idDemarcacion) FROM Jugadores WHERE idJugadorElvitra = 8201")))
+        Assert.Equal("Lucho-8002-4-0", CStr(Valor("SELECT CONCAT(nbJugador, '-', idEquipo, '-', idDemarcacion, '-', Peso) FROM Jugadores WHERE idJugadorElvitra = 8202")))
+    End Sub
+End Class

@@ -1,0 +1,144 @@
+Imports System.Data.Odbc
+Imports WindowsApplication1
+
+''' <summary>
+''' What the tests share: GSElvitra started as the menu starts it (main form FrmMain, out/Pgm as working folder
+''' laid by ./run.sh setup), the rows of db/008 reloaded, the feed served from config/008_WindowsApplication1/www
+''' by its feed.py on port 8808 (strOMO.OMO_URL, read from the OMO setting, pointed at it), and the
+''' answers to the message boxes. The main form is never closed.
+''' </summary>
+Friend Module Entorno
+    Friend ReadOnly Raiz As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
+    Private Const CADENA As String = "DRIVER={MariaDB Unicode};SERVER=localhost;DATABASE=optaesp_allsports;UID=drasara;PWD=drasara"
+
+    Friend Function Principal() As FrmMain
+        Dim frm = WindowsApplication1.My.MyProject.Forms.FrmMain
+        If Not frm.Visible Then
+            Environment.CurrentDirectory = IO.Path.Combine(Raiz, "out", "Pgm")
+            frm.Show()
+            For i = 1 To 20
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
+            Next
+        End If
+        strOMO.OMO_URL = "http://localhost:8808/omo"
+        Return frm
+    End Function
+
+    ''' <summary>Runs accion with the feed served by feed.py on port 8808.</summary>
+    Friend Sub ConFeed(accion As Action)
+        Using srv = Process.Start(New ProcessStartInfo("python3", """" & IO.Path.Combine(Raiz, "config", "008_WindowsApplication1", "feed.py") & """ 8808") With {.UseShellExecute = False, .RedirectStandardError = True})
+            For i = 1 To 50
+                Try
+                    Using c As New Net.Sockets.TcpClient("127.0.0.1", 8808)
+                        Exit For
+                    End Using
+                Catch ex As Net.Sockets.SocketException
+                    Threading.Thread.Sleep(100)
+                End Try
+            Next
+            Try
+                accion()
+            Finally
+                srv.Kill()
+                srv.WaitForExit()
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>Puts back the rows of db/008 and starts the program if it isn't.</summary>
+    Friend Function Recargar() As FrmMain
+        Dim frm = Principal()
+        For Each s In {"DELETE FROM Calendario WHERE idCompe BETWEEN 8001 AND 8999",
+                       "DELETE FROM Competiciones WHERE idCompe BETWEEN 8001 AND 8999",
+                       "DELETE FROM Equipos WHERE idEquipo BETWEEN 8001 AND 8999",
+                       "DELETE FROM Estadios WHERE idEstadio BETWEEN 8001 AND 8999",
+                       "DELETE FROM EquiposTemporadas WHERE idCompe BETWEEN 8001 AND 8999",
+                       "DELETE FROM Jugadores WHERE idJugador BETWEEN 8001 AND 8999",
+                       "DELETE FROM Servicios WHERE idServicio BETWEEN 8001 AND 8999",
+                       "DELETE FROM PartidosFutbol WHERE idCalElvitra = 808001",
+                       "DELETE FROM Conceptos WHERE idTipo = 14 AND idConcepto BETWEEN 8001 AND 8999",
+                       "DELETE FROM CompeticionesUID WHERE idCompeUnico BETWEEN 8001 AND 8999"}
+            Sql(s)
+        Next
+        Using p = Process.Start(New ProcessStartInfo("sh", "-c ""mariadb < '" & IO.Path.Combine(Raiz, "db", "008_WindowsApplication1.sql") & "'""") With {.UseShellExecute = False})
+            p.WaitForExit()
+        End Using
+        Return frm
+    End Function
+
+    Friend Sub Sql(texto As String)
+        Using cn As New System.Data.Odbc.OdbcConnection(CADENA)
+            cn.Open()
+            Using cmd As New OdbcCommand(texto, cn)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    Friend Function Valor(texto As String) As Object
+        Using cn As New System.Data.Odbc.OdbcConnection(CADENA)
+            cn.Open()
+            Using cmd As New OdbcCommand(texto, cn)
+                Return cmd.ExecuteScalar()
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>Runs accion; each message box it opens is answered Yes and its texts are given back.</summary>
+    Friend Function Responder(accion As Action) As String
+        Dim textos As New List(Of String)
+        Dim tmr As New Timer With {.Interval = 200}
+        AddHandler tmr.Tick, Sub()
+                                 For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                     If f.GetType().Name.Contains("MessageBox") Then
+                                         textos.Add(String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+                                                    Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f)))))
+                                         f.DialogResult = DialogResult.Yes
+                                     End If
+                                 Next
+                             End Sub
+        tmr.Start()
+        Try
+            accion()
+        Finally
+            tmr.Stop()
+        End Try
+        Return String.Join(" | ", textos)
+    End Function
+
+    ''' <summary>Opens FrmLst for the FrmMain option (iFormatoProcedencia) and selects the competition.</summary>
+    Friend Function Lista(opcion As Short, idCompe As Integer) As FrmLst
+        iFormatoProcedencia = opcion
+        Dim lst As New FrmLst
+        lst.Show()
+        Application.DoEvents()
+        lst.Sacar_Competiciones("nbCompe")
+        For i = 0 To lst.Lst1.Items.Count - 1
+            If lst.Lst1.Items(i).indice = idCompe Then lst.Lst1.SelectedIndex = i
+        Next
+        Return lst
+    End Function
+
+    ''' <summary>Runs abrir; when it shows a T (ShowDialog), paso gets it once, then it is closed.</summary>
+    Friend Sub EnDialogo(Of T As Form)(abrir As Action, paso As Action(Of T))
+        Dim hecho = False
+        Dim tmr As New Timer With {.Interval = 300}
+        AddHandler tmr.Tick, Sub()
+                                 If hecho Then Exit Sub
+                                 For Each f In Application.OpenForms.OfType(Of T)().ToList()
+                                     If f.Visible Then
+                                         hecho = True
+                                         paso(f)
+                                         f.Close()
+                                     End If
+                                 Next
+                             End Sub
+        tmr.Start()
+        Try
+            abrir()
+        Finally
+            tmr.Stop()
+        End Try
+    End Sub
+End Module
