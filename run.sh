@@ -13,7 +13,7 @@ WINPATHS="$OUT/winpaths.so"   # stubs/winpaths: Windows path names for Mono, pre
 
 need_packages() {
   command -v mono >/dev/null && command -v xvfb-run >/dev/null && command -v mariadbd >/dev/null \
-    && command -v gcc >/dev/null && [ -f /usr/include/dlfcn.h ] && command -v locale-gen >/dev/null \
+    && command -v gcc >/dev/null && [ -f /usr/include/dlfcn.h ] && command -v locale-gen >/dev/null && [ -x /usr/sbin/sshd ] \
     && /usr/bin/python3 -c "import pyftpdlib, aiosmtpd" 2>/dev/null \
     && [ -f /etc/odbcinst.ini ] && grep -q "MariaDB Unicode" /etc/odbcinst.ini && return 1 || return 0
 }
@@ -62,7 +62,7 @@ case "${1:-}" in
     if need_packages; then
       apt-get update -q
       DEBIAN_FRONTEND=noninteractive apt-get install -y -q mono-complete xvfb mariadb-server odbc-mariadb unixodbc \
-        python3-pyftpdlib python3-aiosmtpd openssl gcc libc6-dev locales
+        python3-pyftpdlib python3-aiosmtpd openssl gcc libc6-dev locales openssh-server
     fi
     # the es_ES.UTF-8 locale the programs run in (Encoding.Default is its charset)
     locale -a | grep -qi "^es_ES.utf8$" || { sed -i 's/^# *es_ES.UTF-8 UTF-8/es_ES.UTF-8 UTF-8/' /etc/locale.gen; locale-gen >/dev/null; }

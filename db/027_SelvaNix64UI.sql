@@ -1,6 +1,7 @@
 -- 027/030 SelvaNix (Transmisor): the services and clients it delivers to, the files it keeps and the sends it logs,
 -- remote send requests (Envios_Resultados, idCliente 1000), activity/stop rows (Seguridad), mails and SFTP keys (Noticias),
--- the cycling code mapping (Conceptos). Rows in the ids 27001-27999; the client 27001 sends by FTP to this machine.
+-- the cycling code mapping (Conceptos). Rows in the ids 27001-27999; the client 27001 sends by FTP, 27002 and 27004-27006 by HTTP POST,
+-- 27003 by SFTP, all to this machine.
 USE rallalin_allsports;
 
 CREATE TABLE IF NOT EXISTS Servicios (idServicio INT NOT NULL PRIMARY KEY);
@@ -28,11 +29,14 @@ ALTER TABLE Envios_Resultados ADD COLUMN IF NOT EXISTS idCliente INT NOT NULL DE
   ADD COLUMN IF NOT EXISTS HoraInicio VARCHAR(100) NOT NULL DEFAULT '', ADD COLUMN IF NOT EXISTS Maquina VARCHAR(200) NOT NULL DEFAULT '',
   ADD COLUMN IF NOT EXISTS Servicio TEXT, ADD COLUMN IF NOT EXISTS TipoEnvio VARCHAR(30) NOT NULL DEFAULT '',
   ADD COLUMN IF NOT EXISTS FechaEnvio VARCHAR(20) NOT NULL DEFAULT '';
+-- The remote requests are marked done by idResultado (Mdl_EnviosRemotos.vb:127-137): the shared table's key under that name.
+ALTER TABLE Envios_Resultados ADD COLUMN IF NOT EXISTS idResultado INT AS (idEnvio) VIRTUAL;
 CREATE TABLE IF NOT EXISTS Seguridad (FinCopia VARCHAR(100));
 ALTER TABLE Seguridad ADD COLUMN IF NOT EXISTS InicioCopia VARCHAR(30);
 CREATE TABLE IF NOT EXISTS Noticias (idNoticia INT NOT NULL AUTO_INCREMENT PRIMARY KEY);
 ALTER TABLE Noticias ADD COLUMN IF NOT EXISTS idSeccion INT, ADD COLUMN IF NOT EXISTS Noticia TEXT, ADD COLUMN IF NOT EXISTS idCompe INT,
-  ADD COLUMN IF NOT EXISTS FechaCreacion VARCHAR(30), ADD COLUMN IF NOT EXISTS Prioridad INT;
+  ADD COLUMN IF NOT EXISTS FechaCreacion VARCHAR(30), ADD COLUMN IF NOT EXISTS Prioridad INT,
+  ADD COLUMN IF NOT EXISTS idAccion INT NOT NULL DEFAULT 0;
 CREATE TABLE IF NOT EXISTS Conceptos (idTipo INT NOT NULL, idConcepto INT NOT NULL, PRIMARY KEY (idTipo, idConcepto));
 ALTER TABLE Conceptos ADD COLUMN IF NOT EXISTS nbConcepto VARCHAR(100) NOT NULL DEFAULT '', ADD COLUMN IF NOT EXISTS abrConcepto VARCHAR(20) NOT NULL DEFAULT '',
   ADD COLUMN IF NOT EXISTS abrConceptoElvitra VARCHAR(20) NOT NULL DEFAULT '', ADD COLUMN IF NOT EXISTS idConceptoElvitra INT NOT NULL DEFAULT 0;
@@ -41,5 +45,17 @@ INSERT IGNORE INTO ClientesMaster (idClienteMaster, nbClienteMaster) VALUES (270
 INSERT IGNORE INTO Clientes (idCliente, nbCliente, idTipoEnvio, idClienteMaster, Envio_Ftp_Host, Envio_Ftp_Usuario, Envio_Ftp_Password,
   Envio_Ftp_Directorio, Envio_Ftp_Puerto, Envio_Ftp_Passive, Trace) VALUES
   (27001, 'Diario FTP 027', 1, 27001, 'localhost', 'trs027', 'trs027', '/', '2127', 1, 1);
-INSERT IGNORE INTO Servicios (idServicio, idCliente, idProducto, SiglasProducto, idCompe) VALUES (27001, 27001, 27001, 'R27', 27001);
+INSERT IGNORE INTO Clientes (idCliente, nbCliente, idTipoEnvio, idClienteMaster, Envio_Http_Url, Envio_Http_Usuario, Envio_Http_Password, Trace) VALUES
+  (27002, 'Diario HTTP 027', 2, 27001, 'localhost:2128/r27', 'trs027', 'trs027', 1);
+-- 27003 sends by SFTP with the key it takes from Noticias (idSeccion 101, idAccion 27003), which the test lays with its sshd.
+INSERT IGNORE INTO Clientes (idCliente, nbCliente, idTipoEnvio, idClienteMaster, Envio_Ftp_Host, Envio_Ftp_Usuario, Envio_Ftp_Directorio,
+  Envio_Ftp_Puerto, Envio_Ftp_ftps, Trace) VALUES (27003, 'Diario SFTP 027', 4, 27001, 'localhost', 'root', '/tmp/sftp027/in', '2129', 1, 1);
+-- 27004-27006 post the file in the other HTTP forms (5 form-urlencoded, 6 multipart, 7 header list) to the same receiver.
+INSERT IGNORE INTO Clientes (idCliente, nbCliente, idTipoEnvio, idClienteMaster, Envio_Http_Url, Envio_Http_Password, Trace) VALUES
+  (27004, 'Diario HTTP5 027', 5, 27001, 'http://localhost:2128/r5', 'trs027', 1), (27005, 'Diario HTTP6 027', 6, 27001, 'http://localhost:2128/r6', 'trs027', 1),
+  (27006, 'Diario HTTP7 027', 7, 27001, 'http://localhost:2128/r7', 'trs027', 1);
+INSERT IGNORE INTO Servicios (idServicio, idCliente, idProducto, SiglasProducto, idCompe, idTabla, idEquipo) VALUES
+  (27001, 27001, 27001, 'R27', 27001, 0, 0), (27002, 27002, 27001, 'R27', 27001, 0, 0),
+  (27003, 27003, 27001, 'R27', 27001, 0, 0), (27004, 27004, 27001, 'R27', 27001, 0, 0), (27005, 27005, 27001, 'R27', 27001, 0, 0),
+  (27006, 27006, 27001, 'R27', 27001, 0, 0);
 INSERT IGNORE INTO Conceptos (idTipo, idConcepto, nbConcepto, abrConcepto, abrConceptoElvitra) VALUES (7, 27001, 'Ciclismo 027', 'R27', 'C27');

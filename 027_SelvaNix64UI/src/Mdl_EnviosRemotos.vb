@@ -153,8 +153,9 @@ Module Mdl_EnviosRemotos
     Private Function RutaDentroDeCarpeta(carpeta As String, ruta As String) As Boolean
         ' The folder is normalized to end in exactly one separator, so a sibling such as
         ' Transmitir2 fails the prefix test. The length test rejects the folder itself.
-        Dim carpetaCompleta As String = IO.Path.GetFullPath(carpeta).TrimEnd(IO.Path.DirectorySeparatorChar, IO.Path.AltDirectorySeparatorChar) + IO.Path.DirectorySeparatorChar
-        Dim rutaCompleta As String = IO.Path.GetFullPath(ruta)
+        ' Backslashes become the system's separator first (Mono keeps them as plain characters).
+        Dim carpetaCompleta As String = IO.Path.GetFullPath(carpeta.Replace("\"c, IO.Path.DirectorySeparatorChar)).TrimEnd(IO.Path.DirectorySeparatorChar, IO.Path.AltDirectorySeparatorChar) + IO.Path.DirectorySeparatorChar
+        Dim rutaCompleta As String = IO.Path.GetFullPath(ruta.Replace("\"c, IO.Path.DirectorySeparatorChar))
         Return rutaCompleta.Length > carpetaCompleta.Length AndAlso rutaCompleta.StartsWith(carpetaCompleta, StringComparison.OrdinalIgnoreCase)
     End Function
 

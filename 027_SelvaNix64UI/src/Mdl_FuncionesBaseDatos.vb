@@ -779,7 +779,7 @@ Module Mdl_FuncionesBaseDatos
                 ' The file named for the current minute in today's folder is skipped because it
                 ' may still be receiving lines. For example, at 09:05 local time RES_CLI_09_05.txt
                 ' waits for a later pass.
-                If sFicheroResultados <> DiscoBase & "\Drasara\log\" & sFechaHoy & "\RES_CLI_" & sHoraMinuto & ".txt" Then
+                If sFicheroResultados <> IO.Path.GetFullPath((DiscoBase & "\Drasara\log\" & sFechaHoy & "\RES_CLI_" & sHoraMinuto & ".txt").Replace("\"c, IO.Path.DirectorySeparatorChar)) Then
 
                     ActualizarResultadosDesdeFichero(sFicheroResultados, "")
 
@@ -867,7 +867,7 @@ Module Mdl_FuncionesBaseDatos
             For Each sFicheroCorroeos In My.Computer.FileSystem.GetFiles(DiscoBase & "\Drasara\log\", FileIO.SearchOption.SearchAllSubDirectories, "MAIL_CLI_*.txt")
 
 
-                If sFicheroCorroeos <> DiscoBase & "\Drasara\log\" & sFechaHoy & "\MAIL_CLI_" & sHoraMinuto & ".txt" Then
+                If sFicheroCorroeos <> IO.Path.GetFullPath((DiscoBase & "\Drasara\log\" & sFechaHoy & "\MAIL_CLI_" & sHoraMinuto & ".txt").Replace("\"c, IO.Path.DirectorySeparatorChar)) Then
 
                     ActualizarCorreosDesdeFichero(sFicheroCorroeos)
 

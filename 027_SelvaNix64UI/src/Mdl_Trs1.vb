@@ -14,7 +14,7 @@ Module Mdl_Trs1
             ' values.
             Call ResetArchivoEncontrado()
 
-            idx = InStrRev(FileName, "\")
+            idx = InStrRev(FileName, IO.Path.DirectorySeparatorChar)
             If idx <> 0 Then
                 Fichero = Mid(FileName, idx + 1)
             Else

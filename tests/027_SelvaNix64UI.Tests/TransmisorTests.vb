@@ -3,7 +3,8 @@ Imports SelvaNix_64_UI
 
 ''' <summary>
 ''' The jobs of SelvaNix_64.exe from the form its start opens (FrmMain), on the rows of db/027: a file dropped in
-''' \Drasara\Online\ is kept in Envios_Ficheros and delivered by FTP to a local server (port 2127).
+''' \Drasara\Online\ is kept in Envios_Ficheros and delivered by FTP (local server, port 2127), HTTP POST (local receiver,
+''' port 2128) and SFTP (local sshd, port 2129; needs openssh-server); a remote send request (Envios_Resultados) goes out too.
 ''' </summary>
 Public Class TransmisorTests
     Private Const CADENA As String = "DRIVER={MariaDB Unicode};SERVER=localhost;DATABASE=rallalin_allsports;UID=drasara;PWD=drasara"
@@ -16,23 +17,59 @@ Public Class TransmisorTests
         End While
     End Sub
 
-    Private Shared Function Valor(texto As String) As Object
+    Private Shared Function Valor(texto As String, ParamArray valores() As Object) As Object
         Using cn As New Odbc.OdbcConnection(CADENA)
             cn.Open()
             Using cmd As New Odbc.OdbcCommand(texto, cn)
+                For Each v In valores : cmd.Parameters.AddWithValue("?", v) : Next
                 Return cmd.ExecuteScalar()
             End Using
         End Using
     End Function
 
     <Fact>
-    Public Sub Arranque_y_Comenzar_guardan_y_envian_por_ftp_el_fichero_de_Online()
+    Public Sub Arranque_y_Comenzar_guardan_y_envian_por_ftp_http_y_sftp_el_fichero_de_Online()
         Dim dirFtp = IO.Path.Combine(IO.Path.GetTempPath(), "ftp027")
         IO.Directory.CreateDirectory(dirFtp)
         Dim ftp = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-c ""from pyftpdlib.servers import FTPServer;from pyftpdlib.handlers import FTPHandler;from pyftpdlib.authorizers import DummyAuthorizer;a=DummyAuthorizer();a.add_user('trs027','trs027','" & dirFtp & "',perm='elradfmw');FTPHandler.authorizer=a;FTPServer(('127.0.0.1',2127),FTPHandler).serve_forever()""") With {.UseShellExecute = False})
+        ' The HTTP clients (27002, 27004-27006: protocols 2, 5, 6, 7) post to a receiver on port 2128 that keeps the feed header and body.
+        Dim dirHttp = IO.Path.Combine(IO.Path.GetTempPath(), "http027")
+        IO.Directory.CreateDirectory(dirHttp)
+        Dim py = IO.Path.Combine(IO.Path.GetTempPath(), "http027.py")
+        IO.File.WriteAllText(py, String.Join(vbLf, "import http.server,os,sys", "class H(http.server.BaseHTTPRequestHandler):",
+            " def do_POST(s):", "  b=s.rfile.read(int(s.headers['Content-Length']))",
+            "  open(os.path.join(sys.argv[1],str(len(os.listdir(sys.argv[1])))),'wb').write(s.headers.get('x-meta-feed-parameters','').encode()+b)",
+            "  s.send_response(200);s.end_headers();s.wfile.write(b'OK')", "http.server.HTTPServer(('127.0.0.1',2128),H).serve_forever()"))
+        Dim http = Process.Start(New ProcessStartInfo("/usr/bin/python3", py & " " & dirHttp) With {.UseShellExecute = False})
+        ' The SFTP client (27003) logs in as root to an sshd on port 2129 with the key the transmitter takes from Noticias.
+        Dim dirSftp = IO.Path.Combine(IO.Path.GetTempPath(), "sftp027")
+        If IO.Directory.Exists(dirSftp) Then IO.Directory.Delete(dirSftp, True)
+        IO.Directory.CreateDirectory(IO.Path.Combine(dirSftp, "in")) : IO.Directory.CreateDirectory("/run/sshd")
+        For Each k In {"-t ed25519 -f host", "-t rsa -m PEM -f cli"}
+            Process.Start(New ProcessStartInfo("/usr/bin/ssh-keygen", "-q -N """" " & k) With {.UseShellExecute = False, .WorkingDirectory = dirSftp}).WaitForExit()
+        Next
+        IO.File.WriteAllText(dirSftp & "/sshd_config", String.Join(vbLf, "Port 2129", "ListenAddress 127.0.0.1", "HostKey " & dirSftp & "/host",
+            "AuthorizedKeysFile " & dirSftp & "/cli.pub", "StrictModes no", "PasswordAuthentication no", "UsePAM no", "PidFile none",
+            "PubkeyAcceptedAlgorithms +ssh-rsa", "Subsystem sftp internal-sftp"))
+        Valor("DELETE FROM Noticias WHERE idSeccion = 101 AND idAccion = 27003")
+        Valor("INSERT INTO Noticias (idSeccion, idAccion, Noticia) VALUES (101, 27003, ?)", IO.File.ReadAllText(dirSftp & "/cli"))
+        Dim sshd = Process.Start(New ProcessStartInfo("/usr/sbin/sshd", "-D -f " & dirSftp & "/sshd_config") With {.UseShellExecute = False})
+        Dim sNombre = "R27_27001_" & Format(Now, "yyyyMMddHHmmss") & ".xml"
+        Dim Recibido = Function() IO.Directory.GetFiles(dirHttp).Count(Function(f) IO.File.ReadAllText(f).Contains(sNombre))
         Try
-            Dim sNombre = "R27_27001_" & Format(Now, "yyyyMMddHHmmss") & ".xml"
-            IO.File.WriteAllText("/Drasara/Online/" & sNombre, "<R><DG ID=""27001"" DEP=""1"" IDUNICO=""1"" TEMP=""1"" FN=""R27"" FG=""x""/></R>")
+            IO.File.WriteAllText("/Drasara/Online/" & sNombre, "<R><DG ID=""27001"" DEP=""1"" IDUNICO=""1"" TEMP=""1"" FN=""R27"" FG=""" & sNombre & """/></R>")
+
+            ' A remote send request (Envios_Resultados, idCliente 1000) for a file kept in Envios_Ficheros.
+            Dim sHora = Format(Now, "yyyyMMddHHmmss")
+            Valor("INSERT INTO Envios_Ficheros (idFicheroEnviado, FicheroEnviado) VALUES (?, ?)", "27" & sHora, "<R><DG ID=""27001""/></R>")
+            Valor("INSERT INTO Envios_Resultados (idCliente, Finalizado, HoraUltimoBien, Horainicio, HoraUltimoMal, TipoEnvio, Servicio) " &
+                "VALUES (1000, 0, '', 'R27_27001_R', ?, ?, '""SS""=""R27""###""SSH""=""R27""###""idC""=""27001""###""idU""=""1""###""idS""=""1""###""idD""=""1""###""idL""=""0""###""idV""=""0""###""idT""=""0""###""FG""=""R""###""FN""=""R27""')", sHora & ".xml", "27" & sHora)
+
+            ' Two that must not go out: a service no client takes (closed as 'NO Cliente') and a name outside Transmitir (left claimed).
+            For Each r In {"X27_", "..\..\R27_"}
+                Valor("INSERT INTO Envios_Resultados (idCliente, Finalizado, HoraUltimoBien, Horainicio, HoraUltimoMal, TipoEnvio, Servicio) " &
+                    "VALUES (1000, 0, '', ?, ?, ?, '""SS""=""X27""###""idC""=""27001""###""idU""=""1""###""idS""=""1""###""idD""=""1""###""idL""=""0""###""idV""=""0""###""idT""=""0""')", r, sHora & ".xml", "27" & sHora)
+            Next
 
             Dim frm As New FrmMain
             ' The level-99 start asks for the working mode: close the dialog as the user would (mode 2 stays marked).
@@ -47,13 +84,19 @@ Public Class TransmisorTests
             Assert.Equal("drasara", frm.StatusStripCAL.Items(1).Text)
 
             frm.ComenzarToolStripMenuItem.PerformClick()
-            Esperar(60, Function() IO.File.Exists(IO.Path.Combine(dirFtp, sNombre)))
+            Esperar(60, Function() IO.File.Exists(IO.Path.Combine(dirFtp, sNombre)) AndAlso Recibido() = 4 AndAlso IO.File.Exists(dirSftp & "/in/" & sNombre) AndAlso IO.File.Exists(IO.Path.Combine(dirFtp, "R27_27001_R" & sHora & ".xml")))
             t.Stop()
             Assert.False(IO.File.Exists("/Drasara/Online/" & sNombre))
-            Assert.Contains("ID=""27001""", CStr(Valor("SELECT FicheroEnviado FROM Envios_Ficheros WHERE FicheroEnviado LIKE '%27001%' ORDER BY idFicheroEnviado DESC LIMIT 1")))
+            Assert.Contains("ID=""27001""", CStr(Valor("SELECT FicheroEnviado FROM Envios_Ficheros WHERE FicheroEnviado LIKE '%" & sNombre & "%'")))
             Assert.True(IO.File.Exists(IO.Path.Combine(dirFtp, sNombre)), "el fichero no llegó al servidor FTP")
+            Assert.Equal(4, Recibido())
+            Assert.True(IO.File.Exists(dirSftp & "/in/" & sNombre), "el fichero no llegó al servidor SFTP")
+            Assert.Equal("100 0|100 1|0 0", CStr(Valor("SELECT GROUP_CONCAT(Finalizado, ' ', HoraUltimoBien = 'NO Cliente' ORDER BY idEnvio SEPARATOR '|') FROM Envios_Resultados WHERE TipoEnvio = ?", "27" & sHora)))
+            Assert.True(IO.File.Exists(IO.Path.Combine(dirFtp, "R27_27001_R" & sHora & ".xml")), "el envío remoto no llegó al servidor FTP")
         Finally
             ftp.Kill()
+            http.Kill()
+            sshd.Kill()
         End Try
     End Sub
 End Class
