@@ -391,7 +391,7 @@ Public Class FrmCronica
             rec1.Fields("idSeccion").Value = 0
             rec1.Fields("idAccion").Value = idCalSel
             rec1.Fields("FechaCreacion").Value = sFechaRevision
-            rec1.Fields("FechaCreacion").Value = sHoraRevision
+            rec1.Fields("HoraCreacion").Value = sHoraRevision
             rec1.Fields("FechaRevision").Value = ""
             rec1.Fields("HoraRevision").Value = ""
             rec1.Fields("usrAlta").Value = SUsrModif

@@ -772,7 +772,7 @@ Module Funciones_Xml_Stream
         ' File number 1 is used for the whole method and is released only by FileClose below.
         FileOpen(1, Unidad_Servidor & "\Drasara\Noticias\" & szFichero, OpenMode.Output)
 
-        PrintLine(1, Chr$(239) & Chr$(187) & Chr$(191) & "<?xml version=" & Chr(34) & "1.0" & Chr(34) & " encoding =" & Chr(34) & "UTF-8" & Chr(34) & " standalone=" & Chr(34) & "yes" & Chr(34) & "?>")
+        PrintLine(1, Chr(239) & Chr(187) & Chr(191) & "<?xml version=" & Chr(34) & "1.0" & Chr(34) & " encoding =" & Chr(34) & "UTF-8" & Chr(34) & " standalone=" & Chr(34) & "yes" & Chr(34) & "?>")
         PrintLine(1, "<Versiones>")
 
         sLinea = "<DG ID=" & Chr(34) & Trim$(idCompFichero) & Chr(34)

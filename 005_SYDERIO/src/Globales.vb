@@ -100,6 +100,7 @@ Module Globales
     Public Const TEXT_BRONCE As String = "3º-4º Puesto"
 
     Public iModoTrabajo As Short
+    Public User_MySQL As String
     Public Const MODO_TRABAJO_EN_LOCAL As Short = 1
     Public Const MODO_TRABAJO_EN_SERVIDOR As Short = 2
 

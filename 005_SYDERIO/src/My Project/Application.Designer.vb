@@ -1,0 +1,8 @@
+Namespace My
+    Partial Friend Class MyApplication
+        <Global.System.Diagnostics.DebuggerStepThroughAttribute()> _
+        Protected Overrides Sub OnCreateMainForm()
+            Me.MainForm = Global.SYDERIO.frmMenu
+        End Sub
+    End Class
+End Namespace

@@ -1,0 +1,132 @@
+Imports SYDERIO
+
+Public Class SyderioTests
+
+    <Fact>
+    Public Sub Consulta_lista_las_noticias_del_deporte_y_la_fecha()
+        Dim titulos As New List(Of String)
+        Responder(Of frmConsulta)(Sub() Menu().btnNoticias.PerformClick(),
+            Sub(f)
+                Elegir(f.cbDeportes, "Deporte 005")
+                Elegir(f.cbFec, "15-01-2024")
+                f.btnBuscar.PerformClick()
+                For i = 0 To f.dgvNOT.RowCount - 1
+                    titulos.Add(CStr(f.dgvNOT.Item(COL_FLEXNOT_TITU, i).Value))
+                Next
+            End Sub)
+        Assert.Equal({"Noticia de prueba 005"}, titulos)
+    End Sub
+
+    <Fact>
+    Public Sub Consulta_Onmobile_lista_los_mensajes_enviados_del_dia()
+        Dim celdas As New List(Of String)
+        Responder(Of frmConsulta)(Sub() Menu().btnOnmobile.PerformClick(),
+            Sub(f)
+                f.DTP1.Value = New Date(2024, 1, 15)
+                Elegir(f.cbIdm, "Enviados")
+                Elegir(f.cbFec, "ARGENTINA")
+                f.btnBuscar.PerformClick()
+                For Each r As DataGridViewRow In f.dgvNOT.Rows
+                    For Each c As DataGridViewCell In r.Cells
+                        celdas.Add(CStr(c.Value))
+                    Next
+                Next
+            End Sub)
+        Assert.Contains("Gol en el partido 005", celdas)
+    End Sub
+
+    <Fact>
+    Public Sub Alta_graba_la_noticia_sus_protagonistas_y_clientes_y_escribe_sus_xml()
+        Borrar("Alta 005")
+        Dim textos = Responder(Of frmNoticias)(Sub() Menu().btnAlta.PerformClick(),
+            Sub(f)
+                Dim tr = Abierta(Of FrmTransmisor)()
+                Elegir(tr.cbTra, "c:")
+                tr.btnAceptar.PerformClick()
+                Elegir(f.cbSecciones, "Deportes")
+                Elegir(f.cbDeportes, "Deporte 005")
+                Elegir(f.cbCompe, "Liga 005")
+                Elegir(f.cbIdm, "Español")
+                Elegir(f.cbTipoProta, "Competicion")
+                f.txtTitulo.Text = "Alta 005"
+                f.txtNoticia.Text = "Cuerpo de la noticia 005"
+                For i = 0 To f.ChkLstClientes.Items.Count - 1
+                    If f.ChkLstClientes.Items(i).ToString().StartsWith("Cliente NO") Then f.ChkLstClientes.SetItemChecked(i, True)
+                Next
+                f.btnAceptar.PerformClick()
+            End Sub)
+        Assert.Contains("NOTICIA DADA DE ALTA", textos)
+        Assert.Equal("c:", Unidad_OnLine)
+        Dim id = CInt(Valor("SELECT idNoticia FROM Noticias WHERE Titulo = 'Alta 005' AND idAccion = 1 AND FechaCreacion = '" & Format(Now, "yyyyMMdd") & "'"))
+        Assert.Equal("Liga 005", Valor("SELECT nbProtagonista FROM Noticias_Protagonistas WHERE idNoticia = " & id & " AND idProtagonista = 5001"))
+        Assert.Equal(2L, CLng(Valor("SELECT COUNT(*) FROM Noticias_ClientesNoticias WHERE idNoticia = " & id)))
+        Dim xml = Fichero("Noticias", "NOT_09999_" & Format(Now, "dd_MM_yyyy") & "_" & Format(id, "00000") & ".Xml")
+        Assert.Contains("<headline><![CDATA[Alta 005]]></headline>", IO.File.ReadAllText(xml))
+        Assert.NotNull(Fichero("OnLine", "NOT_09999_" & Format(Now, "dd_MM") & "_05001_*.Xml"))
+        Borrar("Alta 005")
+    End Sub
+
+    <Fact>
+    Public Sub Baja_de_la_noticia_abierta_desde_la_consulta_la_marca_eliminada()
+        Responder(Of frmConsulta)(Sub() Menu().btnNoticias.PerformClick(),
+            Sub(f)
+                Elegir(f.cbDeportes, "Deporte 005")
+                Elegir(f.cbFec, "15-01-2024")
+                f.btnBuscar.PerformClick()
+                Responder(Of frmNoticias)(Sub() Clic(f.dgvNOT, 0, COL_FLEXNOT_TITU), Sub(n) n.btnEliminar.PerformClick())
+            End Sub)
+        Assert.Equal(2, CInt(Valor("SELECT idAccion FROM Noticias WHERE idNoticia = 5001")))
+        Assert.StartsWith(sFechaHoy & "-", CStr(Valor("SELECT usrBaja FROM Noticias WHERE idNoticia = 5001")))
+        Assert.Equal(0L, CLng(Valor("SELECT COUNT(*) FROM Noticias_ClientesNoticias WHERE idNoticia = 5001")))
+    End Sub
+
+    <Fact>
+    Public Sub Clientes_da_de_alta_el_cliente_y_su_servicio_de_noticias()
+        Sql("DELETE FROM Noticias_Clientes WHERE idClienteMaster = 5003")
+        Sql("DELETE FROM Servicios WHERE idCliente = 5003")
+        Responder(Of FrmClientes)(Sub() Menu().btnClientes.PerformClick(),
+            Sub(f)
+                f.BtnBuscar.PerformClick()
+                Elegir(f.LstCMaster, "Cliente nuevo 005")
+                f.BtnAceptar.PerformClick()
+                Elegir(f.LstClientes, "Cliente nuevo 005")
+                f.BtnServicio.PerformClick()
+                Elegir(f.CbTipo, "producto NOT")
+                Elegir(f.LstCMaster, "URL ftp nuevo 005")
+                f.BtnAceptar.PerformClick()
+            End Sub)
+        Assert.Equal(1, CInt(Valor("SELECT idServicios FROM Noticias_Clientes WHERE idClienteMaster = 5003")))
+        Assert.Equal("NOT 97 5003", CStr(Valor("SELECT CONCAT(siglasProducto, ' ', idProducto, ' ', idEquipo) FROM Servicios WHERE idCliente = 5003")))
+        Sql("DELETE FROM Servicios WHERE idCliente = 5003")
+        Sql("DELETE FROM Noticias_Clientes WHERE idClienteMaster = 5003")
+    End Sub
+
+    <Fact>
+    Public Sub Cronica_guarda_el_xml_del_partido_y_su_fila_en_noticias()
+        Const CRONICA As String = "FROM Noticias WHERE TipoProtagonista = 10 AND idCompe = 5001 AND idAccion = 5001"
+        Sql("DELETE " & CRONICA)
+        Responder(Of FrmCronica)(Sub() Menu().btnCronica.PerformClick(),
+            Sub(f)
+                Elegir(f.cb1, "Lista cronicas 005")
+                Elegir(f.CbCompe, "Liga 005")
+                f.DateTimePicker1.Value = New Date(2024, 1, 15)
+                Elegir(f.cbPar, "Locales 005 - Visitantes 005")
+                f.CmdAceptar.PerformClick()
+            End Sub)
+        Assert.Equal("20240115", CStr(Valor("SELECT FechaCreacion " & CRONICA)))
+        ' c:\drasara\Cronicas\Xml\ is /Drasara/Cronicas/Xml in the letter case the shim made it.
+        Dim xml = IO.Directory.GetFiles("/Drasara", CStr(Valor("SELECT Subtitulo " & CRONICA)), IO.SearchOption.AllDirectories).Single()
+        Assert.Contains("Locales 005", IO.File.ReadAllText(xml))
+        Assert.Contains("Locales 005", CStr(Valor("SELECT Noticia " & CRONICA)))
+        Sql("DELETE " & CRONICA)
+    End Sub
+
+    ''' <summary>The news the tests add (by its title) with its protagonists and clients.</summary>
+    Private Sub Borrar(titulo As String)
+        For Each t In {"Noticias_ClientesNoticias", "Noticias_Protagonistas"}
+            Sql("DELETE FROM " & t & " WHERE idNoticia IN (SELECT idNoticia FROM Noticias WHERE Titulo = '" & titulo & "')")
+        Next
+        Sql("DELETE FROM Noticias WHERE Titulo = '" & titulo & "'")
+    End Sub
+
+End Class
