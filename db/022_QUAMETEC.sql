@@ -76,7 +76,7 @@ ALTER TABLE CalendarioPruebas ADD COLUMN IF NOT EXISTS idCal INT NOT NULL DEFAUL
 CREATE TABLE IF NOT EXISTS CalendarioPruebasPlantilla (idCompe INT NOT NULL, idPruebaUnico INT NOT NULL, PRIMARY KEY (idCompe, idPruebaUnico));
 ALTER TABLE CalendarioPruebasPlantilla ADD COLUMN IF NOT EXISTS colPuesto INT NOT NULL DEFAULT -1,
   ADD COLUMN IF NOT EXISTS colDorsal INT NOT NULL DEFAULT -1, ADD COLUMN IF NOT EXISTS colNombre INT NOT NULL DEFAULT -1,
-  ADD COLUMN IF NOT EXISTS colTiempo INT NOT NULL DEFAULT -1;
+  ADD COLUMN IF NOT EXISTS colTiempo INT NOT NULL DEFAULT -1, ADD COLUMN IF NOT EXISTS idCompeUnico INT NOT NULL DEFAULT 0;
 
 CREATE TABLE IF NOT EXISTS ClasificacionPruebas (idCompe INT NOT NULL DEFAULT 0, KEY (idCompe));
 ALTER TABLE ClasificacionPruebas ADD COLUMN IF NOT EXISTS idClf INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS Jornada INT NOT NULL DEFAULT 0,
@@ -149,3 +149,7 @@ INSERT IGNORE INTO Calendario (idCompe, idCal, CodFase, Jornada, Orden, Fecha, H
 INSERT INTO CalendarioPruebas (idCompe, idCal, idPrueba, idPruebaUnico, nbPrueba, Jornada, Fecha, Hora, idEstado)
   SELECT 22009, 1, 1, 1, 'Etapa', 1, '20240301', '1200', 0 FROM DUAL
   WHERE NOT EXISTS (SELECT 1 FROM CalendarioPruebas WHERE idCompe = 22009 AND idCal = 1 AND idPrueba = 1);
+-- The tennis players as the OMO ranking feed names them.
+UPDATE Jugadores SET idJugadorElvitra = idJugador WHERE idJugador IN (22301, 22302);
+-- The column layout of the cycling stage as its web page gives it (position, bib, name, time).
+INSERT IGNORE INTO CalendarioPruebasPlantilla (idCompe, idPruebaUnico, idCompeUnico, colPuesto, colDorsal, colNombre, colTiempo) VALUES (22009, 1, 22009, 0, 1, 2, 3);

@@ -6,6 +6,10 @@ Public Class frmArreglos
 
     End Sub
 
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        CalcularPuntosJornadaAPartirClfGeneral(iCompe_ACTIVA, CInt(txtJor.Text))
+    End Sub
+
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         xlsExcel = CreateObject("Excel.Application")
         xlsLibro = xlsExcel.ActiveWorkbook

@@ -113,6 +113,7 @@ Public Class frmWEB_TENIS
     End Sub
     Private Sub cbCom_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbCom.SelectedIndexChanged
         If cbCom.SelectedIndex < 0 Then Exit Sub
+        iCompe_ACTIVA = CInt(cbCom.SelectedItem.indice)
 
         ' Only these two competition ids can be downloaded instead of pasted.
         If cbCom.SelectedItem.indice = 7400 Or cbCom.SelectedItem.indice = 7401 Then

@@ -30,7 +30,7 @@ Friend Module Entorno
                        "DELETE FROM CalendarioPruebas WHERE idCompe = 22009",
                        "DELETE FROM ClasificacionPruebas WHERE idCompe = 22009",
                        "DELETE FROM ClasificacionTenis WHERE idCompe = 22012",
-                       "DELETE FROM Jugadores WHERE idJugador BETWEEN 22900 AND 22999"}
+                       "DELETE FROM Jugadores WHERE idJugador BETWEEN 22201 AND 22999"}
             Sql(s)
         Next
         Using p = Process.Start(New ProcessStartInfo("sh", "-c ""mariadb < '" & IO.Path.Combine(Raiz, "db", "022_QUAMETEC.sql") & "'""") With {.UseShellExecute = False})

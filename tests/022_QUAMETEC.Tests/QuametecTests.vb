@@ -67,4 +67,101 @@ Public Class QuametecTests
         Assert.True(9 = CInt(Valor("SELECT idEstado FROM Calendario WHERE idCompe = 22001 AND idCal = 1")), msgs)
     End Sub
 
+    <Fact>
+    Public Sub Web_tenis_carga_el_ranking_del_feed_OMO_y_lo_graba()
+        Recargar()
+        Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), "omo22")
+        IO.Directory.CreateDirectory(IO.Path.Combine(dir, "omo", "com"))
+        ' The feed at the config's Configuracion/OMO URL and COM URI, served on this machine.
+        IO.File.WriteAllText(IO.Path.Combine(dir, "omo", "com", "TT_CCC_SSSS.Xml"), "<abelsoninfo_feed><rankings date=""2024-01-08"">" &
+            "<ranking rank=""1"" rank_change=""0"" points=""9000""><player id=""22301"" display_name=""C. Raqueta""/></ranking>" &
+            "<ranking rank=""2"" rank_change=""1"" points=""8000""><player id=""22302"" display_name=""N. Reves""/></ranking></rankings></abelsoninfo_feed>")
+        Dim f = Menu()
+        Using srv = Process.Start(New ProcessStartInfo("python3", "-m http.server 8089 --bind 127.0.0.1 --directory " & dir) With {.UseShellExecute = False})
+            Threading.Thread.Sleep(1000)
+            Dim msgs = Dialogo(Of frmWEB)(Sub() f.Button5.PerformClick(),
+                Sub(w)
+                    Elegir(w.cbDep.ComboBox, 12)
+                    Dim t = frmWEB_TEN
+                    Elegir(t.cbCom, 22012)
+                    Elegir(t.cbJor, 1)
+                    ' What BtnCargarElvitra does for the ATP (7400) on this competition.
+                    t.txt_ColNom.Text = "1" : t.txt_ColPto.Text = "0" : t.txt_ColPuntos.Text = "2" : t.txt_ColMov.Text = "3" : t.txt_ColTor.Text = "4" : t.txt_ColPais.Text = "5"
+                    Assert.Equal("2024-01-08", Mdl_Tenis_OMO.BajarRankingTemporada(t.dgv, 1, 2024))
+                    t.Comprobar_Datos_Entrada()
+                    t.btnGrabar.PerformClick()
+                End Sub)
+            srv.Kill()
+            Assert.True("22301,22302" = $"{Valor("SELECT GROUP_CONCAT(idJugador ORDER BY Puesto) FROM ClasificacionTenis WHERE idCompe = 22012 AND Fecha = '20240108'")}", msgs)
+            Assert.True(7 = CInt(Valor("SELECT idEstado FROM Calendario WHERE idCompe = 22012 AND Jornada = 1")), msgs)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Web_carreras_pega_la_clasificacion_de_la_etapa_y_la_graba()
+        Recargar()
+        Dim f = Menu()
+        Dim msgs = Dialogo(Of frmWEB)(Sub() f.Button5.PerformClick(),
+            Sub(w)
+                Dialogo(Of FrmTipoCompe)(Sub() Elegir(w.cbDep.ComboBox, 9), Sub(t) t.btnCarreras.PerformClick())
+                Dim c = frmWEB_CIC
+                Elegir(c.cbCom, 22009)
+                Elegir(c.cbJor, 1)
+                Elegir(c.cbPruUnico, 1)
+                Clipboard.SetText("1" & vbTab & "2" & vbTab & "Juan Pedales" & vbTab & "4:00:00" & vbCrLf & "2" & vbTab & "1" & vbTab & "Pedro Ruedas" & vbTab & "4:00:10")
+                c.btnPegar.PerformClick()
+                c.btnComprobar.PerformClick()
+                c.btnGrabar.PerformClick()
+            End Sub)
+        Assert.True("22202,22201" = Valor("SELECT GROUP_CONCAT(idJugador ORDER BY Puesto) FROM ClasificacionPruebas WHERE idCompe = 22009 AND Jornada = 1"), msgs)
+    End Sub
+
+    <Fact>
+    Public Sub Web_jugador_identifica_al_corredor_y_guarda_su_nombre_web()
+        Recargar()
+        Dim f = Menu()
+        Dim msgs = Dialogo(Of frmWEB)(Sub() f.Button5.PerformClick(),
+            Sub(w)
+                Dialogo(Of FrmTipoCompe)(Sub() Elegir(w.cbDep.ComboBox, 9), Sub(t) t.btnCarreras.PerformClick())
+                Dim c = frmWEB_CIC
+                Elegir(c.cbCom, 22009) : Elegir(c.cbJor, 1) : Elegir(c.cbPruUnico, 1)
+                Clipboard.SetText("1" & vbTab & "9" & vbTab & "Ruedas Pedrito" & vbTab & "4:00:00")
+                c.btnPegar.PerformClick()
+                Dialogo(Of frmWEB_JUG)(Sub() Clic(c.dgv, 0, 2),
+                    Sub(j)
+                        j.dgvJUG.CurrentCell = j.dgvJUG.Item(0, Fila(j.dgvJUG, "idJugador", 22201))
+                        Clic(j.dgvJUG, j.dgvJUG.CurrentCell.RowIndex)
+                        j.btnAceptar.PerformClick()
+                    End Sub)
+                Assert.Equal("22201", CStr(c.dgv.Item(10, 0).Value))
+            End Sub)
+        Assert.True("Ruedas Pedrito" = Valor("SELECT webJugador FROM Jugadores WHERE idJugador = 22201"), msgs)
+    End Sub
+
+    <Fact>
+    Public Sub Arreglos_pasa_la_general_de_la_jornada_a_puntos_de_la_jornada()
+        Recargar()
+        Sql("INSERT INTO ClasificacionPruebas (idCompe, idClf, Jornada, idPruebaUnico, idJugador, Puntos) VALUES (22009, 99, 1, 101, 22201, 25), (22009, 99, 2, 101, 22201, 40), (22009, 1, 2, 1, 22201, 0)")
+        Dim f = Menu()
+        iCompe_ACTIVA = 22009
+        Dialogo(Of frmArreglos)(Sub() f.Button4.PerformClick(), Sub(a)
+                                                                             a.txtJor.Text = "2"
+                                                                             a.Button1.PerformClick()
+                                                                         End Sub)
+        Assert.Equal(15, CInt(Valor("SELECT Puntos FROM ClasificacionPruebas WHERE idCompe = 22009 AND Jornada = 2 AND idPruebaUnico = 1")))
+    End Sub
+
+    <Fact>
+    Public Sub Prueba_de_pegado_llena_la_rejilla_desde_el_portapapeles()
+        Dim f = Menu()
+        Dim celda As Object = Nothing
+        Dialogo(Of Form2)(Sub() f.Button1.PerformClick(),
+            Sub(g)
+                Clipboard.SetText("1" & vbTab & "Pedro Ruedas" & vbTab & "ESP")
+                g.btnPegar.PerformClick()
+                celda = g.dgv.Item(1, 0).Value
+            End Sub)
+        Assert.Equal("Pedro Ruedas", celda)
+    End Sub
+
 End Class
