@@ -493,7 +493,7 @@ Public Class FrmPartidos
 
     ''' <summary>
     ''' Rebuilds the grid from Partidos for FechaHoy plus DiasAdicionales days. Any error sends a
-    ''' mail through EnviarcorreoPrivaBex and leaves the rows added so far.
+    ''' mail through EnviarcorreoElvitraEs and leaves the rows added so far.
     ''' </summary>
     Sub ListarPartidosEnCurso()
 
@@ -714,7 +714,7 @@ Public Class FrmPartidos
 
             rs.Close()
         Catch ex As Exception
-            EnviarcorreoPrivaBex("", "ERROR IMPORTANDO PARTIDOS (programa Importer)", "Listando los partido activos. Comprueba si funciona. Err: " & ex.ToString)
+            EnviarcorreoElvitraEs("", "ERROR IMPORTANDO PARTIDOS (programa Importer)", "Listando los partido activos. Comprueba si funciona. Err: " & ex.ToString)
         End Try
 
     End Sub
@@ -834,10 +834,10 @@ Public Class FrmPartidos
                 ' If any of these lookups fails, all four fields take the fallback values,
                 ' overwriting any already set in this block.
                 Try
-                    rs1.Fields("PACOIL").Value = GetPACOIFromMySql(bdMySQL_PRIVABEX, rs.Fields("CodigoLocal").Value)
-                    rs1.Fields("PACOIV").Value = GetPACOIFromMySql(bdMySQL_PRIVABEX, rs.Fields("CodigoVisitante").Value)
-                    rs1.Fields("TVs").Value = GetTelevisiones(bdMySQL_PRIVABEX, rs.Fields("CodTV").Value)
-                    rs1.Fields("TEQU").Value = GetTipoEquipoFromMySql(bdMySQL_PRIVABEX, lCodC)
+                    rs1.Fields("PACOIL").Value = GetPACOIFromMySql(bdMySQL_OPTAES, rs.Fields("CodigoLocal").Value)
+                    rs1.Fields("PACOIV").Value = GetPACOIFromMySql(bdMySQL_OPTAES, rs.Fields("CodigoVisitante").Value)
+                    rs1.Fields("TVs").Value = GetTelevisiones(bdMySQL_OPTAES, rs.Fields("CodTV").Value)
+                    rs1.Fields("TEQU").Value = GetTipoEquipoFromMySql(bdMySQL_OPTAES, lCodC)
                 Catch ex As Exception
                     rs1.Fields("PACOIL").Value = ""
                     rs1.Fields("PACOIV").Value = ""
@@ -1044,12 +1044,12 @@ Public Class FrmPartidos
 
             ' The MySQL connection is checked before every match, even one that is not being
             ' imported. Each failed attempt blocks the UI thread for 5 s.
-            While (bBaseMySqlPRIVABEX_Abierta = False)
-                AbrirBaseMySqlPrivaBex()
+            While (bBaseMySqlOPTAES_Abierta = False)
+                AbrirBaseMySqlElvitraES()
                 ' iContError counts attempts for the whole tick, not per match, so all matches in
                 ' the loop share the six-attempt budget.
                 iContError = iContError + 1
-                If (bBaseMySqlPRIVABEX_Abierta = False) Then
+                If (bBaseMySqlOPTAES_Abierta = False) Then
                     Sleep(5000)
                 End If
                 If (iContError > 5) Then
@@ -1063,7 +1063,7 @@ Public Class FrmPartidos
             ' Only entries whose estadoImportacion is 1 are polled. sPartidosImportandose and
             ' NumPartidosImportandose are the ones HacerListaDePartidosImportandose is called to
             ' prepare when import starts.
-            If ((bBaseMySqlPRIVABEX_Abierta = True) AndAlso (sPartidosImportandose(i).estadoImportacion = 1)) Then
+            If ((bBaseMySqlOPTAES_Abierta = True) AndAlso (sPartidosImportandose(i).estadoImportacion = 1)) Then
                 ' The feed name comes from the match id: idpartido 1234 is looked for as
                 ' "F24_1234.Xml" in DirectorioF24.
                 szFilef24 = "F24_" + Trim(sPartidosImportandose(i).idpartido) & ".Xml"
@@ -1125,7 +1125,7 @@ Public Class FrmPartidos
                         sz = sz + vbCrLf & "Error accediendo: " & DirectorioF24 & ". No existe el directorio o no esta accesible."
                         sz = sz + vbCrLf & "Lista de partidos 'Importandose' que no se immportran mientras existe este problema"
                         sz = sz + vbCrLf & GetListaPartidos(FechaHoy, 1, 7)
-                        EnviarcorreoPrivaBex("", "ERROR IMPORTANDO PARTIDOS (programa Importer), " & Maquina, sz)
+                        EnviarcorreoElvitraEs("", "ERROR IMPORTANDO PARTIDOS (programa Importer), " & Maquina, sz)
                         bEnviadoErrorAcceso = True
                         NEnviosAcceso = NEnviosAcceso + 1
                         TiempoEnvioAcceso = 0
@@ -1947,7 +1947,7 @@ Public Class FrmPartidos
              "WHERE (idDeporte = 1 OR idDeporte = 101) AND idDirectosElvitra  = 1"
 
         rs = New ADODB.Recordset
-        rs.Open(sz, bdMySQL_PRIVABEX)
+        rs.Open(sz, bdMySQL_OPTAES)
 
         Lst1.Items.Clear()
         Do While rs.EOF = False
@@ -1975,7 +1975,7 @@ Public Class FrmPartidos
                 sz = sz & " ORDER BY Hora"
 
                 rs1 = New ADODB.Recordset
-                rs1.Open(sz, bdMySQL_PRIVABEX)
+                rs1.Open(sz, bdMySQL_OPTAES)
 
                 Do While rs1.EOF = False
 
@@ -2029,7 +2029,7 @@ Public Class FrmPartidos
         sz = sz & " WHERE idCompe = " & Trim(lCodC)
 
         rs = New ADODB.Recordset
-        rs.Open(sz, bdMySQL_PRIVABEX)
+        rs.Open(sz, bdMySQL_OPTAES)
 
 
         If (rs.EOF = False) Then
@@ -2060,7 +2060,7 @@ Public Class FrmPartidos
         sz = sz & " AND idCal = " & Trim(lidPar)
 
         rs = New ADODB.Recordset
-        rs.Open(sz, bdMySQL_PRIVABEX)
+        rs.Open(sz, bdMySQL_OPTAES)
 
         If (rs.EOF = False) Then
             sz = "SELECT * FROM Partidos WHERE idCompeticion = " & Trim(lCodC) & " AND idPartido = " & Trim(lidPar)
@@ -2110,8 +2110,8 @@ Public Class FrmPartidos
                 rs1.Fields("ServiciosFin").Value = sz2
                 rs1.Fields("idDeporte").Value = lIdDeporte
 
-                rs1.Fields("idEquipacionLoc").Value = GetEquipacionesEquiposMysql(bdMySQL_PRIVABEX, lCodC, rs.Fields("idLoc").Value)
-                rs1.Fields("idEquipacionVis").Value = GetEquipacionesEquiposMysql(bdMySQL_PRIVABEX, lCodC, rs.Fields("idVis").Value)
+                rs1.Fields("idEquipacionLoc").Value = GetEquipacionesEquiposMysql(bdMySQL_OPTAES, lCodC, rs.Fields("idLoc").Value)
+                rs1.Fields("idEquipacionVis").Value = GetEquipacionesEquiposMysql(bdMySQL_OPTAES, lCodC, rs.Fields("idVis").Value)
 
                 Try
                     rs1.Fields("idUnico").Value = lIdUnico
@@ -2124,10 +2124,10 @@ Public Class FrmPartidos
                 ' If any of these lookups fails, all four fields take the fallback values,
                 ' overwriting any already set in this block.
                 Try
-                    rs1.Fields("PACOIL").Value = GetPACOIFromMySql(bdMySQL_PRIVABEX, rs.Fields("idLoc").Value)
-                    rs1.Fields("PACOIV").Value = GetPACOIFromMySql(bdMySQL_PRIVABEX, rs.Fields("idVis").Value)
-                    rs1.Fields("TVs").Value = GetTelevisiones(bdMySQL_PRIVABEX, rs.Fields("idTV").Value)
-                    rs1.Fields("TEQU").Value = GetTipoEquipoFromMySql(bdMySQL_PRIVABEX, lCodC)
+                    rs1.Fields("PACOIL").Value = GetPACOIFromMySql(bdMySQL_OPTAES, rs.Fields("idLoc").Value)
+                    rs1.Fields("PACOIV").Value = GetPACOIFromMySql(bdMySQL_OPTAES, rs.Fields("idVis").Value)
+                    rs1.Fields("TVs").Value = GetTelevisiones(bdMySQL_OPTAES, rs.Fields("idTV").Value)
+                    rs1.Fields("TEQU").Value = GetTipoEquipoFromMySql(bdMySQL_OPTAES, lCodC)
                 Catch ex As Exception
                     rs1.Fields("PACOIL").Value = ""
                     rs1.Fields("PACOIV").Value = ""
@@ -2193,7 +2193,7 @@ Public Class FrmPartidos
          "WHERE (idDeporte = 1 OR idDeporte = 101) AND idDirectosElvitra = 1"
 
         rs = New ADODB.Recordset
-        rs.Open(sz, bdMySQL_PRIVABEX)
+        rs.Open(sz, bdMySQL_OPTAES)
         Do While rs.EOF = False
             lIdCSel = rs.Fields("idCompe").Value
             sNbCSel = Trim(rs.Fields("nbCompe").Value)
@@ -2219,7 +2219,7 @@ Public Class FrmPartidos
                 sz = sz & " ORDER BY Hora"
 
                 rs1 = New ADODB.Recordset
-                rs1.Open(sz, bdMySQL_PRIVABEX)
+                rs1.Open(sz, bdMySQL_OPTAES)
 
                 Do While rs1.EOF = False
 

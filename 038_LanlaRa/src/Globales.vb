@@ -34,7 +34,7 @@ Module Globales
     ''' Doubled quote marks become literal quotes around each path, so a path containing spaces
     ''' stays one argument.
     ''' </summary>
-    Public Const COMMAND_LINE_BY_DEFAULT As String = "--database=""{dbpath}"" --feed = ""{xmlpath}"""
+    Public Const COMMAND_LINE_BY_DEFAULT As String = "--database=""dbpath"" --feed=""xmlpath"""
     Public F24URL As String
     Public ProgramParser As String
     Public CommandLineModel As String

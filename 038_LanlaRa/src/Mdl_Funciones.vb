@@ -2635,16 +2635,16 @@ Module Mdl_Funciones
         Try
             ' DateSerial accepts a day below 1 and rolls back into earlier months, so subtracting
             ' days across a month start works.
-            sFechaMinima = DateSerial(Year(Today), Month(Today), Day(Today) - iDiasADejar)
+            sFechaMinima = DateSerial(Year(Today), Month(Today), DateAndTime.Day(Today) - iDiasADejar)
             ' Dates become fixed-width yyyymmdd strings, so comparing them as text orders them by
             ' date.
-            sFechaMinima = String.Format("{0:0000}", Year(sFechaMinima)) & String.Format("{0:00}", Month(sFechaMinima)) & String.Format("{0:00}", Day(sFechaMinima))
+            sFechaMinima = String.Format("{0:0000}", Year(sFechaMinima)) & String.Format("{0:00}", Month(sFechaMinima)) & String.Format("{0:00}", DateAndTime.Day(sFechaMinima))
             ' Only the top folder is cleaned. Subfolders and their files are never touched.
             For Each sFile In My.Computer.FileSystem.GetFiles(sDirectorioABorrar, FileIO.SearchOption.SearchTopLevelOnly, "*.*")
                 fecha = My.Computer.FileSystem.GetFileInfo(sFile).LastWriteTime
                 iAnio = String.Format("{0:0000}", Year(fecha))
                 iMes = String.Format("{0:00}", Month(fecha))
-                iDia = String.Format("{0:00}", Day(fecha))
+                iDia = String.Format("{0:00}", DateAndTime.Day(fecha))
                 fecha = iAnio & iMes & iDia
                 ' ######################################################################################
                 ' Si son más antiguos de hoy - iDiasADejar dias los borramos.

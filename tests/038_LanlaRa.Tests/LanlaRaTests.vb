@@ -1,0 +1,138 @@
+Imports System.Data.Odbc
+Imports LanlaRa
+
+''' <summary>
+''' The jobs of LanlaRa.exe, each run inside the importer the start opens (FrmMain -> FrmPartidos, whose first Paint
+''' runs FrmConfiguracion), on the rows of db/038 (IMPORTER038, feed server 3801, match 38001/1 of today).
+''' </summary>
+Public Class LanlaRaTests
+    Private Shared ReadOnly Raiz As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
+    Private Const CADENA As String = "DRIVER={MariaDB Unicode};SERVER=localhost;UID=drasara;PWD=drasara"
+
+    Private Shared Function Valor(texto As String) As Object
+        Using cn As New OdbcConnection(CADENA)
+            cn.Open()
+            Using cmd As New OdbcCommand(texto, cn)
+                Return cmd.ExecuteScalar()
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' Reloads db/038 without the import list, starts the program, answers its configuration dialog (this
+    ''' machine for all roles, server 3801, no GsMix) and message boxes, runs paso on the importer's window
+    ''' once its start-up is done, then closes it.
+    ''' </summary>
+    Private Shared Sub Importador(paso As Action(Of FrmPartidos))
+        Valor("DELETE FROM baseimportacionesf24.Partidos")
+        Valor("DELETE FROM optaesp_allsports.Jugadores WHERE idJugador = 38002")
+        Using p = Process.Start(New ProcessStartInfo("sh", "-c ""mariadb < '" & IO.Path.Combine(Raiz, "db", "038_LanlaRa.sql") & "'""") With {.UseShellExecute = False})
+            p.WaitForExit()
+        End Using
+        Environment.CurrentDirectory = IO.Path.Combine(Raiz, "out", "Pgm")
+        Dim hecho = False
+        Dim tmr As New Timer With {.Interval = 300}
+        AddHandler tmr.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If TypeOf f Is FrmConfiguracion AndAlso f.Visible Then
+                        Dim c = DirectCast(f, FrmConfiguracion)
+                        For Each cb In {c.CbMaquinas1, c.CbMaquinas2, c.CbMaquinas3}
+                            cb.SelectedIndex = cb.Items.Cast(Of Object).ToList().FindIndex(Function(it) it.nombre = "IMPORTER038")
+                        Next
+                        c.CbServidores.SelectedIndex = c.CbServidores.Items.Cast(Of Object).ToList().FindIndex(Function(it) it.indice = 3801)
+                        c.CbMaquinas4.SelectedIndex = 0
+                        c.BtnAceptar.PerformClick()
+                    ElseIf TypeOf f Is FrmPartidos AndAlso f.Visible AndAlso Not hecho AndAlso DirectCast(f, FrmPartidos).LbCnf.Text.StartsWith("Configuraci") AndAlso f.Cursor Is Cursors.Default Then
+                        hecho = True
+                        Try
+                            paso(DirectCast(f, FrmPartidos))
+                        Finally
+                            f.Close()
+                        End Try
+                    End If
+                Next
+            End Sub
+        ' Message boxes are answered Yes by a timer of their own, which also ticks while paso waits on one.
+        Dim tmrMsg As New Timer With {.Interval = 200}
+        AddHandler tmrMsg.Tick, Sub()
+                                    For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name.Contains("MessageBox")).ToList()
+                                        f.DialogResult = DialogResult.Yes
+                                    Next
+                                End Sub
+        tmrMsg.Start()
+        tmr.Start()
+        Try
+            Dim frm As New FrmMain
+            frm.Show()
+            For i = 1 To 100
+                If hecho Then Exit For
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
+            Next
+        Finally
+            tmr.Stop()
+            tmrMsg.Stop()
+            LanlaRa.My.MyProject.Forms.FrmPartidos = Nothing
+        End Try
+        Assert.True(hecho)
+    End Sub
+
+    ''' <summary>Start-up: today's live matches go into the import list with their services, new feed players into Jugadores.</summary>
+    <Fact>
+    Public Sub Arranque_incluye_los_partidos_del_dia_y_los_jugadores_nuevos()
+        Dim filas = 0
+        Importador(Sub(f) filas = f.DG1.Rows.Count)
+        Assert.Equal("01_01-Local 038 - Visitante 038", Valor("SELECT Partido FROM baseimportacionesf24.Partidos WHERE IdCompeticion = 38001 AND IdPartido = 1"))
+        Assert.Equal("POP, |PF5, |1|2", Valor("SELECT CONCAT(Servicios, '|', ServiciosFin, '|', EstadoImportacion, '|', idEquipacionVis) FROM baseimportacionesf24.Partidos"))
+        Assert.True(filas >= 1)
+        Assert.Equal("Nuevo|38001|8|E38", Valor("SELECT CONCAT(nbJugador, '|', idEquipo, '|', Dorsal, '|', PaisNac) FROM optaesp_allsports.Jugadores WHERE idJugador = 38002"))
+    End Sub
+
+    ''' <summary>Actualizar jugadores (menu): a feed player above the highest known id is added again.</summary>
+    <Fact>
+    Public Sub Actualizar_jugadores_anade_los_nuevos_del_feed()
+        Importador(Sub(f)
+                       Valor("DELETE FROM optaesp_allsports.Jugadores WHERE idJugador = 38002")
+                       f.ActualizarJugadoresToolStripMenuItem.PerformClick()
+                   End Sub)
+        Assert.Equal("Juan Nuevo Perez", Valor("SELECT ncJugador FROM optaesp_allsports.Jugadores WHERE idJugador = 38002"))
+    End Sub
+
+    ''' <summary>Anadir (1002): a calendar match not in the list is offered ticked and Anadir partidos puts it back.</summary>
+    <Fact>
+    Public Sub Anadir_pone_en_la_lista_el_partido_del_calendario()
+        Dim ofrecidos = 0
+        Importador(Sub(f)
+                       Valor("DELETE FROM baseimportacionesf24.Partidos")
+                       f.BtnAnadir.PerformClick()
+                       ofrecidos = f.Lst1.CheckedItems.Count
+                       f.BtnALista.PerformClick()
+                   End Sub)
+        Assert.Equal(1, ofrecidos)
+        Assert.Equal(1, CInt(Valor("SELECT EstadoImportacion FROM baseimportacionesf24.Partidos WHERE IdCompeticion = 38001 AND IdPartido = 1")))
+    End Sub
+
+    ''' <summary>Modificar estado importacion (1001): an unticked match stops importing (2).</summary>
+    <Fact>
+    Public Sub Modificar_para_el_partido_desmarcado()
+        Importador(Sub(f)
+                       f.BtnModificar.PerformClick()
+                       f.Lst1.SetItemChecked(0, False)
+                       f.BtnALista.PerformClick()
+                   End Sub)
+        Assert.Equal(2, CInt(Valor("SELECT EstadoImportacion FROM baseimportacionesf24.Partidos WHERE IdCompeticion = 38001 AND IdPartido = 1")))
+    End Sub
+
+    ''' <summary>Cambiar tipo de importacion (5002): the ticked match takes the chosen type (GsMix, 2).</summary>
+    <Fact>
+    Public Sub Cambiar_tipo_de_importacion_del_partido()
+        Importador(Sub(f)
+                       f.MnTipoImportacion.PerformClick()
+                       f.Lst1.SetItemChecked(0, True)
+                       f.CbEstados.SelectedIndex = 1
+                       f.BtnEstado.PerformClick()
+                   End Sub)
+        Assert.Equal(2, CInt(Valor("SELECT TipoImportacion FROM baseimportacionesf24.Partidos WHERE IdCompeticion = 38001 AND IdPartido = 1")))
+    End Sub
+End Class
