@@ -26,8 +26,11 @@ ALTER TABLE Envios_Resultados ADD COLUMN IF NOT EXISTS idCliente INT NOT NULL DE
 INSERT IGNORE INTO Televisiones (idTV, nbTV, abrTV, idTipo, idClase, idsTelevisiones) VALUES
   (4001, 'Canal Deportes 004', 'CD4', 1, 1, ',4001,'), (4002, 'Teledeporte 004', 'TD4', 1, 1, ',4002,'),
   (4003, 'Temática Fútbol 004', 'TF4', 2, 1, ',4001,4002,');
-INSERT IGNORE INTO Conceptos (idTipo, idConcepto, nbConcepto) VALUES (4, 4001, 'Pádel 004');
+-- The sport's id stays under 1000: the programs index their sports arrays (Array_Deportes(999)) by it
+-- (4001, used before, is taken out).
+DELETE FROM Conceptos WHERE idTipo = 4 AND idConcepto = 4001;
+INSERT IGNORE INTO Conceptos (idTipo, idConcepto, nbConcepto) VALUES (4, 904, 'Pádel 004');
 INSERT IGNORE INTO TelevisionesProgramacion (idProgramacion, Fecha, Hora, idTv, idDeporte, idCompe, nbCompe, idCal,
   idTipoProgramacion, nbProgramacion, CodFase, Jornada) VALUES
-  (4001, '20260301', '2100', 4001, 4001, 4001, 'Liga Pádel 004', 1, 1, 'Final en directo', 1, 3),
-  (4002, '20260302', '1030', 4002, 4001, 4001, 'Liga Pádel 004', 1, 2, 'Final en diferido', 1, 3);
+  (4001, '20260301', '2100', 4001, 904, 4001, 'Liga Pádel 004', 1, 1, 'Final en directo', 1, 3),
+  (4002, '20260302', '1030', 4002, 904, 4001, 'Liga Pádel 004', 1, 2, 'Final en diferido', 1, 3);

@@ -134,7 +134,8 @@ Friend Module Entorno
     ''' <summary>
     ''' Runs accion with an SMTP server on localhost:25 (python3-aiosmtpd) with STARTTLS, as Enviarcorreo's SmtpClient
     ''' asks (EnableSsl), and the user of ParametrosMail3; its certificate is put in Mono's trust store (cert-sync
-    ''' --user). Gives back the mails received.
+    ''' --user; a subject of its own: cert-sync drops a trusted root of the same subject hash, such as 029's
+    ''' CN=localhost, after adding this one). Gives back the mails received.
     ''' </summary>
     Friend Function ConCorreo(accion As Action) As String
         Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), "garronia_smtp")
@@ -147,7 +148,7 @@ Friend Module Entorno
                            End Using
                        End Sub
         If Not IO.File.Exists(IO.Path.Combine(dir, "smtp.pem")) Then
-            ejecutar("openssl", "req -x509 -newkey rsa:2048 -nodes -keyout smtp.key -out smtp.pem -days 3650 -subj /CN=localhost -addext subjectAltName=DNS:localhost")
+            ejecutar("openssl", "req -x509 -newkey rsa:2048 -nodes -keyout smtp.key -out smtp.pem -days 3650 -subj /O=GarroNia/CN=localhost -addext subjectAltName=DNS:localhost")
         End If
         ejecutar("sh", "-c ""cert-sync --user smtp.pem > certsync.log 2>&1""")
         IO.File.WriteAllText(IO.Path.Combine(dir, "smtp.py"),

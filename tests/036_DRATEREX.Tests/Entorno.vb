@@ -16,9 +16,9 @@ Friend Module Entorno
         Dim frm = DRATEREX.My.MyProject.Forms.frmMenu
         If Not frm.Visible Then
             Environment.CurrentDirectory = IO.Path.Combine(Raiz, "out", "Pgm")
-            _http = Process.Start(New ProcessStartInfo("python3", "-m http.server 8089 --bind 127.0.0.1 --directory """ &
-                                  IO.Path.Combine(Raiz, "config", "036_DRATEREX", "www") & """") With {.UseShellExecute = False, .RedirectStandardError = True})
-            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Not _http.HasExited Then _http.Kill()
+            _http = Process.Start(New ProcessStartInfo("sh", "-c ""(while kill -0 " & Process.GetCurrentProcess().Id & " 2>/dev/null; do sleep 1; done; kill $$) & " &
+                                  "exec python3 -m http.server 8089 --bind 127.0.0.1 --directory '" & IO.Path.Combine(Raiz, "config", "036_DRATEREX", "www") & "'""") With {.UseShellExecute = False, .RedirectStandardError = True})
+            ' The server stops with this test process (ProcessExit does not run when the test host is ended).
             For i = 1 To 50
                 Try
                     Using c As New Net.Sockets.TcpClient("127.0.0.1", 8089)
