@@ -11,6 +11,8 @@ Friend Module Entorno
 
     Friend Function Menu() As frmMenu
         Dim frm = SYDERIO.My.MyProject.Forms.frmMenu
+        Globalization.CultureInfo.DefaultThreadCurrentCulture = New Globalization.CultureInfo("es-ES")   'as run.sh starts it
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.DefaultThreadCurrentCulture
         If Not frm.Visible Then
             Environment.CurrentDirectory = IO.Path.Combine(Raiz, "out", "Pgm")
             AddHandler Application.ThreadException, Sub(o, ev) Errores.Add(ev.Exception)
