@@ -13,6 +13,8 @@ Friend Module Entorno
 
     ''' <summary>Deja la configuración en /Drasara/Config (menos un archivo, que trae la descarga) y el servidor HTTP en marcha.</summary>
     Friend Sub Preparar()
+        Globalization.CultureInfo.DefaultThreadCurrentCulture = New Globalization.CultureInfo("es-ES")   'as run.sh starts it
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.DefaultThreadCurrentCulture
         If _http IsNot Nothing Then Exit Sub
         Environment.CurrentDirectory = IO.Path.Combine(Raiz, "out", "Pgm")
         For Each f In IO.Directory.GetFiles(IO.Path.Combine(Www, "garbeto", "config"))
