@@ -247,7 +247,7 @@ Public Class FrmDeportes
                         Case 115 ' F4
                             OtrDepManejarReloj(2)
                         Case 120 ' F9
-                            Dim FrmTP As New FrmTiempo
+                            Dim FrmTP As New FrmTiempos2
                             FrmTP.ShowDialog()
                             FrmTP = Nothing
                         Case 121 ' F10

@@ -313,7 +313,7 @@ Partial Friend Class FrmMainFlow
 
                 Case 120
 
-                    formulario = New FrmTiempo
+                    formulario = New FrmTiempos2
 
                     formulario.ShowDialog()
 
@@ -369,7 +369,7 @@ Partial Friend Class FrmMainFlow
 
                             Case 120
 
-                                formulario = New FrmTiempo
+                                formulario = New FrmTiempos2
 
                                 formulario.ShowDialog()
 

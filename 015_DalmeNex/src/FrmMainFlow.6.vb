@@ -6,7 +6,7 @@ Partial Friend Class FrmMainFlow
 		' Definición del AcumBMarcador, cuando se ha pulsado el botón de enter
 		
 		Dim FrmNCanasta As FrmDatos2
-		Dim FrmTmp As FrmTiempo
+		Dim FrmTmp As FrmTiempos2
 		
 		' This runs before the key is matched, so it also runs for F1, Space and keys with no
 		' case.
@@ -49,7 +49,7 @@ Partial Friend Class FrmMainFlow
 				
 				
 			Case Keys.F9
-				FrmTmp = New FrmTiempo
+				FrmTmp = New FrmTiempos2
 				FrmTmp.ShowDialog()
 				FrmTmp = Nothing
 				ActualizarTiemposJuego()

@@ -248,7 +248,7 @@ Partial Friend Class FrmMainFlow
                 If JuegoParado = False Then ManejarReloj(1)
                 ' Three-pointers and substitutions open the time dialog before the data dialog, so
                 ' the time is entered first.
-                FrmTiempoTmp = New FrmTiempo
+                FrmTiempoTmp = New FrmTiempos2
                 FrmTiempoTmp.ShowDialog()
                 FrmTiempoTmp = Nothing
                 sJugada.Hch = 3
@@ -279,7 +279,7 @@ Partial Friend Class FrmMainFlow
                 DatosForm = Nothing
             Case 5 ' CAMBIO
                 iFormatoProcedencia = 210
-                FrmTiempoTmp = New FrmTiempo
+                FrmTiempoTmp = New FrmTiempos2
                 FrmTiempoTmp.ShowDialog()
                 FrmTiempoTmp = Nothing
                 sJugada.Hch = 8

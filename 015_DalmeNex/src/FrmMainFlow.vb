@@ -56,7 +56,7 @@ Partial Friend Class FrmMainFlow
     ' Esta variable de clase llamada FrmTiempo va a usarse
     ' para gestionar la instancia de  ese formulario
     '
-    Private FrmTiempoTmp As FrmTiempo
+    Private FrmTiempoTmp As FrmTiempos2
 
     ''' <summary>
     ''' These arrays start as Nothing, so indexing one or reading its Length before it is assigned

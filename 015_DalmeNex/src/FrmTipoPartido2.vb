@@ -5,7 +5,7 @@
 Public Class FrmTipoPartido2
     Dim FrmMenuTmp As FrmMenu
     Private Sub FrmTipoPartido2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        FrmMenuTmp = New FrmMenu
+        FrmMenuTmp = FrmMenu
         Me.CenterToParent()
         CmdAceptar.Text = Mensajes(9)
         ' With ControlBox off and Cancel hidden, Aceptar is the only close button shown in every

@@ -1,8 +1,20 @@
 Module Mdl_Globales
 
-    Public Declare Function GetComputerName Lib "kernel32" Alias "GetComputerNameA" (ByVal lpBuffer As String, ByRef nSize As Integer) As Integer
     Declare Function GetUniversalName Lib "kernel32" Alias "wGetUniversalName" (ByVal lpBuffer As String, ByRef nSize As Integer) As Integer
-    Public Declare Function GetUserName Lib "advapi32.dll" Alias "GetUserNameA" (ByVal lpBuffer As String, ByRef nSize As Integer) As Integer
+    ' GetComputerName y GetUserName de kernel32/advapi32, que aquí no existen: dejan el nombre del equipo o
+    ' del usuario en lpBuffer terminado en Chr(0) y devuelven 1 (0 si no cabe en nSize), como las de Windows.
+    Public Function GetComputerName(ByRef lpBuffer As String, ByRef nSize As Integer) As Integer
+        Return NombreEnBuffer(Environment.MachineName, lpBuffer, nSize)
+    End Function
+    Public Function GetUserName(ByRef lpBuffer As String, ByRef nSize As Integer) As Integer
+        Return NombreEnBuffer(Environment.UserName, lpBuffer, nSize)
+    End Function
+    Private Function NombreEnBuffer(ByVal sNombre As String, ByRef lpBuffer As String, ByRef nSize As Integer) As Integer
+        If Len(sNombre) >= nSize Then Return 0
+        lpBuffer = sNombre & vbNullChar & Mid(lpBuffer, Len(sNombre) + 2)
+        nSize = Len(sNombre)
+        Return 1
+    End Function
     '
     Public Const DIR_CONFIG = "\Drasara\Config\"
     Public Const FICHERO_CONFIG = "CFG_MYSQL_CONNECTION.Xml"
@@ -447,6 +459,64 @@ Module Mdl_Globales
     Public Const FORMATO_TIPO_NARRACION As Short = 209
     Public Const FORMATO_ELEGIR_DEPORTE As Short = 1000
     Public Const FORMATO_ELEGIR_IDIOMA_NARRACION As Short = 210
+    '
+    ' Códigos de iFormatoProcedencia de los menús de FrmMainFlow: los mismos que abren esos diálogos
+    ' en FrmDeportes (160 añadir jugador, 120 eliminar) y los FORMATO_* de arriba.
+    Public Const F_MNANADIRJUGADOR As Short = 160
+    Public Const F_MNELIMINARJUGADOR As Short = 120
+    Public Const F_MNCAMISETAS As Short = FORMATO_INDUMENTARIA
+    Public Const F_MNCAMBIOARBITRO As Short = FORMATO_ARBITRO
+    Public Const F_MNJUGPORJUG As Short = 140
+    Public Const F_MNJUGRESERVA As Short = 150
+    Public Const F_MNANDJUGADA_ANDOPCIONAL As Short = 215
+    '
+    ' Equipos en sEquipos() y Direccion(): 0 local, 1 visitante; sentido de ataque.
+    Public Const iLocal As Short = 0
+    Public Const iVisitante As Short = 1
+    Public Const IZQDCHA As Short = DIRECCION_IZQUIERDA
+    Public Const DCHAIZQ As Short = DIRECCION_DERECHA
+    '
+    ' Jugadas de las teclas de función (RellenarTeclaFuncion): Hch y las opciones C1..C4 de FrmDatos2,
+    ' cada una el número de su botón (1, 2, ...); NADA deja el nivel sin marcar.
+    Public Const PASE As Short = 21
+    Public Const INTENTO As Short = 22
+    Public Const FALTA As Short = 23
+    Public Const BALON As Short = 24
+    Public Const GOLCONTRA As Short = 25
+    Public Const SUSTITUCION As Short = 26
+    Public Const ARBITRO As Short = 27
+    Public Const NADA As Short = 0
+    Public Const PRECISO As Short = 1
+    Public Const IMPRECISO As Short = 2
+    Public Const NOPRECISO As Short = 2
+    Public Const PASADOR As Short = 2
+    Public Const NOPASADOR As Short = 3
+    Public Const PARADO As Short = 3
+    Public Const CORTO As Short = 2
+    Public Const FALLO As Short = 4
+    Public Const FUERA As Short = 4
+    Public Const POSTE As Short = 5
+    Public Const INI As Short = 4
+    Public Const FALTASACADALINEA As Short = 5
+    Public Const OTROSALIDA As Short = 6
+    Public Const ATRAPADO As Short = 7
+    '
+    Public Enum eDeporte As Short
+        Deportes_Baloncesto = 3
+        Deportes_Balonmano = 4
+        Deportes_BaloncestoNBA = 103
+        Deportes_BalonmanoNBA = 104
+    End Enum
+    ' iFormatoProcedencia de FrmCampoBaloncesto: 194 sitúa los equipos en el campo (PrepararInicio).
+    Public Enum eFormato As Short
+        Deportes_Adriano = 194
+        SacarEquivalenciaGoles = 195
+        SacarEquivalenciaTirosLibres = 199
+    End Enum
+    ' FormatoGrafico: 3015 la portería en 3 x 3 zonas, 3016 el campo.
+    Public Enum eFormatoGrafico As Short
+        Deportes_RegleteBalonMano_Alt_4Lineas = 3015
+    End Enum
     '
     Public DirPuesto As String
     '

@@ -1,0 +1,186 @@
+Imports System.Data.Odbc
+
+''' <summary>
+''' Lo que comparten los tests: el programa arrancado como lo arranca el menú (FrmMenu, carpeta out/Pgm que
+''' deja ./run.sh setup), la configuración servida por HTTP desde config/015_DalmeNex/www y un guion que
+''' contesta cada ventana que el programa abre como diálogo. El formulario principal no se cierra.
+''' </summary>
+Friend Module Entorno
+    Friend ReadOnly Raiz As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
+    Friend ReadOnly Config As String = IO.Path.Combine(Raiz, "config", "015_DalmeNex", "www", "garbeto", "config")
+    Private Const CADENA As String = "DRIVER={MariaDB Unicode};SERVER=localhost;DATABASE=rallalin_allsports;UID=drasara;PWD=drasara"
+    Private _http As Process
+
+    ''' <summary>El menú arrancado: elige el primer deporte (Baloncesto) y el primer idioma de narración.</summary>
+    Friend Function Menu() As FrmMenu
+        Dim frm = DalmeNex.My.MyProject.Forms.FrmMenu
+        If Not frm.Visible Then
+            Environment.CurrentDirectory = IO.Path.Combine(Raiz, "out", "Pgm")
+            For Each f In {"GSP_CNF_00001.Xml", "GS_IDM_00024_00000.Xml"}
+                IO.File.Copy(IO.Path.Combine(Config, f), "/Drasara/Config/" & f, True)
+            Next
+            IO.File.Delete("/Drasara/Config/GS_IDM_00024_00009.Xml")   ' llega por la descarga del arranque
+            _http = Process.Start(New ProcessStartInfo("sh", "-c ""(while kill -0 " & Process.GetCurrentProcess().Id & " 2>/dev/null; do sleep 1; done; kill $$) & " &
+                                  "exec python3 -m http.server 8089 --bind 127.0.0.1 --directory '" & IO.Path.Combine(Raiz, "config", "015_DalmeNex", "www") & "'""") With {.UseShellExecute = False, .RedirectStandardError = True})
+            ' The server stops with this test process (ProcessExit does not run when the test host is ended).
+            Threading.Thread.Sleep(1000)
+            Guion(Sub()
+                      frm.Show()
+                      Esperar(40)
+                  End Sub, Elegir(Of FrmTipoPartido2)(Function(f) f.CbItems, 0, Function(f) f.CmdAceptar),
+                           Elegir(Of FrmTipoPartido2)(Function(f) f.CbItems, 0, Function(f) f.CmdAceptar))
+        End If
+        Return frm
+    End Function
+
+    Private _xml As String
+
+    ''' <summary>
+    ''' El partido 15001 elegido desde el menú (competición y fecha de MySQL), con sus alineaciones, máquina de
+    ''' transmisión DISCO015 y la primera parte comenzada. Devuelve el XML copiado a la carpeta de transmisión.
+    ''' </summary>
+    Friend Function AbrirPartido() As String
+        If _xml IsNot Nothing Then Return _xml
+        Dim frm = Menu()
+        Sql("DELETE FROM Noticias WHERE idSeccion = 10000 AND idCompe = 15001")
+        If IO.Directory.Exists("/Drasara/partidos/15001") Then IO.Directory.Delete("/Drasara/partidos/15001", True)
+        Dim online = "/Drasara/D015/drasara/online/POB_15001_01_01_15011_15012.Xml"
+        If IO.File.Exists(online) Then IO.File.Delete(online)
+        Dim pasos As New List(Of KeyValuePair(Of Type, Action(Of Form))) From {
+              Paso(Of FrmSelBDC)(Sub(f)
+                                     f.LstDescripcion.SelectedIndex = f.LstDescripcion.Items.Cast(Of Object).ToList().FindIndex(Function(x) x.ToString() = "Liga 015 Baloncesto")
+                                     f.CbFechas.SelectedIndex = f.CbFechas.Items.Cast(Of Object).ToList().FindIndex(Function(x) x.ToString() = "15-01-2024")
+                                     f.List1.SelectedIndex = 0
+                                     f.BtnActivar.PerformClick()
+                                     f.BtnSalir.PerformClick()
+                                 End Sub),
+              Paso(Of FrmAlineacion2)(Sub(f)
+                                          f._CmdAli_0.PerformClick()
+                                          f._CmdAli_2.PerformClick()
+                                      End Sub),
+              Paso(Of FrmMainFlow)(Sub(f)
+                                       Hasta(Function() f.MenuDetener.Enabled)   ' arranque del partido (Paint) hecho
+                                       f._CmdBasket_8.PerformClick()   ' comienza la primera parte
+                                       _xml = If(IO.File.Exists(online), IO.File.ReadAllText(online), "")
+                                       f.DialogResult = DialogResult.OK   ' se oculta sin desecharse, como la X de un diálogo
+                                   End Sub)}
+        pasos.AddRange(ArranqueNarracion())
+        Guion(Sub() frm.CmdSelCompe.PerformClick(), pasos.ToArray())
+        Return _xml
+    End Function
+
+    ''' <summary>La pantalla de narración del partido abierto, otra vez a la vista.</summary>
+    Friend Function Narracion() As FrmMainFlow
+        AbrirPartido()
+        Dim f = DalmeNex.My.MyProject.Forms.FrmMainFlow
+        ' Mono vuelve a cargar la ventana al mostrarla: su arranque vuelve a pedir sus diálogos.
+        If Not f.Visible Then Guion(Sub()
+                                        f.Show()
+                                        Esperar(10)
+                                        Hasta(Function() Application.OpenForms.Cast(Of Form).All(Function(x) Not x.Visible OrElse TypeOf x Is FrmMenu OrElse TypeOf x Is FrmMainFlow))
+                                    End Sub, ArranqueNarracion())
+        Return f
+    End Function
+
+    ''' <summary>Espera, atendiendo la cola de mensajes, a que se cumpla la condición (como mucho 20 s).</summary>
+    Friend Sub Hasta(condicion As Func(Of Boolean))
+        For i = 1 To 400
+            If condicion() Then Exit Sub
+            Esperar(1)
+        Next
+    End Sub
+
+    ''' <summary>Lo que hace el gestor de ventanas al activar una ventana (Xvfb no tiene): su evento Activated.</summary>
+    Friend Sub Activar(f As Form)
+        GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, {EventArgs.Empty})
+    End Sub
+
+    Friend Sub Esperar(veces As Integer)
+        For i = 1 To veces
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        Next
+    End Sub
+
+    ''' <summary>Un paso del guion: lo que se hace en la ventana de tipo T cuando se abre.</summary>
+    Friend Function Paso(Of T As Form)(accion As Action(Of T)) As KeyValuePair(Of Type, Action(Of Form))
+        Return New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) accion(DirectCast(f, T)))
+    End Function
+
+    ''' <summary>Paso que marca el elemento n (o el que se llama así) de una lista y pulsa el botón.</summary>
+    Friend Function Elegir(Of T As Form)(lista As Func(Of T, ListControl), elemento As Object, boton As Func(Of T, Button)) As KeyValuePair(Of Type, Action(Of Form))
+        Return Paso(Of T)(Sub(f)
+                              Dim l = lista(f)
+                              Dim items As IList = If(TypeOf l Is ComboBox, DirectCast(DirectCast(l, ComboBox).Items, IList), DirectCast(l, ListBox).Items)
+                              Dim i = If(TypeOf elemento Is Integer, CInt(elemento),
+                                         items.Cast(Of Object).ToList().FindIndex(Function(x) x.ToString() = CStr(elemento)))
+                              l.SelectedIndex = i
+                              boton(f).PerformClick()
+                          End Sub)
+    End Function
+
+    ''' <summary>
+    ''' Ejecuta accion; cada ventana que abre cuyo tipo tiene paso lo recibe una vez (los pasos de un tipo, en
+    ''' orden, uno por ventana), y cada MsgBox se contesta Sí. Devuelve los textos de los MsgBox.
+    ''' </summary>
+    Friend Function Guion(accion As Action, ParamArray pasos() As KeyValuePair(Of Type, Action(Of Form))) As String
+        Dim textos As New List(Of String)
+        Dim hechos As New HashSet(Of Form)
+        Dim usados As New HashSet(Of Integer)
+        Dim fallo As Exception = Nothing
+        Dim tmr As New Timer With {.Interval = 200}
+        AddHandler tmr.Tick, Sub()
+                                 For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                     If f.GetType().Name.Contains("MessageBox") Then
+                                         textos.Add(String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)) &
+                                                    String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+                                                    Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f)))))
+                                         f.DialogResult = DialogResult.Yes
+                                     ElseIf f.Visible AndAlso Not hechos.Contains(f) Then
+                                         For i = 0 To pasos.Length - 1
+                                             If pasos(i).Key Is f.GetType() AndAlso Not usados.Contains(i) Then
+                                                 hechos.Add(f) : usados.Add(i)
+                                                 Dim paso = pasos(i).Value
+                                                 ' Fuera del Tick: un paso que abre otro diálogo deja correr el temporizador.
+                                                 f.BeginInvoke(Sub()
+                                                                   Try
+                                                                       paso.Invoke(f)
+                                                                   Catch ex As Exception
+                                                                       If fallo Is Nothing Then fallo = ex
+                                                                       f.Close()
+                                                                   End Try
+                                                               End Sub)
+                                                 Exit For
+                                             End If
+                                         Next
+                                     End If
+                                 Next
+                             End Sub
+        tmr.Start()
+        Try
+            accion()
+        Finally
+            tmr.Stop()
+        End Try
+        If fallo IsNot Nothing Then Throw New Exception("paso: " & fallo.Message, fallo)
+        Return String.Join(" | ", textos)
+    End Function
+
+    Friend Sub Sql(texto As String)
+        Using cn As New System.Data.Odbc.OdbcConnection(CADENA)
+            cn.Open()
+            Using cmd As New OdbcCommand(texto, cn)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    Friend Function Valor(texto As String) As Object
+        Using cn As New System.Data.Odbc.OdbcConnection(CADENA)
+            cn.Open()
+            Using cmd As New OdbcCommand(texto, cn)
+                Return cmd.ExecuteScalar()
+            End Using
+        End Using
+    End Function
+End Module
