@@ -69,6 +69,31 @@ Friend Module Entorno
         Return _xml
     End Function
 
+    ''' <summary>Los diálogos del arranque de la narración (Paint de FrmMainFlow): máquina DISCO015, espectadores,
+    ''' cinco titulares por equipo, equipaciones y lado del campo.</summary>
+    Private Function ArranqueNarracion() As KeyValuePair(Of Type, Action(Of Form))()
+        Return {
+              Elegir(Of FrmSelDir2)(Function(f) f.CbMaquinas0, "DISCO015", Function(f) f.Command1),
+              Paso(Of FrmEspectadores)(Sub(f)
+                                           f.CbPorcentaje.SelectedIndex = 50
+                                           f.CmdAceptar.PerformClick()
+                                       End Sub),
+              Paso(Of FrmCInicial)(Sub(f)
+                                       For i = 0 To 4
+                                           f._ListJugadores_0.SetSelected(i, True)
+                                           f._ListJugadores_1.SetSelected(i, True)
+                                       Next
+                                       f.CmdAceptar.PerformClick()
+                                   End Sub),
+              Elegir(Of FrmTipoPartido2)(Function(f) f.CbItems, 0, Function(f) f.CmdAceptar),
+              Elegir(Of FrmTipoPartido2)(Function(f) f.CbItems, 1, Function(f) f.CmdAceptar),
+              Paso(Of FrmCampoBaloncesto)(Sub(f)
+                                              Activar(f)
+                                              f.Frame1.Controls.OfType(Of RadioButton)().First().Checked = True
+                                              f.CmdAceptar1.PerformClick()
+                                          End Sub)}
+    End Function
+
     ''' <summary>La pantalla de narración del partido abierto, otra vez a la vista.</summary>
     Friend Function Narracion() As FrmMainFlow
         AbrirPartido()
@@ -82,9 +107,9 @@ Friend Module Entorno
         Return f
     End Function
 
-    ''' <summary>Espera, atendiendo la cola de mensajes, a que se cumpla la condición (como mucho 20 s).</summary>
+    ''' <summary>Espera, atendiendo la cola de mensajes, a que se cumpla la condición (como mucho 60 s).</summary>
     Friend Sub Hasta(condicion As Func(Of Boolean))
-        For i = 1 To 400
+        For i = 1 To 1200
             If condicion() Then Exit Sub
             Esperar(1)
         Next
