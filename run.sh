@@ -41,6 +41,7 @@ lay_files() {
   cp "$ROOT/config/CFG_MYSQL_CONNECTION.Xml" /Drasara/Config/
   cp "$ROOT"/config/012_SolteMex/www/garbeto/config/*.Xml /Drasara/Config/   # 012's settings and texts, as its start downloads them
   cp "$ROOT"/config/023_CalleDex/www/garbeto/config/*.Xml /Drasara/Config/   # 023's, the same way
+  cp "$ROOT"/config/015_DalmeNex/www/garbeto/config/*.Xml /Drasara/Config/   # 015's, the same way
   cp "$ROOT/config/GSP_CNF_00112.Xml" /Drasara/Config/   # 006: its machines/transmitters configuration
   # 013: the IRPF letter template, its output folder (c:\Drasara\Doc) and the file the menu copies before it starts it
   mkdir -p /Drasara/Doc /Drasara/Flash/09999
