@@ -298,6 +298,14 @@ Module Mdl_Comunes
             End Try
             XmlNIdm = Nothing
 
+            ' Las URL que eligen Btn3, Btn4 y FrmPartido (FrmSelDir 100, 101 y 102); la activa es la primera.
+            strURLsDescarga = CogerURLs("URLSDESCARGA")
+            strURLsEnvio = CogerURLs("URLSENVIO")
+            strURLsConfig = CogerURLs("URLSCONFIG")
+            UrlActivaDescarga = 1
+            UrlActivaEnvio = 1
+            UrlActivaConfig = 1
+
             XmlIdm = Nothing
             XmlNIdm = Nothing
             XmlIdm = Nothing
@@ -311,6 +319,25 @@ Module Mdl_Comunes
         End Try
 
     End Sub
+
+    ''' <summary>
+    ''' Las URL de un nodo de la configuración (@Des, @Add). Como las recorre FrmSelDir, el Id es la posición
+    ''' más uno y queda un hueco de más al final.
+    ''' </summary>
+    Private Function CogerURLs(ByVal sNodo As String) As STR_URLS()
+        Dim i As Short
+        Dim strURLs() As STR_URLS
+
+        XmlNIdm = XmlIdm.SelectNodes("Configuracion/" & sNodo & "/*")
+        ReDim strURLs(XmlNIdm.Count)
+        For i = 0 To XmlNIdm.Count - 1
+            strURLs(i).Id = i + 1
+            strURLs(i).Nombre = Trim(XmlNIdm.Item(i).SelectSingleNode("@Des").Value)
+            strURLs(i).url = Trim(XmlNIdm.Item(i).SelectSingleNode("@Add").Value)
+        Next i
+        XmlNIdm = Nothing
+        CogerURLs = strURLs
+    End Function
 
     Public Sub Escribir_Log(ByRef Texto As String, ByVal iCategoria As Short)
         Dim TiempoActual As String

@@ -158,6 +158,50 @@ Public Class CarruselTests
         Assert.Equal("LEYENDA DE COLORES", leyenda)
     End Sub
 
+    ''' <summary>frmGoles, Actualizar Resultado: el resultado a mano (penaltis vacíos, 0) en Calendario, el grid y el log.</summary>
+    <Fact>
+    Public Sub Manual_corrige_el_resultado_de_un_partido()
+        Dim frm = DirectCast(Arrancar(False), frmChequear)
+        frm.btnPartidos.PerformClick()
+        Dim texto = Responder(Sub() Clic(frm.dgvPar, 0, COL_PAR_RES, "OnCellContentClick"),
+                              Sub(dlg)
+                                  Dim gol = DirectCast(dlg, frmGoles)
+                                  gol.txt_ResLoc.Text = "2"
+                                  gol.txt_ResVis.Text = "1"
+                                  gol.txt_PenLoc.Text = ""
+                                  gol.btnResultado.PerformClick()
+                              End Sub)
+        Assert.Contains("RESULTADO ACTUALIZADO", texto)
+        Assert.Equal("2-1-0", CStr(Valor("SELECT CONCAT(ResLoc, '-', ResVis, '-', PenLoc) FROM Calendario WHERE idCompe = 7001 AND idCal = 7001")))
+        Assert.Equal("2 - 1", frm.dgvPar.Item(COL_PAR_RES, 0).Value)
+        Dim sLog = IO.Directory.GetFiles("/Drasara/Carrusel/Log", "CARRUSEL_ACTUALIZAR_ELVITRA_GOLES_" & Format(Now, "yyyy_MM_dd") & ".log")
+        Assert.Contains("-CAMBIO RESULTADO-MANUAL-Leones - Osos [ ANTES: 0 - 0]   [ AHORA: 2 - 1]", IO.File.ReadAllText(sLog.Single()))
+    End Sub
+
+    ''' <summary>
+    ''' Recepción abre en el navegador http://MAQUINA_ORIGEN/mirarix/post/logf26.php y no escribe nada. Aquí no hay
+    ''' navegador: Mono busca la URL como un programa en el PATH, y uno puesto ahí anota lo que se abre.
+    ''' </summary>
+    <Fact>
+    Public Sub Manual_Recepcion_abre_el_log_F26_de_la_maquina_de_origen()
+        Dim frm = DirectCast(Arrancar(False), frmChequear)
+        Dim sDir = IO.Path.Combine(IO.Path.GetTempPath(), "navegador007")
+        Dim sPagina = sDir & "/http:/" & Maquina_XmlOrigen & "/mirarix/post/logf26.php"
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(sPagina))
+        IO.File.WriteAllText(sPagina, "#!/bin/sh" & vbLf & "echo ""$0"" > " & sDir & "/abierto" & vbLf)
+        Process.Start("chmod", "+x """ & sPagina & """").WaitForExit()
+        Dim sPath = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", sDir & ":" & sPath)
+        Try
+            frm.btnRecepción.PerformClick()
+            Threading.Thread.Sleep(500)
+        Finally
+            Environment.SetEnvironmentVariable("PATH", sPath)
+        End Try
+        Assert.Equal(sDir & "/http://" & Environment.MachineName.ToUpper() & "/mirarix/post/logf26.php", IO.File.ReadAllText(sDir & "/abierto").Trim())
+        IO.Directory.Delete(sDir, True)
+    End Sub
+
     <Fact>
     Public Sub Linea_de_comandos_y_fechas()
         Leer_Linea_Comandos("SERVIDOR=x:&MODOTRABAJO=1&IDUSER=7&NIVELUSER=5")

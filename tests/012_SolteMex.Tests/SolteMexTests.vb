@@ -85,6 +85,37 @@ Public Class SolteMexTests
     End Sub
 
     ''' <summary>
+    ''' Btn3 y Btn4: la URL activa se elige entre las de GSP_CNF_00003.Xml; Btn4 trae entonces la configuración del
+    ''' Flash del servidor (en modo URL, TipoEnvio 1, no copia nada).
+    ''' </summary>
+    <Fact>
+    Public Sub Urls_EligenLaActivaYBtn4ActualizaLaConfiguracion()
+        Dim frm = Menu()
+        Dim cfg = "/Drasara/Config/GSP_CNF_00003.Xml"
+        Dim elegir = Paso(Of FrmSelDir)(Sub(f)
+                                            Marcar(f.CbMaquinas, If(f.CbMaquinas.Items.Count = 2, "Pruebas", "Local"))
+                                            f.CmdAceptar.PerformClick()
+                                        End Sub)
+        Guion(Sub() Pulsar(frm.Btn3), elegir)
+        Assert.Equal(2, Globales.UrlActivaDescarga)
+        Assert.Equal("http://127.0.0.1:8089/drasara/Flash", Globales.strURLsDescarga(Globales.UrlActivaDescarga - 1).url)
+        IO.Directory.CreateDirectory("/Drasara/Flash")
+        IO.File.WriteAllText("/Drasara/Flash/GSP_CNF_00003.Xml", IO.File.ReadAllText(cfg) & "<!-- Flash -->")
+        Try
+            Globales.TipoEnvio = 1
+            Assert.Equal("", Guion(Sub() Pulsar(frm.Btn4), elegir))
+            Assert.DoesNotContain("Flash -->", IO.File.ReadAllText(cfg))
+            Globales.TipoEnvio = 2
+            Guion(Sub() Pulsar(frm.Btn4), elegir)
+            Assert.Contains("Flash -->", IO.File.ReadAllText(cfg))
+        Finally
+            Globales.TipoEnvio = 2
+            IO.File.Delete("/Drasara/Flash/GSP_CNF_00003.Xml")
+            IO.File.Copy(IO.Path.Combine(Www, "garbeto", "config", "GSP_CNF_00003.Xml"), cfg, True)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Un partido de punta a punta desde el menú: se elige, transmisor y carrusel, se prepara e inicia, cuatro saques
     ''' directos (un juego) y se elimina la última jugada. Devuelve las jugadas vivas antes y después de eliminar.
     ''' </summary>
