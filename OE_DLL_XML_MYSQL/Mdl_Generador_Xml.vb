@@ -65,9 +65,16 @@ Module Mdl_Generador_Xml
 
         Try
             Select Case Datos_DLL.TipoXml
-                Case "CAL", "CNC" : iRes = CAL_Generar(sMensaje)
+                Case "CAL", "CNC", "CND" : iRes = CAL_Generar(sMensaje)
                 Case "CSF" : iRes = CSF_Generar(sMensaje)
                 Case "CMP" : iRes = CMP_Generar(sMensaje)
+                Case "CMJ" : iRes = CMJ_Generar(sMensaje)
+                Case "DCG" : iRes = DCG_Generar(sMensaje)
+                Case "POP" : iRes = POP_Generar(sMensaje)
+                Case "PRF" : iRes = PRF_Generar(sMensaje)
+                Case "TCM", "TC1" : iRes = TCM_Generar(sMensaje)
+                Case "CCO" : iRes = CCO_Generar(sMensaje)
+                Case "TPA" : iRes = TPA_Generar(sMensaje)
                 Case "DCO" : iRes = DCO_Generar(sMensaje)
                 Case "CRF", "CR3" : iRes = CRF_Generar(sMensaje)
                 Case "RKG" : iRes = RKG_Generar(sMensaje)

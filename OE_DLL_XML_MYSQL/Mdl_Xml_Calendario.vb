@@ -1,6 +1,7 @@
 ''' <summary>
 ''' CAL: the competition's calendar (file CNC_NNNNN.Xml, as the callers' grids and messages name it), from
 ''' Calendario with the teams' names from Equipos; FAS and JOR (when above 0) narrow it to a phase and round.
+''' CND: the quick calendar 006 queues after each results pass (CND_NNNNN.Xml): without JOR, only the round in play.
 ''' ALI: the aliases (Alias) of the competition and of its teams (ALI_NNNNN.Xml).
 ''' </summary>
 Module Mdl_Xml_Calendario
@@ -15,13 +16,14 @@ Module Mdl_Xml_Calendario
                              " WHERE CAL.idCompe = ? AND (? <= 0 OR CAL.CodFase = ?) AND (? <= 0 OR CAL.Jornada = ?)" &
                              " ORDER BY CAL.CodFase, CAL.Jornada, CAL.Fecha, CAL.Hora, CAL.idCal"
         Dim iFas As Integer = Param_Int("FAS", 0), iJor As Integer = Param_Int("JOR", 0)
+        If Datos_DLL.TipoXml = "CND" AndAlso iJor <= 0 Then Jornada_En_Juego(iCom, iFas, iJor)
         Dim dt As DataTable = Consulta(sSql, iCom, iFas, iFas, iJor, iJor)
         If dt.Rows.Count = 0 Then
             sMensaje = "NO HAY PARTIDOS EN EL CALENDARIO DE LA COMPETICIÓN " & iCom
             Return Codigo_Resultado.Rs_Sin_Datos
         End If
 
-        Dim sArchivo As String = "CNC_" & Format(iCom, "00000") & ".Xml"
+        Dim sArchivo As String = If(Datos_DLL.TipoXml = "CND", "CND_", "CNC_") & Format(iCom, "00000") & ".Xml"
         Dim f As New Fichero_Xml("MIRARIX")
         Escribir_DG(f, iCom, Txt(rCompe, "nbCompe"), Num(rCompe, "idDeporte"), sArchivo)
         f.Abrir("Calendario", "TEM", Txt(rCompe, "Temporada"))
@@ -31,6 +33,16 @@ Module Mdl_Xml_Calendario
         Next
         Return Publicar(f, sArchivo, iCom, Num(rCompe, "idDeporte"), sMensaje)
     End Function
+
+    ''' <summary>The round in play: the last one with a match started or played (idEstado above 0), else the first.</summary>
+    Sub Jornada_En_Juego(ByVal iCom As Integer, ByRef iFas As Integer, ByRef iJor As Integer)
+        Dim dt As DataTable = Consulta("SELECT CodFase, Jornada FROM Calendario WHERE idCompe = ? AND idEstado > 0" &
+                                       " ORDER BY CodFase DESC, Jornada DESC LIMIT 1", iCom)
+        If dt.Rows.Count = 0 Then dt = Consulta("SELECT CodFase, Jornada FROM Calendario WHERE idCompe = ? ORDER BY CodFase, Jornada LIMIT 1", iCom)
+        If dt.Rows.Count = 0 Then Exit Sub
+        iFas = Num(dt.Rows(0), "CodFase")
+        iJor = Num(dt.Rows(0), "Jornada")
+    End Sub
 
     ''' <summary>Opens the PAR element of a Calendario row (with nbEquLoc/nbEquVis from Equipos); the caller closes it.</summary>
     Sub Escribir_Partido(ByVal f As Fichero_Xml, ByVal r As DataRow)

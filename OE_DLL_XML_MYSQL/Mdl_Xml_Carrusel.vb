@@ -3,6 +3,7 @@
 ''' phase FAS / round JOR when given (above 0), else of the day FEC (yyyymmdd, today when absent), each with
 ''' its Carrusel events (goals, cards, state changes) not deleted. CR3: the same for the matches of every
 ''' competition on that day (CR3_NNNNN.Xml, NNNNN the COM the caller passes, 9995).
+''' DCG: the competition's scorers (the "pichichi" 007 asks for), DCG_NNNNN.Xml.
 ''' </summary>
 Module Mdl_Xml_Carrusel
 
@@ -49,6 +50,40 @@ Module Mdl_Xml_Carrusel
             f.Cerrar()
         Next
         Return Publicar(f, sArchivo, iCom, iDeporte, sMensaje)
+    End Function
+
+    ''' <summary>
+    ''' The goals of the competition's Carrusel not deleted, by player: idAccion 1 (goal) and 4 (penalty) count, 3 (own
+    ''' goal) does not, as 007 marks them; most goals first, players level on goals share the place.
+    ''' </summary>
+    Function DCG_Generar(ByRef sMensaje As String) As Short
+        Dim iCom As Integer = Datos_Param.iCom
+        Dim rCompe As DataRow = Sacar_Competicion(iCom)
+        If rCompe Is Nothing Then Return Sin_Competicion(sMensaje)
+        Dim dt As DataTable = Consulta("SELECT CRR.idJugador, CRR.idEquipo, COALESCE(MAX(JUG.nbJugador), MAX(CRR.nbJugador), '') AS nbJugador," &
+                                       " IFNULL(MAX(EQU.nbEquipo),'') AS nbEquipo, COUNT(*) AS Goles, SUM(CRR.idAccion = 4) AS Penaltis" &
+                                       " FROM Carrusel CRR LEFT JOIN Jugadores JUG ON JUG.idJugador = CRR.idJugador" &
+                                       " LEFT JOIN Equipos EQU ON EQU.idEquipo = CRR.idEquipo" &
+                                       " WHERE CRR.idCompe = ? AND CRR.idAccion IN (1, 4) AND IFNULL(CRR.idDeleted, 0) = 0" &
+                                       " GROUP BY CRR.idJugador, CRR.idEquipo ORDER BY Goles DESC, nbJugador", iCom)
+        If dt.Rows.Count = 0 Then
+            sMensaje = "NO HAY GOLES EN EL CARRUSEL DE LA COMPETICIÓN " & iCom
+            Return Codigo_Resultado.Rs_Sin_Datos
+        End If
+
+        Dim sArchivo As String = "DCG_" & Format(iCom, "00000") & ".Xml"
+        Dim f As New Fichero_Xml("MIRARIX")
+        Escribir_DG(f, iCom, Txt(rCompe, "nbCompe"), Num(rCompe, "idDeporte"), sArchivo)
+        f.Abrir("Goleadores", "TEM", Txt(rCompe, "Temporada"))
+        Dim iPuesto As Integer = 0, iGolesAnt As Integer = -1
+        For i As Integer = 0 To dt.Rows.Count - 1
+            Dim r As DataRow = dt.Rows(i)
+            If Num(r, "Goles") <> iGolesAnt Then iPuesto = i + 1
+            iGolesAnt = Num(r, "Goles")
+            f.Elemento("JUG", "PUE", iPuesto, "ID", Txt(r, "idJugador"), "NB", Txt(r, "nbJugador"), "EQU", Txt(r, "idEquipo"),
+                       "NBE", Txt(r, "nbEquipo"), "GOL", Txt(r, "Goles"), "PEN", Txt(r, "Penaltis"))
+        Next
+        Return Publicar(f, sArchivo, iCom, Num(rCompe, "idDeporte"), sMensaje)
     End Function
 
 End Module

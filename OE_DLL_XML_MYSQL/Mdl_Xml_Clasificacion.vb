@@ -4,6 +4,8 @@
 ''' names the file and its DG with that code instead of the competition's. For the race sports (cycling, motor:
 ''' DEPORTES_PRUEBAS) the standings are the stored ones of ClasificacionPruebas (CSF_Pruebas).
 ''' CMP: the end-of-season standings that QUABEFEN/GARRITOR leave in ClasificacionFin (CLFFIN=1), CMP_NNNNN.Xml.
+''' CMJ: after CMP, the end-of-season drivers' / riders' standings of the race sports (003 asks it for 10 and 11):
+''' the last round stored in ClasificacionPruebas, CMJ_NNNNN.Xml.
 ''' DCO: the rankings of the type-8 competitions, DCO_NNNNN.Xml: ClasificacionTenis (tennis) or, for cycling,
 ''' ClasificacionPruebas; round JOR, or the latest when 0.
 ''' </summary>
@@ -24,6 +26,12 @@ Module Mdl_Xml_Clasificacion
         Dim rCompe As DataRow = Sacar_Competicion(Datos_Param.iCom)
         If rCompe Is Nothing Then Return Sin_Competicion(sMensaje)
         Return Clasificacion_Generar(rCompe, "ClasificacionFin", sMensaje)
+    End Function
+
+    Function CMJ_Generar(ByRef sMensaje As String) As Short
+        Dim rCompe As DataRow = Sacar_Competicion(Datos_Param.iCom)
+        If rCompe Is Nothing Then Return Sin_Competicion(sMensaje)
+        Return Pruebas_Generar(rCompe, "CMJ", sMensaje)
     End Function
 
     Private Function Clasificacion_Generar(ByVal rCompe As DataRow, ByVal sTabla As String, ByRef sMensaje As String) As Short

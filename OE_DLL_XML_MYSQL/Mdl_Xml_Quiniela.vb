@@ -2,6 +2,7 @@
 ''' The football pools of the quiniela competition COM (Competiciones of type 10): QUC its calendar
 ''' (QUC_NNNNN.Xml: every round of Quiniela_Jornadas with its matches), QUJ one round JOR with its takings and
 ''' prizes (QUJ_NNNNN_JJ.Xml), and ACTUALIZA_QUI, which writes each match's result and sign from Calendario.
+''' COM=0 (003, 007) is the quiniela in force: the type-10 competition with idEstado 0, as 006 and 034 find it.
 ''' </summary>
 Module Mdl_Xml_Quiniela
 
@@ -11,7 +12,7 @@ Module Mdl_Xml_Quiniela
         " WHERE QUI.idCompeQuiniela = ? AND (? <= 0 OR QUI.JornadaQuiniela = ?) ORDER BY QUI.JornadaQuiniela, QUI.Orden"
 
     Function QUC_Generar(ByRef sMensaje As String) As Short
-        Dim iCom As Integer = Datos_Param.iCom
+        Dim iCom As Integer = Quiniela_Activa(Datos_Param.iCom)
         Dim rCompe As DataRow = Sacar_Competicion(iCom)
         If rCompe Is Nothing Then Return Sin_Competicion(sMensaje)
         Dim dtJor As DataTable = Consulta("SELECT * FROM Quiniela_Jornadas WHERE idCompeQuiniela = ? ORDER BY JornadaQuiniela", iCom)
@@ -36,14 +37,21 @@ Module Mdl_Xml_Quiniela
     End Function
 
     Function QUJ_Generar(ByRef sMensaje As String) As Short
-        Dim iCom As Integer = Datos_Param.iCom
-        Dim iJor As Integer = Param_Int("JOR", 0)
-        If iJor <= 0 Then
-            sMensaje = "FALTA EL PARÁMETRO DE JORNADA (JOR) PARA QUJ"
-            Return Codigo_Resultado.Error_Datos_Incompletos
-        End If
+        Dim iCom As Integer = Quiniela_Activa(Datos_Param.iCom)
         Dim rCompe As DataRow = Sacar_Competicion(iCom)
         If rCompe Is Nothing Then Return Sin_Competicion(sMensaje)
+        ' JOR=0: the round in play, as 034 finds it: the last one dated today or before, else the first.
+        Dim iJor As Integer = Param_Int("JOR", 0)
+        If iJor <= 0 Then
+            Dim dtJ As DataTable = Consulta("SELECT JornadaQuiniela FROM Quiniela_Jornadas WHERE idCompeQuiniela = ? AND Fecha <= ?" &
+                                            " ORDER BY JornadaQuiniela DESC LIMIT 1", iCom, Format(Now, "yyyyMMdd"))
+            If dtJ.Rows.Count = 0 Then dtJ = Consulta("SELECT MIN(JornadaQuiniela) AS JornadaQuiniela FROM Quiniela_Jornadas WHERE idCompeQuiniela = ?", iCom)
+            iJor = Num(dtJ.Rows(0), "JornadaQuiniela")
+        End If
+        If iJor <= 0 Then
+            sMensaje = "NO HAY JORNADAS DE LA QUINIELA " & iCom
+            Return Codigo_Resultado.Rs_Sin_Datos
+        End If
         Dim dtPar As DataTable = Consulta(SQL_PARTIDOS, iCom, iJor, iJor)
         If dtPar.Rows.Count = 0 Then
             sMensaje = "NO HAY PARTIDOS EN LA JORNADA " & iJor & " DE LA QUINIELA " & iCom
@@ -68,6 +76,14 @@ Module Mdl_Xml_Quiniela
         Return Publicar(f, sArchivo, iCom, Num(rCompe, "idDeporte"), sMensaje)
     End Function
 
+    ''' <summary>iCom, or for 0 the quiniela in force (0 when there is none).</summary>
+    Private Function Quiniela_Activa(ByVal iCom As Integer) As Integer
+        If iCom > 0 Then Return iCom
+        Dim dt As DataTable = Consulta("SELECT idCompe FROM Competiciones WHERE idTipoCompe = 10 AND idEstado = 0")
+        If dt.Rows.Count = 0 Then Return 0
+        Return Num(dt.Rows(0), "idCompe")
+    End Function
+
     Private Sub Escribir_Partido_Quiniela(ByVal f As Fichero_Xml, ByVal r As DataRow)
         f.Elemento("PAR", "ORD", Txt(r, "Orden"), "COM", Txt(r, "idCompe"), "IDCAL", Txt(r, "idCal"),
                    "IDL", Txt(r, "idLoc"), "NBL", Nombre_Equipo(r, "Loc"), "IDV", Txt(r, "idVis"), "NBV", Nombre_Equipo(r, "Vis"),
@@ -81,7 +97,7 @@ Module Mdl_Xml_Quiniela
     ''' sign is missing, else how many are (the callers show that count).
     ''' </summary>
     Function ACTUALIZA_QUI(ByRef sMensaje As String) As Short
-        Dim iCom As Integer = Datos_Param.iCom
+        Dim iCom As Integer = Quiniela_Activa(Datos_Param.iCom)
         Dim iJor As Integer = Param_Int("JOR", 0)
         Dim dt As DataTable = Consulta("SELECT QUI.idQuiniela, QUI.JornadaQuiniela, QUI.Orden, QUI.Signo, QUI.NoActualizar," &
                                        " CAL.ResLoc AS CalLoc, CAL.ResVis AS CalVis, CAL.idEstado AS CalEstado FROM Quiniela_Calendario QUI" &

@@ -170,3 +170,39 @@ INSERT IGNORE INTO Listas (idLista, nbLista, idTipoLista) VALUES (30001, 'Ligas 
 DELETE FROM Clasificacion WHERE idCompe = 30003;
 INSERT INTO Clasificacion (idCompe, idEquipo, CodFase, Jornada, Grupo, Puesto, NPuntos, NPartidosJugados) VALUES
   (30003, 30011, 0, 2, '', 1, 6, 2), (30003, 30012, 0, 2, '', 2, 3, 2), (30003, 30013, 0, 2, '', 3, 1, 2);
+
+-- 30002 (motor, sport 10) at the end of the season: CMP (teams, ClasificacionFin) and CMJ (drivers, ClasificacionPruebas).
+CREATE TABLE IF NOT EXISTS ClasificacionFin (idCompe INT NOT NULL DEFAULT 0, KEY (idCompe));
+ALTER TABLE ClasificacionFin ADD COLUMN IF NOT EXISTS idEquipo INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS CodFase INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS Jornada INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS Grupo VARCHAR(10) NOT NULL DEFAULT '',
+  ADD COLUMN IF NOT EXISTS Puesto INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS NPuntos INT NOT NULL DEFAULT 0;
+CREATE TABLE IF NOT EXISTS ClasificacionPruebas (idCompe INT NOT NULL DEFAULT 0, KEY (idCompe));
+ALTER TABLE ClasificacionPruebas ADD COLUMN IF NOT EXISTS idClf INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS Jornada INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS Puesto INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS idPrueba INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS idJugador INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS idEquipo INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS Puntos DECIMAL(10,2) NOT NULL DEFAULT 0;
+DELETE FROM ClasificacionFin WHERE idCompe = 30002;
+INSERT INTO ClasificacionFin (idCompe, idEquipo, CodFase, Jornada, Grupo, Puesto, NPuntos) VALUES
+  (30002, 30011, 0, 2, '', 1, 43), (30002, 30012, 0, 2, '', 2, 30);
+DELETE FROM ClasificacionPruebas WHERE idCompe = 30002;
+INSERT INTO ClasificacionPruebas (idCompe, idClf, Jornada, Puesto, idPrueba, idJugador, idEquipo, Puntos) VALUES
+  (30002, 1, 2, 1, 2, 101, 30011, 43), (30002, 1, 2, 2, 2, 201, 30012, 30);
+-- 30001: the goals of rounds 1-2 in the carousel (DCG: goals and penalties count, the own goal does not).
+CREATE TABLE IF NOT EXISTS Carrusel (idCarrusel INT NOT NULL AUTO_INCREMENT PRIMARY KEY);
+ALTER TABLE Carrusel ADD COLUMN IF NOT EXISTS idCompe INT, ADD COLUMN IF NOT EXISTS idCal INT, ADD COLUMN IF NOT EXISTS idAccion INT,
+  ADD COLUMN IF NOT EXISTS Parte INT, ADD COLUMN IF NOT EXISTS Minuto INT, ADD COLUMN IF NOT EXISTS idEquipo INT,
+  ADD COLUMN IF NOT EXISTS idJugador INT, ADD COLUMN IF NOT EXISTS nbJugador VARCHAR(100), ADD COLUMN IF NOT EXISTS idDeleted INT DEFAULT 0;
+DELETE FROM Carrusel WHERE idCompe = 30001;
+INSERT INTO Carrusel (idCompe, idCal, idAccion, Parte, Minuto, idEquipo, idJugador, nbJugador, idDeleted) VALUES
+  (30001, 1, 1, 1, 12, 30011, 109, 'Jugador 1-09', 0), (30001, 1, 4, 2, 70, 30011, 109, 'Jugador 1-09', 0),
+  (30001, 2, 1, 1, 30, 30013, 309, 'Jugador 3-09', 0), (30001, 2, 3, 2, 88, 30013, 409, 'Jugador 4-09', 0),
+  (30001, 3, 1, 1, 5, 30012, 209, 'Jugador 2-09', 0), (30001, 4, 1, 2, 60, 30011, 110, 'Jugador 1-10', 0);
+-- TPA's time zones (the other tables it writes, Paises and Televisiones, hold other parts' rows too).
+CREATE TABLE IF NOT EXISTS TimeZones (idZona INT NOT NULL PRIMARY KEY);
+ALTER TABLE TimeZones ADD COLUMN IF NOT EXISTS UTCVerano VARCHAR(10) NOT NULL DEFAULT '', ADD COLUMN IF NOT EXISTS UTCInvierno VARCHAR(10) NOT NULL DEFAULT '';
+INSERT IGNORE INTO TimeZones (idZona, UTCVerano, UTCInvierno) VALUES (30001, '+2', '+1');
+-- The list of job 10 (CCO) holds the league.
+CREATE TABLE IF NOT EXISTS Listas_Items (idLista INT NOT NULL DEFAULT 0, KEY (idLista));
+ALTER TABLE Listas_Items ADD COLUMN IF NOT EXISTS idItem INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS idTipoItem INT NOT NULL DEFAULT 0;
+INSERT INTO Listas_Items (idLista, idItem, idTipoItem) SELECT 30001, 30001, 0 FROM DUAL
+  WHERE NOT EXISTS (SELECT 1 FROM Listas_Items WHERE idLista = 30001 AND idItem = 30001);

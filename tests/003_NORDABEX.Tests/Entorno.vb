@@ -107,6 +107,12 @@ Friend Module Entorno
         Return -1
     End Function
 
+    ''' <summary>In FrmTransmisor: the first transmitter, accepted.</summary>
+    Friend Sub Elegir_Transmisor(t As FrmTransmisor)
+        t.cbTra.SelectedIndex = 0
+        t.btnAceptar.PerformClick()
+    End Sub
+
     ''' <summary>In frmXml_Compe: the machine of this host as transmitter, every date, and competition iCom ticked.</summary>
     Friend Sub Marcar_Competicion(frm As frmXml_Compe, iCom As Integer)
         Clic(frm.dgvTrans, Fila(frm.dgvTrans, "Maquina", UCase(Environment.MachineName)))

@@ -130,14 +130,84 @@ Public Class NordabexTests
     <Fact>
     Public Sub Television_TTV_tras_elegir_transmisor()
         Dim frm = Menu()
-        Dim txt = Responder(Of FrmTransmisor)(Sub() frm.btn_TTV.PerformClick(),
-            Sub(t)
-                t.cbTra.SelectedIndex = 0
-                t.btnAceptar.PerformClick()
-            End Sub)
+        IO.File.Delete("/Drasara/Flash/09999/TPA_09999.Xml")
+        Dim txt = Responder(Of FrmTransmisor)(Sub() frm.btn_TTV.PerformClick(), AddressOf Elegir_Transmisor)
         Assert.Equal("c:", Unidad_OnLine)
         Assert.True(IO.File.Exists("/Drasara/Flash/09999/TTV_09999.Xml"))
-        Assert.Contains("TPA", txt)
+        Assert.Contains("<TZ ID=""30001""", IO.File.ReadAllText("/Drasara/Flash/09999/TPA_09999.Xml"))
+        Assert.Contains("FICHEROS GENERADOS", txt)
+    End Sub
+
+    ' Job 6: COM=0 is the quiniela in force (idTipoCompe 10, idEstado 0), JOR=0 its round in play.
+    <Fact>
+    Public Sub Quiniela_QUC_y_QUJ_de_la_quiniela_en_vigor()
+        Dim frm = Menu()
+        Dim sQui = Format(CInt(Valor("SELECT idCompe FROM Competiciones WHERE idTipoCompe = 10 AND idEstado = 0")), "00000")
+        IO.File.Delete("/Drasara/Flash/" & sQui & "/QUC_" & sQui & ".Xml")
+        Dim txt = Responder(Of FrmTransmisor)(Sub() frm.btn_QUI.PerformClick(), AddressOf Elegir_Transmisor)
+        Assert.Contains("FICHEROS GENERADOS", txt)
+        Assert.True(IO.File.Exists("/Drasara/Flash/" & sQui & "/QUC_" & sQui & ".Xml"))
+    End Sub
+
+    ' Job 2: end of season of the motor championship (CMP, then CMJ for sport 10) and the league's scorers (DCG).
+    <Fact>
+    Public Sub Fin_de_temporada_CMJ_y_goleadores_DCG()
+        Dim frm = Menu()
+        Responder(Of frmXml_Compe)(Sub() frm.btn_CMP.PerformClick(),
+            Sub(f)
+                Marcar_Competicion(f, 30002)
+                Mensajes(Sub() f.btnXml.PerformClick())
+                Assert.Equal({"CMP", "CMJ"}, Enumerable.Range(1, 2).Select(Function(i) CStr(f.dgvXml.Item(1, i).Value)))
+                Assert.DoesNotContain("ERROR", Enumerable.Range(1, 2).Select(Function(i) CStr(f.dgvXml.Item(3, i).Value)))
+            End Sub)
+        Assert.Contains("ID=""101""", IO.File.ReadAllText("/Drasara/Flash/30002/CMJ_30002.Xml"))
+        Responder(Of frmXml_Compe)(Sub() frm.btn_DCG.PerformClick(),
+            Sub(f)
+                Marcar_Competicion(f, 30001)
+                Mensajes(Sub() f.btnXml.PerformClick())
+            End Sub)
+        Dim jug = XDocument.Load("/Drasara/Flash/30001/DCG_30001.Xml").Root.Element("Goleadores").Elements("JUG")
+        Assert.Equal({"Jugador 1-09|2|1", "Jugador 1-10|1|2", "Jugador 2-09|1|2", "Jugador 3-09|1|2"}, jug.Select(Function(j) j.@NB & "|" & j.@GOL & "|" & j.@PUE))
+    End Sub
+
+    ' Job 4 in mode 1: the automatic POP (line-ups) and PRF (preview) files of a match with complete line-ups.
+    <Fact>
+    Public Sub Partido_genera_POP_y_PRF()
+        Dim frm = Menu()
+        Responder(Of frmXml_Compe)(Sub() frm.btn_POP_PRF.PerformClick(),
+            Sub(f)
+                Marcar_Competicion(f, 30001)
+                Responder(Of frmXml_Compe_Partidos)(Sub() Clic(f.dgvCom, Fila(f.dgvCom, COL_COM_IDCOM, 30001), COL_COM_COM),
+                    Sub(p)
+                        Clic(p.dgvPar, 1, p.dgvPar.Columns("chkPar").Index)
+                        Assert.Contains("XML GENERADOS", Mensajes(Sub() p.btnAuto.PerformClick()))
+                    End Sub)
+            End Sub)
+        Dim pop = XDocument.Load("/Drasara/Flash/30001/POP_30001_02_01_30013_30014.Xml").Root
+        Assert.Equal({"Cinca UD", "442", "FF0000"}, {pop.Element("EquipoLocal").@Nb, pop.Element("EquipoLocal").@ST, pop.Element("EquipoLocal").@EC1})
+        Assert.Equal(11, pop.Element("EquipoVisitante").Elements("Jugador").Count(Function(j) j.@TIT = "1"))
+        Assert.Contains("Deba CD", IO.File.ReadAllText("/Drasara/Flash/30001/PRF_30001_8.Xml"))
+    End Sub
+
+    ' Jobs 9 and 10 in mode 1: the competitions of all (TCM) and of a client (TC1), and of a list (CCO).
+    <Fact>
+    Public Sub Clientes_TCM_TC1_y_listas_CCO()
+        Dim frm = Menu()
+        Responder(Of frmXml_Clientes_TCM)(Sub() frm.btn_TCM.PerformClick(),
+            Sub(c)
+                Clic(c.dgvCLI, Fila(c.dgvCLI, "idCliente", 30001), c.dgvCLI.Columns("chkCLI").Index)
+                Responder(Of FrmTransmisor)(Sub() c.btnXml_TC1.PerformClick(), AddressOf Elegir_Transmisor)
+                Responder(Of FrmTransmisor)(Sub() c.btnXml_TCM.PerformClick(), AddressOf Elegir_Transmisor)
+            End Sub)
+        Responder(Of FrmXml_CCO)(Sub() frm.btn_CCO.PerformClick(),
+            Sub(c)
+                c.Lst1.SetItemChecked(Enumerable.Range(0, c.Lst1.Items.Count).First(Function(i) c.Lst1.Items(i).Indice = 30001), True)
+                Responder(Of FrmTransmisor)(Sub() c.btnXml.PerformClick(), AddressOf Elegir_Transmisor)
+            End Sub)
+        Dim tc1 = XDocument.Load("/Drasara/Flash/09999/TC1_09999_30001.Xml").Root.Element("ListaCompeticiones").Elements("Competicion")
+        Assert.Equal({"30001"}, tc1.Select(Function(c) c.@ID))
+        Assert.Contains("Des=""Liga NORDABEX""", IO.File.ReadAllText("/Drasara/Flash/09999/TCM_09999.Xml"))
+        Assert.Contains("Liga NORDABEX", IO.File.ReadAllText("/Drasara/Flash/09999/CCO_09999_30001.Xml"))
     End Sub
 
     ' Jobs 9-11 in mode 2: the client list, the competition lists and an old season's calendar.

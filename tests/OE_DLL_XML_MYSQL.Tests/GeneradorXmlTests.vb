@@ -12,7 +12,8 @@ Public Class GeneradorXmlTests
         Directory.CreateDirectory(BASE & "/OnLine")
         Sql("DELETE FROM Competiciones WHERE idCompe IN (99901, 99902)")
         For Each t In {"Calendario", "Clasificacion", "Carrusel", "Quiniela_Calendario", "Estadisticas_OD_Jugadores_Partidos",
-                       "Estadisticas_OD_Equipos_Partidos", "Estadisticas_OD_Jugadores_Acumuladas", "Servicios"}
+                       "Estadisticas_OD_Equipos_Partidos", "Estadisticas_OD_Jugadores_Acumuladas", "Servicios",
+                       "JugadoresTemporadas", "EquiposTemporadas", "CalendarioArbitros"}
             Sql("DELETE FROM " & t & " WHERE idCompe IN (99901, 99902)")
         Next
         Sql("DELETE FROM Quiniela_Calendario WHERE idCompeQuiniela = 99902")
@@ -62,6 +63,9 @@ Public Class GeneradorXmlTests
         Assert.Equal({"1", "2"}, pars.Select(Function(p) p.@JOR).ToArray())
         Assert.Equal("Local FC", pars(0).@NBL)
         Assert.Equal("3", pars(0).@RL)
+        ' CND: only the round in play, the last one with a match started (round 1).
+        Assert.Equal(0S, gen32.Generar_Xml(ado, "CND", "", BASE, "\Flash\", BASE, "\OnLine\", "COM=99901", s))
+        Assert.Equal({"1"}, Leer("Flash/99901/CND_99901.Xml").Element("Calendario").Elements("PAR").Select(Function(p) p.@ID).ToArray())
         Sql("REPLACE INTO Televisiones (idTV, nbTV, abrTV, idTipo, idClase) VALUES (99901, 'Canal XML', 'CX', 1, 1)")
         Assert.Equal(0S, gen32.Generar_Xml(ado, "TTV", "", BASE, "\Flash\", BASE, "\OnLine\", "COM=9999", s))
         Assert.Contains(Leer("Flash/09999/TTV_09999.Xml").Element("Teles").Elements("TELE"), Function(t) t.@NB = "Canal XML")
@@ -81,6 +85,8 @@ Public Class GeneradorXmlTests
         Assert.Equal(0S, Generar("CSF", "COM=99901&FAS=0&JOR=0", s))
         Dim clf = Leer("Flash/99901/CSF_99901.Xml").Element("Clasificaciones").Element("CLF")
         Assert.Equal({"Ana", "Bea"}, clf.Elements("PIL").Select(Function(p) p.@NB).ToArray())
+        Assert.Equal(0S, Generar("CMJ", "COM=99901", s))
+        Assert.Equal("Ana", Leer("Flash/99901/CMJ_99901.Xml").Element("Clasificaciones").Element("CLF").Element("PIL").@NB)
         Assert.Equal(0S, Generar("DCO", "COM=99902&JOR=0", s))
         Assert.Equal("3", Leer("Flash/99902/DCO_99902.Xml").Element("Clasificaciones").Element("CLF").@JOR)
     End Sub
@@ -94,6 +100,12 @@ Public Class GeneradorXmlTests
         Dim par = Leer("Flash/99901/CRR_99901.Xml").Element("Carrusel").Elements("PAR").Single()
         Assert.Equal("1", par.@ID)
         Assert.Equal({"Ana"}, par.Elements("ACC").Select(Function(a) a.@NB).ToArray())
+        ' DCG: goals (1) and penalties (4) count for the scorer, own goals (3) do not.
+        Sql("INSERT INTO Carrusel (idCompe, idCal, idAccion, Parte, Minuto, idEquipo, nbJugador, idDeleted) VALUES " &
+            "(99901, 1, 4, 2, 60, 99901, 'Ana', 0), (99901, 1, 3, 2, 70, 99902, 'Bea', 0)")
+        Assert.Equal(0S, Generar("DCG", "COM=99901", s))
+        Dim jug = Leer("Flash/99901/DCG_99901.Xml").Element("Goleadores").Elements("JUG").Single()
+        Assert.Equal({"Ana", "2", "1"}, {jug.@NB, jug.@GOL, jug.@PEN})
     End Sub
 
     <Fact>
@@ -105,7 +117,8 @@ Public Class GeneradorXmlTests
         Dim s As String = ""
         ' The match of idCal 2 is not finished: one sign is still missing.
         Assert.Equal(1S, Generar("ACTUALIZA_QUI", "COM=99902&JOR=1", s))
-        Assert.Equal(0S, Generar("QUJ", "COM=99902&JOR=1", s))
+        ' JOR=0: the round in play, the last one dated today or before.
+        Assert.Equal(0S, Generar("QUJ", "COM=99902&JOR=0", s))
         Dim jor = Leer("Flash/99902/QUJ_99902_01.Xml").Element("JOR")
         Assert.Equal({"1", "", "M-1"}, jor.Elements("PAR").Select(Function(p) p.@SIG).ToArray())
         Assert.Equal(0S, Generar("QUC", "COM=99902", s))
@@ -148,6 +161,57 @@ Public Class GeneradorXmlTests
                                      " WHERE R.Horainicio = 'CSF_99901.Xml'", con)
             Assert.Contains("<CLF FAS=""1""", CStr(cmd.ExecuteScalar()))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub POP_Alineaciones_Y_PRF_Previa_De_La_Jornada_Por_Jugar()
+        Sql("INSERT INTO JugadoresTemporadas (idCompe, idJugador, idEquipo, Dorsal, idPuesto, idPosicion) VALUES " &
+            "(99901, 99901, 99901, '9', 1, 2), (99901, 99902, 99902, '1', 1, 1), (99901, 99903, 99902, '12', 10, 0)")
+        Sql("INSERT INTO EquiposTemporadas (idCompe, idEquipo, idEquipacion, idSistema) VALUES (99901, 99901, 1, 9991), (99901, 99902, 2, 9991)")
+        Sql("REPLACE INTO Equipaciones (idEquipo, idEquipacion, idPrenda, codColorHtml) VALUES (99902, 2, 1, 'FFFFFF'), (99902, 2, 3, '0000FF')")
+        Sql("REPLACE INTO SistemasJuego (idSistema, nbSistema, idSistemaElvitra) VALUES (9991, '4-3-3', '433')")
+        Sql("REPLACE INTO SistemasPosiciones (idSistema, idPosicion, idPosicionCampo) VALUES (9991, 1, 0), (9991, 2, 9)")
+        Sql("REPLACE INTO Arbitros (idArbitro, nbArbitro) VALUES (99901, 'Colegiado XML')")
+        Sql("INSERT INTO CalendarioArbitros (idCompe, idCal, idOrden, idArbitro) VALUES (99901, 2, 1, 99901)")
+        Sql("UPDATE Calendario SET GSDirecto = 1 WHERE idCompe = 99901 AND idCal = 2")
+        Dim s As String = ""
+        Assert.Equal(CShort(OE_DLL_XML_MYSQL_64.Codigo_Resultado.Rs_Sin_Datos), Generar("POP", "COM=99901&IDCAL=2&DIRECTO=1", s))
+        Assert.Equal(0S, Generar("POP", "COM=99901&IDCAL=2&DIRECTO=99", s))
+        Dim loc = Leer("Flash/99901/POP_99901_01_02_99902_99901.Xml").Element("EquipoLocal")
+        Assert.Equal({"Visitante CF", "433", "FFFFFF", "", "0000FF"}, {loc.@Nb, loc.@ST, loc.@EC1, loc.@EC2, loc.@EC3})
+        Assert.Equal({"1|0", "0|"}, loc.Elements("Jugador").Select(Function(j) j.@TIT & "|" & j.@PS).ToArray())
+        Assert.Equal("9", Leer("Flash/99901/POP_99901_01_02_99902_99901.Xml").Element("EquipoVisitante").Element("Jugador").@PS)
+        ' PRF with COM only: the first round with a match still to play (round 2).
+        Assert.Equal(0S, Generar("PRF", "COM=99901", s))
+        Dim par = Leer("Flash/99901/PRF_99901_02.Xml").Element("Previa").Elements("PAR").Single()
+        Assert.Equal("Colegiado XML", par.Element("ARB").@NB)
+        Assert.Equal({"99902", "99901"}, par.Elements("EQU").Select(Function(e) e.@ID).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub Ficheros_09999_TCM_TC1_CCO_Y_TPA()
+        Sql("UPDATE Competiciones SET idEstado = 0, opcResultados = 1 WHERE idCompe IN (99901, 99902)")
+        Sql("REPLACE INTO Clientes (idCliente, nbCliente, idClienteMaster) VALUES (99901, 'Cliente XML', 99901)")
+        Sql("REPLACE INTO Servicios (idServicio, idCompe, idCliente, siglasProducto, idTabla, idEquipo) VALUES (999012, 99902, 99901, 'CSF', 0, 0)")
+        Sql("DELETE FROM Listas_Items WHERE idLista = 99901")
+        Sql("INSERT INTO Listas_Items (idLista, idItem, idTipoItem) VALUES (99901, 99901, 0)")
+        Sql("REPLACE INTO Paises (Pais, nbPais) VALUES ('XQX', 'País XML')")
+        Sql("REPLACE INTO TimeZones (idZona, UTCVerano, UTCInvierno) VALUES (99901, '+2', '+1')")
+        Dim s As String = ""
+        Assert.Equal(0S, Generar("TCM", "COM=9999", s))
+        ' As 015 reads it: Competiciones/ListaCompeticiones/Competicion, @Des and @RE.
+        Dim doc = XDocument.Load(BASE & "/Flash/09999/TCM_09999.Xml")
+        Dim com = doc.Root.Element("ListaCompeticiones").Elements("Competicion").Single(Function(c) c.@ID = "99901")
+        Assert.Equal({"Liga XML", "1", "3"}, {com.Attribute("Des").Value, com.@RE, com.@DEP})
+        Assert.Equal(0S, Generar("TC1", "COM=9999&CLI=99901", s))
+        Assert.Equal({"99902"}, Leer("Flash/09999/TC1_09999_99901.Xml").Element("ListaCompeticiones").Elements("Competicion").Select(Function(c) c.@ID).ToArray())
+        Assert.Equal(CShort(OE_DLL_XML_MYSQL_64.Codigo_Resultado.Error_Datos_Incompletos), Generar("TC1", "COM=9999", s))
+        Assert.Equal(0S, Generar("CCO", "COM=9999&LISTA=99901&DES=Lista XML", s))
+        Assert.Equal("Liga XML", Leer("Flash/09999/CCO_09999_99901.Xml").Element("Competiciones").Element("COM").@DES)
+        Assert.Equal(0S, Generar("TPA", "COM=9999", s))
+        Dim tpa = Leer("Flash/09999/TPA_09999.Xml")
+        Assert.Contains(tpa.Element("Paises").Elements("PAIS"), Function(p) p.@NB = "País XML")
+        Assert.Contains(tpa.Element("TimeZones").Elements("TZ"), Function(t) t.@ID = "99901" AndAlso t.@UTCV = "+2")
     End Sub
 
     <Fact>
