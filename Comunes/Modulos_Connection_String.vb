@@ -11,7 +11,7 @@ Module Modulos_Connection_String
     Private Const FICHERO_CFG_MYSQL As String = "C:\Drasara\Config\CFG_MYSQL_CONNECTION.Xml"
 
     '*********************************************************************************************
-    ' iTipoConexion: 1, 5 = Access (Jet 4.0), 2 = Access 97 (Jet 3.5), 10 = Access por ODBC, 4 = MySQL
+    ' iTipoConexion: 1, 5 = Access (Jet 4.0), 2 = Access 97 (Jet 3.5), 10 = Access por ODBC, 4 y 6 = MySQL
     ' sTipoAcceso: R = lectura, W = escritura (sólo MySQL). Los que llaman con 4 argumentos escriben.
     '*********************************************************************************************
     Public Function Sacar_String_Conexion(ByVal sUnidadDisco As String, ByVal sDirectorioBD As String, ByVal sNombreBD As String, ByVal iTipoConexion As Short, Optional ByVal sTipoAcceso As String = "W") As String
@@ -25,8 +25,9 @@ Module Modulos_Connection_String
                 Sacar_String_Conexion = "Provider = Microsoft.Jet.OLEDB.3.5; Persist Security Info= False; Data Source = " & sUnidadDisco & sDirectorioBD & sNombreBD & ".mdb; Jet OLEDB:Database Password = ;"
             Case 10
                 Sacar_String_Conexion = "Driver={Microsoft Access Driver (*.mdb)};Dbq=" & sUnidadDisco & sDirectorioBD & sNombreBD & ".mdb; Uid=Admin;Pwd=;"
-            Case 4
-                ' La cadena guardada nombra rallalin_allsports: se cambia por la base pedida.
+            Case 4, 6
+                ' La cadena guardada nombra rallalin_allsports: se cambia por la base pedida. El tipo 6
+                ' (BBDD_MYSQL_SOCCERANALYSIS de 008) es la base MySQL de análisis, en el mismo servidor.
                 Sacar_String_Conexion = Sacar_String_Conexion_XML(sTipoAcceso, sUser).Replace("rallalin_allsports", sNombreBD)
         End Select
     End Function

@@ -320,7 +320,8 @@ Public Class FrmMain
         For Each sArchivo In My.Computer.FileSystem.GetFiles _
          (DirectorioOrigen, Microsoft.VisualBasic.FileIO.SearchOption.SearchAllSubDirectories, String.Format("{0:00000}", CodCompeticionOrigen) & "_*.mdb")
 
-            iPos = InStrRev(sArchivo, "\")
+            ' GetFiles joins the folder and the name with the system's separator ("\" on Windows).
+            iPos = InStrRev(sArchivo, IO.Path.DirectorySeparatorChar)
             If iPos <> 0 Then
                 sNombreArchivo = Mid(sArchivo, iPos + 1)
             Else

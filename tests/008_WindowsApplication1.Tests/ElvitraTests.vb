@@ -108,4 +108,40 @@ Public Class ElvitraTests
         Assert.Equal("Juan Portero-8001-1-1", CStr(Valor("SELECT CONCAT(nbJugador, '-', idEquipo, '-', Dorsal, '-', idDemarcacion) FROM Jugadores WHERE idJugadorElvitra = 8201")))
         Assert.Equal("Lucho-8002-4-0", CStr(Valor("SELECT CONCAT(nbJugador, '-', idEquipo, '-', idDemarcacion, '-', Peso) FROM Jugadores WHERE idJugadorElvitra = 8202")))
     End Sub
+
+    ''' <summary>Casar entrenadores y presidentes (Button4, hidden by its designer: clicked through OnClick): FrmCasarArbitros links team 8001's coach and president to the analysis base (type 6).</summary>
+    <Fact>
+    Public Sub Casar_entrenadores_y_presidentes_con_la_base_de_analisis()
+        Dim frm = Recargar()
+        Dim texto = Responder(Sub() EnDialogo(Of FrmCasarArbitros)(Sub() Pulsar(frm.Button4), Sub(f) f.Btn1.PerformClick()))
+        Assert.Contains("Casados: 2", texto)
+        Assert.Equal("8501-8502", CStr(Valor("SELECT CONCAT(E.idEntrenadorElvitra, '-', P.idPresidenteElvitra) FROM Entrenadores E, Presidentes P WHERE E.idEntrenador = 8001 AND P.idPresidente = 8001")))
+    End Sub
+
+    ''' <summary>Plantillas NBA (Button6): the STATS squad of team 8103 renews the team's season squad and adds the new player.</summary>
+    <Fact>
+    Public Sub Plantillas_NBA_renuevan_la_plantilla_del_equipo()
+        Dim frm = Recargar()
+        IO.Directory.CreateDirectory("/Drasara/stats")
+        Dim texto = ""
+        ConFeed(Sub() texto = Responder(Sub() frm.Button6.PerformClick()), 8093)
+        Assert.Contains("Fin de Proceso", texto)
+        Assert.Equal("8301-7 8302-15", CStr(Valor("SELECT GROUP_CONCAT(CONCAT(idJugador, '-', Dorsal) ORDER BY idJugador SEPARATOR ' ') FROM JugadoresTemporadas WHERE idCompe = 8003 AND idEquipo = 8003")))
+        Assert.Equal("Pivot Nuevo-8402-211-110-20010304-5", CStr(Valor("SELECT CONCAT(nbJugador, '-', idJugadorWeb, '-', Altura, '-', Peso, '-', FechaNac, '-', idDemarcacion) FROM Jugadores WHERE idJugador = 8302")))
+    End Sub
+
+    ''' <summary>Mover partidos (BtnMover, hidden): the bases of competition 8001 are copied as 8002's and their codes rewritten.</summary>
+    <Fact>
+    Public Sub Mover_partidos_copia_las_bases_con_el_codigo_nuevo()
+        Dim frm = Recargar()
+        IO.Directory.CreateDirectory("/Drasara/Partidos/08001")
+        For Each f In {"/Drasara/BasesDatos/08001.mdb", "/Drasara/BasesDatos/Partidos08001.mdb", "/Drasara/Partidos/08001/08001_00_02_8002_8001.mdb"}
+            IO.File.WriteAllText(f, "")
+        Next
+        Teclear(Sub() Pulsar(frm.BtnMover), "8001", "8002")
+        Assert.True(IO.File.Exists("/Drasara/Partidos/08002/08002_00_02_8002_8001.mdb"))
+        Assert.Equal("Integración - Pruebas - Liga Elvitra 008|08002|8002", CStr(Valor("SELECT CONCAT(Descripcion, '|', IdentificadorCompeticion, '|', Nid_Competicion) FROM `08002`.Descripcion")))
+        Assert.Equal("c:\Drasara\Partidos\08002\08002_00_02_8002_8001.mdb", CStr(Valor("SELECT Nombre FROM partidos08002.BasesDeDatos")))
+        Assert.Equal("08002|8002|Integración - Pruebas - ", CStr(Valor("SELECT CONCAT(Competicion, '|', CodCompeticion, '|', Descripcion) FROM `08002_00_02_8002_8001`.DatosGenerales")))
+    End Sub
 End Class

@@ -25,12 +25,12 @@ Friend Module Entorno
         Return frm
     End Function
 
-    ''' <summary>Runs accion with the feed served by feed.py on port 8808.</summary>
-    Friend Sub ConFeed(accion As Action)
-        Using srv = Process.Start(New ProcessStartInfo("python3", """" & IO.Path.Combine(Raiz, "config", "008_WindowsApplication1", "feed.py") & """ 8808") With {.UseShellExecute = False, .RedirectStandardError = True})
+    ''' <summary>Runs accion with the feed served by feed.py on port 8808 (the STATS setting's port is 8093).</summary>
+    Friend Sub ConFeed(accion As Action, Optional puerto As Integer = 8808)
+        Using srv = Process.Start(New ProcessStartInfo("python3", """" & IO.Path.Combine(Raiz, "config", "008_WindowsApplication1", "feed.py") & """ " & puerto) With {.UseShellExecute = False, .RedirectStandardError = True})
             For i = 1 To 50
                 Try
-                    Using c As New Net.Sockets.TcpClient("127.0.0.1", 8808)
+                    Using c As New Net.Sockets.TcpClient("127.0.0.1", puerto)
                         Exit For
                     End Using
                 Catch ex As Net.Sockets.SocketException
@@ -58,7 +58,12 @@ Friend Module Entorno
                        "DELETE FROM Servicios WHERE idServicio BETWEEN 8001 AND 8999",
                        "DELETE FROM PartidosFutbol WHERE idCalElvitra = 808001",
                        "DELETE FROM Conceptos WHERE idTipo = 14 AND idConcepto BETWEEN 8001 AND 8999",
-                       "DELETE FROM CompeticionesUID WHERE idCompeUnico BETWEEN 8001 AND 8999"}
+                       "DELETE FROM CompeticionesUID WHERE idCompeUnico BETWEEN 8001 AND 8999",
+                       "DELETE FROM Entrenadores WHERE idEntrenador BETWEEN 8001 AND 8999",
+                       "DELETE FROM Presidentes WHERE idPresidente BETWEEN 8001 AND 8999",
+                       "DELETE FROM JugadoresTemporadas WHERE idCompe BETWEEN 8001 AND 8999",
+                       "DROP DATABASE IF EXISTS `08002`", "DROP DATABASE IF EXISTS partidos08002",
+                       "DROP DATABASE IF EXISTS `08002_00_02_8002_8001`"}
             Sql(s)
         Next
         Using p = Process.Start(New ProcessStartInfo("sh", "-c ""mariadb < '" & IO.Path.Combine(Raiz, "db", "008_WindowsApplication1.sql") & "'""") With {.UseShellExecute = False})
@@ -137,6 +142,33 @@ Friend Module Entorno
         tmr.Start()
         Try
             abrir()
+        Finally
+            tmr.Stop()
+        End Try
+    End Sub
+
+    ''' <summary>Clicks a button the designer hides (Visible = False), through its OnClick.</summary>
+    Friend Sub Pulsar(b As Button)
+        GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(b, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Runs accion; each InputBox it opens (a plain Form with a TextBox under Mono) gets the next of respuestas.</summary>
+    Friend Sub Teclear(accion As Action, ParamArray respuestas() As String)
+        Dim n = 0
+        Dim tmr As New Timer With {.Interval = 200}
+        AddHandler tmr.Tick, Sub()
+                                 For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType() Is GetType(Form) AndAlso x.Visible).ToList()
+                                     Dim t = f.Controls.OfType(Of TextBox)().FirstOrDefault()
+                                     If t IsNot Nothing AndAlso n < respuestas.Length Then
+                                         t.Text = respuestas(n)
+                                         n += 1
+                                         f.DialogResult = DialogResult.OK
+                                     End If
+                                 Next
+                             End Sub
+        tmr.Start()
+        Try
+            accion()
         Finally
             tmr.Stop()
         End Try
