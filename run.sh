@@ -45,6 +45,8 @@ lay_files() {
   cp "$ROOT/config/GSP_CNF_00112.Xml" /Drasara/Config/   # 006: its machines/transmitters configuration
   # 013: the IRPF letter template, its output folder (c:\Drasara\Doc) and the file the menu copies before it starts it
   mkdir -p /Drasara/Doc /Drasara/Flash/09999
+  mkdir -p /Drasara/F24   # 038 polls it for F24_<id>.Xml
+  touch /Drasara/BasesDatos/BaseModeloPartidoIntegracion_V6.mdb   # 038/008 make each match database from it (data: MariaDB basemodelopartidointegracion_v6)
   mkdir -p /Drasara/stats   # 008: the NBA squad copies (the job skips a team when the folder is missing)
   mkdir -p /Drasara/Flash/11002   # 011's FCP writes into its competition's folder, which the code doesn't make
   cp "$ROOT/config/013_DORBEREL/carta_colaboradores_irpf.rtf" /Drasara/BasesDatos/

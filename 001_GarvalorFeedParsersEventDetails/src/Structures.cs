@@ -96,8 +96,10 @@ namespace Garvalor.Feed.Parsers.EventDetails
         HandlingOnTheLine = 166,
         OffTheBallFoul = 191,
         Dissent = 184,
-        // The names the Garbeto card mapping reads: the same ids where the reason is one above,
-        // ids of their own (900 on) for the reasons this list has no id for.
+        // The names the Garbeto card mapping reads: the same ids where the reason is one above.
+        // 192 and 242 are the hand and obstruction qualifiers of 008's foul reasons (GetRazonFalta:
+        // 192 -> Hand, 242 -> Obstruction). The rest have no id anywhere in the code: ids of their
+        // own (900 on), which no feed sends.
         ForFoul = Foul,
         FightViolentConduct = Fight,
         HandBalloFault = HandBall,
@@ -105,13 +107,13 @@ namespace Garvalor.Feed.Parsers.EventDetails
         SimulatesFall = Simulation,
         Protest = Dissent,
         InapropiateLanguage = FoulAndAbusiveLanguage,
-        HandBallBoneRelated = 900,
+        HandBallBoneRelated = 192,
         ObsceneGestures = 901,
         FakesFall = 902,
         SimulatesInjury = 903,
         SaysWhistlesToDisrupt = 904,
         UnsportingBehavior = 905,
-        Obstruction = 906,
+        Obstruction = 242,
         RemovesOpponentsTradeMark = 907,
         Careless = 908,
         UnsortsmanlikeConductC = 909

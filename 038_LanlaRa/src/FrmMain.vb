@@ -27,7 +27,7 @@ Public Class FrmMain
         Usuario_Win = Environment.UserName
         BaseImportaciones = DiscoBases & DRASARA_BASES & "BaseImportacionesF24.mdb"
         DirectorioXML = DiscoBases & "\Drasara\PartidosXml\"
-        ProgramParser = Application.StartupPath & "\F24toGarbetoDatabase.exe"
+        ProgramParser = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "F24toGarbetoDatabase.exe")
         CommandLineModel = COMMAND_LINE_BY_DEFAULT
 
         AbrirBaseMySqlElvitraES()

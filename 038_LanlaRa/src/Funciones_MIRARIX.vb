@@ -412,7 +412,7 @@ Module Funciones_MIRARIX
                 ' idPosicion to 0 for every player of the team in this competition, so players
                 ' missing from the lineup end up at 0.
                 sSQL = "SELECT Sis, NIDEquipo" & _
-                      " FROM EquiposPEL"
+                      " FROM EquiposPel"
                 rs = New ADODB.Recordset
                 rs.Open(sSQL, bdPartidoADO, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
                 Do While Not rs.EOF

@@ -20,11 +20,9 @@ Module Mdl_Actualizaciones
 
             Try
                 'Calcular las estadisticas antes de copiar las bases de datos.
-                Dim res As New Guid("5E7A6B5E-C2B1-11D7-B17D-0000865227CC")
-                ' The statistics component is created late from its COM class id. If it is not
-                ' registered or EstPart fails, the Catch only sends a warning mail and the copies
-                ' below still run, without recalculated statistics.
-                DllCalcularEst = Activator.CreateInstance(Type.GetTypeFromCLSID(res))
+                ' If the statistics component fails, the Catch only sends a warning mail and the
+                ' copies below still run, without recalculated statistics.
+                DllCalcularEst = New GsEstMix.EstMix
 
                 DllCalcularEst.DiscoBase = DiscoBases
                 DllCalcularEst.EstPart(szPartido)

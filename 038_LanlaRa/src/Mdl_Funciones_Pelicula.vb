@@ -1091,7 +1091,7 @@ Module Mdl_Funciones_Pelicula
         Try
 
 
-            sSql = "SELECT * FROM Pelicula 0"
+            sSql = "SELECT * FROM Pelicula"
             rs = New ADODB.Recordset
             rs.Open(sSql, Globales.bdPartidoADO, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             While Not rs.EOF

@@ -754,7 +754,7 @@ Module Mdl_Pelicula
             End If
 
             ' BORRADO DE LA TABLA DE ALINEACIONES
-            strSql = "SELECT * FROM AlineacionPEL WHERE CodLV = " & Trim(idLV) & " AND Borrado = 1"
+            strSql = "SELECT * FROM AlineacionPel WHERE CodLV = " & Trim(idLV) & " AND Borrado = 1"
             ' Deleting only the still-flagged rows removes players of this side who no longer
             ' appear in the feed.
             rsAli = New ADODB.Recordset

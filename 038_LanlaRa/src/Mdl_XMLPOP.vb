@@ -891,7 +891,7 @@ Module Mdl_XMLPOP
             szLinea = szLinea & ">"
             streamWriter.WriteLine(vbTab & vbTab & szLinea)
 
-            strSQL = "SELECT * FROM AccionesGOL WHERE idPel = " & Trim(rsTemp.Fields("idPel").Value) & " ORDER BY Orden"
+            strSQL = "SELECT * FROM AccionesGol WHERE idPel = " & Trim(rsTemp.Fields("idPel").Value) & " ORDER BY Orden"
             rsAcc = New Recordset
             rsAcc.Open(strSQL, bdPartidoADO)
 

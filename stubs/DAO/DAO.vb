@@ -22,7 +22,7 @@ Namespace DAO
             Return New Database(Name)
         End Function
 
-        ''' <summary>Creates the MariaDB database of the file Name; fails, as DAO does, when it exists.</summary>
+        ''' <summary>Creates the MariaDB database of the file Name (and the empty file); fails, as DAO does, when it exists.</summary>
         Public Function CreateDatabase(ByVal Name As String, ByVal Locale As String, Optional ByVal Options As Object = Nothing) As Database
             Dim con As New ADODB.Connection
             con.Open(CadenaMdb(""))
@@ -30,6 +30,11 @@ Namespace DAO
                 con.Execute("CREATE DATABASE `" & NombreMdb(Name) & "`")
             Finally
                 con.Close()
+            End Try
+            ' As Jet, the file is made too (empty: its data is the database), so File.Exists and copies of it work.
+            Try
+                IO.File.Create(Name).Dispose()
+            Catch ex As Exception
             End Try
             Return New Database(Name)
         End Function

@@ -135,4 +135,33 @@ Public Class LanlaRaTests
                    End Sub)
         Assert.Equal(2, CInt(Valor("SELECT TipoImportacion FROM baseimportacionesf24.Partidos WHERE IdCompeticion = 38001 AND IdPartido = 1")))
     End Sub
+
+    ''' <summary>Comenzar: the F24 file of a finished match is archived and imported into its match database, where
+    ''' 037 (run by the importer) writes the moves; the live POP and final PF5 XML reach Online; the list row ends imported.</summary>
+    <Fact>
+    Public Sub Comenzar_importa_el_F24_del_partido()
+        Valor("DROP DATABASE IF EXISTS `38001_01_01_38001_38002`")
+        For Each f In IO.Directory.GetFiles("/Drasara", "*38001_01_01_38001_38002*", IO.SearchOption.AllDirectories).Concat(
+                      IO.Directory.GetFiles("/Drasara", "*_F24_38501.Xml", IO.SearchOption.AllDirectories))
+            IO.File.Delete(f)
+        Next
+        Importador(Sub(f)
+                       IO.Directory.CreateDirectory("/Drasara/F24")
+                       IO.File.Copy(IO.Path.Combine(Raiz, "config", "038_LanlaRa", "F24_38501.Xml"), "/Drasara/F24/F24_38501.Xml", True)
+                       f.BtnComenzar.PerformClick()
+                       For i = 1 To 1200
+                           If Not IO.File.Exists("/Drasara/F24/F24_38501.Xml") AndAlso f.Timer1.Enabled Then Exit For
+                           Application.DoEvents()
+                           Threading.Thread.Sleep(50)
+                       Next
+                       f.BtnDetener.PerformClick()
+                   End Sub)
+        Assert.Equal("2|7|1 - 0", Valor("SELECT CONCAT(EstadoImportacion, '|', Estado, '|', Resultado) FROM baseimportacionesf24.Partidos WHERE IdCompeticion = 38001 AND IdPartido = 1"))
+        Assert.Single(IO.Directory.GetFiles("/Drasara", "*_F24_38501.Xml", IO.SearchOption.AllDirectories))
+        Assert.Equal("2 22", Valor("SELECT CONCAT((SELECT COUNT(*) FROM `38001_01_01_38001_38002`.JugadasFlow), ' ', (SELECT COUNT(*) FROM `38001_01_01_38001_38002`.Alineacion))"))
+        For Each sXml In {"POP", "PF5"}
+            Dim sRuta = IO.Path.Combine("/Drasara/Online", sXml & "_38001_01_01_38001_38002.Xml")
+            Assert.Contains("EP=""7"" GL=""1"" GV=""0""", IO.File.ReadAllText(sRuta))
+        Next
+    End Sub
 End Class
