@@ -138,3 +138,17 @@ INSERT IGNORE INTO Calendario (idCompe, idCal, CodFase, Jornada, Orden, Fecha, H
 DELETE FROM Clasificacion WHERE idCompe = 30311;
 INSERT INTO Clasificacion (idCompe, idDeporte, Temporada, idEquipo, CodFase, Jornada, Grupo, Puesto, NPuntos, NPartidosJugados) VALUES
   (30311, 3, 2024, 60301, 1, 1, '11', 0, 1, 1), (30311, 3, 2024, 60302, 1, 1, '21', 0, 0, 1);
+-- 6004: SDAPI football league (opcResultados 5, tournament calendar "sdapi6" of the feed, stage Regular Season = phase 1),
+-- two matches linked by their feed ids. 6005: tennis tournament (men's singles) for Casar Torneos, not yet matched.
+ALTER TABLE Competiciones ADD COLUMN IF NOT EXISTS FechaFin VARCHAR(10) NOT NULL DEFAULT '';
+INSERT IGNORE INTO Competiciones (idCompe, nbCompe, idDeporte, Temporada, idEstado, idTipoCompe, idTipoEquipo, Division, opcResultados,
+  idCompeSDAPI, NJornadas, FechaFin) VALUES
+  (6004, 'Liga SDAPI 06', 1, 2024, 0, 1, 1, 0, 5, 'sdapi6', 2, ''), (6005, 'Torneo Previo 06', 12, 2024, 0, 2, 2, 1, 0, '', 1, '20240908');
+INSERT IGNORE INTO CompeticionesFases (idCompe, CodFase, TFases, NJornadas) VALUES (6004, 1, 3, 2);
+INSERT IGNORE INTO Garbeto_Gsm (idCompe, stageSDAPI, nbCompe, idDeporte, idCompeSDAPI, nbRoundGsm) VALUES
+  (6004, '', 'Liga SDAPI 06', 1, 'sdapi6', 'Regular Season=1');
+INSERT IGNORE INTO Equipos (idEquipo, nbEquipo, idDeporte, Pais, idEquipoSDAPI) VALUES
+  (60041, 'Equipo 1', 1, 'ESP', 't6041'), (60042, 'Equipo 2', 1, 'ESP', 't6042');
+INSERT IGNORE INTO Calendario (idCompe, idCal, CodFase, Jornada, Orden, Fecha, Hora, FechaUTC, idLoc, idVis, nbLoc, nbVis, idEstado, idCalSDAPI) VALUES
+  (6004, 1, 1, 1, 1, '20240901', '1200', '2024-09-01T12:00:00', 60041, 60042, 'Equipo 1', 'Equipo 2', 0, 'g6401'),
+  (6004, 2, 1, 2, 1, '20240908', '1200', '2024-09-08T12:00:00', 60042, 60041, 'Equipo 2', 'Equipo 1', 0, 'g6402');

@@ -17,6 +17,7 @@ Public Class FrmMenuPrincipal
         Me.ToolStripMenuItem1.Enabled = False
         Me.CompeticionesElvitraToolStripMenuItem.Enabled = False
         Me.PruebaToolStripMenuItem.Visible = False
+        FormatoProcedencia = FORMATO_TENIS_CASAR_TORNEOS
         Dim I As Int16
         For I = 0 To MdiChildren.Length - 1
             MdiChildren(I).Close()
@@ -724,8 +725,8 @@ Public Class FrmMenuPrincipal
         Me.ToolStripMenuItem1.Enabled = False
         Me.CompeticionesElvitraToolStripMenuItem.Enabled = False
         Me.PruebaToolStripMenuItem.Visible = False
-        ' 1200 is set before FrmTorneos is created. The tournament matching handler opens the same
-        ' form without setting FormatoProcedencia.
+        ' 1200 is set before FrmTorneos is created; the tournament matching handler opens the same
+        ' form with 1201.
         FormatoProcedencia = 1200
         Dim I As Int16
         For I = 0 To MdiChildren.Length - 1

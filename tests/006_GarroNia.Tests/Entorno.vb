@@ -3,9 +3,8 @@ Imports GarroNia
 
 ''' <summary>
 ''' What the tests share: the importer opened once as its start opens it (main form FrmMenuPrincipal, out/Pgm as
-''' working folder laid by ./run.sh setup), its database optaesp_allsports, the STATS feed (feeds/ served by
-''' python3 -m http.server on the config's port 8093 while a job runs) and the answers to the dialogs it opens. The main form is
-''' never closed.
+''' working folder laid by ./run.sh setup), its database optaesp_allsports, the feeds (feeds/, served by feeds/servidor.py on the
+''' config's ports while a job runs) and the answers to the dialogs it opens. The main form is never closed.
 ''' </summary>
 Friend Module Entorno
     Friend ReadOnly Raiz As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
@@ -87,7 +86,7 @@ Friend Module Entorno
 
     ''' <summary>Puts back the rows of db/006 that the jobs change, and the STATS selection of a fresh start.</summary>
     Friend Sub Recargar()
-        For Each s In {"DELETE FROM Calendario WHERE idCompe BETWEEN 6001 AND 6003", "DELETE FROM Jugadores WHERE idJugadorElvitra > 6000",
+        For Each s In {"DELETE FROM Calendario WHERE idCompe BETWEEN 6001 AND 6004", "DELETE FROM Competiciones WHERE idCompe = 6005", "DELETE FROM Jugadores WHERE idJugadorElvitra > 6000",
                        "DELETE FROM EnviosPendientes", "DELETE FROM Clasificacion WHERE idCompe IN (6003, 30311)", "DELETE FROM Seguridad"}
             Sql(s)
         Next
@@ -110,18 +109,20 @@ Friend Module Entorno
         Next
         Throw New ArgumentException("no item " & CStr(indice))
     End Sub
-    ''' <summary>Runs accion with the STATS feed (feeds/) served on the config's port 8093.</summary>
+    ''' <summary>Runs accion with the feeds (feeds/) served on the config's ports: STATS 8093, SDAPI 8094, OMO 8089.</summary>
     Friend Sub ConFeeds(accion As Action)
-        Using srv = Process.Start(New ProcessStartInfo("python3", "-m http.server 8093 --bind 127.0.0.1 --directory """ &
-                                  IO.Path.Combine(Raiz, "tests", "006_GarroNia.Tests", "feeds") & """") With {.UseShellExecute = False, .RedirectStandardError = True})
-            For i = 1 To 50
-                Try
-                    Using c As New Net.Sockets.TcpClient("127.0.0.1", 8093)
-                        Exit For
-                    End Using
-                Catch ex As Net.Sockets.SocketException
-                    Threading.Thread.Sleep(100)
-                End Try
+        Using srv = Process.Start(New ProcessStartInfo("python3", """" & IO.Path.Combine(Raiz, "tests", "006_GarroNia.Tests", "feeds", "servidor.py") &
+                                  """ 8093 8094 8089") With {.UseShellExecute = False, .RedirectStandardError = True})
+            For Each puerto In {8093, 8094, 8089}
+                For i = 1 To 50
+                    Try
+                        Using c As New Net.Sockets.TcpClient("127.0.0.1", puerto)
+                            Exit For
+                        End Using
+                    Catch ex As Net.Sockets.SocketException
+                        Threading.Thread.Sleep(100)
+                    End Try
+                Next
             Next
             Try
                 accion()

@@ -4,7 +4,8 @@ Imports GarroNia
 <Collection("GarroNia")>
 Public Class ImportadorTests
 
-    Private ReadOnly DATOS As String = IO.Path.Combine(Raiz, "tests", "006_GarroNia.Tests", "datos")
+    ''' <summary>The OMO feed's file of tennis match 6201 (TAB7), as the download saves it in c:\Drasara\Tenis\.</summary>
+    Private ReadOnly PARTIDO As String = IO.Path.Combine(Raiz, "tests", "006_GarroNia.Tests", "feeds", "omo", "par", "TAB7_6201.Xml")
 
     ''' <summary>Start: the MySQL connection and the folders; job 10: the matched STATS competitions of a sport.</summary>
     <Fact>
@@ -30,7 +31,7 @@ Public Class ImportadorTests
     Public Sub Tenis_actualizar_resultados_carga_los_partidos()
         Dim frm = Menu()
         Recargar()
-        IO.File.Copy(IO.Path.Combine(DATOS, "tenis_partido_6201.Xml"), "/Drasara/Tenis/tenis_partido_6201.Xml", True)
+        IO.File.Copy(PARTIDO, "/Drasara/Tenis/tenis_partido_6201.Xml", True)
         Dim textos = Dialogos(Sub() Clic(frm.TenisActualizarResultados))
         Assert.Contains("procesados: 1", textos)
         Assert.False(IO.File.Exists("/Drasara/Tenis/tenis_partido_6201.Xml"))
@@ -73,7 +74,7 @@ Public Class ImportadorTests
         Recargar()
         IO.File.Delete("/Drasara/Online/CNC_06001.Xml")
         Sql("INSERT INTO EnviosPendientes (idCompe, Siglas, parametros, Enviado) VALUES (6001, 'CAL', 'COM=6001', 0)")
-        IO.File.Copy(IO.Path.Combine(DATOS, "tenis_partido_6201.Xml"), "/Drasara/Tenis/tenis_partido_6201.Xml", True)
+        IO.File.Copy(PARTIDO, "/Drasara/Tenis/tenis_partido_6201.Xml", True)
         Dialogos(Sub()
                      Clic(frm.MnImportar)
                      Esperar(20000, Function() Valor("SELECT Enviado FROM EnviosPendientes") = "1")
@@ -131,6 +132,78 @@ Public Class ImportadorTests
         Dialogos(Sub() casar.Button5.PerformClick())
         Assert.Equal("Regular Season@@--@@1@@0", Valor("SELECT nbConcepto FROM Conceptos WHERE idTipo = 51"))
         casar.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Job 8 (SDAPI): SDAPI › Actualizar Calendario for the ticked league pages through the match feed (_pgNm 1, 2 and the
+    ''' empty page 3) and puts each page's date and final result on the matches linked by their feed ids.
+    ''' </summary>
+    <Fact>
+    Public Sub Sdapi_actualizar_calendario_recorre_las_paginas()
+        Dim frm = Menu()
+        Recargar()
+        Clic(frm.ActualizarCalendarioToolStripMenuItem)
+        Dim res = frm.MdiChildren.OfType(Of FrmResultados)().Single()
+        Elegir(res.CbDep, 1)
+        For i = 0 To res.LstCompe.Items.Count - 1
+            res.LstCompe.SetItemChecked(i, res.LstCompe.Items(i).indice = 6004)
+        Next
+        Assert.Contains("Proceso finalizado", Dialogos(Sub() ConFeeds(Sub() res.BtnAceptar.PerformClick())))
+        Assert.Equal("1:7:2-1:2024-09-01T16:30:00,2:7:3-3:2024-09-08T16:30:00",
+                     Valor("SELECT GROUP_CONCAT(idCal, ':', idEstado, ':', ResLoc, '-', ResVis, ':', FechaUTC ORDER BY idCal) FROM Calendario WHERE idCompe = 6004"))
+        res.Close()
+    End Sub
+
+    ''' <summary>Opens FrmTorneos from item and picks the season 2024 (its tournaments come from the OMO feed), men, singles.</summary>
+    Private Function Torneos(item As ToolStripMenuItem) As FrmTorneos
+        Clic(item)
+        Dim tor = Menu().MdiChildren.OfType(Of FrmTorneos)().Single()
+        Dialogos(Sub()
+                     Elegir(tor.cbTemporada, 2024)
+                     Elegir(tor.CbSex, 1)
+                     Elegir(tor.CbCat, 1)
+                 End Sub)
+        Return tor
+    End Function
+    Private Sub Fila(dg As DataGridView, columna As Integer, valor As String)
+        dg.CurrentCell = dg.Rows.Cast(Of DataGridViewRow)().Single(Function(r) CStr(r.Cells(columna).Value) = valor).Cells(0)
+    End Sub
+
+    ''' <summary>
+    ''' Job 5: Tenis › Descargar partidos de un torneo: the chosen feed tournament's calendar and match files are downloaded,
+    ''' loaded into Calendario and filed under c:\Drasara\Tenis\Torneos\00600.
+    ''' </summary>
+    <Fact>
+    Public Sub Tenis_descargar_un_torneo_carga_sus_partidos()
+        Dim frm = Menu()
+        Recargar()
+        If IO.Directory.Exists("/Drasara/Tenis/Torneos/00600") Then IO.Directory.Delete("/Drasara/Tenis/Torneos/00600", True)
+        Dim textos = ""
+        ConFeeds(Sub()
+                     Dim tor = Torneos(frm.TenisDescargarPartidosDeUnTorneo)
+                     Fila(tor.DG1, 4, "600")
+                     textos = Dialogos(Sub() tor.BtnCasar.PerformClick())
+                     tor.Close()
+                 End Sub)
+        Assert.Contains("procesados: 1", textos)
+        Assert.Equal("6201|7|2|0", Valor("SELECT CONCAT(idCalElvitra, '|', idEstado, '|', ResLoc, '|', ResVis) FROM Calendario WHERE idCompe = 6002 AND idCal = 1"))
+        Assert.True(IO.File.Exists("/Drasara/Tenis/Torneos/00600/tenis_partido_6201.Xml"))
+    End Sub
+
+    ''' <summary>Job 6: Tenis › Casar Torneos de Tenis gives the chosen feed tournament's id to the chosen Garbeto tournament, which then leaves the feed list.</summary>
+    <Fact>
+    Public Sub Tenis_casar_torneos_une_el_torneo_del_feed()
+        Dim frm = Menu()
+        Recargar()
+        ConFeeds(Sub()
+                     Dim tor = Torneos(frm.CasarTorneosDeTenisToolStripMenuItem)
+                     Fila(tor.DG1, 4, "605")
+                     Fila(tor.DG2, 2, "6005")
+                     Dialogos(Sub() tor.BtnCasar.PerformClick())
+                     Assert.Equal({"600"}, tor.DG1.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(4).Value)))
+                     tor.Close()
+                 End Sub)
+        Assert.Equal("605", Valor("SELECT idCompeElvitra FROM Competiciones WHERE idCompe = 6005"))
     End Sub
 
     ''' <summary>Job 9: STATS › Clasificaciones puts the NBA conference and division ranks of the feed on the standings.</summary>
