@@ -33,6 +33,7 @@ Public Class CalleDexTests
     Private Shared Function Carrera(compe As String, ParamArray pasos() As KeyValuePair(Of Type, Action(Of Form))) As String
         Dim frm = Menu()
         ' Cada carrera se narra en una sesión del programa (sus menús Salir acaban con End): empieza sin tablas.
+        ' (bActivate no se toca: FrmMain.Load lo pone a False y FrmMenu.Paint, visible aquí, lo comparte.)
         DsBaseDatos.Tables.Clear()
         Dim todos As New List(Of KeyValuePair(Of Type, Action(Of Form)))
         todos.Add(Paso(Of FrmSelBDC)(Sub(f)
@@ -53,13 +54,10 @@ Public Class CalleDexTests
     End Sub
 
     Private Shared Sub Limpiar(idCompe As Integer)
-        IO.Directory.CreateDirectory("/Drasara/partidos/" & idCompe)
-        For Each f In IO.Directory.GetFiles("/Drasara/partidos/" & idCompe).Concat(IO.Directory.GetFiles("/Drasara/Online", "*_" & idCompe & "_*"))
-            IO.File.Delete(f)
-        Next
-        IO.Directory.CreateDirectory("/Drasara/Comentarios")
-        For Each f In IO.Directory.GetFiles("/Drasara/Comentarios", "*_" & idCompe & "_*")
-            IO.File.Delete(f)
+        For Each d In Drasara("Partidos/" & idCompe).Concat(Drasara("Online")).Concat(Drasara("Comentarios"))
+            For Each f In IO.Directory.GetFiles(d, If(d.EndsWith(CStr(idCompe)), "*", "*_" & idCompe & "_*"))
+                IO.File.Delete(f)
+            Next
         Next
         Sql("DELETE FROM Noticias WHERE idSeccion = 10000 AND idCompe = " & idCompe)
         Sql("DELETE FROM Comentarios WHERE idCompe = " & idCompe & " AND usrModif <> ''")
@@ -83,6 +81,11 @@ Public Class CalleDexTests
         Menu()
         Dim cfg = IO.Path.GetTempFileName()
         IO.File.WriteAllText(cfg, "<Configuracion><URLConfiguraciones><url>" & URL & "</url></URLConfiguraciones></Configuracion>")
+        ' Si junto a /Drasara/TMP (run.sh) queda otra /Drasara/Tmp, "c:\DRASARA\TMP" nombra dos carpetas: Mono deja la
+        ' descarga en una y la copia la busca en la otra. Mientras baja, solo queda la que el código nombra.
+        Dim aparte = IO.Directory.GetDirectories("/Drasara").Where(Function(d) IO.Path.GetFileName(d).ToUpper() = "TMP" AndAlso
+                                                                     IO.Path.GetFileName(d) <> "TMP" AndAlso IO.Directory.Exists("/Drasara/TMP")).ToList()
+        aparte.ForEach(Sub(d) IO.Directory.Move(d, d & ".023"))
         Try
             LeerConfiguracionGeneral(cfg)
             IO.File.Delete("/Drasara/Config/GS_IDM_00025_00009.Xml")
@@ -93,6 +96,7 @@ Public Class CalleDexTests
             Assert.False(IO.File.Exists("/Drasara/Config/GSP_CNF_99999.Xml"))
         Finally
             IO.File.Delete(cfg)
+            aparte.ForEach(Sub(d) IO.Directory.Move(d & ".023", d))
         End Try
     End Sub
 
@@ -120,19 +124,24 @@ Public Class CalleDexTests
                                             f.CmdAceptar.PerformClick()
                                         End Sub),
                 Paso(Of FrmMain)(Sub(f)
+                                     ' Paint prepara la carrera (con sus diálogos) y arranca el hilo de comentarios, que
+                                     ' baja el fichero; se espera con un reloj para no quedar dentro de esos diálogos.
                                      Dim n = 0
-                                     ' Paint prepara la carrera y arranca el hilo de comentarios, que baja el fichero.
-                                     Do Until (f.Timer1.Enabled AndAlso IO.File.Exists("/Drasara/Comentarios/comentarios_idm_0_23001_3.Xml")) Or n > 600
-                                         Esperar(1) : n += 1
-                                     Loop
-                                     f.CmdEnviar.PerformClick()
-                                     f.Timer1.Enabled = False
-                                     Terminar(f)
+                                     Dim reloj As New Timer With {.Interval = 50}
+                                     AddHandler reloj.Tick, Sub()
+                                                                n += 1
+                                                                If (f.Timer1.Enabled AndAlso Fichero("Comentarios/comentarios_idm_0_23001_3.Xml") IsNot Nothing) Or n > 600 Then
+                                                                    reloj.Stop()
+                                                                    f.CmdEnviar.PerformClick()
+                                                                    f.Timer1.Enabled = False
+                                                                    Terminar(f)
+                                                                End If
+                                                            End Sub
+                                     reloj.Start()
                                  End Sub))
-        Assert.True(IO.File.Exists("/Drasara/partidos/23001/Xml_23001_00_03_23001.Xml"))
-        Assert.Contains("<NombreCarrera>GP 023</NombreCarrera>", IO.File.ReadAllText("/Drasara/partidos/23001/Xml_23001_00_03_23001.Xml"))
-        Assert.True(IO.File.Exists("/Drasara/Online/POB_23001_03.Xml"))
-        Assert.Contains("Comentario descargado de la redaccion", IO.File.ReadAllText("/Drasara/Online/PC1_23001_03.Xml"))
+        Assert.Contains("<NombreCarrera>GP 023</NombreCarrera>", Leer("Partidos/23001/Xml_23001_00_03_23001.Xml"))
+        Assert.NotNull(Fichero("Online/POB_23001_03.Xml"))
+        Assert.Contains("Comentario descargado de la redaccion", Leer("Online/PC1_23001_03.Xml"))
         Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM Noticias WHERE idSeccion = 10000 AND idCompe = 23001 AND idAccion = 23001")))
         Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM Comentarios WHERE idCompe = 23001 AND usrModif = '2300101'")))
     End Sub
@@ -161,7 +170,7 @@ Public Class CalleDexTests
                                         f.TimerDaytona.Enabled = False
                                         Terminar(f)
                                     End Sub))
-        Assert.Contains("Salida en Indy 023", IO.File.ReadAllText("/Drasara/partidos/23003/Xml_23003_00_02_23003.Xml"))
+        Assert.Contains("Salida en Indy 023", Leer("Partidos/23003/Xml_23003_00_02_23003.Xml"))
         Assert.True(CInt(Valor("SELECT COUNT(*) FROM Envios_Resultados WHERE TipoEnvio LIKE '%23002'")) > 0, msgs)
         Assert.True(CInt(Valor("SELECT COUNT(*) FROM Envios_Ficheros WHERE idFicheroEnviado LIKE '%23002' AND FicheroEnviado LIKE '%Salida en Indy 023%'")) > 0)
     End Sub
@@ -190,7 +199,7 @@ Public Class CalleDexTests
         End Try
         Assert.Equal(1, iTipoCarrera)
         Assert.Equal(50, NKMs)
-        Assert.NotEmpty(IO.Directory.GetFiles("/Drasara/Online", "*_23002*"))
+        Assert.NotEmpty(Drasara("Online").SelectMany(Function(d) IO.Directory.GetFiles(d, "*_23002*")))
         Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM Noticias WHERE idSeccion = 10000 AND idCompe = 23002")))
     End Sub
 
@@ -200,7 +209,9 @@ Public Class CalleDexTests
         If CInt(Valor("SELECT COUNT(*) FROM Noticias WHERE idSeccion = 10000 AND idCompe = 23001")) = 0 Then
             CarreraF1_GuardaLaCarreraEnviaLosXmlYGuardaLosComentariosBajados()   ' la carrera guardada que se rehace
         End If
-        IO.File.Delete("/Drasara/Online/POB_23001_03.Xml")
+        For Each d In Drasara("Online")
+            IO.File.Delete(d & "/POB_23001_03.Xml")
+        Next
         Dim msgs = Guion(Sub() frm.Btn_Compe.PerformClick(),
                          Paso(Of FrmSelBDC)(Sub(f)
                                                 Marcar(f.LstDescripcion, "Formula 1 023")
@@ -208,7 +219,7 @@ Public Class CalleDexTests
                                                 f.Close()
                                             End Sub),
                          Transmisor("TRANSMISOR23"))
-        Assert.True(IO.File.Exists("/Drasara/Online/POB_23001_03.Xml"), msgs)
+        Assert.True(Fichero("Online/POB_23001_03.Xml") IsNot Nothing, msgs)
     End Sub
 
     <Fact>
@@ -252,12 +263,17 @@ Public Class CalleDexTests
         DiscoBase = "c:"
         NbArchivoPartido = "Xml_23001_00_03_23001.Xml"
         NombrePartido = Replace(Replace(NbArchivoPartido, ".Xml", ""), "Xml_", "POB_")
-        IO.Directory.CreateDirectory("/Drasara/partidos/23001")
-        IO.File.WriteAllText("/Drasara/partidos/23001/Xml_23001_00_03_23001_2024_03_10_16_00_00.Xml", "<NewDataSet />")
+        ' La lista sale de "\drasara\partidos\": la carpeta con esas letras si también hay otra Partidos. La copia se
+        ' deja ahí con mv, pues Mono (MONO_IOMAP) llevaría lo escrito a la primera carpeta que encuentra.
+        Dim copia = "Xml_23001_00_03_23001_2024_03_10_16_00_00.Xml"
+        Dim dirs = Drasara("partidos/23001")
+        Dim tmp = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(tmp, "<NewDataSet />")
+        Process.Start("mv", tmp & " " & IO.Path.Combine(If(dirs.FirstOrDefault(Function(d) d.StartsWith("/Drasara/partidos/")), dirs(0)), copia)).WaitForExit()
         Dim frm As New FrmRecuperarCopia
         frm.Show()
         Esperar(20)
-        Assert.Contains("Xml_23001_00_03_23001_2024_03_10_16_00_00.Xml", frm.ListFiles.Items.Cast(Of Object).Select(Function(x) x.ToString()))
+        Assert.Contains(copia, frm.ListFiles.Items.Cast(Of Object).Select(Function(x) x.ToString()))
         frm.Close()
     End Sub
     <Fact>

@@ -28,6 +28,29 @@ Friend Module Entorno
         Threading.Thread.Sleep(1000)
     End Sub
 
+    ''' <summary>
+    ''' Las carpetas que "c:\Drasara\" &amp; ruta puede nombrar: en Linux la primera carpeta puede estar varias veces con
+    ''' otras mayúsculas (partidos y Partidos) y el programa usa la que le da Mono; se crean las que falten de ruta.
+    ''' </summary>
+    Friend Function Drasara(ruta As String) As String()
+        Dim primera = ruta.Split("/"c)(0)
+        Dim resto = ruta.Substring(primera.Length)
+        Dim hay = IO.Directory.GetDirectories("/Drasara").Where(Function(d) String.Equals(IO.Path.GetFileName(d), primera, StringComparison.OrdinalIgnoreCase)).ToList()
+        If hay.Count = 0 Then hay.Add("/Drasara/" & primera)
+        Return hay.Select(Function(d) IO.Directory.CreateDirectory(d & resto).FullName).ToArray()
+    End Function
+
+    ''' <summary>El fichero "c:\Drasara\" &amp; ruta en la carpeta donde esté, o Nothing.</summary>
+    Friend Function Fichero(ruta As String) As String
+        Return Drasara(IO.Path.GetDirectoryName(ruta)).Select(Function(d) IO.Path.Combine(d, IO.Path.GetFileName(ruta))).FirstOrDefault(AddressOf IO.File.Exists)
+    End Function
+
+    Friend Function Leer(ruta As String) As String
+        Dim f = Fichero(ruta)
+        Assert.True(f IsNot Nothing, ruta)
+        Return IO.File.ReadAllText(f)
+    End Function
+
     Friend Sub Esperar(veces As Integer)
         For i = 1 To veces
             Application.DoEvents()
