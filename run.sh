@@ -83,8 +83,9 @@ case "${1:-}" in
     # one test project at a time: they share MariaDB and the local servers' ports
     xvfb-run -a env LD_PRELOAD="$WINPATHS" dotnet test "$ROOT/Suite.slnx" --no-build -nologo -m:1 ;;
   menu|029|[0-9][0-9][0-9])
-    # The programs run as on the Spanish desktops they were written for: dates and numbers in es-ES.
-    export LANG=es_ES.UTF-8
+    # The programs run as on the Spanish desktops they were written for: dates and numbers in es-ES. The C
+    # library's numbers stay in C: under an es_ES LC_NUMERIC the MariaDB ODBC driver sends decimals as "1,7".
+    export LANG=es_ES.UTF-8 LC_NUMERIC=C
     ;;&
   menu|029)
     shift

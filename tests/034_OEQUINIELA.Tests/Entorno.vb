@@ -3,8 +3,8 @@ Imports OE_QUINIELA
 
 ''' <summary>
 ''' What the tests share: the pools opened once as the menu starts it (main form frmQuiniela, the menu's command
-''' line, out/Pgm as working folder laid by ./run.sh setup), the data of db/034 reloaded before each test, and the
-''' answers to the message boxes it opens. The form is never closed: its FormClosing ends the process.
+''' line, out/Pgm as working folder laid by ./run.sh setup, es-ES as run.sh gives), the data of db/034 reloaded
+''' before each test, and the answers to the message boxes it opens. The form is never closed: its FormClosing ends the process.
 ''' </summary>
 Friend Module Entorno
     Friend ReadOnly Raiz As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
@@ -12,6 +12,8 @@ Friend Module Entorno
 
     Friend Function Quiniela() As frmQuiniela
         Dim frm = OE_QUINIELA.My.MyProject.Forms.frmQuiniela
+        Globalization.CultureInfo.DefaultThreadCurrentCulture = New Globalization.CultureInfo("es-ES")   'as run.sh starts it
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.DefaultThreadCurrentCulture
         If Not frm.Visible Then
             Environment.CurrentDirectory = IO.Path.Combine(Raiz, "out", "Pgm")
             AddHandler frm.Load, Sub() LineaComandos = "SERVIDOR=localhost&MODOTRABAJO=2&IDUSER=1&NIVELUSER=99"

@@ -85,7 +85,7 @@ Public Class QuinielaTests
         frm.menuFrmREC.PerformClick()
         Dim rec = frmQUI_REC
         rec.txt_Recaudacion.Text = "1000000"
-        rec.txt_ParaPremios.Text = "550000.5"
+        rec.txt_ParaPremios.Text = "550000,5"
         rec.txt_Bote.Text = "0"
         Assert.Contains("DEBE DE ELEGIR UN TRANSMISOR", Responder(Sub() rec.btnActualizar.PerformClick()))
         Elegir(frm.cbTrans, "c:")
@@ -97,7 +97,7 @@ Public Class QuinielaTests
         Assert.Equal(6L, Valor("SELECT COUNT(*) FROM Quiniela_Cantidades WHERE idCompeQuiniela = 34016 AND JornadaQuiniela = 1"))
         Assert.Equal(100000.25D, CDec(Valor("SELECT Cantidad FROM Quiniela_Cantidades WHERE idCompeQuiniela = 34016 AND JornadaQuiniela = 1 AND idAciertos = 15")))
         Assert.Equal(550000.5D, CDec(Valor("SELECT Premios FROM Quiniela_Jornadas WHERE idCompeQuiniela = 34016 AND JornadaQuiniela = 1")))
-        Assert.Contains("<PREMIO ACI=""15"" CAN=""100000.25"" ACE=""1""", IO.File.ReadAllText(FLASH & "QUJ_34016_01.Xml"))
+        Assert.Contains("<PREMIO ACI=""15"" CAN=""100000,25"" ACE=""1""", IO.File.ReadAllText(FLASH & "QUJ_34016_01.Xml"))
         Assert.True(IO.File.Exists(ONLINE & "QUJ_34016_01.Xml"))
     End Sub
 
