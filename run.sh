@@ -47,6 +47,8 @@ lay_files() {
   mkdir -p /Drasara/Doc /Drasara/Flash/09999
   mkdir -p /Drasara/F24   # 038 polls it for F24_<id>.Xml
   touch /Drasara/BasesDatos/BaseModeloPartidoIntegracion_V6.mdb   # 038/008 make each match database from it (data: MariaDB basemodelopartidointegracion_v6)
+  cp "$ROOT/config/008_WindowsApplication1/OPT_CNF_00001.Xml" /Drasara/Config/   # 008's F24/F7 feed URLs and the F24 parser (037)
+  touch /Drasara/BasesDatos/BaseModeloBasePartidos.mdb   # 008/038 make PartidosNNNNN.mdb from it (data: MariaDB basemodelobasepartidos)
   mkdir -p /Drasara/stats   # 008: the NBA squad copies (the job skips a team when the folder is missing)
   mkdir -p /Drasara/Flash/11002   # 011's FCP writes into its competition's folder, which the code doesn't make
   cp "$ROOT/config/013_DORBEREL/carta_colaboradores_irpf.rtf" /Drasara/BasesDatos/

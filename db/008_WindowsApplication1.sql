@@ -6,16 +6,16 @@ ALTER TABLE Competiciones ADD COLUMN IF NOT EXISTS idDirectosElvitra INT NOT NUL
 ALTER TABLE Competiciones ADD COLUMN IF NOT EXISTS idTemporada INT NOT NULL DEFAULT 0;
 ALTER TABLE Equipos ADD COLUMN IF NOT EXISTS abrEquipo VARCHAR(30) NOT NULL DEFAULT '';
 ALTER TABLE Equipos ADD COLUMN IF NOT EXISTS idEstadio INT NOT NULL DEFAULT 0;
-ALTER TABLE Estadios ADD COLUMN IF NOT EXISTS nbEstadio VARCHAR(100) NOT NULL DEFAULT '';
+ALTER TABLE Estadios ADD COLUMN IF NOT EXISTS nbEstadio VARCHAR(100) NOT NULL DEFAULT '', ADD COLUMN IF NOT EXISTS Capacidad INT NOT NULL DEFAULT 0;
 
 -- Competition 8001 paired with the feed's competition 8023, season 2024; its teams 8001/8002 are feed teams 8101/8102.
 INSERT IGNORE INTO Competiciones (idCompe, nbCompe, idDeporte, Temporada, idEstado, idCompeElvitra, idSeasonElvitra, idDirectosElvitra, idCompeUnico, idTipoCompe)
   VALUES (8001, 'Liga Elvitra 008', 1, 2024, 0, 8023, 2024, 1, 8001, 1);
-INSERT IGNORE INTO Estadios (idEstadio, nbEstadio) VALUES (8001, 'Estadio 008');
+INSERT IGNORE INTO Estadios (idEstadio, nbEstadio, Capacidad) VALUES (8001, 'Estadio 008', 30000);
 INSERT IGNORE INTO Equipos (idEquipo, nbEquipo, idDeporte, idEquipoElvitra, abrEquipo, Pais, idEstadio, idTipoEquipo) VALUES
   (8001, 'Equipo Local 008', 1, 8101, 'LOC', 'ESP', 8001, 1), (8002, 'Equipo Visitante 008', 1, 8102, 'VIS', 'ESP', 8001, 1);
-INSERT IGNORE INTO Calendario (idCompe, idCal, CodFase, Jornada, idLoc, idVis, nbLoc, nbVis, idCalElvitra)
-  VALUES (8001, 1, 0, 1, 8001, 8002, 'Equipo Local 008', 'Equipo Visitante 008', 0);
+INSERT IGNORE INTO Calendario (idCompe, idCal, CodFase, Jornada, idLoc, idVis, nbLoc, nbVis, idCalElvitra, idEstadio, Fecha, Hora)
+  VALUES (8001, 1, 0, 1, 8001, 8002, 'Equipo Local 008', 'Equipo Visitante 008', 0, 8001, '20240817', '21:00');
 
 -- The feed's competitions (FrmBajarXml lists those with idCompeElvitra > 0).
 CREATE TABLE IF NOT EXISTS CompeticionesUID (idCompeUnico INT NOT NULL PRIMARY KEY, idDeporte INT NOT NULL DEFAULT 0,
@@ -90,3 +90,65 @@ CREATE TABLE IF NOT EXISTS `08002_00_02_8002_8001`.DatosGenerales (Competicion V
   Descripcion VARCHAR(255));
 INSERT INTO `08002_00_02_8002_8001`.DatosGenerales SELECT '08001', 8001, 'c:\\Drasara\\Partidos\\08001\\08001_00_02_8002_8001.mdb', NULL
   FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM `08002_00_02_8002_8001`.DatosGenerales);
+
+-- Partidos completos F24 (Button2, 3012) and fichas F07 (BtnFichas, 3011): the match base is made from
+-- BaseModeloPartidoIntegracion_V6.mdb (db/037, columns 008 also fills below) and listed in PartidosNNNNN.mdb, made
+-- from BaseModeloBasePartidos.mdb (database basemodelobasepartidos).
+CREATE DATABASE IF NOT EXISTS basemodelobasepartidos CHARACTER SET utf8mb4;
+CREATE TABLE IF NOT EXISTS basemodelobasepartidos.BasesDeDatos (Descripcion VARCHAR(255), Nombre VARCHAR(255));
+ALTER TABLE basemodelobasepartidos.BasesDeDatos ADD COLUMN IF NOT EXISTS Jornada INT, ADD COLUMN IF NOT EXISTS JornadaFase INT,
+  ADD COLUMN IF NOT EXISTS CodFase INT, ADD COLUMN IF NOT EXISTS CodEliminatoria INT, ADD COLUMN IF NOT EXISTS Documentador1 VARCHAR(100),
+  ADD COLUMN IF NOT EXISTS Documentador2 VARCHAR(100), ADD COLUMN IF NOT EXISTS NidDocumentador1 INT, ADD COLUMN IF NOT EXISTS NidDocumentador2 INT,
+  ADD COLUMN IF NOT EXISTS EquipoLocal VARCHAR(100), ADD COLUMN IF NOT EXISTS EquipoVisitante VARCHAR(100), ADD COLUMN IF NOT EXISTS Fecha VARCHAR(10),
+  ADD COLUMN IF NOT EXISTS FechaDocumentacion VARCHAR(10), ADD COLUMN IF NOT EXISTS Grupo VARCHAR(10);
+-- Kits, systems and positions of a match base's teams (as db/003 makes them in rallalin_allsports); team 8001's first kit.
+CREATE TABLE IF NOT EXISTS Equipaciones (idEquipo INT NOT NULL, idEquipacion INT NOT NULL, idPrenda INT NOT NULL,
+  PRIMARY KEY (idEquipo, idEquipacion, idPrenda));
+ALTER TABLE Equipaciones ADD COLUMN IF NOT EXISTS CodColor INT NOT NULL DEFAULT 0;
+INSERT IGNORE INTO Equipaciones (idEquipo, idEquipacion, idPrenda, CodColor) VALUES (8001, 1, 1, 255), (8001, 1, 2, 16777215), (8001, 1, 3, 0);
+CREATE TABLE IF NOT EXISTS SistemasJuego (idSistema INT NOT NULL PRIMARY KEY);
+ALTER TABLE SistemasJuego ADD COLUMN IF NOT EXISTS idSistemaElvitra VARCHAR(20) NOT NULL DEFAULT '';
+CREATE TABLE IF NOT EXISTS SistemasPosiciones (idSistema INT NOT NULL, idPosicion INT NOT NULL, PRIMARY KEY (idSistema, idPosicion));
+ALTER TABLE SistemasPosiciones ADD COLUMN IF NOT EXISTS idSistemaElvitra VARCHAR(20) NOT NULL DEFAULT '',
+  ADD COLUMN IF NOT EXISTS idPosicionElvitra INT NOT NULL DEFAULT 0;
+ALTER TABLE Calendario ADD COLUMN IF NOT EXISTS GsFicha INT NOT NULL DEFAULT 0;
+-- The F24 match's line-ups (feed players 9001-9011 of team 8001, 9012-9022 of team 8002), known to Jugadores.
+ALTER TABLE Jugadores ADD COLUMN IF NOT EXISTS idJugadorElvitra INT NOT NULL DEFAULT 0;
+INSERT IGNORE INTO Jugadores (idJugador, nbJugador, ncJugador, idDeporte, idEquipo, idJugadorElvitra, idDemarcacion, Dorsal) VALUES
+  (8501, 'Jugador 9001', 'Jugador 9001', 1, 8001, 9001, 1, '1'), (8502, 'Jugador 9002', 'Jugador 9002', 1, 8001, 9002, 2, '2'), (8503, 'Jugador 9003', 'Jugador 9003', 1, 8001, 9003, 2, '3'),
+  (8504, 'Jugador 9004', 'Jugador 9004', 1, 8001, 9004, 2, '4'), (8505, 'Jugador 9005', 'Jugador 9005', 1, 8001, 9005, 2, '5'), (8506, 'Jugador 9006', 'Jugador 9006', 1, 8001, 9006, 3, '6'),
+  (8507, 'Jugador 9007', 'Jugador 9007', 1, 8001, 9007, 3, '7'), (8508, 'Jugador 9008', 'Jugador 9008', 1, 8001, 9008, 3, '8'), (8509, 'Jugador 9009', 'Jugador 9009', 1, 8001, 9009, 3, '9'),
+  (8510, 'Jugador 9010', 'Jugador 9010', 1, 8001, 9010, 4, '10'), (8511, 'Jugador 9011', 'Jugador 9011', 1, 8001, 9011, 4, '11'), (8512, 'Jugador 9012', 'Jugador 9012', 1, 8002, 9012, 1, '1'),
+  (8513, 'Jugador 9013', 'Jugador 9013', 1, 8002, 9013, 2, '2'), (8514, 'Jugador 9014', 'Jugador 9014', 1, 8002, 9014, 2, '3'), (8515, 'Jugador 9015', 'Jugador 9015', 1, 8002, 9015, 2, '4'),
+  (8516, 'Jugador 9016', 'Jugador 9016', 1, 8002, 9016, 2, '5'), (8517, 'Jugador 9017', 'Jugador 9017', 1, 8002, 9017, 3, '6'), (8518, 'Jugador 9018', 'Jugador 9018', 1, 8002, 9018, 3, '7'),
+  (8519, 'Jugador 9019', 'Jugador 9019', 1, 8002, 9019, 3, '8'), (8520, 'Jugador 9020', 'Jugador 9020', 1, 8002, 9020, 3, '9'), (8521, 'Jugador 9021', 'Jugador 9021', 1, 8002, 9021, 4, '10'),
+  (8522, 'Jugador 9022', 'Jugador 9022', 1, 8002, 9022, 4, '11');
+-- What CheckAcciones, GsEstMix.EstPart and ComprobarEventosF24Base (F24 job) read and write in the match base: the ids of
+-- the actions, the team counters, the players of each side (EquipoLocal, EquipoVisitante), the pass/tackle flow per team
+-- and player, fouls and penalties. The model is made by db/037 and db/038, which load after this file.
+CREATE DATABASE IF NOT EXISTS basemodelopartidointegracion_v6 CHARACTER SET utf8mb4;
+USE basemodelopartidointegracion_v6;
+CREATE TABLE IF NOT EXISTS Acciones (IDJugada INT);
+ALTER TABLE Acciones ADD COLUMN IF NOT EXISTS ID INT NOT NULL AUTO_INCREMENT PRIMARY KEY;
+CREATE TABLE IF NOT EXISTS Equipos (ID INT NOT NULL AUTO_INCREMENT PRIMARY KEY);
+ALTER TABLE Equipos ADD COLUMN IF NOT EXISTS CodLV INT, ADD COLUMN IF NOT EXISTS idElvitra INT, ADD COLUMN IF NOT EXISTS NombreEquipo VARCHAR(255),
+  ADD COLUMN IF NOT EXISTS NumJugadas INT, ADD COLUMN IF NOT EXISTS NumTarjetasAmarillas INT, ADD COLUMN IF NOT EXISTS NumTarjetasRojas INT,
+  ADD COLUMN IF NOT EXISTS NumCambios INT, ADD COLUMN IF NOT EXISTS NumCornersAFavor INT, ADD COLUMN IF NOT EXISTS NumCornersEnContra INT,
+  ADD COLUMN IF NOT EXISTS NumFaltasAFavor INT, ADD COLUMN IF NOT EXISTS NumFaltasEnContra INT, ADD COLUMN IF NOT EXISTS NumFueraJuegoAFavor INT,
+  ADD COLUMN IF NOT EXISTS NumFueraJuegoEnContra INT, ADD COLUMN IF NOT EXISTS NumPenaltyAFavor INT, ADD COLUMN IF NOT EXISTS NumPenaltyEnContra INT;
+CREATE TABLE IF NOT EXISTS DatosGenerales (EquipoLocal VARCHAR(255));
+ALTER TABLE DatosGenerales ADD COLUMN IF NOT EXISTS EstadoPartido VARCHAR(50);
+CREATE TABLE IF NOT EXISTS EquipoLocal (Numero INT, NIDJugador INT, idElvitra INT, Nombre VARCHAR(100), NombreEquipo VARCHAR(100),
+  NumTarjetasAmarillas INT, NumTarjetasRojas INT, NumFaltasAFavor INT, NumFaltasEnContra INT, NumFueraJuegoEnContra INT,
+  NumCornersEnContra INT, NumPenaltyAFavor INT, NumPenaltyEnContra INT);
+CREATE TABLE IF NOT EXISTS EquipoVisitante LIKE EquipoLocal;
+CREATE TABLE IF NOT EXISTS EquiposFlow (CodLV INT, idElvitra INT, NombreEquipo VARCHAR(100), NPasesTotales INT, NPasesBuenos INT,
+  NPasesMalos INT, PLS INT, PLSOK INT, PLSMal INT, TKLS INT, TKLSOK INT, TKLSMal INT);
+CREATE TABLE IF NOT EXISTS JugadoresFlow (CodLV INT, idElvitra INT, Dorsal INT, Nombre VARCHAR(100), NPasesTotales INT, NPasesBuenos INT,
+  NPasesMalos INT, PLS INT, PLSOK INT, PLSMal INT, TKLS INT, TKLSOK INT, TKLSMal INT);
+CREATE TABLE IF NOT EXISTS Falta (ID INT NOT NULL AUTO_INCREMENT PRIMARY KEY, IDParte INT, MinutoPartido INT, SegundoPartido INT,
+  MinutoGrabacion INT, SegundoGrabacion INT, EquipoInfractor VARCHAR(255), EquipoReceptor VARCHAR(255), NumJugInfractor INT,
+  NumJugReceptor INT, CodCausa INT, CodTarjeta INT, Categoria INT, CausoLesion INT, Dureza INT, FaltaPeligrosa INT, CoordenadaX INT,
+  CoordenadaY INT, Direccion INT);
+CREATE TABLE IF NOT EXISTS Penalty LIKE Falta;
+USE optaesp_allsports;

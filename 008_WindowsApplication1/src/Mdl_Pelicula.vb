@@ -604,7 +604,7 @@ Module Mdl_Pelicula
             '****************************************************************'
             'Borramos los que no están en el listado de gs.
             '****************************************************************'
-            sSql = "SELECT * FROM AlineacionPEL WHERE CodLV = " + Trim(CStr(idLV)) + " AND Borrado = 1"
+            sSql = "SELECT * FROM AlineacionPel WHERE CodLV = " + Trim(CStr(idLV)) + " AND Borrado = 1"
             RdoAli = New ADODB.Recordset
             RdoAli.Open(sSql, bdPartidoADO, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             While Not RdoAli.EOF

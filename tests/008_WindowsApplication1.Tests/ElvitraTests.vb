@@ -144,4 +144,25 @@ Public Class ElvitraTests
         Assert.Equal("c:\Drasara\Partidos\08002\08002_00_02_8002_8001.mdb", CStr(Valor("SELECT Nombre FROM partidos08002.BasesDeDatos")))
         Assert.Equal("08002|8002|Integración - Pruebas - ", CStr(Valor("SELECT CONCAT(Competicion, '|', CodCompeticion, '|', Descripcion) FROM `08002_00_02_8002_8001`.DatosGenerales")))
     End Sub
+
+    ''' <summary>Partidos completos F24 (Button2, 3012): the F24 of the checked match builds its match base, parsed by 037's F24toGarbetoDatabase.</summary>
+    <Fact>
+    Public Sub Partidos_completos_F24_crean_la_base_del_partido()
+        Dim frm = Recargar()
+        Sql("UPDATE Calendario SET idCalElvitra = 808001, idEstado = 7 WHERE idCompe = 8001 AND idCal = 1")
+        Dim texto = ""
+        ConFeed(Sub() texto = Responder(Sub() EnDialogo(Of FrmLst)(
+            Sub() frm.Button2.PerformClick(),
+            Sub(f)
+                f.Refresh()
+                f.Lst1.SelectedIndex = f.Lst1.Items.Cast(Of Object).ToList.FindIndex(Function(i) i.indice = 8001)
+                f.CbJornada.SelectedIndex = f.CbJornada.Items.Cast(Of Object).ToList.FindIndex(Function(i) i.indice = 1)
+                f.LstPar.SetItemChecked(0, True)
+                f.Btn1.PerformClick()
+            End Sub)))
+        Assert.Matches("^ESTE PROCESO[^|]*\| Proceso de carga de partidos completos ha finalizado", texto)
+        Assert.Equal(1, CInt(Valor("SELECT GsFicha FROM Calendario WHERE idCompe = 8001 AND idCal = 1")))
+        Assert.Equal("1-1-1-11", CStr(Valor("SELECT CONCAT(E.NumJugadas, '-', E.NumTarjetasAmarillas, '-', F.NPasesBuenos, '-', COUNT(L.Numero)) FROM `08001_00_01_8001_8002`.Equipos E, " &
+                                           "`08001_00_01_8001_8002`.EquiposFlow F, `08001_00_01_8001_8002`.EquipoLocal L WHERE E.CodLV = 1 AND F.CodLV = 1 GROUP BY E.ID")))
+    End Sub
 End Class

@@ -63,9 +63,14 @@ Friend Module Entorno
                        "DELETE FROM Presidentes WHERE idPresidente BETWEEN 8001 AND 8999",
                        "DELETE FROM JugadoresTemporadas WHERE idCompe BETWEEN 8001 AND 8999",
                        "DROP DATABASE IF EXISTS `08002`", "DROP DATABASE IF EXISTS partidos08002",
-                       "DROP DATABASE IF EXISTS `08002_00_02_8002_8001`"}
+                       "DROP DATABASE IF EXISTS `08002_00_02_8002_8001`", "DROP DATABASE IF EXISTS partidos08001",
+                       "DROP DATABASE IF EXISTS `08001_00_01_8001_8002`"}
             Sql(s)
         Next
+        For Each f In {"/Drasara/BasesDatos/Partidos08001.mdb", "/Drasara/Partidos/08001/08001_00_01_8001_8002.Mdb"}
+            IO.File.Delete(f)
+        Next
+        IO.File.WriteAllText("/Drasara/BasesDatos/BaseModeloBasePartidos.mdb", "")
         Using p = Process.Start(New ProcessStartInfo("sh", "-c ""mariadb < '" & IO.Path.Combine(Raiz, "db", "008_WindowsApplication1.sql") & "'""") With {.UseShellExecute = False})
             p.WaitForExit()
         End Using
