@@ -166,6 +166,14 @@ INSERT IGNORE INTO Fichas_OD_Estadisticas_W (id, idColumnasWeb, idTipoEstadistic
 -- Last pasted row = team totals; shift it 1 column right (the web's totals row has no starter column).
 INSERT IGNORE INTO Fichas_OD_Config (idColumnasWeb, idTipoEstadisticas, idTipoJugador, DatosEquipo, TotalesUltimaFila, DesplazarUltimaFila, DesplazarNumeroVeces) VALUES
   (2101, 1, 0, 0, 1, 0, 0), (2101, 2, 0, 0, 1, 0, 0);
+-- Handball league 2102 (web columns 2102): the goalkeepers' season table, "saves/shots" per kind in one cell, last row the team's.
+INSERT IGNORE INTO Fichas_OD_Compe (idCompeUnico, idColumnasWeb) VALUES (2102, 2102);
+INSERT IGNORE INTO Fichas_OD_Estadisticas_W (id, idColumnasWeb, idTipoEstadisticas, idTipoJugador, nbDescri, abrDescri, ColumnaGrid, ColumnaGridWeb, ColumnaWebAncho, TipoDatos, Separador) VALUES
+  (2121, 2102, 1, 1, 'Portero', 'Portero', '2', 0, 150, 1, ','), (2122, 2102, 1, 1, 'Paradas / Lanzamientos', 'Par/Lan', '3,4', 1, 50, 10, '/'),
+  (2123, 2102, 1, 1, '7 metros', '7m', '5,6', 2, 50, 10, '/'), (2124, 2102, 1, 1, 'Extremo', 'Ext', '7,8', 3, 50, 10, '/'),
+  (2125, 2102, 1, 1, 'Contraataque', 'CA', '9,10', 4, 50, 10, '/');
+INSERT IGNORE INTO Fichas_OD_Config (idColumnasWeb, idTipoEstadisticas, idTipoJugador, DatosEquipo, TotalesUltimaFila, DesplazarUltimaFila, DesplazarNumeroVeces) VALUES
+  (2102, 1, 1, 0, 1, 0, 0);
 INSERT IGNORE INTO Servicios (idServicio, idCompe, siglasProducto, idTabla, idEquipo) VALUES (2101, 2101, 'DCF', 2101, 0);
 INSERT IGNORE INTO ClasificacionesXml (idTabla, nbTabla, idProtagonista, idTipoOrden, OrderBy, NumeroItems) VALUES (2101, 'MAXIMOS ANOTADORES 21', 2, 2, 'C019', 10);
 INSERT IGNORE INTO ClasificacionesXmlDetalle (idTabla, idDetalle, Columna, SeccionXml, chkFlow) VALUES (2101, 1, 'C019', 'PUN', 0), (2101, 2, 'C002', 'MIN', 0);

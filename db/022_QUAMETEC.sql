@@ -89,11 +89,19 @@ ALTER TABLE ClasificacionPruebas ADD COLUMN IF NOT EXISTS idClf INT NOT NULL DEF
   ADD COLUMN IF NOT EXISTS Tiempo_seg INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS Tiempo_dec INT NOT NULL DEFAULT 0,
   ADD COLUMN IF NOT EXISTS Abandono INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS EtapaAbandono INT NOT NULL DEFAULT 0,
   ADD COLUMN IF NOT EXISTS usrRes VARCHAR(150) NOT NULL DEFAULT '';
+-- The riders' general (written without points) is read back with its points added up: no points is 0.
+ALTER TABLE ClasificacionPruebas ALTER COLUMN Puntos SET DEFAULT 0;
 CREATE TABLE IF NOT EXISTS ClasificacionTenis (idCompe INT NOT NULL DEFAULT 0, KEY (idCompe));
 ALTER TABLE ClasificacionTenis ADD COLUMN IF NOT EXISTS Jornada INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS Puesto INT NOT NULL DEFAULT 0,
   ADD COLUMN IF NOT EXISTS Fecha VARCHAR(8) NOT NULL DEFAULT '', ADD COLUMN IF NOT EXISTS idJugador INT NOT NULL DEFAULT 0,
   ADD COLUMN IF NOT EXISTS Puntos INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS Diferencia INT NOT NULL DEFAULT 0,
   ADD COLUMN IF NOT EXISTS Torneos INT NOT NULL DEFAULT 0;
+-- Points per position of each event (and the fastest-lap tables, idPruebaUnico + 100) that the classification entry reads.
+CREATE TABLE IF NOT EXISTS Puntos (idCompeUnico INT NOT NULL DEFAULT 0, KEY (idCompeUnico));
+ALTER TABLE Puntos ADD COLUMN IF NOT EXISTS HastaTemporada INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS Jornada INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS idTipoProtagonista INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS idPruebaUnico INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS Puesto INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS Puntos INT NOT NULL DEFAULT 0;
+CREATE TABLE IF NOT EXISTS PuntosTipos (idCompeUnico INT NOT NULL, idPruebaUnico INT NOT NULL, PRIMARY KEY (idCompeUnico, idPruebaUnico));
 
 CREATE TABLE IF NOT EXISTS Equipos (idEquipo INT NOT NULL PRIMARY KEY);
 ALTER TABLE Equipos ADD COLUMN IF NOT EXISTS nbEquipo VARCHAR(100) NOT NULL DEFAULT '', ADD COLUMN IF NOT EXISTS abrEquipo VARCHAR(20) NOT NULL DEFAULT '',
@@ -105,7 +113,8 @@ ALTER TABLE Jugadores ADD COLUMN IF NOT EXISTS nbJugador VARCHAR(100) NOT NULL D
   ADD COLUMN IF NOT EXISTS abrJugador VARCHAR(50) NOT NULL DEFAULT '', ADD COLUMN IF NOT EXISTS webJugador VARCHAR(100) NOT NULL DEFAULT '',
   ADD COLUMN IF NOT EXISTS idJugadorWeb VARCHAR(50) NOT NULL DEFAULT '', ADD COLUMN IF NOT EXISTS idJugadorElvitra INT NOT NULL DEFAULT 0,
   ADD COLUMN IF NOT EXISTS Pais VARCHAR(10) NOT NULL DEFAULT '', ADD COLUMN IF NOT EXISTS idDeporte INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS idDemarcacion INT NOT NULL DEFAULT 0;
+  ADD COLUMN IF NOT EXISTS idDemarcacion INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS idEquipo INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS Dorsal VARCHAR(10) NOT NULL DEFAULT '';
 CREATE TABLE IF NOT EXISTS JugadoresTemporadas (idCompe INT NOT NULL, idJugador INT NOT NULL, PRIMARY KEY (idCompe, idJugador));
 ALTER TABLE JugadoresTemporadas ADD COLUMN IF NOT EXISTS idEquipo INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS Dorsal VARCHAR(10) NOT NULL DEFAULT '',
   ADD COLUMN IF NOT EXISTS HastaTemporada INT NOT NULL DEFAULT 0;
@@ -137,9 +146,9 @@ INSERT IGNORE INTO Competiciones (idCompe, nbCompe, idDeporte, Temporada, idTipo
   (22012, 'ATP Ranking 22', 12, 2024, 8, 1, 0, 1, 0, 0, 22012, '', '');
 INSERT IGNORE INTO Equipos (idEquipo, nbEquipo, abrEquipo, Pais, idDeporte) VALUES
   (22101, 'Real Norte 22', 'RNO', 'ESP', 1), (22102, 'Atlético Sur 22', 'ASU', 'ESP', 1), (22109, 'Equipo Ciclista 22', 'ECI', 'ESP', 9);
-INSERT IGNORE INTO Jugadores (idJugador, nbJugador, ncJugador, abrJugador, Pais, idDeporte) VALUES
-  (22201, 'Pedro Ruedas', 'RUEDAS', 'P. Ruedas', 'ESP', 9), (22202, 'Juan Pedales', 'PEDALES', 'J. Pedales', 'ESP', 9),
-  (22301, 'Carlos Raqueta', 'RAQUETA', 'C. Raqueta', 'ESP', 12), (22302, 'Novak Revés', 'REVES', 'N. Revés', 'SRB', 12);
+INSERT IGNORE INTO Jugadores (idJugador, nbJugador, ncJugador, abrJugador, Pais, idDeporte, idEquipo, Dorsal) VALUES
+  (22201, 'Pedro Ruedas', 'RUEDAS', 'P. Ruedas', 'ESP', 9, 22109, '1'), (22202, 'Juan Pedales', 'PEDALES', 'J. Pedales', 'ESP', 9, 22109, '2'),
+  (22301, 'Carlos Raqueta', 'RAQUETA', 'C. Raqueta', 'ESP', 12, 0, ''), (22302, 'Novak Revés', 'REVES', 'N. Revés', 'SRB', 12, 0, '');
 INSERT IGNORE INTO EquiposTemporadas (idCompe, idEquipo) VALUES (22001, 22101), (22001, 22102), (22009, 22109);
 INSERT IGNORE INTO JugadoresTemporadas (idCompe, idJugador, idEquipo, Dorsal) VALUES (22009, 22201, 22109, '1'), (22009, 22202, 22109, '2');
 INSERT IGNORE INTO Calendario (idCompe, idCal, CodFase, Jornada, Orden, Fecha, Hora, idLoc, idVis, nbLoc, nbVis, idEstado) VALUES
@@ -149,6 +158,10 @@ INSERT IGNORE INTO Calendario (idCompe, idCal, CodFase, Jornada, Orden, Fecha, H
 INSERT INTO CalendarioPruebas (idCompe, idCal, idPrueba, idPruebaUnico, nbPrueba, Jornada, Fecha, Hora, idEstado)
   SELECT 22009, 1, 1, 1, 'Etapa', 1, '20240301', '1200', 0 FROM DUAL
   WHERE NOT EXISTS (SELECT 1 FROM CalendarioPruebas WHERE idCompe = 22009 AND idCal = 1 AND idPrueba = 1);
+-- The riders' general classification after the stage (idPruebaUnico 101), worked out when the stage is saved.
+INSERT INTO CalendarioPruebas (idCompe, idCal, idPrueba, idPruebaUnico, nbPrueba, Jornada, Fecha, Hora, idEstado)
+  SELECT 22009, 1, 2, 101, 'General', 1, '20240301', '1200', 0 FROM DUAL
+  WHERE NOT EXISTS (SELECT 1 FROM CalendarioPruebas WHERE idCompe = 22009 AND idCal = 1 AND idPrueba = 2);
 -- The tennis players as the OMO ranking feed names them.
 UPDATE Jugadores SET idJugadorElvitra = idJugador WHERE idJugador IN (22301, 22302);
 -- The column layout of the cycling stage as its web page gives it (position, bib, name, time).

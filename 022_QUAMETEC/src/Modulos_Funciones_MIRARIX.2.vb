@@ -24,7 +24,7 @@ Partial Module Modulos_Funciones_MIRARIX
     ''' </summary>
     Public Function Comprobar_Transmisor_Arrancado() As Boolean
         If UCase(DirectorioOnline) = "REMOTO" Then Return True
-        Return Dir(Unidad_OnLine & DirectorioOnline, FileAttribute.Directory) <> ""
+        Return IO.Directory.Exists(Unidad_OnLine & DirectorioOnline)
     End Function
 
 End Module

@@ -376,14 +376,15 @@ Partial Public Class frmResultados_CLF
         ' Tiempo in seconds is the stage time plus the rider's general time from the previous
         ' round (idPruebaUnico 101), less the bonus seconds for this round (idPruebaUnico 30). For
         ' example, a 15005 s stage plus 36000 s of general time, less a 10 s bonus, gives 50995 s.
-        ' IFNULL means a rider with no bonus row loses nothing.
+        ' IFNULL means a rider with no bonus row loses nothing, and one with no previous general
+        ' (the first stage) adds nothing.
         sqlTmp += ", (ETA.Tiempo_hor * 3600)"
         sqlTmp += "+ (ETA.Tiempo_min * 60) "
         sqlTmp += "+ (ETA.Tiempo_seg)"
         sqlTmp += "  +  "
-        sqlTmp += "+ (GRAL.Tiempo_hor * 3600) "
-        sqlTmp += "+ (GRAL.Tiempo_min * 60) "
-        sqlTmp += "+ (GRAL.Tiempo_seg ) "
+        sqlTmp += "+ (IFNULL(GRAL.Tiempo_hor, 0) * 3600) "
+        sqlTmp += "+ (IFNULL(GRAL.Tiempo_min, 0) * 60) "
+        sqlTmp += "+ (IFNULL(GRAL.Tiempo_seg, 0)) "
         '
         ' ===== Restar las bonificaciones
         '

@@ -172,6 +172,8 @@ Partial Public Class frmResultados_RES
 
             End Select
 
+            ' The events grid (its "Resultados" button opens the classification) shows when it was loaded.
+            dgvPru.Visible = dgvPru.DataSource IsNot Nothing
         End If
 
     End Sub

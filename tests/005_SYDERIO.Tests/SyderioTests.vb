@@ -121,6 +121,58 @@ Public Class SyderioTests
         Sql("DELETE " & CRONICA)
     End Sub
 
+    ''' <summary>The report's line-up editor: the line-up text read into the grids, checked, and its new players kept in the team's squad file.</summary>
+    <Fact>
+    Public Sub Alineacion_de_la_cronica_da_de_alta_los_jugadores_nuevos_en_la_plantilla()
+        For Each x In IO.Directory.GetFiles("/Drasara", "plantilla_0501?.Xml", IO.SearchOption.AllDirectories)
+            IO.File.Delete(x)
+        Next
+        Responder(Of FrmCronica)(Sub() Menu().btnCronica.PerformClick(),
+            Sub(f)
+                Elegir(f.cb1, "Lista cronicas 005")
+                Elegir(f.CbCompe, "Liga 005")
+                f.DateTimePicker1.Value = New Date(2024, 1, 15)
+                Elegir(f.cbPar, "Locales 005 - Visitantes 005")
+                f.TxtEqL.Text = "1.Portero Uno, 5.Defensa Dos (Suplente Tres, min. 60)"
+                f.TxtEqV.Text = "Visitante Uno"
+                Responder(Of FrmAlineacionCronica)(Sub() f.CmdAdd.PerformClick(),
+                    Sub(a)
+                        a.Button1.PerformClick()
+                        Assert.Equal("Suplente Tres|60", a.dgvEql.Item(0, 2).Value & "|" & a.dgvEql.Item(2, 2).Value)
+                        a.Button2.PerformClick()
+                        a.BtnSalvar.PerformClick()
+                    End Sub)
+            End Sub)
+        Assert.Equal("Defensa Dos", strAlineacionL(1).nbJugador)
+        Dim jug = Xml.Linq.XElement.Load(IO.Directory.GetFiles("/Drasara", "plantilla_05011.Xml", IO.SearchOption.AllDirectories).Single()).Elements("Jugador").Last()
+        Assert.Equal("3|Suplente Tres", jug.Attribute("idJugador").Value & "|" & jug.Element("nbJugador").Value)
+    End Sub
+
+    ''' <summary>Generating for the ticked competitions / matches goes over each one in the log.</summary>
+    <Fact>
+    Public Sub Generar_por_competiciones_y_por_partidos_recorre_los_marcados()
+        Dim log = ""
+        Dim msgs = Responder(Of FrmCroCompe)(Sub() Menu().btnCroCompe.PerformClick(),
+            Sub(f)
+                Elegir(f.cb1, "Lista cronicas 005")
+                f.BtnSel.PerformClick()
+                f.btnGenerar.PerformClick()
+                log = String.Join("|", f.lstLog.Items.Cast(Of Object))
+            End Sub)
+        Assert.Contains("INICIO de : 05001 - Liga 005|FIN de : 05001 - Liga 005|FIN DEL PROCESO", log)
+        msgs &= Responder(Of FrmPartidoCro)(Sub() Menu().btnPartidoCro.PerformClick(),
+            Sub(f)
+                Elegir(f.cb1, "Lista cronicas 005")
+                Elegir(f.CbCompe, "Liga 005")
+                f.DateTimePicker1.Value = New Date(2024, 1, 15)
+                f.BtnSel.PerformClick()
+                f.btnGenerar.PerformClick()
+                log = String.Join("|", f.lstLog.Items.Cast(Of Object))
+            End Sub)
+        Assert.Equal("INICIO de : Locales 005 - Visitantes 005|FIN de : Locales 005 - Visitantes 005", log)
+        Assert.Contains("FIN DE PROCESO", msgs)
+    End Sub
+
     ''' <summary>The news the tests add (by its title) with its protagonists and clients.</summary>
     Private Sub Borrar(titulo As String)
         For Each t In {"Noticias_ClientesNoticias", "Noticias_Protagonistas"}

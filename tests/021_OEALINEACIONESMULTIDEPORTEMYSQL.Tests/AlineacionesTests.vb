@@ -123,7 +123,7 @@ Public Class AlineacionesTests
                 Assert.Contains("Elija la Competición y pulse AÑADIR", String.Join(" | ", Mensajes))
                 Elegir(cfg.cb_Unico, 2103)
                 cfg.btnAñadirCOM.PerformClick()
-                Assert.Equal("2102", cfg.txt_idColumnasWeb.Text)
+                Assert.Equal("2103", cfg.txt_idColumnasWeb.Text)
                 Elegir(cfg.cb_DatosEquipo_10, 0) : Elegir(cfg.cb_TotalesUltimaFila_10, 1) : Elegir(cfg.cb_DesplazarUltimaFila_10, 1)
                 cfg.txt_DesplazarNumeroVeces_10.Text = "2"
                 Elegir(cfg.cb_DatosEquipo_20, 0) : Elegir(cfg.cb_TotalesUltimaFila_20, 0)
@@ -139,9 +139,9 @@ Public Class AlineacionesTests
                     End Sub)
             End Sub)
         Assert.Contains("COMPETICIÓN DADA DE ALTA", String.Join(" | ", Mensajes))
-        Assert.Equal(2102, Valor("SELECT idColumnasWeb FROM Fichas_OD_Compe WHERE idCompeUnico = 2103"))
-        Assert.Equal("1|1|2", Valor("SELECT CONCAT(TotalesUltimaFila, '|', DesplazarUltimaFila, '|', DesplazarNumeroVeces) FROM Fichas_OD_Config WHERE idColumnasWeb = 2102 AND idTipoEstadisticas = 1 AND idTipoJugador = 0"))
-        Assert.Equal("8|0|Pts", Valor("SELECT CONCAT(ColumnaGrid, '|', ColumnaGridWeb, '|', abrDescri) FROM Fichas_OD_Estadisticas_W WHERE idColumnasWeb = 2102 AND idTipoEstadisticas = 2"))
+        Assert.Equal(2103, Valor("SELECT idColumnasWeb FROM Fichas_OD_Compe WHERE idCompeUnico = 2103"))
+        Assert.Equal("1|1|2", Valor("SELECT CONCAT(TotalesUltimaFila, '|', DesplazarUltimaFila, '|', DesplazarNumeroVeces) FROM Fichas_OD_Config WHERE idColumnasWeb = 2103 AND idTipoEstadisticas = 1 AND idTipoJugador = 0"))
+        Assert.Equal("8|0|Pts", Valor("SELECT CONCAT(ColumnaGrid, '|', ColumnaGridWeb, '|', abrDescri) FROM Fichas_OD_Estadisticas_W WHERE idColumnasWeb = 2103 AND idTipoEstadisticas = 2"))
     End Sub
 
     ''' <summary>Handball season totals: the squad loaded from the database, goals typed, checked and saved with the goalkeeper.</summary>
@@ -167,6 +167,32 @@ Public Class AlineacionesTests
         Assert.Equal("6|4|2", Valor("SELECT CONCAT(C003, '|', C005, '|', C009) FROM Estadisticas_OD_Jugadores_Acumuladas WHERE idCompe = 2102 AND idJugador = 210301"))
         Assert.Equal(1L, Valor("SELECT COUNT(*) FROM Estadisticas_OD_Jugadores_Acumuladas WHERE idCompe = 2102 AND idJugador = 210302"))
         Assert.Equal("10|6", Valor("SELECT CONCAT(C001, '|', C003) FROM Estadisticas_OD_Equipos_Acumuladas WHERE idCompe = 2102 AND idEquipo = 2103"))
+    End Sub
+
+    ''' <summary>Handball goalkeepers pasted from the web ("saves/shots" cells, team's last row): goals against worked out and saved.</summary>
+    <Fact>
+    Public Sub Balonmano_porteros_pegados_desde_la_web()
+        Recargar()
+        EnDialogo(Of frmEstadisticas_BM)(Sub() Menu().btnAcumuladasBM.PerformClick(),
+            Sub(est)
+                Elegir(est.cbCom, 2102)
+                Elegir(est.cbEqu, 2103)
+                Elegir(est.cbTrans, 21)
+                est.btnCargar.PerformClick()
+                est.dgvEST_EQU.Item(3, 0).Value = "10"
+                Assert.True(est.chkTotalesPOR.Checked)
+                Clipboard.SetText(Tabla_Web("PEREZ, Gonzalo|12/30|2/5|4/10|6/15", "Equipo|12/30|2/5|4/10|6/15"))
+                est.btnPegarPOR.PerformClick()
+                est.btnComprobarPegarPOR.PerformClick()
+                Assert.Equal(1, est.dgvEST_POR.RowCount)
+                Assert.Equal("Gonzalo PEREZ", est.dgvEST_POR.Item(2, 0).Value)
+                Assert.Equal("30", est.dgvEST_EQU_POR.Item(4, 0).Value)
+                est.btnComprobar.PerformClick()
+                Assert.True(est.btnGrabar.Enabled, String.Join(" | ", Mensajes))
+                Assert.Equal("18", est.dgvEST_POR.Item(17, 0).Value)
+                est.btnGrabar.PerformClick()
+            End Sub)
+        Assert.Equal("12|30|2|5|18|3", Valor("SELECT CONCAT(C024, '|', C025, '|', C026, '|', C027, '|', C038, '|', C039) FROM Estadisticas_OD_Jugadores_Acumuladas WHERE idCompe = 2102 AND idJugador = 210302"))
     End Sub
 
     ''' <summary>The check of a basketball box score: quarter results first, five starters, each player's and the team's points from the shots.</summary>

@@ -45,6 +45,31 @@ Public Class QuametecTests
     End Sub
 
     <Fact>
+    Public Sub Clasificacion_de_la_etapa_se_graba_con_la_general()
+        Recargar()
+        Dim f = Menu()
+        Dim msgs = Dialogo(Of frmResultados_RES)(Sub() f.Button8.PerformClick(),
+            Sub(r)
+                Clic(r.dgvDep, Fila(r.dgvDep, "idConcepto", 9))
+                Clic(r.dgvCom, Fila(r.dgvCom, "idCompe", 22009))
+                Elegir(r.cbJornadas, 1)
+                Assert.True(r.dgvPru.Visible)
+                r.btnTransmisor.PerformClick()
+                Clic(r.dgvTrans, Fila(r.dgvTrans, "Maquina", Environment.MachineName.ToUpper()))
+                Dialogo(Of frmResultados_CLF)(Sub() Clic(r.dgvPru, 0, r.dgvPru.Columns("BotonRes").Index),
+                    Sub(c)
+                        Clic(c.dgvJUG, Fila(c.dgvJUG, "ncJugador", "RUEDAS"))
+                        c.txt_Tiempo_Hor.Text = "4" : c.txt_Tiempo_Min.Text = "0" : c.txt_Tiempo_Seg.Text = "10"
+                        c.btnAceptar.PerformClick()
+                        c.btnGrabar.PerformClick()
+                    End Sub)
+            End Sub)
+        ' The stage (idClf 1) and, asked for, the riders' general after it (idClf 99, event 101): both finished.
+        Assert.True("1:1:22109:4:0:10|99:101:22109:4:0:10" = Valor("SELECT GROUP_CONCAT(CONCAT_WS(':', idClf, idPruebaUnico, idEquipo, Tiempo_hor, Tiempo_min, Tiempo_seg) ORDER BY idClf SEPARATOR '|') FROM ClasificacionPruebas WHERE idCompe = 22009 AND idJugador = 22201"), msgs)
+        Assert.Equal("7,7", Valor("SELECT GROUP_CONCAT(idEstado ORDER BY idPrueba) FROM CalendarioPruebas WHERE idCompe = 22009"))
+    End Sub
+
+    <Fact>
     Public Sub Tarea_abierta_graba_el_estado_de_la_opcion_elegida()
         Recargar()
         Dim f = Menu()
