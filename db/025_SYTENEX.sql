@@ -50,3 +50,34 @@ INSERT IGNORE INTO Palmares_TipoCampeonato (idTipoCampeonato, nbCampeonato, idTi
 -- (130 among them): competition 25003 of that unique id, with team 11001's 2026 statistics row.
 INSERT IGNORE INTO Competiciones (idCompe, nbCompe, idDeporte, Temporada, idTipoCompe, idTipoEquipo, idCompeUnico) VALUES (25003, 'Copa Europa SYTENEX', 1, 2026, 2, 1, 130);
 INSERT IGNORE INTO Palmares_Estadisticas_Equipos (idEquipo, Year, idCompeUnico, NPJ) VALUES (11001, 2026, 130, 1);
+-- Títulos (FrmTitulos, level 99): the categories and types a title is filed under, and the category column it writes.
+CREATE TABLE IF NOT EXISTS Palmares_TitulosCategorias (idCategoria INT NOT NULL PRIMARY KEY);
+ALTER TABLE Palmares_TitulosCategorias ADD COLUMN IF NOT EXISTS nbCategoria VARCHAR(100) NOT NULL DEFAULT '';
+CREATE TABLE IF NOT EXISTS Palmares_TitulosTipos (idTipoTitulo INT NOT NULL PRIMARY KEY);
+ALTER TABLE Palmares_Titulos ADD COLUMN IF NOT EXISTS idCategoria INT NOT NULL DEFAULT 0;
+INSERT IGNORE INTO Palmares_TitulosCategorias (idCategoria, nbCategoria) VALUES (25001, 'Categoría SYTENEX');
+INSERT IGNORE INTO Palmares_TitulosTipos (idTipoTitulo) VALUES (25001);
+-- Trayectoria desde GSM (FrmXmpWelrodor 1006/1007): competition 25003 (unique id 130, of its list) has GSM season 25003, whose
+-- squad (config/025_SYTENEX/gsm) is team 25801 = Club SYTENEX (25002); its career feed names league 25004 (Elvitra id 25004),
+-- player 25001 (GSM id not yet known, -1) and player 25002 (GSM id 25902, the feed says 25999: mailed; palmarés complete).
+ALTER TABLE Competiciones ADD COLUMN IF NOT EXISTS idSeasonGsm INT NOT NULL DEFAULT -1;
+ALTER TABLE CompeticionesUID ADD COLUMN IF NOT EXISTS idCompeGSMUnico INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS bIncluirTrayectoriaGsm INT NOT NULL DEFAULT 0;
+UPDATE Competiciones SET idSeasonGsm = 25003 WHERE idCompe = 25003;
+INSERT IGNORE INTO CompeticionesUID (idCompeUnico, nbCompe, idDeporte, idCompeElvitra, bIncluirTrayectoriaGsm) VALUES (25004, 'Liga GSM SYTENEX', 1, 25004, 1);
+INSERT IGNORE INTO Equipos (idEquipo, nbEquipo, Pais, idDeporte, abrEquipo, idTipoEquipo, idEquipoElvitra, idEquipoGsm) VALUES (25002, 'Club SYTENEX', 'ESP', 1, 'CSY', 1, 25002, 25801);
+INSERT IGNORE INTO EquiposTemporadas (idCompe, idEquipo) VALUES (25003, 25002);
+INSERT IGNORE INTO Jugadores (idJugador, nbJugador, ncJugador, Pais, idDeporte, idJugadorElvitra, idJugadorGSM) VALUES
+  (25001, 'Gus', 'Gustavo Gómez', 'ESP', 1, 25001, -1), (25002, 'Dani', 'Daniel Díaz', 'ESP', 1, 25002, 25902);
+INSERT IGNORE INTO Palmares_Actualizaciones (idTipoProtagonista, idProtagonista, FechaActualizacionPalmares) VALUES (6, 25002, '20260101');
+-- Partidos de selección desde el F9 (FrmCargarPartidos): a national-team league with a played match (Elvitra game 25501,
+-- config/025_SYTENEX/omo) between two national teams, and the player its line-up names; the columns the match rows take.
+INSERT IGNORE INTO Equipos (idEquipo, nbEquipo, Pais, idDeporte, abrEquipo, idTipoEquipo) VALUES (25003, 'Rival SYTENEX', 'FRA', 1, 'RSY', 2);
+INSERT IGNORE INTO CompeticionesUID (idCompeUnico, nbCompe, idDeporte, idTipoEquipo) VALUES (25005, 'Amistosos SYTENEX', 1, 2);
+INSERT IGNORE INTO Competiciones (idCompe, nbCompe, idDeporte, Temporada, idTipoCompe, idTipoEquipo, idCompeUnico, idCompeElvitra, idSeasonElvitra)
+  VALUES (25005, 'Amistosos SYTENEX', 1, 2026, 1, 2, 25005, 25005, 2026);
+INSERT IGNORE INTO Calendario (idCompe, idCal, CodFase, Jornada, Fecha, idLoc, idVis, nbLoc, nbVis, ResLoc, ResVis, PenLoc, PenVis, idEstado, idCalElvitra)
+  VALUES (25005, 25001, 0, 1, '20260610', 25001, 25003, 'Selección SYTENEX', 'Rival SYTENEX', 2, 1, 0, 0, 7, 25501);
+INSERT IGNORE INTO Jugadores (idJugador, nbJugador, ncJugador, Pais, idDeporte, idJugadorElvitra) VALUES (25003, 'Sele', 'Sergio Selección', 'ESP', 1, 25003);
+ALTER TABLE Palmares_Jugadores_Partidos ADD COLUMN IF NOT EXISTS idEquipo INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS idTipoPartido INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS usrModif VARCHAR(100) NOT NULL DEFAULT '';

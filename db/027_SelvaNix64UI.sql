@@ -59,3 +59,8 @@ INSERT IGNORE INTO Servicios (idServicio, idCliente, idProducto, SiglasProducto,
   (27003, 27003, 27001, 'R27', 27001, 0, 0), (27004, 27004, 27001, 'R27', 27001, 0, 0), (27005, 27005, 27001, 'R27', 27001, 0, 0),
   (27006, 27006, 27001, 'R27', 27001, 0, 0);
 INSERT IGNORE INTO Conceptos (idTipo, idConcepto, nbConcepto, abrConcepto, abrConceptoElvitra) VALUES (7, 27001, 'Ciclismo 027', 'R27', 'C27');
+-- 27007 posts by HTTP to a receiver that is not there (port 2128 outside the FTP/HTTP test), so its sends fail and, past the
+-- retries, its error mail (emailError) is queued.
+INSERT IGNORE INTO Clientes (idCliente, nbCliente, idTipoEnvio, idClienteMaster, Envio_Http_Url, Envio_Http_Usuario, Envio_Http_Password, Trace,
+  emailError, emailErrorAdd) VALUES (27007, 'Diario caido 027', 2, 27001, 'localhost:2128/m27', 'trs027', 'trs027', 1, 1, 'errores027@localhost');
+INSERT IGNORE INTO Servicios (idServicio, idCliente, idProducto, SiglasProducto, idCompe, idTabla, idEquipo) VALUES (27007, 27007, 27007, 'M27', 27007, 0, 0);

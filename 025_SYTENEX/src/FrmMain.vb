@@ -577,6 +577,7 @@ Public Class FrmMain
 
         ' Runs last, once the connection, DiscoBase, Unidad_Servidor and the log path are all set.
         OMO_Sacar_Configuracion()
+        Correo_Leer_Configuracion()
 
     End Sub
 

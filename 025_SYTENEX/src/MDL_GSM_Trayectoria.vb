@@ -37,7 +37,7 @@ Module Mdl_GSM_Trayectoria
         fich = DiscoBase & fich & "\"
 
         fichXml = fich & "\file_teams_" & Trim(idCompeGSM) & "_" & hor & ".xml"
-        URL = "http://api.core.garvalor.com/soccer/get_teams?id=CCC&type=season&username=demo_user&authkey=YOUR_AUTHKEY"
+        URL = GSM_URL_EQUIPOS_COMPETICION
         URL = Replace(URL, "CCC", Trim(idCompeGSM))
         Try
             XmlFileEv = New System.Xml.XmlDocument
@@ -54,7 +54,7 @@ Module Mdl_GSM_Trayectoria
 
         ' Cargo Ids de plantillas
         fichXml = fich & "file_plantillas_" & Trim(idCompeGSM) & "_" & hor & ".xml"
-        URL = "http://api.core.garvalor.com/soccer/get_squads?type=season&id=CCC&username=demo_user&authkey=YOUR_AUTHKEY"
+        URL = GSM_URL_PLANTILLAS
         URL = Replace(URL, "CCC", Trim(idCompeGSM))
 
         Try
@@ -137,7 +137,7 @@ Module Mdl_GSM_Trayectoria
         ' Written to usrModif, so each row shows the run time and machine that last wrote it.
         lMaquinaGSM = hor & "-" & Maquina & "-" & "DeGSM"
         fichXml = fich & "\file_Career_" & Trim(idEquipoGsm) & "_" & hor & ".xml"
-        URL = "http://api.core.garvalor.com/soccer/get_career?id=TTT&type=team&active=yes&range=all&username=demo_user&authkey=YOUR_AUTHKEY"
+        URL = GSM_URL_JUGADORES_CAREER
         URL = Replace(URL, "TTT", Trim(idEquipoGsm))
 
         ' A failed download shows a modal box and ends this team only. When called from the
@@ -459,7 +459,7 @@ Module Mdl_GSM_Trayectoria
         Rst = New ADODB.Recordset
         Rst.Open(Query, bdMySQL)
         If Not Rst.EOF Then
-            CheckIfSeHaCasadoGSM = Trim(Rst.Fields("idJugadoropta").Value)
+            CheckIfSeHaCasadoGSM = Trim(Rst.Fields("idJugadorElvitra").Value)
         End If
         Rst.Close()
         Rst = Nothing
@@ -597,7 +597,7 @@ Module Mdl_GSM_Trayectoria
 
         lMaquinaGSM = hor & "-" & Maquina & "-" & "DeGSM"
         fichXml = fich & "file_PlayerCareer_" & Trim(idJugadorGsm) & "_" & hor & ".xml"
-        URL = "http://api.core.garvalor.com/soccer/get_career?id=JJJ&type=player&detailed=yes&username=demo_user&authkey=YOUR_AUTHKEY"
+        URL = GSM_URL_HISTORIAL_JUGADOR
         URL = Replace(URL, "JJJ", Trim(idJugadorGsm))
 
         Try

@@ -429,6 +429,15 @@ Module Mdl_Comunes
                 End If
             Next
         Next
+        ' GSM API URL templates (markers CCC, TTT, JJJ) named in the same file.
+        For Each nodo As XmlNode In xmlDoc.SelectNodes("Configuracion/GSM/URL")
+            Select Case Trim(nodo.SelectSingleNode("@ID").Value)
+                Case "EQUIPOS_COMPETICION" : GSM_URL_EQUIPOS_COMPETICION = Trim(nodo.InnerText)
+                Case "JUGADORES_CAREER" : GSM_URL_JUGADORES_CAREER = Trim(nodo.InnerText)
+                Case "PLANTILLAS" : GSM_URL_PLANTILLAS = Trim(nodo.InnerText)
+                Case "HISTORIAL_JUGADOR" : GSM_URL_HISTORIAL_JUGADOR = Trim(nodo.InnerText)
+            End Select
+        Next
         xmlNodeList2 = Nothing
         xmlDoc = Nothing
     End Sub

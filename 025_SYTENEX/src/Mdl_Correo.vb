@@ -5,6 +5,7 @@ Module Mdl_Correo
 #Region "VARIABLES GENERALES"
     Public Structure p_correo
         Public sHost As String
+        Public iPuerto As Integer
         Public sCuenta As String
         Public sUsuario As String
         Public sPassword As String
@@ -26,6 +27,29 @@ Module Mdl_Correo
         param_Enviar.sAsunto = sTema
         param_Enviar.sMensaje = sTexto
         Enviar_Correo2(szArchivo)
+    End Sub
+    ''' <summary>
+    ''' SMTP server of Enviar_Correo2 from the node ParametrosMailPalmares of CFG_MYSQL_CONNECTION.Xml; without it
+    ''' the server and port stay smtp.gmail.com and 25.
+    ''' </summary>
+    Public Sub Correo_Leer_Configuracion()
+        Dim xmlDoc As New System.Xml.XmlDocument
+        Dim nodo As System.Xml.XmlNode
+
+        param_Correo.sHost = "smtp.gmail.com"
+        param_Correo.iPuerto = 25
+        param_Correo.sUsuario = "envios@correo.example"
+        param_Correo.sPassword = "<SMTP_PASSWORD>"
+        Try
+            xmlDoc.Load("C:\Drasara\Config\CFG_MYSQL_CONNECTION.Xml")
+            nodo = xmlDoc.SelectSingleNode("Configuracion/ParametrosMailPalmares")
+            If nodo Is Nothing Then Exit Sub
+            param_Correo.sHost = Trim(nodo.SelectSingleNode("SmtpAdd").InnerText)
+            param_Correo.iPuerto = CInt(nodo.SelectSingleNode("Puerto").InnerText)
+            param_Correo.sUsuario = Trim(nodo.SelectSingleNode("Usuario").InnerText)
+            param_Correo.sPassword = Trim(nodo.SelectSingleNode("Password").InnerText)
+        Catch ex As Exception
+        End Try
     End Sub
     Public Sub Enviar_Correo2(ByVal sAdjuntos As String)
         Dim oMensaje As MailMessage = New MailMessage()
@@ -56,8 +80,9 @@ Module Mdl_Correo
         End If
 
         Dim smtp As SmtpClient = New SmtpClient()
-        smtp.Host = "smtp.gmail.com"
-        smtp.Credentials = New System.Net.NetworkCredential("envios@correo.example", "<SMTP_PASSWORD>")
+        smtp.Host = param_Correo.sHost
+        smtp.Port = param_Correo.iPuerto
+        smtp.Credentials = New System.Net.NetworkCredential(param_Correo.sUsuario, param_Correo.sPassword)
         smtp.EnableSsl = True
 
         ' Send errors are swallowed, so the caller gets no sign that the mail failed.

@@ -294,10 +294,10 @@ Module Mdl_Globales
     ''' Same marker scheme: CCC, TTT and JJJ are replaced in the text, along with the user and key
     ''' parameters.
     ''' </summary>
-    Public Const GSM_URL_EQUIPOS_COMPETICION As String = "http://api.core.garvalor.com/soccer/get_teams?id=CCC&type=season&username=YOUR_GSM_USER&authkey=YOUR_GSM_AUTHKEY"
-    Public Const GSM_URL_JUGADORES_CAREER As String = "http://api.core.garvalor.com/soccer/get_career?id=TTT&type=team&active=yes&range=all&username=YOUR_GSM_USER&authkey=YOUR_GSM_AUTHKEY"
-    Public Const GSM_URL_PLANTILLAS As String = "http://api.core.garvalor.com/soccer/get_squads?type=season&id=CCC&username=YOUR_GSM_USER&authkey=YOUR_GSM_AUTHKEY"
-    Public Const GSM_URL_HISTORIAL_JUGADOR As String = "http://api.core.garvalor.com/soccer/get_career?id=JJJ&type=player&detailed=yes&username=YOUR_GSM_USER&authkey=YOUR_GSM_AUTHKEY"
+    Public GSM_URL_EQUIPOS_COMPETICION As String = "http://api.core.garvalor.com/soccer/get_teams?id=CCC&type=season&username=YOUR_GSM_USER&authkey=YOUR_GSM_AUTHKEY"
+    Public GSM_URL_JUGADORES_CAREER As String = "http://api.core.garvalor.com/soccer/get_career?id=TTT&type=team&active=yes&range=all&username=YOUR_GSM_USER&authkey=YOUR_GSM_AUTHKEY"
+    Public GSM_URL_PLANTILLAS As String = "http://api.core.garvalor.com/soccer/get_squads?type=season&id=CCC&username=YOUR_GSM_USER&authkey=YOUR_GSM_AUTHKEY"
+    Public GSM_URL_HISTORIAL_JUGADOR As String = "http://api.core.garvalor.com/soccer/get_career?id=JJJ&type=player&detailed=yes&username=YOUR_GSM_USER&authkey=YOUR_GSM_AUTHKEY"
 
     ''' <summary>
     ''' Every field is kept as text, so values must be converted before any arithmetic, and empty

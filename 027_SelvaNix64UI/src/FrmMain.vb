@@ -188,6 +188,8 @@ Public Class FrmMain
             Next
 
             ListaDireccionesCorreo = ""
+            ' Unattended (MODOEJECUCION set): the error mails go to the configuration's list.
+            If iModoEjecucion <> 0 Then Correo_ListaUsuariosReceptoresTrsDesatendido()
 
             ComenzarToolStripMenuItem.Enabled = True
             MnSelClientes.Enabled = True

@@ -433,7 +433,8 @@ Module Mdl_Funciones_Comunes
 
 
         Try
-            File.AppendAllText(sFichero, sCorreo + vbCrLf)
+            ' One statement a line, as ActualizarCorreosDesdeFichero reads them: line breaks of the text go as SQL escapes.
+            File.AppendAllText(sFichero, Replace(Replace(sCorreo, vbCr, "\r"), vbLf, "\n") + vbCrLf)
 
         Catch
             WriteLog("GuardarCorreoEnFichero. No se puede salvar el correo en el fichero" + sFichero + Err.ToString + ", Correo = " + sCorreo, 0)

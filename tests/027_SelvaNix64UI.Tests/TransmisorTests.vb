@@ -27,6 +27,28 @@ Public Class TransmisorTests
         End Using
     End Function
 
+    Private Shared Principal As FrmMain
+
+    ''' <summary>FrmMain shown and started (the level-99 start's working-mode dialog closed as the user would, mode 2 marked)
+    ''' and transmitting (Comenzar), once for all the tests: closing FrmTransmitir ends the process.</summary>
+    Private Shared Function Arrancar() As FrmMain
+        If Principal IsNot Nothing Then Return Principal
+        Dim frm As New FrmMain
+        Dim t As New Timer With {.Interval = 200, .Enabled = True}
+        AddHandler t.Tick, Sub()
+                               For Each o As Form In Application.OpenForms
+                                   If o.Name = "FrmModo" Then o.Close() : Exit For
+                               Next
+                           End Sub
+        frm.Show()
+        Esperar(15, Function() frm.StatusStripCAL.Items(1).Text = "drasara")
+        t.Stop()
+        Assert.Equal("drasara", frm.StatusStripCAL.Items(1).Text)
+        frm.ComenzarToolStripMenuItem.PerformClick()
+        Principal = frm
+        Return frm
+    End Function
+
     <Fact>
     Public Sub Arranque_y_Comenzar_guardan_y_envian_por_ftp_http_y_sftp_el_fichero_de_Online()
         Dim dirFtp = IO.Path.Combine(IO.Path.GetTempPath(), "ftp027")
@@ -71,21 +93,8 @@ Public Class TransmisorTests
                     "VALUES (1000, 0, '', ?, ?, ?, '""SS""=""X27""###""idC""=""27001""###""idU""=""1""###""idS""=""1""###""idD""=""1""###""idL""=""0""###""idV""=""0""###""idT""=""0""')", r, sHora & ".xml", "27" & sHora)
             Next
 
-            Dim frm As New FrmMain
-            ' The level-99 start asks for the working mode: close the dialog as the user would (mode 2 stays marked).
-            Dim t As New Timer With {.Interval = 200, .Enabled = True}
-            AddHandler t.Tick, Sub()
-                                   For Each o As Form In Application.OpenForms
-                                       If o.Name = "FrmModo" Then o.Close() : Exit For
-                                   Next
-                               End Sub
-            frm.Show()
-            Esperar(15, Function() frm.StatusStripCAL.Items(1).Text = "drasara")
-            Assert.Equal("drasara", frm.StatusStripCAL.Items(1).Text)
-
-            frm.ComenzarToolStripMenuItem.PerformClick()
+            Arrancar()
             Esperar(60, Function() IO.File.Exists(IO.Path.Combine(dirFtp, sNombre)) AndAlso Recibido() = 4 AndAlso IO.File.Exists(dirSftp & "/in/" & sNombre) AndAlso IO.File.Exists(IO.Path.Combine(dirFtp, "R27_27001_R" & sHora & ".xml")))
-            t.Stop()
             Assert.False(IO.File.Exists("/Drasara/Online/" & sNombre))
             Assert.Contains("ID=""27001""", CStr(Valor("SELECT FicheroEnviado FROM Envios_Ficheros WHERE FicheroEnviado LIKE '%" & sNombre & "%'")))
             Assert.True(IO.File.Exists(IO.Path.Combine(dirFtp, sNombre)), "el fichero no llegó al servidor FTP")
@@ -98,5 +107,46 @@ Public Class TransmisorTests
             http.Kill()
             sshd.Kill()
         End Try
+    End Sub
+
+    ' With 1 retry (as Configuración sets it): client 27007's receiver is down; its file is sent again after a minute and then,
+    ' past the retries, the error mail is kept in MAIL_CLI_*.txt and replayed into Noticias (idSeccion 50000), the mail queue.
+    <Fact>
+    Public Sub Agotados_los_reintentos_el_correo_de_error_queda_en_Noticias()
+        Dim sNombre = "M27_27007_" & Format(Now, "yyyyMMddHHmmss") & ".xml"
+        Dim Correos = Function() CInt(Valor("SELECT COUNT(*) FROM Noticias WHERE idSeccion = 50000 AND Noticia LIKE ?", "avisos@localhost####Trasmitir, Error%" & sNombre & "%"))
+        Arrancar()
+        NumMaxReintentos = 1
+        ' The recipients: 027's start leaves the list empty (its reader for the unattended mode has no caller).
+        ListaDireccionesCorreo = "avisos@localhost"
+        IO.File.WriteAllText("/Drasara/Online/" & sNombre, "<R><DG ID=""27007"" DEP=""1"" IDUNICO=""1"" TEMP=""1"" FN=""M27"" FG=""" & sNombre & """/></R>")
+        Try
+            Esperar(240, Function() Correos() > 0)
+        Finally
+            NumMaxReintentos = 10
+            ListaDireccionesCorreo = ""
+        End Try
+        Assert.Equal(1, Correos())
+    End Sub
+
+    ' Remote stop (ComprobarSiParar, which the transmitting timer runs every ~30 min and which ends the program once no client
+    ' is active): a PARAR-TRS-<machine> row in Seguridad is taken, renamed PARADO-TRS-<machine>, and the stop is marked.
+    <Fact>
+    Public Sub Parada_remota_desde_Seguridad()
+        Dim m = Environment.MachineName
+        Arrancar()
+        Valor("DELETE FROM Seguridad WHERE FinCopia IN (?, ?)", "PARAR-TRS-" & m, "PARADO-TRS-" & m)
+        bMySqlConnection = Abrir_BBDD_MySQL_ODBC("W", Environment.Is64BitProcess, User_MySQL)
+        Assert.True(bMySqlConnection)
+        Try
+            Assert.False(ComprobarSiParar())
+            Valor("INSERT INTO Seguridad (FinCopia) VALUES (?)", "PARAR-TRS-" & m)
+            Assert.True(ComprobarSiParar())
+            Assert.True(bPararTransmisiones)
+        Finally
+            bPararTransmisiones = False
+            Cerrar_BBDD_MySQL_ODBC()
+        End Try
+        Assert.Equal("PARADO-TRS-" & m, CStr(Valor("SELECT GROUP_CONCAT(FinCopia) FROM Seguridad WHERE FinCopia IN (?, ?)", "PARAR-TRS-" & m, "PARADO-TRS-" & m)))
     End Sub
 End Class
