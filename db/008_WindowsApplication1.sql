@@ -112,7 +112,7 @@ CREATE TABLE IF NOT EXISTS SistemasPosiciones (idSistema INT NOT NULL, idPosicio
 ALTER TABLE SistemasPosiciones ADD COLUMN IF NOT EXISTS idSistemaElvitra VARCHAR(20) NOT NULL DEFAULT '',
   ADD COLUMN IF NOT EXISTS idPosicionElvitra INT NOT NULL DEFAULT 0;
 ALTER TABLE Calendario ADD COLUMN IF NOT EXISTS GsFicha INT NOT NULL DEFAULT 0;
--- The F24 match's line-ups (feed players 9001-9011 of team 8001, 9012-9022 of team 8002), known to Jugadores.
+-- The F24/F7 match's line-ups (feed players 9001-9011 and sub 9023 of team 8001, 9012-9022 of team 8002), known to Jugadores.
 ALTER TABLE Jugadores ADD COLUMN IF NOT EXISTS idJugadorElvitra INT NOT NULL DEFAULT 0;
 INSERT IGNORE INTO Jugadores (idJugador, nbJugador, ncJugador, idDeporte, idEquipo, idJugadorElvitra, idDemarcacion, Dorsal) VALUES
   (8501, 'Jugador 9001', 'Jugador 9001', 1, 8001, 9001, 1, '1'), (8502, 'Jugador 9002', 'Jugador 9002', 1, 8001, 9002, 2, '2'), (8503, 'Jugador 9003', 'Jugador 9003', 1, 8001, 9003, 2, '3'),
@@ -122,7 +122,7 @@ INSERT IGNORE INTO Jugadores (idJugador, nbJugador, ncJugador, idDeporte, idEqui
   (8513, 'Jugador 9013', 'Jugador 9013', 1, 8002, 9013, 2, '2'), (8514, 'Jugador 9014', 'Jugador 9014', 1, 8002, 9014, 2, '3'), (8515, 'Jugador 9015', 'Jugador 9015', 1, 8002, 9015, 2, '4'),
   (8516, 'Jugador 9016', 'Jugador 9016', 1, 8002, 9016, 2, '5'), (8517, 'Jugador 9017', 'Jugador 9017', 1, 8002, 9017, 3, '6'), (8518, 'Jugador 9018', 'Jugador 9018', 1, 8002, 9018, 3, '7'),
   (8519, 'Jugador 9019', 'Jugador 9019', 1, 8002, 9019, 3, '8'), (8520, 'Jugador 9020', 'Jugador 9020', 1, 8002, 9020, 3, '9'), (8521, 'Jugador 9021', 'Jugador 9021', 1, 8002, 9021, 4, '10'),
-  (8522, 'Jugador 9022', 'Jugador 9022', 1, 8002, 9022, 4, '11');
+  (8522, 'Jugador 9022', 'Jugador 9022', 1, 8002, 9022, 4, '11'), (8523, 'Jugador 9023', 'Jugador 9023', 1, 8001, 9023, 4, '12');
 -- What CheckAcciones, GsEstMix.EstPart and ComprobarEventosF24Base (F24 job) read and write in the match base: the ids of
 -- the actions, the team counters, the players of each side (EquipoLocal, EquipoVisitante), the pass/tackle flow per team
 -- and player, fouls and penalties. The model is made by db/037 and db/038, which load after this file.
@@ -151,4 +151,26 @@ CREATE TABLE IF NOT EXISTS Falta (ID INT NOT NULL AUTO_INCREMENT PRIMARY KEY, ID
   NumJugReceptor INT, CodCausa INT, CodTarjeta INT, Categoria INT, CausoLesion INT, Dureza INT, FaltaPeligrosa INT, CoordenadaX INT,
   CoordenadaY INT, Direccion INT);
 CREATE TABLE IF NOT EXISTS Penalty LIKE Falta;
+-- What the F7 fichas (CargarAlineacionElvitraTradicionalMySql and its fill steps) write: goals (Gol, as 008's code names
+-- it), shots, cards and substitutions with the feed time in seconds.
+CREATE TABLE IF NOT EXISTS Gol (ID INT NOT NULL AUTO_INCREMENT PRIMARY KEY, IDParte INT, MinutoPartido INT, SegundoPartido INT,
+  Time INT, CodLV INT, EquipoGoleador VARCHAR(255), EquipoGoleado VARCHAR(255), NumJugGoleador INT, IDOrigen INT, IDCaractCorporal INT);
+ALTER TABLE Gol ADD COLUMN IF NOT EXISTS NumPorteroGoleado INT;
+CREATE TABLE IF NOT EXISTS RematePuerta (ID INT NOT NULL AUTO_INCREMENT PRIMARY KEY);
+ALTER TABLE RematePuerta ADD COLUMN IF NOT EXISTS Time INT, ADD COLUMN IF NOT EXISTS CodLV INT;
+CREATE TABLE IF NOT EXISTS Tarjeta (MinutoPartido INT);
+ALTER TABLE Tarjeta ADD COLUMN IF NOT EXISTS Time INT;
+CREATE TABLE IF NOT EXISTS Cambios (MinutoPartido INT);
+ALTER TABLE Cambios ADD COLUMN IF NOT EXISTS Time INT;
+-- CalcularEstadisticas' counters per team, per player and for the referee.
+ALTER TABLE Equipos ADD COLUMN IF NOT EXISTS NumGolesAFavor INT, ADD COLUMN IF NOT EXISTS NumGolesEnContra INT,
+  ADD COLUMN IF NOT EXISTS NumGolesPenalty INT, ADD COLUMN IF NOT EXISTS NumRemates INT, ADD COLUMN IF NOT EXISTS NumRematesPenalty INT;
+ALTER TABLE EquipoLocal ADD COLUMN IF NOT EXISTS NumGolesAFavor INT, ADD COLUMN IF NOT EXISTS NumGolesEnContra INT,
+  ADD COLUMN IF NOT EXISTS NumGolesPenalty INT, ADD COLUMN IF NOT EXISTS NumRemates INT;
+ALTER TABLE EquipoVisitante ADD COLUMN IF NOT EXISTS NumGolesAFavor INT, ADD COLUMN IF NOT EXISTS NumGolesEnContra INT,
+  ADD COLUMN IF NOT EXISTS NumGolesPenalty INT, ADD COLUMN IF NOT EXISTS NumRemates INT;
+-- Pelicula.ID is a plain number (038's AnadirAPelicula gives MAX(ID) + 1; 008's OrdenarPelicula renumbers it in time order).
+CREATE TABLE IF NOT EXISTS Pelicula (ID INT NULL, KEY ID (ID));
+ALTER TABLE Pelicula MODIFY ID INT NULL, DROP INDEX IF EXISTS `PRIMARY`, ADD INDEX IF NOT EXISTS ID (ID);
+CREATE TABLE IF NOT EXISTS Arbitro (FuerasBandaFavorLocal INT, AmarillasLocal INT, AmarillasVisitante INT, RojasLocal INT, RojasVisitante INT);
 USE optaesp_allsports;

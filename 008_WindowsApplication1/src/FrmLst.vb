@@ -282,10 +282,9 @@ Public Class FrmLst
                         ' Kept outside the Try so the log line can name the base that failed.
                         sNbBaseGenerando = sNbBaseParSel
 
-                        ' Output is produced only when the match item's indicealfa converts to 0.
-                        ' This conversion sits before the Try, so a value that is not numeric
-                        ' stops the whole batch.
-                        If CShort(LstPar.CheckedItems(i).indicealfa) = 0 Then
+                        ' Output is produced only for a match not done live: the first "#" field
+                        ' (GSDirecto) of the match item's indicealfa is 0.
+                        If CShort(Split(LstPar.CheckedItems(i).indicealfa, "#")(0)) = 0 Then
 
                             Try
                                 GrabarDatosGraficoFicha(Lst1.SelectedItem.indice)

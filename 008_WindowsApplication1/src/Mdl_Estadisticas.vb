@@ -2118,7 +2118,7 @@ Module Mdl_Estadisticas
 
         Dim Rec As DAO.Recordset
         Dim sSql As String
-        sSql = "SELECT * FROM GOL WHERE IDParte = " & Trim(iParte)
+        sSql = "SELECT * FROM Gol WHERE IDParte = " & Trim(iParte)
         sSql = sSql & " AND MinutoPartido = " & Trim(iMin) & " AND SegundoPartido = " & Trim(iSec)
         Rec = bdTmp.OpenRecordset(sSql)
         If Not Rec.EOF Then

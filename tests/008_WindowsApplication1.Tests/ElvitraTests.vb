@@ -165,4 +165,26 @@ Public Class ElvitraTests
         Assert.Equal("1-1-1-11", CStr(Valor("SELECT CONCAT(E.NumJugadas, '-', E.NumTarjetasAmarillas, '-', F.NPasesBuenos, '-', COUNT(L.Numero)) FROM `08001_00_01_8001_8002`.Equipos E, " &
                                            "`08001_00_01_8001_8002`.EquiposFlow F, `08001_00_01_8001_8002`.EquipoLocal L WHERE E.CodLV = 1 AND F.CodLV = 1 GROUP BY E.ID")))
     End Sub
+
+    ''' <summary>Fichas F07 (BtnFichas, hidden, 3011): the F7 of the checked match builds its match base and the POP/PO3/PF5 files.</summary>
+    <Fact>
+    Public Sub Fichas_F07_crean_la_base_y_los_xml_del_partido()
+        Dim frm = Recargar()
+        Sql("UPDATE Calendario SET idCalElvitra = 808001, idEstado = 7 WHERE idCompe = 8001 AND idCal = 1")
+        Dim texto = ""
+        ConFeed(Sub() texto = Responder(Sub() EnDialogo(Of FrmLst)(
+            Sub() Pulsar(frm.BtnFichas),
+            Sub(f)
+                f.Refresh()
+                f.Lst1.SelectedIndex = f.Lst1.Items.Cast(Of Object).ToList.FindIndex(Function(i) i.indice = 8001)
+                f.CbJornada.SelectedIndex = f.CbJornada.Items.Cast(Of Object).ToList.FindIndex(Function(i) i.indice = 1)
+                f.LstPar.SetItemChecked(0, True)
+                f.Btn1.PerformClick()
+            End Sub)))
+        Assert.Matches("^¿Quieres generar[^|]*\| Archivos XML geneados[^|]*\| Proceso de obtención de fichas ha finalizado", texto)
+        Assert.Equal("2-1-1-1", CStr(Valor("SELECT CONCAT(SUM(CodLV = 1), '-', SUM(CodLV = 2), '-', SUM(IDOrigen = 3), '-', (SELECT COUNT(*) FROM `08001_00_01_8001_8002`.Cambios)) FROM `08001_00_01_8001_8002`.Gol")))
+        For Each s In {"POP", "PO3", "PF5"}
+            Assert.Contains("NEsp=""12345""", IO.File.ReadAllText("/Drasara/PartidosXml/08001/" & s & "_08001_00_01_08001_08002.Xml"))
+        Next
+    End Sub
 End Class
