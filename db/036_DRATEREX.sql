@@ -52,3 +52,46 @@ CREATE TABLE IF NOT EXISTS Graficos_Equivalencias (idGrafico INT NOT NULL, idPla
 INSERT IGNORE INTO Graficos_Equivalencias (idGrafico, idPlantilla, nbDataGrid, nbColumnDataGrid, idColumnDataGrid, idGrabar, idEstado, nbColumnGrafico) VALUES
   (2, 4, 'dgvCLF', 'PTO', 0, 0, 1, 'PTO'), (2, 4, 'dgvCLF', 'EQU', 1, 0, 1, 'EQU'), (2, 4, 'dgvCLF', 'PUN', 2, 0, 1, 'PUN'),
   (2, 4, 'dgvCLF', 'PJ', 3, 0, 1, 'PJ'), (2, 4, 'dgvCLF', 'GF_TOT', 4, 0, 1, 'GF_TOT');
+
+-- Foreign leagues (2024 menu, FrmWelrodorLio2024_LigasEXT): the English league (Elvitra 8), teams by Elvitra id.
+INSERT IGNORE INTO Equipos (idEquipo, nbEquipo, Grupo, Pais, idEquipoElvitra, idDeporte, abrEquipo) VALUES
+  (36011, 'Aire United', '', 'ING', 3611, 1, 'AIR'), (36012, 'Bure Rovers', '', 'ING', 3612, 1, 'BUR'),
+  (36013, 'Cam Town', '', 'ING', 3613, 1, 'CAM'), (36014, 'Dee Athletic', '', 'ING', 3614, 1, 'DEE');
+-- Groups of 4 (frmWelrodorLio_2024_Grupos): the Europa League 2022 (Elvitra 6), its name for the graphic; groups from the OMO feeds.
+INSERT IGNORE INTO Competiciones (idCompe, nbCompe, idCompeUnico, Temporada, idDeporte, idTipoCompe, idTipoEquipo, Division,
+  PuntosGanar, PuntosEmpatar, PuntosPerder, NJornadas, idTipoClasificacion, idCompeElvitra, idSeasonElvitra, idEstado) VALUES
+  (36006, 'Europa League', 36006, 2022, 1, 2, 1, 0, 3, 1, 0, 6, 1, 6, 2022, 0);
+
+-- Basketball (2024 menu, frmWelrodorLio2024_Baloncesto): the ACB (idCompeUnico 6200) in Garbeto, its standings after round 1
+-- (Clasificacion, as QUABEFEN leaves it) and its calendar; round 2 on 2023-03-05.
+INSERT IGNORE INTO Competiciones (idCompe, nbCompe, idCompeUnico, Temporada, idDeporte, idTipoCompe, idTipoEquipo, Division,
+  PuntosGanar, PuntosEmpatar, PuntosPerder, NJornadas, idTipoClasificacion, idCompeElvitra, idSeasonElvitra, idEstado) VALUES
+  (36200, 'Liga ACB', 6200, 2022, 3, 1, 1, 1, 2, 0, 1, 2, 1, 0, 2022, 0);
+INSERT IGNORE INTO Equipos (idEquipo, nbEquipo, Grupo, Pais, idEquipoElvitra, idDeporte, abrEquipo) VALUES
+  (36201, 'Ebro Basket', '', 'ESP', 0, 3, 'EBR'), (36202, 'Tajo Baloncesto', '', 'ESP', 0, 3, 'TAJ'),
+  (36203, 'Duero Club', '', 'ESP', 0, 3, 'DUE'), (36204, 'Miño Básquet', '', 'ESP', 0, 3, 'MIÑ');
+INSERT IGNORE INTO Calendario (idCompe, idCal, CodFase, Jornada, Grupo, idLoc, idVis, nbLoc, nbVis, ResLoc, ResVis, idEstado, idCalElvitra, Fecha, Hora) VALUES
+  (36200, 1, 1, 1, '', 36201, 36202, 'Ebro Basket', 'Tajo Baloncesto', 88, 80, 7, 0, '20230225', '1800'),
+  (36200, 2, 1, 1, '', 36203, 36204, 'Duero Club', 'Miño Básquet', 70, 75, 7, 0, '20230226', '1230'),
+  (36200, 3, 1, 2, '', 36202, 36203, 'Tajo Baloncesto', 'Duero Club', 91, 85, 7, 0, '20230305', '1230'),
+  (36200, 4, 1, 2, '', 36204, 36201, 'Miño Básquet', 'Ebro Basket', 0, 0, 0, 0, '20230305', '1800');
+-- Clasificacion has no key: the rows are laid afresh on each load.
+DELETE FROM Clasificacion WHERE idCompe IN (36200, 36180, 36181);
+INSERT IGNORE INTO Clasificacion (idCompe, CodFase, Jornada, idEquipo, Puesto, Grupo, NPuntos, NPartidosJugados, NPartidosGanados,
+  NPartidosEmpatados, NPartidosPerdidos, NGolesAFavor, NGolesEnContra, idDeporte, Temporada) VALUES
+  (36200, 1, 1, 36201, 1, '', 2, 1, 1, 0, 0, 88, 80, 3, 2022), (36200, 1, 1, 36204, 2, '', 2, 1, 1, 0, 0, 75, 70, 3, 2022),
+  (36200, 1, 1, 36203, 3, '', 1, 1, 0, 0, 1, 70, 75, 3, 2022), (36200, 1, 1, 36202, 4, '', 1, 1, 0, 0, 1, 80, 88, 3, 2022);
+
+-- Full page (frmWelrodorLio2024_ESP_PaginaCompleta): the two 1ª RFEF groups (idCompeUnico 2180, 2181) in Garbeto, round 1 played.
+INSERT IGNORE INTO Competiciones (idCompe, nbCompe, idCompeUnico, Temporada, idDeporte, idTipoCompe, idTipoEquipo, Division,
+  PuntosGanar, PuntosEmpatar, PuntosPerder, NJornadas, idTipoClasificacion, idCompeElvitra, idSeasonElvitra, idEstado) VALUES
+  (36180, '1ª RFEF Grupo 1', 2180, 2022, 1, 1, 1, 3, 3, 1, 0, 2, 1, 0, 2022, 0), (36181, '1ª RFEF Grupo 2', 2181, 2022, 1, 1, 1, 3, 3, 1, 0, 2, 1, 0, 2022, 0);
+INSERT IGNORE INTO Calendario (idCompe, idCal, CodFase, Jornada, Grupo, idLoc, idVis, nbLoc, nbVis, ResLoc, ResVis, idEstado, idCalElvitra, Fecha, Hora) VALUES
+  (36180, 1, 1, 1, '', 36001, 36002, 'Arlanza', 'Bernesga', 1, 0, 7, 0, '20230226', '1200'),
+  (36180, 2, 1, 2, '', 36002, 36001, 'Bernesga', 'Arlanza', 0, 0, 0, 0, '20230305', '1200'),
+  (36181, 1, 1, 1, '', 36011, 36012, 'Aire', 'Bure', 2, 2, 7, 0, '20230226', '1700'),
+  (36181, 2, 1, 2, '', 36012, 36011, 'Bure', 'Aire', 0, 0, 0, 0, '20230305', '1700');
+INSERT IGNORE INTO Clasificacion (idCompe, CodFase, Jornada, idEquipo, Puesto, Grupo, NPuntos, NPartidosJugados, NPartidosGanados,
+  NPartidosEmpatados, NPartidosPerdidos, NGolesAFavor, NGolesEnContra, idDeporte, Temporada) VALUES
+  (36180, 1, 1, 36001, 1, '', 3, 1, 1, 0, 0, 1, 0, 1, 2022), (36180, 1, 1, 36002, 2, '', 0, 1, 0, 0, 1, 0, 1, 1, 2022),
+  (36181, 1, 1, 36011, 1, '', 1, 1, 0, 1, 0, 2, 2, 1, 2022), (36181, 1, 1, 36012, 2, '', 1, 1, 0, 1, 0, 2, 2, 1, 2022);

@@ -86,7 +86,7 @@ Public Class Frm_Mundial
         Next
     End Sub
 
-    Private Sub btn_Res_Click(sender As Object, e As EventArgs)
+    Private Sub btn_Res_Click(sender As Object, e As EventArgs) Handles btn_Res.Click
         Me.Cursor = Cursors.WaitCursor
         Rellenar_Resultados(dgvRES, CShort(txt_Jor.Text), CShort(txt_FasCLF.Text), 1)
         'Sacar cabeceras datagrid Resultados
@@ -94,7 +94,7 @@ Public Class Frm_Mundial
         Me.Cursor = Cursors.Default
     End Sub
 
-    Private Sub btn_Pro_Click(sender As Object, e As EventArgs)
+    Private Sub btn_Pro_Click(sender As Object, e As EventArgs) Handles btn_Pro.Click
         Me.Cursor = Cursors.WaitCursor
         Rellenar_Proxima_Jornada(dgvPRO, CShort(txt_JorProx.Text), CShort(txt_FasCLF.Text), 1)
         'Sacar cabeceras datagrid Próxima Jornada
@@ -102,7 +102,7 @@ Public Class Frm_Mundial
         Me.Cursor = Cursors.Default
     End Sub
 
-    Private Sub btn_Carpeta_Click(sender As Object, e As EventArgs)
+    Private Sub btn_Carpeta_Click(sender As Object, e As EventArgs) Handles btn_Carpeta.Click
         Dim ofdDatosNuevo As New OpenFileDialog()
         ' "C:" is prepended directly, so DIR_AS_GRAFICOS must begin with a backslash to give an
         ' absolute path.

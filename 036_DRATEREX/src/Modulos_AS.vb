@@ -211,10 +211,9 @@ Module Modulos_AS
         If dgvDatos.Columns("GF").Visible Then iTotal = iTotal + dgvDatos.Columns("GF").Width
         If dgvDatos.Columns("GC").Visible Then iTotal = iTotal + dgvDatos.Columns("GC").Width
         If dgvDatos.Columns("DIF").Visible Then iTotal = iTotal + dgvDatos.Columns("DIF").Width
-        ' Hidden data columns add nothing to the sum. At least one column of each group must stay
-        ' visible, because a width of 0 is below the column's minimum width and the Width setter
-        ' throws.
-        dgvCab.Columns(iCol).Width = iTotal
+        ' Hidden data columns add nothing to the sum. A group with none visible gets the minimum
+        ' width (as .NET's Width setter does; Mono's throws below it) and is hidden afterwards.
+        dgvCab.Columns(iCol).Width = Math.Max(iTotal, dgvCab.Columns(iCol).MinimumWidth)
 
         iCol = 3
         dgvCab.Columns(3).HeaderText = "CASA"
@@ -226,7 +225,7 @@ Module Modulos_AS
         If dgvDatos.Columns("PPC").Visible Then iTotal = iTotal + dgvDatos.Columns("PPC").Width
         If dgvDatos.Columns("GFC").Visible Then iTotal = iTotal + dgvDatos.Columns("GFC").Width
         If dgvDatos.Columns("GCC").Visible Then iTotal = iTotal + dgvDatos.Columns("GCC").Width
-        dgvCab.Columns(iCol).Width = iTotal
+        dgvCab.Columns(iCol).Width = Math.Max(iTotal, dgvCab.Columns(iCol).MinimumWidth)
 
         iCol = 4
         dgvCab.Columns(4).HeaderText = "FUERA"
@@ -238,7 +237,7 @@ Module Modulos_AS
         If dgvDatos.Columns("PPF").Visible Then iTotal = iTotal + dgvDatos.Columns("PPF").Width
         If dgvDatos.Columns("GFF").Visible Then iTotal = iTotal + dgvDatos.Columns("GFF").Width
         If dgvDatos.Columns("GCF").Visible Then iTotal = iTotal + dgvDatos.Columns("GCF").Width
-        dgvCab.Columns(iCol).Width = iTotal
+        dgvCab.Columns(iCol).Width = Math.Max(iTotal, dgvCab.Columns(iCol).MinimumWidth)
 
         iCol = 5
         ' Header column 5 takes the name of the data column it sits over. Columns 6, 8 and 9 are
@@ -252,7 +251,7 @@ Module Modulos_AS
         If dgvDatos.Columns("GF_CAB").Visible Then iTotal = iTotal + dgvDatos.Columns("GF_CAB").Width
         If dgvDatos.Columns("GF_FAL").Visible Then iTotal = iTotal + dgvDatos.Columns("GF_FAL").Width
         If dgvDatos.Columns("GF_EST").Visible Then iTotal = iTotal + dgvDatos.Columns("GF_EST").Width
-        dgvCab.Columns(iCol).Width = iTotal
+        dgvCab.Columns(iCol).Width = Math.Max(iTotal, dgvCab.Columns(iCol).MinimumWidth)
 
         iCol = 6
         dgvCab.Columns(iCol).Name = "GC_TOT"
@@ -264,7 +263,7 @@ Module Modulos_AS
         If dgvDatos.Columns("GC_CAB").Visible Then iTotal = iTotal + dgvDatos.Columns("GC_CAB").Width
         If dgvDatos.Columns("GC_FAL").Visible Then iTotal = iTotal + dgvDatos.Columns("GC_FAL").Width
         If dgvDatos.Columns("GC_EST").Visible Then iTotal = iTotal + dgvDatos.Columns("GC_EST").Width
-        dgvCab.Columns(iCol).Width = iTotal
+        dgvCab.Columns(iCol).Width = Math.Max(iTotal, dgvCab.Columns(iCol).MinimumWidth)
 
         iCol = 7
         dgvCab.Columns(7).HeaderText = "PENALTIS"
@@ -275,7 +274,7 @@ Module Modulos_AS
         If dgvDatos.Columns("PC_MAR").Visible Then iTotal = iTotal + dgvDatos.Columns("PC_MAR").Width
         If dgvDatos.Columns("SEPARA1").Visible Then iTotal = iTotal + dgvDatos.Columns("SEPARA1").Width
         If dgvDatos.Columns("SEPARA2").Visible Then iTotal = iTotal + dgvDatos.Columns("SEPARA2").Width
-        dgvCab.Columns(iCol).Width = iTotal
+        dgvCab.Columns(iCol).Width = Math.Max(iTotal, dgvCab.Columns(iCol).MinimumWidth)
 
         iCol = 8
         dgvCab.Columns(8).Name = "TA"
@@ -284,7 +283,7 @@ Module Modulos_AS
         If dgvDatos.Columns("TA_EQU").Visible Then iTotal = iTotal + dgvDatos.Columns("TA_EQU").Width
         If dgvDatos.Columns("TA_RIV").Visible Then iTotal = iTotal + dgvDatos.Columns("TA_RIV").Width
         If dgvDatos.Columns("SEPARA3").Visible Then iTotal = iTotal + dgvDatos.Columns("SEPARA3").Width
-        dgvCab.Columns(iCol).Width = iTotal
+        dgvCab.Columns(iCol).Width = Math.Max(iTotal, dgvCab.Columns(iCol).MinimumWidth)
 
         iCol = 9
         dgvCab.Columns(9).Name = "TR"
@@ -293,7 +292,7 @@ Module Modulos_AS
         If dgvDatos.Columns("TR_EQU").Visible Then iTotal = iTotal + dgvDatos.Columns("TR_EQU").Width
         If dgvDatos.Columns("TR_RIV").Visible Then iTotal = iTotal + dgvDatos.Columns("TR_RIV").Width
         If dgvDatos.Columns("SEPARA3").Visible Then iTotal = iTotal + dgvDatos.Columns("SEPARA3").Width
-        dgvCab.Columns(iCol).Width = iTotal
+        dgvCab.Columns(iCol).Width = Math.Max(iTotal, dgvCab.Columns(iCol).MinimumWidth)
 
         ' Width 150 matches EQU in the data grid, so the team column and its header line up.
         dgvCab.Columns(1).Width = 150

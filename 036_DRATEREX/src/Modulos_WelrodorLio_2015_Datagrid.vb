@@ -368,7 +368,7 @@ Module Modulos_WelrodorLio_2015_Datagrid
 
         ' Name lookup in the column collection ignores case, so "Grupo" here and "GRUPO" below
         ' refer to the same column.
-        dgv.Columns("Grupo").HeaderText = "Grupo"
+        dgv.Columns("GRUPO").HeaderText = "Grupo"
         dgv.Columns("PTO").HeaderText = ""
         ' Trim converts the round number to text, so iJor = 7 gives the header "Jornada 7".
         dgv.Columns("EQU").HeaderText = "Jornada " & Trim(iJor)
@@ -449,7 +449,7 @@ Module Modulos_WelrodorLio_2015_Datagrid
             dgv.Columns(i).SortMode = DataGridViewColumnSortMode.NotSortable     '*** Quitar orden por títulos ***
         Next i
 
-        dgv.Columns("Grupo").HeaderText = "Grupo"
+        dgv.Columns("GRUPO").HeaderText = "Grupo"
         dgv.Columns("Partido").HeaderText = "Partido"
         dgv.ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
 
@@ -498,7 +498,7 @@ Module Modulos_WelrodorLio_2015_Datagrid
         Next i
 
         dgv.Columns("PTO").HeaderText = ""
-        dgv.Columns("Grupo").HeaderText = "Grupo"
+        dgv.Columns("GRUPO").HeaderText = "Grupo"
         dgv.Columns("EQU").HeaderText = "Jornada " & Trim(iJor)
         dgv.Columns("PUN").HeaderText = "Pt"
         dgv.Columns("PJ").HeaderText = "PJ"
@@ -828,12 +828,12 @@ Module Modulos_WelrodorLio_2015_Datagrid
         Next i
 
         '*** Encabezados del datagridview ***
-        dgv.Columns("Signo1").HeaderText = "1"
-        dgv.Columns("SignoX").HeaderText = "X"
-        dgv.Columns("Signo2").HeaderText = "2"
+        dgv.Columns("SIGNO1").HeaderText = "1"
+        dgv.Columns("SIGNOX").HeaderText = "X"
+        dgv.Columns("SIGNO2").HeaderText = "2"
 
-        dgv.Columns("Partido").Width = 150
-        dgv.Columns("Partido").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+        dgv.Columns("PARTIDO").Width = 150
+        dgv.Columns("PARTIDO").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
 
         'Para quitar el cuadrito activado
         dgv.ClearSelection()

@@ -4,7 +4,7 @@ Partial Public Class frmWelrodorLio2015_ESP_PaginaCompleta
 #Region "Controles Ligas Secundarias"
 #End Region
 
-    Private Sub frmWelrodorLio2015_ESP_PaginaCompleta_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmWelrodorLio2015_ESP_PaginaCompleta_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Top = 0
         Me.Left = 0
         Me.AutoScroll = True

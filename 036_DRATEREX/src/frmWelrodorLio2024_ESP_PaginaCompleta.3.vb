@@ -2,7 +2,7 @@ Imports System.Data.Odbc
 Partial Public Class frmWelrodorLio2024_ESP_PaginaCompleta
     Inherits System.Windows.Forms.Form
 
-    Private Sub frmWelrodorLio2024_ESP_PaginaCompleta_Load(sender As Object, e As EventArgs)
+    Private Sub frmWelrodorLio2024_ESP_PaginaCompleta_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.Top = 0
         Me.Left = 0
 

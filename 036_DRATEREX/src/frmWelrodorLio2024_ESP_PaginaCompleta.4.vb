@@ -497,7 +497,7 @@ Partial Public Class frmWelrodorLio2024_ESP_PaginaCompleta
 
     End Sub
 
-    Private Sub btn_Res2_Click(sender As Object, e As EventArgs)
+    Private Sub btn_Res2_Click(sender As Object, e As EventArgs) Handles btn_Res2.Click
 
         'Descargar partido
         Rellenar_Resultados(dgvRES2, txt_Jor2.Text, txt_FasCLF2.Text, 2)

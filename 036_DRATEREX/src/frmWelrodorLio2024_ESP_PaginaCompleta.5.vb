@@ -5,7 +5,7 @@ Imports DRATEREX.Modulos_OddsEdition_Impresa
 Partial Public Class frmWelrodorLio2024_ESP_PaginaCompleta
     Inherits System.Windows.Forms.Form
 
-    Private Sub btn_Prox2_Click(sender As Object, e As EventArgs)
+    Private Sub btn_Prox2_Click(sender As Object, e As EventArgs) Handles btn_Prox2.Click
         Rellenar_Resultados(dgvPRO2, txt_ProxJor2.Text, txt_FasCLF2.Text, 2)
         WelrodorLio_Sacar_Cabeceras_Datagrid_F1(dgvPRO2, False)
         Reorganizar_Controles()
@@ -13,7 +13,7 @@ Partial Public Class frmWelrodorLio2024_ESP_PaginaCompleta
     End Sub
 
 
-    Private Sub btn_Res2B1_Click(sender As Object, e As EventArgs)
+    Private Sub btn_Res2B1_Click(sender As Object, e As EventArgs) Handles btn_Res2B1.Click
         ' The round text box is passed as the control itself, not its text, so the call can write
         ' to it. When the date option is on, the box is emptied afterwards and the group's grids
         ' are laid out again.
@@ -25,7 +25,7 @@ Partial Public Class frmWelrodorLio2024_ESP_PaginaCompleta
     End Sub
 
 
-    Private Sub btn_Res2B2_Click(sender As Object, e As EventArgs)
+    Private Sub btn_Res2B2_Click(sender As Object, e As EventArgs) Handles btn_Res2B2.Click
         WelrodorLio_Descargar_Datos_Resultados_2B(dgvRES2B2, txt_Com2b2.Text, txt_JorCLF2b2.Text, txt_Jor2B2, 80, False, chkFecha2.Checked)
         If chkFecha2.Checked Then
             txt_Jor2B2.Text = ""

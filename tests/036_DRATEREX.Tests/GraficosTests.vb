@@ -87,4 +87,84 @@ Public Class GraficosTests
         Assert.Equal(lineas, IO.File.ReadAllLines(IO.Path.Combine(ftp, "as", "01_CLASIFICACION_EQUIPOS_PRIMERA.txt")))
     End Sub
 
+    ''' <summary>2024 menu, foreign leagues: the English league's round and standings from OMO, filled into its template.</summary>
+    <Fact>
+    Public Sub Ligas_extranjeras_2024_genera_el_grafico()
+        Dim menu = Entorno.Menu()
+        Dim fin = FUTBOL_2024 & "Futbol_Compe_Liga_Inglesa"
+        IO.File.Delete(fin & ".ai")
+        Dim textos = Guion(Sub() menu.Button1.PerformClick(),
+            Fecha(#3/5/2023#),
+            Paso(Of frmMenuWelrodorLio2024)(Sub(f)
+                                                f.btn_WelrodorLio_EXT.PerformClick()
+                                                f.Close()
+                                            End Sub),
+            Paso(Of FrmWelrodorLio2024_LigasEXT)(Sub(f)
+                                                     f.cbCompes.SelectedIndex = 0
+                                                     f.txt_elvitraSeason.Text = "2022"
+                                                     f.btn_Cargar.PerformClick()
+                                                     f.txt_nbCompe.Text = "Liga Inglesa"
+                                                     f.btn_Generar_Grafico.PerformClick()
+                                                     f.Close()
+                                                 End Sub))
+        Assert.Contains("GRÁFICO GENERADO", textos)
+        Assert.Equal("Jornada 2", Texto(fin & ".ai", "CAB_JORNADA"))
+        Assert.Equal("Aire United" & vbCr & "Cam Town" & vbCr & "Dee Athletic" & vbCr & "Bure Rovers", Texto(fin & ".ai", "CLF_EQU"))
+        Assert.Equal("Bure Rovers" & vbCr & "Dee Athletic", Texto(fin & ".ai", "RES_EQUL"))
+    End Sub
+
+    ''' <summary>2024 menu, groups of 4: the Europa League groups from OMO F3/F1, each checked group into its layer.</summary>
+    <Fact>
+    Public Sub Grupos_2024_genera_el_grafico_de_la_europa_league()
+        Dim menu = Entorno.Menu()
+        Dim fin = FUTBOL_2024 & "Futbol_Compe_Europa_League_Grupos_2.ai"
+        IO.File.Delete(fin)
+        Dim textos = Guion(Sub() menu.Button1.PerformClick(),
+            Fecha(#9/7/2022#),
+            Paso(Of frmMenuWelrodorLio2024)(Sub(f)
+                                                f.btn_WelrodorLio_Champions.PerformClick()
+                                                f.Close()
+                                            End Sub),
+            Paso(Of frmWelrodorLio_2024_Grupos)(Sub(f)
+                                                    f.txt_idSeasonElvitra.Text = "2022"
+                                                    f.cbCompe.SelectedIndex = 1
+                                                    f.btn_Cargar.PerformClick()
+                                                    f.btn_Generar_Grafico.PerformClick()
+                                                    f.Close()
+                                                End Sub))
+        Assert.Contains("GRÁFICOS GENERADOS", textos)
+        Dim grupoB = XElement.Load(fin).Descendants("Layer").First(Function(x) CStr(x.Attribute("Name")) = "GRF_GRU_2")
+        Dim marco = Function(n As String) grupoB.Elements("TextFrame").First(Function(x) CStr(x.Attribute("Name")) = n).Attribute("Contents").Value
+        Assert.Equal("GRUPO B", marco("GRU_NAME"))
+        Assert.Equal("Cam Town" & vbCr & "Deporte Duratón" & vbCr & "Dee Athletic" & vbCr & "Cea Club de Fútbol", marco("CLF_EQU"))
+        Assert.Equal("Cam Town" & vbCr & "Dee Athletic", marco("PRO_EQUL"))
+        Assert.Equal("1" & vbCr & "2", marco("RES_RESL"))
+    End Sub
+
+    ''' <summary>2024 menu, basketball: the ACB's standings and the graphic day's round from Garbeto, win percentage added.</summary>
+    <Fact>
+    Public Sub Baloncesto_2024_genera_el_grafico_de_la_acb()
+        Dim menu = Entorno.Menu()
+        Dim fin = "/Drasara/Graficos/WelrodorLio_2024/Baloncesto/Baloncesto_Compe_Baloncesto_Compe_Liga_ACB.ai"
+        IO.File.Delete(fin)
+        Dim textos = Guion(Sub() menu.Button1.PerformClick(),
+            Fecha(#3/5/2023#),
+            Paso(Of frmMenuWelrodorLio2024)(Sub(f)
+                                                f.btn_WelrodorLio_ESP_ACB.PerformClick()
+                                                f.Close()
+                                            End Sub),
+            Paso(Of frmWelrodorLio2024_Baloncesto)(Sub(f)
+                                                       f.cbCompes.SelectedIndex = 0
+                                                       f.btn_Cargar.PerformClick()
+                                                       f.btn_Generar_Grafico.PerformClick()
+                                                       f.Close()
+                                                   End Sub))
+        Assert.Contains("GRÁFICOS GENERADOS", textos)
+        Assert.Equal("Jornada 2", Texto(fin, "CAB_JORNADA"))
+        Assert.Equal("Ebro Basket" & vbCr & "Miño Básquet" & vbCr & "Duero Club" & vbCr & "Tajo Baloncesto", Texto(fin, "CLF_EQU"))
+        Assert.Equal("100" & vbCr & "100" & vbCr & "0" & vbCr & "0", Texto(fin, "CLF_PU"))
+        Assert.Equal("Tajo Baloncesto" & vbCr & "Miño Básquet", Texto(fin, "RES_EQUL"))
+        Assert.Equal("91", Texto(fin, "RES_RESL_1"))
+    End Sub
+
 End Class
