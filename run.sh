@@ -34,6 +34,10 @@ start_db() {
 # to /Drasara, in any letter case) and the folder the programs start in (out/).
 lay_files() {
   mkdir -p /Drasara/Config /Drasara/log /Drasara/TMP /Drasara/Online /Drasara/BasesDatos /Drasara/Flash "$OUT/Pgm"
+  # Mono's case-insensitive lookup and the shim's exact-case one must meet in one folder: the other spellings
+  # of Online the code uses are links to it.
+  [ -L /Drasara/OnLine ] || { rmdir /Drasara/OnLine 2>/dev/null || true; ln -s Online /Drasara/OnLine; }
+  [ -e /Drasara/online ] || ln -s Online /Drasara/online
   mkdir -p /Drasara/Clf   # 010 writes to c:\Drasara\Clf (and c:\drasara\clf, the same folder)
   mkdir -p /Drasara/Carrusel/OnLine /Drasara/Carrusel/Log   # 002: the CRR files it polls, their copies
   # The menu's updates go to the first GsDrasara folder it finds (GetDiscoFromMaquina): make it out/.

@@ -47,6 +47,8 @@ ALTER TABLE CalendarioPruebas ADD COLUMN IF NOT EXISTS abrPrueba TEXT NOT NULL D
 ALTER TABLE CalendarioPruebas ADD COLUMN IF NOT EXISTS ChkPuntua INT NOT NULL DEFAULT 0;
 ALTER TABLE CalendarioPruebas ADD COLUMN IF NOT EXISTS idTV INT NOT NULL DEFAULT 0;
 ALTER TABLE CalendarioPruebas ADD COLUMN IF NOT EXISTS idTipoParticipante INT NOT NULL DEFAULT 0;
+-- The agenda id ("id"): the grid, the results and the live texts key each event by it.
+ALTER TABLE CalendarioPruebas ADD COLUMN IF NOT EXISTS id INT NOT NULL AUTO_INCREMENT UNIQUE KEY;
 
 -- The medal totals (idClf 10001) are inserted without Jornada and Puesto.
 CREATE TABLE IF NOT EXISTS ClasificacionPruebas (idCompe INT NOT NULL DEFAULT 0, KEY (idCompe));
@@ -102,10 +104,24 @@ INSERT IGNORE INTO Conceptos (idTipo, idConcepto, nbConcepto, abrConcepto, nbCon
 -- Sport 9001 (swimming, Stats discipline 9001 "SWM", individual events, modalities 99 = men and women) of championship 9001.
 REPLACE INTO Conceptos (idTipo, idConcepto, nbConcepto, abrConcepto, nbConceptoING, idConceptoElvitra, abrConceptoElvitra,
   HistoricoRes, idTipoParticipante, Where_In) VALUES
-  (36, 9001, 'Natación', 'NAT', 'Swimming', 9001, 'SWM', '99', 1, '"idTipo"="1"##"Deporte"="9001"##"Competicion"="9001"');
+  (36, 9001, 'Natación', 'NAT', 'Swimming', 9001, 'SWM', '99', 1, '"idTipo"="1"##"idModalidades"="99"##"Deporte"="9001"##"Competicion"="9001"');
+-- Its modalities (Conceptos 44 list 99, which FrmDeportes names in "idModalidades" as in HistoricoRes): men 1, women 2.
+INSERT IGNORE INTO Conceptos (idTipo, idConcepto, nbConcepto, Where_In) VALUES (44, 99, 'Masculino y femenino', '"Masculino"=1##"Femenino"=2');
 -- Event 9001 (100 m libre, men), its final phase 9001 and heat 9001.
 REPLACE INTO Conceptos (idTipo, idConcepto, nbConcepto, abrConcepto, nbConceptoING, idConceptoElvitra, nbConceptoGsm,
   HistoricoRes, idTipoParticipante, Where_In) VALUES
   (53, 9001, '100 m libre', '100L', '100m Freestyle', 9001, '9001', '1', 1, ''),
   (56, 9001, 'Final', 'F', 'Final', 9001, '9001', '3', 1, ''),
   (57, 9001, 'Serie 1', 'S1', 'Heat 1', 9001, '9001', '', 0, '');
+-- This machine as a local transmitter (DiscoDat c:): its XML files are copied to c:\Drasara\OnLine.
+INSERT IGNORE INTO Maquinas (nbMaquina, DiscoDat, Servidor, Transmisor) SELECT UPPER(@@hostname), 'c:', 0, 1;
+-- The agenda's combos: a pool for sport 9001, a TV channel and an event type (Conceptos 61).
+INSERT IGNORE INTO Estadios (idEstadio, nbEstadio, idDeporte, Pais) VALUES (9001, 'Centro Acuático de Tokio', 9001, 'JPN');
+INSERT IGNORE INTO Televisiones (idTV, nbTV, idTipo, idClase) VALUES (9001, 'Canal Olímpico 9001', 1, 1);
+INSERT IGNORE INTO Conceptos (idTipo, idConcepto, nbConcepto) VALUES (61, 9001, 'Final directa');
+-- Event 9001's heat 9001 in the agenda (id 9001): 25 July 10:30, finished, live (dto), gold at stake, pool 9001, TV 9001.
+INSERT IGNORE INTO CalendarioPruebas (id, idCompe, idCal, idPrueba, session_id_GSM, Jornada, Orden, Fecha, Hora, FechaUTC, DesUTC,
+  idEstado, abrPrueba, nbPrueba) VALUES (9001, 9001, 9001, 9001, '1', 9001, 9001, '20200725', '1030', '2020-07-25T01:30:00', '9001', 7, '9001',
+  '"dto"="1"##"Ñ"="0"##"idTv"="9001"##"bClfG"="False"##"M"="1"##"nbPrb"="100 m libre"');
+-- A headline category (Conceptos 41) for the top highlights (Where_In 1).
+INSERT IGNORE INTO Conceptos (idTipo, idConcepto, nbConcepto, Where_In) VALUES (41, 9001, 'Destacados 9001', '1');

@@ -413,8 +413,9 @@ Public Class FrmAgendaCompleta
         DG1.Columns(COL_FLEXAGE_RES).Width = 60
         DG1.Columns(COL_FLEXAGE_COD_DIRECTO).Width = 100
 
-        ' Column 6 is left unused and hidden in every order.
-        DG1.Columns(6).Width = 0
+        ' Column 6 is left unused and hidden in every order. Windows raises a width below
+        ' MinimumWidth to MinimumWidth; Mono throws, so the minimum is set as Windows does.
+        DG1.Columns(6).Width = DG1.Columns(6).MinimumWidth
         DG1.Columns(6).Visible = False
 
         COL_FLEXAGE_COD_DIRECTO = 11

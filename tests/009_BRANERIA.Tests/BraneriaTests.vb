@@ -72,4 +72,159 @@ Public Class BraneriaTests
         Assert.Contains("<MIRARIX>", IO.File.ReadAllText("/Drasara/Flash/09001/JOG_09001.Xml"))
     End Sub
 
+    <Fact>
+    Public Sub Mantenimiento_ModificaElCampeonatoYAnadeUnaCategoria()
+        Menu()
+        Sql("DELETE FROM Conceptos WHERE idTipo = 41 AND nbConcepto = 'CATEGORIA 9001'")
+        Dim m = Guion(Sub() BRANERIA.My.MyProject.Forms.FrmMain.ShowDialog(), Acceso(),
+                      Paso(Of FrmMain)(Function(f)
+                                           If bActivateMain OrElse Application.OpenForms.OfType(Of FrmAcceso)().Any() Then Return False
+                                           f.BtnDefinir.PerformClick()
+                                           f.btnCat.PerformClick()
+                                           f.Close()
+                                           Return True
+                                       End Function),
+                      Paso(Of FrmDefinir)(Function(f)
+                                              f.lstCamp.SelectedIndex = f.lstCamp.Items.Cast(Of Object).ToList().FindIndex(Function(x) CStr(x.indice) = "9001")
+                                              f.txtCampCorta.Text = "TOKIO 2020 (9001)"
+                                              f.btnModificar.PerformClick()
+                                              f.Close()
+                                              Return True
+                                          End Function),
+                      Paso(Of FrmCategorias)(Function(f)
+                                                 f.txtCat.Text = "CATEGORIA 9001"
+                                                 f.opcMod1.Checked = True
+                                               f.btnAñadir.PerformClick()
+                                                 f.Close()
+                                                 Return True
+                                             End Function))
+        Assert.Equal("TOKIO 2020 (9001)", CStr(Valor("SELECT nbCompeOficial FROM Competiciones WHERE idCompe = 9001")))
+        Assert.Equal("9001#7#1", CStr(Valor("SELECT InfoAdicional FROM Competiciones WHERE idCompe = 9001")))
+        Assert.Equal("1", CStr(Valor("SELECT Where_In FROM Conceptos WHERE idTipo = 41 AND nbConcepto = 'CATEGORIA 9001'")))
+        Sql("UPDATE Competiciones SET nbCompeOficial = 'TOKIO 2020' WHERE idCompe = 9001")
+        Sql("DELETE FROM Conceptos WHERE idTipo = 41 AND nbConcepto = 'CATEGORIA 9001'")
+    End Sub
+
+    <Fact>
+    Public Sub CalendarioDeportes_GuardaLosDiasYCopiaElJOD()
+        Menu()
+        IO.File.Delete("/Drasara/Flash/09001/JOD_09001.Xml")
+        Sql("DELETE FROM Noticias WHERE idSeccion = 3000 AND idCompe = 9001")
+        Dim m = Guion(Sub() Menu().btnDepCal.PerformClick(),
+                      Paso(Of FrmDeportesCal)(Function(f)
+                                                  If f.DG1.RowCount = 0 Then Return False
+                                                  f.DG1.Item(2, 0).Style.BackColor = Drawing.Color.Gold
+                                               f.btnAñadir.PerformClick()
+                                                  f.btnXml.PerformClick()
+                                                  f.Close()
+                                                  Return True
+                                              End Function), TransmisorLocal())
+        Assert.StartsWith("07-24,0", CStr(Valor("SELECT Subtitulo FROM Noticias WHERE idSeccion = 3000 AND idCompe = 9001 AND idDeporte = 9001")))
+        Assert.Contains("FICHERO XML GENERADO", m)
+        Assert.False(m.Contains("No se ha podido copiar"), m)
+        Assert.Contains("9001", IO.File.ReadAllText("/Drasara/Flash/09001/JOD_09001.Xml"))
+    End Sub
+
+    <Fact>
+    Public Sub Agenda_AnadeLaPruebaYEscribeResultadosYVeldatro()
+        Menu()
+        Sql("DELETE FROM CalendarioPruebas WHERE idCompe = 9001 AND id <> 9001")
+        Dim m = Guion(Sub() Menu().btnCal.PerformClick(),
+                      Paso(Of FrmAgendaPruebasStats)(Function(f)
+                                                         If f.cbDep.SelectedIndex < 0 Then Return False
+                                                         f.cbMod.SelectedIndex = 0 : f.cbPru.SelectedIndex = 0 : f.cbFas.SelectedIndex = 0
+                                                         f.cbFechas.SelectedIndex = 1 : f.txtHorPek.Text = "1030"
+                                                         f.CbEstadios.SelectedIndex = f.CbEstadios.Items.Cast(Of Object).ToList().FindIndex(Function(x) CStr(x.indice) = "9001")
+                                                         For Each c In {f.CbTv, f.cbEstado, f.CbEnf, f.cbMedalla}
+                                                             c.SelectedIndex = 0
+                                                         Next
+                                               f.btnAñadir.PerformClick()
+                                                         f.btnXml.PerformClick()
+                                                         f.Close()
+                                                         Return True
+                                                     End Function), TransmisorLocal())
+        ' 10:30 in Tokio, stored with the championship's 7 hours (InfoAdicional).
+        Assert.True("20200724 1730" = CStr(Valor("SELECT CONCAT(Fecha, ' ', Hora) FROM CalendarioPruebas WHERE idCompe = 9001 AND id <> 9001")), m)
+        Assert.Contains("Archivo generado", m)
+        Assert.DoesNotContain("No se ha podido copiar", m)
+        Assert.Contains("<comp id_comp=""9001"" id_moda=""1"">", IO.File.ReadAllText("/Drasara/Flash/09001/JOZ_09001_09001.Xml"))
+    End Sub
+
+    <Fact>
+    Public Sub AgendaCompleta_ExportaElDiaYEscribeElJOA()
+        Menu()
+        IO.File.Delete("/Drasara/Doc/JJOO_Agenda_Directos.xls")
+        IO.File.Delete("/Drasara/Flash/09001/JOA_09001.Xml")
+        Dim m = Guion(Sub() Menu().btnAgeCom.PerformClick(),
+                      Paso(Of FrmAgendaCompleta)(Function(f)
+                                                     f.cbFec.SelectedIndex = f.cbFec.Items.Cast(Of Object).ToList().FindIndex(Function(x) CStr(x.indice) = "20200725")
+                                                     f.btnBuscar.PerformClick()
+                                                     f.btnExcel.PerformClick()
+                                                     f.cbFec.SelectedIndex = 0
+                                                     f.btnBuscar.PerformClick()
+                                                     f.btnXml.PerformClick()
+                                                     f.Close()
+                                                     Return True
+                                                 End Function), TransmisorLocal())
+        Assert.Contains("FICHERO GENERADO: c:\Drasara\Doc\JJOO_Agenda_20200725.xls", m)
+        Assert.Contains(vbTab & "100 m libre" & vbTab, IO.File.ReadAllText("/Drasara/Doc/JJOO_Agenda_20200725.xls"))
+        Assert.True(IO.File.Exists("/Drasara/Doc/JJOO_Agenda_Directos.xls"))
+        Assert.Contains("Fichero XML de Agenda generado.", m)
+        Assert.DoesNotContain("No se ha podido copiar", m)
+        Assert.Contains("9001", IO.File.ReadAllText("/Drasara/Flash/09001/JOA_09001.Xml"))
+    End Sub
+
+    <Fact>
+    Public Sub Titulares_GuardaElTitularYEncolaElJOT()
+        Menu()
+        Sql("DELETE FROM Noticias WHERE idSeccion = 7001 AND idCompe = 9001")
+        Dim antes = Encolados("JOT")
+        Dim m = Guion(Sub() Menu().btnTitulares.PerformClick(),
+                      Paso(Of FrmTitulares)(Function(f)
+                                                f.cbTra.SelectedIndex = f.cbTra.Items.Cast(Of Object).ToList().FindIndex(Function(x) x.ToString() = "TRANSMISOR 9001")
+                                                f.cbFec.SelectedIndex = f.cbFec.Items.Cast(Of Object).ToList().FindIndex(Function(x) CStr(x.indice) = "20200725")
+                                                f.cbDep.SelectedIndex = 0
+                                                f.cbCat.SelectedIndex = f.cbCat.Items.Cast(Of Object).ToList().FindIndex(Function(x) CStr(x.indice) = "9001")
+                                                f.txtTitular.Text = "Oro en 100 m libre"
+                                               f.btnAñadir.PerformClick()
+                                                f.Close()
+                                                Return True
+                                            End Function))
+        Assert.True("Oro en 100 m libre" = CStr(Valor("SELECT Noticia FROM Noticias WHERE idSeccion = 7001 AND idCompe = 9001 AND FechaCreacion = '20200725' AND idAccion = 9001")), m)
+        Assert.True(Encolados("JOT") > antes, m)
+        Assert.Contains("Oro en 100 m libre", IO.File.ReadAllText("/Drasara/Flash/09001/JOT_09001_20_07_25.Xml"))
+    End Sub
+
+    <Fact>
+    Public Sub Idiomas_GuardaLosMarcadosYVuelveADescargarLosTextos()
+        Menu()
+        IO.File.Delete("/Drasara/Config/IDM_OLIMPICOS_PAISES_00.Xml")
+        Dim m = Guion(Sub() Menu().Button4.PerformClick(),
+                      Paso(Of FrmIdiomas)(Function(f)
+                                              If f.ChkLstIdiomas.Items.Count = 0 Then Return False
+                                              f.Button4.PerformClick()
+                                              Return True
+                                          End Function))
+        Assert.Contains("Idiomas a generar actualizados", m)
+        Assert.Equal(1, CInt(Valor("SELECT idTipoParticipante FROM Conceptos WHERE idTipo = 46 AND idConcepto = 0")))
+        Assert.True(IO.File.Exists("/Drasara/Config/IDM_OLIMPICOS_PAISES_00.Xml"))
+    End Sub
+
+    <Fact>
+    Public Sub XmlPorDeportes_EscribeElVeldatroDelDeporte()
+        Menu()
+        IO.File.Delete("/Drasara/Flash/09001/JOZ_09001_09001.Xml")
+        Dim m = Guion(Sub() Menu().BtnXmlCOM.PerformClick(), TransmisorLocal(),
+                      Paso(Of FrmCompeVeldatrovb)(Function(f)
+                                                      f.ChkLst1.SetItemChecked(f.ChkLst1.Items.Cast(Of Object).ToList().FindIndex(Function(x) CStr(x.indice) = "9001"), True)
+                                                      f.ChkWelrodor.Checked = True
+                                                      f.ChkResto.Checked = True
+                                                      f.Button1.PerformClick()
+                                                      f.Close()
+                                                      Return True
+                                                  End Function))
+        Assert.DoesNotContain("No se ha podido copiar", m)
+        Assert.Contains("100 m libre", IO.File.ReadAllText("/Drasara/Flash/09001/JOZ_09001_09001.Xml"))
+    End Sub
+
 End Class

@@ -16,14 +16,28 @@ Friend Module Entorno
     Friend MensajesArranque As String
 
     ''' <summary>Paso de FrmTransmisor: elige el transmisor REMOTO de db/009 (los XML quedan en cola de envío).</summary>
-    Friend Function Transmisor() As KeyValuePair(Of Type, Func(Of Form, Boolean))
+    Friend Function Transmisor(Optional nombre As String = "TRANSMISOR 9001") As KeyValuePair(Of Type, Func(Of Form, Boolean))
         Return Paso(Of FrmTransmisor)(Function(f)
                                           For i = 0 To f.cbTra.Items.Count - 1
-                                              If f.cbTra.Items(i).ToString() = "TRANSMISOR 9001" Then f.cbTra.SelectedIndex = i
+                                              If f.cbTra.Items(i).ToString() = nombre Then f.cbTra.SelectedIndex = i
                                           Next
                                           f.btnAceptar.PerformClick()
                                           Return True
                                       End Function)
+    End Function
+
+    ''' <summary>Paso de FrmAcceso: el usuario braneria de db/009.</summary>
+    Friend Function Acceso() As KeyValuePair(Of Type, Func(Of Form, Boolean))
+        Return Paso(Of FrmAcceso)(Function(f)
+                                      f.TxtUsuario.Text = "braneria" : f.TxtPassword.Text = "braneria"
+                                      f.BtnAceptar.PerformClick()
+                                      Return True
+                                  End Function)
+    End Function
+
+    ''' <summary>Paso de FrmTransmisor con el transmisor de esta máquina (db/009): los XML se copian a c:\Drasara\OnLine.</summary>
+    Friend Function TransmisorLocal() As KeyValuePair(Of Type, Func(Of Form, Boolean))
+        Return Transmisor(Environment.MachineName.ToUpper())
     End Function
 
     ''' <summary>Filas de la cola de envíos (Envios_Resultados) del servicio dado, del campeonato 9001.</summary>
@@ -76,13 +90,16 @@ Friend Module Entorno
                                      End If
                                  Next
                              End Sub
+        Dim errorHilo As Threading.ThreadExceptionEventHandler = Sub(o, e) Mensajes.Add("EXC " & e.Exception.ToString())
+        AddHandler Application.ThreadException, errorHilo
         tmr.Start()
         Try
             accion()
         Finally
             tmr.Stop()
+            RemoveHandler Application.ThreadException, errorHilo
         End Try
-        If fallo IsNot Nothing Then Throw New Exception("paso: " & fallo.Message, fallo)
+        If fallo IsNot Nothing Then Throw New Exception("paso: " & fallo.Message & " | " & String.Join(" | ", Mensajes), fallo)
         Return String.Join(" | ", Mensajes)
     End Function
 
@@ -111,11 +128,7 @@ Friend Module Entorno
                       frm.Show()
                       Esperar(60)
                   End Sub,
-                  Paso(Of FrmAcceso)(Function(f)
-                                         f.TxtUsuario.Text = "braneria" : f.TxtPassword.Text = "braneria"
-                                         f.BtnAceptar.PerformClick()
-                                         Return True
-                                     End Function),
+                  Acceso(),
                   Paso(Of FrmMain)(Function(f)
                                        ' URLConfiguraciones/url names the suite's web server: the tests serve it here.
                                        paramGenerales.urlDescargaConfig = "http://localhost:" & PUERTO
