@@ -46,7 +46,7 @@ INSERT IGNORE INTO EquiposTemporadas (idCompe, idEquipo, idDeporte, nbEquipo, id
 INSERT INTO Calendario (idCompe, idCal, CodFase, Jornada, Fecha, Hora, idLoc, idVis, nbLoc, nbVis, idCalElvitra, idTV, GSDirecto)
   VALUES (38001, 1, 1, 1, DATE_FORMAT(CURDATE(), '%Y%m%d'), '2000', 38001, 38002, 'Local 038', 'Visitante 038', 38501, 38001, 1)
   ON DUPLICATE KEY UPDATE Fecha = VALUES(Fecha);
-INSERT IGNORE INTO Televisiones (idTV, idTipo, idClase, Servicios, idsTelevisiones) VALUES (38001, 1, 1, ',PO2,PF8,', '38001');
+INSERT IGNORE INTO Televisiones (idTV, idClase, Servicios, idsTelevisiones) VALUES (38001, 1, ',PO2,PF8,', '38001');
 INSERT IGNORE INTO Productos (idProducto, idTipoProducto) VALUES (38001, 2), (38002, 3);
 INSERT IGNORE INTO Servicios (idServicio, idCompe, idEquipo, idProducto, siglasProducto) VALUES
   (38001, 38001, 0, 38001, 'POP'), (38002, 38001, 0, 38002, 'PF5');

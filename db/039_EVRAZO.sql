@@ -39,7 +39,7 @@ ALTER TABLE Documentadores_Planificacion ADD COLUMN IF NOT EXISTS idDoc INT NOT 
 INSERT IGNORE INTO Conceptos (idTipo, idConcepto, nbConcepto, abrConcepto) VALUES (4, 1, 'Fútbol Masculino', 'FUT');
 INSERT IGNORE INTO Competiciones (idCompe, nbCompe, idDeporte, idTipoCompe, idTipoEquipo, NJornadas, Division, opcAgencia, opcResultados) VALUES
   (39001, 'Liga Planificación 39', 1, 1, 1, 38, 1, 2, 1);
-INSERT IGNORE INTO Televisiones (idTV, nbTV, idClase, idCategoria) VALUES (39001, 'TV Planificación', 1, 1);
+INSERT IGNORE INTO Televisiones (idTV, nbTV, idTipo, idClase, idCategoria) VALUES (39001, 'TV Planificación', 1, 1, 1);
 INSERT IGNORE INTO Documentadores (idDocumentador, nbDocumentador, idDoc, nbDoc) VALUES
   (39001, 'Ana Analista', 39001, 'Ana Analista'), (39002, 'Benito Redactor', 39002, 'Benito Redactor'),
   (39003, 'Carmen Manager', 39003, 'Carmen Manager');
