@@ -30,14 +30,28 @@ start_db() {
   for f in "$ROOT"/db/*.sql; do mariadb < "$f"; done
 }
 
+# same_folder NAME ALIAS...: /Drasara/NAME, and each /Drasara/ALIAS a link to it (what an alias held moves in).
+same_folder() {
+  local name=$1 a; shift
+  mkdir -p "/Drasara/$name"
+  for a in "$@"; do
+    if [ -d "/Drasara/$a" ] && [ ! -L "/Drasara/$a" ]; then cp -a "/Drasara/$a/." "/Drasara/$name/" && rm -rf "/Drasara/$a"; fi
+    [ -L "/Drasara/$a" ] || ln -s "$name" "/Drasara/$a"
+  done
+}
+
 # Lays the tree the code reaches by "\Drasara\..." and "C:\Drasara\..." paths (the winpaths shim maps them
 # to /Drasara, in any letter case) and the folder the programs start in (out/).
 lay_files() {
   mkdir -p /Drasara/Config /Drasara/log /Drasara/TMP /Drasara/Online /Drasara/BasesDatos /Drasara/Flash "$OUT/Pgm"
-  # Mono's case-insensitive lookup and the shim's exact-case one must meet in one folder: the other spellings
-  # of Online the code uses are links to it.
-  [ -L /Drasara/OnLine ] || { rmdir /Drasara/OnLine 2>/dev/null || true; ln -s Online /Drasara/OnLine; }
-  [ -e /Drasara/online ] || ln -s Online /Drasara/online
+  # Windows doesn't tell "Partidos" from "partidos"; Linux does, and Mono's case-insensitive lookup and the
+  # shim's exact-case one must meet in one folder: each other spelling the code and the tests use is a link.
+  same_folder Online OnLine online
+  same_folder partidos Partidos
+  same_folder TMP Tmp tmp
+  same_folder log Log
+  same_folder Config config
+  same_folder Clf clf
   mkdir -p /Drasara/Clf   # 010 writes to c:\Drasara\Clf (and c:\drasara\clf, the same folder)
   mkdir -p /Drasara/Carrusel/OnLine /Drasara/Carrusel/Log   # 002: the CRR files it polls, their copies
   # The menu's updates go to the first GsDrasara folder it finds (GetDiscoFromMaquina): make it out/.
