@@ -354,6 +354,7 @@ Public Class FrmMenuPrincipal
         Next
 
         iformatoProcedencia = 2051 ' Actualizar Resultados SDAPI TENIS
+        Proveedor = 101
         Dim FrmResultados As New FrmResultados
         FrmResultados.MdiParent = Me
         FrmResultados.Top = 0
@@ -382,6 +383,7 @@ Public Class FrmMenuPrincipal
         Next
 
         iformatoProcedencia = 2052 ' Actualizar Clasificaciones SDAPI TENIS
+        Proveedor = 101
         Dim FrmResultados As New FrmResultados
         FrmResultados.MdiParent = Me
         FrmResultados.Top = 0

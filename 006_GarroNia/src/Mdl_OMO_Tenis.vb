@@ -116,7 +116,7 @@ Module Mdl_OMO_Tenis
 
 
             idTorDia = XmlEvents.Count
-            For iN1 = 1 To XmlEvents.Count - 1
+            For iN1 = 0 To XmlEvents.Count - 1
                 sElvitra = Trim(XmlEvents.Item(iN1).SelectSingleNode("@start_time").Value)
                 ' start_time must begin with yyyy-MM-dd. A shorter or non-numeric value throws,
                 ' and the outer Catch stops the remaining tournaments.

@@ -26,13 +26,27 @@ Public Class ImportadorTests
         ver.Close()
     End Sub
 
-    ''' <summary>Job 4: Tenis › Actualizar resultados loads each match file of c:\Drasara\Tenis\ into Calendario and deletes it.</summary>
+    ''' <summary>Job 4: Tenis › Actualizar resultados downloads the day's matches from the OMO feed to c:\Drasara\Tenis\, loads each into Calendario and deletes it.</summary>
     <Fact>
-    Public Sub Tenis_actualizar_resultados_carga_los_partidos()
+    Public Sub Tenis_actualizar_resultados_baja_y_carga_los_partidos()
         Dim frm = Menu()
         Recargar()
-        IO.File.Copy(PARTIDO, "/Drasara/Tenis/tenis_partido_6201.Xml", True)
-        Dim textos = Dialogos(Sub() Clic(frm.TenisActualizarResultados))
+        ' The download asks the OMO feed for the season of today's year (in December also the next one) and takes
+        ' the matches of the tournaments on today's date: those seasons' files are made here from the 2024 ones.
+        Dim com = IO.Path.Combine(Raiz, "tests", "006_GarroNia.Tests", "feeds", "omo", "com")
+        Dim hechos As New List(Of String)
+        For Each f In {"TAB1_0_", "TAB2_600_", "TAB2_600_+"}
+            Dim destino = IO.Path.Combine(com, f.TrimEnd("+"c) & (Date.Now.Year + If(f.EndsWith("+"), 1, 0)) & ".Xml")
+            If IO.File.Exists(destino) Then Continue For
+            IO.File.WriteAllText(destino, IO.File.ReadAllText(IO.Path.Combine(com, f.TrimEnd("+"c) & "2024.Xml")).Replace("2024-09-01", Date.UtcNow.ToString("yyyy-MM-dd")))
+            hechos.Add(destino)
+        Next
+        Dim textos As String
+        Try
+            textos = Dialogos(Sub() ConFeeds(Sub() Clic(frm.TenisActualizarResultados)))
+        Finally
+            hechos.ForEach(AddressOf IO.File.Delete)
+        End Try
         Assert.Contains("procesados: 1", textos)
         Assert.False(IO.File.Exists("/Drasara/Tenis/tenis_partido_6201.Xml"))
         Assert.Equal("6201|7|2|0", Valor("SELECT CONCAT(idCalElvitra, '|', idEstado, '|', ResLoc, '|', ResVis) FROM Calendario WHERE idCompe = 6002 AND idCal = 1"))
@@ -151,6 +165,12 @@ Public Class ImportadorTests
         Assert.Contains("Proceso finalizado", Dialogos(Sub() ConFeeds(Sub() res.BtnAceptar.PerformClick())))
         Assert.Equal("1:7:2-1:2024-09-01T16:30:00,2:7:3-3:2024-09-08T16:30:00",
                      Valor("SELECT GROUP_CONCAT(idCal, ':', idEstado, ':', ResLoc, '-', ResVis, ':', FechaUTC ORDER BY idCal) FROM Calendario WHERE idCompe = 6004"))
+        ' After a STATS window, SDAPI › Actualizar Resultados still lists the SDAPI leagues.
+        Clic(frm.ActualizarResultadosToolStripMenuItem1)
+        Clic(frm.ActualizarResultadosToolStripMenuItem)
+        res = frm.MdiChildren.OfType(Of FrmResultados)().Single()
+        Elegir(res.CbDep, 1)
+        Assert.Contains(res.LstCompe.Items.Cast(Of Object)(), Function(x) x.indice = 6004)
         res.Close()
     End Sub
 

@@ -101,15 +101,19 @@ Public Class CalleDexTests
     End Sub
 
     <Fact>
-    Public Sub BotonPruebas_PasaAlEntornoDePruebas()
+    Public Sub BotonPruebas_PasaAlEntornoDePruebasYBtnDiscoCambiaElDiscoDeTrabajo()
         Dim frm = Menu()
-        Dim antes = bEntornoPruebas
+        Dim antes = bEntornoPruebas, disco = DiscoServer
         Try
             frm.BtnPruebas.PerformClick()
             Assert.Equal(100, bEntornoPruebas)
             Assert.True(frm.BtnDisco.Visible)
+            ' BtnDisco: FrmSelDir2 (99) lista Maquinas; la elegida da su DiscoDat como disco de trabajo.
+            Guion(Sub() frm.BtnDisco.PerformClick(), Transmisor("REMOTO23"))
+            Assert.Equal("REMOTO", DiscoServer)
+            Assert.Equal("Entorno de pruebas, disco de trabajo: REMOTO", frm.Label2.Text)
         Finally
-            bEntornoPruebas = antes
+            bEntornoPruebas = antes : DiscoServer = disco
             frm.BtnPruebas.Enabled = True
         End Try
     End Sub
