@@ -35,7 +35,7 @@ same_folder() {
   local name=$1 a; shift
   mkdir -p "/Drasara/$name"
   for a in "$@"; do
-    if [ -d "/Drasara/$a" ] && [ ! -L "/Drasara/$a" ]; then cp -a "/Drasara/$a/." "/Drasara/$name/" && rm -rf "/Drasara/$a"; fi
+    if [ -d "/Drasara/$a" ] && [ ! -L "/Drasara/$a" ]; then cp -a "/Drasara/$a/." "/Drasara/$name/" 2>/dev/null || true; rm -rf "/Drasara/$a"; fi
     [ -L "/Drasara/$a" ] || ln -s "$name" "/Drasara/$a"
   done
 }
