@@ -26,11 +26,17 @@ INSERT IGNORE INTO Calendario (idCompe, idCal, CodFase, Jornada, Grupo, idLoc, i
   (36023, 2, 1, 1, '', 36003, 36004, 'Cea', 'Duratón', 1, 1, 7, 360012, '20230226', '2100'),
   (36023, 3, 1, 2, '', 36002, 36003, 'Bernesga', 'Cea', 3, 1, 7, 360021, '20230304', '1615'),
   (36023, 4, 1, 2, '', 36004, 36001, 'Duratón', 'Arlanza', 0, 0, 0, 360022, '20230305', '2100');
-INSERT IGNORE INTO PartidosFutbol (idCalElvitra, idEquipoElvitra, idCompeElvitra, idSeasonElvitra, GolesMarcados_1P, GolesMarcados_2P,
-  GolesEncajados_1P, GolesEncajados_2P, TarjetasAmarillas, TarjetasAmarillasRival, TarjetasRojas, TarjetasRojasRival) VALUES
-  (360011, 3601, 23, 2022, 1, 1, 0, 0, 2, 3, 0, 0), (360011, 3602, 23, 2022, 0, 0, 1, 1, 3, 2, 0, 0),
-  (360012, 3603, 23, 2022, 0, 1, 1, 0, 1, 1, 0, 1), (360012, 3604, 23, 2022, 1, 0, 0, 1, 1, 1, 1, 0),
-  (360021, 3602, 23, 2022, 2, 1, 0, 1, 0, 4, 0, 0), (360021, 3603, 23, 2022, 0, 1, 2, 1, 4, 0, 0, 0);
+-- The full page's round figures and team rankings (frmWelrodorLio2024_ESP_PaginaCompleta) read these per round.
+ALTER TABLE PartidosFutbol ADD COLUMN IF NOT EXISTS Jornada INT, ADD COLUMN IF NOT EXISTS RematesRealizados INT,
+  ADD COLUMN IF NOT EXISTS FaltasCometidas INT, ADD COLUMN IF NOT EXISTS Paradas INT;
+INSERT INTO PartidosFutbol (idCalElvitra, idEquipoElvitra, idCompeElvitra, idSeasonElvitra, GolesMarcados_1P, GolesMarcados_2P,
+  GolesEncajados_1P, GolesEncajados_2P, TarjetasAmarillas, TarjetasAmarillasRival, TarjetasRojas, TarjetasRojasRival, PenaltisFavor_Lanzados,
+  Jornada, RematesRealizados, FaltasCometidas, Paradas) VALUES
+  (360011, 3601, 23, 2022, 1, 1, 0, 0, 2, 3, 0, 0, 1, 1, 12, 10, 3), (360011, 3602, 23, 2022, 0, 0, 1, 1, 3, 2, 0, 0, 0, 1, 8, 14, 5),
+  (360012, 3603, 23, 2022, 0, 1, 1, 0, 1, 1, 0, 1, 0, 1, 9, 11, 2), (360012, 3604, 23, 2022, 1, 0, 0, 1, 1, 1, 1, 0, 1, 1, 7, 13, 4),
+  (360021, 3602, 23, 2022, 2, 1, 0, 1, 0, 4, 0, 0, 1, 2, 15, 9, 1), (360021, 3603, 23, 2022, 0, 1, 2, 1, 4, 0, 0, 0, 0, 2, 6, 12, 6)
+  ON DUPLICATE KEY UPDATE Jornada = VALUES(Jornada), RematesRealizados = VALUES(RematesRealizados), FaltasCometidas = VALUES(FaltasCometidas),
+  Paradas = VALUES(Paradas), PenaltisFavor_Lanzados = VALUES(PenaltisFavor_Lanzados);
 -- Match states (ConceptosDeportes idTipo 8) that the menus load.
 INSERT IGNORE INTO ConceptosDeportes (idDeporte, idTipo, idConcepto, nbConcepto) VALUES
   (0, 8, 0, 'Sin jugar'), (0, 8, 1, 'En juego'), (0, 8, 7, 'Finalizado');
@@ -95,3 +101,9 @@ INSERT IGNORE INTO Clasificacion (idCompe, CodFase, Jornada, idEquipo, Puesto, G
   NPartidosEmpatados, NPartidosPerdidos, NGolesAFavor, NGolesEnContra, idDeporte, Temporada) VALUES
   (36180, 1, 1, 36001, 1, '', 3, 1, 1, 0, 0, 1, 0, 1, 2022), (36180, 1, 1, 36002, 2, '', 0, 1, 0, 0, 1, 0, 1, 1, 2022),
   (36181, 1, 1, 36011, 1, '', 1, 1, 0, 1, 0, 2, 2, 1, 2022), (36181, 1, 1, 36012, 2, '', 1, 1, 0, 1, 0, 2, 2, 1, 2022);
+
+-- Motor (2024 menu, frmWelrodorLio2024_Motor): the Grand Prix name of the OMO calendar's country (MR6 <country>).
+INSERT IGNORE INTO Paises (Pais, nbPais, nbPaisINT) VALUES ('SAU', 'Arabia Saudí', 'Saudi Arabia');
+-- AS paper 2022-23 (FrmAs2022_futbol): the booked players of round 1 (OMO F9), named from Garbeto by their Elvitra id.
+INSERT IGNORE INTO Jugadores (idJugador, nbJugador, idDeporte, idJugadorElvitra) VALUES
+  (36101, 'Arlanza Uno', 1, 360101), (36102, 'Iker Bernal', 1, 360201), (36103, 'Mario Lanza', 1, 360203), (36104, 'Duratón Cuatro', 1, 360401);

@@ -723,7 +723,7 @@ SALIR:
                 sDia = Mid(sFechaOrigen, 9, 2)
                 sMes = Mid(sFechaOrigen, 6, 2)
                 sAño = Mid(sFechaOrigen, 1, 4)
-            Case "D-M-A", "D/M/A"
+            Case "D-M-A", "D/M/A", "D.M.A"
                 sDia = Mid(sFechaOrigen, 1, 2)
                 sMes = Mid(sFechaOrigen, 4, 2)
                 sAño = Mid(sFechaOrigen, 7, 4)

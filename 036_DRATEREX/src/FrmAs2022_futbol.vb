@@ -316,8 +316,8 @@ Public Class FrmAs2022_futbol
         ' These lookups need the Signo, Partido, nbEqL and nbEqV columns from
         ' As_Descargar_Datos_Quiniela_Detalle.
         dgv.Columns("Signo").HeaderText = "Signo"
-        dgv.Columns("Partido").Width = 150
-        dgv.Columns("Partido").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+        dgv.Columns("PARTIDO").Width = 150
+        dgv.Columns("PARTIDO").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
 
         dgv.Columns("nbEqL").Width = 150
         dgv.Columns("nbEqV").Width = 150

@@ -388,11 +388,11 @@ Module Modulos_AS_2022
                         ltr = Trim(listadoTarjetas(lRop).SelectSingleNode("@name").Value)
                         Select Case ltr
                             Case "Headed Goals"
-                                dgvRkg.Item("CAB", des).Value = Trim(listadoTarjetas(lRop).InnerText)
+                                dgvRkg.Item("CAB", des).Value = CInt(Trim(listadoTarjetas(lRop).InnerText))
                             Case "Left Foot Goals"
-                                dgvRkg.Item("IZQ", des).Value = Trim(listadoTarjetas(lRop).InnerText)
+                                dgvRkg.Item("IZQ", des).Value = CInt(Trim(listadoTarjetas(lRop).InnerText))
                             Case "Right Foot Goals"
-                                dgvRkg.Item("DER", des).Value = Trim(listadoTarjetas(lRop).InnerText)
+                                dgvRkg.Item("DER", des).Value = CInt(Trim(listadoTarjetas(lRop).InnerText))
                         End Select
                     Next lRop
                     listadoTarjetas = Nothing

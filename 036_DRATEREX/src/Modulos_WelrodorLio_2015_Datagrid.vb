@@ -726,7 +726,7 @@ Module Modulos_WelrodorLio_2015_Datagrid
         Next i
 
         dgv.Columns("nbAccion").HeaderText = ""
-        dgv.Columns("Total").HeaderText = "Total"
+        dgv.Columns("TOTAL").HeaderText = "Total"
         dgv.Columns("MAX_JOR").HeaderText = "Jornada +"
         dgv.Columns("MAX_TOTAL").HeaderText = "Total +"
         dgv.Columns("MIN_JOR").HeaderText = "Jornada -"

@@ -226,7 +226,8 @@ Partial Public Class frmWelrodorLio2024_ESP_PaginaCompleta
         End Try
 
         ' EQU comes back empty from the query and is filled here from the alias array, which must
-        ' already be loaded.
+        ' already be loaded. The grid's new-row line (the headers drop it afterwards) is left out.
+        dgv.AllowUserToAddRows = False
         For iLoop1 = 0 To dgv.RowCount - 1
             dgv.Item("EQU", iLoop1).Value = Buscar_Array_Alias_EquipoElvitra(dgv.Item("idEquipoElvitra", iLoop1).Value, "")
         Next

@@ -375,7 +375,7 @@ Namespace Illustrator
         End Sub
 
         Public Sub Close(Optional ByVal Saving As Object = Nothing)
-            If Saving IsNot Nothing AndAlso CInt(Saving) = AiSaveOptions.aiSaveChanges Then Save()
+            If Saving IsNot Nothing AndAlso Not TypeOf Saving Is Reflection.Missing AndAlso CInt(Saving) = AiSaveOptions.aiSaveChanges Then Save()
             Application.Abiertos.Remove(Me)
         End Sub
 

@@ -167,4 +167,102 @@ Public Class GraficosTests
         Assert.Equal("91", Texto(fin, "RES_RESL_1"))
     End Sub
 
+    ''' <summary>2024 menu, full page (model 3): the leagues, pools, round figures and rankings from OMO and
+    ''' PartidosFutbol, the model chosen in Frm_EligeModelo, filled into its template.</summary>
+    <Fact>
+    Public Sub Pagina_completa_2024_genera_el_modelo_3()
+        Dim menu = Entorno.Menu()
+        Dim fin = FUTBOL_2024 & "Pagina_Completa_Mod_3"
+        IO.File.Delete(fin & ".ai")
+        Dim textos = Guion(Sub() menu.Button1.PerformClick(),
+            Fecha(#3/5/2023#),
+            Paso(Of frmMenuWelrodorLio2024)(Sub(f)
+                                                f.btn_WelrodorLio_ESP_Pagina1.PerformClick()
+                                                f.Close()
+                                            End Sub),
+            Paso(Of frmWelrodorLio2024_ESP_PaginaCompleta)(Sub(f)
+                                                               f.btn_Cargar.PerformClick()
+                                                               f.btn_Generar_Modelo1.PerformClick()
+                                                               f.Close()
+                                                           End Sub),
+            Paso(Of Frm_EligeModelo)(Sub(f)
+                                         f.cbModelos.SelectedIndex = 2
+                                         f.btn_aceptar.PerformClick()
+                                     End Sub))
+        Assert.Contains("GRÁFICO GENERADO", textos)
+        ' Round 2's figures from PartidosFutbol against round 1's, the season rankings of F15.
+        Assert.Equal("21", Texto(fin & ".ai", "JOR_REMATES"))
+        Assert.Equal("J1", Texto(fin & ".ai", "REMATES_MAX_JOR"))
+        Assert.Equal("36", Texto(fin & ".ai", "REMATES_MAX_NUM"))
+        Assert.Equal("3" & vbCr & "2", Texto(fin & ".ai", "GOL_NUM"))
+        Assert.Equal("Pablo Portero" & vbCr & "Luis Guante" & vbCr, Texto(fin & ".ai", "PAR_JUG"))
+        Assert.Equal("EPS", XElement.Load(fin & ".eps").Attribute("Formato").Value)
+    End Sub
+
+    ''' <summary>2024 menu, motor (Formula 1, model 1): OMO MR6/MR1-L-NT/MR5/MR4 and each run race's MR1-L-NT,
+    ''' the model chosen in Frm_EligeModelo, race and championship into the template.</summary>
+    <Fact>
+    Public Sub Motor_2024_genera_el_grafico_de_formula_1()
+        Dim menu = Entorno.Menu()
+        Dim fin = "/Drasara/Graficos/WelrodorLio_2024/Motor/Motor_Compe_Formula_1_Mod_1"
+        IO.File.Delete(fin & ".ai")
+        Dim grafico As frmWelrodorLio2024_Motor = Nothing
+        Dim textos = Guion(Sub() menu.Button1.PerformClick(),
+            Fecha(#3/20/2023#),
+            Paso(Of frmMenuWelrodorLio2024)(Sub(f)
+                                                f.btn_WelrodorLio_ESP_Motor.PerformClick()
+                                                f.Close()
+                                            End Sub),
+            Paso(Of frmWelrodorLio2024_Motor)(Sub(f)
+                                                  grafico = f
+                                                  f.cbDep.SelectedIndex = 0
+                                                  f.btn_Cargar.PerformClick()
+                                                  f.TextBox1.Text = "Jeddah"
+                                                  f.btn_Generar_Modelo1.PerformClick()
+                                                  f.Close()
+                                              End Sub),
+            Paso(Of Frm_EligeModelo)(Sub(f)
+                                         f.cbModelos.SelectedIndex = 0
+                                         f.btn_aceptar.PerformClick()
+                                     End Sub))
+        Assert.Contains("GRÁFICOS GENERADOS", textos)
+        ' Each run race's points (the per-race MR1-L-NT feeds) beside the championship.
+        Assert.Equal({"25", "18"}, {grafico.dgvCLF1("J1", 0).Value, grafico.dgvCLF1("J2", 0).Value})
+        Assert.Equal("GP Arabia Saudí", Texto(fin & ".ai", "CAB_GPNAME"))
+        Dim capa = Function(n As String) XElement.Load(fin & ".ai").Descendants("Layer").First(Function(x) CStr(x.Attribute("Name")) = n).
+                                          Elements("TextFrame").First(Function(x) CStr(x.Attribute("Name")) = "CLF_JUG").Attribute("Contents").Value
+        Assert.StartsWith("Fermín Alonso" & vbCr & "Marco Vela" & vbCr, capa("CLF_CARRERA"))
+        Assert.StartsWith("Marco Vela" & vbCr & "Fermín Alonso" & vbCr, capa("CLF_GENERAL"))
+    End Sub
+
+    ''' <summary>AS menu, paper 2022-23: LaLiga's standings (F3), round (F1), cards (F9), scorers (F15, F30) and the
+    ''' pools, filled into the AS template.</summary>
+    <Fact>
+    Public Sub As_2022_genera_el_grafico_de_la_liga()
+        Dim menu = Entorno.Menu()
+        Dim fin = "/Drasara/Graficos/AsCS4/Futbol/AS_Futbol_Grafico_1.ai"
+        IO.File.Delete(fin)
+        Dim textos = Guion(Sub() menu.btn_As.PerformClick(),
+            Fecha(#2/26/2023#),
+            Paso(Of frmMenuAs)(Sub(f)
+                                   f.Button3.PerformClick()
+                                   f.Close()
+                               End Sub),
+            Paso(Of FrmAs2022_futbol)(Sub(f)
+                                          f.txt_idSeasonElvitra.Text = "2022"
+                                          f.btn_Cargar.PerformClick()
+                                          f.btn_Generar_Modelo1.PerformClick()
+                                          f.Close()
+                                      End Sub))
+        Assert.Contains("GRÁFICOS GENERADOS", textos)
+        Assert.Equal("2ª Jornada", Texto(fin, "PROX_JORNADA_NUM"))
+        Assert.Equal("Real Bernesga-Cea Club de Fútbol", Texto(fin, "PARTIDO_0"))
+        Assert.Equal("2-0", Texto(fin, "CUADRO_RES_2_4"))
+        Assert.Equal("Iker Bernal", Texto(fin, "GOL_JUGADOR_1"))
+        Assert.Equal("1", Texto(fin, "GOL_GOLES_PD_1"))
+        ' Sent off in round 1 (F9) and the fifth yellow card of the season (F30): out of the next match.
+        Assert.Equal("Roja: Mario Lanza (Real Bernesga). Amarilla: Arlanza Uno (Club Atlético Arlanza),  Duratón Cuatro (Deporte Duratón)", Texto(fin, "TEXTO_SE_PIERDEN"))
+        Assert.Equal(4, XElement.Load("/Drasara/tarjetas.xml").Elements("Tarjetas").Count())
+    End Sub
+
 End Class
