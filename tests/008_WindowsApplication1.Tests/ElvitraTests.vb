@@ -20,7 +20,7 @@ Public Class ElvitraTests
         ConFeed(Sub() Assert.Contains("realizado", Responder(Sub() lst.Btn1.PerformClick())))
         lst.Close()
         Assert.Equal(808001, CInt(Valor("SELECT idCalElvitra FROM Calendario WHERE idCompe = 8001 AND idCal = 1")))
-        Assert.True(IO.File.Exists("/Drasara/Elvitra/Xml/08023/srml-8023-2024-results.xml"))
+        Assert.True(IO.File.Exists(GetPathArchicoF1(8023, 2024)))
     End Sub
 
     ''' <summary>Casar a mano (3013): FrmCasarPartidos lists the fixtures without feed id and the F1 games; Casar pairs them.</summary>
@@ -44,7 +44,7 @@ Public Class ElvitraTests
     <Fact>
     Public Sub Bajar_xml_guarda_los_archivos_del_partido_elegido()
         Dim frm = Recargar()
-        Dim fichero = "/Drasara/Elvitra/Xml/08023/2024/f7/f7-8023-2024-808001-matchresults.xml"
+        Dim fichero = "c:\Drasara\elvitra\xml\08023\2024\f7\f7-8023-2024-808001-matchresults.xml"
         If IO.File.Exists(fichero) Then IO.File.Delete(fichero)
         Dim texto = ""
         ConFeed(Sub() texto = Responder(Sub() EnDialogo(Of FrmBajarXml)(
