@@ -119,9 +119,10 @@ Friend Module Entorno
             For Each f In IO.Directory.GetFiles("/Drasara/Config", "IDM_OLIMPICOS_*_00.Xml")
                 IO.File.Delete(f)
             Next
-            Dim http = Process.Start(New ProcessStartInfo("sh", "-c ""exec timeout 900 python3 -m http.server " & PUERTO & " --bind 127.0.0.1 --directory '" &
-                                     IO.Path.Combine(Raiz, "config", "009_BRANERIA", "www") & "' 2>/dev/null""") With {.UseShellExecute = False})
-            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Not http.HasExited Then http.Kill()
+            ' The server stops with this test process (ProcessExit does not run when the test host is ended).
+            Process.Start(New ProcessStartInfo("sh", "-c ""(while kill -0 " & Process.GetCurrentProcess().Id & " 2>/dev/null; do sleep 1; done; kill $$) & " &
+                          "exec python3 -m http.server " & PUERTO & " --bind 127.0.0.1 --directory '" &
+                          IO.Path.Combine(Raiz, "config", "009_BRANERIA", "www") & "' 2>/dev/null""") With {.UseShellExecute = False})
             Threading.Thread.Sleep(1000)
             Environment.CurrentDirectory = IO.Path.Combine(Raiz, "out", "Pgm")
             Guion(Sub()
