@@ -22,12 +22,12 @@ Public Class ServidoresTests
         Return Arrancar(Path.Combine(XmlTests.Raiz, "config", "025_SYTENEX"), "/usr/bin/python3", "-m http.server 8251 --bind 127.0.0.1", 8251)
     End Function
 
-    ''' <summary>SMTP on 8252 with STARTTLS (its certificate put in Mono's store) and the user drasara; the mails go to buzon.</summary>
+    ''' <summary>SMTP on 8252 with STARTTLS (its certificate, of a subject of its own, put in Mono's store) and the user drasara; the mails go to buzon.</summary>
     Private Shared Function Smtp(buzon As String) As Process
         Dim d = Path.Combine(Path.GetTempPath(), "smtp025")
         Directory.CreateDirectory(d)
         If Not File.Exists(Path.Combine(d, "smtp.pem")) Then
-            Arrancar(d, "openssl", "req -x509 -newkey rsa:2048 -nodes -keyout smtp.key -out smtp.pem -days 3650 -subj /CN=localhost -addext subjectAltName=DNS:localhost").WaitForExit()
+            Arrancar(d, "openssl", "req -x509 -newkey rsa:2048 -nodes -keyout smtp.key -out smtp.pem -days 3650 -subj /O=SYTENEX/CN=localhost -addext subjectAltName=DNS:localhost").WaitForExit()
         End If
         Arrancar(d, "sh", "-c ""cert-sync --user smtp.pem > certsync.log 2>&1""").WaitForExit()
         File.WriteAllText(Path.Combine(d, "smtp.py"), String.Join(vbLf, "import ssl, sys, time", "from aiosmtpd.controller import Controller",
