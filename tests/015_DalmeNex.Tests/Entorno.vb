@@ -11,9 +11,26 @@ Friend Module Entorno
     Private Const CADENA As String = "DRIVER={MariaDB Unicode};SERVER=localhost;DATABASE=rallalin_allsports;UID=drasara;PWD=drasara"
     Private _http As Process
 
-    ''' <summary>El menú arrancado: elige el primer deporte (Baloncesto) y el primer idioma de narración.</summary>
-    Friend Function Menu() As FrmMenu
+    ''' <summary>
+    ''' El menú arrancado con el deporte elegido (por su nombre en la lista) y el primer idioma de narración. Otro
+    ''' deporte es otra sesión del programa (la de antes acabaría con el End de su Salir): sus ventanas se
+    ''' desechan, el DataSet del partido se vacía y el arranque del menú se hace de nuevo.
+    ''' </summary>
+    Friend Function Menu(Optional deporte As String = "Baloncesto") As FrmMenu
         Dim frm = DalmeNex.My.MyProject.Forms.FrmMenu
+        Dim arranque = {Elegir(Of FrmTipoPartido2)(Function(f) f.CbItems, deporte, Function(f) f.CmdAceptar),
+                        Elegir(Of FrmTipoPartido2)(Function(f) f.CbItems, 0, Function(f) f.CmdAceptar)}
+        If frm.Visible AndAlso frm.LabelDeporte.Text <> deporte Then
+            DalmeNex.My.MyProject.Forms.FrmMainFlow = Nothing   ' desechadas, con sus relojes
+            DalmeNex.My.MyProject.Forms.FrmDeportes = Nothing
+            DsBaseDatos.Tables.Clear()
+            _xml = Nothing
+            bActivate = False : DeporteElegido = -1 : IdiomaNarracion = ""   ' lo que pone FrmMenu_Load
+            Guion(Sub()
+                      frm.Refresh()
+                      Esperar(20)
+                  End Sub, arranque)
+        End If
         If Not frm.Visible Then
             Environment.CurrentDirectory = IO.Path.Combine(Raiz, "out", "Pgm")
             For Each f In {"GSP_CNF_00001.Xml", "GS_IDM_00024_00000.Xml"}
@@ -27,8 +44,7 @@ Friend Module Entorno
             Guion(Sub()
                       frm.Show()
                       Esperar(40)
-                  End Sub, Elegir(Of FrmTipoPartido2)(Function(f) f.CbItems, 0, Function(f) f.CmdAceptar),
-                           Elegir(Of FrmTipoPartido2)(Function(f) f.CbItems, 0, Function(f) f.CmdAceptar))
+                  End Sub, arranque)
         End If
         Return frm
     End Function
@@ -40,10 +56,10 @@ Friend Module Entorno
     ''' transmisión DISCO015 y la primera parte comenzada. Devuelve el XML copiado a la carpeta de transmisión.
     ''' </summary>
     Friend Function AbrirPartido() As String
-        If _xml IsNot Nothing Then Return _xml
         Dim frm = Menu()
+        If _xml IsNot Nothing Then Return _xml
         Sql("DELETE FROM Noticias WHERE idSeccion = 10000 AND idCompe = 15001")
-        If IO.Directory.Exists("/Drasara/partidos/15001") Then IO.Directory.Delete("/Drasara/partidos/15001", True)
+        Vaciar("c:\drasara\partidos\15001")
         Dim online = "/Drasara/D015/drasara/online/POB_15001_01_01_15011_15012.Xml"
         If IO.File.Exists(online) Then IO.File.Delete(online)
         Dim pasos As New List(Of KeyValuePair(Of Type, Action(Of Form))) From {
@@ -190,6 +206,14 @@ Friend Module Entorno
         If fallo IsNot Nothing Then Throw New Exception("paso: " & fallo.Message, fallo)
         Return String.Join(" | ", textos)
     End Function
+
+    ''' <summary>
+    ''' Borra los ficheros de una carpeta del programa, nombrada como él la nombra (la carpeta queda: en Linux
+    ''' "partidos" y "Partidos" pueden ser dos, y el programa nombra la suya de las dos formas).
+    ''' </summary>
+    Friend Sub Vaciar(carpeta As String)
+        If IO.Directory.Exists(carpeta) Then Array.ForEach(IO.Directory.GetFiles(carpeta), AddressOf IO.File.Delete)
+    End Sub
 
     Friend Sub Sql(texto As String)
         Using cn As New System.Data.Odbc.OdbcConnection(CADENA)
