@@ -172,13 +172,7 @@ Public Class DalmeNexTests
                                        d.DialogResult = DialogResult.OK   ' Salir acaba con End
                                    End Sub),
               Elegir(Of FrmSelDir2)(Function(d) d.CbMaquinas0, "DISCO015", Function(d) d.Command1),
-              Paso(Of FrmCInicial)(Sub(c)
-                                       For i = 0 To 4
-                                           c._ListJugadores_0.SetSelected(i, True)
-                                           c._ListJugadores_1.SetSelected(i, True)
-                                       Next
-                                       c.CmdAceptar.PerformClick()
-                                   End Sub),
+              Titulares(),
               Paso(Of FrmTexto)(Sub(t)
                                     t.TxtTexto.Text = "Gol de fútbol sala"
                                     t.BtnAceptar.PerformClick()

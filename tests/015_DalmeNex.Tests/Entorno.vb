@@ -85,6 +85,17 @@ Friend Module Entorno
         Return _xml
     End Function
 
+    ''' <summary>FrmCInicial: los cinco primeros de cada plantilla como titulares.</summary>
+    Friend Function Titulares() As KeyValuePair(Of Type, Action(Of Form))
+        Return Paso(Of FrmCInicial)(Sub(f)
+                                        For i = 0 To 4
+                                            f._ListJugadores_0.SetSelected(i, True)
+                                            f._ListJugadores_1.SetSelected(i, True)
+                                        Next
+                                        f.CmdAceptar.PerformClick()
+                                    End Sub)
+    End Function
+
     ''' <summary>Los diálogos del arranque de la narración (Paint de FrmMainFlow): máquina DISCO015, espectadores,
     ''' cinco titulares por equipo, equipaciones y lado del campo.</summary>
     Private Function ArranqueNarracion() As KeyValuePair(Of Type, Action(Of Form))()
@@ -94,13 +105,7 @@ Friend Module Entorno
                                            f.CbPorcentaje.SelectedIndex = 50
                                            f.CmdAceptar.PerformClick()
                                        End Sub),
-              Paso(Of FrmCInicial)(Sub(f)
-                                       For i = 0 To 4
-                                           f._ListJugadores_0.SetSelected(i, True)
-                                           f._ListJugadores_1.SetSelected(i, True)
-                                       Next
-                                       f.CmdAceptar.PerformClick()
-                                   End Sub),
+              Titulares(),
               Elegir(Of FrmTipoPartido2)(Function(f) f.CbItems, 0, Function(f) f.CmdAceptar),
               Elegir(Of FrmTipoPartido2)(Function(f) f.CbItems, 1, Function(f) f.CmdAceptar),
               Paso(Of FrmCampoBaloncesto)(Sub(f)
