@@ -81,11 +81,6 @@ Public Class CalleDexTests
         Menu()
         Dim cfg = IO.Path.GetTempFileName()
         IO.File.WriteAllText(cfg, "<Configuracion><URLConfiguraciones><url>" & URL & "</url></URLConfiguraciones></Configuracion>")
-        ' Si junto a /Drasara/TMP (run.sh) queda otra /Drasara/Tmp, "c:\DRASARA\TMP" nombra dos carpetas: Mono deja la
-        ' descarga en una y la copia la busca en la otra. Mientras baja, solo queda la que el código nombra.
-        Dim aparte = IO.Directory.GetDirectories("/Drasara").Where(Function(d) IO.Path.GetFileName(d).ToUpper() = "TMP" AndAlso
-                                                                     IO.Path.GetFileName(d) <> "TMP" AndAlso IO.Directory.Exists("/Drasara/TMP")).ToList()
-        aparte.ForEach(Sub(d) IO.Directory.Move(d, d & ".023"))
         Try
             LeerConfiguracionGeneral(cfg)
             IO.File.Delete("/Drasara/Config/GS_IDM_00025_00009.Xml")
@@ -96,7 +91,6 @@ Public Class CalleDexTests
             Assert.False(IO.File.Exists("/Drasara/Config/GSP_CNF_99999.Xml"))
         Finally
             IO.File.Delete(cfg)
-            aparte.ForEach(Sub(d) IO.Directory.Move(d & ".023", d))
         End Try
     End Sub
 
