@@ -1,4 +1,3 @@
-Imports System.Data.Odbc
 Imports OE_CARRUSEL_OTROS_DEPORTES_MYSQL
 
 ''' <summary>
@@ -7,9 +6,8 @@ Imports OE_CARRUSEL_OTROS_DEPORTES_MYSQL
 ''' C:\Drasara\X is /Drasara/X (the winpaths shim run.sh preloads); the form is never closed.
 ''' </summary>
 Friend Module Entorno
-    Friend ReadOnly Raiz As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
     Friend Const ONLINE_CRR As String = "/Drasara/Carrusel/OnLine/"
-    Private Const CADENA As String = "DRIVER={MariaDB Unicode};SERVER=localhost;DATABASE=rallalin_allsports;UID=drasara;PWD=drasara"
+    Friend Const BASE_DATOS As String = "rallalin_allsports"
 
     Friend Function Carrusel() As frmCarrusel
         Dim frm = OE_CARRUSEL_OTROS_DEPORTES_MYSQL.My.MyProject.Forms.frmCarrusel
@@ -26,9 +24,7 @@ Friend Module Entorno
     Friend Function Recargar() As frmCarrusel
         Dim frm = Carrusel()
         Sql("DELETE FROM Calendario WHERE idCompe IN (2001, 2002, 2004)")
-        Using p = Process.Start(New ProcessStartInfo("sh", "-c ""mariadb < '" & IO.Path.Combine(Raiz, "db", "002_OECARRUSELOTROSDEPORTESMYSQL.sql") & "'""") With {.UseShellExecute = False})
-            p.WaitForExit()
-        End Using
+        Cargar_Sql("db", "002_OECARRUSELOTROSDEPORTESMYSQL.sql")
         For Each f In IO.Directory.GetFiles(ONLINE_CRR)
             IO.File.Delete(f)
         Next
@@ -46,24 +42,6 @@ Friend Module Entorno
         Next
     End Sub
 
-    Friend Sub Sql(texto As String)
-        Using cn As New Odbc.OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New OdbcCommand(texto, cn)
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
-
-    Friend Function Valor(texto As String) As Object
-        Using cn As New Odbc.OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New OdbcCommand(texto, cn)
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
-    End Function
-
     ''' <summary>
     ''' Runs accion; each message box it opens is answered Yes and its texts are given back. When the follow-up
     ''' window (frmCarrusel_CRR) opens, enVentana runs on it and then the window is closed.
@@ -74,8 +52,7 @@ Friend Module Entorno
         AddHandler tmr.Tick, Sub()
                                  For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
                                      If f.GetType().Name.Contains("MessageBox") Then
-                                         textos.Add(String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
-                                                    Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f)))))
+                                         textos.Add(Texto_Mensaje(f))
                                          f.DialogResult = DialogResult.Yes
                                      ElseIf TypeOf f Is frmCarrusel_CRR AndAlso f.Visible Then
                                          tmr.Stop()

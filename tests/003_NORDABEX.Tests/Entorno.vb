@@ -7,8 +7,7 @@ Imports NORDABEX
 ''' C:\Drasara\X is /Drasara/X (the winpaths shim run.sh preloads).
 ''' </summary>
 Friend Module Entorno
-    Friend ReadOnly Raiz As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
-    Private Const CADENA As String = "DRIVER={MariaDB Unicode};SERVER=localhost;DATABASE=rallalin_allsports;UID=drasara;PWD=drasara"
+    Friend Const BASE_DATOS As String = "rallalin_allsports"
 
     ''' <summary>The menu, shown and activated (its start-up work), with the rows of db/003 put back.</summary>
     Friend ReadOnly Errores As New List(Of Exception)
@@ -21,28 +20,13 @@ Friend Module Entorno
             ' (user32, FrmTransmisor) does not exist under Mono.
             AddHandler Application.ThreadException, Sub(o, ev) If Not TypeOf ev.Exception Is EntryPointNotFoundException Then Errores.Add(ev.Exception)
             frm.Show()
-            GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm, {EventArgs.Empty})
+            Activar(frm)
         End If
-        Using p = Process.Start(New ProcessStartInfo("sh", "-c ""mariadb < '" & IO.Path.Combine(Raiz, "db", "003_NORDABEX.sql") & "'""") With {.UseShellExecute = False})
-            p.WaitForExit()
-        End Using
+        Cargar_Sql("db", "003_NORDABEX.sql")
         iOpcionPrograma = 1
         Unidad_OnLine = Nothing
         Return frm
     End Function
-
-    Friend Function Valor(texto As String) As Object
-        Using cn As New Odbc.OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New Odbc.OdbcCommand(texto, cn)
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
-    End Function
-
-    Friend Sub Sql(texto As String)
-        Valor(texto)
-    End Sub
 
     ''' <summary>
     ''' Runs accion; each message box it opens is answered (Yes, or No when its text holds sNo) and its text kept;
@@ -56,8 +40,7 @@ Friend Module Entorno
         AddHandler tmr.Tick, Sub()
                                  For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
                                      If f.GetType().Name.Contains("MessageBox") AndAlso f.Visible Then
-                                         Dim s = String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
-                                                    Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f))))
+                                         Dim s = Texto_Mensaje(f)
                                          textos.Add(s)
                                          f.DialogResult = If(sNo IsNot Nothing AndAlso s.Contains(sNo), DialogResult.No, DialogResult.Yes)
                                      ElseIf TypeOf f Is T AndAlso f.Visible AndAlso Not hecho Then

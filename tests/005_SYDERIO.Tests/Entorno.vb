@@ -5,8 +5,7 @@ Imports SYDERIO
 ''' answers to its message boxes and dialogs. C:\Drasara\X is /Drasara/X (the winpaths shim run.sh preloads).
 ''' </summary>
 Friend Module Entorno
-    Friend ReadOnly Raiz As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
-    Private Const CADENA As String = "DRIVER={MariaDB Unicode};SERVER=localhost;DATABASE=rallalin_allsports;UID=drasara;PWD=drasara"
+    Friend Const BASE_DATOS As String = "rallalin_allsports"
     Private ReadOnly Errores As New List(Of Exception)
 
     Friend Function Menu() As frmMenu
@@ -19,15 +18,13 @@ Friend Module Entorno
             frm.Show()
         End If
         Sql("DELETE FROM Noticias WHERE idNoticia = 5001")
-        Using p = Process.Start(New ProcessStartInfo("sh", "-c ""mariadb < '" & IO.Path.Combine(Raiz, "db", "005_SYDERIO.sql") & "'""") With {.UseShellExecute = False})
-            p.WaitForExit()
-        End Using
+        Cargar_Sql("db", "005_SYDERIO.sql")
         Unidad_OnLine = Nothing
         ' Other parts keep mail rows in Noticias with no FechaCreacion (032's 32001, 035's): the search lists
         ' every FechaCreacion and stops at them. The tests work on views of rallalin_allsports without those rows.
         Sql("CREATE DATABASE IF NOT EXISTS syderio_pruebas")
         Dim tablas As New List(Of String)
-        Using cn As New Odbc.OdbcConnection(CADENA)
+        Using cn As New Odbc.OdbcConnection(Cadena())
             cn.Open()
             Using rd = New Odbc.OdbcCommand("SELECT table_name FROM information_schema.tables WHERE table_schema = 'rallalin_allsports' AND table_type = 'BASE TABLE'", cn).ExecuteReader()
                 While rd.Read() : tablas.Add(rd.GetString(0)) : End While
@@ -37,22 +34,9 @@ Friend Module Entorno
             Sql("CREATE OR REPLACE VIEW syderio_pruebas.`" & t & "` AS SELECT * FROM `" & t & "`" & If(t = "Noticias", " WHERE FechaCreacion IS NOT NULL", ""))
         Next
         bdMySQL = New ADODB.Connection
-        bdMySQL.Open(CADENA.Replace("rallalin_allsports", "syderio_pruebas"))
+        bdMySQL.Open(Cadena("syderio_pruebas"))
         Return frm
     End Function
-
-    Friend Function Valor(texto As String) As Object
-        Using cn As New Odbc.OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New Odbc.OdbcCommand(texto, cn)
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
-    End Function
-
-    Friend Sub Sql(texto As String)
-        Valor(texto)
-    End Sub
 
     ''' <summary>
     ''' Runs accion; each message box it opens is answered (OK/Yes) and its text kept; each other form of type T that
@@ -66,8 +50,7 @@ Friend Module Entorno
         AddHandler tmr.Tick, Sub()
                                  For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
                                      If f.GetType().Name.Contains("MessageBox") AndAlso f.Visible Then
-                                         textos.Add(String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
-                                                    Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f)))))
+                                         textos.Add(Texto_Mensaje(f))
                                          f.DialogResult = DialogResult.Yes
                                      ElseIf TypeOf f Is T AndAlso f.Visible AndAlso Not vistos.Contains(f) Then
                                          vistos.Add(f)

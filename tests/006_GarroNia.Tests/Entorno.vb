@@ -1,4 +1,3 @@
-Imports System.Data.Odbc
 Imports GarroNia
 
 ''' <summary>
@@ -7,8 +6,7 @@ Imports GarroNia
 ''' config's ports while a job runs) and the answers to the dialogs it opens. The main form is never closed.
 ''' </summary>
 Friend Module Entorno
-    Friend ReadOnly Raiz As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
-    Private Const CADENA As String = "DRIVER={MariaDB Unicode};SERVER=localhost;DATABASE=optaesp_allsports;UID=drasara;PWD=drasara"
+    Friend Const BASE_DATOS As String = "optaesp_allsports"
 
     Friend Function Menu() As FrmMenuPrincipal
         Dim frm = GarroNia.My.MyProject.Forms.FrmMenuPrincipal
@@ -34,54 +32,15 @@ Friend Module Entorno
     ''' FrmConfig gets the transmitter TRANSMISOR06 and Aceptar.
     ''' </summary>
     Friend Function Dialogos(accion As Action) As String
-        Dim textos As New List(Of String)
-        Dim tmr As New Timer With {.Interval = 200}
-        AddHandler tmr.Tick, Sub()
-                                 For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                     If f.GetType().Name.Contains("MessageBox") Then
-                                         textos.Add(String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
-                                                    Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f)))))
-                                         f.Close()
-                                     ElseIf TypeOf f Is FrmConfig AndAlso f.Visible Then
-                                         Dim cfg = DirectCast(f, FrmConfig)
-                                         For i = 0 To cfg.CbTrans.Items.Count - 1
-                                             If cfg.CbTrans.Items(i).nombre = "TRANSMISOR06" Then cfg.CbTrans.SelectedIndex = i
-                                         Next
-                                         cfg.BtnAceptar.PerformClick()
-                                     End If
-                                 Next
-                             End Sub
-        tmr.Start()
-        Try
-            accion()
-        Finally
-            tmr.Stop()
-        End Try
-        Return String.Join(" | ", textos)
-    End Function
-
-    Friend Sub Sql(texto As String, ParamArray valores() As Object)
-        Using cn As New OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New OdbcCommand(texto, cn)
-                For Each v In valores
-                    cmd.Parameters.AddWithValue("?", v)
-                Next
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
-
-    Friend Function Valor(texto As String, ParamArray valores() As Object) As String
-        Using cn As New OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New OdbcCommand(texto, cn)
-                For Each v In valores
-                    cmd.Parameters.AddWithValue("?", v)
-                Next
-                Return Convert.ToString(cmd.ExecuteScalar())
-            End Using
-        End Using
+        Return String.Join(" | ", Contestar(accion, DialogResult.None, Sub(f)
+                                                                           If TypeOf f Is FrmConfig AndAlso f.Visible Then
+                                                                               Dim cfg = DirectCast(f, FrmConfig)
+                                                                               For i = 0 To cfg.CbTrans.Items.Count - 1
+                                                                                   If cfg.CbTrans.Items(i).nombre = "TRANSMISOR06" Then cfg.CbTrans.SelectedIndex = i
+                                                                               Next
+                                                                               cfg.BtnAceptar.PerformClick()
+                                                                           End If
+                                                                       End Sub))
     End Function
 
     ''' <summary>Puts back the rows of db/006 that the jobs change, and the STATS selection of a fresh start.</summary>
@@ -90,9 +49,7 @@ Friend Module Entorno
                        "DELETE FROM EnviosPendientes", "DELETE FROM Clasificacion WHERE idCompe IN (6003, 30311)", "DELETE FROM Seguridad"}
             Sql(s)
         Next
-        Using p = Process.Start(New ProcessStartInfo("sh", "-c ""mariadb < '" & IO.Path.Combine(Raiz, "db", "006_GarroNia.sql") & "'""") With {.UseShellExecute = False})
-            p.WaitForExit()
-        End Using
+        Cargar_Sql("db", "006_GarroNia.sql")
         Mdl_Stats2.ResetStrSTATS()
         ' The import's timer closes the connection on each tick; it opens it again as the timer does.
         If Not bConexionMySql Then AbrirBaseMySql()
@@ -114,15 +71,7 @@ Friend Module Entorno
         Using srv = Process.Start(New ProcessStartInfo("python3", """" & IO.Path.Combine(Raiz, "tests", "006_GarroNia.Tests", "feeds", "servidor.py") &
                                   """ 8093 8094 8089") With {.UseShellExecute = False, .RedirectStandardError = True})
             For Each puerto In {8093, 8094, 8089}
-                For i = 1 To 50
-                    Try
-                        Using c As New Net.Sockets.TcpClient("127.0.0.1", puerto)
-                            Exit For
-                        End Using
-                    Catch ex As Net.Sockets.SocketException
-                        Threading.Thread.Sleep(100)
-                    End Try
-                Next
+                Esperar_Puerto(puerto)
             Next
             Try
                 accion()
@@ -140,34 +89,10 @@ Friend Module Entorno
     ''' </summary>
     Friend Function ConCorreo(accion As Action) As String
         Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), "garronia_smtp")
-        IO.Directory.CreateDirectory(dir)
         Dim buzon = IO.Path.Combine(dir, "buzon.txt")
+        IO.Directory.CreateDirectory(dir)
         IO.File.WriteAllText(buzon, "")
-        Dim ejecutar = Sub(prog As String, args As String)
-                           Using p = Process.Start(New ProcessStartInfo(prog, args) With {.UseShellExecute = False, .WorkingDirectory = dir})
-                               p.WaitForExit()
-                           End Using
-                       End Sub
-        If Not IO.File.Exists(IO.Path.Combine(dir, "smtp.pem")) Then
-            ejecutar("openssl", "req -x509 -newkey rsa:2048 -nodes -keyout smtp.key -out smtp.pem -days 3650 -subj /O=GarroNia/CN=localhost -addext subjectAltName=DNS:localhost")
-        End If
-        ejecutar("sh", "-c ""cert-sync --user smtp.pem > certsync.log 2>&1""")
-        IO.File.WriteAllText(IO.Path.Combine(dir, "smtp.py"),
-            "import ssl, sys, time" & vbLf &
-            "from aiosmtpd.controller import Controller" & vbLf &
-            "from aiosmtpd.smtp import AuthResult" & vbLf &
-            "class Buzon:" & vbLf &
-            "    async def handle_DATA(self, server, session, envelope):" & vbLf &
-            "        open(sys.argv[1], 'ab').write(envelope.content)" & vbLf &
-            "        return '250 OK'" & vbLf &
-            "def usuario(server, session, envelope, mechanism, data):" & vbLf &
-            "    return AuthResult(success=(data.login, data.password) == (b'drasara', b'drasara'))" & vbLf &
-            "ctx = ssl.create_default_context(ssl.Purpose.CLIENT_AUTH)" & vbLf &
-            "ctx.load_cert_chain('smtp.pem', 'smtp.key')" & vbLf &
-            "ctx.set_ciphers('DEFAULT:@SECLEVEL=0')" & vbLf &
-            "Controller(Buzon(), hostname='127.0.0.1', port=25, tls_context=ctx, authenticator=usuario).start()" & vbLf &
-            "time.sleep(600)" & vbLf)
-        Using srv = Process.Start(New ProcessStartInfo("/usr/bin/python3", "smtp.py " & buzon) With {.UseShellExecute = False, .WorkingDirectory = dir})
+        Using srv = Servidor_Smtp(dir, buzon, "/O=GarroNia/CN=localhost")
             Esperar(1500)
             Try
                 accion()

@@ -64,9 +64,9 @@ Public Class ImportadorTests
         IO.File.WriteAllText("/Drasara/Elvitra/recibidos/srml-8-2024-results.xml", F1(Date.UtcNow.AddHours(-2)))
         Dialogos(Sub()
                      Clic(frm.MnImportar)
-                     Esperar(3000, Function() Valor("SELECT COUNT(*) FROM Seguridad WHERE FinCopia LIKE 'IMP-%-Res'") = "1")
+                     Esperar(3000, Function() Convert.ToString(Valor("SELECT COUNT(*) FROM Seguridad WHERE FinCopia LIKE 'IMP-%-Res'")) = "1")
                      ContadorTiempoCalendariosClasificaciones = 31
-                     Esperar(8000, Function() Valor("SELECT idEstado FROM Calendario WHERE idCompe = 6001 AND idCal = 1") = "7")
+                     Esperar(8000, Function() Convert.ToString(Valor("SELECT idEstado FROM Calendario WHERE idCompe = 6001 AND idCal = 1")) = "7")
                  End Sub)
         Assert.Equal("6101|7|2|1", Valor("SELECT CONCAT(idCalElvitra, '|', idEstado, '|', ResLoc, '|', ResVis) FROM Calendario WHERE idCompe = 6001 AND idCal = 1"))
         Assert.Empty(IO.Directory.GetFiles("/Drasara/Elvitra/recibidos", "srml*"))
@@ -91,14 +91,14 @@ Public Class ImportadorTests
         IO.File.Copy(PARTIDO, "/Drasara/Tenis/tenis_partido_6201.Xml", True)
         Dialogos(Sub()
                      Clic(frm.MnImportar)
-                     Esperar(20000, Function() Valor("SELECT Enviado FROM EnviosPendientes") = "1")
+                     Esperar(20000, Function() Convert.ToString(Valor("SELECT Enviado FROM EnviosPendientes")) = "1")
                  End Sub)
         Clic(frm.MnDetener)
-        Assert.Equal("1", Valor("SELECT Enviado FROM EnviosPendientes"))
+        Assert.Equal("1", Convert.ToString(Valor("SELECT Enviado FROM EnviosPendientes")))
         Assert.Contains("Alba 06", IO.File.ReadAllText("/Drasara/Flash/06001/CNC_06001.Xml"))
         Assert.True(IO.File.Exists("/Drasara/Online/CNC_06001.Xml"))
         Assert.Equal("6201|7", Valor("SELECT CONCAT(idCalElvitra, '|', idEstado) FROM Calendario WHERE idCompe = 6002 AND idCal = 1"))
-        Assert.Equal("1", Valor("SELECT COUNT(*) FROM Seguridad WHERE FinCopia LIKE 'IMP-%-Tenis'"))
+        Assert.Equal("1", Convert.ToString(Valor("SELECT COUNT(*) FROM Seguridad WHERE FinCopia LIKE 'IMP-%-Tenis'")))
     End Sub
 
     ''' <summary>
@@ -223,7 +223,7 @@ Public Class ImportadorTests
                      Assert.Equal({"600"}, tor.DG1.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(4).Value)))
                      tor.Close()
                  End Sub)
-        Assert.Equal("605", Valor("SELECT idCompeElvitra FROM Competiciones WHERE idCompe = 6005"))
+        Assert.Equal("605", Convert.ToString(Valor("SELECT idCompeElvitra FROM Competiciones WHERE idCompe = 6005")))
     End Sub
 
     ''' <summary>Job 9: STATS › Clasificaciones puts the NBA conference and division ranks of the feed on the standings.</summary>

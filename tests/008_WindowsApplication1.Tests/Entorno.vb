@@ -1,4 +1,3 @@
-Imports System.Data.Odbc
 Imports WindowsApplication1
 
 ''' <summary>
@@ -8,8 +7,7 @@ Imports WindowsApplication1
 ''' answers to the message boxes. The main form is never closed.
 ''' </summary>
 Friend Module Entorno
-    Friend ReadOnly Raiz As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
-    Private Const CADENA As String = "DRIVER={MariaDB Unicode};SERVER=localhost;DATABASE=optaesp_allsports;UID=drasara;PWD=drasara"
+    Friend Const BASE_DATOS As String = "optaesp_allsports"
 
     Friend Function Principal() As FrmMain
         Dim frm = WindowsApplication1.My.MyProject.Forms.FrmMain
@@ -28,15 +26,7 @@ Friend Module Entorno
     ''' <summary>Runs accion with the feed served by feed.py on port 8808 (the STATS setting's port is 8093).</summary>
     Friend Sub ConFeed(accion As Action, Optional puerto As Integer = 8808)
         Using srv = Process.Start(New ProcessStartInfo("python3", """" & IO.Path.Combine(Raiz, "config", "008_WindowsApplication1", "feed.py") & """ " & puerto) With {.UseShellExecute = False, .RedirectStandardError = True})
-            For i = 1 To 50
-                Try
-                    Using c As New Net.Sockets.TcpClient("127.0.0.1", puerto)
-                        Exit For
-                    End Using
-                Catch ex As Net.Sockets.SocketException
-                    Threading.Thread.Sleep(100)
-                End Try
-            Next
+            Esperar_Puerto(puerto)
             Try
                 accion()
             Finally
@@ -71,50 +61,13 @@ Friend Module Entorno
             IO.File.Delete(f)
         Next
         IO.File.WriteAllText("/Drasara/BasesDatos/BaseModeloBasePartidos.mdb", "")
-        Using p = Process.Start(New ProcessStartInfo("sh", "-c ""mariadb < '" & IO.Path.Combine(Raiz, "db", "008_WindowsApplication1.sql") & "'""") With {.UseShellExecute = False})
-            p.WaitForExit()
-        End Using
+        Cargar_Sql("db", "008_WindowsApplication1.sql")
         Return frm
-    End Function
-
-    Friend Sub Sql(texto As String)
-        Using cn As New System.Data.Odbc.OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New OdbcCommand(texto, cn)
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
-
-    Friend Function Valor(texto As String) As Object
-        Using cn As New System.Data.Odbc.OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New OdbcCommand(texto, cn)
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
     End Function
 
     ''' <summary>Runs accion; each message box it opens is answered Yes and its texts are given back.</summary>
     Friend Function Responder(accion As Action) As String
-        Dim textos As New List(Of String)
-        Dim tmr As New Timer With {.Interval = 200}
-        AddHandler tmr.Tick, Sub()
-                                 For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                     If f.GetType().Name.Contains("MessageBox") Then
-                                         textos.Add(String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
-                                                    Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f)))))
-                                         f.DialogResult = DialogResult.Yes
-                                     End If
-                                 Next
-                             End Sub
-        tmr.Start()
-        Try
-            accion()
-        Finally
-            tmr.Stop()
-        End Try
-        Return String.Join(" | ", textos)
+        Return String.Join(" | ", Contestar(accion))
     End Function
 
     ''' <summary>Opens FrmLst for the FrmMain option (iFormatoProcedencia) and selects the competition.</summary>

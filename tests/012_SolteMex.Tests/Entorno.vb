@@ -1,14 +1,11 @@
-Imports System.Data.Odbc
-
 ''' <summary>
 ''' Lo que comparten los tests: la carpeta out/Pgm donde arranca el programa, su configuración
 ''' (config/012_SolteMex/www, servida por HTTP en el puerto 8089 que nombra CFG_MYSQL_CONNECTION.Xml) y un guion
 ''' que contesta cada ventana que el programa abre como diálogo.
 ''' </summary>
 Friend Module Entorno
-    Friend ReadOnly Raiz As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
     Friend ReadOnly Www As String = IO.Path.Combine(Raiz, "config", "012_SolteMex", "www")
-    Private Const CADENA As String = "DRIVER={MariaDB Unicode};SERVER=localhost;DATABASE=rallalin_allsports;UID=drasara;PWD=drasara"
+    Friend Const BASE_DATOS As String = "rallalin_allsports"
     Private _http As Process
 
     ''' <summary>Deja la configuración en /Drasara/Config (menos un archivo, que trae la descarga) y el servidor HTTP en marcha.</summary>
@@ -21,9 +18,7 @@ Friend Module Entorno
             IO.File.Copy(f, "/Drasara/Config/" & IO.Path.GetFileName(f), True)
         Next
         IO.File.Delete("/Drasara/Config/GS_TEXTOS_TENIS_1.Xml")
-        _http = Process.Start(New ProcessStartInfo("python3", "-m http.server 8089 --bind 127.0.0.1 --directory """ & Www & """") With
-                              {.UseShellExecute = False, .RedirectStandardError = True})
-        Threading.Thread.Sleep(1000)
+        _http = Servidor_Http(Www, 8089)
     End Sub
 
     ''' <summary>Para el servidor HTTP: el programa descarga sólo al arrancar, y el puerto es de toda la suite.</summary>
@@ -37,10 +32,6 @@ Friend Module Entorno
             Threading.Thread.Sleep(50)
         Next
     End Sub
-
-    Friend Function Paso(Of T As Form)(accion As Action(Of T)) As KeyValuePair(Of Type, Action(Of Form))
-        Return New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) accion(DirectCast(f, T)))
-    End Function
 
     ''' <summary>Marca en la lista el elemento que se llama así (ELista.ToString).</summary>
     Friend Sub Marcar(lista As ListControl, nombre As String)
@@ -79,69 +70,5 @@ Friend Module Entorno
     Friend Sub Clic(c As Control, x As Integer, y As Integer)
         GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
             Invoke(c, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
-    End Sub
-
-    ''' <summary>
-    ''' Ejecuta accion; cada ventana que se abre y tiene un paso de su tipo lo recibe (en orden, uno por ventana) y
-    ''' cada MsgBox se contesta Sí. Devuelve los textos de los MsgBox.
-    ''' </summary>
-    Friend Function Guion(accion As Action, ParamArray pasos() As KeyValuePair(Of Type, Action(Of Form))) As String
-        Dim textos As New List(Of String)
-        Dim hechos As New HashSet(Of Form)
-        Dim usados As New HashSet(Of Integer)
-        Dim fallo As Exception = Nothing
-        Dim tmr As New Timer With {.Interval = 200}
-        AddHandler tmr.Tick, Sub()
-                                 For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                     If f.GetType().Name.Contains("MessageBox") Then
-                                         textos.Add(String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
-                                                    Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f)))))
-                                         f.DialogResult = DialogResult.Yes
-                                     ElseIf f.Visible AndAlso Not hechos.Contains(f) Then
-                                         For i = 0 To pasos.Length - 1
-                                             If pasos(i).Key Is f.GetType() AndAlso Not usados.Contains(i) Then
-                                                 hechos.Add(f) : usados.Add(i)
-                                                 Dim pasoF = pasos(i).Value
-                                                 ' Fuera del Tick: el paso puede abrir otra ventana modal.
-                                                 f.BeginInvoke(New Action(Sub()
-                                                                              Try
-                                                                                  pasoF.Invoke(f)
-                                                                              Catch ex As Exception
-                                                                                  If fallo Is Nothing Then fallo = ex
-                                                                                  f.Close()
-                                                                              End Try
-                                                                          End Sub))
-                                                 Exit For
-                                             End If
-                                         Next
-                                     End If
-                                 Next
-                             End Sub
-        tmr.Start()
-        Try
-            accion()
-        Finally
-            tmr.Stop()
-        End Try
-        If fallo IsNot Nothing Then Throw New Exception("paso: " & fallo.ToString(), fallo)
-        Return String.Join(" | ", textos)
-    End Function
-
-    Friend Function Valor(texto As String) As Object
-        Using cn As New OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New OdbcCommand(texto, cn)
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
-    End Function
-
-    Friend Sub Sql(texto As String)
-        Using cn As New OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New OdbcCommand(texto, cn)
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
     End Sub
 End Module

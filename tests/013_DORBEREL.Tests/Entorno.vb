@@ -1,4 +1,3 @@
-Imports System.Data.Odbc
 Imports DORBEREL
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
@@ -9,8 +8,7 @@ Imports DORBEREL
 ''' and helpers that answer message boxes and work inside the dialogs the menu opens.
 ''' </summary>
 Friend Module Entorno
-    Friend ReadOnly Raiz As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
-    Private Const CADENA As String = "DRIVER={MariaDB Unicode};SERVER=localhost;DATABASE=rallalin_allsports;UID=drasara;PWD=drasara"
+    Friend Const BASE_DATOS As String = "rallalin_allsports"
 
     Friend Function Menu() As frmMenu
         Dim frm = DORBEREL.My.MyProject.Forms.frmMenu
@@ -31,50 +29,13 @@ Friend Module Entorno
                        "Agencia_PartidosExcluidos WHERE idCompe = 13001", "Calendario WHERE idCompe = 13001", "Equipos WHERE idEquipo = 13003", "HistoricoCambios WHERE Tabla LIKE 'Agencia%'"}
             Sql("DELETE FROM " & t)
         Next
-        Using p = Process.Start(New ProcessStartInfo("sh", "-c ""mariadb < '" & IO.Path.Combine(Raiz, "db", "013_DORBEREL.sql") & "'""") With {.UseShellExecute = False})
-            p.WaitForExit()
-        End Using
+        Cargar_Sql("db", "013_DORBEREL.sql")
         Return Menu()
-    End Function
-
-    Friend Sub Sql(texto As String)
-        Using cn As New System.Data.Odbc.OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New OdbcCommand(texto, cn)
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
-
-    Friend Function Valor(texto As String) As Object
-        Using cn As New System.Data.Odbc.OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New OdbcCommand(texto, cn)
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
     End Function
 
     ''' <summary>Runs accion; each message box it opens is answered Yes and its texts are given back.</summary>
     Friend Function Responder(accion As Action) As String
-        Dim textos As New List(Of String)
-        Dim tmr As New Timer With {.Interval = 150}
-        AddHandler tmr.Tick, Sub()
-                                 For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                     If f.GetType().Name.Contains("MessageBox") Then
-                                         textos.Add(String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
-                                                    Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f)))))
-                                         f.DialogResult = DialogResult.Yes
-                                     End If
-                                 Next
-                             End Sub
-        tmr.Start()
-        Try
-            accion()
-        Finally
-            tmr.Stop()
-        End Try
-        Return String.Join(" | ", textos)
+        Return String.Join(" | ", Contestar(accion, ms:=150))
     End Function
 
     ''' <summary>

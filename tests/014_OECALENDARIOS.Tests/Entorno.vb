@@ -1,4 +1,3 @@
-Imports System.Data.Odbc
 Imports OE_CALENDARIOS
 
 ''' <summary>
@@ -7,8 +6,7 @@ Imports OE_CALENDARIOS
 ''' before each test, the choice of sport and competition, and the answers to the dialogs it opens.
 ''' </summary>
 Friend Module Entorno
-    Friend ReadOnly Raiz As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
-    Private Const CADENA As String = "DRIVER={MariaDB Unicode};SERVER=localhost;DATABASE=rallalin_allsports;UID=drasara;PWD=drasara"
+    Friend Const BASE_DATOS As String = "rallalin_allsports"
 
     Friend Function Calendario() As frmCalendario
         Dim frm = OE_CALENDARIOS.My.MyProject.Forms.frmCalendario
@@ -28,9 +26,7 @@ Friend Module Entorno
         If bRecargar Then
             Sql("DELETE FROM Calendario WHERE idCompe BETWEEN 14001 AND 14006")
             Sql("DELETE FROM Competiciones WHERE idCompe BETWEEN 14001 AND 14006")
-            Using p = Process.Start(New ProcessStartInfo("sh", "-c ""mariadb < '" & IO.Path.Combine(Raiz, "db", "014_OECALENDARIOS.sql") & "'""") With {.UseShellExecute = False})
-                p.WaitForExit()
-            End Using
+            Cargar_Sql("db", "014_OECALENDARIOS.sql")
         End If
         For i = 0 To frm.dgvDep.RowCount - 1
             If frm.dgvDep.Item(1, i).Value = idDeporte Then frm.Cambiar_Deporte(i)
@@ -43,51 +39,18 @@ Friend Module Entorno
         Return frm
     End Function
 
-    Friend Sub Sql(texto As String)
-        Using cn As New Odbc.OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New OdbcCommand(texto, cn)
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
-
-    Friend Function Valor(texto As String) As Object
-        Using cn As New Odbc.OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New OdbcCommand(texto, cn)
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
-    End Function
-
     ''' <summary>
     ''' Runs accion; each message box it opens is answered Yes (its texts are given back), and each other
     ''' dialog is handed once to responder (which fills it and presses its button).
     ''' </summary>
     Friend Function Responder(accion As Action, Optional rellenar As Action(Of Form) = Nothing) As List(Of String)
-        Dim textos As New List(Of String)
         Dim vistos As New List(Of Form)
-        Dim tmr As New Timer With {.Interval = 200}
-        AddHandler tmr.Tick, Sub()
-                                 For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                     If f.GetType().Name.Contains("MessageBox") Then
-                                         textos.Add(String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
-                                                    Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f)))))
-                                         f.DialogResult = DialogResult.Yes
-                                     ElseIf f.Modal AndAlso Not vistos.Contains(f) AndAlso rellenar IsNot Nothing Then
-                                         vistos.Add(f)
-                                         f.BeginInvoke(Sub() rellenar(f))     'fuera del Tick: sus mensajes se siguen contestando
-                                     End If
-                                 Next
-                             End Sub
-        tmr.Start()
-        Try
-            accion()
-        Finally
-            tmr.Stop()
-        End Try
-        Return textos
+        Return Contestar(accion, otra:=Sub(f)
+                                           If f.Modal AndAlso Not vistos.Contains(f) AndAlso rellenar IsNot Nothing Then
+                                               vistos.Add(f)
+                                               f.BeginInvoke(Sub() rellenar(f))     'fuera del Tick: sus mensajes se siguen contestando
+                                           End If
+                                       End Sub)
     End Function
 
     Friend Function Control(Of T As Control)(f As Form, nombre As String) As T

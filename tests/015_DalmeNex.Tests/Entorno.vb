@@ -1,14 +1,11 @@
-Imports System.Data.Odbc
-
 ''' <summary>
 ''' Lo que comparten los tests: el programa arrancado como lo arranca el menú (FrmMenu, carpeta out/Pgm que
 ''' deja ./run.sh setup), la configuración servida por HTTP desde config/015_DalmeNex/www y un guion que
 ''' contesta cada ventana que el programa abre como diálogo. El formulario principal no se cierra.
 ''' </summary>
 Friend Module Entorno
-    Friend ReadOnly Raiz As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
     Friend ReadOnly Config As String = IO.Path.Combine(Raiz, "config", "015_DalmeNex", "www", "garbeto", "config")
-    Private Const CADENA As String = "DRIVER={MariaDB Unicode};SERVER=localhost;DATABASE=rallalin_allsports;UID=drasara;PWD=drasara"
+    Friend Const BASE_DATOS As String = "rallalin_allsports"
     Private _http As Process
 
     ''' <summary>
@@ -37,10 +34,7 @@ Friend Module Entorno
                 IO.File.Copy(IO.Path.Combine(Config, f), "/Drasara/Config/" & f, True)
             Next
             IO.File.Delete("/Drasara/Config/GS_IDM_00024_00009.Xml")   ' llega por la descarga del arranque
-            _http = Process.Start(New ProcessStartInfo("sh", "-c ""(while kill -0 " & Process.GetCurrentProcess().Id & " 2>/dev/null; do sleep 1; done; kill $$) & " &
-                                  "exec python3 -m http.server 8089 --bind 127.0.0.1 --directory '" & IO.Path.Combine(Raiz, "config", "015_DalmeNex", "www") & "'""") With {.UseShellExecute = False, .RedirectStandardError = True})
-            ' The server stops with this test process (ProcessExit does not run when the test host is ended).
-            Threading.Thread.Sleep(1000)
+            _http = Servidor_Http(IO.Path.Combine(Raiz, "config", "015_DalmeNex", "www"), 8089)
             Guion(Sub()
                       frm.Show()
                       Esperar(40)
@@ -136,22 +130,12 @@ Friend Module Entorno
         Next
     End Sub
 
-    ''' <summary>Lo que hace el gestor de ventanas al activar una ventana (Xvfb no tiene): su evento Activated.</summary>
-    Friend Sub Activar(f As Form)
-        GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, {EventArgs.Empty})
-    End Sub
-
     Friend Sub Esperar(veces As Integer)
         For i = 1 To veces
             Application.DoEvents()
             Threading.Thread.Sleep(50)
         Next
     End Sub
-
-    ''' <summary>Un paso del guion: lo que se hace en la ventana de tipo T cuando se abre.</summary>
-    Friend Function Paso(Of T As Form)(accion As Action(Of T)) As KeyValuePair(Of Type, Action(Of Form))
-        Return New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) accion(DirectCast(f, T)))
-    End Function
 
     ''' <summary>Paso que marca el elemento n (o el que se llama así) de una lista y pulsa el botón.</summary>
     Friend Function Elegir(Of T As Form)(lista As Func(Of T, ListControl), elemento As Object, boton As Func(Of T, Button)) As KeyValuePair(Of Type, Action(Of Form))
@@ -166,75 +150,10 @@ Friend Module Entorno
     End Function
 
     ''' <summary>
-    ''' Ejecuta accion; cada ventana que abre cuyo tipo tiene paso lo recibe una vez (los pasos de un tipo, en
-    ''' orden, uno por ventana), y cada MsgBox se contesta Sí. Devuelve los textos de los MsgBox.
-    ''' </summary>
-    Friend Function Guion(accion As Action, ParamArray pasos() As KeyValuePair(Of Type, Action(Of Form))) As String
-        Dim textos As New List(Of String)
-        Dim hechos As New HashSet(Of Form)
-        Dim usados As New HashSet(Of Integer)
-        Dim fallo As Exception = Nothing
-        Dim tmr As New Timer With {.Interval = 200}
-        AddHandler tmr.Tick, Sub()
-                                 For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                     If f.GetType().Name.Contains("MessageBox") Then
-                                         textos.Add(String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)) &
-                                                    String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
-                                                    Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f)))))
-                                         f.DialogResult = DialogResult.Yes
-                                     ElseIf f.Visible AndAlso Not hechos.Contains(f) Then
-                                         For i = 0 To pasos.Length - 1
-                                             If pasos(i).Key Is f.GetType() AndAlso Not usados.Contains(i) Then
-                                                 hechos.Add(f) : usados.Add(i)
-                                                 Dim paso = pasos(i).Value
-                                                 ' Fuera del Tick: un paso que abre otro diálogo deja correr el temporizador.
-                                                 f.BeginInvoke(Sub()
-                                                                   Try
-                                                                       paso.Invoke(f)
-                                                                   Catch ex As Exception
-                                                                       If fallo Is Nothing Then fallo = ex
-                                                                       f.Close()
-                                                                   End Try
-                                                               End Sub)
-                                                 Exit For
-                                             End If
-                                         Next
-                                     End If
-                                 Next
-                             End Sub
-        tmr.Start()
-        Try
-            accion()
-        Finally
-            tmr.Stop()
-        End Try
-        If fallo IsNot Nothing Then Throw New Exception("paso: " & fallo.Message, fallo)
-        Return String.Join(" | ", textos)
-    End Function
-
-    ''' <summary>
     ''' Borra los ficheros de una carpeta del programa, nombrada como él la nombra (la carpeta queda: en Linux
     ''' "partidos" y "Partidos" pueden ser dos, y el programa nombra la suya de las dos formas).
     ''' </summary>
     Friend Sub Vaciar(carpeta As String)
         If IO.Directory.Exists(carpeta) Then Array.ForEach(IO.Directory.GetFiles(carpeta), AddressOf IO.File.Delete)
     End Sub
-
-    Friend Sub Sql(texto As String)
-        Using cn As New System.Data.Odbc.OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New OdbcCommand(texto, cn)
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
-
-    Friend Function Valor(texto As String) As Object
-        Using cn As New System.Data.Odbc.OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New OdbcCommand(texto, cn)
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
-    End Function
 End Module

@@ -7,8 +7,7 @@ Imports OE_MNTO_DRASARA_MYSQL
 ''' is never closed: its FormClosing ends the process.
 ''' </summary>
 Friend Module Entorno
-    Friend ReadOnly Raiz As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
-    Private Const CADENA As String = "DRIVER={MariaDB Unicode};SERVER=localhost;DATABASE=rallalin_allsports;UID=drasara;PWD=drasara"
+    Friend Const BASE_DATOS As String = "rallalin_allsports"
 
     Friend Function Menu() As frmMenu
         Dim frm = OE_MNTO_DRASARA_MYSQL.My.MyProject.Forms.frmMenu
@@ -28,9 +27,7 @@ Friend Module Entorno
                        "Conceptos WHERE idTipo = 10 AND idConcepto >= 18000", "HistoricoCambios WHERE Tabla = 'Arbitros'"}
             Sql("DELETE FROM " & t)
         Next
-        Using p = Process.Start(New ProcessStartInfo("sh", "-c ""mariadb < '" & IO.Path.Combine(Raiz, "db", "018_OEMNTODRASARAMYSQL.sql") & "'""") With {.UseShellExecute = False})
-            p.WaitForExit()
-        End Using
+        Cargar_Sql("db", "018_OEMNTODRASARAMYSQL.sql")
         Return Menu()
     End Function
 
@@ -41,50 +38,16 @@ Friend Module Entorno
         Next
     End Sub
 
-    Friend Sub Sql(texto As String)
-        Using cn As New Odbc.OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New Odbc.OdbcCommand(texto, cn)
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
-
-    Friend Function Valor(texto As String) As Object
-        Using cn As New Odbc.OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New Odbc.OdbcCommand(texto, cn)
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
-    End Function
-
     ''' <summary>
     ''' Runs accion; each message box it opens is answered Yes, an input box (a plain Form with a TextBox) gets sEntrada, and their texts are given back.
     ''' </summary>
     Friend Function Responder(accion As Action, Optional sEntrada As String = "") As String
-        Dim textos As New List(Of String)
-        Dim tmr As New Timer With {.Interval = 150}
-        AddHandler tmr.Tick, Sub()
-                                 For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                     Dim sTipo = f.GetType().Name
-                                     If sTipo.Contains("MessageBox") Then
-                                         textos.Add(String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
-                                                    Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f)))))
-                                         f.DialogResult = DialogResult.Yes
-                                     ElseIf f.GetType() Is GetType(Form) AndAlso Controles(f).OfType(Of TextBox)().Any() Then
-                                         Controles(f).OfType(Of TextBox)().First().Text = sEntrada
-                                         f.DialogResult = DialogResult.OK
-                                     End If
-                                 Next
-                             End Sub
-        tmr.Start()
-        Try
-            accion()
-        Finally
-            tmr.Stop()
-        End Try
-        Return String.Join(" | ", textos)
+        Return String.Join(" | ", Contestar(accion, otra:=Sub(f)
+                                                              If f.GetType() Is GetType(Form) AndAlso Controles(f).OfType(Of TextBox)().Any() Then
+                                                                  Controles(f).OfType(Of TextBox)().First().Text = sEntrada
+                                                                  f.DialogResult = DialogResult.OK
+                                                              End If
+                                                          End Sub, ms:=150))
     End Function
 
     ''' <summary>

@@ -1,4 +1,3 @@
-Imports System.Data.Odbc
 Imports OE_RANKINGS_EDITOR
 
 ''' <summary>
@@ -7,8 +6,7 @@ Imports OE_RANKINGS_EDITOR
 ''' they are shown, and every message box answered Yes (its text kept in Mensajes).
 ''' </summary>
 Friend Module Entorno
-    Friend ReadOnly Raiz As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
-    Private Const CADENA As String = "DRIVER={MariaDB Unicode};SERVER=localhost;DATABASE=rallalin_allsports;UID=drasara;PWD=drasara"
+    Friend Const BASE_DATOS As String = "rallalin_allsports"
     Friend ReadOnly Mensajes As New List(Of String)
     Private Responder As Timer
 
@@ -24,17 +22,7 @@ Friend Module Entorno
             ' The menu's SERVIDOR=c:&NIVELUSER=99 (the test host's own command line carries none)
             Unidad_Servidor = "c:"
             Nivel_Usuario = 99
-            Responder = New Timer With {.Interval = 100}
-            AddHandler Responder.Tick, Sub()
-                                           For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                               If f.GetType().Name.Contains("MessageBox") Then
-                                                   Mensajes.Add(String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
-                                                                Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f)))))
-                                                   f.DialogResult = DialogResult.Yes
-                                               End If
-                                           Next
-                                       End Sub
-            Responder.Start()
+            Responder = Contestar_Siempre(Mensajes)
         End If
         Return frm
     End Function
@@ -43,32 +31,12 @@ Friend Module Entorno
     Friend Function Recargar() As frmEditor
         Sql("DELETE FROM ClasificacionesXmlDetalle WHERE idTabla IN (SELECT idTabla FROM ClasificacionesXml WHERE nbTabla LIKE 'TEST 20 %')")
         Sql("DELETE FROM ClasificacionesXml WHERE nbTabla LIKE 'TEST 20 %'")
-        Using p = Process.Start(New ProcessStartInfo("sh", "-c ""mariadb < '" & IO.Path.Combine(Raiz, "db", "020_OERANKINGSEDITOR.sql") & "'""") With {.UseShellExecute = False})
-            p.WaitForExit()
-        End Using
+        Cargar_Sql("db", "020_OERANKINGSEDITOR.sql")
         Dim frm = Editor()
         Mensajes.Clear()
         Elegir(frm.cb_idDeporte, 1)
         frm.Sacar_Tablas_Deporte()      ' the tables again and the fields cleared, as a change of sport does
         Return frm
-    End Function
-
-    Friend Sub Sql(texto As String)
-        Using cn As New Data.Odbc.OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New OdbcCommand(texto, cn)
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
-
-    Friend Function Valor(texto As String) As Object
-        Using cn As New Data.Odbc.OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New OdbcCommand(texto, cn)
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
     End Function
 
     ''' <summary>Runs abrir, which shows a T with ShowDialog; while it is shown usar works on it, then it is closed.</summary>

@@ -1,4 +1,3 @@
-Imports System.Data.Odbc
 Imports OE_ALINEACIONES_MULTIDEPORTE_MYSQL
 
 ''' <summary>
@@ -7,8 +6,7 @@ Imports OE_ALINEACIONES_MULTIDEPORTE_MYSQL
 ''' and every message box answered Yes (its text kept in Mensajes).
 ''' </summary>
 Friend Module Entorno
-    Friend ReadOnly Raiz As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
-    Private Const CADENA As String = "DRIVER={MariaDB Unicode};SERVER=localhost;DATABASE=rallalin_allsports;UID=drasara;PWD=drasara"
+    Friend Const BASE_DATOS As String = "rallalin_allsports"
     Friend ReadOnly Mensajes As New List(Of String)
     Private Responder As Timer
 
@@ -22,17 +20,7 @@ Friend Module Entorno
                 Application.DoEvents()
                 Threading.Thread.Sleep(50)
             Next
-            Responder = New Timer With {.Interval = 100}
-            AddHandler Responder.Tick, Sub()
-                                           For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                               If f.GetType().Name.Contains("MessageBox") Then
-                                                   Mensajes.Add(String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
-                                                                Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f)))))
-                                                   f.DialogResult = DialogResult.Yes
-                                               End If
-                                           Next
-                                       End Sub
-            Responder.Start()
+            Responder = Contestar_Siempre(Mensajes)
         End If
         Return frm
     End Function
@@ -49,29 +37,9 @@ Friend Module Entorno
                        "UPDATE Jugadores SET webJugador = '' WHERE idJugador BETWEEN 210101 AND 210399"}
             Sql(s)
         Next
-        Using p = Process.Start(New ProcessStartInfo("sh", "-c ""mariadb < '" & IO.Path.Combine(Raiz, "db", "021_OEALINEACIONESMULTIDEPORTEMYSQL.sql") & "'""") With {.UseShellExecute = False})
-            p.WaitForExit()
-        End Using
+        Cargar_Sql("db", "021_OEALINEACIONESMULTIDEPORTEMYSQL.sql")
         Mensajes.Clear()
         Return Menu()
-    End Function
-
-    Friend Sub Sql(texto As String)
-        Using cn As New Data.Odbc.OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New OdbcCommand(texto, cn)
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
-
-    Friend Function Valor(texto As String) As Object
-        Using cn As New Data.Odbc.OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New OdbcCommand(texto, cn)
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
     End Function
 
     ''' <summary>Runs abrir, which shows a T with ShowDialog; while it is shown usar works on it, then it is closed.</summary>

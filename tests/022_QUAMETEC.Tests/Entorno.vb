@@ -1,4 +1,3 @@
-Imports System.Data.Odbc
 Imports QUAMETEC
 
 ''' <summary>
@@ -7,8 +6,7 @@ Imports QUAMETEC
 ''' The menu is never closed: its FormClosing ends the process.
 ''' </summary>
 Friend Module Entorno
-    Friend ReadOnly Raiz As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
-    Private Const CADENA As String = "DRIVER={MariaDB Unicode};SERVER=localhost;DATABASE=rallalin_allsports;UID=drasara;PWD=drasara"
+    Friend Const BASE_DATOS As String = "rallalin_allsports"
 
     Friend Function Menu() As frmMenu
         Dim frm = QUAMETEC.My.MyProject.Forms.frmMenu
@@ -33,28 +31,8 @@ Friend Module Entorno
                        "DELETE FROM Jugadores WHERE idJugador BETWEEN 22201 AND 22999"}
             Sql(s)
         Next
-        Using p = Process.Start(New ProcessStartInfo("sh", "-c ""mariadb < '" & IO.Path.Combine(Raiz, "db", "022_QUAMETEC.sql") & "'""") With {.UseShellExecute = False})
-            p.WaitForExit()
-        End Using
+        Cargar_Sql("db", "022_QUAMETEC.sql")
     End Sub
-
-    Friend Sub Sql(texto As String)
-        Using cn As New System.Data.Odbc.OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New OdbcCommand(texto, cn)
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
-
-    Friend Function Valor(texto As String) As Object
-        Using cn As New System.Data.Odbc.OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New OdbcCommand(texto, cn)
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
-    End Function
 
     ''' <summary>
     ''' Runs abrir (which shows a modal window); when a window of type T is up, accion runs on it and the
@@ -69,8 +47,7 @@ Friend Module Entorno
                                  Dim bCaja As Boolean = False
                                  For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
                                      If f.GetType().Name.Contains("MessageBox") AndAlso f.Visible Then
-                                         textos.Add(String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
-                                                    Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f)))))
+                                         textos.Add(Texto_Mensaje(f))
                                          f.DialogResult = DialogResult.Yes
                                          bCaja = True
                                      End If

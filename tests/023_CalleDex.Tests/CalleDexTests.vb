@@ -54,7 +54,7 @@ Public Class CalleDexTests
     End Sub
 
     Private Shared Sub Limpiar(idCompe As Integer)
-        For Each d In Drasara("Partidos/" & idCompe).Concat(Drasara("Online")).Concat(Drasara("Comentarios"))
+        For Each d In {Drasara("Partidos/" & idCompe), Drasara("Online"), Drasara("Comentarios")}
             For Each f In IO.Directory.GetFiles(d, If(d.EndsWith(CStr(idCompe)), "*", "*_" & idCompe & "_*"))
                 IO.File.Delete(f)
             Next
@@ -197,7 +197,7 @@ Public Class CalleDexTests
         End Try
         Assert.Equal(1, iTipoCarrera)
         Assert.Equal(50, NKMs)
-        Assert.NotEmpty(Drasara("Online").SelectMany(Function(d) IO.Directory.GetFiles(d, "*_23002*")))
+        Assert.NotEmpty(IO.Directory.GetFiles(Drasara("Online"), "*_23002*"))
         Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM Noticias WHERE idSeccion = 10000 AND idCompe = 23002")))
     End Sub
 
@@ -207,9 +207,7 @@ Public Class CalleDexTests
         If CInt(Valor("SELECT COUNT(*) FROM Noticias WHERE idSeccion = 10000 AND idCompe = 23001")) = 0 Then
             CarreraF1_GuardaLaCarreraEnviaLosXmlYGuardaLosComentariosBajados()   ' la carrera guardada que se rehace
         End If
-        For Each d In Drasara("Online")
-            IO.File.Delete(d & "/POB_23001_03.Xml")
-        Next
+        IO.File.Delete(Drasara("Online") & "/POB_23001_03.Xml")
         Dim msgs = Guion(Sub() frm.Btn_Compe.PerformClick(),
                          Paso(Of FrmSelBDC)(Sub(f)
                                                 Marcar(f.LstDescripcion, "Formula 1 023")
@@ -261,13 +259,9 @@ Public Class CalleDexTests
         DiscoBase = "c:"
         NbArchivoPartido = "Xml_23001_00_03_23001.Xml"
         NombrePartido = Replace(Replace(NbArchivoPartido, ".Xml", ""), "Xml_", "POB_")
-        ' La lista sale de "\drasara\partidos\": la carpeta con esas letras si también hay otra Partidos. La copia se
-        ' deja ahí con mv, pues Mono (MONO_IOMAP) llevaría lo escrito a la primera carpeta que encuentra.
+        ' La lista sale de "\drasara\partidos\".
         Dim copia = "Xml_23001_00_03_23001_2024_03_10_16_00_00.Xml"
-        Dim dirs = Drasara("partidos/23001")
-        Dim tmp = IO.Path.GetTempFileName()
-        IO.File.WriteAllText(tmp, "<NewDataSet />")
-        Process.Start("mv", tmp & " " & IO.Path.Combine(If(dirs.FirstOrDefault(Function(d) d.StartsWith("/Drasara/partidos/")), dirs(0)), copia)).WaitForExit()
+        IO.File.WriteAllText(IO.Path.Combine(Drasara("partidos/23001"), copia), "<NewDataSet />")
         Dim frm As New FrmRecuperarCopia
         frm.Show()
         Esperar(20)

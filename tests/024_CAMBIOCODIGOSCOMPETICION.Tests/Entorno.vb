@@ -1,4 +1,3 @@
-Imports System.Data.Odbc
 Imports CAMBIO_CODIGOS_COMPETICION
 
 ''' <summary>
@@ -7,14 +6,11 @@ Imports CAMBIO_CODIGOS_COMPETICION
 ''' y las respuestas a los mensajes que abre.
 ''' </summary>
 Friend Module Entorno
-    Friend ReadOnly Raiz As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
-    Private Const CADENA As String = "DRIVER={MariaDB Unicode};SERVER=localhost;DATABASE=rallalin_allsports;UID=drasara;PWD=drasara"
+    Friend Const BASE_DATOS As String = "rallalin_allsports"
 
     ''' <summary>Recarga Datos.sql y da el formulario principal del arranque, ya cargado.</summary>
     Friend Function Principal() As frmCambio_MYSQL_Lista
-        Using p = Process.Start(New ProcessStartInfo("sh", "-c ""mariadb < '" & IO.Path.Combine(Raiz, "tests", "024_CAMBIOCODIGOSCOMPETICION.Tests", "Datos.sql") & "'""") With {.UseShellExecute = False})
-            p.WaitForExit()
-        End Using
+        Cargar_Sql("tests", "024_CAMBIOCODIGOSCOMPETICION.Tests", "Datos.sql")
         Dim frm = CAMBIO_CODIGOS_COMPETICION.My.MyProject.Forms.frmCambio_MYSQL_Lista
         If Not frm.Visible Then
             Environment.CurrentDirectory = IO.Path.Combine(Raiz, "out", "Pgm")
@@ -45,42 +41,18 @@ Friend Module Entorno
         Next
     End Sub
 
-    Friend Function Valor(texto As String) As Object
-        Using cn As New Odbc.OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New OdbcCommand(texto, cn)
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
-    End Function
-
     ''' <summary>
     ''' Ejecuta accion; cada mensaje que abre se contesta Sí (se devuelven sus textos) y cada otro diálogo
     ''' modal se pasa una vez a rellenar.
     ''' </summary>
     Friend Function Responder(accion As Action, Optional rellenar As Action(Of Form) = Nothing) As List(Of String)
-        Dim textos As New List(Of String)
         Dim vistos As New List(Of Form)
-        Dim tmr As New Timer With {.Interval = 100}
-        AddHandler tmr.Tick, Sub()
-                                 For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                     If f.GetType().Name.Contains("MessageBox") Then
-                                         textos.Add(String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
-                                                    Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f)))))
-                                         f.DialogResult = DialogResult.Yes
-                                     ElseIf f.Modal AndAlso Not vistos.Contains(f) AndAlso rellenar IsNot Nothing Then
-                                         vistos.Add(f)
-                                         rellenar(f)
-                                     End If
-                                 Next
-                             End Sub
-        tmr.Start()
-        Try
-            accion()
-        Finally
-            tmr.Stop()
-        End Try
-        Return textos
+        Return Contestar(accion, otra:=Sub(f)
+                                           If f.Modal AndAlso Not vistos.Contains(f) AndAlso rellenar IsNot Nothing Then
+                                               vistos.Add(f)
+                                               rellenar(f)
+                                           End If
+                                       End Sub, ms:=100)
     End Function
 
     ''' <summary>El primer Paint de un formulario (Xvfb sin gestor de ventanas no lo pide).</summary>

@@ -1,4 +1,3 @@
-Imports System.Data.Odbc
 Imports OE_CARRUSEL_TENIS_MYSQL
 
 ''' <summary>
@@ -7,8 +6,7 @@ Imports OE_CARRUSEL_TENIS_MYSQL
 ''' C:\Drasara\X is /Drasara/X (the winpaths shim run.sh preloads); the form is never closed.
 ''' </summary>
 Friend Module Entorno
-    Friend ReadOnly Raiz As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
-    Private Const CADENA As String = "DRIVER={MariaDB Unicode};SERVER=localhost;DATABASE=rallalin_allsports;UID=drasara;PWD=drasara"
+    Friend Const BASE_DATOS As String = "rallalin_allsports"
 
     Friend Function Principal() As frmCarrusel_TENIS
         Dim frm = OE_CARRUSEL_TENIS_MYSQL.My.MyProject.Forms.frmCarrusel_TENIS
@@ -37,9 +35,7 @@ Friend Module Entorno
     Friend Function Recargar() As frmCarrusel_TENIS
         Dim frm = Principal()
         Sql("DELETE FROM Calendario WHERE idCompe IN (28001, 28002, 28003)")
-        Using p = Process.Start(New ProcessStartInfo("sh", "-c ""mariadb < '" & IO.Path.Combine(Raiz, "db", "028_OECARRUSELTENISMYSQL.sql") & "'""") With {.UseShellExecute = False})
-            p.WaitForExit()
-        End Using
+        Cargar_Sql("db", "028_OECARRUSELTENISMYSQL.sql")
         sFechaCarrusel = Format(Today, "yyyyMMdd")
         If Crr().chkCompe.Checked Then Crr().chkCompe.Checked = False
         Crr().dgvDoc.Rows.Clear()
@@ -91,44 +87,9 @@ Friend Module Entorno
         Next
     End Sub
 
-    Friend Sub Sql(texto As String)
-        Using cn As New Odbc.OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New OdbcCommand(texto, cn)
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
-
-    Friend Function Valor(texto As String) As String
-        Using cn As New Odbc.OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New OdbcCommand(texto, cn)
-                Return CStr(cmd.ExecuteScalar())
-            End Using
-        End Using
-    End Function
-
     ''' <summary>Runs accion; each message box it opens is answered and its texts are given back.</summary>
     Friend Function Responder(accion As Action) As String
-        Dim textos As New List(Of String)
-        Dim tmr As New Timer With {.Interval = 200}
-        AddHandler tmr.Tick, Sub()
-                                 For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                     If f.GetType().Name.Contains("MessageBox") Then
-                                         textos.Add(String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
-                                                    Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f)))))
-                                         f.DialogResult = DialogResult.OK
-                                     End If
-                                 Next
-                             End Sub
-        tmr.Start()
-        Try
-            accion()
-        Finally
-            tmr.Stop()
-        End Try
-        Return String.Join(" | ", textos)
+        Return String.Join(" | ", Contestar(accion, DialogResult.OK))
     End Function
 
     ''' <summary>A click on a cell, as the user gives it (CellClick, or CellContentClick for a check box).</summary>

@@ -1,6 +1,4 @@
-Imports System.Data.Odbc
 Imports System.Diagnostics
-Imports System.Net.Sockets
 Imports System.Reflection
 Imports System.Reflection.Emit
 
@@ -10,9 +8,8 @@ Imports System.Reflection.Emit
 ''' database, local servers started from Debian's Python packages, and the closing of message boxes.
 ''' </summary>
 Friend Module Entorno
-    Friend ReadOnly Raiz As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
     Friend ReadOnly Temporal As String = IO.Path.Combine(IO.Path.GetTempPath(), "menu029_tests")
-    Private Const CADENA As String = "DRIVER={MariaDB Unicode};SERVER=localhost;DATABASE=rallalin_allsports;UID=drasara;PWD=drasara"
+    Friend Const BASE_DATOS As String = "rallalin_allsports"
 
     ''' <summary>The menu's main form, opened once. The menu's folder\Pgm\ (sArranque) is a folder of the test.</summary>
     Friend Function Menu() As OE_MENU_PROGRAMAS.frmMenu
@@ -30,30 +27,6 @@ Friend Module Entorno
 
     Friend Function Boton(frm As Form, nombre As String) As Button
         Return CType(frm.Controls.Find(nombre, True)(0), Button)
-    End Function
-
-    Friend Sub Sql(texto As String, ParamArray valores() As Object)
-        Using cn As New OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New OdbcCommand(texto, cn)
-                For Each v In valores
-                    cmd.Parameters.AddWithValue("?", v)
-                Next
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
-
-    Friend Function Valor(texto As String, ParamArray valores() As Object) As Object
-        Using cn As New OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New OdbcCommand(texto, cn)
-                For Each v In valores
-                    cmd.Parameters.AddWithValue("?", v)
-                Next
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
     End Function
 
     ''' <summary>
@@ -83,16 +56,7 @@ Friend Module Entorno
         Dim psi As New ProcessStartInfo(programa, argumentos) With {.UseShellExecute = False, .WorkingDirectory = If(carpeta, Temporal)}
         IO.Directory.CreateDirectory(psi.WorkingDirectory)
         Dim p = Process.Start(psi)
-        For i = 1 To 100
-            If puerto = 0 Then Exit For
-            Try
-                Using c As New TcpClient("127.0.0.1", puerto)
-                    Exit For
-                End Using
-            Catch ex As SocketException
-                Threading.Thread.Sleep(100)
-            End Try
-        Next
+        If puerto <> 0 Then Esperar_Puerto(puerto, 100)
         Return p
     End Function
 
@@ -102,48 +66,12 @@ Friend Module Entorno
     ''' (cert-sync --user) each time. Mails received are appended to buzon.
     ''' </summary>
     Friend Function ServidorSmtp(buzon As String) As Process
-        If Not IO.File.Exists(IO.Path.Combine(Temporal, "smtp.pem")) Then
-            Arrancar("openssl", "req -x509 -newkey rsa:2048 -nodes -keyout smtp.key -out smtp.pem -days 3650 -subj /CN=localhost -addext subjectAltName=DNS:localhost").WaitForExit()
-        End If
-        Arrancar("sh", "-c ""cert-sync --user smtp.pem > certsync.log 2>&1""").WaitForExit()
-        IO.File.WriteAllText(IO.Path.Combine(Temporal, "smtp.py"),
-            "import ssl, sys, time" & vbLf &
-            "from aiosmtpd.controller import Controller" & vbLf &
-            "from aiosmtpd.smtp import AuthResult" & vbLf &
-            "class Buzon:" & vbLf &
-            "    async def handle_DATA(self, server, session, envelope):" & vbLf &
-            "        open(sys.argv[1], 'ab').write(envelope.content)" & vbLf &
-            "        return '250 OK'" & vbLf &
-            "def usuario(server, session, envelope, mechanism, data):" & vbLf &
-            "    return AuthResult(success=(data.login, data.password) == (b'drasara', b'drasara'))" & vbLf &
-            "ctx = ssl.create_default_context(ssl.Purpose.CLIENT_AUTH)" & vbLf &
-            "ctx.load_cert_chain('smtp.pem', 'smtp.key')" & vbLf &
-            "ctx.set_ciphers('DEFAULT:@SECLEVEL=0')  # Mono's TLS client offers only older signature algorithms" & vbLf &
-            "Controller(Buzon(), hostname='127.0.0.1', port=25, tls_context=ctx, authenticator=usuario).start()" & vbLf &
-            "time.sleep(600)" & vbLf)
-        Return Arrancar("/usr/bin/python3", "smtp.py " & buzon, 25)
+        Return Servidor_Smtp(Temporal, buzon, "/CN=localhost")
     End Function
 
     ''' <summary>Runs accion and closes each message box it opens, giving back their texts.</summary>
     Friend Function ConMensajes(accion As Action) As List(Of String)
-        Dim textos As New List(Of String)
-        Dim tmr As New Timer With {.Interval = 300}
-        AddHandler tmr.Tick, Sub()
-                                 For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                     If f.GetType().Name.Contains("MessageBox") Then
-                                         textos.Add(String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
-                                                    Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f)))))
-                                         f.Close()
-                                     End If
-                                 Next
-                             End Sub
-        tmr.Start()
-        Try
-            accion()
-        Finally
-            tmr.Stop()
-        End Try
-        Return textos
+        Return Contestar(accion, DialogResult.None, ms:=300)
     End Function
 
     ''' <summary>Pumps the form messages for the given time (timers tick, started programs end).</summary>

@@ -1,4 +1,3 @@
-Imports System.Data.Odbc
 Imports OE_QUINIELA
 
 ''' <summary>
@@ -7,8 +6,7 @@ Imports OE_QUINIELA
 ''' before each test, and the answers to the message boxes it opens. The form is never closed: its FormClosing ends the process.
 ''' </summary>
 Friend Module Entorno
-    Friend ReadOnly Raiz As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
-    Private Const CADENA As String = "DRIVER={MariaDB Unicode};SERVER=localhost;DATABASE=rallalin_allsports;UID=drasara;PWD=drasara"
+    Friend Const BASE_DATOS As String = "rallalin_allsports"
 
     Friend Function Quiniela() As frmQuiniela
         Dim frm = OE_QUINIELA.My.MyProject.Forms.frmQuiniela
@@ -39,53 +37,16 @@ Friend Module Entorno
                        "DELETE FROM Servicios WHERE idServicio = 34001"}
             Sql(s)
         Next
-        Using p = Process.Start(New ProcessStartInfo("sh", "-c ""mariadb < '" & IO.Path.Combine(Raiz, "db", "034_OEQUINIELA.sql") & "'""") With {.UseShellExecute = False})
-            p.WaitForExit()
-        End Using
+        Cargar_Sql("db", "034_OEQUINIELA.sql")
         frm.cbTrans.SelectedIndex = -1
         frm.cb_JornadaQuiniela.SelectedIndex = -1
         frm.cb_JornadaQuiniela.SelectedIndex = 0
         Return frm
     End Function
 
-    Friend Sub Sql(texto As String)
-        Using cn As New Odbc.OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New OdbcCommand(texto, cn)
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
-
-    Friend Function Valor(texto As String) As Object
-        Using cn As New Odbc.OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New OdbcCommand(texto, cn)
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
-    End Function
-
     ''' <summary>Runs accion; each message box it opens is answered Yes and its texts are given back.</summary>
     Friend Function Responder(accion As Action) As String
-        Dim textos As New List(Of String)
-        Dim tmr As New Timer With {.Interval = 200}
-        AddHandler tmr.Tick, Sub()
-                                 For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                     If f.GetType().Name.Contains("MessageBox") Then
-                                         textos.Add(String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
-                                                    Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f)))))
-                                         f.DialogResult = DialogResult.Yes
-                                     End If
-                                 Next
-                             End Sub
-        tmr.Start()
-        Try
-            accion()
-        Finally
-            tmr.Stop()
-        End Try
-        Return String.Join(" | ", textos)
+        Return String.Join(" | ", Contestar(accion))
     End Function
 
     ''' <summary>A click on a cell of the grid's row, as the user gives it (its CellClick handler runs).</summary>

@@ -1,4 +1,3 @@
-Imports System.Data.Odbc
 Imports OE_HISTORICO_MOTOR
 
 ''' <summary>
@@ -6,8 +5,7 @@ Imports OE_HISTORICO_MOTOR
 ''' menú más la opción, cultura es-ES, out/Pgm de carpeta, y las respuestas a los MsgBox (sus textos vuelven).
 ''' </summary>
 Friend Module Entorno
-    Private ReadOnly Raiz As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
-    Private Const CADENA As String = "DRIVER={MariaDB Unicode};SERVER=localhost;DATABASE=rallalin_allsports;UID=drasara;PWD=drasara"
+    Friend Const BASE_DATOS As String = "rallalin_allsports"
     Friend ReadOnly T As Integer = Today.Year - 1
 
     Friend Function Arrancar(sOpcion As String) As Form
@@ -20,55 +18,20 @@ Friend Module Entorno
             Next
         Next
         Sql("DELETE FROM His_F1_Circuitos WHERE Nid_Estadio BETWEEN 35001 AND 35999")
-        Using p = Process.Start(New ProcessStartInfo("sh", "-c ""mariadb < '" & IO.Path.Combine(Raiz, "db", "035_OEHISTORICOMOTOR.sql") & "'""") With {.UseShellExecute = False})
-            p.WaitForExit()
-        End Using
+        Cargar_Sql("db", "035_OEHISTORICOMOTOR.sql")
         Dim f = Formulario_Inicio("SERVIDOR=c:&MODOTRABAJO=2&IDUSER=1&NIVELUSER=99" & sOpcion)
         Responder(Sub() f.Show())
         Return f
     End Function
 
-    Friend Sub Sql(texto As String)
-        Using cn As New System.Data.Odbc.OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New OdbcCommand(texto, cn)
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
-
-    Friend Function Valor(texto As String) As String
-        Using cn As New System.Data.Odbc.OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New OdbcCommand(texto, cn)
-                Return CStr(cmd.ExecuteScalar())
-            End Using
-        End Using
-    End Function
-
     ''' <summary>Runs accion answering each message box with OK; gives back their texts.</summary>
     Friend Function Responder(accion As Action) As String
-        Dim textos As New List(Of String)
-        Dim tmr As New Timer With {.Interval = 100}
-        AddHandler tmr.Tick, Sub()
-                                 For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                     If f.GetType().Name.Contains("MessageBox") Then
-                                         textos.Add(String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
-                                                    Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f)))))
-                                         f.DialogResult = DialogResult.OK
-                                     End If
-                                 Next
-                             End Sub
-        tmr.Start()
-        Try
-            accion()
-            For i = 1 To 5
-                Application.DoEvents()
-            Next
-        Finally
-            tmr.Stop()
-        End Try
-        Return String.Join(" | ", textos)
+        Return String.Join(" | ", Contestar(Sub()
+                                                accion()
+                                                For i = 1 To 5
+                                                    Application.DoEvents()
+                                                Next
+                                            End Sub, DialogResult.OK, ms:=100))
     End Function
 
     Friend Sub Elegir(cb As ComboBox, indice As Object)

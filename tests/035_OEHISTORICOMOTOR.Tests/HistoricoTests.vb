@@ -18,12 +18,12 @@ Public Class HistoricoTests
         Assert.Equal("1", f.txt_Division.Text)
         Assert.Contains("FIN DEL PROCESO", Responder(Sub() f.btnCarga_CAL.PerformClick()))
         Responder(Sub() f.btnCarga_CAL.PerformClick())
-        Assert.Equal("2", Valor("SELECT COUNT(*) FROM His_F1_Calendario WHERE Temporada = " & T))
-        Assert.Equal("35002", Valor("SELECT NidGP FROM His_F1_Calendario WHERE Temporada = " & T & " AND Jornada = 2 AND GP = 'GP de Italia'"))
+        Assert.Equal("2", CStr(Valor("SELECT COUNT(*) FROM His_F1_Calendario WHERE Temporada = " & T)))
+        Assert.Equal("35002", CStr(Valor("SELECT NidGP FROM His_F1_Calendario WHERE Temporada = " & T & " AND Jornada = 2 AND GP = 'GP de Italia'")))
         ' Un GP sin su estadio en His_F1_GrandesPremios para la carga con el aviso.
         Sql("DELETE FROM His_F1_GrandesPremios WHERE NidGP = 35002")
         Assert.Contains("NO SE HA ENCONTRADO EL ESTADIO", Responder(Sub() f.btnCarga_CAL.PerformClick()))
-        Assert.Equal("1", Valor("SELECT COUNT(*) FROM His_F1_Calendario WHERE Temporada = " & T))
+        Assert.Equal("1", CStr(Valor("SELECT COUNT(*) FROM His_F1_Calendario WHERE Temporada = " & T)))
         f.Close()
     End Sub
 
@@ -32,7 +32,7 @@ Public Class HistoricoTests
         Dim f = Carga()
         Responder(Sub() f.btnCarga_RES.PerformClick())
         Dim w = " FROM His_F1_Resultados WHERE Temporada = " & T & " AND Modalidad = 1"
-        Assert.Equal("6", Valor("SELECT COUNT(*)" & w))
+        Assert.Equal("6", CStr(Valor("SELECT COUNT(*)" & w)))
         Assert.Equal("0013205123|2|250", Valor("SELECT CONCAT(Tiempo, '|', PtoParrilla, '|', CAST(Puntos AS SIGNED))" & w & " AND Jornada = 1 AND NidJugador = 35001"))
         Assert.Equal("ZZZZZZZ001|0", Valor("SELECT CONCAT(TiempoTxt, '|', PtoParrilla)" & w & " AND Jornada = 2 AND NidJugador = 35001"))
         ' Las sumas cuadran con la general: la lista queda vacía; con otra general sale el piloto que no cuadra.
@@ -72,7 +72,7 @@ Public Class HistoricoTests
         Elegir(f.cbTem, T)
         Elegir(f.cbCom, -99)
         Responder(Sub() f.btnCarga_RES.PerformClick())
-        Assert.Equal("4", Valor("SELECT COUNT(*) FROM His_Mt_Resultados WHERE Temporada = " & T & " AND Modalidad = 3"))
+        Assert.Equal("4", CStr(Valor("SELECT COUNT(*) FROM His_Mt_Resultados WHERE Temporada = " & T & " AND Modalidad = 3")))
         f.Close()
     End Sub
 
@@ -130,7 +130,7 @@ Public Class HistoricoTests
         f.TxtCurvas.Text = "14" : f.TxtRecord.Text = "1:16.330"
         Elegir(f.CbPiloto, 35002)
         Assert.Contains("Información actualizada", Responder(Sub() f.Btn1.PerformClick()))
-        Dim n = Valor("SELECT Noticia FROM Noticias WHERE idSeccion = 20000 AND idAccion = 35001 AND idDeporte = 11 AND Prioridad = 100")
+        Dim n = CStr(Valor("SELECT Noticia FROM Noticias WHERE idSeccion = 20000 AND idAccion = 35001 AND idDeporte = 11 AND Prioridad = 100"))
         Assert.Equal("14", Modulos_Funciones_MIRARIX.GetCampoResultado(n, "curvas"))
         Assert.Equal("ITA", Modulos_Funciones_MIRARIX.GetCampoResultado(n, "Pais"))
         ' Récord por temporada: sin tipo se avisa; el de db/035 (vuelta rápida de la temporada pasada) se reescribe.

@@ -1,5 +1,4 @@
 Imports System.Data
-Imports System.Data.Odbc
 Imports EVRAZO
 
 ''' <summary>
@@ -9,8 +8,7 @@ Imports EVRAZO
 ''' closed for good: its FormClosing ends the process.
 ''' </summary>
 Friend Module Entorno
-    Friend ReadOnly Raiz As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
-    Private Const CADENA As String = "DRIVER={MariaDB Unicode};SERVER=localhost;DATABASE=rallalin_allsports;UID=drasara;PWD=drasara"
+    Friend Const BASE_DATOS As String = "rallalin_allsports"
     Friend ReadOnly HOY As String = Format(Today, "dd-MM-yyyy")
 
     Friend Function Recargar() As frmPlanificar
@@ -25,9 +23,7 @@ Friend Module Entorno
                       End Sub)
         End If
         Sql("DELETE FROM Documentadores_Planificacion WHERE idCompe BETWEEN 39001 AND 39999")
-        Using p = Process.Start(New ProcessStartInfo("sh", "-c ""mariadb < '" & IO.Path.Combine(Raiz, "db", "039_EVRAZO.sql") & "'""") With {.UseShellExecute = False})
-            p.WaitForExit()
-        End Using
+        Cargar_Sql("db", "039_EVRAZO.sql")
         Return frm
     End Function
 
@@ -47,53 +43,12 @@ Friend Module Entorno
         Next
     End Sub
 
-    Friend Sub Sql(texto As String)
-        Using cn As New Odbc.OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New OdbcCommand(texto, cn)
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
-
-    Friend Function Valor(texto As String) As Object
-        Using cn As New Odbc.OdbcConnection(CADENA)
-            cn.Open()
-            Using cmd As New OdbcCommand(texto, cn)
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
-    End Function
-
     ''' <summary>
     ''' Runs accion; each message box it opens is answered with respuesta (its texts are given back), and each other
     ''' dialog (FrmModo, frmPlanificar_DOC_DOC) is handed once to enDialogo, then closed if still open.
     ''' </summary>
     Friend Function Responder(accion As Action, Optional enDialogo As Action(Of Form) = Nothing, Optional respuesta As DialogResult = DialogResult.Yes) As String
-        Dim textos As New List(Of String)
-        Dim vistos As New HashSet(Of Form)
-        Dim tmr As New Timer With {.Interval = 150}
-        AddHandler tmr.Tick, Sub()
-                                 For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                     If f.GetType().Name.Contains("MessageBox") Then
-                                         textos.Add(String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
-                                                    Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f)))))
-                                         f.DialogResult = respuesta
-                                     ElseIf f.Modal AndAlso f.Visible AndAlso vistos.Add(f) Then
-                                         f.BeginInvoke(New Action(Sub()
-                                                                      If enDialogo IsNot Nothing Then enDialogo(f)
-                                                                      If f.Visible Then f.Close()
-                                                                  End Sub))
-                                     End If
-                                 Next
-                             End Sub
-        tmr.Start()
-        Try
-            accion()
-        Finally
-            tmr.Stop()
-        End Try
-        Return String.Join(" | ", textos)
+        Return String.Join(" | ", Contestar(accion, respuesta, Modales(enDialogo), 150))
     End Function
 
     ''' <summary>A click on a cell of the grid, as the user gives it (its CellClick handler runs).</summary>
