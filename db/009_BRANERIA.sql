@@ -46,7 +46,8 @@ ALTER TABLE CalendarioPruebas ADD COLUMN IF NOT EXISTS DesUTC VARCHAR(20) NOT NU
 ALTER TABLE CalendarioPruebas ADD COLUMN IF NOT EXISTS abrPrueba TEXT NOT NULL DEFAULT '';
 ALTER TABLE CalendarioPruebas ADD COLUMN IF NOT EXISTS ChkPuntua INT NOT NULL DEFAULT 0;
 ALTER TABLE CalendarioPruebas ADD COLUMN IF NOT EXISTS idTV INT NOT NULL DEFAULT 0;
-ALTER TABLE CalendarioPruebas ADD COLUMN IF NOT EXISTS idTipoParticipante INT NOT NULL DEFAULT 0;
+-- No idTipoParticipante here: the agenda reads it from the event (CPR.*, CON.idTipoParticipante), a column of the same name would hide it.
+ALTER TABLE CalendarioPruebas DROP COLUMN IF EXISTS idTipoParticipante;
 -- The agenda id ("id"): the grid, the results and the live texts key each event by it.
 ALTER TABLE CalendarioPruebas ADD COLUMN IF NOT EXISTS id INT NOT NULL AUTO_INCREMENT UNIQUE KEY;
 
@@ -111,12 +112,12 @@ REPLACE INTO Conceptos (idTipo, idConcepto, nbConcepto, abrConcepto, nbConceptoI
   (36, 9001, 'Natación', 'NAT', 'Swimming', 9001, 'SWM', '99', 1, '"idTipo"="1"##"idModalidades"="99"##"Deporte"="9001"##"Competicion"="9001"');
 -- Its modalities (Conceptos 44 list 99, which FrmDeportes names in "idModalidades" as in HistoricoRes): men 1, women 2.
 INSERT IGNORE INTO Conceptos (idTipo, idConcepto, nbConcepto, Where_In) VALUES (44, 99, 'Masculino y femenino', '"Masculino"=1##"Femenino"=2');
--- Event 9001 (100 m libre, men), its final phase 9001 and heat 9001.
+-- Event 9001 (100 m libre, men), its final phase 9001 and heat 9001 (a heat's HistoricoRes is its phase).
 REPLACE INTO Conceptos (idTipo, idConcepto, nbConcepto, abrConcepto, nbConceptoING, idConceptoElvitra, nbConceptoGsm,
   HistoricoRes, idTipoParticipante, Where_In) VALUES
   (53, 9001, '100 m libre', '100L', '100m Freestyle', 9001, '9001', '1', 1, ''),
   (56, 9001, 'Final', 'F', 'Final', 9001, '9001', '3', 1, ''),
-  (57, 9001, 'Serie 1', 'S1', 'Heat 1', 9001, '9001', '', 0, '');
+  (57, 9001, 'Serie 1', 'S1', 'Heat 1', 9001, '9001', '9001', 0, '');
 -- This machine as a local transmitter (DiscoDat c:): its XML files are copied to c:\Drasara\OnLine.
 INSERT IGNORE INTO Maquinas (nbMaquina, DiscoDat, Servidor, Transmisor) SELECT UPPER(@@hostname), 'c:', 0, 1;
 -- The agenda's combos: a pool for sport 9001, a TV channel and an event type (Conceptos 61).
@@ -129,3 +130,33 @@ INSERT IGNORE INTO CalendarioPruebas (id, idCompe, idCal, idPrueba, session_id_G
   '"dto"="1"##"Ñ"="0"##"idTv"="9001"##"bClfG"="False"##"M"="1"##"nbPrb"="100 m libre"');
 -- A headline category (Conceptos 41) for the top highlights (Where_In 1).
 INSERT IGNORE INTO Conceptos (idTipo, idConcepto, nbConcepto, Where_In) VALUES (41, 9001, 'Destacados 9001', '1');
+
+-- Jobs 7, 15 and 17 (imported competitions, athlete list from the clipboard, import from Stats): ids 9600-9699 / 96000-96999.
+-- frmExcel looks countries up by nbPaisHOL too; new athletes are written with IdConcepto5/6.
+ALTER TABLE Paises ADD COLUMN IF NOT EXISTS nbPaisHOL VARCHAR(100) NOT NULL DEFAULT '';
+ALTER TABLE Jugadores ADD COLUMN IF NOT EXISTS IdConcepto5 INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS IdConcepto6 INT NOT NULL DEFAULT 0;
+-- Job 7: football 9602 (a team sport, idTipo 4, men only; no Stats discipline) and its tournament 9602.
+REPLACE INTO Conceptos (idTipo, idConcepto, nbConcepto, idConceptoElvitra, Where_In) VALUES
+  (36, 9602, 'Fútbol 9602', -1, '"idTipo"="4"##"idModalidades"="9602"'), (44, 9602, 'Masculino', 0, '"Masculino"=1');
+INSERT IGNORE INTO Competiciones (idCompe, nbCompe, nbCompeOficial, idDeporte, Temporada, idEstado, InfoAdicional)
+  VALUES (9602, 'TORNEO OLIMPICO FUTBOL 9602', 'FUTBOL 9602', 9602, 2020, 0, '');
+-- Athletes get MAX(idJugador) + 1 of their sport (sport * 1000000 overflows when it has none): one athlete each of
+-- sports 9001 (job 15) and 9601 (job 17).
+INSERT IGNORE INTO Jugadores (idJugador, idDeporte, nbJugador, ncJugador, Pais) VALUES
+  (96500, 9001, 'TARO YAMADA', 'TARO YAMADA', 'JPN'), (96000, 9601, 'JOSEPH KIPRONO', 'JOSEPH KIPRONO', 'KEN');
+-- Job 17: athletics 9601 (Stats discipline 9601 "ATH", not in championship 9001's sports) with its event 9601
+-- (10000 m, men), and the countries of its results (Stats abbreviations KEN, ETH).
+REPLACE INTO Conceptos (idTipo, idConcepto, nbConcepto, nbConceptoING, idConceptoElvitra, abrConceptoElvitra, nbConceptoGsm,
+  HistoricoRes, idTipoParticipante, Where_In) VALUES
+  (36, 9601, 'Atletismo 9601', 'Athletics', 9601, 'ATH', '', '', 1, '"idTipo"="1"##"idModalidades"="99"'),
+  (53, 9601, '10000 m', '10000m', 9601, '', '9601', '1', 1, '');
+INSERT IGNORE INTO Paises (Pais, nbPais, nbPaisINT, PaisINT, idPaisISO, AlfaISO3, nbPaisING) VALUES
+  ('KEN', 'Kenia', 'Kenya', 'KEN', 9601, 'KEN', 'Kenya'), ('ETH', 'Etiopía', 'Ethiopia', 'ETH', 9602, 'ETH', 'Ethiopia');
+
+-- Jobs 6 and 13 (results entry from the agenda; badminton live): event type 1 (one competitor a row: a code the
+-- code compares with), swimmer 9501 of USA, and agenda row 9501: event 9001's heat on 26 July, live, not played, type 1.
+INSERT IGNORE INTO Conceptos (idTipo, idConcepto, nbConcepto) VALUES (61, 1, 'Por puestos');
+INSERT IGNORE INTO Jugadores (idJugador, Pais, nbJugador, idDeporte) VALUES (9501, 'USA', 'Nadador 9501', 9001);
+INSERT IGNORE INTO CalendarioPruebas (id, idCompe, idCal, idPrueba, session_id_GSM, Jornada, Orden, Fecha, Hora, FechaUTC, DesUTC,
+  idEstado, abrPrueba, nbPrueba) VALUES (9501, 9001, 9001, 9001, '1', 9001, 9001, '20200726', '1030', '2020-07-26T01:30:00', '1', 0, '9001',
+  '"dto"="1"##"Ñ"="0"##"idTv"="9001"##"bClfG"="False"##"M"="1"##"nbPrb"="100 m libre"');

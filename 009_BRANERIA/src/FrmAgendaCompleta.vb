@@ -232,6 +232,8 @@ Public Class FrmAgendaCompleta
                 ' Only flagged rows get an image cell. The others keep the default text cell, and
                 ' exports read the hidden IDESP column instead.
                 DG1.Item(COL_FLEXAGE_ESP, DG1.RowCount - 1) = imgCellEsp
+                ' Mono's grid inserts the new cell instead of replacing the old one: drop the old one.
+                If DG1.Rows(DG1.RowCount - 1).Cells.Count > DG1.ColumnCount Then DG1.Rows(DG1.RowCount - 1).Cells.RemoveAt(COL_FLEXAGE_ESP + 1)
             End If
 
             ' Directo is written again here without a null check, and the icon is added only when
@@ -241,6 +243,7 @@ Public Class FrmAgendaCompleta
                 Dim imgCell As New DataGridViewImageCell
                 imgCell.Value = labelDTO.Image
                 DG1.Item(COL_FLEXAGE_DTO, DG1.RowCount - 1) = imgCell
+                If DG1.Rows(DG1.RowCount - 1).Cells.Count > DG1.ColumnCount Then DG1.Rows(DG1.RowCount - 1).Cells.RemoveAt(COL_FLEXAGE_DTO + 1)
             End If
             ' White is the default for states with no colour of their own below, so only 0, 1, 7
             ' and null get a coloured RES cell.

@@ -223,12 +223,15 @@ Partial Public Class FrmAgendaPruebasStats
                     Dim imgCellBan As DataGridViewImageCell = New DataGridViewImageCell
                     imgCellBan.Value = Me.PictureBAN.Image
                     Me.DG1.Item(COL_FLEXCAL_ESP, DG1.RowCount - 1) = imgCellBan
+                    ' Mono's grid inserts the new cell instead of replacing the old one: drop the old one.
+                    If DG1.Rows(DG1.RowCount - 1).Cells.Count > DG1.ColumnCount Then DG1.Rows(DG1.RowCount - 1).Cells.RemoveAt(COL_FLEXCAL_ESP + 1)
                 End If
 
                 If sDto = "1" Then
                     Dim imgCelldto As DataGridViewImageCell = New DataGridViewImageCell
                     imgCelldto.Value = Me.PictureDTO.Image
                     Me.DG1.Item(COL_FLEXCAL_DTO, DG1.RowCount - 1) = imgCelldto
+                    If DG1.Rows(DG1.RowCount - 1).Cells.Count > DG1.ColumnCount Then DG1.Rows(DG1.RowCount - 1).Cells.RemoveAt(COL_FLEXCAL_DTO + 1)
                     ' The id is zero-padded to at least six digits. For example, id 42 gives
                     ' "JOB_" + sCodCampeonato + "_000042". Longer ids are not cut.
                     DG1.Item(COL_FLEXCAL_COD_DTO, DG1.RowCount - 1).Value = "JOB_" + sCodCampeonato + "_" + String.Format("{0:000000}", tbTmp.Rows(ilinea)("id"))

@@ -234,16 +234,16 @@ Partial Public Class FrmResultadosStats
         Me.DG1.Columns(COL_FLEXRES_RESULT).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
         Me.DG1.Columns(COL_FLEXRES_OBSERV).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
 
-        ' Width 0 keeps the series number and observations columns out of sight while their values
-        ' stay available.
-        Me.DG1.Columns(COL_FLEXRES_NSERIE).Width = 0
+        ' The series number and observations columns are kept out of sight while their values stay
+        ' available (hidden: a width below MinimumWidth throws).
+        Me.DG1.Columns(COL_FLEXRES_NSERIE).Visible = False
         Me.DG1.Columns(COL_FLEXRES_PUESTO).Width = 50
         Me.DG1.Columns(COL_FLEXRES_EQULOC).Width = 140
         Me.DG1.Columns(COL_FLEXRES_PAILOC).Width = 80
         Me.DG1.Columns(COL_FLEXRES_EQUVIS).Width = 120
         Me.DG1.Columns(COL_FLEXRES_PAIVIS).Width = 80
         Me.DG1.Columns(COL_FLEXRES_RESULT).Width = 90
-        Me.DG1.Columns(COL_FLEXRES_OBSERV).Width = 0
+        Me.DG1.Columns(COL_FLEXRES_OBSERV).Visible = False
         Me.DG1.Columns(COL_FLEXRES_CLFLOC).Width = 100
         Me.DG1.Columns(COL_FLEXRES_CLFVIS).Width = 100
 

@@ -326,7 +326,7 @@ Partial Module FuncionesImportarDatos
                         sql = "UPDATE Conceptos SET "
                         sql = sql & "nbConcepto='" & FormatMysqlText(drIdiomas(j)("nbModalidad")) & "'"
                         sql = sql & ",abrConcepto='" & FormatMysqlText(drIdiomas(j)("abrModalidad")) & "'"
-                        sql = sql & ",nbConceptoING='" & FormatMysqlText(drIdiomas(j)("abrModalidadING")) & "'"
+                        sql = sql & ",nbConceptoING='" & FormatMysqlText(drIdiomas(j)("nbModalidadENG")) & "'"
                         sql = sql & ",idConceptoElvitra=0"
                         sql = sql & ",Where_In=''"
                         sql = sql & " WHERE idTipo = " & Trim(idTipo) & " AND idConcepto = " & Trim(drIdiomas(j)("idModalidad"))
@@ -365,17 +365,17 @@ Partial Module FuncionesImportarDatos
                             sql = sql & ",''"
                         End Try
                         sql = sql & ")"
-                        Dim cm As New Odbc.OdbcCommand(sql, odbcMysql)
-                        For Each valor As String In parametros
-                            cm.Parameters.AddWithValue("?", valor)
-                        Next
-                        Try
-                            cm.ExecuteNonQuery()
-                        Catch ex As Exception
-                            MsgBox("sql = " & Trim(sql) & ", Err: " & ex.ToString)
-                            Exit Sub
-                        End Try
                     End If
+                    Dim cm As New Odbc.OdbcCommand(sql, odbcMysql)
+                    For Each valor As String In parametros
+                        cm.Parameters.AddWithValue("?", valor)
+                    Next
+                    Try
+                        cm.ExecuteNonQuery()
+                    Catch ex As Exception
+                        MsgBox("sql = " & Trim(sql) & ", Err: " & ex.ToString)
+                        Exit Sub
+                    End Try
                     dt = Nothing
                 End If
             Next

@@ -1,6 +1,9 @@
 Imports System.Data.Odbc
 Imports BRANERIA
 
+' One program per test process: every test class shares its forms and globals, so they run one after another.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Lo que comparten los tests: el programa arrancado como lo arranca el menú (FrmMenu desde out/Pgm, que deja
 ''' ./run.sh setup; FrmAcceso con el usuario braneria de db/009 y el campeonato 9001 en FrmMain) y un guion que

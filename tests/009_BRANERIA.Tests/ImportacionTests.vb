@@ -1,0 +1,112 @@
+Imports BRANERIA
+
+''' <summary>Jobs 7, 15 and 17: competitions linked to the championship, the athlete list and the Stats import.</summary>
+Public Class ImportacionTests
+
+    Private Shared Function Indice(cb As ComboBox, id As Integer) As Integer
+        Return cb.Items.Cast(Of Object).ToList().FindIndex(Function(x) CInt(x.indice) = id)
+    End Function
+
+    <Fact>
+    Public Sub Competiciones_EnlazaElTorneoUnaSolaVez()
+        Menu()
+        Sql("UPDATE Competiciones SET InfoAdicional = '9001#7#1' WHERE idCompe = 9001")
+        Dim filas = -1
+        Dim m = Guion(Sub() Menu().btnCompe.PerformClick(),
+                      Paso(Of FrmCompeticiones)(Function(f)
+                                                    If f.cbDep.Items.Count = 0 Then Return False
+                                                    ' Added twice: the second is already in the list.
+                                                    For vez = 1 To 2
+                                                        f.cbDep.SelectedIndex = Indice(f.cbDep, 9602)
+                                                        f.cbMod.SelectedIndex = 0
+                                                        f.cbCompe.SelectedIndex = Indice(f.cbCompe, 9602)
+                                                        f.btnAñadir.PerformClick()
+                                                    Next
+                                                    filas = f.DG1.RowCount
+                                                    f.Close()
+                                                    Return True
+                                                End Function))
+        Try
+            Assert.True("9001#7#1#9602,1,9602" = CStr(Valor("SELECT InfoAdicional FROM Competiciones WHERE idCompe = 9001")), m)
+            Assert.Equal(1, filas)
+        Finally
+            Sql("UPDATE Competiciones SET InfoAdicional = '9001#7#1' WHERE idCompe = 9001")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ListaDeportistas_CompruebaLosPaisesYDaDeAltaAlQueFalta()
+        Menu()
+        Sql("DELETE FROM Jugadores WHERE idDeporte = 9001 AND nbJugador = 'Hiro Sato'")
+        Dim siguiente = CInt(Valor("SELECT MAX(idJugador) + 1 FROM Jugadores WHERE idDeporte = 9001"))
+        Dim sinPais As Boolean = True
+        Dim m = Guion(Sub() Menu().BtnListaDeportistas.PerformClick(),
+                      Paso(Of frmExcel)(Function(f)
+                                            f.cbDep.SelectedIndex = Indice(f.cbDep, 9001)
+                                            f.cbMod.SelectedIndex = Indice(f.cbMod, 1)
+                                            ' A row without its country is marked and cannot be saved.
+                                            Clipboard.SetText("Taro Yamada" & vbCrLf)
+                                            f.btnPegar.PerformClick()
+                                            f.btnComprobar.PerformClick()
+                                            sinPais = f.btnGrabar.Enabled
+                                            Clipboard.SetText("Taro Yamada" & vbTab & "JPN" & vbCrLf & "Hiro Sato" & vbTab & "Japan" & vbCrLf)
+                                            f.btnPegar.PerformClick()
+                                            f.btnComprobar.PerformClick()
+                                            f.btnGrabar.PerformClick()
+                                            Return True
+                                        End Function))
+        Assert.False(sinPais, m)
+        Assert.Contains("CORREGIR LAS CASILLAS QUE ESTÁN EN ROJO", m)
+        Assert.Contains("PROCESO TERMINADO", m)
+        Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM Jugadores WHERE idDeporte = 9001 AND nbJugador = 'TARO YAMADA'")))
+        Assert.Equal(siguiente, CInt(Valor("SELECT idJugador FROM Jugadores WHERE idDeporte = 9001 AND nbJugador = 'Hiro Sato' AND Pais = 'JPN'")))
+    End Sub
+
+    ''' <summary>What the Stats import writes for athletics 9601 (db/009) in championship 9001, cleared before and after.</summary>
+    Private Shared Sub LimpiarStats()
+        Sql("DELETE FROM CalendarioPruebas WHERE idCompe = 9001 AND idCal = 9601")
+        Sql("DELETE FROM Noticias WHERE idCompe = 9001 AND idDeporte = 9601")
+        Sql("DELETE FROM ClasificacionPruebas WHERE idCompe = 9001 AND (idClf = 10002 AND Jornada = 9601 OR idClf = 10001 AND idEquipo IN (9601, 9602))")
+        Sql("DELETE FROM Conceptos WHERE idTipo IN (54, 55, 56, 57) AND idConcepto IN (9601, 1009601)")
+        Sql("DELETE FROM Jugadores WHERE idDeporte = 9601 AND idJugador <> 96000")
+        Sql("UPDATE Jugadores SET idJugadorElvitra = 0 WHERE idJugador = 96000")
+        Sql("UPDATE Paises SET PaisElvitra = '' WHERE idPaisISO IN (9601, 9602)")
+        Sql("DELETE FROM Estadios WHERE idDeporte = 9601")
+    End Sub
+
+    <Fact>
+    Public Sub Stats_CargaLaTemporadaDesdeLaApi()
+        Menu()
+        LimpiarStats()
+        ' The championship's days are read as dd-MM-yyyy dates: the program runs in es-ES (as run.sh starts it).
+        Dim cultura = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-ES")
+        Try
+            ' The Stats API of config/009_BRANERIA/www (CFG_MYSQL_CONNECTION.Xml STATSJO), served by Entorno.Menu.
+            Dim m = Guion(Sub() Menu().Button5.PerformClick(),
+                          Paso(Of FrmStats)(Function(f)
+                                                f.Button4.PerformClick()
+                                                f.Close()
+                                                Return True
+                                            End Function))
+            Assert.Contains("Fin de proceso Carga", m)
+            ' The final in the agenda: 31 July, finished (Stats state 3), at the stadium the import added.
+            Dim idEstadio = CStr(Valor("SELECT idEstadio FROM Estadios WHERE idEstadioElvitra = 9601 AND idDeporte = 9601"))
+            Dim agenda = CStr(Valor("SELECT CONCAT(id, '|', Fecha, '|', idEstado, '|', abrPrueba) FROM CalendarioPruebas WHERE idCompe = 9001 AND idCal = 9601 AND Orden = 9601"))
+            Assert.True(agenda IsNot Nothing AndAlso agenda.EndsWith("|20200731|1|" & idEstadio), agenda & " | " & m)
+            Assert.Equal("Final", CStr(Valor("SELECT nbConceptoING FROM Conceptos WHERE idTipo = 57 AND idConcepto = 9601")))
+            ' Kiprono, known by name and country, takes his Stats id; Tola is added; the countries take their Stats codes.
+            Assert.Equal(9601, CInt(Valor("SELECT idJugadorElvitra FROM Jugadores WHERE idJugador = 96000")))
+            Assert.Equal("Abebe Tola", CStr(Valor("SELECT nbJugador FROM Jugadores WHERE idDeporte = 9601 AND idJugadorElvitra = 9602 AND Pais = 'ETH'")))
+            Assert.Equal("KEN", CStr(Valor("SELECT PaisElvitra FROM Paises WHERE idPaisISO = 9601")))
+            ' Both results, and the medals of the event's general classification: gold for Kenya.
+            Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM Noticias WHERE idSeccion = 5000 AND idCompe = 9001 AND FechaCreacion = '" & agenda.Split("|"c)(0) & "'")))
+            Assert.Equal(1, CInt(Valor("SELECT Tiempo_hor FROM ClasificacionPruebas WHERE idClf = 10001 AND idCompe = 9001 AND idEquipo = 9601")))
+            Assert.Contains("31|07", CStr(Valor("SELECT Noticia FROM Noticias WHERE idSeccion = 3000 AND idCompe = 9001 AND idDeporte = 9601")))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = cultura
+            LimpiarStats()
+        End Try
+    End Sub
+
+End Class

@@ -1,0 +1,95 @@
+Imports BRANERIA
+
+Public Class ResultadosTests
+
+    <Fact>
+    Public Sub Resultados_DesdeLaAgendaGuardaElOroYElDirectoDelMenuSeEncola()
+        Menu()
+        ' Row 9501 of db/009, laid again (the agenda test clears the other rows of championship 9001).
+        Sql("REPLACE INTO CalendarioPruebas (id, idCompe, idCal, idPrueba, session_id_GSM, Jornada, Orden, Fecha, Hora, FechaUTC, DesUTC, idEstado, abrPrueba, nbPrueba) " &
+            "VALUES (9501, 9001, 9001, 9001, '1', 9001, 9001, '20200726', '1030', '2020-07-26T01:30:00', '1', 0, '9001', '""dto""=""1""##""idTv""=""9001""##""M""=""1""##""nbPrb""=""100 m libre""')")
+        Sql("DELETE FROM Noticias WHERE idSeccion = 5000 AND idCompe = 9001 AND FechaCreacion = '9501'")
+        Sql("DELETE FROM ClasificacionPruebas WHERE idCompe = 9001 AND idClf = 10002 AND idJugador = 9501")
+        Sql("DELETE FROM Noticias WHERE idSeccion = 7000 AND idCompe = 9001 AND FechaCreacion = '9501'")
+        Dim antes = Encolados("JOB")
+        IO.File.Delete("/Drasara/Flash/09001/JOP_09001_09001_00001.Xml")
+        Dim m = Guion(Sub() Menu().btnCal.PerformClick(),
+                      Paso(Of FrmAgendaPruebasStats)(Function(f)
+                                                         If f.cbDep.SelectedIndex < 0 Then Return False
+                                                         f.btnBuscar.PerformClick()
+                                                         ' The click on row 9501, as the grid raises it.
+                                                         Dim fila = f.DG1.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(COL_FLEXCAL_IDCAL).Value) = "9501").Index
+                                                         f.DG1.CurrentCell = f.DG1.Item(COL_FLEXCAL_IDCAL, fila)
+                                                         GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+                                                             Invoke(f.DG1, {New DataGridViewCellEventArgs(COL_FLEXCAL_IDCAL, fila)})
+                                                         f.btnResultados.PerformClick()
+                                                         f.Close()
+                                                         Return True
+                                                     End Function),
+                      Paso(Of FrmResultadosStats)(Function(f)
+                                                      f.cbPais.SelectedIndex = f.cbPais.Items.Cast(Of Object).ToList().FindIndex(Function(x) CStr(x.indice) = "9002")
+                                                      f.cbD.SelectedIndex = 0
+                                                      f.cbMedalla.SelectedIndex = f.cbMedalla.Items.Cast(Of Object).ToList().FindIndex(Function(x) CStr(x.indice) = "1")
+                                                      f.txtMarca.Text = "47.02" : f.TxtPto.Text = "1"
+                                                      f.BtnAnadir1.PerformClick()
+                                                      ' Finished: only finished or played events go into the JOP.
+                                                      f.cbEstado.SelectedIndex = f.cbEstado.Items.Cast(Of Object).ToList().FindIndex(Function(x) CStr(x.indice) = "7")
+                                                      f.btnXml.PerformClick()
+                                                      f.Close()
+                                                      Return True
+                                                  End Function), TransmisorLocal())
+        Assert.Contains("Resultado Dado de alta", m)
+        Assert.Contains("""Resultado""=""47.02""", CStr(Valor("SELECT Noticia FROM Noticias WHERE idSeccion = 5000 AND idCompe = 9001 AND FechaCreacion = '9501'")))
+        Assert.Equal(1, CInt(Valor("SELECT Puntos FROM ClasificacionPruebas WHERE idCompe = 9001 AND idClf = 10002 AND idJugador = 9501")))
+        Assert.Equal(7, CInt(Valor("SELECT idEstado FROM CalendarioPruebas WHERE id = 9501")))
+        Assert.Contains("NOM=""Nadador 9501"" RES=""47.02""", IO.File.ReadAllText("/Drasara/Flash/09001/JOP_09001_09001_00001.Xml"))
+        Assert.DoesNotContain("No se ha podido copiar", m)
+
+        ' Job 13: the live texts of the event last chosen, from the menu's badminton button. Its GroupBox stays hidden
+        ' (PerformClick does nothing there): its Click is raised as the button's own click would.
+        m = Guion(Sub() GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Menu().btnEsp, {EventArgs.Empty}),
+                  Paso(Of FrmDirectos)(Function(f)
+                                           If f.CbColumnas.Items.Count = 0 Then Return False
+                                           f.cbTra.SelectedIndex = f.cbTra.Items.Cast(Of Object).ToList().FindIndex(Function(x) x.ToString() = "TRANSMISOR 9001")
+                                           f.CbColumnas.SelectedIndex = 1
+                                           f.TxtCabecera.Text = "Calle 4" : f.txtTitular.Text = "Sale el Nadador 9501"
+                                           f.btnAñadir.PerformClick()
+                                           f.Close()
+                                           Return True
+                                       End Function))
+        Assert.True("Calle 4" = CStr(Valor("SELECT Subtitulo FROM Noticias WHERE idSeccion = 7000 AND idCompe = 9001 AND FechaCreacion = '9501' AND idAccion = 2")), m)
+        Assert.Contains("<![CDATA[Sale el Nadador 9501]]>", IO.File.ReadAllText("/Drasara/Flash/09001/JOB_09001_9501.Xml"))
+        Assert.True(Encolados("JOB") > antes)
+    End Sub
+
+    <Fact>
+    Public Sub Idiomas_ExportaFasesYSeriesNuevasYGuardaLosTextosEnConceptos()
+        Menu()
+        Dim dia = "/Drasara/Config/" & Now.ToString("yyyyMMdd") & "/IDM_OLIMPICOS_"
+        IO.File.Delete(dia & "FASES_STATS_00.Xml")
+        IO.File.Delete(dia & "SERIES_STATS_00.Xml")
+        Sql("DELETE FROM Conceptos WHERE idTipo = 63 AND idConcepto = 9001")
+        ' Modality 1 (men) already stored without its English name: updated from the file.
+        Sql("REPLACE INTO Conceptos (idTipo, idConcepto, nbConcepto) VALUES (90, 1, 'Masculino')")
+        Dim m = Guion(Sub() BRANERIA.My.MyProject.Forms.FrmMain.ShowDialog(), Acceso(),
+                      Paso(Of FrmMain)(Function(f)
+                                           If bActivateMain OrElse Application.OpenForms.OfType(Of FrmAcceso)().Any() Then Return False
+                                           f.Button1.PerformClick()
+                                           f.Button3.PerformClick()
+                                           f.Button2.PerformClick()
+                                           f.Close()
+                                           ' FrmMain read the configured URL again: the tests' server, as Menu() sets it.
+                                           paramGenerales.urlDescargaConfig = "http://localhost:" & PUERTO
+                                           Return True
+                                       End Function))
+        ' Button1: phase and heat 9001 (db/009) are not in the downloaded files (config/009_BRANERIA/www): added.
+        Assert.Contains("<idFase>9001</idFase>", IO.File.ReadAllText(dia & "FASES_STATS_00.Xml"))
+        Assert.Contains("<idSerie>9001</idSerie>", IO.File.ReadAllText(dia & "SERIES_STATS_00.Xml"))
+        ' Button3: the event's texts of the Castellano file, back in Conceptos (63 = events, language 0).
+        Assert.True("100 m libre" = CStr(Valor("SELECT nbConcepto FROM Conceptos WHERE idTipo = 63 AND idConcepto = 9001")), m)
+        Assert.Equal("Men", CStr(Valor("SELECT nbConceptoING FROM Conceptos WHERE idTipo = 90 AND idConcepto = 1")))
+        ' Button2: its fixed destination 11021 is not a championship here: nothing is copied.
+        Assert.Contains("No existe la competicion destino", m)
+    End Sub
+
+End Class
