@@ -107,3 +107,104 @@ INSERT IGNORE INTO Paises (Pais, nbPais, nbPaisINT) VALUES ('SAU', 'Arabia Saud�
 -- AS paper 2022-23 (FrmAs2022_futbol): the booked players of round 1 (OMO F9), named from Garbeto by their Elvitra id.
 INSERT IGNORE INTO Jugadores (idJugador, nbJugador, idDeporte, idJugadorElvitra) VALUES
   (36101, 'Arlanza Uno', 1, 360101), (36102, 'Iker Bernal', 1, 360201), (36103, 'Mario Lanza', 1, 360203), (36104, 'Duratón Cuatro', 1, 360401);
+-- AS third division (frmMenuAs Button2, FrmAS_Clasificaciones): list 36600 of type 4 holding group 36601, round 1 played.
+INSERT IGNORE INTO Listas (idLista, nbLista, idTipoLista) VALUES (36600, 'Tercera División', 4);
+INSERT INTO Listas_Items (idLista, idItem) SELECT 36600, 36601 FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM Listas_Items WHERE idLista = 36600);
+INSERT IGNORE INTO Competiciones (idCompe, nbCompe, idCompeUnico, Temporada, idDeporte, idTipoCompe, idTipoEquipo, Division,
+  PuntosGanar, PuntosEmpatar, PuntosPerder, NJornadas, idTipoClasificacion, idCompeElvitra, idSeasonElvitra, idEstado) VALUES
+  (36601, 'Tercera División Grupo 1', 36601, 2022, 1, 1, 1, 4, 3, 1, 0, 1, 1, 0, 2022, 0);
+INSERT IGNORE INTO CompeticionesFases (idCompe, CodFase, TFases, NJornadas) VALUES (36601, 1, 3, 1);
+INSERT IGNORE INTO Calendario (idCompe, idCal, CodFase, Jornada, Grupo, idLoc, idVis, nbLoc, nbVis, ResLoc, ResVis, idEstado, idCalElvitra, Fecha, Hora) VALUES
+  (36601, 1, 1, 1, '', 36001, 36002, 'Arlanza', 'Bernesga', 1, 2, 7, 0, '20230226', '1200'),
+  (36601, 2, 1, 1, '', 36003, 36004, 'Cea', 'Duratón', 3, 0, 7, 0, '20230226', '1700');
+
+
+-- 036d: the 2015 menu's basketball and other sports (frmMenuWelrodorLio2015). Euroleague 36801 (idCompeUnico 6201, no groups),
+-- round 1 played on 2023-03-02 with its match sheet (quarters, referees, arena, OD figures); a world championship 36830 in two
+-- groups of three (ClfMundial, Varios); a cycling race 36850 (stages, ClasificacionPruebas); the medal table 36870.
+ALTER TABLE Paises ADD COLUMN IF NOT EXISTS PaisESP VARCHAR(10) AS (Pais) VIRTUAL;
+INSERT IGNORE INTO Competiciones (idCompe, nbCompe, idCompeUnico, Temporada, idDeporte, idTipoCompe, idTipoEquipo, Division,
+  PuntosGanar, PuntosEmpatar, PuntosPerder, NJornadas, idTipoClasificacion, idCompeElvitra, idSeasonElvitra, idEstado) VALUES
+  (36801, 'Euroliga', 6201, 2022, 3, 1, 1, 0, 2, 0, 1, 2, 1, 0, 2022, 0), (36830, 'Mundial de Baloncesto', 0, 2022, 3, 2, 1, 0, 2, 0, 1, 2, 1, 0, 2022, 0),
+  (36850, 'Vuelta 036', 0, 2023, 9, 7, 1, 0, 0, 0, 0, 3, 1, 0, 2023, 0);
+INSERT IGNORE INTO CompeticionesFases (idCompe, CodFase, TFases, NJornadas) VALUES (36801, 1, 3, 2);
+INSERT IGNORE INTO Equipos (idEquipo, nbEquipo, Grupo, Pais, idEquipoElvitra, idDeporte, abrEquipo) VALUES
+  (36811, 'Real Tormes', '', 'ESP', 0, 3, 'TOR'), (36812, 'Olimpia Adige', '', 'ITA', 0, 3, 'ADI'), (36813, 'Ladon Atenas', '', 'GRE', 0, 3, 'LAD'),
+  (36814, 'Club Sella', '', 'ESP', 0, 3, 'SEL'), (36831, 'España', '', 'ESP', 0, 3, 'ESP'), (36832, 'Italia', '', 'ITA', 0, 3, 'ITA'),
+  (36833, 'Grecia', '', 'GRE', 0, 3, 'GRE'), (36834, 'Francia', '', 'FRA', 0, 3, 'FRA'), (36835, 'Serbia', '', 'SRB', 0, 3, 'SRB'),
+  (36836, 'Letonia', '', 'LET', 0, 3, 'LET'), (36851, 'Equipo Mar', '', 'ESP', 0, 9, 'MAR'), (36852, 'Team Loire', '', 'FRA', 0, 9, 'LOI');
+INSERT IGNORE INTO Calendario (idCompe, idCal, CodFase, Jornada, Grupo, idLoc, idVis, nbLoc, nbVis, ResLoc, ResVis, idEstado, idCalElvitra, Fecha, Hora,
+  idEstadio, ResL1, ResV1, ResL2, ResV2, ResL3, ResV3, ResL4, ResV4) VALUES
+  (36801, 1, 1, 1, '', 36811, 36812, 'Real Tormes', 'Olimpia Adige', 88, 80, 7, 0, '20230302', '2045', 36801, 20, 18, 22, 20, 24, 22, 22, 20),
+  (36801, 2, 1, 1, '', 36813, 36814, 'Ladon Atenas', 'Club Sella', 75, 79, 7, 0, '20230302', '1900', 0, 18, 20, 19, 20, 18, 19, 20, 20),
+  (36801, 3, 1, 2, '', 36812, 36813, 'Olimpia Adige', 'Ladon Atenas', 0, 0, 0, 0, '20230309', '2030', 0, 0, 0, 0, 0, 0, 0, 0, 0),
+  (36801, 4, 1, 2, '', 36814, 36811, 'Club Sella', 'Real Tormes', 0, 0, 0, 0, '20230309', '2100', 0, 0, 0, 0, 0, 0, 0, 0, 0),
+  (36830, 1, 1, 1, 'A', 36831, 36832, 'España', 'Italia', 90, 85, 7, 0, '20230302', '1800', 0, 0, 0, 0, 0, 0, 0, 0, 0),
+  (36830, 2, 1, 1, 'B', 36834, 36835, 'Francia', 'Serbia', 70, 77, 7, 0, '20230302', '2100', 0, 0, 0, 0, 0, 0, 0, 0, 0),
+  (36830, 3, 1, 2, 'A', 36833, 36831, 'Grecia', 'España', 0, 0, 0, 0, '20230304', '1800', 0, 0, 0, 0, 0, 0, 0, 0, 0),
+  (36830, 4, 1, 2, 'B', 36836, 36834, 'Letonia', 'Francia', 0, 0, 0, 0, '20230304', '2100', 0, 0, 0, 0, 0, 0, 0, 0, 0),
+  (36850, 1, 1, 1, '', 0, 0, 'Barcelona - Barcelona', '', 0, 0, 7, 0, '20230826', '', 0, 0, 0, 0, 0, 0, 0, 0, 0),
+  (36850, 2, 1, 2, '', 0, 0, 'Mataró - Barcelona', '', 0, 0, 7, 0, '20230827', '', 0, 0, 0, 0, 0, 0, 0, 0, 0),
+  (36850, 3, 1, 3, '', 0, 0, 'Ortuella - Ortuella', '', 0, 0, 0, 0, '20230828', '', 0, 0, 0, 0, 0, 0, 0, 0, 0);
+DELETE FROM Clasificacion WHERE idCompe = 36830;
+INSERT INTO Clasificacion (idCompe, CodFase, Jornada, idEquipo, Puesto, Grupo, NPuntos, NPartidosJugados, NPartidosGanados,
+  NPartidosEmpatados, NPartidosPerdidos, NGolesAFavor, NGolesEnContra, idDeporte, Temporada) VALUES
+  (36830, 1, 1, 36831, 1, 'A', 2, 1, 1, 0, 0, 90, 85, 3, 2022), (36830, 1, 1, 36833, 2, 'A', 0, 0, 0, 0, 0, 0, 0, 3, 2022),
+  (36830, 1, 1, 36832, 3, 'A', 1, 1, 0, 0, 1, 85, 90, 3, 2022), (36830, 1, 1, 36835, 1, 'B', 2, 1, 1, 0, 0, 77, 70, 3, 2022),
+  (36830, 1, 1, 36836, 2, 'B', 0, 0, 0, 0, 0, 0, 0, 3, 2022), (36830, 1, 1, 36834, 3, 'B', 1, 1, 0, 0, 1, 70, 77, 3, 2022);
+-- The match sheet of Real Tormes - Olimpia Adige: team and player figures (C019 points, C004-C009 shots, C010-C012, C002 minutes, C003 starter).
+INSERT IGNORE INTO Estadios (idEstadio, nbEstadio) VALUES (36801, 'Pabellón del Tormes');
+INSERT IGNORE INTO Arbitros (idArbitro, nbArbitro, Pais) VALUES (36801, 'Luis Silbato', 'ESP'), (36802, 'Dino Fischio', 'ITA');
+DELETE FROM CalendarioArbitros WHERE idCompe = 36801;
+INSERT INTO CalendarioArbitros (idCompe, idCal, idOrden, idArbitro) VALUES (36801, 1, 1, 36801), (36801, 1, 2, 36802);
+INSERT IGNORE INTO Jugadores (idJugador, nbJugador, idDeporte, Pais) VALUES (36821, 'Pablo Ruiz Soto', 3, 'ESP'), (36822, 'Iván Gil', 3, 'ESP'),
+  (36823, 'Marco Bianchi', 3, 'ITA'), (36824, 'Luca Neri', 3, 'ITA'), (36851, 'Enric Costa', 9, 'ESP'), (36852, 'Pierre Lamy', 9, 'FRA'),
+  (36853, 'Marc Vidal', 9, 'ESP');
+INSERT IGNORE INTO Estadisticas_OD_Equipos_Partidos (idCompe, idCal, idEquipo, C019, C004, C005, C006, C007, C008, C009, C010, C011, C012, C002) VALUES
+  (36801, 1, 36811, 88, 25, 45, 8, 20, 14, 18, 10, 25, 18, 200), (36801, 1, 36812, 80, 22, 44, 8, 25, 12, 15, 8, 22, 14, 200);
+INSERT IGNORE INTO Estadisticas_OD_Jugadores_Partidos (idCompe, idCal, idEquipo, idJugador, C019, C004, C005, C006, C007, C008, C009, C010, C011, C012, C002, C003) VALUES
+  (36801, 1, 36811, 36821, 20, 6, 9, 2, 4, 2, 2, 1, 5, 3, 30, 1), (36801, 1, 36811, 36822, 8, 4, 6, 0, 1, 0, 0, 0, 2, 1, 10, 0),
+  (36801, 1, 36812, 36823, 25, 7, 12, 3, 6, 2, 2, 2, 4, 2, 32, 1), (36801, 1, 36812, 36824, 5, 1, 3, 1, 2, 0, 0, 0, 1, 0, 8, 0);
+-- Stage 2 of the race: stage (idPruebaUnico 1), general (101), mountain (102) and points (103); times in Tiempo_*, points x10.
+DELETE FROM ClasificacionPruebas WHERE idCompe IN (36850, 36870);
+INSERT INTO ClasificacionPruebas (idCompe, idClf, Jornada, Puesto, idJugador, idEquipo, idPruebaUnico, Puntos, Tiempo_hor, Tiempo_min, Tiempo_seg) VALUES
+  (36850, 1, 2, 1, 36852, 36852, 1, 0, 4, 10, 0), (36850, 1, 2, 2, 36851, 36851, 1, 0, 4, 10, 0), (36850, 1, 2, 3, 36853, 36851, 1, 0, 4, 11, 5),
+  (36850, 1, 2, 1, 36851, 36851, 101, 0, 8, 20, 0), (36850, 1, 2, 2, 36852, 36852, 101, 0, 8, 20, 10), (36850, 1, 2, 3, 36853, 36851, 101, 0, 8, 25, 0),
+  (36850, 1, 2, 1, 36853, 36851, 102, 150, 0, 0, 0), (36850, 1, 2, 1, 36852, 36852, 103, 320, 0, 0, 0);
+-- Medal table 36870 (idClf 10001; gold, silver and bronze in Tiempo_hor/min/seg; idEquipo = the country's idPaisISO).
+INSERT IGNORE INTO Paises (Pais, nbPais, idPaisISO) VALUES ('NOR', 'Noruega', 36871), ('HOL', 'Países Bajos', 36872), ('JAM', 'Jamaica', 36873);
+INSERT INTO ClasificacionPruebas (idCompe, idClf, Jornada, Puesto, idEquipo, Tiempo_hor, Tiempo_min, Tiempo_seg) VALUES
+  (36870, 10001, 0, 0, 36873, 2, 0, 3), (36870, 10001, 0, 0, 36871, 3, 1, 0), (36870, 10001, 0, 0, 36872, 2, 2, 1);
+
+
+-- Motor (frmWelrodorLio2024_Motor): F1 model 2 and motorcycling (OMO MR6/MR1-L-NT/MR4, comps 3-5), race 1 in Portugal;
+-- full page (frmWelrodorLio2024_ESP_PaginaCompleta): models 1, 2, 4, 5, 6.
+INSERT IGNORE INTO Paises (Pais, nbPais, nbPaisINT) VALUES ('POR', 'Portugal', 'Portugal');
+-- The motorcycling teams the motor graphic meets with no alias are registered here (Modulos_Alias.DarAltaEnEquipElvitra).
+CREATE TABLE IF NOT EXISTS EquiposElvitra (idEquipoElvitra INT NOT NULL, nbEquipoElvitra VARCHAR(100), idDeporte INT NOT NULL,
+  PRIMARY KEY (idEquipoElvitra, idDeporte));
+-- Full page, models 1 and 6: the 1ª RFEF groups' round 1 in the calendar's phase 0 (the phase the page reads their results from),
+-- five matches each, as the two-column results of the page need.
+INSERT IGNORE INTO Calendario (idCompe, idCal, CodFase, Jornada, Grupo, idLoc, idVis, nbLoc, nbVis, ResLoc, ResVis, idEstado, idCalElvitra, Fecha, Hora) VALUES
+  (36180, 36501, 0, 1, '', 36541, 36542, 'Arlanza', 'Bernesga', 1, 0, 7, 0, '20240302', '1200'),
+  (36180, 36502, 0, 1, '', 36543, 36544, 'Carrión', 'Duratón', 2, 2, 7, 0, '20240302', '1600'),
+  (36180, 36503, 0, 1, '', 36545, 36546, 'Esgueva', 'Luna', 0, 1, 7, 0, '20240302', '1800'),
+  (36180, 36504, 0, 1, '', 36547, 36548, 'Órbigo', 'Pisuerga', 3, 1, 7, 0, '20240303', '1200'),
+  (36180, 36505, 0, 1, '', 36549, 36550, 'Sil', 'Tormes', 0, 0, 7, 0, '20240303', '1700'),
+  (36181, 36506, 0, 1, '', 36551, 36552, 'Aire', 'Bure', 2, 2, 7, 0, '20240302', '1700'),
+  (36181, 36507, 0, 1, '', 36553, 36554, 'Cabe', 'Deza', 1, 0, 7, 0, '20240302', '1900'),
+  (36181, 36508, 0, 1, '', 36555, 36556, 'Eo', 'Limia', 0, 2, 7, 0, '20240303', '1200'),
+  (36181, 36509, 0, 1, '', 36557, 36558, 'Mero', 'Navia', 1, 1, 7, 0, '20240303', '1600'),
+  (36181, 36510, 0, 1, '', 36559, 36560, 'Sor', 'Tambre', 4, 0, 7, 0, '20240303', '1800');
+-- Full page, season 2023: the teams of the foreign leagues' feeds (F3 names them by Elvitra id only).
+INSERT IGNORE INTO Equipos (idEquipo, nbEquipo, Grupo, Pais, idEquipoElvitra, idDeporte, abrEquipo) VALUES
+  (36501, 'Aire United', '', 'ING', 36501, 1, 'AIR'), (36502, 'Bure Rovers', '', 'ING', 36502, 1, 'BUR'), (36503, 'Cam Town', '', 'ING', 36503, 1, 'CAM'), (36504, 'Dee Athletic', '', 'ING', 36504, 1, 'DEE'),
+  (36505, 'Exe City', '', 'ING', 36505, 1, 'EXE'), (36506, 'Fal Wanderers', '', 'ING', 36506, 1, 'FAL'), (36507, 'Great Ouse FC', '', 'ING', 36507, 1, 'GRE'), (36508, 'Humber Albion', '', 'ING', 36508, 1, 'HUM'),
+  (36509, 'Itchen Forest', '', 'ING', 36509, 1, 'ITC'), (36510, 'Joiner Vale', '', 'ING', 36510, 1, 'JOI'), (36511, 'Adige Calcio', '', 'ITA', 36511, 1, 'ADI'), (36512, 'Brenta FC', '', 'ITA', 36512, 1, 'BRE'),
+  (36513, 'Crati United', '', 'ITA', 36513, 1, 'CRA'), (36514, 'Dora Sporting', '', 'ITA', 36514, 1, 'DOR'), (36515, 'Entella AC', '', 'ITA', 36515, 1, 'ENT'), (36516, 'Fiora Virtus', '', 'ITA', 36516, 1, 'FIO'),
+  (36517, 'Garigliano FC', '', 'ITA', 36517, 1, 'GAR'), (36518, 'Isonzo Calcio', '', 'ITA', 36518, 1, 'ISO'), (36519, 'Liri Atletico', '', 'ITA', 36519, 1, 'LIR'), (36520, 'Mincio AC', '', 'ITA', 36520, 1, 'MIN'),
+  (36521, 'Aller SV', '', 'ALE', 36521, 1, 'ALL'), (36522, 'Bode FC', '', 'ALE', 36522, 1, 'BOD'), (36523, 'Donau 04', '', 'ALE', 36523, 1, 'DON'), (36524, 'Elbe Borussia', '', 'ALE', 36524, 1, 'ELB'),
+  (36525, 'Fulda Eintracht', '', 'ALE', 36525, 1, 'FUL'), (36526, 'Havel SC', '', 'ALE', 36526, 1, 'HAV'), (36527, 'Ilm Union', '', 'ALE', 36527, 1, 'ILM'), (36528, 'Jagst Fortuna', '', 'ALE', 36528, 1, 'JAG'),
+  (36529, 'Kocher VfB', '', 'ALE', 36529, 1, 'KOC'), (36530, 'Lahn TSV', '', 'ALE', 36530, 1, 'LAH'), (36531, 'Aisne FC', '', 'FRA', 36531, 1, 'AIS'), (36532, 'Blavet Olympique', '', 'FRA', 36532, 1, 'BLA'),
+  (36533, 'Cher Racing', '', 'FRA', 36533, 1, 'CHE'), (36534, 'Dordogne AS', '', 'FRA', 36534, 1, 'DOR'), (36535, 'Eure Stade', '', 'FRA', 36535, 1, 'EUR'), (36536, 'Faou SC', '', 'FRA', 36536, 1, 'FAO'),
+  (36537, 'Garonne FC', '', 'FRA', 36537, 1, 'GAR'), (36538, 'Hérault AC', '', 'FRA', 36538, 1, 'HÉR'), (36539, 'Isère Olympique', '', 'FRA', 36539, 1, 'ISÈ'), (36540, 'Loire Stade', '', 'FRA', 36540, 1, 'LOI');

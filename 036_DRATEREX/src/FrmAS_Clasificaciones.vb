@@ -10,12 +10,37 @@ Public Class FrmAS_Clasificaciones
         Frame6.Visible = False
         Frame7.Visible = False
 
+        ' The competition lists (Listas of type 4) after "Todas las competiciones" (0), as CargarListas fills them.
+        Cargar_Lista(cb1, "SELECT idLista, nbLista FROM Listas WHERE idTipoLista = 4 ORDER BY nbLista")
+        cb1.Items.Insert(0, New addListaIntChar("Todas las competiciones", 0, ""))
+
+    End Sub
+
+    ''' <summary>Fills a combo or checked list with the rows (id, name) of sql, as CargarCompeticionesChkList does.</summary>
+    Private Sub Cargar_Lista(lst As Object, sql As String, ParamArray valores() As Object)
+        Dim tabla As New DataTable
+        Using da As New Odbc.OdbcDataAdapter(sql, odbcMysql)
+            For Each v In valores
+                da.SelectCommand.Parameters.AddWithValue("@p", v)
+            Next
+            da.Fill(tabla)
+        End Using
+        lst.Items.Clear()
+        For Each fila As DataRow In tabla.Rows
+            lst.Items.Add(New addListaIntChar(Trim(fila(1)), fila(0), ""))
+        Next
     End Sub
 
 
     Private Sub cb1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cb1.SelectedIndexChanged
         If cb1.SelectedIndex > -1 Then
             Frame5.Visible = True
+            ' The competitions of the chosen list; 0 gives every active Spanish men's football competition.
+            If cb1.SelectedItem.indice = 0 Then
+                Cargar_Lista(ChkListCom, "SELECT idCompe, nbCompe FROM Competiciones WHERE idEstado = 0 AND idDeporte = 1 AND Pais='ESP' AND idTipoEquipo = 1 ORDER BY nbCompe")
+            Else
+                Cargar_Lista(ChkListCom, "SELECT COM.idCompe, COM.nbCompe FROM Listas_Items LIS, Competiciones COM WHERE idLista = ? AND idItem = idCompe ORDER BY nbCompe", cb1.SelectedItem.indice)
+            End If
         End If
     End Sub
 
@@ -56,6 +81,7 @@ Public Class FrmAS_Clasificaciones
 
     Public Sub AS_Futbol_Tercera_Preparar_Grafico(ByVal iModelo As Short, ByVal sFicPlantilla As String, ByVal sFicFinal As String)
         Call Arrancar_Illustrator()
+        If AS_Preparar_Ficheros(sFicPlantilla, sFicFinal, "Futbol", False) = False Then Exit Sub
         Me.Cursor = Cursors.WaitCursor
 
         Call Rellenar_Grafico_AS_Tercera(0)

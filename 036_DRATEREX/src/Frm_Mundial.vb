@@ -234,6 +234,8 @@ Public Class Frm_Mundial
 
     Private Sub btn_Cargar_Click_1(sender As Object, e As EventArgs) Handles btn_Cargar.Click
         Me.Cursor = Cursors.WaitCursor
+        ' The teams' names come from Garbeto under the competition's sport, as in the other groups forms.
+        idDeporteGarbeto = GetDeporteGarbetoDeCompeticion(CInt(txt_idCompeElvitra.Text))
 
         Cargar_Datos_Grupos(False)
         ' Generating reads the grids and the group list, so it is enabled only after a load.

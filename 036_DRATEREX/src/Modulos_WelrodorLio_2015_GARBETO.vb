@@ -352,8 +352,8 @@ Module Modulos_WelrodorLio_2015_GARBETO
           dgv("FECHA", x).Value = sDia + " (" + dgv("HORA", x).Value + ")"
 
           ' Each fixture costs two more queries, one per team.
-          dgv("PAISL", x).Value = Get_Pais_Equipo_GARBETO(dgv("idLoc", x).Value)
-          dgv("PAISV", x).Value = Get_Pais_Equipo_GARBETO(dgv("idVis", x).Value)
+          dgv("PaisL", x).Value = Get_Pais_Equipo_GARBETO(dgv("idLoc", x).Value)
+          dgv("PaisV", x).Value = Get_Pais_Equipo_GARBETO(dgv("idVis", x).Value)
 
           sDia = CStr(Variables_Globales.T_DIAS(iDiaSemana))
           dgv("DIAHORA", x).Value = Variables_Globales.T_DIAS(iDiaSemana) + " (" + dgv("HORA", x).Value + ")"

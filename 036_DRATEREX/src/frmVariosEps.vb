@@ -7,6 +7,8 @@ Public Class frmVariosEps
         Me.Top = 0
         Me.Left = 0
         Me.CenterToParent()
+        ' The utilities work on the document open in Illustrator; appRef is released after each graphic.
+        Arrancar_Illustrator()
 
     End Sub
 

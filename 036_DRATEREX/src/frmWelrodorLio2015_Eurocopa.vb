@@ -273,7 +273,7 @@ Public Class frmWelrodorLio2015_Eurocopa
         Dim [iN] As Int16 = 0
         For j = 0 To dgvCLF.RowCount - 1
             ' Group names match after trimming and ignoring case.
-            If UCase(Trim(dgvCLF.Item("Grupo", j).Value)) = UCase(sGr) Then
+            If UCase(Trim(dgvCLF.Item("GRUPO", j).Value)) = UCase(sGr) Then
                 [iN] = [iN] + 1
             End If
         Next

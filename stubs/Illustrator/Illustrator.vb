@@ -80,7 +80,9 @@ Namespace Illustrator
 
         ''' <summary>Abre un fichero guardado por SaveAs (o una plantilla escrita en ese formato).</summary>
         Public Function Open(ByVal FileSpec As String, Optional ByVal DocumentColorSpace As Object = Nothing, Optional ByVal Options As Object = Nothing) As Document
-            Dim doc As Document = Document.Leer(FileSpec)
+            ' A file already open is not read again: its document comes to the front, as in Illustrator.
+            Dim doc As Document = Abiertos.Find(Function(d) String.Equals(d.FullName, FileSpec, StringComparison.OrdinalIgnoreCase))
+            If doc IsNot Nothing Then Abiertos.Remove(doc) Else doc = Document.Leer(FileSpec)
             Abiertos.Add(doc)
             Return doc
         End Function

@@ -1,6 +1,9 @@
 Imports System.Data.Odbc
 Imports DRATEREX
 
+' One program per test process: every test class shares its forms and globals, so they run one after another.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' What the tests share: the program started as the menu starts it (main form frmMenu, the menu's command line,
 ''' out/Pgm as working folder laid by ./run.sh setup), the OMO feeds and the templates served over HTTP from
