@@ -32,5 +32,5 @@ INSERT INTO Calendario (idCompe, idCal, CodFase, Jornada, nbLoc, nbVis, idEstado
 INSERT INTO Clasificacion (idCompe, CodFase, Jornada, idEquipo, Puesto) VALUES (94007, 3, 1, 1, 1), (94007, 3, 2, 1, 1);
 INSERT INTO Servicios (idServicio, idCompe) VALUES (94901, 94001);
 INSERT INTO Listas_Items (idLista, idItem, idTipoItem) VALUES (94, 94001, 1);
-INSERT INTO Alias (idItem, idTipoItem, nbAlias) VALUES (94001, 1, 'Liga 94');
+INSERT INTO Alias (idItem, idTipoItem, idAlias, nbAlias) VALUES (94001, 1, 1, 'Liga 94');
 INSERT INTO Garbeto_Gsm (idCompe, stageSDAPI, nbCompeSDAPI, idCompeSDAPI, idSeasonGsm, idRoundGsm) VALUES (94001, 'REG', 'Liga 2024-25', 'sd-5', 2024, 38);
