@@ -208,3 +208,35 @@ INSERT IGNORE INTO Equipos (idEquipo, nbEquipo, Grupo, Pais, idEquipoElvitra, id
   (36529, 'Kocher VfB', '', 'ALE', 36529, 1, 'KOC'), (36530, 'Lahn TSV', '', 'ALE', 36530, 1, 'LAH'), (36531, 'Aisne FC', '', 'FRA', 36531, 1, 'AIS'), (36532, 'Blavet Olympique', '', 'FRA', 36532, 1, 'BLA'),
   (36533, 'Cher Racing', '', 'FRA', 36533, 1, 'CHE'), (36534, 'Dordogne AS', '', 'FRA', 36534, 1, 'DOR'), (36535, 'Eure Stade', '', 'FRA', 36535, 1, 'EUR'), (36536, 'Faou SC', '', 'FRA', 36536, 1, 'FAO'),
   (36537, 'Garonne FC', '', 'FRA', 36537, 1, 'GAR'), (36538, 'Hérault AC', '', 'FRA', 36538, 1, 'HÉR'), (36539, 'Isère Olympique', '', 'FRA', 36539, 1, 'ISÈ'), (36540, 'Loire Stade', '', 'FRA', 36540, 1, 'LOI');
+-- Motor 2024 from Garbeto (frmWelrodorLio2024_Motor, "Cargar Garbeto"): Formula 1 of season 2021 (36950), its calendar (a
+-- cancelled race, state 100, between the two run ones; the third still to run), race results (prueba 1, plus a sprint, 2),
+-- and the drivers' standings after round 2 (prueba 101). Points in tenths, as the code reads them.
+INSERT IGNORE INTO Competiciones (idCompe, nbCompe, Temporada, idDeporte, Division) VALUES (36950, 'Fórmula 1 Garbeto', 2021, 11, 1);
+INSERT IGNORE INTO Estadios (idEstadio, nbEstadio) VALUES (36950, 'Sakhir'), (36951, 'Imola'), (36952, 'Portimao');
+INSERT IGNORE INTO Calendario (idCompe, idCal, Jornada, Fecha, Hora, PaisLoc, idEstadio, nbLoc, idEstado) VALUES
+  (36950, 36950, 1, '20210328', '1700', 'BHR', 36950, 'Baréin', 1), (36950, 36951, 2, '20210411', '1500', 'CHN', 36950, 'China', 100),
+  (36950, 36952, 2, '20210418', '1500', 'ITA', 36951, 'Emilia Romaña', 1), (36950, 36953, 3, '20210502', '1600', 'POR', 36952, 'Portugal', 0);
+INSERT IGNORE INTO Equipos (idEquipo, nbEquipo, idDeporte) VALUES (36950, 'Halcón GP', 11), (36951, 'Norte F1', 11), (36952, 'Cierzo Racing', 11),
+  (36953, 'Meseta Motor', 11), (36954, 'Ría Team', 11);
+INSERT IGNORE INTO Jugadores (idJugador, abrJugador, nbJugador, Pais, idDeporte) VALUES (36950, 'VEL', 'Marco Vela', 'ESP', 11),
+  (36951, 'ALO', 'Fermín Alonso', 'ESP', 11), (36952, 'RIB', 'Óscar Ribas', 'ESP', 11), (36953, 'SAN', 'Luis Sanz', 'ESP', 11),
+  (36954, 'MOR', 'Iván Mora', 'ESP', 11), (36955, 'PAZ', 'Raúl Paz', 'ESP', 11), (36956, 'GIL', 'Toni Gil', 'ESP', 11),
+  (36957, 'LUN', 'Hugo Luna', 'ESP', 11), (36958, 'REY', 'Abel Rey', 'ESP', 11), (36959, 'SOL', 'Dani Sol', 'ESP', 11);
+DELETE FROM ClasificacionPruebas WHERE idCompe = 36950;
+INSERT INTO ClasificacionPruebas (idCompe, idClf, Jornada, idPruebaUnico, Puesto, idJugador, idEquipo, Puntos, Tiempo_hor, Tiempo_min, Tiempo_seg, Tiempo_dec, Vueltas, Abandono) VALUES
+  (36950, 1, 1, 1, 1, 36950, 36950, 250, 1, 32, 3, 0, 0, 0), (36950, 1, 1, 1, 2, 36951, 36950, 180, 1, 32, 9, 0, 0, 0),
+  (36950, 1, 1, 1, 3, 36952, 36951, 150, 1, 32, 20, 0, 0, 0), (36950, 1, 1, 1, 4, 36953, 36951, 120, 1, 32, 31, 0, 0, 0),
+  (36950, 1, 1, 1, 5, 36954, 36952, 100, 1, 32, 40, 0, 0, 0), (36950, 1, 1, 1, 6, 36955, 36952, 80, 1, 32, 52, 0, 0, 0),
+  (36950, 1, 1, 1, 7, 36956, 36953, 60, 1, 33, 1, 0, 0, 0), (36950, 1, 1, 1, 8, 36957, 36953, 40, 1, 33, 14, 0, 0, 0),
+  (36950, 1, 1, 1, 9, 36958, 36954, 20, 1, 33, 30, 0, 0, 0), (36950, 1, 1, 1, 10, 36959, 36954, 10, 1, 33, 45, 0, 0, 0),
+  (36950, 2, 2, 1, 1, 36951, 36950, 250, 1, 32, 3, 897, 0, 0), (36950, 2, 2, 1, 2, 36950, 36950, 180, 1, 32, 4, 642, 0, 0),
+  (36950, 2, 2, 1, 3, 36953, 36951, 150, 1, 32, 20, 100, 0, 0), (36950, 2, 2, 1, 4, 36952, 36951, 120, 1, 32, 31, 0, 0, 0),
+  (36950, 2, 2, 1, 5, 36955, 36952, 100, 1, 32, 40, 0, 0, 0), (36950, 2, 2, 1, 6, 36954, 36952, 80, 1, 32, 52, 0, 0, 0),
+  (36950, 2, 2, 1, 7, 36957, 36953, 60, 1, 33, 1, 0, 0, 0), (36950, 2, 2, 1, 8, 36956, 36953, 40, 1, 33, 14, 0, 0, 0),
+  (36950, 2, 2, 1, 9, 36959, 36954, 20, 0, 0, 0, 0, 1, 0), (36950, 2, 2, 1, 10, 36958, 36954, 10, 0, 0, 0, 0, 50, 1),
+  (36950, 3, 2, 2, 1, 36951, 36950, 30, 0, 0, 0, 0, 0, 0),
+  (36950, 4, 2, 101, 1, 36951, 36950, 460, 0, 0, 0, 0, 0, 0), (36950, 4, 2, 101, 2, 36950, 36950, 430, 0, 0, 0, 0, 0, 0),
+  (36950, 4, 2, 101, 3, 36953, 36951, 270, 0, 0, 0, 0, 0, 0), (36950, 4, 2, 101, 4, 36952, 36951, 270, 0, 0, 0, 0, 0, 0),
+  (36950, 4, 2, 101, 5, 36955, 36952, 180, 0, 0, 0, 0, 0, 0), (36950, 4, 2, 101, 6, 36954, 36952, 180, 0, 0, 0, 0, 0, 0),
+  (36950, 4, 2, 101, 7, 36957, 36953, 100, 0, 0, 0, 0, 0, 0), (36950, 4, 2, 101, 8, 36956, 36953, 100, 0, 0, 0, 0, 0, 0),
+  (36950, 4, 2, 101, 9, 36959, 36954, 30, 0, 0, 0, 0, 0, 0), (36950, 4, 2, 101, 10, 36958, 36954, 30, 0, 0, 0, 0, 0, 0);

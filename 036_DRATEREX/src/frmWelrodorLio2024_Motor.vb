@@ -1084,7 +1084,8 @@ Salir:
                 End Try
             Else
                 Try
-                    dgv.Columns("J" & Trim(oRow.gpno)).HeaderText = Trim(CShort(Mid(oRow.fecha, 1, 2))) & " de " & LCase(T_MESES(Mid(oRow.fecha, 4, 2)))
+                    ' Garbeto's dates are year-month-day ("20210502" gives "2 de mayo"), unlike the feed's day.month.year.
+                    dgv.Columns("J" & Trim(oRow.gpno)).HeaderText = Trim(CShort(Mid(oRow.fecha, 7, 2))) & " de " & LCase(T_MESES(Mid(oRow.fecha, 5, 2)))
                 Catch ex As Exception
 
                 End Try
