@@ -240,3 +240,23 @@ INSERT INTO ClasificacionPruebas (idCompe, idClf, Jornada, idPruebaUnico, Puesto
   (36950, 4, 2, 101, 5, 36955, 36952, 180, 0, 0, 0, 0, 0, 0), (36950, 4, 2, 101, 6, 36954, 36952, 180, 0, 0, 0, 0, 0, 0),
   (36950, 4, 2, 101, 7, 36957, 36953, 100, 0, 0, 0, 0, 0, 0), (36950, 4, 2, 101, 8, 36956, 36953, 100, 0, 0, 0, 0, 0, 0),
   (36950, 4, 2, 101, 9, 36959, 36954, 30, 0, 0, 0, 0, 0, 0), (36950, 4, 2, 101, 10, 36958, 36954, 30, 0, 0, 0, 0, 0, 0);
+
+
+-- 036e: the 2015 menu's UEFA Nations League (frmWelrodorLio2015_UEFAN, Elvitra 941, season 2022; groups from the OMO feeds).
+INSERT IGNORE INTO Competiciones (idCompe, nbCompe, idCompeUnico, Temporada, idDeporte, idTipoCompe, idTipoEquipo, Division,
+  PuntosGanar, PuntosEmpatar, PuntosPerder, NJornadas, idTipoClasificacion, idCompeElvitra, idSeasonElvitra, idEstado) VALUES
+  (36901, 'UEFA Liga de Naciones', 36901, 2022, 1, 2, 1, 0, 3, 1, 0, 6, 1, 941, 2022, 0);
+-- 036e: the 2015 full page (frmWelrodorLio2015_ESP_PaginaCompleta): the round's assists ranking reads PartidosFutbol.Asistencias.
+ALTER TABLE PartidosFutbol ADD COLUMN IF NOT EXISTS Asistencias INT NOT NULL DEFAULT 0;
+-- The pools (Quiniela, idCompeUnico 10001): round 1 closed (idEstado 7), three matches with their signs.
+INSERT IGNORE INTO Competiciones (idCompe, nbCompe, idCompeUnico, Temporada, idDeporte, idTipoCompe, idTipoEquipo, Division,
+  PuntosGanar, PuntosEmpatar, PuntosPerder, NJornadas, idTipoClasificacion, idCompeElvitra, idSeasonElvitra, idEstado) VALUES
+  (36902, 'Quiniela', 10001, 2022, 1, 1, 1, 0, 0, 0, 0, 1, 1, 0, 2022, 0);
+INSERT IGNORE INTO Quiniela_Equipos (idEquipo, nbEquipo) VALUES (36901, 'Arlanza'), (36902, 'Bernesga'), (36903, 'Cea'),
+  (36904, 'Duratón'), (36905, 'Aire'), (36906, 'Bure');
+INSERT IGNORE INTO Quiniela_Calendario (idQuiniela, idCompeQuiniela, JornadaQuiniela, Orden, idLoc, idVis, Signo, idEstado) VALUES
+  (36901, 36902, 1, 1, 36901, 36902, '1', 7), (36902, 36902, 1, 2, 36903, 36904, 'X', 7), (36903, 36902, 1, 3, 36905, 36906, '2', 7);
+-- The women's league's teams (OMO 903, read with Garbeto sport 101), named by their Elvitra id.
+INSERT IGNORE INTO Equipos (idEquipo, nbEquipo, Grupo, Pais, idEquipoElvitra, idDeporte, abrEquipo) VALUES
+  (36911, 'Arlanza Femenino', '', 'ESP', 3601, 101, 'ARL'), (36912, 'Bernesga Femenino', '', 'ESP', 3602, 101, 'BER'),
+  (36913, 'Cea Femenino', '', 'ESP', 3603, 101, 'CEA'), (36914, 'Duratón Femenino', '', 'ESP', 3604, 101, 'DUR');

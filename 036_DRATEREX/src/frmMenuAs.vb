@@ -58,6 +58,8 @@ Public Class frmMenuAs
 
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
 
+        ' Its 1st division (23) as the other buttons set it: a full page's origin left here made Leer_Xml_F3 read results never loaded.
+        iProcedencia = OPC_LIGA_DIVISION_1
         idDeporteGarbeto = 1
         Dim frmAs As New FrmAs2022_futbol
         frmAs.ShowDialog()

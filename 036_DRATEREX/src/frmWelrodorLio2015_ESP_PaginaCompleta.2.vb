@@ -225,6 +225,8 @@ Partial Public Class frmWelrodorLio2015_ESP_PaginaCompleta
 
         End Try
 
+        ' The grid's new-row line (the headers drop it afterwards) is left out, as in the 2024 page.
+        dgv.AllowUserToAddRows = False
         For s = 0 To dgv.RowCount - 1
 
             dgv.Item("EQU", s).Value = Buscar_Array_Alias_EquipoElvitra(dgv.Item("idEquipoElvitra", s).Value, "")

@@ -40,8 +40,9 @@ Partial Public Class frmWelrodorLio2015_ESP_PaginaCompleta
         End Try
         ' With no other rounds in the table, the list entries are left unchanged.
         If dt.Rows.Count > 0 Then
+            ' The entries carry their action in idAccion (WelrodorLio_Sacar_Cifras_Jornada sets it), as the 2024 page reads it.
             query = From reslist In lista _
-                Where reslist.iAccion = iAccion _
+                Where reslist.idAccion = iAccion _
                 Select reslist
 
             For Each it As Object In query
@@ -71,7 +72,7 @@ Partial Public Class frmWelrodorLio2015_ESP_PaginaCompleta
         End Try
         If dt.Rows.Count > 0 Then
             query = From reslist In lista _
-                Where reslist.iAccion = iAccion _
+                Where reslist.idAccion = iAccion _
                 Select reslist
 
             For Each it As Object In query

@@ -5,11 +5,6 @@ Public Class AsVariosTests
 
     Private Const AS_FUTBOL As String = "/Drasara/Graficos/AsCS4/Futbol/"
 
-    ''' <summary>A button its designer hides (Visible = False), clicked through its OnClick.</summary>
-    Private Shared Sub Pulsar(b As Button)
-        GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(b, {EventArgs.Empty})
-    End Sub
-
     ''' <summary>AS menu, paper 2022-23: FrmAs2022_futbol sends nothing itself; its page (AsCS4\Futbol) goes to the
     ''' client through frmFTP (frmAs_ESP's Button1), the file chosen by its path, to the FTP server of Clientes 1396.</summary>
     <Fact>

@@ -73,7 +73,7 @@ Public Class CargasTests
                                        f.Close()
                                    End Sub),
                 Paso(Of frmAs_ESP)(Sub(f)
-                                       GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f.Button1, {EventArgs.Empty})
+                                       Pulsar(f.Button1)
                                        f.Close()
                                    End Sub),
                 Paso(Of frmFTP)(Sub(f)

@@ -128,4 +128,19 @@ Friend Module Entorno
     Friend Function Texto(fichero As String, marco As String) As String
         Return XElement.Load(fichero).Descendants("TextFrame").First(Function(x) CStr(x.Attribute("Name")) = marco).Attribute("Contents").Value
     End Function
+
+    ''' <summary>Raises a button's Click as the user's click does: Mono's PerformClick does nothing on a hidden button (it asks CanSelect), and the menus keep theirs hidden.</summary>
+    Friend Sub Pulsar(boton As Button)
+        GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(boton, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>The 2015 menu (frmMenu's hidden "2015" button) on the graphics date, its button, then the steps of the form it opens.</summary>
+    Friend Function Menu2015(dia As Date, boton As Func(Of frmMenuWelrodorLio2015, Button), ParamArray pasos() As KeyValuePair(Of Type, Action(Of Form))) As String
+        Dim frm = Menu()
+        Return Guion(Sub() Pulsar(frm.btn_WelrodorLio2015),
+                     {Fecha(dia), Paso(Of frmMenuWelrodorLio2015)(Sub(f)
+                                                                      Pulsar(boton(f))
+                                                                      f.Close()
+                                                                  End Sub)}.Concat(pasos).ToArray())
+    End Function
 End Module

@@ -6,17 +6,6 @@ Public Class Futbol2015Tests
 
     Private Const FUTBOL_2015 As String = "/Drasara/Graficos/WelrodorLioCS4_2015/Futbol/"
 
-    ''' <summary>The 2015 menu's job: the hidden buttons are clicked as a click raises them (PerformClick skips a hidden control).</summary>
-    Private Shared Function Menu2015(dia As Date, boton As Func(Of frmMenuWelrodorLio2015, Button), ParamArray pasos() As KeyValuePair(Of Type, Action(Of Form))) As String
-        Dim pulsar = Sub(b As Button) GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(b, {EventArgs.Empty})
-        Dim menu = Entorno.Menu()
-        Return Guion(Sub() pulsar(menu.btn_WelrodorLio2015),
-                     {Fecha(dia), Paso(Of frmMenuWelrodorLio2015)(Sub(f)
-                                                                      pulsar(boton(f))
-                                                                      f.Close()
-                                                                  End Sub)}.Concat(pasos).ToArray())
-    End Function
-
     Private Shared Function Borrar(ParamArray ficheros() As String) As String()
         For Each f In ficheros
             IO.File.Delete(f)

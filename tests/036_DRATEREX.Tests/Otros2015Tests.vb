@@ -6,21 +6,6 @@ Public Class Otros2015Tests
 
     Private Const GRAFICOS As String = "/Drasara/Graficos/WelrodorLioCS4_2015/"
 
-    ''' <summary>Raises a button's Click as the user's click does: Mono's PerformClick does nothing on a hidden button (it asks CanSelect), and the menus keep theirs hidden.</summary>
-    Private Shared Sub Pulsar(boton As Button)
-        GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(boton, {EventArgs.Empty})
-    End Sub
-
-    ''' <summary>The 2015 menu on the graphics date, its button, then the steps of the form it opens.</summary>
-    Private Shared Function Menu2015(dia As Date, boton As Func(Of frmMenuWelrodorLio2015, Button), ParamArray pasos() As KeyValuePair(Of Type, Action(Of Form))) As String
-        Dim menu = Entorno.Menu()
-        Return Guion(Sub() Pulsar(menu.btn_WelrodorLio2015),
-                     {Fecha(dia), Paso(Of frmMenuWelrodorLio2015)(Sub(f)
-                                                                      Pulsar(boton(f))
-                                                                      f.Close()
-                                                                  End Sub)}.Concat(pasos).ToArray())
-    End Function
-
     ''' <summary>Removes the graphics a test expects and its sport's local templates, so they are downloaded again.</summary>
     Private Shared Sub Borrar(deporte As String, ParamArray ficheros() As String)
         Dim plantillas = "/Drasara/Graficos/Plantillas/Illustrator/WelrodorLioCS4_2015/" & deporte
