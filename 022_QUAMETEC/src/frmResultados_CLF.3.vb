@@ -165,7 +165,8 @@ Partial Public Class frmResultados_CLF
         cb_idPrueba.Enabled = False
         ' The entered player is removed from the pending list, so the same player cannot be added
         ' twice. iRowJUG must still point at that player.
-        Call dgvJUG.Rows.RemoveAt(iRowJUG)
+        ' Deleted from the bound DataView, as Rows.RemoveAt does on Windows (Mono's drops only the grid row, out of step with the view).
+        Call CType(dgvJUG.DataSource, DataView).Delete(iRowJUG)
         Call Limpiar_Campos(False)
 
     End Sub

@@ -61,7 +61,11 @@ Module Modulos_DataGridView
 
         For i = 0 To CShort(dgvOri.RowCount - 1)
             For j = 0 To dgvBorrar.RowCount - 1
-                If dgvOri.Item(sName, i).Value = dgvBorrar.Item(sName, j).Value Then dgvBorrar.Rows.RemoveAt(j) : Exit For
+                If dgvOri.Item(sName, i).Value = dgvBorrar.Item(sName, j).Value Then
+                    ' A bound grid's row goes through its data, as Rows.RemoveAt does on Windows (Mono's drops only the grid row).
+                    If dgvBorrar.DataSource Is Nothing Then dgvBorrar.Rows.RemoveAt(j) Else CType(dgvBorrar.BindingContext(dgvBorrar.DataSource, dgvBorrar.DataMember), CurrencyManager).RemoveAt(j)
+                    Exit For
+                End If
             Next
         Next
 

@@ -58,14 +58,27 @@ Public Class QuametecTests
                 Clic(r.dgvTrans, Fila(r.dgvTrans, "Maquina", Environment.MachineName.ToUpper()))
                 Dialogo(Of frmResultados_CLF)(Sub() Clic(r.dgvPru, 0, r.dgvPru.Columns("BotonRes").Index),
                     Sub(c)
-                        Clic(c.dgvJUG, Fila(c.dgvJUG, "ncJugador", "RUEDAS"))
-                        c.txt_Tiempo_Hor.Text = "4" : c.txt_Tiempo_Min.Text = "0" : c.txt_Tiempo_Seg.Text = "10"
-                        c.btnAceptar.PerformClick()
+                        ' Two riders in one go: each one accepted leaves the list, the next is picked from what stays.
+                        For Each n In {"PEDALES", "RUEDAS"}
+                            Clic(c.dgvJUG, Fila(c.dgvJUG, "ncJugador", n))
+                            c.txt_Tiempo_Hor.Text = "4" : c.txt_Tiempo_Min.Text = "0" : c.txt_Tiempo_Seg.Text = "10"
+                            c.btnAceptar.PerformClick()
+                            Assert.Equal(-1, Fila(c.dgvJUG, "ncJugador", n))
+                        Next
                         c.btnGrabar.PerformClick()
+                    End Sub)
+                ' Reopened, the stage lists only the riders not in it yet, each row on its own data.
+                Dialogo(Of frmResultados_CLF)(Sub() Clic(r.dgvPru, 0, r.dgvPru.Columns("BotonRes").Index),
+                    Sub(c)
+                        Assert.Equal(-1, Fila(c.dgvJUG, "ncJugador", "PEDALES"))
+                        Assert.Equal(-1, Fila(c.dgvJUG, "ncJugador", "RUEDAS"))
+                        Assert.Equal(CType(c.dgvJUG.DataSource, DataView).Count, c.dgvJUG.Rows.Cast(Of DataGridViewRow).Count(Function(x) Not x.IsNewRow))
+                        c.Close()
                     End Sub)
             End Sub)
         ' The stage (idClf 1) and, asked for, the riders' general after it (idClf 99, event 101): both finished.
         Assert.True("1:1:22109:4:0:10|99:101:22109:4:0:10" = Valor("SELECT GROUP_CONCAT(CONCAT_WS(':', idClf, idPruebaUnico, idEquipo, Tiempo_hor, Tiempo_min, Tiempo_seg) ORDER BY idClf SEPARATOR '|') FROM ClasificacionPruebas WHERE idCompe = 22009 AND idJugador = 22201"), msgs)
+        Assert.Equal("22202,22201", Valor("SELECT GROUP_CONCAT(idJugador ORDER BY Puesto) FROM ClasificacionPruebas WHERE idCompe = 22009 AND idClf = 1"))
         Assert.Equal("7,7", Valor("SELECT GROUP_CONCAT(idEstado ORDER BY idPrueba) FROM CalendarioPruebas WHERE idCompe = 22009"))
     End Sub
 
