@@ -58,6 +58,7 @@ Public Class CargasTests
         Dim buzon = IO.Path.Combine(tmp, "buzon.txt")
         IO.Directory.CreateDirectory(IO.Path.Combine(tmp, "as"))
         IO.File.Delete(buzon)
+        IO.Directory.CreateDirectory("/Drasara/Graficos/AsCS4/Futbol")   ' the AS graphics' folder, made by the first graphic
         IO.File.WriteAllText("/Drasara/Graficos/AsCS4/Futbol/32_CLASIFICACION_EQUIPOS_PRIMERA.txt", "1" & vbTab & "Club Atlético Arlanza")
         Dim marcado As Boolean = True
         Dim ftp = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-m pyftpdlib -i 127.0.0.1 -p 2136 -w -u drasara -P drasara -d """ & tmp & """") With {.UseShellExecute = False, .RedirectStandardError = True})
