@@ -165,8 +165,7 @@ Partial Public Class frmResultados_CLF
         cb_idPrueba.Enabled = False
         ' The entered player is removed from the pending list, so the same player cannot be added
         ' twice. iRowJUG must still point at that player.
-        ' Deleted from the bound DataView, as Rows.RemoveAt does on Windows (Mono's drops only the grid row, out of step with the view).
-        Call CType(dgvJUG.DataSource, DataView).Delete(iRowJUG)
+        Call Borrar_Fila_Datagrid(dgvJUG, iRowJUG)
         Call Limpiar_Campos(False)
 
     End Sub

@@ -55,17 +55,19 @@ Module Modulos_DataGridView
         Next
 
     End Sub
+    ''' <summary>Removes row iFila of dgv; a bound grid's row goes through its data, as Rows.RemoveAt does on Windows
+    ''' (Mono's drops only the grid row, leaving the grid out of step with its DataView).</summary>
+    Public Sub Borrar_Fila_Datagrid(ByVal dgv As DataGridView, ByVal iFila As Integer)
+        If dgv.DataSource Is Nothing Then dgv.Rows.RemoveAt(iFila) Else CType(dgv.BindingContext(dgv.DataSource, dgv.DataMember), CurrencyManager).RemoveAt(iFila)
+    End Sub
+
     Public Sub Borrar_Filas_Iguales_dos_Datagrid_Name(ByVal dgvOri As DataGridView, ByVal dgvBorrar As DataGridView, ByVal sName As String)
 
         Dim i As Short, j As Integer
 
         For i = 0 To CShort(dgvOri.RowCount - 1)
             For j = 0 To dgvBorrar.RowCount - 1
-                If dgvOri.Item(sName, i).Value = dgvBorrar.Item(sName, j).Value Then
-                    ' A bound grid's row goes through its data, as Rows.RemoveAt does on Windows (Mono's drops only the grid row).
-                    If dgvBorrar.DataSource Is Nothing Then dgvBorrar.Rows.RemoveAt(j) Else CType(dgvBorrar.BindingContext(dgvBorrar.DataSource, dgvBorrar.DataMember), CurrencyManager).RemoveAt(j)
-                    Exit For
-                End If
+                If dgvOri.Item(sName, i).Value = dgvBorrar.Item(sName, j).Value Then Borrar_Fila_Datagrid(dgvBorrar, j) : Exit For
             Next
         Next
 
