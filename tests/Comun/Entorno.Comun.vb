@@ -122,7 +122,8 @@ Friend Module Comun
                                                      hechos.Add(f)
                                                      f.Controls.OfType(Of TextBox)().First().Text = Entrada
                                                      f.DialogResult = DialogResult.OK
-                                                 ElseIf f.Visible Then
+                                                 ElseIf f.Visible AndAlso Not Application.OpenForms.Cast(Of Form)().SkipWhile(Function(x) x IsNot f).Skip(1).Any(Function(x) x.Visible AndAlso x.Modal) Then
+                                                     ' A window gets its step once the dialogs it opened on top of it are closed.
                                                      For i = 0 To pasos.Length - 1
                                                          If pasos(i).Key Is f.GetType() AndAlso Not usados.Contains(i) Then
                                                              hechos.Add(f) : usados.Add(i)
