@@ -160,3 +160,16 @@ INSERT IGNORE INTO Jugadores (idJugador, Pais, nbJugador, idDeporte) VALUES (950
 INSERT IGNORE INTO CalendarioPruebas (id, idCompe, idCal, idPrueba, session_id_GSM, Jornada, Orden, Fecha, Hora, FechaUTC, DesUTC,
   idEstado, abrPrueba, nbPrueba) VALUES (9501, 9001, 9001, 9001, '1', 9001, 9001, '20200726', '1030', '2020-07-26T01:30:00', '1', 0, '9001',
   '"dto"="1"##"Ñ"="0"##"idTv"="9001"##"bClfG"="False"##"M"="1"##"nbPrb"="100 m libre"');
+
+-- Job 3's Button2 copies championship 11027 onto 11021 (its fixed ids; kept off the menu, idEstado 1): of 11027, its
+-- agenda row 9701 (event 9001's heat) with its result (5000) and live note (7000) kept under the row's id, a calendar
+-- note (3000), a headline (7001) and a latest-news note (7002).
+REPLACE INTO Competiciones (idCompe, nbCompe, nbCompeOficial, idDeporte, Temporada, Division, idEstado, InfoAdicional) VALUES
+  (11027, 'JUEGOS OLIMPICOS 11027', '11027', 999, 2024, 1, 1, '11027#7#1'), (11021, 'JUEGOS OLIMPICOS 11021', '11021', 999, 2024, 1, 1, '');
+INSERT IGNORE INTO CalendarioPruebas (id, idCompe, idCal, idPrueba, Jornada, Orden, Fecha, Hora, idEstado, abrPrueba, nbPrueba)
+  VALUES (9701, 11027, 9001, 9001, 9001, 9001, '20240727', '1030', 7, '9001', '"nbPrb"="100 m libre"');
+DELETE FROM Noticias WHERE idCompe = 11027;
+INSERT INTO Noticias (idSeccion, Noticia, idCompe, Prioridad, Titulo, FechaCreacion, FechaRevision, HoraRevision) VALUES
+  (3000, 'Calendario 11027', 11027, 0, 'Natación', '20240727', '', ''), (5000, 'Resultado 11027', 11027, 0, '9001', '9701', '9001', '9001'),
+  (7000, 'Directo 11027', 11027, 0, '9001', '9701', '9001', '9001'), (7001, 'Titular 11027', 11027, 0, 'Titular', '', '', ''),
+  (7002, 'La última hora 11027', 11027, 0, 'La última hora', '', '', '');

@@ -88,8 +88,16 @@ Public Class ResultadosTests
         ' Button3: the event's texts of the Castellano file, back in Conceptos (63 = events, language 0).
         Assert.True("100 m libre" = CStr(Valor("SELECT nbConcepto FROM Conceptos WHERE idTipo = 63 AND idConcepto = 9001")), m)
         Assert.Equal("Men", CStr(Valor("SELECT nbConceptoING FROM Conceptos WHERE idTipo = 90 AND idConcepto = 1")))
-        ' Button2: its fixed destination 11021 is not a championship here: nothing is copied.
-        Assert.Contains("No existe la competicion destino", m)
+        ' Button2: championship 11027 (db/009) copied onto 11021: its agenda row under a new id, the result and live note
+        ' that row keeps, the calendar, headline and latest-news notes, InfoAdicional.
+        Assert.Contains("Fin del proceso", m)
+        Assert.Equal("11027#7#1", CStr(Valor("SELECT InfoAdicional FROM Competiciones WHERE idCompe = 11021")))
+        Dim id = CStr(Valor("SELECT id FROM CalendarioPruebas WHERE idCompe = 11021 AND idPrueba = 9001 AND Jornada = 9001 AND Orden = 9001"))
+        Assert.NotEqual("9701", id)
+        For Each seccion In {5000, 7000}
+            Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM Noticias WHERE idCompe = 11021 AND idSeccion = " & seccion & " AND FechaCreacion = '" & id & "'")))
+        Next
+        Assert.Equal(3, CInt(Valor("SELECT COUNT(*) FROM Noticias WHERE idCompe = 11021 AND idSeccion IN (3000, 7001, 7002)")))
     End Sub
 
 End Class
