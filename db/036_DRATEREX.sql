@@ -260,3 +260,23 @@ INSERT IGNORE INTO Quiniela_Calendario (idQuiniela, idCompeQuiniela, JornadaQuin
 INSERT IGNORE INTO Equipos (idEquipo, nbEquipo, Grupo, Pais, idEquipoElvitra, idDeporte, abrEquipo) VALUES
   (36911, 'Arlanza Femenino', '', 'ESP', 3601, 101, 'ARL'), (36912, 'Bernesga Femenino', '', 'ESP', 3602, 101, 'BER'),
   (36913, 'Cea Femenino', '', 'ESP', 3603, 101, 'CEA'), (36914, 'Duratón Femenino', '', 'ESP', 3604, 101, 'DUR');
+-- 036 (issue 35, next European round of the 2015 full page, frmWelrodorLio2015_ESP_PaginaCompleta): season 2022's Champions
+-- (Elvitra 5, 36970, groups) and Conference (Elvitra 1125, 36971) beside the Europa League (36006): round 1 played (idEstado 7),
+-- round 2 next; Europa and Conference each with one Spanish match (Pais ESP) and one without, laid before it in the grid's order.
+INSERT IGNORE INTO Competiciones (idCompe, nbCompe, idCompeUnico, Temporada, idDeporte, idTipoCompe, idTipoEquipo, Division,
+  PuntosGanar, PuntosEmpatar, PuntosPerder, NJornadas, idTipoClasificacion, idCompeElvitra, idSeasonElvitra, idEstado) VALUES
+  (36970, 'Champions League', 36970, 2022, 1, 2, 1, 0, 3, 1, 0, 6, 1, 5, 2022, 0),
+  (36971, 'Conference League', 36971, 2022, 1, 2, 1, 0, 3, 1, 0, 6, 1, 1125, 2022, 0);
+DELETE FROM Calendario WHERE idCompe IN (36970, 36971, 36006) AND idCal BETWEEN 36970 AND 36989;
+INSERT INTO Calendario (idCompe, idCal, CodFase, Jornada, Grupo, idLoc, idVis, nbLoc, nbVis, ResLoc, ResVis, idEstado, idCalElvitra, Fecha, Hora) VALUES
+  (36970, 36970, 1, 1, 'A', 36001, 36011, 'Club Atlético Arlanza', 'Aire United', 2, 0, 7, 0, '20230221', '2100'),
+  (36970, 36971, 1, 1, 'B', 36012, 36002, 'Bure Rovers', 'Real Bernesga', 0, 1, 7, 0, '20230222', '2100'),
+  (36970, 36972, 1, 2, 'A', 36011, 36013, 'Aire United', 'Cam Town', 0, 0, 0, 0, '20230314', '1845'),
+  (36970, 36973, 1, 2, 'A', 36003, 36001, 'Cea Club de Fútbol', 'Club Atlético Arlanza', 0, 0, 0, 0, '20230314', '2100'),
+  (36970, 36974, 1, 2, 'B', 36002, 36014, 'Real Bernesga', 'Dee Athletic', 0, 0, 0, 0, '20230315', '2100'),
+  (36006, 36975, 1, 1, '', 36014, 36004, 'Dee Athletic', 'Deporte Duratón', 1, 0, 7, 0, '20230216', '2100'),
+  (36006, 36976, 1, 2, '', 36011, 36012, 'Aire United', 'Bure Rovers', 0, 0, 0, 0, '20230316', '1845'),
+  (36006, 36977, 1, 2, '', 36004, 36014, 'Deporte Duratón', 'Dee Athletic', 0, 0, 0, 0, '20230316', '2100'),
+  (36971, 36978, 1, 1, '', 36002, 36013, 'Real Bernesga', 'Cam Town', 3, 1, 7, 0, '20230309', '1845'),
+  (36971, 36979, 1, 2, '', 36012, 36014, 'Bure Rovers', 'Dee Athletic', 0, 0, 0, 0, '20230316', '1845'),
+  (36971, 36980, 1, 2, '', 36013, 36002, 'Cam Town', 'Real Bernesga', 0, 0, 0, 0, '20230316', '2100');

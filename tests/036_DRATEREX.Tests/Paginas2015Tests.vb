@@ -64,6 +64,11 @@ Public Class Paginas2015Tests
         Assert.Equal("15", Texto(lf, "REM_EQU_JOR_TOT_PRIMERO"))
         Assert.Equal("Real Bernesga" & vbCr & "Cea Club de Fútbol", Texto(lf, "REM_EQU_JOR_EQU"))
         Assert.Equal("Aire United" & vbCr & "Cam Town" & vbCr & "Dee Athletic" & vbCr & "Bure Rovers", Texto(fin & "LP_2021.ai", "POR_CLF1_EQU"))
-        Assert.Equal("1", Texto(fin & "CH_2021.ai", "LEU_JOR_PRO"))
+        Dim ch = fin & "CH_2021.ai"
+        Assert.Equal("2", Texto(ch, "LEU_JOR_PRO"))
+        ' Champions round 2: each group numbers its own matches; the day and month come from the group's last match.
+        Assert.Equal({"Cea Club de Fútbol", "Real Bernesga", "14", "MARZO"}, {"CHA_NB_EQUL_GA2", "CHA_NB_EQUL_GB1", "CHA_FECHA_DIA_GA", "CHA_FECHA_MES_GA"}.Select(Function(m) Texto(ch, m)))
+        ' Europa, then the Conference: only the matches with a Spanish club, numbered on (the others come first in the grids).
+        Assert.Equal({"Deporte Duratón", "Dee Athletic", "Cam Town", "Real Bernesga"}, {"LEU_NB_EQUL_1", "LEU_NB_EQUV_1", "LEU_NB_EQUL_2", "LEU_NB_EQUV_2"}.Select(Function(m) Texto(ch, m)))
     End Sub
 End Class
