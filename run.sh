@@ -15,6 +15,7 @@ need_packages() {
   command -v mono >/dev/null && command -v xvfb-run >/dev/null && command -v mariadbd >/dev/null \
     && command -v gcc >/dev/null && [ -f /usr/include/dlfcn.h ] && command -v locale-gen >/dev/null && [ -x /usr/sbin/sshd ] \
     && /usr/bin/python3 -c "import pyftpdlib, aiosmtpd" 2>/dev/null \
+    && command -v openbox >/dev/null \
     && [ -f /etc/odbcinst.ini ] && grep -q "MariaDB Unicode" /etc/odbcinst.ini && return 1 || return 0
 }
 
@@ -60,18 +61,27 @@ lay_files() {
   cp "$ROOT"/config/012_SolteMex/www/garbeto/config/*.Xml /Drasara/Config/   # 012's settings and texts, as its start downloads them
   cp "$ROOT"/config/023_CalleDex/www/garbeto/config/*.Xml /Drasara/Config/   # 023's, the same way
   cp "$ROOT"/config/015_DalmeNex/www/garbeto/config/*.Xml /Drasara/Config/   # 015's, the same way
+  cp "$ROOT"/config/009_BRANERIA/www/garbeto/config/*.Xml /Drasara/Config/   # 009's texts (FrmMain reads them before its menu downloads)
   cp "$ROOT/config/GSP_CNF_00112.Xml" /Drasara/Config/   # 006: its machines/transmitters configuration
   # 013: the IRPF letter template, its output folder (c:\Drasara\Doc) and the file the menu copies before it starts it
   mkdir -p /Drasara/Doc /Drasara/Flash/09999
   mkdir -p /Drasara/F24   # 038 polls it for F24_<id>.Xml
+  # 038's Mover partido: the disk of the other importer machine GSMIX038 (db/038) and its competition base (data: MariaDB partidos38001)
+  mkdir -p /Drasara/D038/Drasara/BasesDatos && touch /Drasara/D038/Drasara/BasesDatos/Partidos38001.mdb
   touch /Drasara/BasesDatos/BaseModeloPartidoIntegracion_V6.mdb   # 038/008 make each match database from it (data: MariaDB basemodelopartidointegracion_v6)
   cp "$ROOT/config/008_WindowsApplication1/OPT_CNF_00001.Xml" /Drasara/Config/   # 008's F24/F7 feed URLs and the F24 parser (037)
   touch /Drasara/BasesDatos/BaseModeloBasePartidos.mdb   # 008/038 make PartidosNNNNN.mdb from it (data: MariaDB basemodelobasepartidos)
   mkdir -p /Drasara/stats   # 008: the NBA squad copies (the job skips a team when the folder is missing)
-  mkdir -p /Drasara/Flash/11002   # 011's FCP writes into its competition's folder, which the code doesn't make
   cp "$ROOT/config/013_DORBEREL/carta_colaboradores_irpf.rtf" /Drasara/BasesDatos/
   cp "$ROOT/config/013_DORBEREL/TCMT_09999.Xml" /Drasara/Flash/09999/
   touch /Drasara/BasesDatos/DrasaraCentros.mdb   # 005 checks the file before it reads it (its data: MariaDB drasaracentros)
+}
+
+# in_display CMD...: CMD in an Xvfb display with a window manager (openbox), as on a desktop: it activates the
+# windows (Form.Activated, where several programs do their start), and the programs the menu starts share it.
+# -noreset keeps the display up while no client is connected (between two test projects).
+in_display() {
+  xvfb-run -a -s "-screen 0 1280x1024x24 -noreset" sh -c 'openbox >/dev/null 2>&1 & sleep 1; exec "$@"' sh "$@"
 }
 
 exe_of() {
@@ -86,7 +96,7 @@ case "${1:-}" in
     if need_packages; then
       apt-get update -q
       DEBIAN_FRONTEND=noninteractive apt-get install -y -q mono-complete xvfb mariadb-server odbc-mariadb unixodbc \
-        python3-pyftpdlib python3-aiosmtpd openssl gcc libc6-dev locales openssh-server
+        python3-pyftpdlib python3-aiosmtpd openssl gcc libc6-dev locales openssh-server openbox
     fi
     # the es_ES.UTF-8 locale the programs run in (Encoding.Default is its charset)
     locale -a | grep -qi "^es_ES.utf8$" || { sed -i 's/^# *es_ES.UTF-8 UTF-8/es_ES.UTF-8 UTF-8/' /etc/locale.gen; locale-gen >/dev/null; }
@@ -95,13 +105,14 @@ case "${1:-}" in
     [ "$WINPATHS" -nt "$ROOT/stubs/winpaths/winpaths.c" ] \
       || gcc -shared -fPIC -O2 -o "$WINPATHS" "$ROOT/stubs/winpaths/winpaths.c" -ldl ;;
   build)
-    dotnet build "$ROOT/Suite.slnx" -nologo -v q -clp:ErrorsOnly ;;
+    # Release, as the programs are shipped (023's catches are compiled only outside a Debug build)
+    dotnet build "$ROOT/Suite.slnx" -c Release -nologo -v q -clp:ErrorsOnly ;;
   test)
     "$0" setup
     "$0" build
     cd "$OUT"
     # one test project at a time: they share MariaDB and the local servers' ports
-    xvfb-run -a env LD_PRELOAD="$WINPATHS" dotnet test "$ROOT/Suite.slnx" --no-build -nologo -m:1 ;;
+    in_display env LD_PRELOAD="$WINPATHS" dotnet test "$ROOT/Suite.slnx" --no-build -c Release -nologo -m:1 ;;
   menu|029|[0-9][0-9][0-9])
     # The programs run as on the Spanish desktops they were written for: dates and numbers in es-ES. The C
     # library's numbers stay in C: under an es_ES LC_NUMERIC the MariaDB ODBC driver sends decimals as "1,7".
@@ -110,14 +121,14 @@ case "${1:-}" in
   menu|029)
     shift
     "$0" setup >/dev/null
-    cd "$OUT" && exec xvfb-run -a env LD_PRELOAD="$WINPATHS" mono OE_MENU_PROGRAMAS.exe "$@" ;;
+    cd "$OUT" && in_display env LD_PRELOAD="$WINPATHS" mono OE_MENU_PROGRAMAS.exe "$@" ;;
   [0-9][0-9][0-9])
     part=$1; shift
     "$0" setup >/dev/null
     exe=$(exe_of "$part")
     cd "$OUT/Pgm"
-    [ $# -gt 0 ] || set -- "SERVIDOR=c:&MODOTRABAJO=2&IDUSER=1&NIVELUSER=99"
-    exec xvfb-run -a env LD_PRELOAD="$WINPATHS" mono "$exe.exe" "$@" ;;
+    [ $# -gt 0 ] || set -- "&SERVIDOR=c:&MODOTRABAJO=2&IDUSER=1&NIVELUSER=99"
+    in_display env LD_PRELOAD="$WINPATHS" mono "$exe.exe" "$@" ;;
   *)
     sed -n '2,8p' "$0"; exit 2 ;;
 esac

@@ -86,7 +86,7 @@ Module Mdl_Xml_Estadisticas
 
     ''' <summary>
     ''' One table: its rows are the competition's teams (idProtagonista 1) or players (of team iEquipo when
-    ''' above 0) from the accumulated statistics, ordered by the OrderBy column when idTipoOrden is 2 and cut
+    ''' above 0) from the accumulated statistics, ordered by OrderBy ("Columna ASC|DESC", DESC when bare) when idTipoOrden is 2 and cut
     ''' at NumeroItems when above 0; each row carries the columns of ClasificacionesXmlDetalle, grouped by SeccionXml.
     ''' </summary>
     Private Function RKG_Tabla(ByVal rCompe As DataRow, ByVal sSiglas As String, ByVal iTabla As Integer,
@@ -110,9 +110,9 @@ Module Mdl_Xml_Estadisticas
                                iCom, iEquipo, iEquipo)
         End If
         Dim filas As IEnumerable(Of DataRow) = dtDatos.Rows.Cast(Of DataRow)()
-        Dim sOrden As String = Txt(t, "OrderBy")
-        If Num(t, "idTipoOrden") = 2 AndAlso dtDatos.Columns.Contains(sOrden) Then
-            filas = filas.OrderByDescending(Function(r) Val(Txt(r, sOrden)))
+        Dim sOrden() As String = (Txt(t, "OrderBy") & " DESC").Split(" "c)
+        If Num(t, "idTipoOrden") = 2 AndAlso dtDatos.Columns.Contains(sOrden(0)) Then
+            filas = If(UCase(sOrden(1)) = "ASC", filas.OrderBy(Function(r) Val(Txt(r, sOrden(0)))), filas.OrderByDescending(Function(r) Val(Txt(r, sOrden(0)))))
         End If
         If Num(t, "NumeroItems") > 0 Then filas = filas.Take(Num(t, "NumeroItems"))
 

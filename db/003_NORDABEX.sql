@@ -82,7 +82,7 @@ ALTER TABLE Maquinas ADD COLUMN IF NOT EXISTS DiscoDat VARCHAR(100) NOT NULL DEF
   ADD COLUMN IF NOT EXISTS DiscoProgramas VARCHAR(100) NOT NULL DEFAULT '', ADD COLUMN IF NOT EXISTS DiscoActualizarProgramas VARCHAR(100) NOT NULL DEFAULT '';
 CREATE TABLE IF NOT EXISTS Servicios (idServicio INT NOT NULL PRIMARY KEY);
 ALTER TABLE Servicios ADD COLUMN IF NOT EXISTS idCompe INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS idCliente INT NOT NULL DEFAULT 0,
-  ADD COLUMN IF NOT EXISTS siglasProducto VARCHAR(10) NOT NULL DEFAULT '', ADD COLUMN IF NOT EXISTS idTabla INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS SiglasProducto VARCHAR(10) NOT NULL DEFAULT '', ADD COLUMN IF NOT EXISTS idTabla INT NOT NULL DEFAULT 0,
   ADD COLUMN IF NOT EXISTS idEquipo INT NOT NULL DEFAULT 0;
 CREATE TABLE IF NOT EXISTS ClientesMaster (idClienteMaster INT NOT NULL PRIMARY KEY);
 ALTER TABLE ClientesMaster ADD COLUMN IF NOT EXISTS nbClienteMaster VARCHAR(100) NOT NULL DEFAULT '',
@@ -112,7 +112,7 @@ ALTER TABLE Envios_Resultados ADD COLUMN IF NOT EXISTS TipoEnvio VARCHAR(30) NOT
 
 -- Rows
 INSERT IGNORE INTO Conceptos (idTipo, idConcepto, nbConcepto, abrConcepto) VALUES
-  (4, 1, 'Fútbol Masculino', 'FUT'), (4, 10, 'Fórmula 1', 'F1'), (22, 1, 'Final', ''), (22, 2, 'Semifinales', '');
+  (4, 1, 'Fútbol Masculino', 'FUT'), (4, 11, 'Fórmula 1', 'F1'), (22, 1, 'Final', ''), (22, 2, 'Semifinales', '');
 INSERT IGNORE INTO ConceptosDeportes (idDeporte, idTipo, idConcepto, nbConcepto) VALUES
   (0, 8, 0, 'Sin comenzar'), (0, 8, 7, 'Finalizado'), (0, 1, 1, 'Portero'), (0, 1, 2, 'Defensa'), (0, 1, 3, 'Centrocampista');
 -- This machine: transmitter whose files stay here (DiscoDat 'c:') and start point of the programs.
@@ -123,9 +123,12 @@ UPDATE Maquinas SET DiscoProgramas = 'c:', DiscoActualizarProgramas = 'c:' WHERE
 INSERT IGNORE INTO Competiciones (idCompe, nbCompe, idDeporte, Temporada, idTipoCompe, idTipoEquipo, Division, idTipoClasificacion,
   NJornadas, FechaInicio, FechaFin, opcAgencia, opcResultados, opcCarrusel, bdPruebas, idEstado, idCompeUnico) VALUES
   (30001, 'Liga NORDABEX', 1, 2024, 2, 1, 1, 1, 3, '20240101', '20240601', 0, 1, 1, 0, 0, 30000),
-  (30002, 'Mundial F1 NORDABEX', 10, 2024, 7, 1, 1, 10000, 2, '20240101', '20241201', 0, 1, 0, 0, 0, 0),
+  (30002, 'Mundial F1 NORDABEX', 11, 2024, 7, 1, 1, 10000, 2, '20240101', '20241201', 0, 1, 0, 0, 0, 0),
   (30003, 'Liga Londres NORDABEX', 1, 2024, 1, 1, 1, 1000, 2, '20240101', '20240601', 0, 1, 0, 0, 0, 0);
 INSERT IGNORE INTO CompeticionesUID (idCompeUnico, nbCompe, idDeporte) VALUES (30000, 'Liga NORDABEX', 1);
+-- 30004: a carousel competition (opcCarrusel) with a match today: the CRF screen lists those with matches on its day.
+INSERT IGNORE INTO Competiciones (idCompe, nbCompe, idDeporte, Temporada, idTipoCompe, idTipoEquipo, NJornadas, opcCarrusel) VALUES
+  (30004, 'Copa NORDABEX', 1, 2024, 2, 1, 1, 1);
 INSERT IGNORE INTO CompeticionesFases (idCompe, CodFase, TFases, NJornadas, NGrupos, TGrupos, GrupoInicio) VALUES
   (30001, 1, 3, 3, 0, 0, 0), (30001, 2, 3, 1, 0, 0, 0);
 INSERT IGNORE INTO Equipos (idEquipo, nbEquipo, idDeporte) VALUES
@@ -141,6 +144,9 @@ INSERT IGNORE INTO Calendario (idCompe, idCal, CodFase, Jornada, Fecha, Hora, id
   (30001, 6, 1, 3, '20240121', '2000', 30012, 30014, 'Boira FC', 'Deba CD', 0, 0, 0, 1),
   (30001, 7, 2, 1, '20240128', '1800', 30011, 30012, 'Arga CF', 'Boira FC', 0, 0, 0, 0),
   (30001, 8, 2, 1, '20240128', '2000', 30013, 30014, 'Cinca UD', 'Deba CD', 0, 0, 0, 0);
+DELETE FROM Calendario WHERE idCompe = 30004;
+INSERT INTO Calendario (idCompe, idCal, CodFase, Jornada, Fecha, Hora, idLoc, idVis, nbLoc, nbVis, ResLoc, ResVis, idEstado) VALUES
+  (30004, 1, 1, 1, DATE_FORMAT(CURDATE(), '%Y%m%d'), '1800', 30013, 30014, 'Cinca UD', 'Deba CD', 1, 0, 7);
 INSERT IGNORE INTO Arbitros (idArbitro, nbArbitro) VALUES (30001, 'Ruiz Ortega');
 DELETE FROM CalendarioArbitros WHERE idCompe = 30001;
 INSERT INTO CalendarioArbitros (idCompe, idCal, idOrden, idArbitro) VALUES (30001, 5, 1, 30001);
@@ -159,11 +165,13 @@ INSERT IGNORE INTO SistemasJuego (idSistema, nbSistema, idSistemaElvitra) VALUES
 INSERT IGNORE INTO SistemasPosiciones (idSistema, idPosicion, idPosicionCampo, idSistemaElvitra)
   SELECT 1, seq, seq - 1, '442' FROM seq_1_to_11;
 
+-- Two master clients (the TC1 grid lists ClientesMaster; a TC1 holds the competitions of its Clientes' services).
 INSERT IGNORE INTO ClientesMaster (idClienteMaster, nbClienteMaster, Contacto1_Nombre, Contacto1_email) VALUES
-  (30001, 'Diario NORDABEX', 'Redacción', 'redaccion@localhost');
-INSERT IGNORE INTO Clientes (idCliente, nbCliente, idTipoEnvio, idClienteMaster) VALUES (30001, 'Diario NORDABEX web', 1, 30001);
+  (30001, 'Diario NORDABEX', 'Redacción', 'redaccion@localhost'), (30002, 'Radio NORDABEX', 'Deportes', 'deportes@localhost');
+INSERT IGNORE INTO Clientes (idCliente, nbCliente, idTipoEnvio, idClienteMaster) VALUES
+  (30001, 'Diario NORDABEX web', 1, 30001), (30002, 'Radio NORDABEX web', 1, 30002);
 INSERT IGNORE INTO Servicios (idServicio, idCompe, idCliente, siglasProducto, idTabla, idEquipo) VALUES
-  (30001, 30001, 30001, 'CSF', 0, 0), (30002, 30001, 30001, 'PRF', 0, 0);
+  (30001, 30001, 30001, 'CSF', 0, 0), (30002, 30001, 30001, 'PRF', 0, 0), (30003, 30003, 30002, 'CSF', 0, 0);
 INSERT IGNORE INTO Listas (idLista, nbLista, idTipoLista) VALUES (30001, 'Ligas NORDABEX', 4);
 
 -- 30003: standings as London sent them (rounds 1-2); the standings editor rewrites Puesto.
@@ -171,7 +179,7 @@ DELETE FROM Clasificacion WHERE idCompe = 30003;
 INSERT INTO Clasificacion (idCompe, idEquipo, CodFase, Jornada, Grupo, Puesto, NPuntos, NPartidosJugados) VALUES
   (30003, 30011, 0, 2, '', 1, 6, 2), (30003, 30012, 0, 2, '', 2, 3, 2), (30003, 30013, 0, 2, '', 3, 1, 2);
 
--- 30002 (motor, sport 10) at the end of the season: CMP (teams, ClasificacionFin) and CMJ (drivers, ClasificacionPruebas).
+-- 30002 (Formula 1, sport 11) at the end of the season: CMP (teams, ClasificacionFin) and CMJ (drivers, ClasificacionPruebas).
 CREATE TABLE IF NOT EXISTS ClasificacionFin (idCompe INT NOT NULL DEFAULT 0, KEY (idCompe));
 ALTER TABLE ClasificacionFin ADD COLUMN IF NOT EXISTS idEquipo INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS CodFase INT NOT NULL DEFAULT 0,
   ADD COLUMN IF NOT EXISTS Jornada INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS Grupo VARCHAR(10) NOT NULL DEFAULT '',
@@ -187,16 +195,17 @@ INSERT INTO ClasificacionFin (idCompe, idEquipo, CodFase, Jornada, Grupo, Puesto
 DELETE FROM ClasificacionPruebas WHERE idCompe = 30002;
 INSERT INTO ClasificacionPruebas (idCompe, idClf, Jornada, Puesto, idPrueba, idJugador, idEquipo, Puntos) VALUES
   (30002, 1, 2, 1, 2, 101, 30011, 43), (30002, 1, 2, 2, 2, 201, 30012, 30);
--- 30001: the goals of rounds 1-2 in the carousel (DCG: goals and penalties count, the own goal does not).
+-- 30001: the goals of rounds 1-2 in the carousel (DCG: goals and penalties count, the own goal does not); 30004's of today.
 CREATE TABLE IF NOT EXISTS Carrusel (idCarrusel INT NOT NULL AUTO_INCREMENT PRIMARY KEY);
 ALTER TABLE Carrusel ADD COLUMN IF NOT EXISTS idCompe INT, ADD COLUMN IF NOT EXISTS idCal INT, ADD COLUMN IF NOT EXISTS idAccion INT,
   ADD COLUMN IF NOT EXISTS Parte INT, ADD COLUMN IF NOT EXISTS Minuto INT, ADD COLUMN IF NOT EXISTS idEquipo INT,
   ADD COLUMN IF NOT EXISTS idJugador INT, ADD COLUMN IF NOT EXISTS nbJugador VARCHAR(100), ADD COLUMN IF NOT EXISTS idDeleted INT DEFAULT 0;
-DELETE FROM Carrusel WHERE idCompe = 30001;
+DELETE FROM Carrusel WHERE idCompe IN (30001, 30004);
 INSERT INTO Carrusel (idCompe, idCal, idAccion, Parte, Minuto, idEquipo, idJugador, nbJugador, idDeleted) VALUES
   (30001, 1, 1, 1, 12, 30011, 109, 'Jugador 1-09', 0), (30001, 1, 4, 2, 70, 30011, 109, 'Jugador 1-09', 0),
   (30001, 2, 1, 1, 30, 30013, 309, 'Jugador 3-09', 0), (30001, 2, 3, 2, 88, 30013, 409, 'Jugador 4-09', 0),
-  (30001, 3, 1, 1, 5, 30012, 209, 'Jugador 2-09', 0), (30001, 4, 1, 2, 60, 30011, 110, 'Jugador 1-10', 0);
+  (30001, 3, 1, 1, 5, 30012, 209, 'Jugador 2-09', 0), (30001, 4, 1, 2, 60, 30011, 110, 'Jugador 1-10', 0),
+  (30004, 1, 1, 1, 25, 30013, 309, 'Jugador 3-09', 0);
 -- TPA's time zones (the other tables it writes, Paises and Televisiones, hold other parts' rows too).
 CREATE TABLE IF NOT EXISTS TimeZones (idZona INT NOT NULL PRIMARY KEY);
 ALTER TABLE TimeZones ADD COLUMN IF NOT EXISTS UTCVerano VARCHAR(10) NOT NULL DEFAULT '', ADD COLUMN IF NOT EXISTS UTCInvierno VARCHAR(10) NOT NULL DEFAULT '';

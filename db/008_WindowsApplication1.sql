@@ -8,9 +8,10 @@ ALTER TABLE Equipos ADD COLUMN IF NOT EXISTS abrEquipo VARCHAR(30) NOT NULL DEFA
 ALTER TABLE Equipos ADD COLUMN IF NOT EXISTS idEstadio INT NOT NULL DEFAULT 0;
 ALTER TABLE Estadios ADD COLUMN IF NOT EXISTS nbEstadio VARCHAR(100) NOT NULL DEFAULT '', ADD COLUMN IF NOT EXISTS Capacidad INT NOT NULL DEFAULT 0;
 
--- Competition 8001 paired with the feed's competition 8023, season 2024; its teams 8001/8002 are feed teams 8101/8102.
-INSERT IGNORE INTO Competiciones (idCompe, nbCompe, idDeporte, Temporada, idEstado, idCompeElvitra, idSeasonElvitra, idDirectosElvitra, idCompeUnico, idTipoCompe)
-  VALUES (8001, 'Liga Elvitra 008', 1, 2024, 0, 8023, 2024, 1, 8001, 1);
+-- Competition 8001 (of clubs: idTipoEquipo 1) paired with the feed's competition 8023, season 2024; its teams 8001/8002 are
+-- feed teams 8101/8102.
+INSERT IGNORE INTO Competiciones (idCompe, nbCompe, idDeporte, Temporada, idEstado, idCompeElvitra, idSeasonElvitra, idDirectosElvitra, idCompeUnico, idTipoCompe,
+  idTipoEquipo) VALUES (8001, 'Liga Elvitra 008', 1, 2024, 0, 8023, 2024, 1, 8001, 1, 1);
 INSERT IGNORE INTO Estadios (idEstadio, nbEstadio, Capacidad) VALUES (8001, 'Estadio 008', 30000);
 INSERT IGNORE INTO Equipos (idEquipo, nbEquipo, idDeporte, idEquipoElvitra, abrEquipo, Pais, idEstadio, idTipoEquipo) VALUES
   (8001, 'Equipo Local 008', 1, 8101, 'LOC', 'ESP', 8001, 1), (8002, 'Equipo Visitante 008', 1, 8102, 'VIS', 'ESP', 8001, 1);
@@ -40,9 +41,20 @@ CREATE TABLE IF NOT EXISTS PartidosFutbol (idCalElvitra INT NOT NULL, idEquipoEl
   TarjetasAmarillas INT NULL, TarjetasAmarillasRival INT NULL, TarjetasRojas INT NULL, TarjetasRojasRival INT NULL,
   Paradas INT NULL, FaltasCometidas INT NULL, RematesRealizados INT NULL, PRIMARY KEY (idCalElvitra, idEquipoElvitra));
 
--- Squads (3100): the teams of competition 8001; feed players 8201/8202 (F40) are new to Jugadores.
+-- Squads (3100, 3101): the teams of competition 8001; feed players 8201/8202 (F40) are new to Jugadores, 9010/9020 (8510/8520)
+-- known with other numbers.
 INSERT IGNORE INTO EquiposTemporadas (idCompe, idEquipo, idDeporte, nbEquipo, idEquipoElvitra) VALUES
   (8001, 8001, 1, 'Equipo Local 008', 8101), (8001, 8002, 1, 'Equipo Visitante 008', 8102);
+-- Actualizar (frmActPlantillas): the players' release mark, the season squads (EquiposPlantillas by idTemporada, the
+-- competitions' JugadoresTemporadas) and, for its error mails, the documentalists (user 1, the menu's IDUSER, gets a copy).
+ALTER TABLE Jugadores ADD COLUMN IF NOT EXISTS idEstadoJug INT NOT NULL DEFAULT 0;
+CREATE TABLE IF NOT EXISTS EquiposPlantillas (idTemporada INT NOT NULL, idEquipo INT NOT NULL, idJugador INT NOT NULL,
+  idEquipoPlantilla INT NOT NULL DEFAULT 0, Dorsal INT NOT NULL DEFAULT 0, idEstado INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (idTemporada, idEquipo, idJugador));
+CREATE TABLE IF NOT EXISTS Documentadores (idDocumentador INT NOT NULL PRIMARY KEY);
+ALTER TABLE Documentadores ADD COLUMN IF NOT EXISTS idDoc INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS nbDoc VARCHAR(100) NOT NULL DEFAULT '',
+  ADD COLUMN IF NOT EXISTS eMail VARCHAR(100) NOT NULL DEFAULT '';
+INSERT IGNORE INTO Documentadores (idDocumentador, idDoc, nbDoc, eMail) VALUES (8001, 1, 'Documentalista 008', 'documentalista@localhost');
 
 -- Casar entrenadores y presidentes (Button4, FrmCasarArbitros): team 8001's coach and president, not yet linked; the
 -- analysis database (type 6, socceranalysis) holds feed team 8101's coach (type 1) and president (type 21).
@@ -68,6 +80,8 @@ ALTER TABLE Jugadores ADD COLUMN IF NOT EXISTS idEquipoPlantilla INT NOT NULL DE
 CREATE TABLE IF NOT EXISTS JugadoresTemporadas (idCompe INT NOT NULL, idEquipo INT NOT NULL, idJugador INT NOT NULL,
   idDeporte INT NOT NULL DEFAULT 0, Temporada INT NOT NULL DEFAULT 0, Dorsal INT NOT NULL DEFAULT 0, idEquipoClub INT NOT NULL DEFAULT 0,
   idEquipoPlantilla INT NOT NULL DEFAULT 0, idEstado INT NOT NULL DEFAULT 0, PRIMARY KEY (idCompe, idEquipo, idJugador));
+ALTER TABLE JugadoresTemporadas ADD COLUMN IF NOT EXISTS FechaAlta VARCHAR(8) NOT NULL DEFAULT '',
+  ADD COLUMN IF NOT EXISTS FechaBaja VARCHAR(8) NOT NULL DEFAULT '';
 INSERT IGNORE INTO Competiciones (idCompe, nbCompe, idDeporte, Temporada, idEstado, idCompeUnico, idSeasonElvitra)
   VALUES (8003, 'NBA 008', 3, 2024, 0, 6202, 2024);
 INSERT IGNORE INTO Equipos (idEquipo, nbEquipo, idDeporte, idEquipoElvitra, idTipoEquipo) VALUES (8003, 'Baloncesto 008', 3, 8103, 1);
@@ -169,6 +183,22 @@ ALTER TABLE EquipoLocal ADD COLUMN IF NOT EXISTS NumGolesAFavor INT, ADD COLUMN 
   ADD COLUMN IF NOT EXISTS NumGolesPenalty INT, ADD COLUMN IF NOT EXISTS NumRemates INT;
 ALTER TABLE EquipoVisitante ADD COLUMN IF NOT EXISTS NumGolesAFavor INT, ADD COLUMN IF NOT EXISTS NumGolesEnContra INT,
   ADD COLUMN IF NOT EXISTS NumGolesPenalty INT, ADD COLUMN IF NOT EXISTS NumRemates INT;
+-- The F24's shots (AnadirRemate): the counters by result, origin and body part it adds to per team and per player, and
+-- the attack direction of each part (D1-D4, SalvarDireccionesAtaque writes them, GetDireccionAtaque reads them).
+SET @remates = 'ADD COLUMN IF NOT EXISTS NumAsistencias INT, ADD COLUMN IF NOT EXISTS NumRematesPenalty INT,
+  ADD COLUMN IF NOT EXISTS NumRematesFuera INT, ADD COLUMN IF NOT EXISTS NumRematesPoste INT, ADD COLUMN IF NOT EXISTS NumRematesPorteria INT,
+  ADD COLUMN IF NOT EXISTS NumRematesSalvados INT, ADD COLUMN IF NOT EXISTS NumRematesOtroResultado INT,
+  ADD COLUMN IF NOT EXISTS NumRematesJugadaColectiva INT, ADD COLUMN IF NOT EXISTS NumRematesJugadaIndividual INT,
+  ADD COLUMN IF NOT EXISTS NumRematesOtroTipo INT, ADD COLUMN IF NOT EXISTS NumRematesFaltaDirecta INT,
+  ADD COLUMN IF NOT EXISTS NumRematesRemateFalta INT, ADD COLUMN IF NOT EXISTS NumRematesCornerDirecto INT,
+  ADD COLUMN IF NOT EXISTS NumRematesRemateCorner INT, ADD COLUMN IF NOT EXISTS NumRematesSaqueBanda INT,
+  ADD COLUMN IF NOT EXISTS NumRematesBalonParado INT, ADD COLUMN IF NOT EXISTS NumRematesPieDerecho INT,
+  ADD COLUMN IF NOT EXISTS NumRematesPieIzquierdo INT, ADD COLUMN IF NOT EXISTS NumRematesCabeza INT, ADD COLUMN IF NOT EXISTS NumRematesOtros INT';
+EXECUTE IMMEDIATE CONCAT('ALTER TABLE Equipos ', @remates);
+EXECUTE IMMEDIATE CONCAT('ALTER TABLE EquipoLocal ', @remates);
+EXECUTE IMMEDIATE CONCAT('ALTER TABLE EquipoVisitante ', @remates);
+ALTER TABLE DatosGenerales ADD COLUMN IF NOT EXISTS D1 INT, ADD COLUMN IF NOT EXISTS D2 INT, ADD COLUMN IF NOT EXISTS D3 INT,
+  ADD COLUMN IF NOT EXISTS D4 INT;
 -- Pelicula.ID is a plain number (038's AnadirAPelicula gives MAX(ID) + 1; 008's OrdenarPelicula renumbers it in time order).
 CREATE TABLE IF NOT EXISTS Pelicula (ID INT NULL, KEY ID (ID));
 ALTER TABLE Pelicula MODIFY ID INT NULL, DROP INDEX IF EXISTS `PRIMARY`, ADD INDEX IF NOT EXISTS ID (ID);

@@ -173,3 +173,14 @@ INSERT INTO Noticias (idSeccion, Noticia, idCompe, Prioridad, Titulo, FechaCreac
   (3000, 'Calendario 11027', 11027, 0, 'Natación', '20240727', '', ''), (5000, 'Resultado 11027', 11027, 0, '9001', '9701', '9001', '9001'),
   (7000, 'Directo 11027', 11027, 0, '9001', '9701', '9001', '9001'), (7001, 'Titular 11027', 11027, 0, 'Titular', '', '', ''),
   (7002, 'La última hora 11027', 11027, 0, 'La última hora', '', '', '');
+
+-- Job 12 (biographies XML, FT2_): the birthplace the query reads (LocalidadNac as 011 adds it, ProvinciaNac as 038
+-- does) and a biography of athlete 96500 for the Games of 2020 (Noticias 7003: SubTitulo the athlete, idAccion the year).
+ALTER TABLE Jugadores ADD COLUMN IF NOT EXISTS LocalidadNac VARCHAR(100) NULL, ADD COLUMN IF NOT EXISTS ProvinciaNac VARCHAR(100) NOT NULL DEFAULT '';
+UPDATE Jugadores SET FechaNac = '12-03-1998', LocalidadNac = 'Setagaya', ProvinciaNac = 'Tokio', Altura = '178', Peso = '72' WHERE idJugador = 96500;
+DELETE FROM Noticias WHERE idSeccion = 7003 AND SubTitulo = '96500';
+INSERT INTO Noticias (idSeccion, idCompe, idDeporte, TipoProtagonista, idIdioma, SubTitulo, idAccion, Prioridad, Titulo, Noticia)
+  VALUES (7003, 0, 9001, 1, 0, '96500', 2020, 0, 'Taro Yamada', 'Nadador japonés de 100 m libre.');
+-- Maintenance › records (FrmRecords): the record types (Conceptos 45).
+INSERT IGNORE INTO Conceptos (idTipo, idConcepto, nbConcepto, abrConcepto) VALUES (45, 9001, 'Récord olímpico', 'RO'),
+  (45, 9002, 'Récord mundial', 'RM');

@@ -29,6 +29,7 @@ CREATE TABLE IF NOT EXISTS Equipos (idEquipo INT NOT NULL PRIMARY KEY);
 ALTER TABLE Equipos ADD COLUMN IF NOT EXISTS nbEquipo VARCHAR(100) NOT NULL DEFAULT '', ADD COLUMN IF NOT EXISTS abrEquipo VARCHAR(20) NOT NULL DEFAULT '',
   ADD COLUMN IF NOT EXISTS Pais VARCHAR(10) NOT NULL DEFAULT '';
 CREATE TABLE IF NOT EXISTS EquiposTemporadas (idCompe INT NOT NULL, idEquipo INT NOT NULL, PRIMARY KEY (idCompe, idEquipo));
+ALTER TABLE EquiposTemporadas ADD COLUMN IF NOT EXISTS nbEquipoTem VARCHAR(100) NOT NULL DEFAULT '';
 CREATE TABLE IF NOT EXISTS Jugadores (idJugador INT NOT NULL PRIMARY KEY);
 ALTER TABLE Jugadores ADD COLUMN IF NOT EXISTS nbJugador VARCHAR(100) NOT NULL DEFAULT '', ADD COLUMN IF NOT EXISTS abrJugador VARCHAR(20) NOT NULL DEFAULT '',
   ADD COLUMN IF NOT EXISTS Pais VARCHAR(10) NOT NULL DEFAULT '';
@@ -65,13 +66,16 @@ INSERT IGNORE INTO Estadios (idEstadio, nbEstadio) VALUES (23001, 'Circuito 023'
 INSERT IGNORE INTO Calendario (idCompe, idCal, Jornada, Fecha, Hora, idLoc, nbLoc, PaisLoc, idEstadio, idTV) VALUES
   (23001, 23001, 3, '20240310', '1600', 23001, 'GP 023', 'ESP', 23001, 0),
   (23002, 23002, 5, '20240310', '1200', 23002, 'Etapa 023', 'ESP', 23002, 0),
-  (23003, 23003, 2, '20240310', '1800', 23003, 'Indy 023', 'USA', 23001, 0);
+  (23003, 23003, 2, '20240310', '1800', 23003, 'Indy 023', 'USA', 23001, 0),
+  (23002, 23004, 6, '20240311', '1200', 23002, 'Etapa 023 sin comentarios', 'ESP', 23002, 0);
 INSERT IGNORE INTO CalendarioPruebas (idCompe, idCal, idPrueba, idPruebaUnico, nbPrueba, Fecha, Hora, idEstado, Orden) VALUES
   (23001, 23001, 23001, -12, 'Clasificacion', '20240309', '1500', 0, 1),
   (23001, 23001, 23002, -1, 'Carrera', '20240310', '1600', 0, 2),
   (23003, 23003, 23003, -1, 'Carrera', '20240310', '1800', 0, 1);
 INSERT IGNORE INTO Equipos (idEquipo, nbEquipo, abrEquipo, Pais) VALUES (23001, 'Escuderia 023 A', 'E23A', 'ESP'), (23002, 'Escuderia 023 B', 'E23B', 'FRA');
-INSERT IGNORE INTO EquiposTemporadas (idCompe, idEquipo) VALUES (23001, 23001), (23001, 23002), (23002, 23001), (23002, 23002), (23003, 23001), (23003, 23002);
+INSERT INTO EquiposTemporadas (idCompe, idEquipo, nbEquipoTem) VALUES (23001, 23001, 'Escuderia 023 A'), (23001, 23002, 'Escuderia 023 B'),
+  (23002, 23001, 'Equipo ciclista 023 A'), (23002, 23002, 'Equipo ciclista 023 B'), (23003, 23001, 'Escuderia 023 A'), (23003, 23002, 'Escuderia 023 B')
+  ON DUPLICATE KEY UPDATE nbEquipoTem = VALUES(nbEquipoTem);
 INSERT IGNORE INTO Jugadores (idJugador, nbJugador, abrJugador, Pais) VALUES
   (23001, 'Piloto Uno', 'UNO', 'ESP'), (23002, 'Piloto Dos', 'DOS', 'FRA'), (23003, 'Piloto Tres', 'TRE', 'JPN'), (23004, 'Piloto Cuatro', 'CUA', 'USA');
 INSERT IGNORE INTO JugadoresTemporadas (idCompe, idJugador, idEquipo, Dorsal, idPuesto) VALUES
@@ -86,3 +90,12 @@ INSERT IGNORE INTO Directorios (nbDirectorio, pathDirectorio) VALUES ('Transmisi
 INSERT INTO Comentarios (idCompe, idPruebaUnico, idEstado, idIdioma, nbCom, Jornada, Vuelta, usrAlta)
   SELECT 23001, 1, 0, '0', 'Comentario de la redaccion 023', 3, 5, 'redaccion' FROM DUAL
   WHERE NOT EXISTS (SELECT 1 FROM Comentarios WHERE idCompe = 23001 AND usrAlta = 'redaccion');
+-- Una carrera ya narrada y salvada en la base (la copia que "Generar todos los XML" rehace): la de F1 023, como la deja
+-- el programa al abrirla.
+INSERT INTO Noticias (idSeccion, idCompe, idAccion, idRevision, idDeporte, FechaCreacion, Noticia)
+  SELECT 10000, 23001, 23001, 2, 11, '2024-03-10T16:00:00', CONCAT('<NewDataSet>',
+    '<DatosGenerales><IdDeporte>11</IdDeporte><TipoCompeticion>0</TipoCompeticion><CodCompeticion>23001</CodCompeticion><Competicion>23001</Competicion><Nombre>c:\\drasara\\Partidos\\23001\\Xml_23001_00_03_23001.Xml</Nombre><Descripcion>Formula 1 023</Descripcion><NombreCarrera>GP 023</NombreCarrera><CodCarrera>0</CodCarrera><Jornada>3</Jornada><CodEstadio>23001</CodEstadio><Estadio>Circuito 023</Estadio><PorcentajeOcupacion>0</PorcentajeOcupacion><NumeroEspectadores>0</NumeroEspectadores><Capacidad>0</Capacidad><NIDDocumentador1>0</NIDDocumentador1><Fecha>10-03-2024</Fecha><FechaDocumentacion>2024/03/10</FechaDocumentacion><VersionPrograma>GsMotor-Versión 4.2.4: 2023-08-02</VersionPrograma><TAtmos>0</TAtmos><Temperatura>0</Temperatura><TipoPartido>0</TipoPartido><UltimaJugada>0</UltimaJugada><Hora>1600</Hora><NVueltas>50</NVueltas><VActual>0</VActual><CodEstCircuito>0</CodEstCircuito><CodigoIdioma>0</CodigoIdioma><HRI /><FinR>1</FinR><INC>0</INC><idUnico>23001</idUnico><Temporada>2024</Temporada><CTVS>0</CTVS><bPruebas>0</bPruebas><FechaHoraUltimaActualizacion>20240310160000</FechaHoraUltimaActualizacion><idGranPremio>23001</idGranPremio><IDPAR>23001</IDPAR></DatosGenerales>',
+    '<Pruebas><IdPrb>12</IdPrb><Orden>1</Orden><Prueba>Clasificacion</Prueba><Estado>0</Estado><Fecha>20240309</Fecha><Hora>1500</Hora><PrbIdClf>12</PrbIdClf><HRI1 /><HF1 /><HRI2 /><HF2 /><HRI3 /><HF3 /><VueltaActual>0</VueltaActual><VueltasTotales>0</VueltasTotales></Pruebas>',
+    '<Pruebas><IdPrb>1</IdPrb><Orden>2</Orden><Prueba>Carrera</Prueba><Estado>0</Estado><Fecha>20240310</Fecha><Hora>1600</Hora><PrbIdClf>1</PrbIdClf><HRI1 /><HF1 /><HRI2 /><HF2 /><HRI3 /><HF3 /><VueltaActual>0</VueltaActual><VueltasTotales>50</VueltasTotales></Pruebas>',
+    '</NewDataSet>') FROM DUAL
+  WHERE NOT EXISTS (SELECT 1 FROM Noticias WHERE idSeccion = 10000 AND idCompe = 23001 AND idAccion = 23001);

@@ -256,6 +256,9 @@ INSERT IGNORE INTO Quiniela_Equipos (idEquipo, nbEquipo) VALUES (36901, 'Arlanza
   (36904, 'Duratón'), (36905, 'Aire'), (36906, 'Bure');
 INSERT IGNORE INTO Quiniela_Calendario (idQuiniela, idCompeQuiniela, JornadaQuiniela, Orden, idLoc, idVis, Signo, idEstado) VALUES
   (36901, 36902, 1, 1, 36901, 36902, '1', 7), (36902, 36902, 1, 2, 36903, 36904, 'X', 7), (36903, 36902, 1, 3, 36905, 36906, '2', 7);
+-- The next round's first match is broadcast (the AS 2022 page's PROX_JORNADA_TV_ reads Calendario.idTV by idCalElvitra).
+INSERT IGNORE INTO Televisiones (idTV, nbTV) VALUES (36001, 'Canal Norte');
+UPDATE Calendario SET idTV = 36001 WHERE idCompe = 36023 AND idCal = 3;
 -- The women's league's teams (OMO 903, read with Garbeto sport 101), named by their Elvitra id.
 INSERT IGNORE INTO Equipos (idEquipo, nbEquipo, Grupo, Pais, idEquipoElvitra, idDeporte, abrEquipo) VALUES
   (36911, 'Arlanza Femenino', '', 'ESP', 3601, 101, 'ARL'), (36912, 'Bernesga Femenino', '', 'ESP', 3602, 101, 'BER'),

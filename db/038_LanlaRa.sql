@@ -30,12 +30,14 @@ ALTER TABLE Jugadores ADD COLUMN IF NOT EXISTS idDemarcacion INT NOT NULL DEFAUL
   ADD COLUMN IF NOT EXISTS Ficha INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS Rescision INT NOT NULL DEFAULT 0,
   ADD COLUMN IF NOT EXISTS FinContrato INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS LocalidadNacING VARCHAR(100) NOT NULL DEFAULT '';
 
--- This machine imports, transmits and exports (disk c:); the feed server is this MariaDB (its id is read as Short: 3801).
-INSERT IGNORE INTO Maquinas (idMaquina, nbMaquina, DiscoDat, Transmisor, DiscoExportar) VALUES (38001, 'IMPORTER038', 'c:', 1, 'c:');
+-- This machine imports, transmits and exports (disk c:); GSMIX038 is the other importer machine a match moves to (its
+-- disk c:\Drasara\D038). Machine ids are read as Short: 3801, 3802; so is the feed server's (this MariaDB): 3801.
+INSERT IGNORE INTO Maquinas (idMaquina, nbMaquina, DiscoDat, Transmisor, DiscoExportar) VALUES (3801, 'IMPORTER038', 'c:', 1, 'c:'),
+  (3802, 'GSMIX038', 'c:\\Drasara\\D038', 0, '');
 INSERT IGNORE INTO ServidorMySql (idServidor, `host`, `user`, `database`, `password`, `port`)
   VALUES (3801, 'localhost', 'drasara', 'elvitra038', 'drasara', '3306');
 INSERT IGNORE INTO Paises (Siglas, SiglasINT, Pais, PaisINT, idPaisElvitra_Affiliation) VALUES ('E38', 'ESP', 'E38', 'ESP', 38);
--- Competition 38001 takes live feed matches; match 1 (feed game 38501, game system 1) is played today. Feed team ids
+-- Competition 38001 takes live feed matches; match 1 (feed game 38501, game system 1) and match 2 (round 2) are played today. Feed team ids
 -- are read as Short: 3811, 3812.
 INSERT IGNORE INTO Competiciones (idCompe, nbCompe, idDeporte, Temporada, idEstado, idTipoEquipo, idCompeUnico, idCompeElvitra, idSeasonElvitra, idDirectosElvitra)
   VALUES (38001, 'Liga F24 038', 1, 2024, 0, 1, 38001, 38023, 2024, 1);
@@ -44,7 +46,8 @@ INSERT IGNORE INTO Equipos (idEquipo, nbEquipo, idDeporte, Pais, idEquipoElvitra
 INSERT IGNORE INTO EquiposTemporadas (idCompe, idEquipo, idDeporte, nbEquipo, idEquipoElvitra, idEquipacion) VALUES
   (38001, 38001, 1, 'Local 038', 3811, 1), (38001, 38002, 1, 'Visitante 038', 3812, 2);
 INSERT INTO Calendario (idCompe, idCal, CodFase, Jornada, Fecha, Hora, idLoc, idVis, nbLoc, nbVis, idCalElvitra, idTV, GSDirecto)
-  VALUES (38001, 1, 1, 1, DATE_FORMAT(CURDATE(), '%Y%m%d'), '2000', 38001, 38002, 'Local 038', 'Visitante 038', 38501, 38001, 1)
+  VALUES (38001, 1, 1, 1, DATE_FORMAT(CURDATE(), '%Y%m%d'), '2000', 38001, 38002, 'Local 038', 'Visitante 038', 38501, 38001, 1),
+  (38001, 2, 1, 2, DATE_FORMAT(CURDATE(), '%Y%m%d'), '2200', 38001, 38002, 'Local 038', 'Visitante 038', 38502, 38001, 1)
   ON DUPLICATE KEY UPDATE Fecha = VALUES(Fecha);
 INSERT IGNORE INTO Televisiones (idTV, idClase, Servicios, idsTelevisiones) VALUES (38001, 1, ',PO2,PF8,', '38001');
 INSERT IGNORE INTO Productos (idProducto, idTipoProducto) VALUES (38001, 2), (38002, 3);
@@ -69,9 +72,9 @@ ALTER TABLE Game ADD COLUMN IF NOT EXISTS home_team INT, ADD COLUMN IF NOT EXIST
   ADD COLUMN IF NOT EXISTS away_teamkit_id INT;
 CREATE TABLE IF NOT EXISTS TeamKit (id INT NOT NULL, team_id INT NOT NULL, kittype_id INT, PRIMARY KEY (id, team_id));
 INSERT IGNORE INTO Game_System (id) VALUES (1);
--- Game 38501 has ended (state 11), home kit 1 and away kit 2.
+-- Game 38501 has ended (state 11), home kit 1 and away kit 2; game 38502 (match 2) has not started.
 INSERT IGNORE INTO Game (id, game_system_id, home_team, away_team, game_state_id, game_state_qual_id, attendance, home_teamkit_id, away_teamkit_id)
-  VALUES (38501, 1, 3811, 3812, 11, 0, 30000, 1, 2);
+  VALUES (38501, 1, 3811, 3812, 11, 0, 30000, 1, 2), (38502, 1, 3811, 3812, 0, 0, 0, 1, 2);
 INSERT IGNORE INTO TeamKit (id, team_id, kittype_id) VALUES (1, 3811, 1), (2, 3812, 2);
 INSERT IGNORE INTO Player VALUES (38002, '1990-05-01', 'Nuevo', 'Juan', 'Nuevo Perez', 180, 75, 1, 38, 'Madrid');
 INSERT IGNORE INTO Team_Player (player_id, team_id, position_id, jersey_num) VALUES (38002, 3811, 2, 8);

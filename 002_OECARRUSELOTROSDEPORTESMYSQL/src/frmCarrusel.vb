@@ -23,7 +23,7 @@ Public Class frmCarrusel
             Dim sCampo As String
             Dim sResto As String
 
-            For i = 0 To UBound(Mi_Linea_comando)
+            For i = 1 To UBound(Mi_Linea_comando)
 
                 Mi_Linea_campos = Split(Mi_Linea_comando(i), "=")
 
@@ -146,11 +146,6 @@ Public Class frmCarrusel
 
         Sacar_Competiciones()
 
-    End Sub
-    '********************************************************************************************************
-    Private Sub frmCarrusel_BC_Shown(sender As Object, e As System.EventArgs) Handles Me.Shown
-        ' Sin gestor de ventanas (Xvfb) Mono no da el Activated: la carga se hace también aquí (bActivateMain la hace una vez)
-        frmCarrusel_BC_Activated(sender, e)
     End Sub
     '********************************************************************************************************
     Private Sub frmCarrusel_BC_Load(sender As Object, e As System.EventArgs) Handles Me.Load

@@ -330,7 +330,7 @@ Public Class frmMenu
         dll_Xml_MySQL = New OE_DLL_XML_MYSQL.Generar
 
         sResultado = ""
-        Res = Generar_Xml_TPA_MySQL(sResultado)
+        Res = Generar_Xml_PTV_MySQL(sResultado)
 
         If Res = 0 Then
             MsgBox("FICHEROS GENERADOS EN:" + Chr(13) + Chr(13) + UCase(Unidad_OnLine))

@@ -44,7 +44,7 @@ Module Mdl_Stats
             My.Computer.FileSystem.CreateDirectory(Carpeta)
         End If
         Dim FileGet As String
-        FileGet = Mdl_Stats2.StatsCrearURLDescarga(idDeporte, strSTATS.idCompeSTATS, "leagues", "")
+        FileGet = Mdl_Stats2.StatsCrearURLDescarga(idDeporte, "", "leagues", "")
         Try
             Dim FullPathFileDest As String
             FullPathFileDest = Carpeta & "\" & "file_Compes_" & Trim(idDeporte) & "_" & Hoy_Dia_Carpeta & ".xml"

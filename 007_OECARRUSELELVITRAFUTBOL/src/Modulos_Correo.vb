@@ -1,7 +1,37 @@
+Imports System.Net.Mail
+Imports System.Xml
+
 Module Modulos_Correo
 
+    ''' <summary>
+    ''' Manda el correo sAsunto/sCuerpo (HTML); sin asunto, uno por cada casilla de estr_Correo que lo tenga.
+    ''' Servidor, cuenta, usuario, clave y destinatarios (CORREOS) salen de ParametrosMail3 de la configuración,
+    ''' como en los demás programas. Un fallo queda en el log de errores.
+    ''' </summary>
     Public Sub Enviar_Correo(ByVal sAsunto As String, ByVal sCuerpo As String)
-
+        Dim lCorreos As New List(Of t_correo)
+        If sAsunto <> "" Then
+            lCorreos.Add(New t_correo With {.sAsunto = sAsunto, .sMensaje = sCuerpo})
+        Else
+            lCorreos.AddRange(estr_Correo.Where(Function(c) c.sAsunto <> ""))
+        End If
+        Try
+            Dim xmlCfg As New XmlDocument
+            xmlCfg.Load("C:" & DIR_CONFIG & FICHERO_CONFIG)
+            Dim nodo As XmlNode = xmlCfg.SelectSingleNode("Configuracion/ParametrosMail3")
+            Dim smtp As New SmtpClient(nodo.SelectSingleNode("SmtpAdd").InnerText) With {.EnableSsl = True,
+                .Credentials = New Net.NetworkCredential(nodo.SelectSingleNode("Usuario").InnerText, nodo.SelectSingleNode("Password").InnerText)}
+            For Each correo In lCorreos
+                Dim mail As New MailMessage With {.From = New MailAddress(nodo.SelectSingleNode("Cuenta").InnerText),
+                    .Subject = correo.sAsunto, .Body = correo.sMensaje, .IsBodyHtml = True}
+                For Each dest As XmlNode In nodo.SelectNodes("CORREOS/CORREO")
+                    If dest.Attributes("TIPO").Value = "TO" Then mail.To.Add(dest.Attributes("ADD").Value) Else mail.CC.Add(dest.Attributes("ADD").Value)
+                Next
+                smtp.Send(mail)
+            Next
+        Catch ex As Exception
+            Enviar_Correo_MySQL(sAsunto, "ERROR AL ENVIAR EL CORREO " & sAsunto & ": " & ex.Message)
+        End Try
     End Sub
 
     ''' <summary>

@@ -395,7 +395,7 @@ Public Class frmCarrusel
             '' ==================  RECORRE EL DIRECTORIO DE XMLS A PROCESAR Y LO CARGA EN LA BBDD =====================================
             F26_Recorrer_Directorio_A_Procesar()
 
-            ' At most one email is sent per sweep, however many entries have a subject.
+            ' One call with no subject sends every mail queued in estr_Correo during the sweep.
             For i = 0 To UBound(estr_Correo)
                 If estr_Correo(i).sAsunto <> "" Then
                     Enviar_Correo("", "")

@@ -17,11 +17,6 @@ Public Class FrmImportarCal
     ''' Activated fires every time the form regains focus. The bActivate flag, set in Load and
     ''' cleared here, makes this setup run once per Load.
     ''' </summary>
-    Private Sub FrmImportarCal_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
-        ' Mono (Xvfb) no da Activated al abrir el diálogo: la carga se hace también aquí (bActivate la hace una vez).
-        FrmImportarCal_Activated(sender, e)
-    End Sub
-
     Private Sub FrmImportarCal_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         If bActivate = False Then
             Exit Sub

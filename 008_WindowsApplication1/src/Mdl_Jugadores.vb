@@ -1540,9 +1540,12 @@ Module Mdl_Jugadores
         End If
         Msg.Priority = Net.Mail.MailPriority.Normal
 
-        SmtpMail = New System.Net.Mail.SmtpClient
-        SmtpMail.Host = "smtp.example"
-        SmtpMail.Credentials = New NetworkCredential("SMTP_USER", "SMTP_PASSWORD")
+        ' Servidor (SMTP con STARTTLS) y usuario de ParametrosMail3 de la configuración.
+        Dim xmlCfg As New Xml.XmlDocument
+        xmlCfg.Load("C:\Drasara\Config\CFG_MYSQL_CONNECTION.Xml")
+        Dim nodoCorreo As Xml.XmlNode = xmlCfg.SelectSingleNode("Configuracion/ParametrosMail3")
+        SmtpMail = New System.Net.Mail.SmtpClient(nodoCorreo.SelectSingleNode("SmtpAdd").InnerText) With {.EnableSsl = True}
+        SmtpMail.Credentials = New NetworkCredential(nodoCorreo.SelectSingleNode("Usuario").InnerText, nodoCorreo.SelectSingleNode("Password").InnerText)
 
         ' A failed send is shown and logged, not rethrown, so callers carry on.
         Try

@@ -378,6 +378,8 @@ Public Class FrmMain
         sResp = MsgBox("El contenido de los ficheros de Idiomas situados en 'c:\drasara\config' se van a guardar en la BD, tabla Conceptos. Se machacara el actual contenido. Es algo que deberia hacerse solo despues de finalizados los Juegos Olimpicos ¿Estas seguro seguro?", MsgBoxStyle.YesNo)
         If sResp = MsgBoxResult.Yes Then
             Me.Cursor = Cursors.WaitCursor
+            ' The language tables the files are read into, as BtnEspeciales makes them (this runs before a championship is picked).
+            CrearBaseIdiomas()
 
             '   ' PRUEBAS
             GuardarNbPruebas(0, 63)

@@ -35,6 +35,7 @@ Module Modulos_Fichas_FCP
         ' Crear directorios
         '
         CrearDirectoriosFichas(Datos_DLL.Unidad_Almacen, Datos_DLL.Directorio_Almacen, Datos_Param.iCom)
+        Crear_Directorios(Datos_DLL.Unidad_Almacen, Datos_DLL.Directorio_Almacen & String.Format("{0:00000}", Datos_Param.iCom))
         '
         ' Eliminar fichero destino si no pudiéramos tener acceso a él
         '

@@ -111,7 +111,7 @@ Partial Public Class frmFacturacion
             For i = 0 To dataGrid.ColumnCount - 1
                 ' Every existing column must carry a name from the "c" numbering scheme set below,
                 ' or the lookup by name fails.
-                dataGrid.Columns.Remove("C" & Trim(CStr(i)))
+                dataGrid.Columns.Remove("c" & Trim(CStr(i)))
             Next
         End If
         dataGrid.RowHeadersVisible = False
@@ -294,8 +294,8 @@ Partial Public Class frmFacturacion
                 ' which column the next pass finds. The dgvCAB removal is driven by dgv's count,
                 ' so both grids must have been built together by this method with the same 301
                 ' columns.
-                dgv.Columns.Remove("C" & Trim(CStr(x)))
-                If dgvCAB.ColumnCount > 0 Then dgvCAB.Columns.Remove("C" & Trim(CStr(x)))
+                dgv.Columns.Remove("c" & Trim(CStr(x)))
+                If dgvCAB.ColumnCount > 0 Then dgvCAB.Columns.Remove("c" & Trim(CStr(x)))
             Next
         End If
         dgv.RowHeadersVisible = False

@@ -383,7 +383,7 @@ Public Class frmPagosCobros
             ' although the count shrinks. Removal goes by name, so shifting positions do not skip
             ' columns.
             For i = 0 To DataGrid.ColumnCount - 1
-                DataGrid.Columns.Remove("C" & Trim(i))
+                DataGrid.Columns.Remove("c" & Trim(i))
             Next
         End If
         '*****************************
@@ -452,7 +452,7 @@ Public Class frmPagosCobros
         '*****************************
         If DataGrid.ColumnCount > 0 Then
             For i = 0 To DataGrid.ColumnCount - 1
-                DataGrid.Columns.Remove("C" & Trim(i))
+                DataGrid.Columns.Remove("c" & Trim(i))
             Next
         End If
         '*****************************

@@ -24,6 +24,7 @@ Public Class frmMenu
 
         T_LETRAS = {"", "A", "B", "C", "D", "E", "F", "G", "H", "I", "J", "K", "L", "M", "N", "0", "P", "Q", "R", "S", "T", "U", "V", "W", "X", "Y", "Z"}
 
+        LineaComandos = Command()
         bActivateMain = True
 
     End Sub
@@ -45,7 +46,6 @@ Public Class frmMenu
             Nivel_Usuario = -1
             Nivel_Usuario = Get_Nivel_Usuario()
 
-            LineaComandos = Command()
             If Trim(LineaComandos) <> "" Then
                 '' VIENEN POR LINEA DE COMANDOS
 

@@ -129,6 +129,8 @@ Module Mdl_Utils
                             AnadirTablasMotor()
                             'Si existe una copia del partido la carga
                             RecuperarCopiaPartido()
+                            'Sacamos los idiomas de los comentarios a descargar
+                            CogerIdiomasADescargar(FicheroConfiguracion)
 
                             'Enviamos el XML POB
                             EnviarPartido()

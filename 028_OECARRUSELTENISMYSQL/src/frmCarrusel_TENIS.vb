@@ -181,11 +181,6 @@ Public Class frmCarrusel_TENIS
 
     End Sub
 
-    Private Sub frmCarrusel_TENIS_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
-        ' Sin gestor de ventanas (Xvfb) Mono no da el Activated: la carga se hace también aquí (bActivateMain la hace una vez)
-        frmCarrusel_TENIS_Activated(sender, e)
-    End Sub
-
     Private Sub btnSeguimiento_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSeguimiento.Click
 
         Dim nbBoton As String = CType(sender, ToolStripButton).Name

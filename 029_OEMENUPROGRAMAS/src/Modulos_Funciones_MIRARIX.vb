@@ -664,7 +664,11 @@ Module Modulos_Funciones_MIRARIX
                     ' A process that ends while the list is read has no name any more: skip it.
                     Try
                         nbProceso = UCase(proc.ProcessName)
+                        ' En Mono todo programa .NET es el proceso mono (mono-sgen): su exe es el primer .exe de su línea de órdenes.
+                        If nbProceso Like "MONO*" Then nbProceso = UCase(IO.Path.GetFileNameWithoutExtension(Split(IO.File.ReadAllText("/proc/" & proc.Id & "/cmdline"), vbNullChar).FirstOrDefault(Function(s) UCase(s) Like "*.EXE")))
                     Catch ex As InvalidOperationException
+                        Continue For
+                    Catch ex As IO.IOException
                         Continue For
                     End Try
                     If nbProceso = UCase(sProceso) OrElse nbProceso = UCase(sProceso) & ".exe" Then

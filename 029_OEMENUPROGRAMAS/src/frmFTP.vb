@@ -71,11 +71,11 @@ Public Class frmFTP
 
         Mi_fichero = txt_Fichero.Text
 
-        iPosicion = InStrRev(Mi_fichero, "\")
+        iPosicion = Math.Max(InStrRev(Mi_fichero, "\"), InStrRev(Mi_fichero, "/"))
         Dim name_original As String
 
-        ' InStrRev gives 0 when there is no backslash, so the whole text becomes the name; for
-        ' "c:\a\b.xml" it gives 5 and the name is "b.xml".
+        ' After the last "\" or "/" (Mono's file dialog gives "/" paths); with neither the whole text
+        ' becomes the name; for "c:\a\b.xml" the name is "b.xml".
         name_original = Mid(Mi_fichero, iPosicion + 1)
 
         ' Zero from subirFichero counts as success; any other value shows Mi_COnsulta as the error

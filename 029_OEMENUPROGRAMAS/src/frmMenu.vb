@@ -39,8 +39,8 @@ Public Class frmMenu
                 End If
             Next
         End If
-        ' Los programas arrancados leen Command() partido por "&" en CLAVE=valor.
-        sParamUser = "SERVIDOR=" & Unidad_Servidor & "&MODOTRABAJO=" & iModoTrabajo & "&IDUSER=" & Nid_Usuario & "&NIVELUSER=" & Nivel_Usuario
+        ' Los programas arrancados leen Command() partido por "&" en CLAVE=valor, desde el segundo trozo: empieza por "&".
+        sParamUser = "&SERVIDOR=" & Unidad_Servidor & "&MODOTRABAJO=" & iModoTrabajo & "&IDUSER=" & Nid_Usuario & "&NIVELUSER=" & Nivel_Usuario
 
         LeerConfiguracionGeneral(Unidad_Servidor & DIR_CONFIG & FICHERO_CONFIG)
         Ver_Maquinas_Arranque_de_Programas()

@@ -84,7 +84,7 @@ Module Modulos_AS_2022
                     nbTv = GetAlias(16, dtTv.Rows(i).Item("idTV"), Trim(dtTv.Rows(i).Item("nbTv")), 56)
                     ' DataTable column names are matched case-insensitively, so "nbTv" reads the
                     ' nbTV column of the query.
-                    dg1.Item("nbTv", j).Value = Trim(nbTv)
+                    dg1.Item("nbTV", j).Value = Trim(nbTv)
                 End If
             Next j
         Next i
@@ -576,7 +576,7 @@ Module Modulos_AS_2022
                 appRef.ActiveDocument.TextFrames(sObjeto).contents = sTexto
 
                 sObjeto = "PROX_JORNADA_TV_" & Trim(i)
-                sTexto = Trim(dgv.Item("nbTv", i).Value)
+                sTexto = Trim(dgv.Item("nbTV", i).Value)
                 appRef.ActiveDocument.TextFrames(sObjeto).contents = sTexto
             Next
         Catch ex As Exception
@@ -598,7 +598,7 @@ Module Modulos_AS_2022
                 sTexto = Trim(dgv_Qui_Act.Item("nbEqL", i).Value)
                 sObjeto = "QUI_ACT_EQU_L_" & Trim(i)
                 appRef.ActiveDocument.TextFrames(sObjeto).contents = Trim(sTexto)
-                sTexto = Trim(dgv_Qui_Act.Item("nbEqv", i).Value)
+                sTexto = Trim(dgv_Qui_Act.Item("nbEqV", i).Value)
                 sObjeto = "QUI_ACT_EQU_V_" & Trim(i)
                 appRef.ActiveDocument.TextFrames(sObjeto).contents = Trim(sTexto)
                 sTexto = Trim(dgv_Qui_Act.Item("Signo", i).Value)
@@ -616,7 +616,7 @@ Module Modulos_AS_2022
                 sTexto = Trim(dgv_Qui_Pro.Item("nbEqL", i).Value)
                 sObjeto = "QUI_PRO_EQU_L_" & Trim(i)
                 appRef.ActiveDocument.TextFrames(sObjeto).contents = Trim(sTexto)
-                sTexto = Trim(dgv_Qui_Pro.Item("nbEqv", i).Value)
+                sTexto = Trim(dgv_Qui_Pro.Item("nbEqV", i).Value)
                 sObjeto = "QUI_PRO_EQU_V_" & Trim(i)
                 appRef.ActiveDocument.TextFrames(sObjeto).contents = Trim(sTexto)
             Next

@@ -347,6 +347,8 @@ Module Mdl_Importar
                         End Select
 
                         If bOKGenerarFicheros Then
+                            ' La última base de partido buena (la que Mover partido lleva a otra máquina).
+                            My.Computer.FileSystem.CopyFile(sNbBaseParSel, szNbBasePartidoUltimaOK, True)
 
                             ' For this import type the run stops here. No POL base is built, and
                             ' HoraUlt, NImportaciones and Errores are not updated.

@@ -120,11 +120,6 @@ Public Class frmPlanificar
         End Select
      End Sub
 
-    Private Sub frmPlanificar_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
-        ' En Mono (Xvfb) no llega Activated al arrancar: la carga se hace aquí (bActivateMain evita repetirla)
-        frmPlanificar_Activated(sender, e)
-    End Sub
-
     Private Sub frmPlanificar_DOC_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' ESTE FORMULARIO SE CARGA A NIVEL PAR... (TRABAJO CALENDARIO) PERO UNA VEZ GUARDADA LA PLANIFICACION VIENE AQUI
         ' ANTES DE SALIR VEMOS SI EN ESE CALENDARIO HAY ALGUIN CONS INFORMACION PARA PER... (NO SE HA GRABADO)

@@ -1,7 +1,7 @@
 ' Stand-in for COM ADO's Recordset (ADODB): the rows of a SELECT (or of a bare table name) read
 ' through System.Data.Odbc from MariaDB into a DataTable; AddNew/Update/Delete write through to the
 ' table with parameterized INSERT/UPDATE/DELETE keyed on its primary key (or on all the row's old
-' values when it has none).
+' values when it has none, within the source's own WHERE when the key columns were not read).
 Imports System.Text.RegularExpressions
 
 Namespace ADODB
@@ -17,6 +17,7 @@ Namespace ADODB
         Private _borrada As Boolean        ' the current row was deleted: the next MoveNext stays
         Private _tablaBase As String
         Private _claves As List(Of String)
+        Private _donde As String           ' the source's WHERE (FROM table WHERE ..): it finds the row when the key isn't read
         Private ReadOnly _fields As Fields
 
         Public Property CursorType As CursorTypeEnum = CursorTypeEnum.adOpenForwardOnly
@@ -91,9 +92,12 @@ Namespace ADODB
             _tabla = tabla
             _claves = Nothing
             _tablaBase = Nothing
+            _donde = Nothing
             Dim m As Match = Regex.Match(sSql, "\bFROM\s+([`\w.$]+)", RegexOptions.IgnoreCase)
             If m.Success Then
                 _tablaBase = m.Groups(1).Value.Replace("`", "")
+                Dim w As Match = Regex.Match(sSql.Substring(m.Index + m.Length), "^\s+WHERE\s+(.+?)\s*(\b(ORDER\s+BY|LIMIT)\b.*)?$", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+                If w.Success AndAlso Not w.Groups(1).Value.Contains("?") Then _donde = w.Groups(1).Value
             ElseIf Not sSql.Trim().Contains(" ") Then
                 _tablaBase = sSql.Trim().Replace("`", "")
             End If
@@ -276,7 +280,7 @@ Namespace ADODB
                 For Each fila As DataRow In rs._tabla.Rows
                     If _tabla.Columns.Contains(CStr(fila("Column_name"))) Then _claves.Add(CStr(fila("Column_name")))
                 Next
-                If _claves.Count < rs._tabla.Rows.Count Then _claves.Clear()
+                If _claves.Count < rs._tabla.Rows.Count Then _claves.Clear() Else If _claves.Count > 0 Then _donde = Nothing
             End If
             Return _claves
         End Function
@@ -290,6 +294,7 @@ Namespace ADODB
                 Next
             End If
             Dim partes As New List(Of String)
+            If _donde IsNot Nothing Then partes.Add("(" & _donde & ")")
             For Each sCol As String In columnas
                 Dim v As Object = If(fila.HasVersion(DataRowVersion.Original), fila(sCol, DataRowVersion.Original), fila(sCol))
                 If IsDBNull(v) Then

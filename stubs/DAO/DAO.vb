@@ -22,11 +22,13 @@ Namespace DAO
             Return New Database(Name)
         End Function
 
-        ''' <summary>Creates the MariaDB database of the file Name (and the empty file); fails, as DAO does, when it exists.</summary>
+        ''' <summary>Creates the MariaDB database of the file Name (and the empty file); fails, as DAO does, when it exists.
+        ''' Where the file is gone its data went with it, as under Jet: the database left from it is dropped first.</summary>
         Public Function CreateDatabase(ByVal Name As String, ByVal Locale As String, Optional ByVal Options As Object = Nothing) As Database
             Dim con As New ADODB.Connection
             con.Open(CadenaMdb(""))
             Try
+                If Not IO.File.Exists(Name) Then con.Execute("DROP DATABASE IF EXISTS `" & NombreMdb(Name) & "`")
                 con.Execute("CREATE DATABASE `" & NombreMdb(Name) & "`")
             Finally
                 con.Close()

@@ -67,6 +67,18 @@ Namespace Illustrator
         Public Property Visible As Boolean = True
         Public Property UserInteractionLevel As Integer
 
+        ''' <summary>
+        ''' El documento que el usuario tiene abierto en Illustrator: el fichero (en el formato de SaveAs) que nombra
+        ''' la variable ILLUSTRATOR_DOCUMENTO se abre cuando Illustrator arranca sin documentos, y lo que se le haga
+        ''' queda guardado en él al acabar el programa, como queda a la vista en Illustrator.
+        ''' </summary>
+        Public Sub New()
+            Dim fichero = Environment.GetEnvironmentVariable("ILLUSTRATOR_DOCUMENTO")
+            If Abiertos.Count > 0 OrElse String.IsNullOrEmpty(fichero) OrElse Not IO.File.Exists(fichero) Then Exit Sub
+            Dim doc = Open(fichero)
+            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Abiertos.Contains(doc) Then doc.Save()
+        End Sub
+
         Public Property ActiveDocument As Document
             Get
                 If Abiertos.Count = 0 Then Throw New COMException("No hay documento abierto")

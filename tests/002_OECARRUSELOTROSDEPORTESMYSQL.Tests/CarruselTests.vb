@@ -23,15 +23,13 @@ Public Class CarruselTests
         Assert.Equal(1, frm.dgvCompe.RowCount)
         Assert.False(frm.dgvCompe.Item("chkAuto", 0).Value)
 
-        ' Handball, as the menu's second button starts it.
-        sFechaCarrusel = Format(Today, "yyyyMMdd")
-        LineaComandos = "SERVIDOR=c:&MODOTRABAJO=2&IDUSER=1&NIVELUSER=99&DEPORTE=4"
-        bActivateMain = True
-        GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm, {EventArgs.Empty})
+        ' Handball, as the menu's second button starts it (the next test starts basketball again).
+        frm.Dispose()
+        frm = Carrusel(4)
         Assert.Equal("BALONMANO CARRUSEL. COMPETICIONES", frm.Text)
         Assert.Equal("2004", CStr(frm.dgvCompe.Item("idCompe", 0).Value))
         Assert.DoesNotContain(Array_Estados_Deporte, Function(e) e.iId = 3 AndAlso e.sDes <> "")
-        Recargar()
+        frm.Dispose()
     End Sub
 
     <Fact>

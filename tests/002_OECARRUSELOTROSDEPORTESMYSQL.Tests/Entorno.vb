@@ -9,13 +9,13 @@ Friend Module Entorno
     Friend Const ONLINE_CRR As String = "/Drasara/Carrusel/OnLine/"
     Friend Const BASE_DATOS As String = "rallalin_allsports"
 
-    Friend Function Carrusel() As frmCarrusel
+    Friend Function Carrusel(Optional deporte As Integer = 3) As frmCarrusel
         Dim frm = OE_CARRUSEL_OTROS_DEPORTES_MYSQL.My.MyProject.Forms.frmCarrusel
         If Not frm.Visible Then
             Environment.CurrentDirectory = IO.Path.Combine(Raiz, "out")
-            AddHandler frm.Load, Sub() LineaComandos = "SERVIDOR=c:&MODOTRABAJO=2&IDUSER=1&NIVELUSER=99&DEPORTE=3"
+            AddHandler frm.Load, Sub() LineaComandos = "&SERVIDOR=c:&MODOTRABAJO=2&IDUSER=1&NIVELUSER=99&DEPORTE=" & deporte
             frm.Show()
-            Esperar()
+            Activar(frm)
         End If
         Return frm
     End Function

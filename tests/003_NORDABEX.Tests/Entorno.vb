@@ -14,6 +14,7 @@ Friend Module Entorno
 
     Friend Function Menu() As frmMenu
         Dim frm = NORDABEX.My.MyProject.Forms.frmMenu
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-ES")   'as run.sh starts it
         If Not frm.Visible Then
             Environment.CurrentDirectory = IO.Path.Combine(Raiz, "out", "Pgm")
             ' An exception in a dialog's handler reaches here (Mono): kept and thrown by Responder. FindWindow

@@ -138,6 +138,33 @@ Public Class NordabexTests
         Assert.Contains("FICHEROS GENERADOS", txt)
     End Sub
 
+    ' Job 7: the TV schedule (PTV) from today on, after the transmitter is chosen.
+    <Fact>
+    Public Sub Television_PTV_con_la_programacion_del_dia()
+        Dim frm = Menu()
+        IO.File.Delete("/Drasara/Flash/09999/PTV_09999.Xml")
+        Sql("REPLACE INTO TelevisionesProgramacion (idProgramacion, Fecha, Hora, idTv, idDeporte, idCompe, nbCompe, idCal, idTipoProgramacion," &
+            " nbProgramacion, CodFase, Jornada) VALUES (30001, DATE_FORMAT(CURDATE(), '%Y%m%d'), '2100', 4001, 1, 30004, 'Copa NORDABEX', 1, 1, 'Copa en directo', 1, 1)")
+        Assert.Contains("FICHEROS GENERADOS", Responder(Of FrmTransmisor)(Sub() frm.btn_PTV.PerformClick(), AddressOf Elegir_Transmisor))
+        Dim dia = XDocument.Load("/Drasara/Flash/09999/PTV_09999.Xml").Root.Element("Programas").Element("Dia")
+        Assert.Equal({Format(Today, "dd-MM-yyyy"), "Copa en directo"}, {dia.@FCH, dia.Element("PGM").@DES})
+    End Sub
+
+    ' Job 2 (btn_CRF): the carousel competitions with matches today; a click shows the matches, Generar writes the CRF.
+    <Fact>
+    Public Sub Carrusel_CRF_de_los_partidos_del_dia()
+        Dim frm = Menu()
+        IO.File.Delete("/Drasara/Flash/30004/CRR_30004.Xml")
+        Responder(Of frmXml_Compe)(Sub() frm.btn_CRF.PerformClick(),
+            Sub(f)
+                Clic(f.dgvTrans, Fila(f.dgvTrans, "Maquina", UCase(Environment.MachineName)))
+                Clic(f.dgvCom, Fila(f.dgvCom, COL_COM_IDCOM, 30004), COL_COM_COM)
+                Assert.Contains("FICHEROS GENERADOS", Mensajes(Sub() f.btnXml.PerformClick()))
+            End Sub)
+        Dim par = XDocument.Load("/Drasara/Flash/30004/CRR_30004.Xml").Root.Element("Carrusel").Element("PAR")
+        Assert.Equal({"Cinca UD", "Jugador 3-09"}, {par.@NBL, par.Element("ACC").@NB})
+    End Sub
+
     ' Job 6: COM=0 is the quiniela in force (idTipoCompe 10, idEstado 0), JOR=0 its round in play.
     <Fact>
     Public Sub Quiniela_QUC_y_QUJ_de_la_quiniela_en_vigor()
@@ -149,7 +176,7 @@ Public Class NordabexTests
         Assert.True(IO.File.Exists("/Drasara/Flash/" & sQui & "/QUC_" & sQui & ".Xml"))
     End Sub
 
-    ' Job 2: end of season of the motor championship (CMP, then CMJ for sport 10) and the league's scorers (DCG).
+    ' Job 2: end of season of the motor championship (CMP, then CMJ for sport 11) and the league's scorers (DCG).
     <Fact>
     Public Sub Fin_de_temporada_CMJ_y_goleadores_DCG()
         Dim frm = Menu()
@@ -193,9 +220,11 @@ Public Class NordabexTests
     <Fact>
     Public Sub Clientes_TCM_TC1_y_listas_CCO()
         Dim frm = Menu()
+        IO.File.Delete("/Drasara/Flash/09999/TC1_09999_30002.Xml")
         Responder(Of frmXml_Clientes_TCM)(Sub() frm.btn_TCM.PerformClick(),
             Sub(c)
                 Clic(c.dgvCLI, Fila(c.dgvCLI, "idCliente", 30001), c.dgvCLI.Columns("chkCLI").Index)
+                Clic(c.dgvCLI, Fila(c.dgvCLI, "idCliente", 30002), c.dgvCLI.Columns("chkCLI").Index)
                 Responder(Of FrmTransmisor)(Sub() c.btnXml_TC1.PerformClick(), AddressOf Elegir_Transmisor)
                 Responder(Of FrmTransmisor)(Sub() c.btnXml_TCM.PerformClick(), AddressOf Elegir_Transmisor)
             End Sub)
@@ -206,6 +235,7 @@ Public Class NordabexTests
             End Sub)
         Dim tc1 = XDocument.Load("/Drasara/Flash/09999/TC1_09999_30001.Xml").Root.Element("ListaCompeticiones").Elements("Competicion")
         Assert.Equal({"30001"}, tc1.Select(Function(c) c.@ID))
+        Assert.Equal("30003", XDocument.Load("/Drasara/Flash/09999/TC1_09999_30002.Xml").Root.Element("ListaCompeticiones").Element("Competicion").@ID)
         Assert.Contains("Des=""Liga NORDABEX""", IO.File.ReadAllText("/Drasara/Flash/09999/TCM_09999.Xml"))
         Assert.Contains("Liga NORDABEX", IO.File.ReadAllText("/Drasara/Flash/09999/CCO_09999_30001.Xml"))
     End Sub

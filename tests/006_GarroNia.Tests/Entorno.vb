@@ -43,14 +43,13 @@ Friend Module Entorno
                                                                        End Sub))
     End Function
 
-    ''' <summary>Puts back the rows of db/006 that the jobs change, and the STATS selection of a fresh start.</summary>
+    ''' <summary>Puts back the rows of db/006 that the jobs change.</summary>
     Friend Sub Recargar()
         For Each s In {"DELETE FROM Calendario WHERE idCompe BETWEEN 6001 AND 6004", "DELETE FROM Competiciones WHERE idCompe = 6005", "DELETE FROM Jugadores WHERE idJugadorElvitra > 6000",
                        "DELETE FROM EnviosPendientes", "DELETE FROM Clasificacion WHERE idCompe IN (6003, 30311)", "DELETE FROM Seguridad"}
             Sql(s)
         Next
         Cargar_Sql("db", "006_GarroNia.sql")
-        Mdl_Stats2.ResetStrSTATS()
         ' The import's timer closes the connection on each tick; it opens it again as the timer does.
         If Not bConexionMySql Then AbrirBaseMySql()
     End Sub

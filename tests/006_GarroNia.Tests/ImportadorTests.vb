@@ -109,27 +109,34 @@ Public Class ImportadorTests
     Public Sub Stats_actualizar_resultados_calcula_y_encola()
         Dim frm = Menu()
         Recargar()
+        Assert.Contains("Proceso finalizado", Stats_actualizar_resultados(frm))
+        Assert.Equal("7|101|99", Valor("SELECT CONCAT(idEstado, '|', ResLoc, '|', ResVis) FROM Calendario WHERE idCompe = 6003 AND idCal = 1"))
+        Assert.Equal("60031:3,60032:0", Valor("SELECT GROUP_CONCAT(idEquipo, ':', NPuntos ORDER BY idEquipo) FROM Clasificacion WHERE idCompe = 6003"))
+        Assert.Equal("CAL,CSF", Valor("SELECT GROUP_CONCAT(DISTINCT Siglas ORDER BY Siglas) FROM EnviosPendientes WHERE idCompe = 6003 AND Enviado = 0"))
+    End Sub
+
+    ''' <summary>STATS › Actualizar Resultados for the ticked competition 6003 (nba6), the feeds served; gives back the dialogs' texts.</summary>
+    Private Function Stats_actualizar_resultados(frm As FrmMenuPrincipal) As String
         Clic(frm.ActualizarResultadosToolStripMenuItem1)
         Dim res = frm.MdiChildren.OfType(Of FrmResultados)().Single()
         Elegir(res.CbDep, 3)
         For i = 0 To res.LstCompe.Items.Count - 1
             res.LstCompe.SetItemChecked(i, res.LstCompe.Items(i).indice = 6003)
         Next
-        Assert.Contains("Proceso finalizado", Dialogos(Sub() ConFeeds(Sub() res.BtnAceptar.PerformClick())))
-        Assert.Equal("7|101|99", Valor("SELECT CONCAT(idEstado, '|', ResLoc, '|', ResVis) FROM Calendario WHERE idCompe = 6003 AND idCal = 1"))
-        Assert.Equal("60031:3,60032:0", Valor("SELECT GROUP_CONCAT(idEquipo, ':', NPuntos ORDER BY idEquipo) FROM Clasificacion WHERE idCompe = 6003"))
-        Assert.Equal("CAL,CSF", Valor("SELECT GROUP_CONCAT(DISTINCT Siglas ORDER BY Siglas) FROM EnviosPendientes WHERE idCompe = 6003 AND Enviado = 0"))
+        Stats_actualizar_resultados = Dialogos(Sub() ConFeeds(Sub() res.BtnAceptar.PerformClick()))
         res.Close()
-    End Sub
+    End Function
 
     ''' <summary>
     ''' Job 7: STATS › Listar Competiciones por deporte: the sport's leagues from the feed, the rounds of the chosen
-    ''' league and season (Button2), saved as round concepts (Conceptos type 51, Button5).
+    ''' league and season (Button2), saved as round concepts (Conceptos type 51, Button5); after another STATS job, as
+    ''' right after the start.
     ''' </summary>
     <Fact>
     Public Sub Stats_rondas_de_una_competicion_se_guardan()
         Dim frm = Menu()
         Recargar()
+        Stats_actualizar_resultados(frm)
         Sql("DELETE FROM Conceptos WHERE idTipo = 51")
         Clic(frm.ListarCompeticionesPorDeporteToolStripMenuItem1)
         Dim casar = frm.MdiChildren.OfType(Of FrmCasarMotor)().Single()

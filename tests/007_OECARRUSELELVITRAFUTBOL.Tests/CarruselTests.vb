@@ -202,6 +202,26 @@ Public Class CarruselTests
         IO.Directory.Delete(sDir, True)
     End Sub
 
+    ''' <summary>Una pasada sobre un F26 recibido con un partido suspendido manda su correo (ParametrosMail3: SMTP en localhost:25).</summary>
+    <Fact>
+    Public Sub Partido_suspendido_manda_su_correo()
+        Dim frm = DirectCast(Arrancar(True), frmCarrusel)
+        Dim sCarpeta = IO.Path.Combine(IO.Path.GetTempPath(), "smtp007"), sBuzon = IO.Path.Combine(IO.Path.GetTempPath(), "smtp007", "buzon")
+        IO.Directory.CreateDirectory("/Drasara/F26")
+        IO.File.WriteAllText("/Drasara/F26/football_results.7101." & sFechaCarrusel & ".xml",
+                             IO.File.ReadAllText(IO.Path.Combine(Raiz, "config", "007_F26", "competition.php")).Replace("period=""Second Half"" match-status=""LIVE""", "period=""Abandoned"" match-status=""ABANDONED"""))
+        Dim smtp = Servidor_Smtp(sCarpeta, sBuzon, "/O=CARRUSEL007/CN=localhost")
+        IO.File.Delete(sBuzon)
+        Try
+            Responder(Sub() frm.btnComenzar.PerformClick())
+        Finally
+            smtp.Kill()
+        End Try
+        Dim sCorreo = IO.File.ReadAllText(sBuzon)
+        Assert.Contains("Subject: [Carrusel elvitra] PARTIDO SUSPENDIDO  ........  Leones - Osos", sCorreo)
+        Assert.Contains("To: avisos@localhost", sCorreo)
+    End Sub
+
     <Fact>
     Public Sub Linea_de_comandos_y_fechas()
         Leer_Linea_Comandos("SERVIDOR=x:&MODOTRABAJO=1&IDUSER=7&NIVELUSER=5")

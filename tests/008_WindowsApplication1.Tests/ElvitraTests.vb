@@ -93,21 +93,59 @@ Public Class ElvitraTests
         Assert.Equal("0-1-1", CStr(Valor("SELECT CONCAT(TarjetasAmarillas, '-', TarjetasAmarillasRival, '-', Paradas) FROM PartidosFutbol WHERE idCalElvitra = 808001 AND idEquipoElvitra = 8102")))
     End Sub
 
-    ''' <summary>Actualizar plantillas (3100): frmActPlantillas adds the F40 players that MySQL lacks and lists the competition's teams.</summary>
+    ''' <summary>Actualizar plantillas (3100): frmActPlantillas adds the F40 players that MySQL lacks and lists the competition's teams, all
+    ''' marked; Comprobar and Actualizar give the known players their F40 numbers, release those the F40 lacks and renew the squads.</summary>
     <Fact>
     Public Sub Plantillas_dan_de_alta_los_jugadores_nuevos_del_F40()
         Recargar()
         Dim equipos = 0
-        ConFeed(Sub() Responder(Sub() EnDialogo(Of frmActPlantillas)(
-            Sub() Lista(3100, 8001).Close(),
-            Sub(f)
-                Application.DoEvents()
-                equipos = f.dgvEqu.Rows.Count
-            End Sub)))
+        Dim texto = Actualizar_plantillas(3100, Sub(f) equipos = f.dgvEqu.Rows.Count)
         Assert.Equal(2, equipos)
         Assert.Equal("Juan Portero-8001-1-1", CStr(Valor("SELECT CONCAT(nbJugador, '-', idEquipo, '-', Dorsal, '-', idDemarcacion) FROM Jugadores WHERE idJugadorElvitra = 8201")))
         Assert.Equal("Lucho-8002-4-0", CStr(Valor("SELECT CONCAT(nbJugador, '-', idEquipo, '-', idDemarcacion, '-', Peso) FROM Jugadores WHERE idJugadorElvitra = 8202")))
+        Assert.EndsWith("FIN DEL PROCESO. JUGADORES ACTUALIZADOS", texto.TrimEnd())
+        Assert.Equal("8001:1,8001:14,8002:9,8002:19", Plantillas_de_la_competicion())
+        Assert.Equal("9999-14-19", Equipo_y_dorsales())
     End Sub
+
+    ''' <summary>Actualizar plantillas de equipos (3101): no team starts marked; the user marks the home team, and Comprobar and
+    ''' Actualizar renew its players from the F40 and leave the other team's as they were.</summary>
+    <Fact>
+    Public Sub Plantillas_del_equipo_marcado_se_actualizan_del_F40()
+        Recargar()
+        Dim texto = Actualizar_plantillas(3101, Sub(f)
+                                                    f.dgvEqu.CurrentCell = f.dgvEqu(4, 0)
+                                                    GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+                                                        Invoke(f.dgvEqu, {New DataGridViewCellEventArgs(4, 0)})
+                                                End Sub)
+        Assert.EndsWith("FIN DEL PROCESO. JUGADORES ACTUALIZADOS", texto.TrimEnd())
+        Assert.Equal("8001:1,8001:14", Plantillas_de_la_competicion())
+        Assert.Equal("9999-14-9", Equipo_y_dorsales())
+    End Sub
+
+    ''' <summary>frmActPlantillas of competition 8001 for the option (3100, 3101): once shown, marcar, then Comprobar and Actualizar.</summary>
+    Private Function Actualizar_plantillas(opcion As Short, marcar As Action(Of frmActPlantillas)) As String
+        Dim texto = ""
+        ConFeed(Sub() texto = Responder(Sub() EnDialogo(Of frmActPlantillas)(Sub() Lista(opcion, 8001).Close(),
+            Sub(f)
+                Application.DoEvents()
+                marcar(f)
+                f.btnComprobarPlantillas.PerformClick()
+                f.btnActualizar.PerformClick()
+            End Sub)))
+        Return texto
+    End Function
+
+    ''' <summary>Competition 8001's season squads (JugadoresTemporadas) as team:number.</summary>
+    Private Function Plantillas_de_la_competicion() As String
+        Return CStr(Valor("SELECT GROUP_CONCAT(idEquipo, ':', Dorsal ORDER BY idEquipo, Dorsal) FROM JugadoresTemporadas WHERE idCompe = 8001"))
+    End Function
+
+    ''' <summary>The team of player 8501 (not in the F40) and the numbers of 8510 (F40: 14, team 8101) and 8520 (F40: 19, team 8102).</summary>
+    Private Function Equipo_y_dorsales() As String
+        Return CStr(Valor("SELECT CONCAT((SELECT idEquipo FROM Jugadores WHERE idJugador = 8501), '-', (SELECT Dorsal FROM Jugadores WHERE idJugador = 8510), '-', " &
+                          "(SELECT Dorsal FROM Jugadores WHERE idJugador = 8520))"))
+    End Function
 
     ''' <summary>Casar entrenadores y presidentes (Button4, hidden by its designer: clicked through OnClick): FrmCasarArbitros links team 8001's coach and president to the analysis base (type 6).</summary>
     <Fact>
@@ -145,25 +183,21 @@ Public Class ElvitraTests
         Assert.Equal("08002|8002|Integración - Pruebas - ", CStr(Valor("SELECT CONCAT(Competicion, '|', CodCompeticion, '|', Descripcion) FROM `08002_00_02_8002_8001`.DatosGenerales")))
     End Sub
 
-    ''' <summary>Partidos completos F24 (Button2, 3012): the F24 of the checked match builds its match base, parsed by 037's F24toGarbetoDatabase.</summary>
+    ''' <summary>Partidos completos F24 (Button2, 3012): the F24 of the checked match builds its match base, parsed by 037's F24toGarbetoDatabase;
+    ''' its shot (on target, no origin or body part given) is counted for the team and the player and written in RematePuerta.</summary>
     <Fact>
     Public Sub Partidos_completos_F24_crean_la_base_del_partido()
         Dim frm = Recargar()
         Sql("UPDATE Calendario SET idCalElvitra = 808001, idEstado = 7 WHERE idCompe = 8001 AND idCal = 1")
         Dim texto = ""
-        ConFeed(Sub() texto = Responder(Sub() EnDialogo(Of FrmLst)(
-            Sub() frm.Button2.PerformClick(),
-            Sub(f)
-                f.Refresh()
-                f.Lst1.SelectedIndex = f.Lst1.Items.Cast(Of Object).ToList.FindIndex(Function(i) i.indice = 8001)
-                f.CbJornada.SelectedIndex = f.CbJornada.Items.Cast(Of Object).ToList.FindIndex(Function(i) i.indice = 1)
-                f.LstPar.SetItemChecked(0, True)
-                f.Btn1.PerformClick()
-            End Sub)))
+        ConFeed(Sub() texto = Responder(Sub() EnDialogo(Of FrmLst)(Sub() frm.Button2.PerformClick(), AddressOf Importar_partido)))
         Assert.Matches("^ESTE PROCESO[^|]*\| Proceso de carga de partidos completos ha finalizado", texto)
         Assert.Equal(1, CInt(Valor("SELECT GsFicha FROM Calendario WHERE idCompe = 8001 AND idCal = 1")))
         Assert.Equal("1-1-1-11", CStr(Valor("SELECT CONCAT(E.NumJugadas, '-', E.NumTarjetasAmarillas, '-', F.NPasesBuenos, '-', COUNT(L.Numero)) FROM `08001_00_01_8001_8002`.Equipos E, " &
                                            "`08001_00_01_8001_8002`.EquiposFlow F, `08001_00_01_8001_8002`.EquipoLocal L WHERE E.CodLV = 1 AND F.CodLV = 1 GROUP BY E.ID")))
+        Assert.Equal("1-1-1-1-1", CStr(Valor("SELECT CONCAT(E.NumRematesPorteria, '-', E.NumRematesOtroTipo, '-', E.NumRematesOtros, '-', L.NumRematesPorteria, '-', " &
+                                             "(SELECT COUNT(*) FROM `08001_00_01_8001_8002`.RematePuerta)) FROM `08001_00_01_8001_8002`.Equipos E, " &
+                                             "`08001_00_01_8001_8002`.EquipoLocal L WHERE E.CodLV = 1 AND L.idElvitra = 9010")))
     End Sub
 
     ''' <summary>Fichas F07 (BtnFichas, hidden, 3011): the F7 of the checked match builds its match base and the POP/PO3/PF5 files.</summary>
@@ -172,19 +206,24 @@ Public Class ElvitraTests
         Dim frm = Recargar()
         Sql("UPDATE Calendario SET idCalElvitra = 808001, idEstado = 7 WHERE idCompe = 8001 AND idCal = 1")
         Dim texto = ""
-        ConFeed(Sub() texto = Responder(Sub() EnDialogo(Of FrmLst)(
-            Sub() Pulsar(frm.BtnFichas),
-            Sub(f)
-                f.Refresh()
-                f.Lst1.SelectedIndex = f.Lst1.Items.Cast(Of Object).ToList.FindIndex(Function(i) i.indice = 8001)
-                f.CbJornada.SelectedIndex = f.CbJornada.Items.Cast(Of Object).ToList.FindIndex(Function(i) i.indice = 1)
-                f.LstPar.SetItemChecked(0, True)
-                f.Btn1.PerformClick()
-            End Sub)))
+        ConFeed(Sub() texto = Responder(Sub() EnDialogo(Of FrmLst)(Sub() Pulsar(frm.BtnFichas), AddressOf Importar_partido)))
         Assert.Matches("^¿Quieres generar[^|]*\| Archivos XML geneados[^|]*\| Proceso de obtención de fichas ha finalizado", texto)
         Assert.Equal("2-1-1-1", CStr(Valor("SELECT CONCAT(SUM(CodLV = 1), '-', SUM(CodLV = 2), '-', SUM(IDOrigen = 3), '-', (SELECT COUNT(*) FROM `08001_00_01_8001_8002`.Cambios)) FROM `08001_00_01_8001_8002`.Gol")))
         For Each s In {"POP", "PO3", "PF5"}
             Assert.Contains("NEsp=""12345""", IO.File.ReadAllText("/Drasara/PartidosXml/08001/" & s & "_08001_00_01_08001_08002.Xml"))
         Next
+    End Sub
+
+    ''' <summary>Fichas F07 of a match whose base exists: answered Yes, the base file is deleted and the base made anew from the F7.</summary>
+    <Fact>
+    Public Sub Fichas_F07_otra_vez_rehacen_la_base_del_partido()
+        Dim frm = Recargar()
+        Sql("UPDATE Calendario SET idCalElvitra = 808001, idEstado = 7 WHERE idCompe = 8001 AND idCal = 1")
+        Dim texto = ""
+        For vez = 1 To 2
+            ConFeed(Sub() texto = Responder(Sub() EnDialogo(Of FrmLst)(Sub() Pulsar(frm.BtnFichas), AddressOf Importar_partido)))
+        Next
+        Assert.Matches("\| La base de este partido ya existe[^|]*\| Archivos XML geneados[^|]*\| Proceso de obtención de fichas ha finalizado", texto)
+        Assert.Equal("3-1", CStr(Valor("SELECT CONCAT(COUNT(*), '-', SUM(CodLV = 2)) FROM `08001_00_01_8001_8002`.Gol")))
     End Sub
 End Class

@@ -3,7 +3,7 @@ Imports WindowsApplication1
 ''' <summary>
 ''' What the tests share: GSElvitra started as the menu starts it (main form FrmMain, out/Pgm as working folder
 ''' laid by ./run.sh setup), the rows of db/008 reloaded, the feed served from config/008_WindowsApplication1/www
-''' by its feed.py on port 8808 (strOMO.OMO_URL, read from the OMO setting, pointed at it), and the
+''' by its feed.py on port 8089 (the OMO setting's URL, and OPT_CNF_00001.Xml's F24 and F7 URLs), and the
 ''' answers to the message boxes. The main form is never closed.
 ''' </summary>
 Friend Module Entorno
@@ -19,12 +19,11 @@ Friend Module Entorno
                 Threading.Thread.Sleep(50)
             Next
         End If
-        strOMO.OMO_URL = "http://localhost:8808/omo"
         Return frm
     End Function
 
-    ''' <summary>Runs accion with the feed served by feed.py on port 8808 (the STATS setting's port is 8093).</summary>
-    Friend Sub ConFeed(accion As Action, Optional puerto As Integer = 8808)
+    ''' <summary>Runs accion with the feed served by feed.py on port 8089 (the STATS setting's port is 8093).</summary>
+    Friend Sub ConFeed(accion As Action, Optional puerto As Integer = 8089)
         Using srv = Process.Start(New ProcessStartInfo("python3", """" & IO.Path.Combine(Raiz, "config", "008_WindowsApplication1", "feed.py") & """ " & puerto) With {.UseShellExecute = False, .RedirectStandardError = True})
             Esperar_Puerto(puerto)
             Try
@@ -82,6 +81,15 @@ Friend Module Entorno
         Next
         Return lst
     End Function
+
+    ''' <summary>FrmLst's import of a match: competition 8001, round 1, its match ticked, then Btn1.</summary>
+    Friend Sub Importar_partido(f As FrmLst)
+        f.Refresh()
+        f.Lst1.SelectedIndex = f.Lst1.Items.Cast(Of Object).ToList.FindIndex(Function(i) i.indice = 8001)
+        f.CbJornada.SelectedIndex = f.CbJornada.Items.Cast(Of Object).ToList.FindIndex(Function(i) i.indice = 1)
+        f.LstPar.SetItemChecked(0, True)
+        f.Btn1.PerformClick()
+    End Sub
 
     ''' <summary>Runs abrir; when it shows a T (ShowDialog), paso gets it once, then it is closed.</summary>
     Friend Sub EnDialogo(Of T As Form)(abrir As Action, paso As Action(Of T))

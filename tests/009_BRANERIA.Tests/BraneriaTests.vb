@@ -9,7 +9,7 @@ Public Class BraneriaTests
         Assert.Equal("JUEGOS OLIMPICOS TOKIO", frm.Label1.Text)
         Assert.Equal(99, Nivel_Usuario)
         Assert.True(IO.Directory.Exists("/Drasara/Flash/09001"))
-        Assert.True(IO.File.Exists("/Drasara/Config/IDM_OLIMPICOS_PAISES_00.Xml"))
+        Assert.True(IO.File.Exists("/Drasara/Config/IDM_OLIMPICOS_COMPETICIONES_00.Xml"))
         ' Job 3: the export of the texts to the folder of the day.
         Dim dia = Now.ToString("yyyyMMdd")
         Assert.Contains("JPN", IO.File.ReadAllText("/Drasara/Config/" & dia & "/IDM_OLIMPICOS_PAISES_00.Xml"))
@@ -31,9 +31,13 @@ Public Class BraneriaTests
     <Fact>
     Public Sub Biografias_EscribeElFT2()
         Menu()
+        IO.File.Delete("/Drasara/Flash/09001/FT2_09001_00.Xml")
         Dim m = Guion(Sub() Menu().Button1.PerformClick(), Transmisor())
         Assert.Contains("FICHERO XML GENERADO", m)
-        Assert.NotEmpty(IO.Directory.GetFiles("/Drasara/Flash/09001", "FT2_*"))
+        ' The biography of athlete 96500 (db/009), with his birthplace and its province.
+        Dim ft2 = IO.File.ReadAllText("/Drasara/Flash/09001/FT2_09001_00.Xml")
+        Assert.True(ft2.Contains("IDDEPORTISTA=""96500""") AndAlso ft2.Contains("LOCNAC=""Setagaya (Tokio)"""), m)
+        Assert.Contains("<![CDATA[Nadador japonés de 100 m libre.]]>", ft2)
     End Sub
 
     <Fact>
@@ -73,14 +77,16 @@ Public Class BraneriaTests
     End Sub
 
     <Fact>
-    Public Sub Mantenimiento_ModificaElCampeonatoYAnadeUnaCategoria()
+    Public Sub Mantenimiento_ModificaElCampeonatoYAnadeUnaCategoriaYUnRecord()
         Menu()
         Sql("DELETE FROM Conceptos WHERE idTipo = 41 AND nbConcepto = 'CATEGORIA 9001'")
+        Sql("DELETE FROM Noticias WHERE idSeccion = 7004 AND idDeporte = 9001")
         Dim m = Guion(Sub() BRANERIA.My.MyProject.Forms.FrmMain.ShowDialog(), Acceso(),
                       Paso(Of FrmMain)(Function(f)
                                            If bActivateMain OrElse Application.OpenForms.OfType(Of FrmAcceso)().Any() Then Return False
                                            f.BtnDefinir.PerformClick()
                                            f.btnCat.PerformClick()
+                                           f.btnRec.PerformClick()
                                            f.Close()
                                            Return True
                                        End Function),
@@ -97,7 +103,18 @@ Public Class BraneriaTests
                                                f.btnAñadir.PerformClick()
                                                  f.Close()
                                                  Return True
-                                             End Function))
+                                             End Function),
+                      Paso(Of FrmRecords)(Function(f)
+                                              Dim elegir = Sub(cb As ComboBox, id As Integer) cb.SelectedIndex = cb.Items.Cast(Of Object).ToList().FindIndex(Function(x) CInt(x.indice) = id)
+                                              elegir(f.cbDep, 9001) : elegir(f.cbMod, 1) : elegir(f.cbPru, 9001)
+                                              ' The record type of db/009 (Conceptos 45).
+                                              elegir(f.cbTipo, 9001) : elegir(f.cbPais, 9001)
+                                              f.txtJug.Text = "Taro Yamada" : f.txtMar.Text = "47.02" : f.txtLug.Text = "Tokio" : f.txtFec.Text = "25-07-2021"
+                                              f.btnAñadir.PerformClick()
+                                              f.Close()
+                                              Return True
+                                          End Function))
+        Assert.True("Taro Yamada" = CStr(Valor("SELECT SubTitulo FROM Noticias WHERE idSeccion = 7004 AND idDeporte = 9001 AND idCompe = 9001 AND idAccion = 9001")), m)
         Assert.Equal("TOKIO 2020 (9001)", CStr(Valor("SELECT nbCompeOficial FROM Competiciones WHERE idCompe = 9001")))
         Assert.Equal("9001#7#1", CStr(Valor("SELECT InfoAdicional FROM Competiciones WHERE idCompe = 9001")))
         Assert.Equal("1", CStr(Valor("SELECT Where_In FROM Conceptos WHERE idTipo = 41 AND nbConcepto = 'CATEGORIA 9001'")))
@@ -207,7 +224,7 @@ Public Class BraneriaTests
                                           End Function))
         Assert.Contains("Idiomas a generar actualizados", m)
         Assert.Equal(1, CInt(Valor("SELECT idTipoParticipante FROM Conceptos WHERE idTipo = 46 AND idConcepto = 0")))
-        Assert.True(IO.File.Exists("/Drasara/Config/IDM_OLIMPICOS_PAISES_00.Xml"))
+        Assert.True(IO.File.Exists("/Drasara/Config/IDM_OLIMPICOS_COMPETICIONES_00.Xml"))
     End Sub
 
     <Fact>

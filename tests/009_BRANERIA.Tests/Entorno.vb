@@ -118,14 +118,18 @@ Friend Module Entorno
         Dim frm = BRANERIA.My.MyProject.Forms.FrmMenu
         If Not Arrancado Then
             Arrancado = True
-            ' The language files and the Stats API, served as the program downloads them.
-            For Each f In IO.Directory.GetFiles("/Drasara/Config", "IDM_OLIMPICOS_*_00.Xml")
-                IO.File.Delete(f)
+            ' A language file that the program downloads (the others, laid by setup, are read by Button3 below first).
+            IO.File.Delete("/Drasara/Config/IDM_OLIMPICOS_COMPETICIONES_00.Xml")
+            ' Button3 below puts the texts of the event and of the Catalan sport back; modality 1 is stored without its English name.
+            Sql("DELETE FROM Conceptos WHERE idTipo IN (63, 64, 65, 66, 77) AND idConcepto = 9001")
+            Sql("REPLACE INTO Conceptos (idTipo, idConcepto, nbConcepto) VALUES (90, 1, 'Masculino')")
+            ' On the ports of CFG_MYSQL_CONNECTION.Xml: URLConfiguraciones/url (8089) and STATSJO (PUERTO). The servers stop
+            ' with this test process (ProcessExit does not run when the test host is ended).
+            For Each p In {8089, PUERTO}
+                Process.Start(New ProcessStartInfo("sh", "-c ""(while kill -0 " & Process.GetCurrentProcess().Id & " 2>/dev/null; do sleep 1; done; kill $$) & " &
+                              "exec python3 -m http.server " & p & " --bind 127.0.0.1 --directory '" &
+                              IO.Path.Combine(Raiz, "config", "009_BRANERIA", "www") & "' 2>/dev/null""") With {.UseShellExecute = False})
             Next
-            ' The server stops with this test process (ProcessExit does not run when the test host is ended).
-            Process.Start(New ProcessStartInfo("sh", "-c ""(while kill -0 " & Process.GetCurrentProcess().Id & " 2>/dev/null; do sleep 1; done; kill $$) & " &
-                          "exec python3 -m http.server " & PUERTO & " --bind 127.0.0.1 --directory '" &
-                          IO.Path.Combine(Raiz, "config", "009_BRANERIA", "www") & "' 2>/dev/null""") With {.UseShellExecute = False})
             Threading.Thread.Sleep(1000)
             Environment.CurrentDirectory = IO.Path.Combine(Raiz, "out", "Pgm")
             Guion(Sub()
@@ -134,11 +138,11 @@ Friend Module Entorno
                   End Sub,
                   Acceso(),
                   Paso(Of FrmMain)(Function(f)
-                                       ' URLConfiguraciones/url names the suite's web server: the tests serve it here.
-                                       paramGenerales.urlDescargaConfig = "http://localhost:" & PUERTO
                                        Dim b = f.FrameCamp.Controls.OfType(Of Button)().FirstOrDefault(Function(x) CStr(x.Tag) = "9001")
                                        If b Is Nothing Then Return False
-                                       ' Job 3 (level 99): the DB texts exported to c:\drasara\config\<yyyymmdd>\.
+                                       ' Job 3, right after the login: the language files back into Conceptos (Button3); then
+                                       ' (level 99) the DB texts exported to c:\drasara\config\<yyyymmdd>\.
+                                       f.Button3.PerformClick()
                                        f.BtnEspeciales.PerformClick()
                                        b.PerformClick()
                                        Return True

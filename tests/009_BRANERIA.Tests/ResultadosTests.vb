@@ -68,26 +68,26 @@ Public Class ResultadosTests
         Dim dia = "/Drasara/Config/" & Now.ToString("yyyyMMdd") & "/IDM_OLIMPICOS_"
         IO.File.Delete(dia & "FASES_STATS_00.Xml")
         IO.File.Delete(dia & "SERIES_STATS_00.Xml")
-        Sql("DELETE FROM Conceptos WHERE idTipo = 63 AND idConcepto = 9001")
-        ' Modality 1 (men) already stored without its English name: updated from the file.
-        Sql("REPLACE INTO Conceptos (idTipo, idConcepto, nbConcepto) VALUES (90, 1, 'Masculino')")
         Dim m = Guion(Sub() BRANERIA.My.MyProject.Forms.FrmMain.ShowDialog(), Acceso(),
                       Paso(Of FrmMain)(Function(f)
                                            If bActivateMain OrElse Application.OpenForms.OfType(Of FrmAcceso)().Any() Then Return False
                                            f.Button1.PerformClick()
-                                           f.Button3.PerformClick()
                                            f.Button2.PerformClick()
                                            f.Close()
-                                           ' FrmMain read the configured URL again: the tests' server, as Menu() sets it.
-                                           paramGenerales.urlDescargaConfig = "http://localhost:" & PUERTO
                                            Return True
                                        End Function))
         ' Button1: phase and heat 9001 (db/009) are not in the downloaded files (config/009_BRANERIA/www): added.
         Assert.Contains("<idFase>9001</idFase>", IO.File.ReadAllText(dia & "FASES_STATS_00.Xml"))
         Assert.Contains("<idSerie>9001</idSerie>", IO.File.ReadAllText(dia & "SERIES_STATS_00.Xml"))
-        ' Button3: the event's texts of the Castellano file, back in Conceptos (63 = events, language 0).
-        Assert.True("100 m libre" = CStr(Valor("SELECT nbConcepto FROM Conceptos WHERE idTipo = 63 AND idConcepto = 9001")), m)
+        ' Button3, pressed by Menu() right after the login (before a championship is picked): the event's texts of the
+        ' Castellano file back in Conceptos (63 = events, language 0), the modality's English name, and those of the Italian,
+        ' German and Catalan files (64-66 events, 77 Catalan sports; config/009_BRANERIA/www).
+        Assert.True("100 m libre" = CStr(Valor("SELECT nbConcepto FROM Conceptos WHERE idTipo = 63 AND idConcepto = 9001")), MensajesArranque)
         Assert.Equal("Men", CStr(Valor("SELECT nbConceptoING FROM Conceptos WHERE idTipo = 90 AND idConcepto = 1")))
+        Assert.DoesNotContain("FileNotFoundException", MensajesArranque)
+        Assert.DoesNotContain("NullReferenceException", MensajesArranque)
+        Assert.Equal("100 m stile libero|100 m Freistil|100 m lliures|Natació",
+                     CStr(Valor("SELECT GROUP_CONCAT(nbConcepto ORDER BY idTipo SEPARATOR '|') FROM Conceptos WHERE idTipo IN (64, 65, 66, 77) AND idConcepto = 9001")))
         ' Button2: championship 11027 (db/009) copied onto 11021: its agenda row under a new id, the result and live note
         ' that row keeps, the calendar, headline and latest-news notes, InfoAdicional.
         Assert.Contains("Fin del proceso", m)

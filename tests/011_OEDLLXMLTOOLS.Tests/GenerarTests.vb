@@ -48,7 +48,6 @@ Public Class GenerarTests
     <Fact>
     Public Sub FCP_Pilotos()
         Dim s As String = ""
-        Directory.CreateDirectory(BASE & "/Flash/11002")
         Assert.Equal(0S, Generar("FCP", "COM=11002", s))
         ' Statistics from HistoricoF1 (stubs/ADODB: MariaDB historicof1), its Jet "COUNT (x)" included.
         Dim est = XDocument.Load(BASE & "/Flash/11002/FCP_11002.Xml").Root.Descendants("est").ToDictionary(Function(e) e.@name, Function(e) e.@Value)

@@ -78,7 +78,9 @@ Public Class FacturacionTests
                                                                       fac.txt_FechaHasta.Text = "05-2024"
                                                                       fac.btnBuscar.PerformClick()
                                                                   End Sub))
+                Buscar(fac, 4, 201, "05-2024")
                 Buscar(fac, 5, 1, "05-2024")
+                Assert.Equal(51, fac.dgvFac.ColumnCount)
                 Assert.Equal("Total: 255,00", fac.StatusStrip_BASE.Text)
                 Assert.Equal("Clientes: 2", fac.StatusStrip_IRPF.Text)
                 Assert.Equal("TOTAL", fac.dgvFac.Item(0, 0).Value)
@@ -89,5 +91,6 @@ Public Class FacturacionTests
         Assert.Contains("FACTURACIÓN DE SERVICIOS DE CLIENTES", xls)
         Assert.Contains(">155,00<", xls)
         Assert.Contains(">Radio Sur<", xls)
+        Assert.DoesNotContain("García Pérez", xls)
     End Sub
 End Class

@@ -72,6 +72,13 @@ Public Class DalmeNexTests
     End Sub
 
     <Fact>
+    Public Sub Narracion_muestra_los_textos_de_GS_IDM()
+        Dim textos = Textos_Ventana(Narracion())
+        Assert.Contains("Suspender", textos)   ' MnSuspender, como en su diseño
+        Assert.DoesNotContain(textos, Function(t) Text.RegularExpressions.Regex.IsMatch(t, "Texto \d"))
+    End Sub
+
+    <Fact>
     Public Sub Estadisticas_finales_se_cargan_de_MySQL()
         Dim f = Narracion()
         Dim textos = Guion(Sub() f.MnCargarestFinales.PerformClick())

@@ -159,6 +159,7 @@ Public Class MantenimientoTests
                         Assert.Contains("DADOS DE ALTA: 2", Responder(Sub() u.btnCopiarServicios.PerformClick()))
                     End Sub)
                 Assert.Equal(2L, Valor("SELECT COUNT(*) FROM Servicios WHERE idCliente = 18002 AND idCompe = 18001"))
+                Assert.Equal("CSF", Valor("SELECT SiglasProducto FROM Servicios WHERE idCliente = 18002 AND idProducto = 18002"))
 
                 EnDialogo(Of frmServicios_UTIL)(ser.btnBorrarServicios,
                     Sub(u)

@@ -11,6 +11,11 @@ Friend Module Entorno
     Friend Function Menu() As frmMenu
         Dim frm = QUAMETEC.My.MyProject.Forms.frmMenu
         If Not frm.Visible Then
+            ' Its command line, as the menu (029) gives it to the programs it starts.
+            Dim menu029 As New OE_MENU_PROGRAMAS.frmMenu
+            menu029.Show()
+            menu029.Close()
+            AddHandler frm.Load, Sub() LineaComandos = OE_MENU_PROGRAMAS.sParamUser
             Environment.CurrentDirectory = IO.Path.Combine(Raiz, "out", "Pgm")
             frm.Show()
             For i = 1 To 20

@@ -33,8 +33,8 @@ Public Class QuametecTests
                 Elegir(r.cbEstado, 7)
                 r.btnAceptar.PerformClick()
                 ' Job 4: the XML of what was saved, at this machine's transmitter (its Online folder).
-                IO.Directory.CreateDirectory("/Drasara/Flash/22001")
-                IO.File.Delete("/Drasara/Flash/22001/CNC_22001.Xml")
+                ' The program makes the folder on the server drive of its command line (SERVIDOR).
+                If IO.Directory.Exists("/Drasara/Flash/22001") Then IO.Directory.Delete("/Drasara/Flash/22001", True)
                 r.btnTransmisor.PerformClick()
                 Clic(r.dgvTrans, Fila(r.dgvTrans, "Maquina", Environment.MachineName.ToUpper()))
                 r.btnXml.PerformClick()

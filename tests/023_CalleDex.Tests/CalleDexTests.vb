@@ -4,6 +4,7 @@ Imports CalleDex
 ''' Los trabajos de CalleDex desde su arranque (FrmMenu) hasta lo que escriben: la copia de la carrera, los XML en
 ''' el directorio online, la copia en Noticias, los comentarios bajados en Comentarios.
 ''' </summary>
+<TestCaseOrderer("CalleDex.Tests.Orden", "023_CalleDex.Tests")>
 Public Class CalleDexTests
 
     ''' <summary>El menú arrancado como lo arranca el programa, con el deporte Automovilismo elegido.</summary>
@@ -30,7 +31,7 @@ Public Class CalleDexTests
     End Function
 
     ''' <summary>Btn_Compe: elige competición, fecha y carrera; pasos da lo que se hace en las ventanas que siguen.</summary>
-    Private Shared Function Carrera(compe As String, ParamArray pasos() As KeyValuePair(Of Type, Action(Of Form))) As String
+    Private Shared Function Carrera(compe As String, fecha As String, ParamArray pasos() As KeyValuePair(Of Type, Action(Of Form))) As String
         Dim frm = Menu()
         ' Cada carrera se narra en una sesión del programa (sus menús Salir acaban con End): empieza sin tablas.
         ' (bActivate no se toca: FrmMain.Load lo pone a False y FrmMenu.Paint, visible aquí, lo comparte.)
@@ -38,7 +39,7 @@ Public Class CalleDexTests
         Dim todos As New List(Of KeyValuePair(Of Type, Action(Of Form)))
         todos.Add(Paso(Of FrmSelBDC)(Sub(f)
                                          Marcar(f.LstDescripcion, compe)
-                                         Marcar(f.CbFechas, "10-03-2024")
+                                         Marcar(f.CbFechas, fecha)
                                          f.List1.SelectedIndex = 0
                                          f.BtnActivar.PerformClick()
                                      End Sub))
@@ -115,7 +116,7 @@ Public Class CalleDexTests
     <Fact>
     Public Sub CarreraF1_GuardaLaCarreraEnviaLosXmlYGuardaLosComentariosBajados()
         Limpiar(23001)
-        Carrera("Formula 1 023",
+        Carrera("Formula 1 023", "10-03-2024",
                 Transmisor("TRANSMISOR23"),
                 Paso(Of FrmTipoPartido)(Sub(f)
                                             Marcar(f.CbMaquinas, "Carrera")
@@ -149,7 +150,7 @@ Public Class CalleDexTests
         ' La clave de cada envío acaba en el id de la máquina transmisora (REMOTO23 = 23002).
         Sql("DELETE FROM Envios_Ficheros WHERE idFicheroEnviado LIKE '%23002'")
         Sql("DELETE FROM Envios_Resultados WHERE TipoEnvio LIKE '%23002'")
-        Dim msgs = Carrera("Indycar 023",
+        Dim msgs = Carrera("Indycar 023", "10-03-2024",
                 Transmisor("REMOTO23"),
                 Paso(Of FrmTipoPartido)(Sub(f)
                                             Marcar(f.CbMaquinas, "Carrera")
@@ -173,13 +174,13 @@ Public Class CalleDexTests
         Assert.True(CInt(Valor("SELECT COUNT(*) FROM Envios_Ficheros WHERE idFicheroEnviado LIKE '%23002' AND FicheroEnviado LIKE '%Salida en Indy 023%'")) > 0)
     End Sub
 
-    <Fact>
-    Public Sub Ciclismo_NarraLaEtapaYLaEnviaAlDirectorioOnline()
+    ''' <summary>La etapa de Vuelta 023 de esa fecha narrada en FrmCiclismo: en su pantalla se hace enLaEtapa y se cierra.</summary>
+    Private Shared Sub Etapa(fecha As String, enLaEtapa As Action(Of FrmCiclismo))
         Limpiar(23002)
         Menu()
         DeporteElegido = DEP_CICLISMO_MAS   ' el deporte que se elige al arrancar
         Try
-            Carrera("Vuelta 023",
+            Carrera("Vuelta 023", fecha,
                     Transmisor("TRANSMISOR23"),
                     Paso(Of FrmTipoPartido)(Sub(f)
                                                 f._OptionSitio_2.Checked = True
@@ -188,25 +189,54 @@ Public Class CalleDexTests
                                             End Sub),
                     Paso(Of FrmCiclismo)(Sub(f)
                                              Esperar(40)
-                                             f.G2_Enviar.PerformClick()
+                                             enLaEtapa(f)
                                              f.Timer1.Enabled = False
                                              Terminar(f)
                                          End Sub))
         Finally
             DeporteElegido = DEP_MOTOR_F1
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub Ciclismo_NarraLaEtapaYLaEnviaAlDirectorioOnline()
+        Dim textos As List(Of String) = Nothing, equipos As List(Of String) = Nothing
+        Etapa("10-03-2024", Sub(f)
+                                textos = Textos_Ventana(f)
+                                equipos = f.LstEquipos.Items.Cast(Of Object).Select(Function(x) x.ToString()).ToList()
+                                f.G2_Enviar.PerformClick()
+                            End Sub)
         Assert.Equal(1, iTipoCarrera)
         Assert.Equal(50, NKMs)
         Assert.NotEmpty(IO.Directory.GetFiles(Drasara("Online"), "*_23002*"))
         Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM Noticias WHERE idSeccion = 10000 AND idCompe = 23002")))
+        ' Los equipos llevan su nombre de la temporada (EquiposTemporadas.nbEquipoTem); los textos, los de GS_IDM_00025.
+        Assert.Contains("E23A - Equipo ciclista 023 A", equipos)
+        Assert.Contains("Comentarios", textos)   ' MnComentario, como en su diseño
+        Assert.DoesNotContain(textos, Function(t) Text.RegularExpressions.Regex.IsMatch(t, "Texto \d"))
+    End Sub
+
+    <Fact>
+    Public Sub Ciclismo_EtapaSinComentariosDeLaRedaccionSigueEnMarcha()
+        ' La redacción no tiene fichero de la etapa 6 (responde 404): el hilo de comentarios lo deja y sigue con su vuelta.
+        Dim vivo = False
+        Etapa("11-03-2024", Sub(f)
+                                Dim hilo = CType(GetType(ClassThread).GetField("workerThread", Reflection.BindingFlags.Instance Or
+                                                 Reflection.BindingFlags.NonPublic).GetValue(ThreadComentarios), Threading.Thread)
+                                Dim n = 0
+                                Do Until n > 200 OrElse Not hilo.IsAlive OrElse (hilo.ThreadState And Threading.ThreadState.WaitSleepJoin) <> 0
+                                    Esperar(1) : n += 1   ' hasta que, bajada la primera vez, espere la siguiente (o acabe)
+                                Loop
+                                vivo = hilo.IsAlive
+                            End Sub)
+        Assert.True(vivo)
+        Assert.Null(Fichero("Comentarios/comentarios_idm_0_23002_6.Xml"))
     End Sub
 
     <Fact>
     Public Sub GenerarTodosLosXml_RehaceLosDeLasCarrerasGuardadasEnNoticias()
+        ' Lo primero tras el arranque (Orden), sin carrera abierta: la carrera que se rehace es la salvada en db/023.
         Dim frm = Menu()
-        If CInt(Valor("SELECT COUNT(*) FROM Noticias WHERE idSeccion = 10000 AND idCompe = 23001")) = 0 Then
-            CarreraF1_GuardaLaCarreraEnviaLosXmlYGuardaLosComentariosBajados()   ' la carrera guardada que se rehace
-        End If
         IO.File.Delete(Drasara("Online") & "/POB_23001_03.Xml")
         Dim msgs = Guion(Sub() frm.Btn_Compe.PerformClick(),
                          Paso(Of FrmSelBDC)(Sub(f)
@@ -292,4 +322,12 @@ Public Class CalleDexTests
         Assert.Equal(30000, fila("Capacidad"))
         Assert.NotEmpty(msgs)
     End Sub
+End Class
+
+''' <summary>Orden de los tests: "Generar todos los XML" el primero (justo tras el arranque), los demás por nombre.</summary>
+Public Class Orden
+    Implements Xunit.Sdk.ITestCaseOrderer
+    Public Function OrderTestCases(Of T As Xunit.Abstractions.ITestCase)(casos As IEnumerable(Of T)) As IEnumerable(Of T) Implements Xunit.Sdk.ITestCaseOrderer.OrderTestCases
+        Return casos.OrderBy(Function(c) If(c.TestMethod.Method.Name.StartsWith("GenerarTodosLosXml"), 0, 1)).ThenBy(Function(c) c.TestMethod.Method.Name)
+    End Function
 End Class

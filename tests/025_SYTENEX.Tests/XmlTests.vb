@@ -77,8 +77,7 @@ Public Class XmlTests
 
     <Fact>
     Public Sub Xmls_Fichas_De_Pilotos_F1()
-        Directory.CreateDirectory("/Drasara/Flash/11002")
-        File.Delete("/Drasara/Flash/11002/FCP_11002.Xml")
+        If Directory.Exists("/Drasara/Flash/11002") Then Directory.Delete("/Drasara/Flash/11002", True)   ' FCP makes its competition's folder
         Generar(Principal().MnLstF1, 11002)
         Assert.Contains("Pedro Piloto", File.ReadAllText("/Drasara/Flash/11002/FCP_11002.Xml"))
     End Sub

@@ -30,10 +30,10 @@ Friend Module Entorno
     End Function
 
     ''' <summary>
-    ''' Writes a small program carpeta/nombre.exe that writes marca and its arguments to salida: the
-    ''' stand-in of a suite program for the launch checks.
+    ''' Writes a small program carpeta/nombre.exe that writes marca and its arguments to salida (then runs on
+    ''' for ms milliseconds): the stand-in of a suite program for the launch checks.
     ''' </summary>
-    Friend Sub Programa(carpeta As String, nombre As String, marca As String, salida As String)
+    Friend Sub Programa(carpeta As String, nombre As String, marca As String, salida As String, Optional ms As Integer = 0)
         Dim ab = AppDomain.CurrentDomain.DefineDynamicAssembly(New AssemblyName(nombre), AssemblyBuilderAccess.Save, carpeta)
         Dim tb = ab.DefineDynamicModule(nombre, nombre & ".exe").DefineType("Programa", TypeAttributes.Public)
         Dim main = tb.DefineMethod("Main", MethodAttributes.Public Or MethodAttributes.Static, GetType(Void), {GetType(String())})
@@ -45,6 +45,8 @@ Friend Module Entorno
         il.Emit(OpCodes.Call, GetType(String).GetMethod("Join", {GetType(String), GetType(String())}))
         il.Emit(OpCodes.Call, GetType(String).GetMethod("Concat", {GetType(String), GetType(String)}))
         il.Emit(OpCodes.Call, GetType(IO.File).GetMethod("WriteAllText", {GetType(String), GetType(String)}))
+        il.Emit(OpCodes.Ldc_I4, ms)
+        il.Emit(OpCodes.Call, GetType(Threading.Thread).GetMethod("Sleep", {GetType(Integer)}))
         il.Emit(OpCodes.Ret)
         tb.CreateType()
         ab.SetEntryPoint(main, PEFileKinds.ConsoleApplication)

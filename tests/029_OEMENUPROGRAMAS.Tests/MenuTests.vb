@@ -10,7 +10,7 @@ Public Class MenuTests
         Boton(frm, "btn_BBDD").PerformClick()
         Assert.True(frmMEN_BBDD.Visible)
         Assert.False(frmMEN_MNTO.Visible)
-        Assert.Matches("^SERVIDOR=c:&MODOTRABAJO=2&IDUSER=\d+&NIVELUSER=-?\d+$", sParamUser)
+        Assert.Matches("^&SERVIDOR=c:&MODOTRABAJO=2&IDUSER=\d+&NIVELUSER=-?\d+$", sParamUser)
         Assert.Equal("http://localhost:8089", paramGenerales.urlDescargaConfig)
     End Sub
 
@@ -23,6 +23,19 @@ Public Class MenuTests
         Boton(frmMEN_RES, "btn_RES_TAREAS").PerformClick()
         Esperar(5000, Function() IO.File.Exists(salida))
         Assert.Equal("QUAMETEC " & sParamUser & "&OPCION=9", IO.File.ReadAllText(salida))
+    End Sub
+
+    <Fact>
+    Public Sub UnProgramaYaArrancadoNoArrancaOtraVez()
+        Boton(Menu(), "btn_MNTO").PerformClick()
+        Dim salida = IO.Path.Combine(Temporal, "evrazo.txt")
+        IO.File.Delete(salida)
+        Programa(IO.Path.Combine(Temporal, "Pgm"), "EVRAZO", "EVRAZO", salida, 30000)
+        Boton(frmMEN_MNTO, "btn_MNTO_TAR").PerformClick()
+        Esperar(5000, Function() IO.File.Exists(salida))
+        Dim textos = ConMensajes(Sub() Boton(frmMEN_MNTO, "btn_MNTO_TAR").PerformClick())
+        Process.GetProcessById(RetVal).Kill()
+        Assert.Contains(textos, Function(t) t.Contains("Programa ya arrancado"))
     End Sub
 
     <Fact>
@@ -48,7 +61,7 @@ Public Class MenuTests
                 Dim textos = ConMensajes(Sub() Boton(frmMEN_TOOLS, "btn_02").PerformClick())
                 Esperar(5000, Function() IO.File.Exists(salida))
                 Assert.Empty(textos)
-                Assert.StartsWith("nueva SERVIDOR=", IO.File.ReadAllText(salida))
+                Assert.StartsWith("nueva &SERVIDOR=", IO.File.ReadAllText(salida))
             Finally
                 frm.chkCopiar.Checked = False
                 servidor.Kill()
@@ -133,6 +146,14 @@ Public Class MenuTests
                 Dim textos = ConMensajes(Sub() frm.btn_Enviar.PerformClick())
                 Assert.Contains(textos, Function(t) t.Contains("FICHERO ENVIADO"))
                 Assert.Equal(IO.File.ReadAllText("/Drasara/Config/CFG_MYSQL_CONNECTION.Xml"), IO.File.ReadAllText(subido))
+                ' A file picked with the Carpeta dialog (a "/" path under Mono) goes up under its own name.
+                IO.File.Delete(subido)
+                Contestar(Sub() frm.btn_Carpeta.PerformClick(), otra:=Modales(Sub(d)
+                                                                                  d.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = "/Drasara/Config/CFG_MYSQL_CONNECTION.Xml"
+                                                                                  CType(d.AcceptButton, Button).PerformClick()
+                                                                              End Sub))
+                textos = ConMensajes(Sub() frm.btn_Enviar.PerformClick())
+                Assert.True(IO.File.Exists(subido), frm.txt_Fichero.Text & ": " & String.Join(" ", textos))
                 frm.Close()
             Finally
                 ftp.Kill()

@@ -69,6 +69,7 @@ Public Class HistoricoTests
     Sub Todas_las_competiciones_del_combo()
         Dim f = CType(Arrancar(""), frmCarga)
         Elegir(f.cbDep, 10)
+        Assert.Equal("Motociclismo", Trim(f.cbDep.Text))   ' sport 10; 11 is Formula 1
         Elegir(f.cbTem, T)
         Elegir(f.cbCom, -99)
         Responder(Sub() f.btnCarga_RES.PerformClick())

@@ -8,6 +8,8 @@ Imports LanlaRa
 Public Class LanlaRaTests
     Private Shared ReadOnly Raiz As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
     Private Const CADENA As String = "DRIVER={MariaDB Unicode};SERVER=localhost;UID=drasara;PWD=drasara"
+    ''' <summary>What the InputBoxes are given.</summary>
+    Private Shared Entrada As String
 
     Private Shared Function Valor(texto As String) As Object
         Using cn As New OdbcConnection(CADENA)
@@ -53,11 +55,17 @@ Public Class LanlaRaTests
                     End If
                 Next
             End Sub
-        ' Message boxes are answered Yes by a timer of their own, which also ticks while paso waits on one.
+        ' Message boxes are answered Yes (InputBoxes, Entrada) by a timer of their own, which also ticks while paso waits on one.
         Dim tmrMsg As New Timer With {.Interval = 200}
         AddHandler tmrMsg.Tick, Sub()
-                                    For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name.Contains("MessageBox")).ToList()
-                                        f.DialogResult = DialogResult.Yes
+                                    For Each f In Application.OpenForms.Cast(Of Form)().ToList()
+                                        If f.GetType().Name.Contains("MessageBox") Then
+                                            f.DialogResult = DialogResult.Yes
+                                        ElseIf f.GetType() Is GetType(Form) AndAlso f.Controls.OfType(Of TextBox)().Any() Then
+                                            ' Visual Basic's InputBox on Mono is a Form with a text box.
+                                            f.Controls.OfType(Of TextBox)().First().Text = Entrada
+                                            f.DialogResult = DialogResult.OK
+                                        End If
                                     Next
                                 End Sub
         tmrMsg.Start()
@@ -109,7 +117,7 @@ Public Class LanlaRaTests
                        ofrecidos = f.Lst1.CheckedItems.Count
                        f.BtnALista.PerformClick()
                    End Sub)
-        Assert.Equal(1, ofrecidos)
+        Assert.Equal(2, ofrecidos)
         Assert.Equal(1, CInt(Valor("SELECT EstadoImportacion FROM baseimportacionesf24.Partidos WHERE IdCompeticion = 38001 AND IdPartido = 1")))
     End Sub
 
@@ -136,26 +144,35 @@ Public Class LanlaRaTests
         Assert.Equal(2, CInt(Valor("SELECT TipoImportacion FROM baseimportacionesf24.Partidos WHERE IdCompeticion = 38001 AND IdPartido = 1")))
     End Sub
 
-    ''' <summary>Comenzar: the F24 file of a finished match is archived and imported into its match database, where
-    ''' 037 (run by the importer) writes the moves; the live POP and final PF5 XML reach Online; the list row ends imported.</summary>
-    <Fact>
-    Public Sub Comenzar_importa_el_F24_del_partido()
+    ''' <summary>Removes match 38001/1's databases and files (its POL base, its copies on GSMIX038) and the archived F24.</summary>
+    Private Shared Sub Borrar_Partido()
         Valor("DROP DATABASE IF EXISTS `38001_01_01_38001_38002`")
+        Valor("DROP DATABASE IF EXISTS `pol_38001_01_01_38001_38002`")
         For Each f In IO.Directory.GetFiles("/Drasara", "*38001_01_01_38001_38002*", IO.SearchOption.AllDirectories).Concat(
                       IO.Directory.GetFiles("/Drasara", "*_F24_38501.Xml", IO.SearchOption.AllDirectories))
             IO.File.Delete(f)
         Next
-        Importador(Sub(f)
-                       IO.Directory.CreateDirectory("/Drasara/F24")
-                       IO.File.Copy(IO.Path.Combine(Raiz, "config", "038_LanlaRa", "F24_38501.Xml"), "/Drasara/F24/F24_38501.Xml", True)
-                       f.BtnComenzar.PerformClick()
-                       For i = 1 To 1200
-                           If Not IO.File.Exists("/Drasara/F24/F24_38501.Xml") AndAlso f.Timer1.Enabled Then Exit For
-                           Application.DoEvents()
-                           Threading.Thread.Sleep(50)
-                       Next
-                       f.BtnDetener.PerformClick()
-                   End Sub)
+    End Sub
+
+    ''' <summary>Puts the F24 of match 1 in the F24 folder, presses Comenzar until its pass is done, then Detener.</summary>
+    Private Shared Sub Importar_F24(f As FrmPartidos)
+        IO.Directory.CreateDirectory("/Drasara/F24")
+        IO.File.Copy(IO.Path.Combine(Raiz, "config", "038_LanlaRa", "F24_38501.Xml"), "/Drasara/F24/F24_38501.Xml", True)
+        f.BtnComenzar.PerformClick()
+        For i = 1 To 1200
+            If Not IO.File.Exists("/Drasara/F24/F24_38501.Xml") AndAlso f.Timer1.Enabled Then Exit For
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        Next
+        f.BtnDetener.PerformClick()
+    End Sub
+
+    ''' <summary>Comenzar: the F24 file of a finished match is archived and imported into its match database, where
+    ''' 037 (run by the importer) writes the moves; the live POP and final PF5 XML reach Online; the list row ends imported.</summary>
+    <Fact>
+    Public Sub Comenzar_importa_el_F24_del_partido()
+        Borrar_Partido()
+        Importador(AddressOf Importar_F24)
         Assert.Equal("2|7|1 - 0", Valor("SELECT CONCAT(EstadoImportacion, '|', Estado, '|', Resultado) FROM baseimportacionesf24.Partidos WHERE IdCompeticion = 38001 AND IdPartido = 1"))
         Assert.Single(IO.Directory.GetFiles("/Drasara", "*_F24_38501.Xml", IO.SearchOption.AllDirectories))
         Assert.Equal("2 22", Valor("SELECT CONCAT((SELECT COUNT(*) FROM `38001_01_01_38001_38002`.JugadasFlow), ' ', (SELECT COUNT(*) FROM `38001_01_01_38001_38002`.Alineacion))"))
@@ -163,5 +180,41 @@ Public Class LanlaRaTests
             Dim sRuta = IO.Path.Combine("/Drasara/Online", sXml & "_38001_01_01_38001_38002.Xml")
             Assert.Contains("EP=""7"" GL=""1"" GV=""0""", IO.File.ReadAllText(sRuta))
         Next
+    End Sub
+
+    ''' <summary>Modif. Servicios partido (5003): of two matches with the same services, each takes the ones given to it.</summary>
+    <Fact>
+    Public Sub Servicios_van_al_partido_elegido()
+        Importador(Sub(f)
+                       For Each sPar In {"2POP,PF5,EST", "1PO2,PF5"}
+                           f.MnServicios.PerformClick()
+                           Entrada = sPar.Substring(1)
+                           f.CbEstados.SelectedIndex = f.CbEstados.Items.Cast(Of Object).ToList().FindIndex(Function(it) it.indicealfa = sPar.Substring(0, 1))
+                       Next
+                   End Sub)
+        Assert.Equal("1:PO2,PF5|2:POP,PF5,EST", Valor("SELECT GROUP_CONCAT(IdPartido, ':', Servicios ORDER BY IdPartido SEPARATOR '|') FROM baseimportacionesf24.Partidos"))
+    End Sub
+
+    ''' <summary>Mover partido (5004): an imported GsMix match's last good base and its POL base go to GSMIX038's disk,
+    ''' whose competition base registers the match.</summary>
+    <Fact>
+    Public Sub Mover_partido_lo_lleva_a_la_otra_maquina()
+        Borrar_Partido()
+        Importador(Sub(f)
+                       f.MnTipoImportacion.PerformClick()
+                       f.Lst1.SetItemChecked(0, True)
+                       f.CbEstados.SelectedIndex = 1
+                       f.BtnEstado.PerformClick()
+                       Importar_F24(f)
+                       Valor("DELETE FROM partidos38001.BasesDeDatos")
+                       f.MoverPartidoToolStripMenuItem.PerformClick()
+                       f.Lst1.SetItemChecked(0, True)
+                       f.CbEstados.SelectedIndex = f.CbEstados.Items.Cast(Of Object).ToList().FindIndex(Function(it) it.nombre = "GSMIX038")
+                       f.BtnEstado.PerformClick()
+                   End Sub)
+        For Each sBase In {"", "POL_"}
+            Assert.True(IO.File.Exists("/Drasara/D038/Drasara/Partidos/38001/" & sBase & "38001_01_01_38001_38002.Mdb"), sBase)
+        Next
+        Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM partidos38001.BasesDeDatos WHERE Nombre = 'c:\\Drasara\\Partidos\\38001_01_01_38001_38002.Mdb'")))
     End Sub
 End Class

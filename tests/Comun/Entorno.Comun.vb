@@ -47,6 +47,21 @@ Friend Module Comun
                            Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f))))
     End Function
 
+    ''' <summary>The texts a window holds: its own, its controls' at every level and its menu items'.</summary>
+    Friend Function Textos_Ventana(c As Control) As List(Of String)
+        Dim textos As New List(Of String) From {c.Text}
+        For Each h As Control In c.Controls
+            textos.AddRange(Textos_Ventana(h))
+        Next
+        Dim items = If(TypeOf c Is ToolStrip, DirectCast(c, ToolStrip).Items.Cast(Of ToolStripItem).ToList(), New List(Of ToolStripItem))
+        Do While items.Count > 0
+            textos.Add(items(0).Text)
+            If TypeOf items(0) Is ToolStripDropDownItem Then items.AddRange(DirectCast(items(0), ToolStripDropDownItem).DropDownItems.Cast(Of ToolStripItem))
+            items.RemoveAt(0)
+        Loop
+        Return textos
+    End Function
+
     ''' <summary>
     ''' Runs accion while a timer (every ms) answers each message box that is open with respuesta (None: closes it),
     ''' keeping its texts, and hands each other open form to otra. Gives back the texts.
@@ -146,9 +161,20 @@ Friend Module Comun
         Return String.Join(" | ", textos)
     End Function
 
-    ''' <summary>What the window manager does on activating a window (Xvfb has none): its Activated event.</summary>
+    ''' <summary>
+    ''' Waits (10 s at most) until the window manager (openbox, in run.sh's display) has activated f, as a desktop does
+    ''' with a window that opens: its Activated event has run.
+    ''' </summary>
     Friend Sub Activar(f As Form)
-        GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, {EventArgs.Empty})
+        Dim hecho = False
+        Dim h As EventHandler = Sub() hecho = True
+        AddHandler f.Activated, h
+        Dim fin = Now.AddSeconds(10)
+        Do Until hecho OrElse Now > fin
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        RemoveHandler f.Activated, h
     End Sub
 
     ''' <summary>Waits (veces times 100 ms at most) until something listens on the local TCP port.</summary>

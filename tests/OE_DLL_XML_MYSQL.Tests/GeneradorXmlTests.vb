@@ -141,7 +141,7 @@ Public Class GeneradorXmlTests
     <Fact>
     Public Sub RKG_Tablas_De_Los_Servicios_Ordenadas_Y_Cortadas()
         Sql("INSERT INTO Estadisticas_OD_Jugadores_Acumuladas (idCompe, idEquipo, idJugador, C001, C002) VALUES (99901, 99901, 99901, 5, 1), (99901, 99902, 99902, 9, 2)")
-        Sql("REPLACE INTO ClasificacionesXml (idTabla, nbTabla, idProtagonista, idTipoOrden, OrderBy, NumeroItems) VALUES (9991, 'Anotadoras', 2, 2, 'C001', 1)")
+        Sql("REPLACE INTO ClasificacionesXml (idTabla, nbTabla, idProtagonista, idTipoOrden, OrderBy, NumeroItems) VALUES (9991, 'Anotadoras', 2, 2, 'C001 DESC', 1)")
         Sql("INSERT INTO ClasificacionesXmlDetalle (idTabla, idDetalle, Columna, SeccionXml, chkFlow) VALUES (9991, 1, 'C001', 'PUNTOS', 0)")
         Sql("REPLACE INTO Servicios (idServicio, idCompe, siglasProducto, idTabla, idEquipo) VALUES (999011, 99901, 'DCF', 9991, 0)")
         Dim s As String = ""
@@ -149,6 +149,10 @@ Public Class GeneradorXmlTests
         Dim item = Leer("Flash/99901/DCF_99901_9991.Xml").Element("Tabla").Elements("ITEM").Single()
         Assert.Equal("Bea", item.@NB)
         Assert.Equal("9", item.Element("SEC").@C001)
+        ' As 020's editor stores it: "Columna ASC|DESC".
+        Sql("UPDATE ClasificacionesXml SET OrderBy = 'C001 ASC' WHERE idTabla = 9991")
+        Assert.Equal(0S, Generar("RKG", "COM=99901", s))
+        Assert.Equal("Ana", Leer("Flash/99901/DCF_99901_9991.Xml").Element("Tabla").Elements("ITEM").Single().@NB)
     End Sub
 
     <Fact>
