@@ -6,7 +6,8 @@ Public Class AsVariosTests
     Private Const AS_FUTBOL As String = "/Drasara/Graficos/AsCS4/Futbol/"
 
     ''' <summary>AS menu, paper 2022-23: FrmAs2022_futbol sends nothing itself; its page (AsCS4\Futbol) goes to the
-    ''' client through frmFTP (frmAs_ESP's Button1), the file chosen by its path, to the FTP server of Clientes 1396.</summary>
+    ''' client through frmFTP (frmAs_ESP's Button1), the file chosen by its path, to the FTP server of Clientes 1396; the page
+    ''' holds the pools and the next round.</summary>
     <Fact>
     Public Sub As_2022_pagina_enviada_por_ftp()
         Dim menu = Entorno.Menu()
@@ -43,6 +44,9 @@ Public Class AsVariosTests
             Assert.Contains("FICHERO ENVIADO", textos)
         End Using
         Assert.Equal(IO.File.ReadAllBytes(AS_FUTBOL & "AS_Futbol_Grafico_1.ai"), IO.File.ReadAllBytes(IO.Path.Combine(ftp, "as", "AS_Futbol_Grafico_1.ai")))
+        ' The page's pools block and next round, read from the grids' nbEqV and nbTV columns.
+        Assert.Equal({"Bernesga", "1", "Deporte Duratón-Club Atlético Arlanza", "Canal Norte"},
+                     {"QUI_ACT_EQU_V_0", "QUI_ACT_SIG_0", "PARTIDO_1", "PROX_JORNADA_TV_0"}.Select(Function(m) Texto(AS_FUTBOL & "AS_Futbol_Grafico_1.ai", m)))
     End Sub
 
     ''' <summary>AS menu, third division (hidden Button2): the groups of the chosen list, each group's standings
@@ -74,8 +78,8 @@ Public Class AsVariosTests
         Assert.Equal("3" & vbCr & "1" & vbCr & "-1" & vbCr & "-3", Texto(fin, "CLF_DIF"))
     End Sub
 
-    ''' <summary>Hidden VARIOS (frmVariosEps): each Illustrator utility on the document open in Illustrator, one opened
-    ''' from a groups template: backgrounds, a group in DATOS CUADRO/FONDOS, the paragraphs of RES_JUG, everything
+    ''' <summary>Hidden VARIOS (frmVariosEps): each Illustrator utility on the document the user has open in Illustrator
+    ''' (the stand-in's ILLUSTRATOR_DOCUMENTO), a groups template: backgrounds, a group in DATOS CUADRO/FONDOS, the paragraphs of RES_JUG, everything
     ''' recoloured red, copied group layers renamed, group D's backgrounds resized.</summary>
     <Fact>
     Public Sub Varios_utilidades_sobre_el_documento_abierto()
@@ -90,8 +94,7 @@ Public Class AsVariosTests
                                 <Layer Name="GRUPO_E"><Layer Name="CLASIFICACION copia"><TextFrame Name="CLF_H_EQU"/></Layer></Layer></Layer>
                         </Document>
         documento.Save(plantilla)
-        Dim doc = New Illustrator.Application().Open(plantilla)
-        Variables_Globales_EPS.appRef = Nothing   ' as every graphic leaves it
+        Environment.SetEnvironmentVariable("ILLUSTRATOR_DOCUMENTO", plantilla)   ' the document the user keeps open in Illustrator
 
         Dim textos = Guion(Sub() Pulsar(menu.btn_Varios),
             Paso(Of frmVariosEps)(Sub(f)
@@ -100,7 +103,10 @@ Public Class AsVariosTests
                                       Next
                                       f.Close()
                                   End Sub))
+        Environment.SetEnvironmentVariable("ILLUSTRATOR_DOCUMENTO", Nothing)
+        Dim doc = New Illustrator.Application().ActiveDocument
         doc.Close()
+        Assert.Equal(plantilla, doc.FullName)
 
         Assert.Contains("LAYERS = 4", textos)
         Assert.Contains("GRUPOS = 2", textos)

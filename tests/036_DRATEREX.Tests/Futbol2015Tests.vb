@@ -17,8 +17,10 @@ Public Class Futbol2015Tests
     ''' filled; the backgrounds of the rows the league lacks are removed.</summary>
     <Fact>
     Public Sub Futbol_2015_primera_segunda_y_femenina()
-        Dim fin = Borrar(FUTBOL_2015 & "WelrodorLio_Futbol_Primera_Segunda_Femenina_Verde_2021.ai",
-                         "/Drasara/Graficos/Plantillas/Illustrator/WelrodorLioCS4_2015/Futbol/WelrodorLio_Plantilla_Futbol_Primera_Segunda_Femenina_Verde_2021.ai")(0)
+        Dim ficheros = Borrar(FUTBOL_2015 & "WelrodorLio_Futbol_Primera_Segunda_Femenina_Verde_2021.ai",
+                              "/Drasara/Graficos/Plantillas/Illustrator/WelrodorLioCS4_2015/Futbol/WelrodorLio_Plantilla_Futbol_Primera_Segunda_Femenina_Verde_2021.ai",
+                              FUTBOL_2015 & "WelrodorLio_Futbol_Liga_Femenina_Azul_2021.ai")
+        Dim fin = ficheros(0)
         Dim textos = Menu2015(#3/5/2023#, Function(f) f.btn_WelrodorLio_ESP_Futbol,
             Paso(Of frmWelrodorLio2015_ESP)(Sub(f)
                                                 f.btn_Cargar.PerformClick()
@@ -26,8 +28,11 @@ Public Class Futbol2015Tests
                                                 f.Close()
                                             End Sub))
         Assert.Contains("GRÁFICO GENERADO", textos)
+        Assert.DoesNotContain("NO SE HA PODIDO", textos)
+        Assert.Equal("JORNADA 2", Texto(ficheros(2), "CAB_JORNADA"))   ' every variant's template is served
         Assert.Equal("J2", Texto(fin, "CAB_JORNADA_1"))
         Assert.Equal("Club Atlético Arlanza", Texto(fin, "CLF1_EQU").Split(CChar(vbCr))(0))
+        Assert.Equal({"J2", "Club Atlético Arlanza"}, {Texto(fin, "CAB_JORNADA_2"), Texto(fin, "CLF2_EQU").Split(CChar(vbCr))(0)})   ' the 2nd division too
         Assert.Equal("3" & vbCr & "1" & vbCr & "1" & vbCr & "0", Texto(fin, "CLF3_PUN"))
         ' Four teams: the row backgrounds from the fifth on go, the first missing one ends the removal.
         Assert.Equal({"CLF1_FONDO4"}, XElement.Load(fin).Descendants("PathItem").Select(Function(x) CStr(x.Attribute("Name"))))
@@ -36,7 +41,7 @@ Public Class Futbol2015Tests
     ''' <summary>Foreign leagues: the four default leagues loaded from OMO; the English one (4th slot) into its template.</summary>
     <Fact>
     Public Sub Futbol_2015_ligas_extranjeras()
-        Dim fin = Borrar(FUTBOL_2015 & "WelrodorLio_Futbol_Liga_Inglesa_Verde.ai")(0)
+        Dim fin = Borrar(FUTBOL_2015 & "WelrodorLio_Futbol_Liga_Inglesa_Verde.ai", FUTBOL_2015 & "WelrodorLio_Futbol_Liga_Alemana_Azul.ai")(0)
         Dim textos = Menu2015(#3/5/2023#, Function(f) f.btn_WelrodorLio_EXT,
             Paso(Of frmWelrodorLio2015_EXT)(Sub(f)
                                                 f.btn_Cargar.PerformClick()
@@ -48,6 +53,7 @@ Public Class Futbol2015Tests
         Assert.Equal("Premier League ", Texto(fin, "CAB_COMPE"))
         Assert.Equal("Aire United" & vbCr & "Cam Town" & vbCr & "Dee Athletic" & vbCr & "Bure Rovers", Texto(fin, "CLF1_EQU"))
         Assert.Equal("Bure Rovers" & vbCr & vbCr & "Dee Athletic" & vbCr, Texto(fin, "RES1_EQUL"))
+        Assert.Equal("Bundesliga ", Texto(FUTBOL_2015 & "WelrodorLio_Futbol_Liga_Alemana_Azul.ai", "CAB_COMPE"))   ' each league's template is served
     End Sub
 
     ''' <summary>Groups of 4 (Champions): the Europa League's groups from OMO into the 8-slot templates.</summary>
@@ -63,8 +69,10 @@ Public Class Futbol2015Tests
                                                       f.Close()
                                                   End Sub))
         Assert.Contains("GRÁFICOS GENERADOS", textos)
+        Assert.DoesNotContain("ERROR", textos)
         Assert.Equal("GRUPO B", Texto(fin, "NB_GRUPO_B"))
         Assert.Equal("Europa League", Texto(fin, "CAB_COMPE"))
+        Assert.Equal("Cea Club de Fútbol - Cam Town" & vbCr & "Deporte Duratón - Dee Athletic", Texto(fin, "ACT_B_PARTIDO"))
         ' Two groups checked: the template's further slots (GRUPO_C) go.
         Assert.Equal({"DATOS", "GRUPO_A", "GRUPO_B"}, XElement.Load(fin).Descendants("Layer").Select(Function(x) CStr(x.Attribute("Name"))).Where(Function(n) Not n.Contains("_JORNADA_") AndAlso Not n.StartsWith("RESULTADOS_")))
     End Sub
@@ -90,7 +98,8 @@ Public Class Futbol2015Tests
     ''' both on the one document Illustrator has open.</summary>
     <Fact>
     Public Sub Futbol_2015_mundial_2018()
-        Dim fin = Borrar(FUTBOL_2015 & "WelrodorLio_Especial_Futbol_Mundial_2018.ai")(0)
+        Dim fin = Borrar(FUTBOL_2015 & "WelrodorLio_Especial_Futbol_Mundial_2018.ai",
+                         "/Drasara/Graficos/Plantillas/Illustrator/WelrodorLioCS4_2015/Futbol/WelrodorLio_Plantilla_Futbol_Mundial_2018.ai")(0)
         Dim textos = Menu2015(#9/7/2022#, Function(f) f.Button1,
             Paso(Of Frm_Mundial)(Sub(f)
                                      f.txt_idCompeElvitra.Text = "6"
@@ -102,7 +111,7 @@ Public Class Futbol2015Tests
         Assert.Contains("GRÁFICOS GENERADOS", textos)
         Assert.Equal("Cam Town" & vbCr & "Deporte Duratón" & vbCr & "Dee Athletic" & vbCr & "Cea Club de Fútbol", Texto(fin, "CLF_B_EQU"))
         Assert.Equal("1", Texto(fin, "CLF_JOR"))
-        Assert.Equal("Club Atlético Arlanza" & vbCr & "Aire United", Texto(fin, "PAR_ID_360601"))
+        Assert.Equal({"Club Atlético Arlanza" & vbCr & "Aire United", "Real Bernesga" & vbCr & "Bure Rovers"}, {Texto(fin, "PAR_ID_360601"), Texto(fin, "PAR_ID_360602")})
     End Sub
 
     ''' <summary>Match graphics: the graphic day's matches from OMO F1, the chosen one's F9 team figures into the teams' template.</summary>

@@ -127,16 +127,19 @@ Public Class Otros2015Tests
         Assert.Equal("false", CStr(capa.Attribute("Visible")))
     End Sub
 
-    ''' <summary>Formula 1: OMO MR6 calendar, MR1-L-NT race, MR5 constructors, MR4 championship with each race's points.</summary>
+    ''' <summary>Formula 1: OMO MR6 calendar, MR1-L-NT race, MR5 constructors, MR4 championship with each race's points;
+    ''' then motorcycling, its three classes into their template.</summary>
     <Fact>
-    Public Sub Motor_2015_formula_1()
+    Public Sub Motor_2015_formula_1_y_motociclismo()
         Dim fin = GRAFICOS & "Motor/WelrodorLio_Motor_Formula1_Modelo_3_Verde.ai"
-        Borrar("Motor", "WelrodorLio_Motor_Formula1_Modelo_3_Verde")
+        Borrar("Motor", "WelrodorLio_Motor_Formula1_Modelo_3_Verde", "WelrodorLio_Motor_Motociclismo_Modelo_2_Azul")
         Dim textos = Menu2015(#3/20/2023#, Function(m) m.btn_WelrodorLio_ESP_Motor,
             Paso(Of frmWelrodorLio2015_Motor)(Sub(f)
-                                                  f.cbDep.SelectedIndex = 0
-                                                  f.btn_Cargar.PerformClick()
-                                                  f.btn_Generar_Modelo1.PerformClick()
+                                                  For Each deporte In {0, 1}
+                                                      f.cbDep.SelectedIndex = deporte
+                                                      f.btn_Cargar.PerformClick()
+                                                      f.btn_Generar_Modelo1.PerformClick()
+                                                  Next
                                                   f.Close()
                                               End Sub))
         Assert.Contains("GRÁFICOS GENERADOS", textos)
@@ -145,6 +148,7 @@ Public Class Otros2015Tests
         Assert.StartsWith("1.33.56:736" & vbCr, Texto(fin, "RES1_COMPLETO"))
         Assert.StartsWith("Halcon Racing" & vbCr & "Norte Motor" & vbCr, Texto(fin, "CONST_EQUIPO"))
         Assert.StartsWith("Marco Vela" & vbCr & "Fermín Alonso" & vbCr, Texto(fin, "CLF_DRIVER"))
+        Assert.StartsWith("P. Ebro" & vbCr, Texto(GRAFICOS & "Motor/WelrodorLio_Motor_Motociclismo_Modelo_2_Azul.ai", "RES2_PILOTO"))
     End Sub
 
     ''' <summary>Cycling: the graphics day's stage picked from the calendar, its stage, general, mountain and points
