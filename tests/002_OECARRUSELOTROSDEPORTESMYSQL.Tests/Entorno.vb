@@ -54,7 +54,7 @@ Friend Module Entorno
                                      If f.GetType().Name.Contains("MessageBox") Then
                                          textos.Add(Texto_Mensaje(f))
                                          f.DialogResult = DialogResult.Yes
-                                     ElseIf TypeOf f Is frmCarrusel_CRR AndAlso f.Visible Then
+                                     ElseIf TypeOf f Is frmCarrusel_CRR AndAlso f.Visible AndAlso Enfocada(f) Then
                                          tmr.Stop()
                                          If enVentana IsNot Nothing Then enVentana(DirectCast(f, frmCarrusel_CRR))
                                          f.Close()

@@ -44,7 +44,7 @@ Friend Module Entorno
                                          Dim s = Texto_Mensaje(f)
                                          textos.Add(s)
                                          f.DialogResult = If(sNo IsNot Nothing AndAlso s.Contains(sNo), DialogResult.No, DialogResult.Yes)
-                                     ElseIf TypeOf f Is T AndAlso f.Visible AndAlso Not hecho Then
+                                     ElseIf TypeOf f Is T AndAlso f.Visible AndAlso Enfocada(f) AndAlso Not hecho Then
                                          hecho = True
                                          tmr.Stop()
                                          Try

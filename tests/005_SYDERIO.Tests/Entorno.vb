@@ -52,7 +52,7 @@ Friend Module Entorno
                                      If f.GetType().Name.Contains("MessageBox") AndAlso f.Visible Then
                                          textos.Add(Texto_Mensaje(f))
                                          f.DialogResult = DialogResult.Yes
-                                     ElseIf TypeOf f Is T AndAlso f.Visible AndAlso Not vistos.Contains(f) Then
+                                     ElseIf TypeOf f Is T AndAlso f.Visible AndAlso Enfocada(f) AndAlso Not vistos.Contains(f) Then
                                          vistos.Add(f)
                                          ' Run after this tick, so the timer keeps answering the message boxes enVentana opens.
                                          f.BeginInvoke(New Action(Sub()

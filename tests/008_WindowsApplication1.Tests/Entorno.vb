@@ -98,7 +98,7 @@ Friend Module Entorno
         AddHandler tmr.Tick, Sub()
                                  If hecho Then Exit Sub
                                  For Each f In Application.OpenForms.OfType(Of T)().ToList()
-                                     If f.Visible Then
+                                     If f.Visible AndAlso Enfocada(f) Then
                                          hecho = True
                                          paso(f)
                                          f.Close()

@@ -61,12 +61,13 @@ Friend Module Entorno
         Dim fallo As Exception = Nothing
         Dim tmr As New Timer With {.Interval = 150}
         AddHandler tmr.Tick, Sub()
+                                 Dim activa = Form.ActiveForm   ' read once: it is asked of the X server each time
                                  For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
                                      If f.GetType().Name.Contains("MessageBox") Then
                                          Mensajes.Add(String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
                                                       Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f)))))
                                          f.DialogResult = Respuesta
-                                     ElseIf f.Visible Then
+                                     ElseIf f.Visible AndAlso (Not f.Modal OrElse activa Is Nothing OrElse activa Is f OrElse Not activa.Modal) Then
                                          ' The first step of the form's type not done yet; a step that opens a MsgBox or a
                                          ' dialog runs a nested loop, where the later steps go on.
                                          Dim i = -1

@@ -46,7 +46,7 @@ Friend Module Entorno
         Dim tmr As New Timer With {.Interval = 100}
         Dim fallo As Exception = Nothing
         AddHandler tmr.Tick, Sub()
-                                 Dim f = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible)
+                                 Dim f = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible AndAlso Enfocada(x))
                                  If f Is Nothing Then Exit Sub
                                  tmr.Stop()
                                  Try

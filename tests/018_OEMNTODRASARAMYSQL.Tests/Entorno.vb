@@ -58,7 +58,7 @@ Friend Module Entorno
         Dim tmr As New Timer With {.Interval = 100}
         AddHandler tmr.Tick, Sub()
                                  Dim frm = Application.OpenForms.OfType(Of T)().FirstOrDefault()
-                                 If frm Is Nothing OrElse Not frm.Visible Then Exit Sub
+                                 If frm Is Nothing OrElse Not frm.Visible OrElse Not Enfocada(frm) Then Exit Sub
                                  tmr.Stop()
                                  Try
                                      Esperar()

@@ -49,7 +49,7 @@ Friend Module Entorno
         Dim tmr As New Timer With {.Interval = 100}
         AddHandler tmr.Tick, Sub()
                                  Dim f = Application.OpenForms.OfType(Of T)().FirstOrDefault()
-                                 If f Is Nothing OrElse Not f.Visible Then Return
+                                 If f Is Nothing OrElse Not f.Visible OrElse Not Enfocada(f) Then Return
                                  tmr.Stop()
                                  usado = True
                                  Try

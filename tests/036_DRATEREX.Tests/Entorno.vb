@@ -59,18 +59,20 @@ Friend Module Entorno
         Dim textos As New List(Of String)
         Dim hechos As New HashSet(Of Form)
         Dim vistos As New HashSet(Of Form)   ' a window gets its step on the tick after it is first seen, once its Load has run
+        ' (a dialog, not while another dialog is the active form: Mono ignores its Close then)
         Dim fallo As Exception = Nothing
         Dim vigias As New List(Of Timer)
         Dim vigilar As Func(Of Timer) = Nothing
         vigilar = Function()
                       Dim tmr As New Timer With {.Interval = 200}
                       AddHandler tmr.Tick, Sub()
+                                               Dim activa = Form.ActiveForm   ' read once: it is asked of the X server each time
                                                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
                                                    If f.GetType().Name.Contains("MessageBox") Then
                                                        textos.Add(String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
                                                                   Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f)))))
                                                        f.DialogResult = DialogResult.Yes
-                                                   ElseIf f.Visible AndAlso Not vistos.Add(f) AndAlso Not hechos.Contains(f) Then
+                                                   ElseIf f.Visible AndAlso (Not f.Modal OrElse activa Is Nothing OrElse activa Is f OrElse Not activa.Modal) AndAlso Not vistos.Add(f) AndAlso Not hechos.Contains(f) Then
                                                        For Each p In pasos.Where(Function(x) x.Key Is f.GetType())
                                                            hechos.Add(f)
                                                            vigilar()

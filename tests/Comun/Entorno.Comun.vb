@@ -74,7 +74,7 @@ Friend Module Comun
                                      If f.GetType().Name.Contains("MessageBox") Then
                                          textos.Add(Texto_Mensaje(f))
                                          If respuesta = DialogResult.None Then f.Close() Else f.DialogResult = respuesta
-                                     ElseIf otra IsNot Nothing Then
+                                     ElseIf otra IsNot Nothing AndAlso Enfocada(f) Then
                                          otra(f)
                                      End If
                                  Next
@@ -86,6 +86,15 @@ Friend Module Comun
             tmr.Stop()
         End Try
         Return textos
+    End Function
+
+    ''' <summary>
+    ''' Whether a dialog can be acted on: not while another dialog is the active form, as it is for a moment after a new
+    ''' one opens (Mono ignores the new one's Close then).
+    ''' </summary>
+    Friend Function Enfocada(f As Form) As Boolean
+        Dim activa = Form.ActiveForm
+        Return Not f.Modal OrElse activa Is Nothing OrElse activa Is f OrElse Not activa.Modal
     End Function
 
     ''' <summary>
