@@ -60,6 +60,7 @@ Friend Module Entorno
         Dim hechos As New HashSet(Of Form)
         Dim vistos As New HashSet(Of Form)   ' a window gets its step on the tick after it is first seen, once its Load has run
         ' (a dialog, not while another dialog is the active form: Mono ignores its Close then)
+        Dim terminados As New HashSet(Of Form)   ' dialogs whose steps have run
         Dim fallo As Exception = Nothing
         Dim vigias As New List(Of Timer)
         Dim vigilar As Func(Of Timer) = Nothing
@@ -68,11 +69,14 @@ Friend Module Entorno
                       AddHandler tmr.Tick, Sub()
                                                Dim activa = Form.ActiveForm   ' read once: it is asked of the X server each time
                                                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                                   Dim libre = Not f.Modal OrElse activa Is Nothing OrElse activa Is f OrElse Not activa.Modal
                                                    If f.GetType().Name.Contains("MessageBox") Then
                                                        textos.Add(String.Join(" ", f.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
                                                                   Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f)))))
                                                        f.DialogResult = DialogResult.Yes
-                                                   ElseIf f.Visible AndAlso (Not f.Modal OrElse activa Is Nothing OrElse activa Is f OrElse Not activa.Modal) AndAlso Not vistos.Add(f) AndAlso Not hechos.Contains(f) Then
+                                                   ElseIf f.Visible AndAlso libre AndAlso terminados.Contains(f) Then
+                                                       f.Close()   ' still open after its step: its Close came while another dialog was active
+                                                   ElseIf f.Visible AndAlso libre AndAlso Not vistos.Add(f) AndAlso Not hechos.Contains(f) Then
                                                        For Each p In pasos.Where(Function(x) x.Key Is f.GetType())
                                                            hechos.Add(f)
                                                            vigilar()
@@ -83,6 +87,7 @@ Friend Module Entorno
                                                                f.Close()
                                                            End Try
                                                        Next
+                                                       If f.Modal AndAlso hechos.Contains(f) Then terminados.Add(f)
                                                    End If
                                                Next
                                            End Sub
