@@ -280,21 +280,21 @@ Namespace ADODB
                 For Each fila As DataRow In rs._tabla.Rows
                     If _tabla.Columns.Contains(CStr(fila("Column_name"))) Then _claves.Add(CStr(fila("Column_name")))
                 Next
-                If _claves.Count < rs._tabla.Rows.Count Then _claves.Clear() Else If _claves.Count > 0 Then _donde = Nothing
+                If _claves.Count < rs._tabla.Rows.Count Then _claves.Clear()
             End If
             Return _claves
         End Function
 
-        ''' <summary>WHERE on the key columns (or on every column) with the row's values as they were read.</summary>
+        ''' <summary>WHERE on the key columns (or on every column, within the source's own WHERE) with the row's values as they were read.</summary>
         Private Function Condicion(ByVal fila As DataRow, ByVal valores As List(Of Object)) As String
+            Dim partes As New List(Of String)
             Dim columnas As New List(Of String)(Claves())
             If columnas.Count = 0 Then
+                If _donde IsNot Nothing Then partes.Add("(" & _donde & ")")
                 For Each c As DataColumn In _tabla.Columns
                     columnas.Add(c.ColumnName)
                 Next
             End If
-            Dim partes As New List(Of String)
-            If _donde IsNot Nothing Then partes.Add("(" & _donde & ")")
             For Each sCol As String In columnas
                 Dim v As Object = If(fila.HasVersion(DataRowVersion.Original), fila(sCol, DataRowVersion.Original), fila(sCol))
                 If IsDBNull(v) Then
