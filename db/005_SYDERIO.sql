@@ -71,8 +71,11 @@ CREATE TABLE IF NOT EXISTS infodeportistas.Jugadores (NidJugador INT NOT NULL PR
   idDeporte INT NOT NULL DEFAULT 0, CodigoEquipo INT NOT NULL DEFAULT 0);
 INSERT IGNORE INTO infodeportistas.Jugadores (NidJugador, Jugador, idDeporte, CodigoEquipo) VALUES (5001, 'Deportista 005', 905, 5001);
 
--- Job 7: a match report of the match 5001 of the competition 5001 (list 5001 of type 4)
+-- Job 7: match reports of the matches 5001 and 5002 of the competition 5001 (list 5001 of type 4); job 9 puts them in Excel
 INSERT IGNORE INTO Listas (idLista, idTipoLista, nbLista) VALUES (5001, 4, 'Lista cronicas 005');
-INSERT IGNORE INTO Listas_Items (idLista, idItem) VALUES (5001, 5001);
+-- Listas_Items has no unique key: the row is put back once, not added again at each load.
+DELETE FROM Listas_Items WHERE idLista = 5001;
+INSERT INTO Listas_Items (idLista, idItem) VALUES (5001, 5001);
 INSERT IGNORE INTO Calendario (idCompe, idCal, CodFase, Jornada, Fecha, Hora, idLoc, idVis, nbLoc, nbVis, ResLoc, ResVis, PenLoc, PenVis, idEstado, Grupo)
-  VALUES (5001, 5001, 0, 1, '20240115', '2030', 5011, 5012, 'Locales 005', 'Visitantes 005', 2, 1, 0, 0, 7, '');
+  VALUES (5001, 5001, 0, 1, '20240115', '2030', 5011, 5012, 'Locales 005', 'Visitantes 005', 2, 1, 0, 0, 7, ''),
+  (5001, 5002, 0, 1, '20240115', '1800', 5013, 5014, 'Atletico 005', 'Deportivo 005', 0, 3, 0, 0, 7, '');

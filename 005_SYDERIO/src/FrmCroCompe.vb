@@ -47,6 +47,9 @@ Public Class FrmCroCompe
         Dim indComp As Integer
 
         Dim txt As String
+        Dim nomc As String
+        Dim cmd As ADODB.Command
+        Dim rsC As ADODB.Recordset
 
         Cursor = Cursors.WaitCursor
 
@@ -66,6 +69,24 @@ Public Class FrmCroCompe
                 txt = ("INICIO de : " & String.Format("{0:00000}", indComp) & " - ") + ChkListCompe.CheckedItems.Item(i).nombre
                 lstLog.Items.Add(New ELista(txt, 0, ""))
 
+                ' La crónica en Excel de cada partido de la competición
+                sql = "SELECT idCal, nbLoc, nbVis FROM Calendario WHERE idCompe = ? ORDER BY Fecha, Hora"
+                cmd = New ADODB.Command
+                cmd.ActiveConnection = bdMySQL
+                cmd.CommandText = sql
+                cmd.Parameters.Append(cmd.CreateParameter("idCompe", ADODB.DataTypeEnum.adInteger, _
+                                                          ADODB.ParameterDirectionEnum.adParamInput, 4, indComp))
+                rsC = cmd.Execute()
+                Do While Not rsC.EOF
+                    nomc = Generar_Excel_Cronica(lstLog, indComp, rsC.Fields("idCal").Value, _
+                                                 Trim(rsC.Fields("nbLoc").Value) & " - " & Trim(rsC.Fields("nbVis").Value))
+                    If nomc <> "" Then
+                        lstLog.Items.Add(New ELista(nomc, 0, ""))
+                    End If
+                    rsC.MoveNext()
+                Loop
+                rsC.Close()
+                rsC = Nothing
 
                 txt = ("FIN de : " & String.Format("{0:00000}", indComp) & " - ") + ChkListCompe.CheckedItems.Item(i).nombre
 

@@ -83,6 +83,7 @@ Public Class FrmPartidoCro
                 vol = CInt(s2(1))
 
                 idpar = ChkListPar.CheckedItems(a).indice
+                nomc = Generar_Excel_Cronica(lstLog, idCompeSel, idpar, ChkListPar.CheckedItems(a).nombre)
                 If nomc <> "" Then
                     lstLog.Items.Add(New ELista(nomc, 0, ""))
                 End If

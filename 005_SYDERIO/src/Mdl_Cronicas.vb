@@ -57,6 +57,9 @@ Module Mdl_Cronicas
 
     Public FicheroXmLCronica As String
 
+    ' Libro Excel de la crónica: el partido y su resultado bajo el título de cada página
+    Private sPartidoExcel As String
+
     ' Fichero de Eventos
     Private XmlFileEventos As XmlDocument
     Private XmlEvs As XmlNodeList
@@ -601,6 +604,132 @@ Module Mdl_Cronicas
             strAlineacionV(i).Titular = strAlineacionX(i).Titular
             strAlineacionV(i).Val = strAlineacionX(i).Val
         Next
+    End Sub
+
+    ''' <summary>
+    ''' Pasa a un libro Excel la crónica grabada del partido (la fila de Noticias que graba FrmCronica: idCompe,
+    ''' idAccion = idCal, el XML en Noticia y el nombre de su fichero en SubTitulo). Cada página lleva arriba el
+    ''' título y el partido, y sus líneas desde LINEA_INICIO_EXCEL; cada LINEA_SALTO_EXCEL líneas empieza otra.
+    ''' El libro va a c:\Drasara\Cronicas con el nombre del fichero de la crónica en .xls, y ese es el nombre que
+    ''' devuelve; sin crónica grabada lo deja en el log y devuelve "".
+    ''' </summary>
+    Public Function Generar_Excel_Cronica(ByVal lstLog As System.Windows.Forms.ListBox, ByVal idCompe As Integer, _
+                                          ByVal idCal As Integer, ByVal nbPartido As String) As String
+
+        Dim rsC As ADODB.Recordset
+        Dim cmd As ADODB.Command
+        Dim documentoXml As XmlDocument
+        Dim xlsExcel, xlsLibro As Object
+        Const xlExcel8 As Integer = 56
+
+        sql = "SELECT Noticia, SubTitulo FROM Noticias"
+        sql += " WHERE idCompe = ? AND idAccion = ? AND TipoProtagonista = 10"
+
+        cmd = New ADODB.Command
+        cmd.ActiveConnection = bdMySQL
+        cmd.CommandText = sql
+        cmd.Parameters.Append(cmd.CreateParameter("idCompe", ADODB.DataTypeEnum.adInteger, _
+                                                  ADODB.ParameterDirectionEnum.adParamInput, 4, idCompe))
+        cmd.Parameters.Append(cmd.CreateParameter("idAccion", ADODB.DataTypeEnum.adInteger, _
+                                                  ADODB.ParameterDirectionEnum.adParamInput, 4, idCal))
+        rsC = cmd.Execute()
+
+        If rsC.EOF Then
+            rsC.Close()
+            lstLog.Items.Add(New ELista("Sin crónica grabada : " & nbPartido, 0, ""))
+            Return ""
+        End If
+
+        ' El texto se leyó del fichero con la codificación por defecto (GetFileInString2): se vuelve a bytes con
+        ' ella, y el XML se carga con la marca de orden de bytes que Save dejó al principio.
+        documentoXml = New XmlDocument
+        documentoXml.XmlResolver = Nothing
+        documentoXml.Load(New IO.MemoryStream(System.Text.Encoding.Default.GetBytes(CStr(rsC.Fields("Noticia").Value))))
+        NombreLibro = "c:\Drasara\Cronicas\" & Replace(Trim(rsC.Fields("SubTitulo").Value), ".Xml", ".xls")
+        rsC.Close()
+        rsC = Nothing
+
+        xlsTituloHoja = "CRÓNICA  " & Texto_Xml_Cronica(documentoXml, "Partido/DG/@DES") & _
+                        "  -  Jornada " & Texto_Xml_Cronica(documentoXml, "Partido/DG/@Jn") & _
+                        "  -  " & Texto_Xml_Cronica(documentoXml, "Partido/DG/@Fch") & " " & Texto_Xml_Cronica(documentoXml, "Partido/DG/@HO")
+        sPartidoExcel = Texto_Xml_Cronica(documentoXml, "Partido/DG/@EL") & "  " & _
+                        Texto_Xml_Cronica(documentoXml, "Partido/DG/@GL") & " - " & Texto_Xml_Cronica(documentoXml, "Partido/DG/@GV") & _
+                        "  " & Texto_Xml_Cronica(documentoXml, "Partido/DG/@EV")
+
+        xlsExcel = CreateObject("Excel.Application")
+        xlsExcel.Visible = False
+        xlsLibro = xlsExcel.Workbooks.Add()
+
+        ' La primera línea abre la página 1
+        xlsPagina = 0
+        xlsLinea = 1
+
+        Excel_Linea_Cronica(xlsExcel, Texto_Xml_Cronica(documentoXml, "Partido/CronicaPartido/Titulo"), True)
+        Excel_Linea_Cronica(xlsExcel, Texto_Xml_Cronica(documentoXml, "Partido/CronicaPartido/Subtitulo"), True)
+        Excel_Linea_Cronica(xlsExcel, "", False)
+        Excel_Linea_Cronica(xlsExcel, "Alineación " & Texto_Xml_Cronica(documentoXml, "Partido/DG/@EL") & ":", True)
+        Excel_Texto_Cronica(xlsExcel, Texto_Xml_Cronica(documentoXml, "Partido/Alineacion/Equipo[@EqLV='L']/AlineacionTexto"))
+        Excel_Linea_Cronica(xlsExcel, "Alineación " & Texto_Xml_Cronica(documentoXml, "Partido/DG/@EV") & ":", True)
+        Excel_Texto_Cronica(xlsExcel, Texto_Xml_Cronica(documentoXml, "Partido/Alineacion/Equipo[@EqLV='V']/AlineacionTexto"))
+        Excel_Linea_Cronica(xlsExcel, "", False)
+        Excel_Texto_Cronica(xlsExcel, "Goles: " & Texto_Xml_Cronica(documentoXml, "Partido/Goles"))
+        Excel_Texto_Cronica(xlsExcel, "Árbitro: " & Texto_Xml_Cronica(documentoXml, "Partido/Arbitro"))
+        Excel_Texto_Cronica(xlsExcel, "Estadio: " & Texto_Xml_Cronica(documentoXml, "Partido/Estadio"))
+        Excel_Linea_Cronica(xlsExcel, "", False)
+        Excel_Texto_Cronica(xlsExcel, Texto_Xml_Cronica(documentoXml, "Partido/CronicaPartido/Cronica"))
+
+        CrearDirectoriosXmlCronicas()
+        If My.Computer.FileSystem.FileExists(NombreLibro) Then Kill(NombreLibro)
+        xlsLibro.SaveAs(NombreLibro, xlExcel8)
+        xlsLibro.Close()
+        xlsExcel.Quit()
+        xlsLibro = Nothing
+        xlsExcel = Nothing
+
+        Return NombreLibro
+
+    End Function
+
+    ''' <summary>El texto del nodo o atributo del XML de la crónica; "" si no está.</summary>
+    Private Function Texto_Xml_Cronica(ByVal documentoXml As XmlDocument, ByVal sRuta As String) As String
+        Dim xNodo As XmlNode = documentoXml.SelectSingleNode(sRuta)
+        If xNodo Is Nothing Then Return ""
+        Return Trim(xNodo.InnerText)
+    End Function
+
+    ''' <summary>Un texto de la crónica, un párrafo en cada línea.</summary>
+    Private Sub Excel_Texto_Cronica(ByVal xlsExcel As Object, ByVal sTexto As String)
+        Dim sParrafo As String
+        For Each sParrafo In Split(Replace(sTexto, vbCr, ""), vbLf)
+            Excel_Linea_Cronica(xlsExcel, Trim(sParrafo), False)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Escribe una línea en la columna A de xlsLinea. Pasada la última línea de la página (LINEA_SALTO_EXCEL)
+    ''' empieza otra: su cabecera (título, partido y número de página) y sus líneas desde LINEA_INICIO_EXCEL.
+    ''' </summary>
+    Private Sub Excel_Linea_Cronica(ByVal xlsExcel As Object, ByVal sTexto As String, ByVal bNegrita As Boolean)
+
+        If xlsLinea > xlsPagina * LINEA_SALTO_EXCEL Then
+            xlsPagina += 1
+            iLinea1 = (xlsPagina - 1) * LINEA_SALTO_EXCEL
+            xlsExcel.Cells(iLinea1 + 1, 1) = xlsTituloHoja
+            xlsExcel.Cells(iLinea1 + 3, 1) = sPartidoExcel
+            xlsExcel.Cells(iLinea1 + 5, 1) = "Página " & Trim(xlsPagina)
+            xlsRango = "A" & Trim(iLinea1 + 1) & ":A" & Trim(iLinea1 + 3)
+            xlsExcel.Range(xlsRango).Font.Bold = True
+            xlsExcel.Range("A" & Trim(iLinea1 + 1)).Font.Size = 14
+            xlsLinea = iLinea1 + LINEA_INICIO_EXCEL
+        End If
+
+        If sTexto <> "" Then
+            xlsRango = "A" & Trim(xlsLinea)
+            xlsExcel.Range(xlsRango).Value = sTexto
+            xlsExcel.Range(xlsRango).Font.Bold = bNegrita
+        End If
+        xlsLinea += 1
+
     End Sub
 
 End Module

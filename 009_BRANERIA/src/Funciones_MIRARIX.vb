@@ -19,26 +19,6 @@ Module Funciones_MIRARIX
         Get_Nivel_Usuario = iNivelUsuario
     End Function
 
-    ''' <summary>
-    ''' ANSI entry point. It returns 0 when no matching window exists.
-    ''' </summary>
-    Private Declare Function FindWindowA Lib "user32" _
-        (ByVal lpClassName As String, _
-         ByVal lpWindowName As String) As Integer
-
-    ''' <summary>
-    ''' FindWindowA of user32; where user32 doesn't hold it (Mono on Linux) no such window exists: 0.
-    ''' </summary>
-    Public Function FindWindow(ByVal lpClassName As String, ByVal lpWindowName As String) As Integer
-        Try
-            Return FindWindowA(lpClassName, lpWindowName)
-        Catch ex As DllNotFoundException
-            Return 0
-        Catch ex As EntryPointNotFoundException
-            Return 0
-        End Try
-    End Function
-
     'DESARROLLO
     Public Function Sacar_Unidad_Servidor() As String
 

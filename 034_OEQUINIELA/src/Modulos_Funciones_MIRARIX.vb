@@ -1,7 +1,5 @@
 Module Modulos_Funciones_MIRARIX
 
-    Public Declare Function FindWindow Lib "user32" Alias "FindWindowA" (ByVal lpClassName As String, ByVal lpWindowName As String) As Integer
-
 #Region "FUNCIONES GENERALES"
 
     Public Function Get_Nivel_Usuario() As Integer

@@ -17,9 +17,8 @@ Friend Module Entorno
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-ES")   'as run.sh starts it
         If Not frm.Visible Then
             Environment.CurrentDirectory = IO.Path.Combine(Raiz, "out", "Pgm")
-            ' An exception in a dialog's handler reaches here (Mono): kept and thrown by Responder. FindWindow
-            ' (user32, FrmTransmisor) does not exist under Mono.
-            AddHandler Application.ThreadException, Sub(o, ev) If Not TypeOf ev.Exception Is EntryPointNotFoundException Then Errores.Add(ev.Exception)
+            ' An exception in a dialog's handler reaches here (Mono): kept and thrown by Responder.
+            AddHandler Application.ThreadException, Sub(o, ev) Errores.Add(ev.Exception)
             frm.Show()
             Activar(frm)
         End If

@@ -148,19 +148,32 @@ Public Class SyderioTests
         Assert.Equal("3|Suplente Tres", jug.Attribute("idJugador").Value & "|" & jug.Element("nbJugador").Value)
     End Sub
 
-    ''' <summary>Generating for the ticked competitions / matches goes over each one in the log.</summary>
+    ''' <summary>
+    ''' The reports of two matches saved through FrmCronica: "Generar Excel Cronica Partido" writes a book for each ticked
+    ''' match with its report (a new page every LINEA_SALTO_EXCEL lines); per competition, a match with no report is
+    ''' logged and skipped.
+    ''' </summary>
     <Fact>
-    Public Sub Generar_por_competiciones_y_por_partidos_recorre_los_marcados()
-        Dim log = ""
-        Dim msgs = Responder(Of FrmCroCompe)(Sub() Menu().btnCroCompe.PerformClick(),
+    Public Sub Generar_Excel_de_las_cronicas_de_los_partidos_marcados_y_de_la_competicion()
+        Const CRONICAS As String = "FROM Noticias WHERE TipoProtagonista = 10 AND idCompe = 5001 AND idAccion IN (5001, 5002)"
+        Const LIBRO_A As String = "CRP_05001_00_01_05011_05012.xls", LIBRO_B As String = "CRP_05001_00_01_05013_05014.xls"
+        Sql("DELETE " & CRONICAS)
+        For Each x In IO.Directory.GetFiles("/Drasara", "CRP_05001_*.xls", IO.SearchOption.AllDirectories) : IO.File.Delete(x) : Next
+        Responder(Of FrmCronica)(Sub() Menu().btnCronica.PerformClick(),
             Sub(f)
                 Elegir(f.cb1, "Lista cronicas 005")
-                f.BtnSel.PerformClick()
-                f.btnGenerar.PerformClick()
-                log = String.Join("|", f.lstLog.Items.Cast(Of Object))
+                Elegir(f.CbCompe, "Liga 005")
+                f.DateTimePicker1.Value = New Date(2024, 1, 15)
+                For Each p In {"Locales 005 - Visitantes 005", "Atletico 005 - Deportivo 005"}
+                    Elegir(f.cbPar, p)
+                    f.TxtTitulo.Text = "Crónica de " & p
+                    f.TxtEqL.Text = "Portero" : f.TxtEqV.Text = "Portero"
+                    f.TxtCronica.Text = String.Join(vbCrLf, Enumerable.Range(1, If(p.StartsWith("Locales"), 60, 1)).Select(Function(n) "Párrafo " & n & " de " & p))
+                    f.CmdAceptar.PerformClick()
+                Next
             End Sub)
-        Assert.Contains("INICIO de : 05001 - Liga 005|FIN de : 05001 - Liga 005|FIN DEL PROCESO", log)
-        msgs &= Responder(Of FrmPartidoCro)(Sub() Menu().btnPartidoCro.PerformClick(),
+        Dim log = ""
+        Responder(Of FrmPartidoCro)(Sub() Menu().btnPartidoCro.PerformClick(),
             Sub(f)
                 Elegir(f.cb1, "Lista cronicas 005")
                 Elegir(f.CbCompe, "Liga 005")
@@ -169,9 +182,38 @@ Public Class SyderioTests
                 f.btnGenerar.PerformClick()
                 log = String.Join("|", f.lstLog.Items.Cast(Of Object))
             End Sub)
-        Assert.Equal("INICIO de : Locales 005 - Visitantes 005|FIN de : Locales 005 - Visitantes 005", log)
-        Assert.Contains("FIN DE PROCESO", msgs)
+        Assert.Contains("|c:\Drasara\Cronicas\" & LIBRO_A & "|", log)
+        Assert.Contains("|c:\Drasara\Cronicas\" & LIBRO_B & "|", log)
+        Dim a = Filas(LIBRO_A), b = Filas(LIBRO_B)
+        Assert.Equal("Crónica de Locales 005 - Visitantes 005", a(LINEA_INICIO_EXCEL))
+        Assert.Contains("Párrafo 60 de Locales 005 - Visitantes 005", a.Values)
+        Assert.Equal(a(1), a(LINEA_SALTO_EXCEL + 1))
+        Assert.Equal("Crónica de Atletico 005 - Deportivo 005", b(LINEA_INICIO_EXCEL))
+        Assert.Contains("Párrafo 1 de Atletico 005 - Deportivo 005", b.Values)
+        Assert.DoesNotContain(b.Values, Function(v) v.Contains("Locales 005 - Visitantes 005"))
+
+        Sql("DELETE " & CRONICAS & " AND idAccion = 5002")
+        For Each x In IO.Directory.GetFiles("/Drasara", "CRP_05001_*.xls", IO.SearchOption.AllDirectories) : IO.File.Delete(x) : Next
+        Responder(Of FrmCroCompe)(Sub() Menu().btnCroCompe.PerformClick(),
+            Sub(f)
+                Elegir(f.cb1, "Lista cronicas 005")
+                f.BtnSel.PerformClick()
+                f.btnGenerar.PerformClick()
+                log = String.Join("|", f.lstLog.Items.Cast(Of Object))
+            End Sub)
+        Assert.Equal("INICIO DEL PROCESO|INICIO de : 05001 - Liga 005|Sin crónica grabada : Atletico 005 - Deportivo 005|" &
+                     "c:\Drasara\Cronicas\" & LIBRO_A & "|FIN de : 05001 - Liga 005|FIN DEL PROCESO", log)
+        Assert.Contains("Párrafo 60 de Locales 005 - Visitantes 005", Filas(LIBRO_A).Values)
+        Assert.Empty(IO.Directory.GetFiles("/Drasara", LIBRO_B, IO.SearchOption.AllDirectories))
+        Sql("DELETE " & CRONICAS)
     End Sub
+
+    ''' <summary>The texts of the first sheet of a book under /Drasara (the stand-in's XML spreadsheet), by row.</summary>
+    Private Function Filas(libro As String) As Dictionary(Of Integer, String)
+        Dim ss As Xml.Linq.XNamespace = "urn:schemas-microsoft-com:office:spreadsheet"
+        Return Xml.Linq.XElement.Load(IO.Directory.GetFiles("/Drasara", libro, IO.SearchOption.AllDirectories).Single()).Descendants(ss + "Row").
+            ToDictionary(Function(r) CInt(r.Attribute(ss + "Index").Value), Function(r) r.Value)
+    End Function
 
     ''' <summary>The news the tests add (by its title) with its protagonists and clients.</summary>
     Private Sub Borrar(titulo As String)
