@@ -67,7 +67,8 @@ INSERT IGNORE INTO Calendario (idCompe, idCal, Jornada, Fecha, Hora, idLoc, nbLo
   (23001, 23001, 3, '20240310', '1600', 23001, 'GP 023', 'ESP', 23001, 0),
   (23002, 23002, 5, '20240310', '1200', 23002, 'Etapa 023', 'ESP', 23002, 0),
   (23003, 23003, 2, '20240310', '1800', 23003, 'Indy 023', 'USA', 23001, 0),
-  (23002, 23004, 6, '20240311', '1200', 23002, 'Etapa 023 sin comentarios', 'ESP', 23002, 0);
+  (23002, 23004, 6, '20240311', '1200', 23002, 'Etapa 023 sin comentarios', 'ESP', 23002, 0),
+  (23001, 23005, 4, '20240317', '1600', 23001, 'GP 023 B', 'ESP', 23001, 0);
 INSERT IGNORE INTO CalendarioPruebas (idCompe, idCal, idPrueba, idPruebaUnico, nbPrueba, Fecha, Hora, idEstado, Orden) VALUES
   (23001, 23001, 23001, -12, 'Clasificacion', '20240309', '1500', 0, 1),
   (23001, 23001, 23002, -1, 'Carrera', '20240310', '1600', 0, 2),
@@ -90,8 +91,8 @@ INSERT IGNORE INTO Directorios (nbDirectorio, pathDirectorio) VALUES ('Transmisi
 INSERT INTO Comentarios (idCompe, idPruebaUnico, idEstado, idIdioma, nbCom, Jornada, Vuelta, usrAlta)
   SELECT 23001, 1, 0, '0', 'Comentario de la redaccion 023', 3, 5, 'redaccion' FROM DUAL
   WHERE NOT EXISTS (SELECT 1 FROM Comentarios WHERE idCompe = 23001 AND usrAlta = 'redaccion');
--- Una carrera ya narrada y salvada en la base (la copia que "Generar todos los XML" rehace): la de F1 023, como la deja
--- el programa al abrirla.
+-- Dos carreras ya narradas y salvadas en la base (las copias que "Generar todos los XML" rehace): las de F1 023 (jornadas
+-- 3 y 4), como las deja el programa al abrirlas.
 INSERT INTO Noticias (idSeccion, idCompe, idAccion, idRevision, idDeporte, FechaCreacion, Noticia)
   SELECT 10000, 23001, 23001, 2, 11, '2024-03-10T16:00:00', CONCAT('<NewDataSet>',
     '<DatosGenerales><IdDeporte>11</IdDeporte><TipoCompeticion>0</TipoCompeticion><CodCompeticion>23001</CodCompeticion><Competicion>23001</Competicion><Nombre>c:\\drasara\\Partidos\\23001\\Xml_23001_00_03_23001.Xml</Nombre><Descripcion>Formula 1 023</Descripcion><NombreCarrera>GP 023</NombreCarrera><CodCarrera>0</CodCarrera><Jornada>3</Jornada><CodEstadio>23001</CodEstadio><Estadio>Circuito 023</Estadio><PorcentajeOcupacion>0</PorcentajeOcupacion><NumeroEspectadores>0</NumeroEspectadores><Capacidad>0</Capacidad><NIDDocumentador1>0</NIDDocumentador1><Fecha>10-03-2024</Fecha><FechaDocumentacion>2024/03/10</FechaDocumentacion><VersionPrograma>GsMotor-Versión 4.2.4: 2023-08-02</VersionPrograma><TAtmos>0</TAtmos><Temperatura>0</Temperatura><TipoPartido>0</TipoPartido><UltimaJugada>0</UltimaJugada><Hora>1600</Hora><NVueltas>50</NVueltas><VActual>0</VActual><CodEstCircuito>0</CodEstCircuito><CodigoIdioma>0</CodigoIdioma><HRI /><FinR>1</FinR><INC>0</INC><idUnico>23001</idUnico><Temporada>2024</Temporada><CTVS>0</CTVS><bPruebas>0</bPruebas><FechaHoraUltimaActualizacion>20240310160000</FechaHoraUltimaActualizacion><idGranPremio>23001</idGranPremio><IDPAR>23001</IDPAR></DatosGenerales>',
@@ -99,3 +100,9 @@ INSERT INTO Noticias (idSeccion, idCompe, idAccion, idRevision, idDeporte, Fecha
     '<Pruebas><IdPrb>1</IdPrb><Orden>2</Orden><Prueba>Carrera</Prueba><Estado>0</Estado><Fecha>20240310</Fecha><Hora>1600</Hora><PrbIdClf>1</PrbIdClf><HRI1 /><HF1 /><HRI2 /><HF2 /><HRI3 /><HF3 /><VueltaActual>0</VueltaActual><VueltasTotales>50</VueltasTotales></Pruebas>',
     '</NewDataSet>') FROM DUAL
   WHERE NOT EXISTS (SELECT 1 FROM Noticias WHERE idSeccion = 10000 AND idCompe = 23001 AND idAccion = 23001);
+INSERT INTO Noticias (idSeccion, idCompe, idAccion, idRevision, idDeporte, FechaCreacion, Noticia)
+  SELECT 10000, 23001, 23005, 2, 11, '2024-03-17T16:00:00', CONCAT('<NewDataSet>',
+    '<DatosGenerales><IdDeporte>11</IdDeporte><TipoCompeticion>0</TipoCompeticion><CodCompeticion>23001</CodCompeticion><Competicion>23001</Competicion><Nombre>c:\\drasara\\Partidos\\23001\\Xml_23001_00_04_23005.Xml</Nombre><Descripcion>Formula 1 023</Descripcion><NombreCarrera>GP 023 B</NombreCarrera><CodCarrera>0</CodCarrera><Jornada>4</Jornada><CodEstadio>23001</CodEstadio><Estadio>Circuito 023</Estadio><PorcentajeOcupacion>0</PorcentajeOcupacion><NumeroEspectadores>0</NumeroEspectadores><Capacidad>0</Capacidad><NIDDocumentador1>0</NIDDocumentador1><Fecha>17-03-2024</Fecha><FechaDocumentacion>2024/03/17</FechaDocumentacion><VersionPrograma>GsMotor-Versión 4.2.4: 2023-08-02</VersionPrograma><TAtmos>0</TAtmos><Temperatura>0</Temperatura><TipoPartido>0</TipoPartido><UltimaJugada>0</UltimaJugada><Hora>1600</Hora><NVueltas>50</NVueltas><VActual>0</VActual><CodEstCircuito>0</CodEstCircuito><CodigoIdioma>0</CodigoIdioma><HRI /><FinR>1</FinR><INC>0</INC><idUnico>23005</idUnico><Temporada>2024</Temporada><CTVS>0</CTVS><bPruebas>0</bPruebas><FechaHoraUltimaActualizacion>20240317160000</FechaHoraUltimaActualizacion><idGranPremio>23005</idGranPremio><IDPAR>23005</IDPAR></DatosGenerales>',
+    '<Pruebas><IdPrb>1</IdPrb><Orden>1</Orden><Prueba>Carrera</Prueba><Estado>0</Estado><Fecha>20240317</Fecha><Hora>1600</Hora><PrbIdClf>1</PrbIdClf><HRI1 /><HF1 /><HRI2 /><HF2 /><HRI3 /><HF3 /><VueltaActual>0</VueltaActual><VueltasTotales>50</VueltasTotales></Pruebas>',
+    '</NewDataSet>') FROM DUAL
+  WHERE NOT EXISTS (SELECT 1 FROM Noticias WHERE idSeccion = 10000 AND idCompe = 23001 AND idAccion = 23005);

@@ -75,6 +75,7 @@ Module Mdl_Utils
 
                 ' Recuperamos el partido
                 idCal = CInt(DtMysqlTabla.Rows(nFila).Item("idCal"))
+                IDPartido = idCal
 
                 ' For example, idCompe 12, Jornada 3 and idCal 45 give
                 ' "Xml_00012_00_03_00045.Xml". The padding sets a minimum width and never cuts

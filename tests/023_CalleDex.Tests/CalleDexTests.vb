@@ -235,9 +235,11 @@ Public Class CalleDexTests
 
     <Fact>
     Public Sub GenerarTodosLosXml_RehaceLosDeLasCarrerasGuardadasEnNoticias()
-        ' Lo primero tras el arranque (Orden), sin carrera abierta: la carrera que se rehace es la salvada en db/023.
+        ' Lo primero tras el arranque (Orden), sin carrera abierta: las carreras que se rehacen son las salvadas en db/023.
         Dim frm = Menu()
         IO.File.Delete(Drasara("Online") & "/POB_23001_03.Xml")
+        IO.File.Delete(Drasara("Online") & "/POB_23001_04.Xml")
+        Dim ahora = Date.UtcNow.AddSeconds(-1).ToString("yyyy-MM-ddTHH:mm:ss")   ' como SalvaPartidoEnLaBase fecha la copia
         Dim msgs = Guion(Sub() frm.Btn_Compe.PerformClick(),
                          Paso(Of FrmSelBDC)(Sub(f)
                                                 Marcar(f.LstDescripcion, "Formula 1 023")
@@ -246,6 +248,14 @@ Public Class CalleDexTests
                                             End Sub),
                          Transmisor("TRANSMISOR23"))
         Assert.True(Fichero("Online/POB_23001_03.Xml") IsNot Nothing, msgs)
+        Assert.NotNull(Fichero("Online/POB_23001_04.Xml"))
+        ' Cada carrera vuelve a Noticias con su propia clave (idAccion = su idCal) y su propio contenido.
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM Noticias WHERE idSeccion = 10000 AND idCompe = 23001 AND idAccion NOT IN (23001, 23005)")))
+        For Each c In {New With {.idCal = 23001, .nombre = "GP 023"}, New With {.idCal = 23005, .nombre = "GP 023 B"}}
+            Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM Noticias WHERE idSeccion = 10000 AND idCompe = 23001 AND idAccion = ? AND idRevision = 2 AND FechaCreacion >= ?", c.idCal, ahora)))
+            Assert.Contains("<NombreCarrera>" & c.nombre & "</NombreCarrera>",
+                            CStr(Valor("SELECT Noticia FROM Noticias WHERE idSeccion = 10000 AND idCompe = 23001 AND idAccion = ?", c.idCal)))
+        Next
     End Sub
 
     <Fact>

@@ -13,6 +13,7 @@ Friend Module Entorno
     Friend Sub Preparar()
         Entrada = "50"   'lo que se escribe en cada InputBox
         If _http IsNot Nothing Then Exit Sub
+        Cargar_Sql("db", "023_CalleDex.sql")   ' las filas que los tests borran (Limpiar), como las deja setup
         Environment.CurrentDirectory = IO.Path.Combine(Raiz, "out", "Pgm")
         For Each f In IO.Directory.GetFiles(IO.Path.Combine(Www, "garbeto", "config"))
             IO.File.Copy(f, "/Drasara/Config/" & IO.Path.GetFileName(f), True)
