@@ -186,16 +186,16 @@ Public Class FrmCronica
             FicheroXmlCabecera = DirectorioXMlCronica + Trim(Rec1.Fields("subTitulo").Value)
             FicheroXmlCabecera = Replace(FicheroXmlCabecera, ".Xml", "_tmp.Xml")
 
-            Globales.stream = File.OpenWrite(FicheroXmlCabecera)
-
-            Globales.streamWriter = New StreamWriter(Globales.stream, System.Text.Encoding.Default)
+            ' A new file each time (an older, longer copy left no tail behind it).
+            Globales.stream = File.Create(FicheroXmlCabecera)
 
             ' Noticia holds the full XML text that CmdAceptar_Click read from the saved file.
             sNoticia = Rec1.Fields("Noticia").Value
 
-            Globales.streamWriter.Write(sNoticia)
-            Globales.streamWriter.Close()
-            Globales.streamWriter = Nothing
+            ' Back to the bytes GetFileInString2 read, with the same encoding; the text already holds the file's
+            ' byte order mark, so no writer adds a second one (Encoding.Default is UTF-8 with a mark under Mono).
+            Dim bNoticia As Byte() = System.Text.Encoding.Default.GetBytes(sNoticia)
+            Globales.stream.Write(bNoticia, 0, bNoticia.Length)
 
             Globales.stream.Close()
 

@@ -118,6 +118,26 @@ Public Class SyderioTests
         Dim xml = IO.Directory.GetFiles("/Drasara", CStr(Valor("SELECT Subtitulo " & CRONICA)), IO.SearchOption.AllDirectories).Single()
         Assert.Contains("Locales 005", IO.File.ReadAllText(xml))
         Assert.Contains("Locales 005", CStr(Valor("SELECT Noticia " & CRONICA)))
+        ' Reopened, twice (its _tmp copy written again over a longer one): the saved report fills the editor.
+        For Each titulo In {"Crónica reabierta, la primera y más larga", "Crónica reabierta"}
+            Responder(Of FrmCronica)(Sub() Menu().btnCronica.PerformClick(),
+                Sub(f)
+                    Elegir(f.cb1, "Lista cronicas 005")
+                    Elegir(f.CbCompe, "Liga 005")
+                    f.DateTimePicker1.Value = New Date(2024, 1, 15)
+                    Elegir(f.cbPar, "Locales 005 - Visitantes 005")
+                    f.TxtTitulo.Text = titulo
+                    f.CmdAceptar.PerformClick()
+                End Sub)
+        Next
+        Responder(Of FrmCronica)(Sub() Menu().btnCronica.PerformClick(),
+            Sub(f)
+                Elegir(f.cb1, "Lista cronicas 005")
+                Elegir(f.CbCompe, "Liga 005")
+                f.DateTimePicker1.Value = New Date(2024, 1, 15)
+                Elegir(f.cbPar, "Locales 005 - Visitantes 005")
+                Assert.Equal("Crónica reabierta", f.TxtTitulo.Text)
+            End Sub)
         Sql("DELETE " & CRONICA)
     End Sub
 
