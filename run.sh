@@ -75,6 +75,10 @@ lay_files() {
   cp "$ROOT/config/013_DORBEREL/carta_colaboradores_irpf.rtf" /Drasara/BasesDatos/
   cp "$ROOT/config/013_DORBEREL/TCMT_09999.Xml" /Drasara/Flash/09999/
   touch /Drasara/BasesDatos/DrasaraCentros.mdb   # 005 checks the file before it reads it (its data: MariaDB drasaracentros)
+  # c:\fenrotia\pgm, where 032 lays the programs it downloads and starts them: what a Windows machine holds for them and
+  # out/Pgm holds here (the forms' resource reader and what it loads, the ADODB stand-in), linked (valid once built)
+  mkdir -p /fenrotia/pgm
+  ln -sf "$OUT"/Pgm/{System.Resources.Extensions,System.Memory,System.Buffers,System.Numerics.Vectors,System.Runtime.CompilerServices.Unsafe,ADODB}.dll /fenrotia/pgm/
 }
 
 # in_display CMD...: CMD in an Xvfb display with a window manager (openbox), as on a desktop: it activates the

@@ -143,8 +143,7 @@ Public Class ResultadosEnviosTests
         Principal()
         Dim web = IO.Path.Combine(IO.Path.GetTempPath(), "web032")
         IO.Directory.CreateDirectory(web & "/garbeto/pgm")
-        Dim selvanix = IO.Path.Combine(Raiz, "out", "Pgm", "SelvaNix_64.exe")
-        If IO.File.Exists(selvanix) Then IO.File.Copy(selvanix, web & "/garbeto/pgm/SelvaNix_64.exe", True) Else IO.File.WriteAllText(web & "/garbeto/pgm/SelvaNix_64.exe", "MZ")
+        IO.File.Copy(IO.Path.Combine(Raiz, "out", "Pgm", "SelvaNix_64.exe"), web & "/garbeto/pgm/SelvaNix_64.exe", True)
         IO.File.WriteAllText(web & "/garbeto/pgm/Renci.SshNet.dll", "dll 032")
         If IO.File.Exists("c:\fenrotia\pgm\Renci.SshNet.dll") Then IO.File.Delete("c:\fenrotia\pgm\Renci.SshNet.dll")
         ' El servidor de descargas es el de la configuración (URLConfiguraciones/url); el test lo sirve en un puerto suyo
@@ -157,6 +156,14 @@ Public Class ResultadosEnviosTests
                 Assert.Equal("dll 032", IO.File.ReadAllText("c:\fenrotia\pgm\Renci.SshNet.dll"))
                 Assert.Equal(IO.File.ReadAllBytes(web & "/garbeto/pgm/SelvaNix_64.exe"), IO.File.ReadAllBytes("c:\fenrotia\pgm\SelvaNix_64.exe"))
                 Assert.Equal("c:\fenrotia\pgm\SelvaNix_64.exe", misProcesos(2).StartInfo.FileName)
+                ' El transmisor arrancado allí (con lo que setup deja en c:\fenrotia\pgm) sigue vivo y muestra su ventana
+                Dim x = XOpenDisplay(IntPtr.Zero), visto = False, fin = Now.AddSeconds(30)
+                Do Until visto OrElse misProcesos(2).HasExited OrElse Now > fin
+                    Threading.Thread.Sleep(300)
+                    visto = Ventana_X(x, XDefaultRootWindow(x), "Transmisor(x64)")
+                Loop
+                Assert.True(visto)
+                Assert.False(misProcesos(2).HasExited)
             Finally
                 http.Kill()
                 Try
@@ -166,6 +173,19 @@ Public Class ResultadosEnviosTests
             End Try
         End Using
     End Sub
+
+    Private Declare Function XOpenDisplay Lib "libX11.so.6" (nombre As IntPtr) As IntPtr
+    Private Declare Function XDefaultRootWindow Lib "libX11.so.6" (d As IntPtr) As IntPtr
+    Private Declare Function XFetchName Lib "libX11.so.6" (d As IntPtr, w As IntPtr, ByRef nombre As IntPtr) As Integer
+    Private Declare Function XQueryTree Lib "libX11.so.6" (d As IntPtr, w As IntPtr, ByRef raiz As IntPtr, ByRef padre As IntPtr, ByRef hijos As IntPtr, ByRef n As Integer) As Integer
+
+    ''' <summary>Si la pantalla X d muestra, en w o bajo ella, una ventana titulada titulo (de cualquier proceso).</summary>
+    Private Function Ventana_X(d As IntPtr, w As IntPtr, titulo As String) As Boolean
+        Dim nombre, raiz, padre, hijos As IntPtr, n As Integer
+        If XFetchName(d, w, nombre) <> 0 AndAlso Runtime.InteropServices.Marshal.PtrToStringAnsi(nombre) = titulo Then Return True
+        XQueryTree(d, w, raiz, padre, hijos, n)
+        Return Enumerable.Range(0, n).Any(Function(i) Ventana_X(d, Runtime.InteropServices.Marshal.ReadIntPtr(hijos, i * IntPtr.Size), titulo))
+    End Function
 
     ''' <summary>python3 -m http.server en el puerto 8832, cuando quede libre.</summary>
     Private Function Servidor(web As String) As Process
