@@ -73,6 +73,17 @@ CREATE TABLE IF NOT EXISTS socceranalysis.Team_Coach (team_id INT NOT NULL, coac
   leave_date VARCHAR(20) NOT NULL DEFAULT '0000-00-00 00:00:00', PRIMARY KEY (team_id, coach_id, type_id));
 INSERT IGNORE INTO socceranalysis.Coach VALUES (8501, 'Luis', NULL, 'Mister'), (8502, 'Pedro', 'El', 'Presidente');
 INSERT IGNORE INTO socceranalysis.Team_Coach (team_id, coach_id, type_id) VALUES (8101, 8501, 1), (8101, 8502, 21);
+-- The match base's general data (RellenarDatosGeneralesMySql, F24 and F07): each team's coach (nbEntrenador) and the
+-- match's referees by order (CalendarioArbitros, 1 the main one).
+ALTER TABLE Entrenadores ADD COLUMN IF NOT EXISTS nbEntrenador VARCHAR(100) NOT NULL DEFAULT '';
+INSERT IGNORE INTO Entrenadores (idEntrenador, ncEntrenador, idEntrenadorElvitra) VALUES (8002, 'Pepe Banquillo', 0);
+UPDATE Entrenadores SET nbEntrenador = ncEntrenador WHERE idEntrenador IN (8001, 8002);
+UPDATE Equipos SET idEntrenador = 8002 WHERE idEquipo = 8002;
+CREATE TABLE IF NOT EXISTS Arbitros (idArbitro INT NOT NULL PRIMARY KEY, nbArbitro VARCHAR(100) NOT NULL DEFAULT '');
+CREATE TABLE IF NOT EXISTS CalendarioArbitros (idCompe INT NOT NULL, idCal INT NOT NULL, idOrden INT NOT NULL,
+  idArbitro INT NOT NULL DEFAULT 0, PRIMARY KEY (idCompe, idCal, idOrden));
+INSERT IGNORE INTO Arbitros (idArbitro, nbArbitro) VALUES (8001, 'Arbitro 008');
+INSERT IGNORE INTO CalendarioArbitros (idCompe, idCal, idOrden, idArbitro) VALUES (8001, 1, 1, 8001);
 
 -- Plantillas NBA (Button6): competition 8003 is the NBA (idCompeUnico 6202), team 8003 its STATS team 8103; player 8301
 -- is STATS player 8401, 8402 is new to Jugadores.
@@ -82,6 +93,14 @@ CREATE TABLE IF NOT EXISTS JugadoresTemporadas (idCompe INT NOT NULL, idEquipo I
   idEquipoPlantilla INT NOT NULL DEFAULT 0, idEstado INT NOT NULL DEFAULT 0, PRIMARY KEY (idCompe, idEquipo, idJugador));
 ALTER TABLE JugadoresTemporadas ADD COLUMN IF NOT EXISTS FechaAlta VARCHAR(8) NOT NULL DEFAULT '',
   ADD COLUMN IF NOT EXISTS FechaBaja VARCHAR(8) NOT NULL DEFAULT '';
+-- Fichas F07 (ActualizarAlineacionEnJugadoresTemporadas): each line-up player's place (idPuesto 1 starter, 10 sub) and
+-- position in his team's system reach the season squads, and the system the team's season row; players 8510 (a starter)
+-- and 8523 (a sub) of team 8001.
+ALTER TABLE JugadoresTemporadas ADD COLUMN IF NOT EXISTS idPuesto INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS idPosicion INT NOT NULL DEFAULT 0;
+ALTER TABLE EquiposTemporadas ADD COLUMN IF NOT EXISTS idSistema INT NOT NULL DEFAULT 0;
+INSERT IGNORE INTO JugadoresTemporadas (idCompe, idEquipo, idJugador, idDeporte, Temporada, Dorsal) VALUES
+  (8001, 8001, 8510, 1, 2024, 10), (8001, 8001, 8523, 1, 2024, 12);
 INSERT IGNORE INTO Competiciones (idCompe, nbCompe, idDeporte, Temporada, idEstado, idCompeUnico, idSeasonElvitra)
   VALUES (8003, 'NBA 008', 3, 2024, 0, 6202, 2024);
 INSERT IGNORE INTO Equipos (idEquipo, nbEquipo, idDeporte, idEquipoElvitra, idTipoEquipo) VALUES (8003, 'Baloncesto 008', 3, 8103, 1);
@@ -150,6 +169,9 @@ ALTER TABLE Equipos ADD COLUMN IF NOT EXISTS CodLV INT, ADD COLUMN IF NOT EXISTS
   ADD COLUMN IF NOT EXISTS NumCambios INT, ADD COLUMN IF NOT EXISTS NumCornersAFavor INT, ADD COLUMN IF NOT EXISTS NumCornersEnContra INT,
   ADD COLUMN IF NOT EXISTS NumFaltasAFavor INT, ADD COLUMN IF NOT EXISTS NumFaltasEnContra INT, ADD COLUMN IF NOT EXISTS NumFueraJuegoAFavor INT,
   ADD COLUMN IF NOT EXISTS NumFueraJuegoEnContra INT, ADD COLUMN IF NOT EXISTS NumPenaltyAFavor INT, ADD COLUMN IF NOT EXISTS NumPenaltyEnContra INT;
+-- AnadirRemate counts each F24 shot's area for its team: in the small box, in the box, outside it.
+ALTER TABLE Equipos ADD COLUMN IF NOT EXISTS NumRematesDAreaPequena INT, ADD COLUMN IF NOT EXISTS NumRematesDArea INT,
+  ADD COLUMN IF NOT EXISTS NumRematesFArea INT;
 CREATE TABLE IF NOT EXISTS DatosGenerales (EquipoLocal VARCHAR(255));
 ALTER TABLE DatosGenerales ADD COLUMN IF NOT EXISTS EstadoPartido VARCHAR(50);
 CREATE TABLE IF NOT EXISTS EquipoLocal (Numero INT, NIDJugador INT, idElvitra INT, Nombre VARCHAR(100), NombreEquipo VARCHAR(100),
@@ -203,4 +225,6 @@ ALTER TABLE DatosGenerales ADD COLUMN IF NOT EXISTS D1 INT, ADD COLUMN IF NOT EX
 CREATE TABLE IF NOT EXISTS Pelicula (ID INT NULL, KEY ID (ID));
 ALTER TABLE Pelicula MODIFY ID INT NULL, DROP INDEX IF EXISTS `PRIMARY`, ADD INDEX IF NOT EXISTS ID (ID);
 CREATE TABLE IF NOT EXISTS Arbitro (FuerasBandaFavorLocal INT, AmarillasLocal INT, AmarillasVisitante INT, RojasLocal INT, RojasVisitante INT);
+-- The main referee (RellenarDatosGeneralesMySql writes his id and name when the calendar gives one).
+ALTER TABLE Arbitro ADD COLUMN IF NOT EXISTS IDArbitro INT, ADD COLUMN IF NOT EXISTS Nombre VARCHAR(255);
 USE optaesp_allsports;

@@ -9,7 +9,8 @@ Namespace Global.GsEstMix
         ''' Estadísticas del partido MIX en su base (sBasePartido, la .mdb del partido): rehace las tablas de jugadores
         ''' EquipoLocal/EquipoVisitante y de flujo EquiposFlow/JugadoresFlow desde la alineación (contadores a 0, que
         ''' luego completa ComprobarEventosF24Base por idElvitra) y suma en Equipos y en los jugadores las jugadas, las
-        ''' tarjetas (CodColor 1 amarilla, otro roja) y los cambios.
+        ''' tarjetas (CodColor 1 amarilla, otro roja), los cambios y los remates que ya están en RematePuerta (los de una
+        ''' importación anterior del mismo F24: ComprobarEventosF24Base sólo cuenta los que añade).
         ''' </summary>
         Public Sub EstPart(ByVal sBasePartido As String)
             Dim bd As DAO.Database = New DAO.DBEngine().Workspaces(0).OpenDatabase(sBasePartido)
@@ -31,6 +32,9 @@ Namespace Global.GsEstMix
                     rsEq.Fields("NumTarjetasAmarillas").Value = Contar(bd, "Tarjeta", "CodLV = " & iCodLV & " AND CodColor = 1")
                     rsEq.Fields("NumTarjetasRojas").Value = Contar(bd, "Tarjeta", "CodLV = " & iCodLV & " AND CodColor <> 1")
                     rsEq.Fields("NumCambios").Value = Contar(bd, "Cambios", "CodLV = " & iCodLV)
+                    For Each sCol As String In REMATES
+                        rsEq.Fields(sCol).Value = 0
+                    Next
                     rsEq.Update()
 
                     rsFl.AddNew()
@@ -59,9 +63,74 @@ Namespace Global.GsEstMix
                     rsT.MoveNext()
                 Loop
                 rsT.Close()
+
+                ' Cada remate, al equipo lanzador y a su dorsal (NumJugLanzador) en la tabla de su equipo.
+                Dim rsR As DAO.Recordset = bd.OpenRecordset("SELECT E.CodLV, R.NumJugLanzador, R.IDResultado, R.IDOrigen, R.IDCaractCorporal FROM RematePuerta R, Equipos E" &
+                                                            " WHERE E.NombreEquipo = R.EquipoLanzador", DAO.RecordsetTypeEnum.dbOpenSnapshot)
+                Do While Not rsR.EOF
+                    For Each sCol As String In ColumnasRemate(rsR.Fields("IDResultado").Value, rsR.Fields("IDOrigen").Value, rsR.Fields("IDCaractCorporal").Value)
+                        Sumar(bd, "Equipos", sCol, "CodLV = " & rsR.Fields("CodLV").Value)
+                        Sumar(bd, If(rsR.Fields("CodLV").Value = 1, "EquipoLocal", "EquipoVisitante"), sCol, "Numero = " & rsR.Fields("NumJugLanzador").Value)
+                    Next
+                    rsR.MoveNext()
+                Loop
+                rsR.Close()
             Finally
                 bd.Close()
             End Try
+        End Sub
+
+        ''' <summary>Los contadores de remates de Equipos y de los jugadores, los que suma AnadirRemate (Mdl_Estadisticas).</summary>
+        Private Shared ReadOnly REMATES As String() = {"NumRemates", "NumRematesFuera", "NumRematesPoste", "NumRematesPorteria",
+            "NumRematesSalvados", "NumRematesOtroResultado", "NumRematesJugadaColectiva", "NumAsistencias", "NumRematesJugadaIndividual",
+            "NumRematesPenalty", "NumRematesOtroTipo", "NumRematesFaltaDirecta", "NumRematesRemateFalta", "NumRematesCornerDirecto",
+            "NumRematesRemateCorner", "NumRematesSaqueBanda", "NumRematesBalonParado", "NumRematesPieDerecho", "NumRematesPieIzquierdo",
+            "NumRematesCabeza", "NumRematesOtros"}
+
+        ''' <summary>
+        ''' Los contadores en que cuenta un remate, como en AnadirRemate: el total, su resultado (IDResultado 7 en ninguno), su
+        ''' origen (IDOrigen 1 también en asistencias, 5 en ninguno, 7 a 11 también en balón parado) y su parte del cuerpo.
+        ''' </summary>
+        Private Shared Function ColumnasRemate(ByVal iResultado As Integer, ByVal iOrigen As Integer, ByVal iCuerpo As Integer) As List(Of String)
+            Dim l As New List(Of String) From {"NumRemates"}
+            Select Case iResultado
+                Case 1 : l.Add("NumRematesFuera")
+                Case 2 : l.Add("NumRematesPoste")
+                Case 3 : l.Add("NumRematesPorteria")
+                Case 4 : l.Add("NumRematesSalvados")
+                Case 7
+                Case Else : l.Add("NumRematesOtroResultado")
+            End Select
+            Select Case iOrigen
+                Case 1 : l.AddRange({"NumRematesJugadaColectiva", "NumAsistencias"})
+                Case 2 : l.Add("NumRematesJugadaIndividual")
+                Case 3 : l.Add("NumRematesPenalty")
+                Case 5
+                Case 7 : l.AddRange({"NumRematesFaltaDirecta", "NumRematesBalonParado"})
+                Case 8 : l.AddRange({"NumRematesRemateFalta", "NumRematesBalonParado"})
+                Case 9 : l.AddRange({"NumRematesCornerDirecto", "NumRematesBalonParado"})
+                Case 10 : l.AddRange({"NumRematesRemateCorner", "NumRematesBalonParado"})
+                Case 11 : l.AddRange({"NumRematesSaqueBanda", "NumRematesBalonParado"})
+                Case Else : l.Add("NumRematesOtroTipo")
+            End Select
+            Select Case iCuerpo
+                Case 1 : l.Add("NumRematesPieDerecho")
+                Case 2 : l.Add("NumRematesPieIzquierdo")
+                Case 3 : l.Add("NumRematesCabeza")
+                Case Else : l.Add("NumRematesOtros")
+            End Select
+            Return l
+        End Function
+
+        ''' <summary>Suma 1 a sCol en la fila de sTabla que cumple sWhere (ninguna: nada).</summary>
+        Private Shared Sub Sumar(ByVal bd As DAO.Database, ByVal sTabla As String, ByVal sCol As String, ByVal sWhere As String)
+            Dim rs As DAO.Recordset = bd.OpenRecordset("SELECT " & sCol & " FROM " & sTabla & " WHERE " & sWhere, DAO.RecordsetTypeEnum.dbOpenDynaset)
+            If Not rs.EOF Then
+                rs.Edit()
+                rs.Fields(0).Value = rs.Fields(0).Value + 1
+                rs.Update()
+            End If
+            rs.Close()
         End Sub
 
         ''' <summary>Vacía sTabla y le pone una fila por jugador de la alineación (iCodLV 0: los dos equipos).</summary>

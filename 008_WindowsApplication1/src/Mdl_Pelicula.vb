@@ -55,6 +55,8 @@ Module Mdl_Pelicula
             strF24.elvitraAttendance = 0
             StrEquiposPOP(0).nidOp = strF24.idLocElvitra
             StrEquiposPOP(1).nidOp = strF24.idVisElvitra
+            strEquipos(0).nidOp = strF24.idLocElvitra
+            strEquipos(1).nidOp = strF24.idVisElvitra
             XmlEvents = Nothing
 
             Dim sSql As String

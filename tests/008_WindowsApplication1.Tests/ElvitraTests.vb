@@ -184,29 +184,64 @@ Public Class ElvitraTests
     End Sub
 
     ''' <summary>Partidos completos F24 (Button2, 3012): the F24 of the checked match builds its match base, parsed by 037's F24toGarbetoDatabase;
-    ''' its shot (on target, no origin or body part given) is counted for the team and the player and written in RematePuerta.</summary>
+    ''' the home team's shot (on target, no origin or body part given) is counted for the team and the player, and each of the F24's three
+    ''' shots is written in RematePuerta.</summary>
     <Fact>
     Public Sub Partidos_completos_F24_crean_la_base_del_partido()
-        Dim frm = Recargar()
-        Sql("UPDATE Calendario SET idCalElvitra = 808001, idEstado = 7 WHERE idCompe = 8001 AND idCal = 1")
-        Dim texto = ""
-        ConFeed(Sub() texto = Responder(Sub() EnDialogo(Of FrmLst)(Sub() frm.Button2.PerformClick(), AddressOf Importar_partido)))
+        Dim texto = Importar_F24(Recargar())
         Assert.Matches("^ESTE PROCESO[^|]*\| Proceso de carga de partidos completos ha finalizado", texto)
         Assert.Equal(1, CInt(Valor("SELECT GsFicha FROM Calendario WHERE idCompe = 8001 AND idCal = 1")))
         Assert.Equal("1-1-1-11", CStr(Valor("SELECT CONCAT(E.NumJugadas, '-', E.NumTarjetasAmarillas, '-', F.NPasesBuenos, '-', COUNT(L.Numero)) FROM `08001_00_01_8001_8002`.Equipos E, " &
                                            "`08001_00_01_8001_8002`.EquiposFlow F, `08001_00_01_8001_8002`.EquipoLocal L WHERE E.CodLV = 1 AND F.CodLV = 1 GROUP BY E.ID")))
-        Assert.Equal("1-1-1-1-1", CStr(Valor("SELECT CONCAT(E.NumRematesPorteria, '-', E.NumRematesOtroTipo, '-', E.NumRematesOtros, '-', L.NumRematesPorteria, '-', " &
+        Assert.Equal("1-1-1-1-3", CStr(Valor("SELECT CONCAT(E.NumRematesPorteria, '-', E.NumRematesOtroTipo, '-', E.NumRematesOtros, '-', L.NumRematesPorteria, '-', " &
                                              "(SELECT COUNT(*) FROM `08001_00_01_8001_8002`.RematePuerta)) FROM `08001_00_01_8001_8002`.Equipos E, " &
                                              "`08001_00_01_8001_8002`.EquipoLocal L WHERE E.CodLV = 1 AND L.idElvitra = 9010")))
     End Sub
 
+    ''' <summary>Partidos completos F24: each shot is counted for its team by area, from its qualifiers (AnadirRemate): the home
+    ''' shot (none) outside the box, the away shots in the box (63) and in the small box (61).</summary>
+    <Fact>
+    Public Sub Partidos_completos_F24_cuentan_los_remates_por_zona()
+        Importar_F24(Recargar())
+        Assert.Equal("1:0-0-1 2:1-1-0", CStr(Valor("SELECT GROUP_CONCAT(CodLV, ':', NumRematesDAreaPequena, '-', NumRematesDArea, '-', NumRematesFArea " &
+                                                   "ORDER BY CodLV SEPARATOR ' ') FROM `08001_00_01_8001_8002`.Equipos")))
+    End Sub
+
+    ''' <summary>The same F24 imported again, as it is while its match goes on: each shot keeps its side (the feed's teams), so
+    ''' RematePuerta keeps its rows (key: side * 10000 + event) and the teams and the shooters the counts of the first import.</summary>
+    <Fact>
+    Public Sub Partidos_completos_F24_otra_vez_dejan_los_remates_y_sus_cuentas()
+        Dim frm = Recargar()
+        Importar_F24(frm)
+        Dim primera = Remates_y_cuentas()
+        Importar_F24(frm)
+        Assert.Equal("10014 20015 20016|1:1-0-1-1-0-1 2:2-2-0-2-1-1|L10:1 V10:1 V11:1", primera)
+        Assert.Equal(primera, Remates_y_cuentas())
+    End Sub
+
+    ''' <summary>The match base's shots (their keys), each team's NumRemates, -Fuera, -Porteria, -OtroTipo, -Cabeza and -Otros, and
+    ''' each shooter's NumRemates (L/V and number).</summary>
+    Private Function Remates_y_cuentas() As String
+        Const b = "`08001_00_01_8001_8002`."
+        Return CStr(Valor("SELECT CONCAT((SELECT GROUP_CONCAT(MinutoGrabacion ORDER BY MinutoGrabacion SEPARATOR ' ') FROM " & b & "RematePuerta), '|', " &
+                          "(SELECT GROUP_CONCAT(CodLV, ':', CONCAT_WS('-', NumRemates, NumRematesFuera, NumRematesPorteria, NumRematesOtroTipo, " &
+                          "NumRematesCabeza, NumRematesOtros) ORDER BY CodLV SEPARATOR ' ') FROM " & b & "Equipos), '|', " &
+                          "(SELECT GROUP_CONCAT(J ORDER BY J SEPARATOR ' ') FROM (SELECT CONCAT('L', Numero, ':', NumRemates) J FROM " & b & "EquipoLocal " &
+                          "WHERE NumRemates > 0 UNION ALL SELECT CONCAT('V', Numero, ':', NumRemates) FROM " & b & "EquipoVisitante WHERE NumRemates > 0) R))"))
+    End Function
+
+    ''' <summary>Partidos completos F24 (Button2, 3012) of match 808001 (finished: idEstado 7); the message boxes' texts.</summary>
+    Private Function Importar_F24(frm As FrmMain) As String
+        Sql("UPDATE Calendario SET idCalElvitra = 808001, idEstado = 7 WHERE idCompe = 8001 AND idCal = 1")
+        Dim texto = ""
+        ConFeed(Sub() texto = Responder(Sub() EnDialogo(Of FrmLst)(Sub() frm.Button2.PerformClick(), AddressOf Importar_partido)))
+        Return texto
+    End Function
+
     ''' <summary>Fichas F07 (BtnFichas, hidden, 3011): the F7 of the checked match builds its match base and the POP/PO3/PF5 files.</summary>
     <Fact>
     Public Sub Fichas_F07_crean_la_base_y_los_xml_del_partido()
-        Dim frm = Recargar()
-        Sql("UPDATE Calendario SET idCalElvitra = 808001, idEstado = 7 WHERE idCompe = 8001 AND idCal = 1")
-        Dim texto = ""
-        ConFeed(Sub() texto = Responder(Sub() EnDialogo(Of FrmLst)(Sub() Pulsar(frm.BtnFichas), AddressOf Importar_partido)))
+        Dim texto = Importar_F07(Recargar())
         Assert.Matches("^¿Quieres generar[^|]*\| Archivos XML geneados[^|]*\| Proceso de obtención de fichas ha finalizado", texto)
         Assert.Equal("2-1-1-1", CStr(Valor("SELECT CONCAT(SUM(CodLV = 1), '-', SUM(CodLV = 2), '-', SUM(IDOrigen = 3), '-', (SELECT COUNT(*) FROM `08001_00_01_8001_8002`.Cambios)) FROM `08001_00_01_8001_8002`.Gol")))
         For Each s In {"POP", "PO3", "PF5"}
@@ -226,4 +261,33 @@ Public Class ElvitraTests
         Assert.Matches("\| La base de este partido ya existe[^|]*\| Archivos XML geneados[^|]*\| Proceso de obtención de fichas ha finalizado", texto)
         Assert.Equal("3-1", CStr(Valor("SELECT CONCAT(COUNT(*), '-', SUM(CodLV = 2)) FROM `08001_00_01_8001_8002`.Gol")))
     End Sub
+
+    ''' <summary>Fichas F07 of a competition with season squads: each squad player of the line-up gets its place and position
+    ''' (starter 8510: place 1, position 10 of the system; sub 8523: place 10, none) in JugadoresTemporadas.</summary>
+    <Fact>
+    Public Sub Fichas_F07_llevan_la_alineacion_a_las_plantillas_de_la_temporada()
+        Importar_F07(Recargar())
+        Assert.Equal("8510:1-10 8523:10-0", CStr(Valor("SELECT GROUP_CONCAT(idJugador, ':', idPuesto, '-', idPosicion ORDER BY idJugador SEPARATOR ' ') " &
+                                                       "FROM JugadoresTemporadas WHERE idCompe = 8001")))
+    End Sub
+
+    ''' <summary>Fichas F07: the teams' coaches (Entrenadores) and the match's referee (CalendarioArbitros, order 1) reach the
+    ''' match base and its POP.</summary>
+    <Fact>
+    Public Sub Fichas_F07_llevan_entrenadores_y_arbitro_al_POP()
+        Dim pop = "/Drasara/PartidosXml/08001/POP_08001_00_01_08001_08002.Xml"
+        If IO.File.Exists(pop) Then IO.File.Delete(pop)
+        Importar_F07(Recargar())
+        Dim texto = IO.File.ReadAllText(pop)
+        Assert.Contains("EnL=""Luis Mister"" EnV=""Pepe Banquillo""", texto)
+        Assert.Contains("Arb=""Arbitro 008""", texto)
+    End Sub
+
+    ''' <summary>Fichas F07 (BtnFichas, hidden, 3011) of match 808001 (finished: idEstado 7); the message boxes' texts.</summary>
+    Private Function Importar_F07(frm As FrmMain) As String
+        Sql("UPDATE Calendario SET idCalElvitra = 808001, idEstado = 7 WHERE idCompe = 8001 AND idCal = 1")
+        Dim texto = ""
+        ConFeed(Sub() texto = Responder(Sub() EnDialogo(Of FrmLst)(Sub() Pulsar(frm.BtnFichas), AddressOf Importar_partido)))
+        Return texto
+    End Function
 End Class
