@@ -11,6 +11,8 @@ ALTER TABLE Conceptos ADD COLUMN IF NOT EXISTS nbConceptoIMG VARCHAR(200) NOT NU
 ALTER TABLE Conceptos ADD COLUMN IF NOT EXISTS HistoricoRes VARCHAR(50) NOT NULL DEFAULT '';
 ALTER TABLE Conceptos ADD COLUMN IF NOT EXISTS Where_In TEXT NOT NULL DEFAULT '';
 ALTER TABLE Conceptos ADD COLUMN IF NOT EXISTS idTipoParticipante INT NOT NULL DEFAULT 0;
+-- An event has no abbreviation of its own: abrConcepto holds its whole name (GuardarNbPruebas, FrmDeportesPruebasStats).
+ALTER TABLE Conceptos MODIFY COLUMN abrConcepto VARCHAR(100) NOT NULL DEFAULT '';
 
 -- Noticias: headlines, results (idSeccion 5000, FechaCreacion = agenda id), records, bios, live text.
 CREATE TABLE IF NOT EXISTS Noticias (idNoticia INT AUTO_INCREMENT PRIMARY KEY);
@@ -32,6 +34,8 @@ ALTER TABLE Noticias ADD COLUMN IF NOT EXISTS usrModif VARCHAR(150) NOT NULL DEF
 ALTER TABLE Noticias ADD COLUMN IF NOT EXISTS Titulo TEXT;
 ALTER TABLE Noticias ADD COLUMN IF NOT EXISTS HoraCreacion VARCHAR(10) NOT NULL DEFAULT '';
 ALTER TABLE Noticias ADD COLUMN IF NOT EXISTS HoraRevision VARCHAR(10) NOT NULL DEFAULT '';
+-- A record (FrmRecords) keeps its mark and its place there, cut to 19 characters.
+ALTER TABLE Noticias MODIFY COLUMN HoraCreacion VARCHAR(20) NOT NULL DEFAULT '', MODIFY COLUMN HoraRevision VARCHAR(20) NOT NULL DEFAULT '';
 ALTER TABLE Noticias ADD COLUMN IF NOT EXISTS idIdioma INT NOT NULL DEFAULT 0;
 ALTER TABLE Noticias ADD COLUMN IF NOT EXISTS TipoProtagonista INT NOT NULL DEFAULT 0;
 
@@ -174,9 +178,12 @@ INSERT INTO Noticias (idSeccion, Noticia, idCompe, Prioridad, Titulo, FechaCreac
   (7000, 'Directo 11027', 11027, 0, '9001', '9701', '9001', '9001'), (7001, 'Titular 11027', 11027, 0, 'Titular', '', '', ''),
   (7002, 'La última hora 11027', 11027, 0, 'La última hora', '', '', '');
 
--- Job 12 (biographies XML, FT2_): the birthplace the query reads (LocalidadNac as 011 adds it, ProvinciaNac as 038
--- does) and a biography of athlete 96500 for the Games of 2020 (Noticias 7003: SubTitulo the athlete, idAccion the year).
-ALTER TABLE Jugadores ADD COLUMN IF NOT EXISTS LocalidadNac VARCHAR(100) NULL, ADD COLUMN IF NOT EXISTS ProvinciaNac VARCHAR(100) NOT NULL DEFAULT '';
+-- Job 12 (biographies XML, FT2_): the birthplace the query reads (LocalidadNac and ProvinciaNac as 038 adds them: the
+-- athlete list and the Stats import set neither) and a biography of athlete 96500 for the Games of 2020 (Noticias 7003:
+-- SubTitulo the athlete, idAccion the year).
+ALTER TABLE Jugadores ADD COLUMN IF NOT EXISTS LocalidadNac VARCHAR(100) NOT NULL DEFAULT '', ADD COLUMN IF NOT EXISTS ProvinciaNac VARCHAR(100) NOT NULL DEFAULT '';
+UPDATE Jugadores SET LocalidadNac = '' WHERE LocalidadNac IS NULL;
+ALTER TABLE Jugadores MODIFY COLUMN LocalidadNac VARCHAR(100) NOT NULL DEFAULT '';
 UPDATE Jugadores SET FechaNac = '12-03-1998', LocalidadNac = 'Setagaya', ProvinciaNac = 'Tokio', Altura = '178', Peso = '72' WHERE idJugador = 96500;
 DELETE FROM Noticias WHERE idSeccion = 7003 AND SubTitulo = '96500';
 INSERT INTO Noticias (idSeccion, idCompe, idDeporte, TipoProtagonista, idIdioma, SubTitulo, idAccion, Prioridad, Titulo, Noticia)

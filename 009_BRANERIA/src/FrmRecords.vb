@@ -527,15 +527,17 @@ Public Class FrmRecords
         Dim sql As String
         Dim dbO As DataTable
 
-        ' The lookup uses only sport and event in section 7004. The update targets the first
-        ' matching row.
+        ' The lookup uses sport and event in section 7004 and the clicked row's id (txtIdRec, as
+        ' btnEliminar_Click does), so an event's other records are left as they are.
         sqlTmp = "SELECT * FROM Noticias WHERE idSeccion= " & Trim(7004)
         sqlTmp = sqlTmp & " AND idDeporte = " & Trim(cbDep.SelectedItem.indice)
         sqlTmp = sqlTmp & " AND idCompe = " & Trim(cbPru.SelectedItem.indice)
+        sqlTmp = sqlTmp & " AND idNoticia = ?"
 
         dbO = New DataTable
         Try
             Dim odbcAdapEuskaraOf As New OdbcDataAdapter(sqlTmp, odbcMysql)
+            odbcAdapEuskaraOf.SelectCommand.Parameters.AddWithValue("?", Trim(txtIdRec.Text))
             odbcAdapEuskaraOf.Fill(dbO)
             odbcAdapEuskaraOf.Dispose()
         Catch ex As Exception

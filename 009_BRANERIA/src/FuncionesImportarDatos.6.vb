@@ -273,6 +273,7 @@ Partial Module FuncionesImportarDatos
                         End Try
                         sql = sql & ",0"
                         sql = sql & ",''"
+                        sql = sql & ",''"
                         sql = sql & ",'" & idioma & "'"
                         Try
                             sql = sql & ",'" & FormatMysqlText(drIdiomasClf(j)("nbClfING")) & "'"

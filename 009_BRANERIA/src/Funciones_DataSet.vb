@@ -70,6 +70,8 @@ Module Funciones_DataSet
 
     Public Sub CrearBaseIdiomas()
 
+        ' Once a session: Button3, BtnEspeciales and the championship's pick all ask for them.
+        If DsBaseIdiomasPaises.Tables.Contains("IdiomasPaises") Then Exit Sub
         CrearTablasIdiomasXMl()  'ESTE METODO FUNCIONARA SIEMPRE Y CUANDO ESTEN CREADAS LAS TABLAS EN LA BASE DE DATOS TRAS LA EJECUCION DEL FICHERO OLIMPICOS_IDIOMAS_TABLAS.sql
         Exit Sub
     End Sub
@@ -293,7 +295,7 @@ Module Funciones_DataSet
             DtIdioma.Columns.Add("idClf", Type.GetType("System.Int32"))
             DtIdioma.Columns.Add("nbClf", Type.GetType("System.String"))
             DtIdioma.Columns.Add("abrClf", Type.GetType("System.String"))
-            DtIdioma.Columns.Add("nClfING", Type.GetType("System.String"))
+            DtIdioma.Columns.Add("nbClfING", Type.GetType("System.String"))
 
             DsBaseIdiomasClf.Tables.Add(DtIdioma)
             DtIdioma = Nothing

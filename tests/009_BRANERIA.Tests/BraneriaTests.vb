@@ -32,12 +32,37 @@ Public Class BraneriaTests
     Public Sub Biografias_EscribeElFT2()
         Menu()
         IO.File.Delete("/Drasara/Flash/09001/FT2_09001_00.Xml")
-        Dim m = Guion(Sub() Menu().Button1.PerformClick(), Transmisor())
-        Assert.Contains("FICHERO XML GENERADO", m)
-        ' The biography of athlete 96500 (db/009), with his birthplace and its province.
-        Dim ft2 = IO.File.ReadAllText("/Drasara/Flash/09001/FT2_09001_00.Xml")
-        Assert.True(ft2.Contains("IDDEPORTISTA=""96500""") AndAlso ft2.Contains("LOCNAC=""Setagaya (Tokio)"""), m)
-        Assert.Contains("<![CDATA[Nadador japonés de 100 m libre.]]>", ft2)
+        ' An athlete added through the athlete list (no birthplace), with a biography of the Games of 2020.
+        Sql("DELETE FROM Noticias WHERE idSeccion = 7003 AND Titulo = 'Ken Mori'")
+        Sql("DELETE FROM Jugadores WHERE idDeporte = 9001 AND nbJugador = 'Ken Mori'")
+        Guion(Sub() Menu().BtnListaDeportistas.PerformClick(),
+              Paso(Of frmExcel)(Function(f)
+                                    f.cbDep.SelectedIndex = f.cbDep.Items.Cast(Of Object).ToList().FindIndex(Function(x) CInt(x.indice) = 9001)
+                                    f.cbMod.SelectedIndex = f.cbMod.Items.Cast(Of Object).ToList().FindIndex(Function(x) CInt(x.indice) = 1)
+                                    Clipboard.SetText("Ken Mori" & vbTab & "JPN" & vbCrLf)
+                                    f.btnPegar.PerformClick()
+                                    f.btnComprobar.PerformClick()
+                                    f.btnGrabar.PerformClick()
+                                    Return True
+                                End Function))
+        Dim mori = CStr(Valor("SELECT idJugador FROM Jugadores WHERE idDeporte = 9001 AND nbJugador = 'Ken Mori'"))
+        Sql("INSERT INTO Noticias (idSeccion, idCompe, idDeporte, TipoProtagonista, idIdioma, SubTitulo, idAccion, Prioridad, Titulo, Noticia) " &
+            "VALUES (7003, 0, 9001, 1, 0, '" & mori & "', 2020, 0, 'Ken Mori', 'Nadador de 200 m braza.')")
+        Dim antes = Encolados("FT2")
+        Try
+            Dim m = Guion(Sub() Menu().Button1.PerformClick(), Transmisor())
+            Assert.Contains("FICHERO XML GENERADO", m)
+            ' The biography of athlete 96500 (db/009), with his birthplace and its province, and the listed one's.
+            Dim ft2 = IO.File.ReadAllText("/Drasara/Flash/09001/FT2_09001_00.Xml")
+            Assert.True(ft2.Contains("IDDEPORTISTA=""96500""") AndAlso ft2.Contains("LOCNAC=""Setagaya (Tokio)"""), m)
+            Assert.Contains("<![CDATA[Nadador japonés de 100 m libre.]]>", ft2)
+            Assert.Contains("<DEPORTISTA IDDEPORTISTA=""" & mori & """", ft2)
+            Assert.Contains("<![CDATA[Nadador de 200 m braza.]]>", ft2)
+            Assert.True(Encolados("FT2") > antes)
+        Finally
+            Sql("DELETE FROM Noticias WHERE idSeccion = 7003 AND Titulo = 'Ken Mori'")
+            Sql("DELETE FROM Jugadores WHERE idDeporte = 9001 AND nbJugador = 'Ken Mori'")
+        End Try
     End Sub
 
     <Fact>
@@ -106,15 +131,26 @@ Public Class BraneriaTests
                                              End Function),
                       Paso(Of FrmRecords)(Function(f)
                                               Dim elegir = Sub(cb As ComboBox, id As Integer) cb.SelectedIndex = cb.Items.Cast(Of Object).ToList().FindIndex(Function(x) CInt(x.indice) = id)
-                                              elegir(f.cbDep, 9001) : elegir(f.cbMod, 1) : elegir(f.cbPru, 9001)
-                                              ' The record type of db/009 (Conceptos 45).
-                                              elegir(f.cbTipo, 9001) : elegir(f.cbPais, 9001)
-                                              f.txtJug.Text = "Taro Yamada" : f.txtMar.Text = "47.02" : f.txtLug.Text = "Tokio" : f.txtFec.Text = "25-07-2021"
-                                              f.btnAñadir.PerformClick()
+                                              ' The olympic and the world record of the event (record types of db/009, Conceptos 45).
+                                              For Each tipo In {9001, 9002}
+                                                  elegir(f.cbDep, 9001) : elegir(f.cbMod, 1) : elegir(f.cbPru, 9001)
+                                                  elegir(f.cbTipo, tipo) : elegir(f.cbPais, 9001)
+                                                  f.txtJug.Text = "Taro Yamada" : f.txtMar.Text = "47.02" : f.txtFec.Text = "25-07-2021"
+                                                  f.txtLug.Text = If(tipo = 9001, "Tokio", "Indianapolis")
+                                                  f.btnAñadir.PerformClick()
+                                              Next
+                                              ' The world record, clicked in the grid, takes a new mark.
+                                              Dim fila = f.dgvRec.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(8).Value) = "9002").Index
+                                              f.dgvRec.CurrentCell = f.dgvRec.Item(0, fila)
+                                              GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+                                                  Invoke(f.dgvRec, {New DataGridViewCellEventArgs(0, fila)})
+                                              f.txtMar.Text = "46.91"
+                                              f.btnModificar.PerformClick()
                                               f.Close()
                                               Return True
                                           End Function))
         Assert.True("Taro Yamada" = CStr(Valor("SELECT SubTitulo FROM Noticias WHERE idSeccion = 7004 AND idDeporte = 9001 AND idCompe = 9001 AND idAccion = 9001")), m)
+        Assert.Equal("47.02|46.91", CStr(Valor("SELECT GROUP_CONCAT(HoraCreacion ORDER BY idAccion SEPARATOR '|') FROM Noticias WHERE idSeccion = 7004 AND idDeporte = 9001 AND idCompe = 9001")))
         Assert.Equal("TOKIO 2020 (9001)", CStr(Valor("SELECT nbCompeOficial FROM Competiciones WHERE idCompe = 9001")))
         Assert.Equal("9001#7#1", CStr(Valor("SELECT InfoAdicional FROM Competiciones WHERE idCompe = 9001")))
         Assert.Equal("1", CStr(Valor("SELECT Where_In FROM Conceptos WHERE idTipo = 41 AND nbConcepto = 'CATEGORIA 9001'")))

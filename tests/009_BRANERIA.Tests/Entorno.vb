@@ -124,6 +124,9 @@ Friend Module Entorno
             ' Button3 below puts the texts of the event and of the Catalan sport back; modality 1 is stored without its English name.
             Sql("DELETE FROM Conceptos WHERE idTipo IN (63, 64, 65, 66, 77) AND idConcepto = 9001")
             Sql("REPLACE INTO Conceptos (idTipo, idConcepto, nbConcepto) VALUES (90, 1, 'Masculino')")
+            ' And the classification text 4 (points): added in three languages (86, 88, 89), the Italian one rewritten.
+            Sql("DELETE FROM Conceptos WHERE idTipo IN (86, 88, 89) AND idConcepto = 4")
+            Sql("REPLACE INTO Conceptos (idTipo, idConcepto, nbConcepto) VALUES (87, 4, 'Pt')")
             ' On the ports of CFG_MYSQL_CONNECTION.Xml: URLConfiguraciones/url (8089) and STATSJO (PUERTO). The servers stop
             ' with this test process (ProcessExit does not run when the test host is ended).
             For Each p In {8089, PUERTO}

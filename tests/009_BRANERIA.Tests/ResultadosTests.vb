@@ -86,6 +86,11 @@ Public Class ResultadosTests
         Assert.Equal("Men", CStr(Valor("SELECT nbConceptoING FROM Conceptos WHERE idTipo = 90 AND idConcepto = 1")))
         Assert.DoesNotContain("FileNotFoundException", MensajesArranque)
         Assert.DoesNotContain("NullReferenceException", MensajesArranque)
+        ' The classification texts (86-89), and the language tables made once although Button3, BtnEspeciales and the
+        ' championship's pick all ask for them.
+        Assert.True("Puntos|Punti|Punkte|Punts" = CStr(Valor("SELECT GROUP_CONCAT(nbConcepto ORDER BY idTipo SEPARATOR '|') FROM Conceptos WHERE idTipo IN (86, 87, 88, 89) AND idConcepto = 4")), MensajesArranque)
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM Conceptos WHERE idTipo IN (86, 87, 88, 89) AND idConcepto = 4 AND nbConceptoING <> 'Points'")))
+        Assert.DoesNotContain("DuplicateNameException", MensajesArranque)
         Assert.Equal("100 m stile libero|100 m Freistil|100 m lliures|Natació",
                      CStr(Valor("SELECT GROUP_CONCAT(nbConcepto ORDER BY idTipo SEPARATOR '|') FROM Conceptos WHERE idTipo IN (64, 65, 66, 77) AND idConcepto = 9001")))
         ' Button2: championship 11027 (db/009) copied onto 11021: its agenda row under a new id, the result and live note
