@@ -50,13 +50,14 @@ INSERT IGNORE INTO Palmares_TipoCampeonato (idTipoCampeonato, nbCampeonato, idTi
 -- (130 among them): competition 25003 of that unique id, with team 11001's 2026 statistics row.
 INSERT IGNORE INTO Competiciones (idCompe, nbCompe, idDeporte, Temporada, idTipoCompe, idTipoEquipo, idCompeUnico) VALUES (25003, 'Copa Europa SYTENEX', 1, 2026, 2, 1, 130);
 INSERT IGNORE INTO Palmares_Estadisticas_Equipos (idEquipo, Year, idCompeUnico, NPJ) VALUES (11001, 2026, 130, 1);
--- Títulos (FrmTitulos, level 99): the categories and types a title is filed under, and the category column it writes.
+-- Títulos (FrmTitulos, level 99): the categories and types a title is filed under (the honours editors list type 1,
+-- FrmPalJugadorInd types 2 and 3), and the category column it writes.
 CREATE TABLE IF NOT EXISTS Palmares_TitulosCategorias (idCategoria INT NOT NULL PRIMARY KEY);
 ALTER TABLE Palmares_TitulosCategorias ADD COLUMN IF NOT EXISTS nbCategoria VARCHAR(100) NOT NULL DEFAULT '';
 CREATE TABLE IF NOT EXISTS Palmares_TitulosTipos (idTipoTitulo INT NOT NULL PRIMARY KEY);
 ALTER TABLE Palmares_Titulos ADD COLUMN IF NOT EXISTS idCategoria INT NOT NULL DEFAULT 0;
 INSERT IGNORE INTO Palmares_TitulosCategorias (idCategoria, nbCategoria) VALUES (25001, 'Categoría SYTENEX');
-INSERT IGNORE INTO Palmares_TitulosTipos (idTipoTitulo) VALUES (25001);
+INSERT IGNORE INTO Palmares_TitulosTipos (idTipoTitulo) VALUES (1), (2), (3), (25001);
 -- Trayectoria desde GSM (FrmXmpWelrodor 1006/1007): competition 25003 (unique id 130, of its list) has GSM season 25003, whose
 -- squad (config/025_SYTENEX/gsm) is team 25801 = Club SYTENEX (25002); its career feed names league 25004 (Elvitra id 25004),
 -- player 25001 (GSM id not yet known, -1) and player 25002 (GSM id 25902, the feed says 25999: mailed; palmarés complete).
@@ -74,6 +75,10 @@ INSERT IGNORE INTO Palmares_Actualizaciones (idTipoProtagonista, idProtagonista,
 -- config/025_SYTENEX/omo) between two national teams, and the player its line-up names; the columns the match rows take.
 INSERT IGNORE INTO Equipos (idEquipo, nbEquipo, Pais, idDeporte, abrEquipo, idTipoEquipo) VALUES (25003, 'Rival SYTENEX', 'FRA', 1, 'RSY', 2);
 INSERT IGNORE INTO CompeticionesUID (idCompeUnico, nbCompe, idDeporte, idTipoEquipo) VALUES (25005, 'Amistosos SYTENEX', 1, 2);
+-- Caps from the F40 (ActualizarInternacionalidadesDesdeF40): a player's national team is his country's first-division
+-- national side (25001), and his cumulative row (idCompeUnico -2, Year -1) counts among the national-team competitions.
+UPDATE Equipos SET Division = 1 WHERE idEquipo = 25001;
+INSERT IGNORE INTO CompeticionesUID (idCompeUnico, nbCompe, idDeporte, idTipoEquipo) VALUES (-2, 'Internacionalidades', 1, 2);
 INSERT IGNORE INTO Competiciones (idCompe, nbCompe, idDeporte, Temporada, idTipoCompe, idTipoEquipo, idCompeUnico, idCompeElvitra, idSeasonElvitra)
   VALUES (25005, 'Amistosos SYTENEX', 1, 2026, 1, 2, 25005, 25005, 2026);
 INSERT IGNORE INTO Calendario (idCompe, idCal, CodFase, Jornada, Fecha, idLoc, idVis, nbLoc, nbVis, ResLoc, ResVis, PenLoc, PenVis, idEstado, idCalElvitra)

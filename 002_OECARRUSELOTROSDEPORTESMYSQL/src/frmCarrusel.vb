@@ -129,6 +129,7 @@ Public Class frmCarrusel
                     txtTransmisor.Text = dgvTrans.Item("Maquina", varibles_Publices.iRowTrans).Value
 
                     varibles_Publices.Unidad_Online = dgvTrans.Item("nbTransmisor", varibles_Publices.iRowTrans).Value
+                    varibles_Publices.DirectorioOnline = If(InStr(UCase(varibles_Publices.Unidad_Online), "REMOTO") > 0, "REMOTO", "\Drasara\Online\")
                     varibles_Publices.Unidad_Carrusel = varibles_Publices.Unidad_Online
                     Exit For
                 End If

@@ -148,7 +148,7 @@ Module Modulos_Correo
                             estr_Correo(ind).sMensaje = "id competición Garbeto: " & Trim(datos_Partido(indF26).idCompe) & "<BR>"
                             estr_Correo(ind).sMensaje = estr_Correo(ind).sMensaje & "Partido: " & Trim(datos_Partido(indF26).nbLoc) & "-" & Trim(datos_Partido(indF26).nbVis) & "<BR>"
                             estr_Correo(ind).sMensaje = estr_Correo(ind).sMensaje & "Resultado en Garbeto: " & Trim(CStr(datos_Partido(indF26).ResLoc)) & " - " & Trim(CStr(datos_Partido(indF26).ResVis)) & "<BR>"
-                            estr_Correo(ind).sMensaje = estr_Correo(ind).sMensaje & "Resultado en F26 : " & Trim(CStr(estr_F26(indF26).game_teams(1).team_score)) & " - " & Trim(CStr(estr_F26(indF26).game_teams(1).team_score)) & "<BR><BR><BR>"
+                            estr_Correo(ind).sMensaje = estr_Correo(ind).sMensaje & "Resultado en F26 : " & Trim(CStr(estr_F26(indF26).game_teams(1).team_score)) & " - " & Trim(CStr(estr_F26(indF26).game_teams(2).team_score)) & "<BR><BR><BR>"
                             estr_Correo(ind).sMensaje = estr_Correo(ind).sMensaje & "Comprobar si el resultado que está llegando es correcto, y si es así, corregir el resultados y los goleadores MANUALMENTE"
                             Exit For
 

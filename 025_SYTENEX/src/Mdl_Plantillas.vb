@@ -535,9 +535,11 @@ Module Mdl_Plantillas
                 idJugadorGs = GetIdJugadorGs(sidJugadorElvitra)
                 idEquipoSeleccion = GetIdEquipoSeleccion(idJugadorGs, snbTeam)
 
-                ' Totals across all of the player's palmares rows.
+                ' Totals across all of the player's palmares rows; -1 (no rows, or a row with no figure) counts as 0.
                 npj_gs = GetSumEstadisticaJugador(idJugadorGs, "NPJ") 'los de todos los palmares
+                If npj_gs = -1 Then npj_gs = 0
                 ngf_gs = GetSumEstadisticaJugador(idJugadorGs, "NGF") 'los de todos los palmares
+                If ngf_gs = -1 Then ngf_gs = 0
 
                 npj_Compe = GetDatosCompeGenerica(idJugadorGs, idEquipoSeleccion, "NPJ") ' los especificos de  cada competicion Elvitra
                 ngf_Compe = GetDatosCompeGenerica(idJugadorGs, idEquipoSeleccion, "NGF")

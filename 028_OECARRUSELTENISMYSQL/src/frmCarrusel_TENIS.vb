@@ -135,6 +135,7 @@ Public Class frmCarrusel_TENIS
 
 
                     End If
+                    DirectorioOnline = If(InStr(UCase(Unidad_Online), "REMOTO") > 0, "REMOTO", "\Drasara\Online\")
                     Unidad_Carrusel = Unidad_Online
                     Exit For
 

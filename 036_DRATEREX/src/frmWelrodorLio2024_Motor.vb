@@ -503,7 +503,7 @@ Public Class frmWelrodorLio2024_Motor
                 appRef = Nothing
         End Select
 
-        MsgBox("GRÁFICOS GENERADOS" & vbCr & vbCr & "C:" & DIR_ELRANEX_GRAFICOS_2015 & "Motor", MsgBoxStyle.Information, "")
+        MsgBox("GRÁFICOS GENERADOS" & vbCr & vbCr & "C:" & DIR_ELRANEX_GRAFICOS_2024 & "Motor", MsgBoxStyle.Information, "")
 Salir:
     End Sub
 

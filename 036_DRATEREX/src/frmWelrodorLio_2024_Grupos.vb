@@ -176,7 +176,7 @@ Public Class frmWelrodorLio_2024_Grupos
 
         WelrodorLio_Grupos_Preparar_Grafico(sPlantilla, sNameDestino, ChkActPlantilla.Checked)
         MsgBox("GRÁFICOS GENERADOS" & vbCr & vbCr &
-               "C:" & DIR_ELRANEX_GRAFICOS_2015 & "Futbol",
+               "C:" & DIR_ELRANEX_GRAFICOS_2024 & "Futbol",
                        MsgBoxStyle.Information, "")
     End Sub
     ''' <summary>

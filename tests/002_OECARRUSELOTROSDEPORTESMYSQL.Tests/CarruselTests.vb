@@ -9,6 +9,7 @@ Public Class CarruselTests
         Assert.Equal("BALONCESTO CARRUSEL. COMPETICIONES", frm.Text)
         Assert.Equal("drasara", frm.StatusStripCAL.Items(1).Text)
         Assert.Equal("c:", frm.StatusStripCAL.Items(3).Text)
+        Assert.Equal("\Drasara\Online\", DirectorioAlArrancar)
         Assert.Contains("load 1", IO.File.ReadAllText("C:\Drasara\Log\OE_CARRUSEL_OTROS_DEPORTES_MYSQL.log"))
         Assert.Equal({"2001", "2002"}, Enumerable.Range(0, frm.dgvCompe.RowCount).Select(Function(i) CStr(frm.dgvCompe.Item("idCompe", i).Value)))
         Assert.True(frm.dgvCompe.Item("chkAuto", 0).Value)

@@ -16,9 +16,13 @@ Friend Module Entorno
             AddHandler frm.Load, Sub() LineaComandos = "&SERVIDOR=c:&MODOTRABAJO=2&IDUSER=1&NIVELUSER=99&DEPORTE=" & deporte
             frm.Show()
             Activar(frm)
+            DirectorioAlArrancar = DirectorioOnline
         End If
         Return frm
     End Function
+
+    ''' <summary>The Online folder of the transmitter the start took (level 99: this machine's row).</summary>
+    Friend DirectorioAlArrancar As String
 
     ''' <summary>Puts back the rows of db/002, empties the CRR folder and lists today's basketball competitions again.</summary>
     Friend Function Recargar() As frmCarrusel

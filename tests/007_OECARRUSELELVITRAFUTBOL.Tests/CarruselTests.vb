@@ -202,14 +202,13 @@ Public Class CarruselTests
         IO.Directory.Delete(sDir, True)
     End Sub
 
-    ''' <summary>Una pasada sobre un F26 recibido con un partido suspendido manda su correo (ParametrosMail3: SMTP en localhost:25).</summary>
-    <Fact>
-    Public Sub Partido_suspendido_manda_su_correo()
-        Dim frm = DirectCast(Arrancar(True), frmCarrusel)
+    ''' <summary>Una pasada (Comenzar) sobre el F26 de config/007_F26 recibido tras pasar por cambiar: los correos que manda
+    ''' (ParametrosMail3: SMTP en localhost:25).</summary>
+    Private Function Correos(frm As frmCarrusel, cambiar As Func(Of String, String)) As String
         Dim sCarpeta = IO.Path.Combine(IO.Path.GetTempPath(), "smtp007"), sBuzon = IO.Path.Combine(IO.Path.GetTempPath(), "smtp007", "buzon")
         IO.Directory.CreateDirectory("/Drasara/F26")
         IO.File.WriteAllText("/Drasara/F26/football_results.7101." & sFechaCarrusel & ".xml",
-                             IO.File.ReadAllText(IO.Path.Combine(Raiz, "config", "007_F26", "competition.php")).Replace("period=""Second Half"" match-status=""LIVE""", "period=""Abandoned"" match-status=""ABANDONED"""))
+                             cambiar(IO.File.ReadAllText(IO.Path.Combine(Raiz, "config", "007_F26", "competition.php"))))
         Dim smtp = Servidor_Smtp(sCarpeta, sBuzon, "/O=CARRUSEL007/CN=localhost")
         IO.File.Delete(sBuzon)
         Try
@@ -217,9 +216,28 @@ Public Class CarruselTests
         Finally
             smtp.Kill()
         End Try
-        Dim sCorreo = IO.File.ReadAllText(sBuzon)
+        Return IO.File.ReadAllText(sBuzon)
+    End Function
+
+    ''' <summary>Un partido suspendido manda su correo.</summary>
+    <Fact>
+    Public Sub Partido_suspendido_manda_su_correo()
+        Dim frm = DirectCast(Arrancar(True), frmCarrusel)
+        Dim sCorreo = Correos(frm, Function(s) s.Replace("period=""Second Half"" match-status=""LIVE""", "period=""Abandoned"" match-status=""ABANDONED"""))
         Assert.Contains("Subject: [Carrusel elvitra] PARTIDO SUSPENDIDO  ........  Leones - Osos", sCorreo)
         Assert.Contains("To: avisos@localhost", sCorreo)
+    End Sub
+
+    ''' <summary>Un partido FINALIZADO en el calendario (2-0) al que el F26 da otro resultado (1-0) no se toca: su correo da los dos.</summary>
+    <Fact>
+    Public Sub Partido_finalizado_con_otro_resultado_manda_su_correo()
+        Dim frm = DirectCast(Arrancar(True), frmCarrusel)
+        Sql("UPDATE Calendario SET ResLoc = 2, ResVis = 0, idEstado = 7 WHERE idCompe = 7001 AND idCal = 7001")
+        Dim sCorreo = Correos(frm, Function(s) s)
+        Assert.Contains("Subject: [Carrusel elvitra] Error en el Resultado de un partido FINALIZADO", sCorreo)
+        Dim sCuerpo = Text.Encoding.UTF8.GetString(Convert.FromBase64String(sCorreo.Substring(sCorreo.IndexOf(vbCrLf & vbCrLf))))
+        Assert.Contains("Resultado en Garbeto: 2 - 0<BR>Resultado en F26 : 1 - 0<BR>", sCuerpo)
+        Assert.Equal("2-0", CStr(Valor("SELECT CONCAT(ResLoc, '-', ResVis) FROM Calendario WHERE idCompe = 7001 AND idCal = 7001")))
     End Sub
 
     <Fact>

@@ -127,4 +127,26 @@ Public Class ServidoresTests
         Dim rs = SYTENEX.bdMySQL.Execute("SELECT idPartido, idEquipo, idEquipoContrario, idLV, NGF, NGC, Fecha, idCompeUnico FROM Palmares_Jugadores_Partidos WHERE idProtagonista = 25003")
         Assert.Equal("25001 25001 25003 1 2 1 20260610 25005", String.Join(" ", Enumerable.Range(0, 8).Select(Function(i) rs.Fields(i).Value)))
     End Sub
+
+    ' "Actualizar Internacionalidades desde F40" (FrmUtils 2206, the competition chosen): the OMO F40 of 25005 (URL_COMPETICION,
+    ' config/025_SYTENEX/f40 on 8726) gives player 25003, who has no palmarés row, his caps and goals in his cumulative row;
+    ' run again, it finds them there and leaves them.
+    <Fact>
+    Public Sub Internacionalidades_Desde_El_F40()
+        Dim f = XmlTests.Principal()
+        SYTENEX.bdMySQL.Execute("DELETE FROM Palmares_Jugadores WHERE idProtagonista = 25003")
+        Dim w = Arrancar(Path.Combine(XmlTests.Raiz, "config", "025_SYTENEX", "f40"), "/usr/bin/python3", "-m http.server 8726 --bind 127.0.0.1", 8726)
+        Try
+            For vez = 1 To 2
+                f.ActualizarInternacionalidadesDesdeF40ToolStripMenuItem.PerformClick()
+                Dim u = f.MdiChildren.OfType(Of SYTENEX.FrmUtils).Last()
+                u.cbCom.SelectedIndex = Indice(u.cbCom.Items, 25005)
+                u.Close()
+                Dim rs = SYTENEX.bdMySQL.Execute("SELECT NPJ, NGF FROM Palmares_Jugadores WHERE idTipoProtagonista = 6 AND idProtagonista = 25003 AND idCompeUnico = -2 AND Year = -1")
+                Assert.Equal("12 3", String.Join(" ", rs.Fields(0).Value, rs.Fields(1).Value))
+            Next
+        Finally
+            w.Kill()
+        End Try
+    End Sub
 End Class

@@ -39,6 +39,28 @@ Public Class CarruselTenisTests
         Assert.Equal(51, Crr().dgvCal.ColumnCount)
     End Sub
 
+    ''' <summary>The start takes this machine's transmitter with its Online folder, also after a remote one was picked by hand:
+    ''' the files go to Online.</summary>
+    <Fact>
+    Public Sub Arranque_con_el_transmisor_de_esta_maquina_copia_a_Online()
+        Sql("INSERT IGNORE INTO Maquinas (nbMaquina, DiscoDat, Servidor, Transmisor) VALUES ('REMOTO028', 'REMOTO', 0, 1)")
+        Dim frm As frmCarrusel_TENIS
+        Try
+            Recargar().Close()
+            frm = Principal()
+            Clic(frm.dgvTrans, Fila(frm.dgvTrans, "Maquina", "REMOTO028"))
+            Assert.Equal("REMOTO", DirectorioOnline)
+            frm.Close()
+            frm = Principal()
+        Finally
+            Sql("DELETE FROM Maquinas WHERE nbMaquina = 'REMOTO028'")
+        End Try
+        Assert.Equal(UCase(Environment.MachineName), frm.txtTransmisor.Text)
+        IO.File.Delete("/Drasara/Online/CRR_28001.Xml")
+        Assert.Contains("FICHEROS GENERADOS", Responder(Sub() Directo(28001, "Nadal").btnXml.PerformClick()))
+        Assert.True(IO.File.Exists("/Drasara/Online/CRR_28001.Xml"))
+    End Sub
+
     <Fact>
     Public Sub Otra_fecha_del_calendario()
         Dim frm = Recargar()

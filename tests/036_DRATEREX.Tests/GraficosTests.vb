@@ -132,7 +132,7 @@ Public Class GraficosTests
                                                     f.btn_Generar_Grafico.PerformClick()
                                                     f.Close()
                                                 End Sub))
-        Assert.Contains("GRÁFICOS GENERADOS", textos)
+        Assert.Contains("GRÁFICOS GENERADOS" & vbCr & vbCr & "C:\Drasara\Graficos\WelrodorLio_2024\Futbol", textos)
         Dim grupoB = XElement.Load(fin).Descendants("Layer").First(Function(x) CStr(x.Attribute("Name")) = "GRF_GRU_2")
         Dim marco = Function(n As String) grupoB.Elements("TextFrame").First(Function(x) CStr(x.Attribute("Name")) = n).Attribute("Contents").Value
         Assert.Equal("GRUPO B", marco("GRU_NAME"))
@@ -225,7 +225,7 @@ Public Class GraficosTests
                                          f.cbModelos.SelectedIndex = 0
                                          f.btn_aceptar.PerformClick()
                                      End Sub))
-        Assert.Contains("GRÁFICOS GENERADOS", textos)
+        Assert.Contains("GRÁFICOS GENERADOS" & vbCr & vbCr & "C:\Drasara\Graficos\WelrodorLio_2024\Motor", textos)
         ' Each run race's points (the per-race MR1-L-NT feeds) beside the championship.
         Assert.Equal({"25", "18"}, {grafico.dgvCLF1("J1", 0).Value, grafico.dgvCLF1("J2", 0).Value})
         Assert.Equal("GP Arabia Saudí", Texto(fin & ".ai", "CAB_GPNAME"))
