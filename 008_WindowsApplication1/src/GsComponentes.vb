@@ -10,7 +10,7 @@ Namespace Global.GsEstMix
         ''' EquipoLocal/EquipoVisitante y de flujo EquiposFlow/JugadoresFlow desde la alineación (contadores a 0, que
         ''' luego completa ComprobarEventosF24Base por idElvitra) y suma en Equipos y en los jugadores las jugadas, las
         ''' tarjetas (CodColor 1 amarilla, otro roja), los cambios y los remates que ya están en RematePuerta (los de una
-        ''' importación anterior del mismo F24: ComprobarEventosF24Base sólo cuenta los que añade).
+        ''' importación anterior del mismo F24: ComprobarEventosF24Base sólo los cuenta por zona).
         ''' </summary>
         Public Sub EstPart(ByVal sBasePartido As String)
             Dim bd As DAO.Database = New DAO.DBEngine().Workspaces(0).OpenDatabase(sBasePartido)

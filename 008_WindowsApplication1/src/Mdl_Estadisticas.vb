@@ -1160,7 +1160,7 @@ Module Mdl_Estadisticas
 
     ''' <summary>
     ''' Links the feed's shots (types 13 to 16) to RematePuerta rows, then appends every feed shot
-    ''' that is still without a row.
+    ''' that is still without a row and counts the others by area.
     ''' </summary>
     Public Sub CasarRemates(ByVal XmlDocFile As Xml.XmlDocument, ByVal bdTmp As DAO.Database, ByVal iDifRemates As Short)
 
@@ -1261,9 +1261,13 @@ Module Mdl_Estadisticas
 
 
                     ' A shot already present in RematePuerta under its key is not added again, so
-                    ' a second run adds nothing new.
+                    ' a second run adds nothing new. Its area is counted again: an import rebuilds
+                    ' Equipos (VaciarTablasDao, InicializarTablaEquipos) and only the feed's
+                    ' qualifiers give the area.
                     If Not RemateYaCasado(bdTmp, idEv, iCLV) Then
                         AnadirRemate(bdTmp, XmlNode.Item(i), XmlDocFile, i, Iev)
+                    Else
+                        ContarRematePorZona(bdTmp, XmlNode.Item(i))
                     End If
                 End If
             Next
@@ -1663,17 +1667,7 @@ Module Mdl_Estadisticas
 
             End Select
 
-            ' The first matching group wins, so a shot counts in exactly one of the three area
-            ' counters, and only for the team.
-            If GetQualifier(xmlNodo, 61) Or GetQualifier(xmlNodo, 60) Or GetQualifier(xmlNodo, 61) Then 'DENTRO DEL AREA PEQUEÑO
-                Call IncrementarColTabla(bdTmp, "Equipos", "NumRematesDAreaPequena", 1, "idElvitra = " & IdElvitraFiltro(xmlNodo.Attributes("team_id").Value))
-            Else
-                If GetQualifier(xmlNodo, 65) Or GetQualifier(xmlNodo, 64) Or GetQualifier(xmlNodo, 63) Or GetQualifier(xmlNodo, 62) Or GetQualifier(xmlNodo, 17) Then 'DENTRO DEL AREA GRANDE
-                    Call IncrementarColTabla(bdTmp, "Equipos", "NumRematesDArea", 1, "idElvitra = " & IdElvitraFiltro(xmlNodo.Attributes("team_id").Value))
-                Else
-                    Call IncrementarColTabla(bdTmp, "Equipos", "NumRematesFArea", 1, "idElvitra = " & IdElvitraFiltro(xmlNodo.Attributes("team_id").Value))
-                End If
-            End If
+            Call ContarRematePorZona(bdTmp, xmlNodo)
 
             Rec.Update()
             Call WriteLogPartido("Remate añadido . Equipo receptor: " & Trim(sEq) & " Parte: " & Trim(iPeriod) & " Minuto: " & Trim(Rec.Fields("MinutoPartido").Value) & ":" & Format(Rec.Fields("SegundoPartido").Value, "00"), 2)
@@ -1685,6 +1679,22 @@ Module Mdl_Estadisticas
 
     End Sub
 
+
+    ''' <summary>
+    ''' Counts a feed shot in one of its team's three area counters, from its qualifiers: the first
+    ''' matching group wins, and only the team is counted.
+    ''' </summary>
+    Public Sub ContarRematePorZona(ByVal bdTmp As DAO.Database, ByVal xmlNodo As Xml.XmlNode)
+        If GetQualifier(xmlNodo, 61) Or GetQualifier(xmlNodo, 60) Or GetQualifier(xmlNodo, 61) Then 'DENTRO DEL AREA PEQUEÑO
+            Call IncrementarColTabla(bdTmp, "Equipos", "NumRematesDAreaPequena", 1, "idElvitra = " & IdElvitraFiltro(xmlNodo.Attributes("team_id").Value))
+        Else
+            If GetQualifier(xmlNodo, 65) Or GetQualifier(xmlNodo, 64) Or GetQualifier(xmlNodo, 63) Or GetQualifier(xmlNodo, 62) Or GetQualifier(xmlNodo, 17) Then 'DENTRO DEL AREA GRANDE
+                Call IncrementarColTabla(bdTmp, "Equipos", "NumRematesDArea", 1, "idElvitra = " & IdElvitraFiltro(xmlNodo.Attributes("team_id").Value))
+            Else
+                Call IncrementarColTabla(bdTmp, "Equipos", "NumRematesFArea", 1, "idElvitra = " & IdElvitraFiltro(xmlNodo.Attributes("team_id").Value))
+            End If
+        End If
+    End Sub
 
     ''' <summary>
     ''' Walks back from the event before Indice to the nearest event of type 1 and returns its

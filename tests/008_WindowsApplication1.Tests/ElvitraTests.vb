@@ -208,24 +208,25 @@ Public Class ElvitraTests
     End Sub
 
     ''' <summary>The same F24 imported again, as it is while its match goes on: each shot keeps its side (the feed's teams), so
-    ''' RematePuerta keeps its rows (key: side * 10000 + event) and the teams and the shooters the counts of the first import.</summary>
+    ''' RematePuerta keeps its rows (key: side * 10000 + event) and the teams and the shooters the counts of the first import,
+    ''' the teams' counts by area included.</summary>
     <Fact>
     Public Sub Partidos_completos_F24_otra_vez_dejan_los_remates_y_sus_cuentas()
         Dim frm = Recargar()
         Importar_F24(frm)
         Dim primera = Remates_y_cuentas()
         Importar_F24(frm)
-        Assert.Equal("10014 20015 20016|1:1-0-1-1-0-1 2:2-2-0-2-1-1|L10:1 V10:1 V11:1", primera)
+        Assert.Equal("10014 20015 20016|1:1-0-1-1-0-1-0-0-1 2:2-2-0-2-1-1-1-1-0|L10:1 V10:1 V11:1", primera)
         Assert.Equal(primera, Remates_y_cuentas())
     End Sub
 
-    ''' <summary>The match base's shots (their keys), each team's NumRemates, -Fuera, -Porteria, -OtroTipo, -Cabeza and -Otros, and
-    ''' each shooter's NumRemates (L/V and number).</summary>
+    ''' <summary>The match base's shots (their keys), each team's NumRemates, -Fuera, -Porteria, -OtroTipo, -Cabeza, -Otros,
+    ''' -DAreaPequena, -DArea and -FArea, and each shooter's NumRemates (L/V and number).</summary>
     Private Function Remates_y_cuentas() As String
         Const b = "`08001_00_01_8001_8002`."
         Return CStr(Valor("SELECT CONCAT((SELECT GROUP_CONCAT(MinutoGrabacion ORDER BY MinutoGrabacion SEPARATOR ' ') FROM " & b & "RematePuerta), '|', " &
                           "(SELECT GROUP_CONCAT(CodLV, ':', CONCAT_WS('-', NumRemates, NumRematesFuera, NumRematesPorteria, NumRematesOtroTipo, " &
-                          "NumRematesCabeza, NumRematesOtros) ORDER BY CodLV SEPARATOR ' ') FROM " & b & "Equipos), '|', " &
+                          "NumRematesCabeza, NumRematesOtros, NumRematesDAreaPequena, NumRematesDArea, NumRematesFArea) ORDER BY CodLV SEPARATOR ' ') FROM " & b & "Equipos), '|', " &
                           "(SELECT GROUP_CONCAT(J ORDER BY J SEPARATOR ' ') FROM (SELECT CONCAT('L', Numero, ':', NumRemates) J FROM " & b & "EquipoLocal " &
                           "WHERE NumRemates > 0 UNION ALL SELECT CONCAT('V', Numero, ':', NumRemates) FROM " & b & "EquipoVisitante WHERE NumRemates > 0) R))"))
     End Function
