@@ -105,41 +105,34 @@ Public Class SyderioTests
     Public Sub Cronica_guarda_el_xml_del_partido_y_su_fila_en_noticias()
         Const CRONICA As String = "FROM Noticias WHERE TipoProtagonista = 10 AND idCompe = 5001 AND idAccion = 5001"
         Sql("DELETE " & CRONICA)
-        Responder(Of FrmCronica)(Sub() Menu().btnCronica.PerformClick(),
-            Sub(f)
-                Elegir(f.cb1, "Lista cronicas 005")
-                Elegir(f.CbCompe, "Liga 005")
-                f.DateTimePicker1.Value = New Date(2024, 1, 15)
-                Elegir(f.cbPar, "Locales 005 - Visitantes 005")
-                f.CmdAceptar.PerformClick()
-            End Sub)
+        Responder(Of FrmCronica)(Sub() Menu().btnCronica.PerformClick(), Sub(f) Partido_Cronica(f).CmdAceptar.PerformClick())
         Assert.Equal("20240115", CStr(Valor("SELECT FechaCreacion " & CRONICA)))
         ' c:\drasara\Cronicas\Xml\ is /Drasara/Cronicas/Xml in the letter case the shim made it.
         Dim xml = IO.Directory.GetFiles("/Drasara", CStr(Valor("SELECT Subtitulo " & CRONICA)), IO.SearchOption.AllDirectories).Single()
         Assert.Contains("Locales 005", IO.File.ReadAllText(xml))
         Assert.Contains("Locales 005", CStr(Valor("SELECT Noticia " & CRONICA)))
-        ' Reopened, twice (its _tmp copy written again over a longer one): the saved report fills the editor.
-        For Each titulo In {"Crónica reabierta, la primera y más larga", "Crónica reabierta"}
+        ' Reopened three times (its _tmp copy written again over a longer one): the saved report fills the editor.
+        Dim titulo = ""
+        For Each nuevo In {"Crónica reabierta, la primera y más larga", "Crónica reabierta", ""}
             Responder(Of FrmCronica)(Sub() Menu().btnCronica.PerformClick(),
                 Sub(f)
-                    Elegir(f.cb1, "Lista cronicas 005")
-                    Elegir(f.CbCompe, "Liga 005")
-                    f.DateTimePicker1.Value = New Date(2024, 1, 15)
-                    Elegir(f.cbPar, "Locales 005 - Visitantes 005")
-                    f.TxtTitulo.Text = titulo
+                    Assert.Equal(titulo, Partido_Cronica(f).TxtTitulo.Text)
+                    f.TxtTitulo.Text = nuevo
                     f.CmdAceptar.PerformClick()
                 End Sub)
+            titulo = nuevo
         Next
-        Responder(Of FrmCronica)(Sub() Menu().btnCronica.PerformClick(),
-            Sub(f)
-                Elegir(f.cb1, "Lista cronicas 005")
-                Elegir(f.CbCompe, "Liga 005")
-                f.DateTimePicker1.Value = New Date(2024, 1, 15)
-                Elegir(f.cbPar, "Locales 005 - Visitantes 005")
-                Assert.Equal("Crónica reabierta", f.TxtTitulo.Text)
-            End Sub)
         Sql("DELETE " & CRONICA)
     End Sub
+
+    ''' <summary>In FrmCronica: the list, competition and day of db/005's matches, and the match partido (its report read in).</summary>
+    Private Function Partido_Cronica(f As FrmCronica, Optional partido As String = "Locales 005 - Visitantes 005") As FrmCronica
+        Elegir(f.cb1, "Lista cronicas 005")
+        Elegir(f.CbCompe, "Liga 005")
+        f.DateTimePicker1.Value = New Date(2024, 1, 15)
+        Elegir(f.cbPar, partido)
+        Return f
+    End Function
 
     ''' <summary>The report's line-up editor: the line-up text read into the grids, checked, and its new players kept in the team's squad file.</summary>
     <Fact>
@@ -149,10 +142,7 @@ Public Class SyderioTests
         Next
         Responder(Of FrmCronica)(Sub() Menu().btnCronica.PerformClick(),
             Sub(f)
-                Elegir(f.cb1, "Lista cronicas 005")
-                Elegir(f.CbCompe, "Liga 005")
-                f.DateTimePicker1.Value = New Date(2024, 1, 15)
-                Elegir(f.cbPar, "Locales 005 - Visitantes 005")
+                Partido_Cronica(f)
                 f.TxtEqL.Text = "1.Portero Uno, 5.Defensa Dos (Suplente Tres, min. 60)"
                 f.TxtEqV.Text = "Visitante Uno"
                 Responder(Of FrmAlineacionCronica)(Sub() f.CmdAdd.PerformClick(),
@@ -181,11 +171,8 @@ Public Class SyderioTests
         For Each x In IO.Directory.GetFiles("/Drasara", "CRP_05001_*.xls", IO.SearchOption.AllDirectories) : IO.File.Delete(x) : Next
         Responder(Of FrmCronica)(Sub() Menu().btnCronica.PerformClick(),
             Sub(f)
-                Elegir(f.cb1, "Lista cronicas 005")
-                Elegir(f.CbCompe, "Liga 005")
-                f.DateTimePicker1.Value = New Date(2024, 1, 15)
                 For Each p In {"Locales 005 - Visitantes 005", "Atletico 005 - Deportivo 005"}
-                    Elegir(f.cbPar, p)
+                    Partido_Cronica(f, p)
                     f.TxtTitulo.Text = "Crónica de " & p
                     f.TxtEqL.Text = "Portero" : f.TxtEqV.Text = "Portero"
                     f.TxtCronica.Text = String.Join(vbCrLf, Enumerable.Range(1, If(p.StartsWith("Locales"), 60, 1)).Select(Function(n) "Párrafo " & n & " de " & p))
