@@ -70,7 +70,7 @@ Public Class ImportadorTests
                  End Sub)
         Assert.Equal("6101|7|2|1", Valor("SELECT CONCAT(idCalElvitra, '|', idEstado, '|', ResLoc, '|', ResVis) FROM Calendario WHERE idCompe = 6001 AND idCal = 1"))
         Assert.Empty(IO.Directory.GetFiles("/Drasara/Elvitra/recibidos", "srml*"))
-        Assert.NotEmpty(IO.Directory.GetFiles("/Drasara/Elvitra/procesados/F1/8", "srml-8-2024-results*"))
+        Assert.NotEmpty(IO.Directory.GetFiles("c:\Drasara\Elvitra\procesados\F1\8", "srml-8-2024-results*"))
         Assert.Equal("Transmisor: c:\Drasara\Online\", frm.MdiChildren.OfType(Of FrmImportar)().Single().LbTransmisor.Text)
         ' Job 3: Detener Importación closes the import (timer and thread stopped) and gives the menus back.
         Clic(frm.MnDetener)
