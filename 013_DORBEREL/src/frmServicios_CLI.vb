@@ -337,7 +337,7 @@ Public Class frmServicios_CLI
       If Trim(txt_Contacto3_email.Text) <> "" Then RS.Fields("Contacto3_email").Value = Trim(txt_Contacto3_email.Text)
       'Datos de facturación
       RS.Fields("FormaPago").Value = Convert.ToInt16(chk_FormaPago.Checked)
-      RS.Fields("PrecioFijo").Value = Trim(txt_PrecioFijo.Text)
+      If Trim(txt_PrecioFijo.Text) = "" Then RS.Fields("PrecioFijo").Value = 0 Else RS.Fields("PrecioFijo").Value = Trim(txt_PrecioFijo.Text)
       RS.Fields("RazonSocial").Value = Trim(txt_RazonSocial.Text)
       RS.Fields("Direccion").Value = Trim(txt_Direccion.Text)
       RS.Fields("Localidad").Value = Trim(txt_Localidad.Text)

@@ -249,7 +249,7 @@ Module Modulos_sql
             WriteLog(", sqltmp = " & sqltmp & ". Err: " & ex.ToString())
             Exit Sub
         End Try
-        If dt.Rows.Count > 0 Then
+        If dt.Rows.Count > 0 AndAlso Not IsDBNull(dt.Rows(0)(0)) Then
             jornada = dt.Rows(0)(0)
         Else
             MsgBox("Error, nos existen registros de dicha competicion", vbCritical, "Atención")

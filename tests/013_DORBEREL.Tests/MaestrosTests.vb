@@ -59,12 +59,15 @@ Public Class MaestrosTests
             End Sub)
         Assert.Equal(45D, CDec(Valor("SELECT PrecioColab FROM Agencia_Planificacion WHERE Observaciones = 'revisado' AND idPlanificacion = 13001")))
     End Sub
-    ''' <summary>Client master: add a client with a monthly fee; deleting needs user level 99.</summary>
+    ''' <summary>Client master: add a client without and one with a monthly fee; deleting needs user level 99.</summary>
     <Fact>
     Public Sub Cliente_alta_y_borrado_solo_con_nivel_99()
         Dim menu = Recargar()
         EnDialogo(Of frmServicios_CLI)(Sub() menu.btn_Clientes.PerformClick(),
             Sub(cli)
+                cli.txt_nbCliente.Text = "Club Oeste"          'sin pago mensual: la cuota vacía se graba 0
+                Assert.Contains("CLIENTE DADO DE ALTA", Responder(Sub() cli.btnAceptar.PerformClick()))
+                Assert.Equal(0D, CDec(Valor("SELECT PrecioFijo FROM Agencia_Clientes WHERE nbCliente = 'Club Oeste' AND FormaPago = 0")))
                 cli.chk_FormaPago.Checked = True
                 cli.txt_nbCliente.Text = "Club Este"
                 Assert.Contains("IMPORTE DE PAGO MENSUAL", Responder(Sub() cli.btnAceptar.PerformClick()))

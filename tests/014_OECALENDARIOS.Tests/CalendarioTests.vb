@@ -147,7 +147,7 @@ Public Class CalendarioTests
     <Fact>
     Public Sub CreaLasFechasDeUnRankingCadaSieteDias()
         Dim frm = Elegir(14006, 12)
-        Responder(Sub() frm.CrearJornadasFechasEnLasQueHayQueActualizarUnRankingToolStripMenuItem.PerformClick(),
+        Dim crear = Function() Responder(Sub() frm.CrearJornadasFechasEnLasQueHayQueActualizarUnRankingToolStripMenuItem.PerformClick(),
                   Sub(f)
                       f.Refresh()
                       Dim cb = Control(Of ComboBox)(f, "cbRkg")
@@ -156,6 +156,11 @@ Public Class CalendarioTests
                       Aceptar(f, "Button1")
                       f.Close()
                   End Sub)
+        Sql("DELETE FROM Calendario WHERE idCompe = 14006")           'un ranking aún sin jornadas: el aviso, ninguna fecha
+        Assert.Contains(crear(), Function(t) t.Contains("nos existen registros"))
+        Assert.Equal(0L, Cal("COUNT(*) FROM Calendario WHERE idCompe = 14006"))
+        Elegir(14006, 12)
+        crear()
         Assert.Equal(52L, Cal("COUNT(*) FROM Calendario WHERE idCompe = 14006 AND Fecha LIKE '2026%'"))
     End Sub
 
