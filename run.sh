@@ -72,6 +72,9 @@ lay_files() {
   cp "$ROOT/config/008_WindowsApplication1/OPT_CNF_00001.Xml" /Drasara/Config/   # 008's F24/F7 feed URLs and the F24 parser (037)
   touch /Drasara/BasesDatos/BaseModeloBasePartidos.mdb   # 008/038 make PartidosNNNNN.mdb from it (data: MariaDB basemodelobasepartidos)
   mkdir -p /Drasara/stats   # 008: the NBA squad copies (the job skips a team when the folder is missing)
+  # 008's Mover partidos: competition 8004's bases, each file naming its database (db/008), as the DAO stand-in's files do
+  mkdir -p /Drasara/Partidos/08004 && printf 08004 > /Drasara/BasesDatos/08004.mdb && printf partidos08004 > /Drasara/BasesDatos/Partidos08004.mdb
+  printf 08004_00_02_8002_8001 > /Drasara/Partidos/08004/08004_00_02_8002_8001.mdb
   cp "$ROOT/config/013_DORBEREL/carta_colaboradores_irpf.rtf" /Drasara/BasesDatos/
   cp "$ROOT/config/013_DORBEREL/TCMT_09999.Xml" /Drasara/Flash/09999/
   touch /Drasara/BasesDatos/DrasaraCentros.mdb   # 005 checks the file before it reads it (its data: MariaDB drasaracentros)

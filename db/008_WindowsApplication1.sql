@@ -108,21 +108,21 @@ INSERT IGNORE INTO EquiposTemporadas (idCompe, idEquipo, idDeporte, nbEquipo, id
 INSERT IGNORE INTO Jugadores (idJugador, nbJugador, ncJugador, idDeporte, idEquipo, idJugadorWeb, Dorsal)
   VALUES (8301, 'Base Conocido', 'Base Conocido', 3, 8003, '8401', 4);
 
--- Mover partidos (BtnMover, 8001 -> 8002): the .mdb files copied are files only (c:\Drasara\BasesDatos\08001.mdb,
--- Partidos08001.mdb, Partidos\08001\08001_00_02_8002_8001.mdb); the DAO stand-in opens each copy as the MariaDB database
--- of its name, so these are the copies' contents, which the job rewrites for competition 8002.
-CREATE DATABASE IF NOT EXISTS `08002` CHARACTER SET utf8mb4;
-CREATE TABLE IF NOT EXISTS `08002`.Descripcion (Descripcion VARCHAR(255), IdentificadorCompeticion VARCHAR(10), Nid_Competicion INT);
-INSERT INTO `08002`.Descripcion SELECT 'Liga Elvitra 008', '08001', 8001 FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM `08002`.Descripcion);
-CREATE DATABASE IF NOT EXISTS partidos08002 CHARACTER SET utf8mb4;
-CREATE TABLE IF NOT EXISTS partidos08002.BasesDeDatos (Descripcion VARCHAR(255), Nombre VARCHAR(255));
-INSERT INTO partidos08002.BasesDeDatos SELECT 'J2 Visitante - Local', 'c:\\Drasara\\Partidos\\08001\\08001_00_02_8002_8001.mdb' FROM DUAL
-  WHERE NOT EXISTS (SELECT 1 FROM partidos08002.BasesDeDatos);
-CREATE DATABASE IF NOT EXISTS `08002_00_02_8002_8001` CHARACTER SET utf8mb4;
-CREATE TABLE IF NOT EXISTS `08002_00_02_8002_8001`.DatosGenerales (Competicion VARCHAR(10), CodCompeticion INT, Nombre VARCHAR(255),
+-- Mover partidos (BtnMover, from 8004 into a code with no bases yet): competition 8004's bases, whose files ./run.sh setup
+-- lays naming these databases (c:\Drasara\BasesDatos\08004.mdb, Partidos08004.mdb, Partidos\08004\08004_00_02_8002_8001.mdb);
+-- the DAO stand-in gives each copy the tables and rows of the database its file names, as Jet's copy of a file.
+CREATE DATABASE IF NOT EXISTS `08004` CHARACTER SET utf8mb4;
+CREATE TABLE IF NOT EXISTS `08004`.Descripcion (Descripcion VARCHAR(255), IdentificadorCompeticion VARCHAR(10), Nid_Competicion INT);
+INSERT INTO `08004`.Descripcion SELECT 'Liga Elvitra 008', '08004', 8004 FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM `08004`.Descripcion);
+CREATE DATABASE IF NOT EXISTS partidos08004 CHARACTER SET utf8mb4;
+CREATE TABLE IF NOT EXISTS partidos08004.BasesDeDatos (Descripcion VARCHAR(255), Nombre VARCHAR(255));
+INSERT INTO partidos08004.BasesDeDatos SELECT 'J2 Visitante - Local', 'c:\\Drasara\\Partidos\\08004\\08004_00_02_8002_8001.mdb' FROM DUAL
+  WHERE NOT EXISTS (SELECT 1 FROM partidos08004.BasesDeDatos);
+CREATE DATABASE IF NOT EXISTS `08004_00_02_8002_8001` CHARACTER SET utf8mb4;
+CREATE TABLE IF NOT EXISTS `08004_00_02_8002_8001`.DatosGenerales (Competicion VARCHAR(10), CodCompeticion INT, Nombre VARCHAR(255),
   Descripcion VARCHAR(255));
-INSERT INTO `08002_00_02_8002_8001`.DatosGenerales SELECT '08001', 8001, 'c:\\Drasara\\Partidos\\08001\\08001_00_02_8002_8001.mdb', NULL
-  FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM `08002_00_02_8002_8001`.DatosGenerales);
+INSERT INTO `08004_00_02_8002_8001`.DatosGenerales SELECT '08004', 8004, 'c:\\Drasara\\Partidos\\08004\\08004_00_02_8002_8001.mdb', NULL
+  FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM `08004_00_02_8002_8001`.DatosGenerales);
 
 -- Partidos completos F24 (Button2, 3012) and fichas F07 (BtnFichas, 3011): the match base is made from
 -- BaseModeloPartidoIntegracion_V6.mdb (db/037, columns 008 also fills below) and listed in PartidosNNNNN.mdb, made

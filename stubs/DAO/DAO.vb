@@ -1,7 +1,8 @@
 ' Stand-in for DAO (Jet): DBEngine, Workspace, Database, TableDefs/TableDef, Fields/Field, Index and
 ' Recordset. An .mdb path opens the MariaDB database named after the file (lower-case, without
 ' extension; see CadenaOdbc.vb); recordsets and SQL go through the ADODB stand-in (System.Data.Odbc),
-' CreateDatabase and TableDefs.Append/Fields.Append create the database, tables and columns.
+' CreateDatabase and TableDefs.Append/Fields.Append create the database, tables and columns. The file holds
+' the name of the database that holds its data (empty: its own), so a copy of it carries the data, as under Jet.
 Imports System.Text.RegularExpressions
 
 Namespace DAO
@@ -22,7 +23,7 @@ Namespace DAO
             Return New Database(Name)
         End Function
 
-        ''' <summary>Creates the MariaDB database of the file Name (and the empty file); fails, as DAO does, when it exists.
+        ''' <summary>Creates the MariaDB database of the file Name (and the file, naming it); fails, as DAO does, when it exists.
         ''' Where the file is gone its data went with it, as under Jet: the database left from it is dropped first.</summary>
         Public Function CreateDatabase(ByVal Name As String, ByVal Locale As String, Optional ByVal Options As Object = Nothing) As Database
             Dim con As New ADODB.Connection
@@ -33,9 +34,9 @@ Namespace DAO
             Finally
                 con.Close()
             End Try
-            ' As Jet, the file is made too (empty: its data is the database), so File.Exists and copies of it work.
+            ' As Jet, the file is made too, naming its database, so File.Exists works and a copy of it holds its data.
             Try
-                IO.File.Create(Name).Dispose()
+                IO.File.WriteAllText(Name, NombreMdb(Name))
             Catch ex As Exception
             End Try
             Return New Database(Name)
@@ -50,7 +51,36 @@ Namespace DAO
 
         Friend Sub New(ByVal sRuta As String)
             Name = sRuta
+            DatosDeLaCopia(sRuta)
             Conexion.Open(CadenaMdb(sRuta))
+        End Sub
+
+        ''' <summary>A file that names another database is a copy of that database's file (File.Copy keeps what the
+        ''' file holds): as under Jet it gets that database's tables and rows as its own, then names its own.</summary>
+        Private Shared Sub DatosDeLaCopia(ByVal sRuta As String)
+            If Not IO.File.Exists(sRuta) Then Return
+            Dim sOrigen As String = IO.File.ReadAllText(sRuta).Trim()
+            Dim sPropia As String = NombreMdb(sRuta)
+            If sOrigen = "" OrElse sOrigen = sPropia Then Return
+            Dim con As New ADODB.Connection
+            con.Open(CadenaMdb(""))
+            Try
+                Dim tablas As New List(Of String)
+                Dim rs As ADODB.Recordset = con.Execute("SHOW TABLES FROM `" & sOrigen & "`")
+                Do While Not rs.EOF
+                    tablas.Add(CStr(rs.Fields(0).Value))
+                    rs.MoveNext()
+                Loop
+                con.Execute("DROP DATABASE IF EXISTS `" & sPropia & "`")
+                con.Execute("CREATE DATABASE `" & sPropia & "`")
+                For Each sTabla As String In tablas
+                    con.Execute("CREATE TABLE `" & sPropia & "`.`" & sTabla & "` LIKE `" & sOrigen & "`.`" & sTabla & "`")
+                    con.Execute("INSERT INTO `" & sPropia & "`.`" & sTabla & "` SELECT * FROM `" & sOrigen & "`.`" & sTabla & "`")
+                Next
+            Finally
+                con.Close()
+            End Try
+            IO.File.WriteAllText(sRuta, sPropia)
         End Sub
 
         Public Function OpenRecordset(ByVal Name As String, Optional ByVal Type As Object = Nothing, Optional ByVal Options As Object = Nothing, Optional ByVal LockEdit As Object = Nothing) As Recordset

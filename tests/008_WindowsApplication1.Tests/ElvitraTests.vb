@@ -168,19 +168,17 @@ Public Class ElvitraTests
         Assert.Equal("Pivot Nuevo-8402-211-110-20010304-5", CStr(Valor("SELECT CONCAT(nbJugador, '-', idJugadorWeb, '-', Altura, '-', Peso, '-', FechaNac, '-', idDemarcacion) FROM Jugadores WHERE idJugador = 8302")))
     End Sub
 
-    ''' <summary>Mover partidos (BtnMover, hidden): the bases of competition 8001 are copied as 8002's and their codes rewritten.</summary>
+    ''' <summary>Mover partidos (BtnMover, hidden): the bases of competition 8004 (db/008) are copied with their rows as those of 8002,
+    ''' which has none, and the copies' codes rewritten; the origin keeps its own.</summary>
     <Fact>
     Public Sub Mover_partidos_copia_las_bases_con_el_codigo_nuevo()
         Dim frm = Recargar()
-        IO.Directory.CreateDirectory("/Drasara/Partidos/08001")
-        For Each f In {"/Drasara/BasesDatos/08001.mdb", "/Drasara/BasesDatos/Partidos08001.mdb", "/Drasara/Partidos/08001/08001_00_02_8002_8001.mdb"}
-            IO.File.WriteAllText(f, "")
-        Next
-        Teclear(Sub() Pulsar(frm.BtnMover), "8001", "8002")
+        Teclear(Sub() Pulsar(frm.BtnMover), "8004", "8002")
         Assert.True(IO.File.Exists("/Drasara/Partidos/08002/08002_00_02_8002_8001.mdb"))
         Assert.Equal("Integración - Pruebas - Liga Elvitra 008|08002|8002", CStr(Valor("SELECT CONCAT(Descripcion, '|', IdentificadorCompeticion, '|', Nid_Competicion) FROM `08002`.Descripcion")))
-        Assert.Equal("c:\Drasara\Partidos\08002\08002_00_02_8002_8001.mdb", CStr(Valor("SELECT Nombre FROM partidos08002.BasesDeDatos")))
-        Assert.Equal("08002|8002|Integración - Pruebas - ", CStr(Valor("SELECT CONCAT(Competicion, '|', CodCompeticion, '|', Descripcion) FROM `08002_00_02_8002_8001`.DatosGenerales")))
+        Assert.Equal("Integración - Pruebas - J2 Visitante - Local|c:\Drasara\Partidos\08002\08002_00_02_8002_8001.mdb", CStr(Valor("SELECT CONCAT(Descripcion, '|', Nombre) FROM partidos08002.BasesDeDatos")))
+        Assert.Equal("08002|8002|Integración - Pruebas - |c:\Drasara\Partidos\08002\08002_00_02_8002_8001.mdb", CStr(Valor("SELECT CONCAT(Competicion, '|', CodCompeticion, '|', Descripcion, '|', Nombre) FROM `08002_00_02_8002_8001`.DatosGenerales")))
+        Assert.Equal("Liga Elvitra 008|08004", CStr(Valor("SELECT CONCAT(Descripcion, '|', IdentificadorCompeticion) FROM `08004`.Descripcion")))
     End Sub
 
     ''' <summary>Partidos completos F24 (Button2, 3012): the F24 of the checked match builds its match base, parsed by 037's F24toGarbetoDatabase;
