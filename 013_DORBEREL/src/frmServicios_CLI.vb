@@ -296,7 +296,7 @@ Public Class frmServicios_CLI
       Dim RS As New ADODB.Recordset
       Select Case sMovimiento
          Case "A"
-            iCli = Sacar_Maximo_id_Tabla("Clientes", "idCliente", "")
+            iCli = Sacar_Maximo_id_Tabla("Agencia_Clientes", "idCliente", "")
             ' The new id is shown in the box before the row is written.
             txt_idCliente.Text = Trim(iCli)
          Case "M"

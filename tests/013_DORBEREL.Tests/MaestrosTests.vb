@@ -59,7 +59,7 @@ Public Class MaestrosTests
             End Sub)
         Assert.Equal(45D, CDec(Valor("SELECT PrecioColab FROM Agencia_Planificacion WHERE Observaciones = 'revisado' AND idPlanificacion = 13001")))
     End Sub
-    ''' <summary>Client master: add a client without and one with a monthly fee; deleting needs user level 99.</summary>
+    ''' <summary>Client master: add a client without and one with a monthly fee, each under its own id; deleting needs user level 99.</summary>
     <Fact>
     Public Sub Cliente_alta_y_borrado_solo_con_nivel_99()
         Dim menu = Recargar()
@@ -74,6 +74,7 @@ Public Class MaestrosTests
                 cli.txt_PrecioFijo.Text = "50"
                 Assert.Contains("CLIENTE DADO DE ALTA", Responder(Sub() cli.btnAceptar.PerformClick()))
                 Dim id = Valor("SELECT idCliente FROM Agencia_Clientes WHERE nbCliente = 'Club Este' AND PrecioFijo = 50 AND FormaPago = 1")
+                Assert.Equal(2L, Valor("SELECT COUNT(DISTINCT idCliente) FROM Agencia_Clientes WHERE (nbCliente = 'Club Oeste' AND PrecioFijo = 0) OR (nbCliente = 'Club Este' AND PrecioFijo = 50)"))
                 Clic(cli.dgvCLI, Fila(cli.dgvCLI, "idCliente", id))
                 cli.dgvCLI.CurrentCell = cli.dgvCLI.Item(0, Fila(cli.dgvCLI, "idCliente", id))
                 Nivel_Usuario = 1
