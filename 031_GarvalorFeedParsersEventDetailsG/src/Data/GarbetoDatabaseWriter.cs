@@ -10,6 +10,7 @@ using OleDbConnection = System.Data.Odbc.OdbcConnection;
 using OleDbCommand = System.Data.Odbc.OdbcCommand;
 using OleDbDataReader = System.Data.Odbc.OdbcDataReader;
 using System.Reflection;
+using System.Globalization;
 using Garvalor.Feed.Parsers.EventDetails.Garbeto.Data.Attributes;
 using log4net;
 
@@ -109,8 +110,8 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto.Data
         {
             string insertStatement= "SELECT EquipoLocal as HomeName, CodLocal as HomeId, " +
                 "EquipoVisitante as AwayName, CodVisitante as AwayId FROM DatosGenerales;";
-            OleDbCommand command = new OleDbCommand(insertStatement, _connection);
-            OleDbDataReader reader = command.ExecuteReader();
+            using (OleDbCommand command = new OleDbCommand(insertStatement, _connection))
+            using (OleDbDataReader reader = command.ExecuteReader())
 
             if (reader.Read())
             {
@@ -295,9 +296,10 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto.Data
                 fieldAttribute = pair.Key;
                 fieldInfo = pair.Value;
                 // A null property value throws here; every mapped property must be set.
-                fieldValue = ((PropertyInfo)fieldInfo).GetValue(item, null).ToString();
+                object rawValue = ((PropertyInfo)fieldInfo).GetValue(item, null);
+                fieldValue = rawValue is IFormattable ? ((IFormattable)rawValue).ToString(null, CultureInfo.InvariantCulture) : rawValue.ToString();
                 // Only strings are quoted, with single quotes doubled; other types use ToString,
-                // so numbers depend on the current culture.
+                // with formattable values written in the invariant culture.
                 if(((PropertyInfo)fieldInfo).PropertyType.Name == "String")
                 {
                     fieldValue = string.Format("'{0}'",fieldValue.Replace("'", "''"));
