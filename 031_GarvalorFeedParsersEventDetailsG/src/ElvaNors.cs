@@ -233,7 +233,7 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto
                     (currentEvent.GarbetoStartMoveType == (int)GarbetoMove.EInitMoveType.GoalKick))
                 {
                     //Process end of previous move for out of play sequence
-                    ProcessEndOfMoveBeforeStart(currentMove, currentEvent.GarbetoStartMoveType);
+                    currentMove = ProcessEndOfMoveBeforeStart(currentMove, currentEvent.GarbetoStartMoveType);
 
                     currentMove = ProcessStartOfMove(currentEvent, currentMove);
                 }
@@ -365,7 +365,7 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto
 
                 //Probably a very bad source code but for the time being it is thinked good enough to
                 //meet ValleRen purpose
-                if (currentEvent.Action != null && currentEvent.Action.Result == 58)
+                if (currentMove != null && currentEvent.Action != null && currentEvent.Action.Result == 58)
                 {
                     // Result 58 from the team already in possession is left unhandled. The move is
                     // returned unchanged.
@@ -377,7 +377,7 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto
                 }
 
                 //Set the shot to out and the clearance to team in possession
-                if ((currentEvent.GarbetoActionResultCode == 59) && (currentMove.LastAction != null)
+                if ((currentEvent.GarbetoActionResultCode == 59) && (currentMove != null) && (currentMove.LastAction != null)
                     && (currentMove.LastAction.ActionType.IsShot) && (currentMove.LastAction.TargetZone > 6))
                 {
                     currentMove.LastAction.TargetZone = 0;
@@ -398,7 +398,7 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto
 
                 // After a save the keeper's team restarts play at once. The possession default
                 // from ProcessStartOfMoveAfterEnd is overwritten with the event's team.
-                if (currentMove.Result == (int)GarbetoMove.EMoveEndType.SaveShot)
+                if (currentMove != null && currentMove.Result == (int)GarbetoMove.EMoveEndType.SaveShot)
                 {
                     currentMove = ProcessStartOfMoveAfterEnd(currentMove);
                     // Set the team in possession based on the current action
