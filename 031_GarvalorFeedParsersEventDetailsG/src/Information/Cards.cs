@@ -221,7 +221,7 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto.Information
         }
 
         /// <summary>
-        /// True when the player is the foul's actor on the same team with FoulSuffered or
+        /// True when the player is the foul's actor on the same team with FoulCommitted or
         /// PenaltyCommitted, or is CorporalCharacteristic on the other team with FoulSuffered or
         /// PenaltySuffered.
         /// </summary>
@@ -230,7 +230,7 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto.Information
             bool someConditionIsTrue = false;
             someConditionIsTrue |= (shirtNumber == foulAction.PlayerShirtNumber &&
                 teamCode == foulAction.TeamCode &&
-                (foulAction.Result == (int)GarbetoActionStatus.FoulSuffered || foulAction.Result == (int)GarbetoActionStatus.PenaltyCommitted));
+                (foulAction.Result == (int)GarbetoActionStatus.FoulCommitted || foulAction.Result == (int)GarbetoActionStatus.PenaltyCommitted));
             
             // Falta o Penalti por parte de tirador
             someConditionIsTrue |= (shirtNumber == foulAction.CorporalCharacteristic &&
