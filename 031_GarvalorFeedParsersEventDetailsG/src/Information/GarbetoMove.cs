@@ -146,12 +146,11 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto.Information
 
                     if (result != null)
                     {
-                        // The start point is always taken from the previous action's result
-                        // coordinates, even when prevX and prevY above fell back to its start
-                        // point, so it can be 0,0.
+                        // The start point is the same point the distance above was measured
+                        // from, prevX and prevY.
                         result.Result = 51;
-                        result.X = previousAction.ResultX;
-                        result.Y = previousAction.ResultY;
+                        result.X = prevX;
+                        result.Y = prevY;
                         result.ResultX = currentAction.X;
                         result.ResultY = currentAction.Y;
                         result.CorporalCharacteristic = -1;
