@@ -155,5 +155,36 @@ namespace CSharpParts.Tests
             // The keeper who came on faces the later move.
             Assert.Equal(12, p.Moves.Single().OppositeGoalkeeperShirtNumber);
         }
+
+        [Fact]
+        public void Fouls_CardedFoulerGetsTheFouledPlayer_EndOfPeriodBeforeAnyMoveIsSkipped()
+        {
+            // Team 20 holds the ball and its player 202 (shirt 9) fouls 102 (shirt 9 of team 10): the foul is
+            // recorded as committed by 202, and his yellow card names the fouled player.
+            var p = Parse(
+                Ev(1, 20, 1, 0, 203, x: 40, q: new[] { "140=45", "141=50" }),
+                Ev(4, 10, 1, 5, 102, x: 45), Ev(4, 20, 1, 5, 202, outcome: 0, x: 55),
+                Ev(17, 20, 1, 20, 202, q: new[] { "31=", "13=" }), Ev(30, 10, 45, 0));
+            var card = p.Bookings.Single();
+            Assert.Equal("9 9 Local FC", string.Join(" ", card.ShirtNumber, card.ProvokingShirtNumber, card.ProvokingTeam));
+
+            // A feed whose first half has no start event: its end is skipped and the second half is read.
+            p = new ElvaNors(Feed("feed.xml", Inicio().Take(2).Concat(new[] { Ev(30, 10, 45, 0),
+                Ev(32, 10, 45, 0, period: 2), Ev(1, 10, 46, 0, 102, period: 2, q: new[] { "140=60", "141=50" }), Ev(30, 10, 90, 0, period: 2) }).ToArray()),
+                1001, "Local FC", 1002, "Visitante CF");
+            p.Refresh();
+            Assert.Equal("8:65", string.Join(" ", p.Moves.Select(m => m.MoveInitCode + ":" + m.Result)));
+        }
+
+        [Fact]
+        public void Run_StartsWhereItsLengthWasMeasured()
+        {
+            // The first pass ends on the touch line (garbeto Y 0), so the run to the next pass is measured, and starts, from the pass's own start.
+            var p = Parse(
+                Ev(1, 10, 1, 0, 102, q: new[] { "140=60", "141=100" }),
+                Ev(1, 10, 1, 5, 101, x: 80, q: new[] { "140=90", "141=50" }), Ev(30, 10, 45, 0));
+            var run = p.Moves.Single().Actions.Single(a => a.ActionType is Garvalor.Feed.Parsers.EventDetails.Garbeto.Information.ActionTypes.Running);
+            Assert.Equal("4950 3240", run.X + " " + run.Y);
+        }
     }
 }
