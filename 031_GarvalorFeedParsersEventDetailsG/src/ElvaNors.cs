@@ -175,10 +175,6 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto
         /// <param name="currentMove">The current move available to which the action should be assigned to if possible</param>
         private GarbetoMove ProcessElvaNorNode(LinkedListNode<ElvaNor> elvanorNode, GarbetoMove currentMove)
         {
-            // moveToReturn is assigned but never returned. Every path returns currentMove.
-            GarbetoMove moveToReturn = null;
-            
-
             ElvaNor currentEvent = elvanorNode.Value;
 
             if (_logger.IsDebugEnabled)
@@ -225,7 +221,6 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto
                 // Corner, throw-in and goal kick always close the previous move with the matching
                 // out-of-play result first, so a new move can start even if the old one was still
                 // open.
-                moveToReturn = currentMove;
 
                 //Process last move end
                 if ((currentEvent.GarbetoStartMoveType == (int)GarbetoMove.EInitMoveType.Corner) ||
@@ -983,10 +978,8 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto
 
             if (currentMove.TeamInPossession == takeOnEvent.Action.TeamCode)
             {
-                GarbetoAction dribbleAction = new GarbetoAction();
-                // The new GarbetoAction above is discarded at once. The dribble is a clone of the
-                // take-on, and its action type is not changed to Dribble here.
-                dribbleAction = (GarbetoAction)takeOnEvent.Action.Clone();
+                // The dribble is a clone of the take-on, whose action type is already Dribble.
+                GarbetoAction dribbleAction = (GarbetoAction)takeOnEvent.Action.Clone();
                 dribbleAction.CorporalCharacteristic = challengeEvent.Action.PlayerShirtNumber;
                 dribbleAction.Result = (int)GarbetoMove.EMoveEndType.Clearance;
 
