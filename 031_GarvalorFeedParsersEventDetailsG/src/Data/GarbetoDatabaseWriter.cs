@@ -108,9 +108,9 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto.Data
         /// </summary>
         private void ReadTeamDetails()
         {
-            string insertStatement= "SELECT EquipoLocal as HomeName, CodLocal as HomeId, " +
+            string selectStatement= "SELECT EquipoLocal as HomeName, CodLocal as HomeId, " +
                 "EquipoVisitante as AwayName, CodVisitante as AwayId FROM DatosGenerales;";
-            using (OleDbCommand command = new OleDbCommand(insertStatement, _connection))
+            using (OleDbCommand command = new OleDbCommand(selectStatement, _connection))
             using (OleDbDataReader reader = command.ExecuteReader())
 
             if (reader.Read())
