@@ -133,8 +133,8 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto.Utils
 
         public int GetGoalX(float elvitraY)
         {
-            // Only values at or beyond a post edge (45.2 or 54.8) are scaled to 0–4500; anything
-            // strictly inside the goal mouth returns -1.
+            // The two tests overlap across the goal mouth, so every value passes and is scaled to
+            // 0–4500, a goal's point between the posts too.
             if (elvitraY >= GOAL_RIGHT_DISTANCE || elvitraY <= (100 - GOAL_RIGHT_DISTANCE))
             {
                 return Convert.ToInt32(elvitraY * 4500 / 100);
