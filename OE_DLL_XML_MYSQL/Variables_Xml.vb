@@ -1,6 +1,6 @@
 Imports System.Data.Odbc
 
-' The rest of the generator's globals: 004's Variables_Globales.2.vb (linked) holds Datos_DLL, Datos_Param,
+' The rest of the generator's globals: 004's Variables_Globales.Configuracion.vb (linked) holds Datos_DLL, Datos_Param,
 ' streamWriter and Maquina; these are what the generators of this library add.
 Partial Module Variables_Globales
     ''' <summary>The caller's ADODB connection (32-bit entry only); 004's TTV/PTV modules read through it.</summary>

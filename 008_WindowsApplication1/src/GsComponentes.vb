@@ -1,5 +1,5 @@
 ' Las tres librerías del fabricante que 008 (y 038) crean por su CLSID (GsEstMix.EstMix, GsCrearPOL.CrearBasePol,
-' GsPartXml.PartXml), con los miembros que llaman MdlEventos.7.vb, mdlEventos.vb y 038 Mdl_Importar.vb /
+' GsPartXml.PartXml), con los miembros que llaman MdlEventos.CargaMySql.vb, mdlEventos.vb y 038 Mdl_Importar.vb /
 ' Mdl_Actualizaciones.vb. Trabajan con DAO sobre la base del partido (la .mdb hecha con BaseModeloPartidoIntegracion_V6).
 Namespace Global.GsEstMix
     Public Class EstMix
