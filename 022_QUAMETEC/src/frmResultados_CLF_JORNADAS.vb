@@ -3,7 +3,7 @@ Imports System.Data.Odbc
 ''' <summary>
 ''' "Mostrar clasificación de todas las Jornadas" de frmResultados_CLF: la clasificación de la prueba
 ''' activa (txt_idPruebaUnico de frmCLF) en cada jornada de la competición activa. Escrito a partir de su
-''' llamada (frmResultados_CLF.9.vb btnTodasJOR).
+''' llamada (frmResultados_CLF.Controles.vb btnTodasJOR).
 ''' </summary>
 Public Class frmResultados_CLF_JORNADAS
     Inherits System.Windows.Forms.Form

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Pegado especial de frmWEB_CARRERAS: el texto copiado de una web cuyas columnas vienen separadas por
 ''' espacios (no por tabuladores) se pega aquí, se retoca y al Aceptar pasa al grid de frmWEB_CIC, una
-''' fila por línea. Escrito a partir de su llamada (frmWEB_CARRERAS.5.vb btnPegarEspecial).
+''' fila por línea. Escrito a partir de su llamada (frmWEB_CARRERAS.Controles.vb btnPegarEspecial).
 ''' </summary>
 Public Class frmWEB_PASTE_ESPECIAL
     Inherits System.Windows.Forms.Form
