@@ -1,4 +1,0 @@
-Partial Class frmResultados_CLF
-    Inherits System.Windows.Forms.Form
-
-End Class
