@@ -79,8 +79,8 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto.Data
         /// </summary>
         public void UpdateGeneralData(string updateString)
         {
-            string insertCommand = string.Format("UPDATE DatosGenerales SET {0};", updateString);
-            ExecuteStatement(insertCommand);
+            string updateCommand = string.Format("UPDATE DatosGenerales SET {0};", updateString);
+            ExecuteStatement(updateCommand);
         }
 
         public string HomeTeamName
