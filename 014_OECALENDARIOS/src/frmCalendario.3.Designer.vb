@@ -1,4 +1,0 @@
-Partial Class frmCalendario
-    Inherits System.Windows.Forms.Form
-
-End Class
