@@ -111,7 +111,7 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto {
                     break;
                 case 8: // Interception
                     _eventToActionProcessingType = EEventToActionType.Simple;
-                    _garbetoActionResultCode = 51;
+                    _garbetoActionResultCode = (int)GarbetoAction.EActionResult.Ok;
                     // ProcessClearance calls ProcessOutcome, which replaces the 51 above, so the
                     // final code is 51 if Outcome is set and 52 otherwise.
                     ProcessClearance();
@@ -119,40 +119,40 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto {
                 case 9:
                     _eventToActionProcessingType = EEventToActionType.Simple;
                     _garbetoActionType = new Control();
-                    _garbetoActionResultCode = 52;
+                    _garbetoActionResultCode = (int)GarbetoAction.EActionResult.Bad;
                     break;
                 case 10:
                     _eventToActionProcessingType = EEventToActionType.Combined;
                     _garbetoActionType = new GkClearShot();
-                    _garbetoActionResultCode = 51;
+                    _garbetoActionResultCode = (int)GarbetoAction.EActionResult.Ok;
                     break;
                 case 11: //Claim - process in different way
                     ProcessClaim();
                     break;
                 case 12: //Clearance
                     _eventToActionProcessingType = EEventToActionType.Simple;
-                    _garbetoActionResultCode = 51;
+                    _garbetoActionResultCode = (int)GarbetoAction.EActionResult.Ok;
                     ProcessClearance();
                     break;
                 case 13:
                     _eventToActionProcessingType = EEventToActionType.Simple;
                     _garbetoActionType = new Information.ActionTypes.Shot();
-                    _garbetoActionResultCode = 52;
+                    _garbetoActionResultCode = (int)GarbetoAction.EActionResult.Bad;
                     break;
                 case 14:
                     _eventToActionProcessingType = EEventToActionType.Simple;
                     _garbetoActionType = new Information.ActionTypes.Shot();
-                    _garbetoActionResultCode = 67;
+                    _garbetoActionResultCode = (int)GarbetoAction.EActionResult.BallHitsPost;
                     break;
                 case 15:
                     _eventToActionProcessingType = EEventToActionType.Combined;
                     _garbetoActionType = new Information.ActionTypes.Shot();
-                    _garbetoActionResultCode = 52;
+                    _garbetoActionResultCode = (int)GarbetoAction.EActionResult.Bad;
                     break;
                 case 16: //Goal
                     _eventToActionProcessingType = EEventToActionType.Simple;
                     _garbetoActionType = new Information.ActionTypes.Shot();
-                    _garbetoActionResultCode = 57;
+                    _garbetoActionResultCode = (int)GarbetoAction.EActionResult.Goal;
                     break;
                 case 17:
                     _eventToActionProcessingType = EEventToActionType.DedicatedTable;
@@ -184,13 +184,13 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto {
                 case 30:
                     processPlayer = false;
                     _eventToActionProcessingType = EEventToActionType.Simple;
-                    _garbetoActionResultCode = 65;
+                    _garbetoActionResultCode = (int)GarbetoAction.EActionResult.EndOfPeriod;
                     break;
                 case 32:
                     processPlayer = false;
                     _eventToActionProcessingType = EEventToActionType.Simple;
-                    _garbetoStartMoveType = 8;
-                    _garbetoActionResultCode = 51;
+                    _garbetoStartMoveType = (int)GarbetoMove.EInitMoveType.KickOff;
+                    _garbetoActionResultCode = (int)GarbetoAction.EActionResult.Ok;
                     // No action type is set for this case, so no action is built and Action stays
                     // null.
                     _action = null;
@@ -219,12 +219,12 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto {
                 case 41:
                     _eventToActionProcessingType = EEventToActionType.Simple;
                     _garbetoActionType = new GkClearanceInPenaltyArea();
-                    _garbetoActionResultCode = 51;
+                    _garbetoActionResultCode = (int)GarbetoAction.EActionResult.Ok;
                     break;
                 case 42:
                     _eventToActionProcessingType = EEventToActionType.Simple;
                     _garbetoActionType = new Control();
-                    _garbetoActionResultCode = 51;
+                    _garbetoActionResultCode = (int)GarbetoAction.EActionResult.Ok;
                     break;
                 case 43:
                     _logger.Info(string.Format("[EVENT TYPE IGNORED] 'Deleted' event type is ignored, Event.id:{0}", Id));
@@ -236,7 +236,7 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto {
                     break;
                 case 45:
                     _eventToActionProcessingType = EEventToActionType.Combined;
-                    _garbetoActionResultCode = 52;
+                    _garbetoActionResultCode = (int)GarbetoAction.EActionResult.Bad;
                     _garbetoActionType = new Dribble();
                     break;
                 case 46:
@@ -256,11 +256,11 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto {
                 case 49:
                     _eventToActionProcessingType = EEventToActionType.Simple;
                     _garbetoActionType = new ShortClearance();
-                    _garbetoActionResultCode = 58;
+                    _garbetoActionResultCode = (int)GarbetoAction.EActionResult.LostOrRecovery;
                     break;
                 case 50:
                     _eventToActionProcessingType = EEventToActionType.Combined;
-                    _garbetoActionResultCode = 52;
+                    _garbetoActionResultCode = (int)GarbetoAction.EActionResult.Bad;
                     _garbetoActionType = new Dribble();
                     break;
                 case 51:
@@ -270,7 +270,7 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto {
                 case 52:
                     _eventToActionProcessingType = EEventToActionType.ActionEnd;
                     _garbetoActionType = new ShortClearance();
-                    _garbetoActionResultCode = 59;
+                    _garbetoActionResultCode = (int)GarbetoAction.EActionResult.GoalkeeperCatch;
                     break;
                 case 53:
                     _logger.Info(string.Format("[EVENT TYPE IGNORED] 'Cross not claimed' event type is ignored, Event.id:{0}", Id));
@@ -411,10 +411,10 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto {
             if (Outcome) {
                 _eventToActionProcessingType = EEventToActionType.ActionEnd;
                 _garbetoActionType = new GkClearanceInPenaltyArea();
-                _garbetoActionResultCode = 59;
+                _garbetoActionResultCode = (int)GarbetoAction.EActionResult.GoalkeeperCatch;
             } else {
                 _eventToActionProcessingType = EEventToActionType.Simple;
-                _garbetoActionResultCode = 52;
+                _garbetoActionResultCode = (int)GarbetoAction.EActionResult.Bad;
                 ProcessClearance();
             }
         }
@@ -464,21 +464,21 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto {
                 // Throw-ins, and the start types 3 and 4, count as a cross only when the ball ends
                 // inside the attacking penalty area.
                 if (HasQualifier(107)) {// Throw-In
-                    _garbetoStartMoveType = 1;
+                    _garbetoStartMoveType = (int)GarbetoMove.EInitMoveType.ThrowIn;
                     if (HasEndCoordinates && Pitch.InAttackingPenaltyArea(EndX,EndY)){
                         _garbetoActionType = new CrossToPenaltyArea();
                     }else{
                         _garbetoActionType =  new NormalPass();
                     }
                 } else if (HasQualifier(6)) {
-                    _garbetoStartMoveType = 3;
+                    _garbetoStartMoveType = (int)GarbetoMove.EInitMoveType.CornerKick;
                     if (HasEndCoordinates && Pitch.InAttackingPenaltyArea(EndX,EndY)){
                         _garbetoActionType = new CrossToPenaltyArea();
                     }else{
                         _garbetoActionType =  new NormalPass();
                     }
                 } else if (HasQualifier(5)) {
-                    _garbetoStartMoveType = 4;
+                    _garbetoStartMoveType = (int)GarbetoMove.EInitMoveType.FreeKick;
                     if (HasEndCoordinates && Pitch.InAttackingPenaltyArea(EndX,EndY)){
                         _garbetoActionType = new CrossToPenaltyArea();
                     }else{
@@ -488,7 +488,7 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto {
                     // Cross
                     _garbetoActionType = new CrossToPenaltyArea();
                 else if (HasQualifier(124)) { // goal kick
-                    _garbetoStartMoveType = 2;
+                    _garbetoStartMoveType = (int)GarbetoMove.EInitMoveType.GoalKick;
                     // Long or short is decided only by the end X of the kick.
                     if (Pitch.IsLongGoalKick(EndX))
                         _garbetoActionType = new LongGoalKick();
@@ -523,9 +523,9 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto {
 
         private void ProcessOutcome() {
             if (Outcome)
-                _garbetoActionResultCode = 51;
+                _garbetoActionResultCode = (int)GarbetoAction.EActionResult.Ok;
             else
-                _garbetoActionResultCode = 52;
+                _garbetoActionResultCode = (int)GarbetoAction.EActionResult.Bad;
         }
 
         /// <summary>
@@ -554,7 +554,7 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto {
             // other free kicks do.
             bool processPlayer = true;
             _eventToActionProcessingType = EEventToActionType.Combined;
-            _garbetoActionResultCode = 51;
+            _garbetoActionResultCode = (int)GarbetoAction.EActionResult.Ok;
             _garbetoActionType = new SameAsResult();
             if (HasQualifier(10) && Outcome) { // free kick - foul won
                 processPlayer = false;

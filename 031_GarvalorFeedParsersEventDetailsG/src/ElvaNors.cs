@@ -296,7 +296,7 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto
 
                                     // Add a fake pass to make the end of previous move consistent like this:
                                     // clearance won fk<action_on_keeper> -> pass fk:<releasing_goal_keeper>
-                                    if (currentMove.MoveInitCode == 5 && previousMove.LastAction.PlayerShirtNumber != currentAction.PlayerShirtNumber)
+                                    if (currentMove.MoveInitCode == (int)GarbetoMove.EInitMoveType.RecoveredBall && previousMove.LastAction.PlayerShirtNumber != currentAction.PlayerShirtNumber)
                                     {
                                         // The clone keeps the previous action's player and team.
                                         // Only the action type changes to a pass with
@@ -360,7 +360,7 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto
 
                 //Probably a very bad source code but for the time being it is thinked good enough to
                 //meet ValleRen purpose
-                if (currentMove != null && currentEvent.Action != null && currentEvent.Action.Result == 58)
+                if (currentMove != null && currentEvent.Action != null && currentEvent.Action.Result == (int)GarbetoMove.EMoveEndType.Recovery)
                 {
                     // Result 58 from the team already in possession is left unhandled. The move is
                     // returned unchanged.
@@ -372,14 +372,14 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto
                 }
 
                 //Set the shot to out and the clearance to team in possession
-                if ((currentEvent.GarbetoActionResultCode == 59) && (currentMove != null) && (currentMove.LastAction != null)
+                if ((currentEvent.GarbetoActionResultCode == (int)GarbetoMove.EMoveEndType.SaveShot) && (currentMove != null) && (currentMove.LastAction != null)
                     && (currentMove.LastAction.ActionType.IsShot) && (currentMove.LastAction.TargetZone > 6))
                 {
                     currentMove.LastAction.TargetZone = 0;
-                    currentMove.LastAction.Result = 52;
+                    currentMove.LastAction.Result = (int)GarbetoMove.EMoveEndType.MissedPass;
                     GarbetoAction clearance = CreateClearance(currentEvent);
                     currentMove.AddAction(clearance);
-                    currentMove.EndMove(58);
+                    currentMove.EndMove((int)GarbetoMove.EMoveEndType.Recovery);
                     currentMove = ProcessStartOfMoveAfterEnd(currentMove);
                     // Set the team in possession based on the current action
                     currentMove.TeamInPossession = currentEvent.TeamCode;
@@ -1403,12 +1403,12 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto
 
                     // Ball in goal kick
                     case (int)GarbetoMove.EInitMoveType.GoalKick:
-                        currentMove.EndMove(53);
+                        currentMove.EndMove((int)GarbetoAction.EActionResult.OutLine);
                         break;
 
                     // Ball in corner
                     case (int)GarbetoMove.EInitMoveType.Corner:
-                        currentMove.EndMove(55);
+                        currentMove.EndMove((int)GarbetoAction.EActionResult.Corner);
                         break;
                     default:
                         _logger.Error("process the end of a move before start for start type:" + startType + " not handled");
@@ -1522,9 +1522,9 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto
                 {
                     //There is a case ending a move ended like is a fST after attempt saved by the keeper!!
                     if ((elvanor.GarbetoActionResultCode == (int)GarbetoMove.EMoveEndType.Out) ||
-                        (elvanor.GarbetoActionResultCode == 53) ||
-                        (elvanor.GarbetoActionResultCode == 55) ||
-                        (elvanor.GarbetoActionResultCode == 65))
+                        (elvanor.GarbetoActionResultCode == (int)GarbetoAction.EActionResult.OutLine) ||
+                        (elvanor.GarbetoActionResultCode == (int)GarbetoAction.EActionResult.Corner) ||
+                        (elvanor.GarbetoActionResultCode == (int)GarbetoAction.EActionResult.EndOfPeriod))
                     {
                         if ((currentMove.LastAction.Result != (int)(GarbetoMove.EMoveEndType.Goal)) && (currentMove.LastAction.Result != (int)(GarbetoMove.EMoveEndType.GoalDisallowed)))
                         {

@@ -58,7 +58,7 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto.Information
             if (Actions.Count > 0)
             {
                 //This happens when two moves end with goals, i.e. overwrite previously set move result code
-                if (this.Result == 57 || this.Result == 64)
+                if (this.Result == (int)GarbetoAction.EActionResult.Goal || this.Result == (int)GarbetoAction.EActionResult.OwnGoalTeamInPossession)
                 {
                     this._logger.Warn(string.Format("[GOAL OVERWRITE] Trying to overwrite Goal/OwnGoal with another result type: {0} - IGNORED", result));
                     return;
@@ -148,7 +148,7 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto.Information
                     {
                         // The start point is the same point the distance above was measured
                         // from, prevX and prevY.
-                        result.Result = 51;
+                        result.Result = (int)GarbetoAction.EActionResult.Ok;
                         result.X = prevX;
                         result.Y = prevY;
                         result.ResultX = currentAction.X;
@@ -200,7 +200,7 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto.Information
                 //we didn't have the next action, so at the time of the out of the field or not on target event
                 //we were able to compute the target zone, but we must null this field as out and nontarget
                 //actions are not target actions in garbeto
-                if (lastAction.Result == 53 || lastAction.Result == 52)
+                if (lastAction.Result == (int)GarbetoAction.EActionResult.OutLine || lastAction.Result == (int)GarbetoAction.EActionResult.Bad)
                 {
                     lastAction.TargetZone = 0;
                 }

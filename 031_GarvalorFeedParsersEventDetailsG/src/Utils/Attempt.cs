@@ -158,7 +158,7 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto.Utils
         {
             var shot = (GarbetoAction)attemptSavedEvent.Action.Clone();
             shot.ActionType = new Shot();
-            shot.Result = 52;
+            shot.Result = (int)GarbetoAction.EActionResult.Bad;
 
             //Compute shot type
             shot.ShotMoveType = Attempt.GetShotType(attemptSavedEvent, currentMove, false);
@@ -170,13 +170,13 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto.Utils
                 //Not a block but a clearance
                 block = (GarbetoAction)saveEvent.Action.Clone();
                 block.ActionType = new ShortClearance();
-                block.Result = 52;
+                block.Result = (int)GarbetoAction.EActionResult.Bad;
             }
             else if (saveEvent.HasQualifier(92) || saveEvent.HasQualifier(176) || saveEvent.HasQualifier(93) || saveEvent.HasQualifier(177))
             {
                 // With qualifiers 92, 176, 93 or 177, no second action is created, and only the
                 // shot is returned, carrying result 59.
-                shot.Result = 59;
+                shot.Result = (int)GarbetoAction.EActionResult.GoalkeeperCatch;
             }
             else
             {
@@ -191,7 +191,7 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto.Utils
                     block.ActionType = new GkClearShot();
                 }
 
-                block.Result = 52;
+                block.Result = (int)GarbetoAction.EActionResult.Bad;
             }
 
             var ret = new List<GarbetoAction>();
@@ -245,7 +245,7 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto.Utils
 
             if (previousAction != null)
             {
-                if (previousAction.Result == 67)
+                if (previousAction.Result == (int)GarbetoAction.EActionResult.BallHitsPost)
                 {
                     return (int)EShotTypes.BallComingFromPost;
                 }
