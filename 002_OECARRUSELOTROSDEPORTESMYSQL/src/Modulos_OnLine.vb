@@ -82,7 +82,7 @@ Module Modulos_OnLine
 
         bCorrecto = False
 
-        ' Any error is swallowed. The file stays in the folder and is retried on the next pass.
+        ' Any error is logged. The file stays in the folder and is retried on the next pass.
         Try
             'si el fichero existe, continuamos
             oStr = New IO.StreamReader(sNombreFic)
@@ -120,7 +120,9 @@ Module Modulos_OnLine
             End If
 
         Catch ex As Exception
+            Call WriteLog(sNombreFic & " " & ex.Message)
         Finally
+            If oStr IsNot Nothing Then oStr.Dispose()
         End Try
 
     End Sub
@@ -262,6 +264,7 @@ Module Modulos_OnLine
         ' An updatable cursor is needed because fields are edited here and written by Update
         ' below.
         rsTmp.Open(sql, bdMySQL, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        Try
 
         If rsTmp.EOF Then
             frmCRR_BC_CRR.lstLog_AUTO.Items.Add(Hora_Actualizacion & "-ERROR-NO ENCUENTRA EL PARTIDO DE LA COMPETICIÓN: " & Trim(CRR_BC.iCompe) & " CON IDCAL: " & Trim(CRR_BC.idCal))
@@ -428,6 +431,14 @@ Module Modulos_OnLine
 
 
         End If
+        Catch ex As Exception
+            If rsTmp IsNot Nothing AndAlso rsTmp.State <> ObjectStateEnum.adStateClosed Then
+                If rsTmp.EditMode <> EditModeEnum.adEditNone Then rsTmp.CancelUpdate()
+                rsTmp.Close()
+            End If
+            rsTmp = Nothing
+            Throw
+        End Try
 
     End Function
 

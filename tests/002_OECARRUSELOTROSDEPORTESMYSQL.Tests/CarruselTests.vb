@@ -52,6 +52,7 @@ Public Class CarruselTests
         Elegir_Maquinas(frm)
         Assert.Contains("NO SE HA MARCADO NINGUNA COMPETICIÓN", Responder(Sub() frm.btnXml.PerformClick()))
         IO.File.Delete("/Drasara/Online/CRR_02001.Xml")
+        Clic(frm.dgvCompe, 0, frm.dgvCompe.Columns("nbCompe").Index)  ' a text cell: no tick, no crash
         Clic(frm.dgvCompe, 0, frm.dgvCompe.Columns("chkCom").Index)
         Assert.Contains("FICHEROS GENERADOS EN", Responder(Sub() frm.btnXml.PerformClick()))
         Assert.Contains("Leones", IO.File.ReadAllText("/Drasara/Flash/02001/CRR_02001.Xml"))
@@ -123,6 +124,9 @@ Public Class CarruselTests
         Assert.Equal({"CRR_02001_099.crr", "CRR_02001_liq.crr", "CRR_02001_mal.crr"}, IO.Directory.GetFiles(ONLINE_CRR).Select(Function(f) IO.Path.GetFileName(f)).OrderBy(Function(f) f))
         Assert.Equal("0", CStr(Valor("SELECT idEstado FROM Calendario WHERE idCompe = 2001 AND idCal = 1")))
         Assert.Contains("-XML-CRF-02001-ERROR -2003", IO.File.ReadAllText(sLog))
+        ' The file that failed is in the log, and closed: the live match can write it again.
+        Assert.Contains("CRR_02001_mal.crr", IO.File.ReadAllText(sLog))
+        IO.File.WriteAllText(ONLINE_CRR & "CRR_02001_mal.crr", "#003#010102001000010XX0410" & vbCrLf)
     End Sub
 
     ''' <summary>Who goes through a knockout tie: one match, or the second leg against the finished first (2002's game 1, 80-70).</summary>
