@@ -28,6 +28,7 @@ Module Modulos_sql_Calendario
             If Not .EOF Then
                 Buscar_Partidos_en_Directo = True
             End If
+            .Close()
         End With
 
     End Function
@@ -61,7 +62,7 @@ Module Modulos_sql_Calendario
 
         With Rs_Tmp
             .Open(sql, bdMySQL)
-            If .EOF Then Exit Sub
+            If .EOF Then .Close() : Exit Sub
 
             While Not .EOF
 
