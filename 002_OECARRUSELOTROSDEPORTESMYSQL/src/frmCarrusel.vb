@@ -287,7 +287,7 @@ Public Class frmCarrusel
             dgvCompe.Item(iColumn, iRows).Value = Not dgvCompe.Item(iColumn, iRows).Value
         End If
         '------------------------------------------------------------------------------------------------------------------
-        If dgvCompe.Item(iColumn, iRows).Value = False Then
+        If (sNomCol = "chkCom" OrElse sNomCol = "chkAuto") AndAlso dgvCompe.Item(iColumn, iRows).Value = False Then
             dgvCompe.Item(iColumn, iRows).Style.BackColor = Color.White
         Else
             Select Case dgvCompe.Columns(iColumn).Name
