@@ -89,6 +89,7 @@ Partial Public Class FrmXml_Antiguos
 
     Private Sub cbPro_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cbPro.SelectedIndexChanged
         If Me.cbPro.SelectedIndex > -1 Then
+            Me.Btn_Aceptar.Enabled = False
             ' The product code in indice2 decides which extra pickers appear. CNC and CMP need
             ' only the season, so Aceptar is enabled at once. QUC enables nothing.
             Select Case Me.cbPro.SelectedItem.indice2
@@ -114,7 +115,7 @@ Partial Public Class FrmXml_Antiguos
                             ' value on as the phase, so seasons without a phase step generate with
                             ' phase 0.
                             Me.idFaseSel = 0
-                            Call Modulos_sql_Compe.CargarJornadasCsfCompe(Me.cbX, Me.cbTemp.SelectedItem.indice, 0)
+                            Call Modulos_sql_Compe.CargarJornadasCsfCompe(Me.cbX2, Me.cbTemp.SelectedItem.indice, 0)
 
                         Case 2
 
@@ -152,6 +153,7 @@ Partial Public Class FrmXml_Antiguos
 
     Private Sub cbX_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cbX.SelectedIndexChanged
         If Me.cbX.SelectedIndex > -1 Then
+            Me.Btn_Aceptar.Enabled = False
             Me.Frame7.Visible = True
             Me.Frame7.Text = "Selecciona Jornada"
             ' Keeps the chosen phase so Aceptar can pass it, and reloads the rounds in cbX2
@@ -165,7 +167,7 @@ Partial Public Class FrmXml_Antiguos
     End Sub
 
     Private Sub cbX2_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cbX2.SelectedIndexChanged
-        If Me.cbTemp.SelectedIndex > -1 Then
+        If Me.cbX2.SelectedIndex > -1 Then
             Me.Btn_Aceptar.Enabled = True
         End If
 

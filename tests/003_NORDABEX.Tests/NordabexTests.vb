@@ -208,6 +208,10 @@ Public Class NordabexTests
                     Sub(p)
                         Clic(p.dgvPar, 1, p.dgvPar.Columns("chkPar").Index)
                         Assert.Contains("XML GENERADOS", Mensajes(Sub() p.btnAuto.PerformClick()))
+                        ' After the automatic run the round picked next is shown (phase 1, round 3).
+                        p.cbFases.SelectedIndex = Enumerable.Range(0, p.cbFases.Items.Count).First(Function(i) p.cbFases.Items(i).Indice = 1)
+                        p.cbJornadas.SelectedIndex = 2
+                        Assert.Equal({"5", "6"}, Enumerable.Range(0, p.dgvPar.RowCount).Select(Function(i) CStr(p.dgvPar.Item("idCal", i).Value)))
                     End Sub)
             End Sub)
         Dim pop = XDocument.Load("/Drasara/Flash/30001/POP_30001_02_01_30013_30014.Xml").Root
@@ -238,6 +242,32 @@ Public Class NordabexTests
         Assert.Equal("30003", XDocument.Load("/Drasara/Flash/09999/TC1_09999_30002.Xml").Root.Element("ListaCompeticiones").Element("Competicion").@ID)
         Assert.Contains("Des=""Liga NORDABEX""", IO.File.ReadAllText("/Drasara/Flash/09999/TCM_09999.Xml"))
         Assert.Contains("Liga NORDABEX", IO.File.ReadAllText("/Drasara/Flash/09999/CCO_09999_30001.Xml"))
+    End Sub
+
+    ' Job 11: an old season of a league without phases (type 1) offers its rounds; the CSF of the chosen one is written.
+    <Fact>
+    Public Sub Temporada_anterior_CSF_de_la_jornada_elegida()
+        Dim frm = Menu()
+        IO.File.Delete("/Drasara/Flash/30003/CSF_30003.Xml")
+        Sql("REPLACE INTO CompeticionesUID (idCompeUnico, nbCompe, idDeporte) VALUES (30003, 'Liga Londres NORDABEX', 1)")
+        Sql("UPDATE Competiciones SET idCompeUnico = 30003 WHERE idCompe = 30003")
+        Try
+            Responder(Of FrmXml_Antiguos)(Sub() frm.Btn_XAN.PerformClick(),
+                Sub(a)
+                    a.CbDep.SelectedIndex = Enumerable.Range(0, a.CbDep.Items.Count).First(Function(i) a.CbDep.Items(i).Indice = 1)
+                    a.CbCompe.SelectedIndex = Enumerable.Range(0, a.CbCompe.Items.Count).First(Function(i) a.CbCompe.Items(i).Indice = 30003)
+                    a.cbTemp.SelectedIndex = 0
+                    a.cbPro.SelectedIndex = 1   'CSF
+                    a.cbX2.SelectedIndex = 0
+                    Assert.Contains("Fin de proceso", Mensajes(Sub() a.Btn_Aceptar.PerformClick()))
+                    a.cbPro.SelectedIndex = 4   'OCF: its table list replaces the rounds, none is chosen yet
+                    Assert.False(a.Btn_Aceptar.Enabled)
+                End Sub)
+        Finally
+            Sql("UPDATE Competiciones SET idCompeUnico = 0 WHERE idCompe = 30003")
+            Sql("DELETE FROM CompeticionesUID WHERE idCompeUnico = 30003")
+        End Try
+        Assert.Contains("NB=""Arga CF""", IO.File.ReadAllText("/Drasara/Flash/30003/CSF_30003.Xml"))
     End Sub
 
     ' Jobs 9-11 in mode 2: the client list, the competition lists and an old season's calendar.
