@@ -50,6 +50,7 @@ Public Class FrmXml_CCO
         Dim Tag As Object
         Dim iError As Object
         Dim ejemplo As Object
+        Dim bFallo As Boolean = False
 
         If iOpcionPrograma = 1 Then
             Dim obj As New FrmTransmisor
@@ -78,7 +79,7 @@ Public Class FrmXml_CCO
             nbLista = Replace(nbLista, "&", " ")
             Tag = "COM=9999" & "&" & "LISTA=" & Trim(iOrden) & "&" & "DES=" & Trim(nbLista)
             ejemplo = ""
-            ' Each list runs in its own Try, so an exception on one list is discarded and the
+            ' Each list runs in its own Try, so an exception on one list is reported and the
             ' remaining ticked lists are still processed.
             Try
 
@@ -96,7 +97,8 @@ Public Class FrmXml_CCO
                 End Select
 
             Catch ex As Exception
-
+                bFallo = True
+                MsgBox("ERROR AL GENERAR LA LISTA " & nbLista & ": " & ex.Message, MsgBoxStyle.Critical, "Atención")
             End Try
 
 
@@ -105,7 +107,11 @@ Public Class FrmXml_CCO
         dll_Xml_MySQL = Nothing
         Me.Cursor = Cursors.Default
 
-        MsgBox("FICHEROS GENERADOS")
+        If bFallo Then
+            MsgBox("NO SE GENERARON TODOS LOS FICHEROS.", MsgBoxStyle.Critical, "Atención")
+        Else
+            MsgBox("FICHEROS GENERADOS")
+        End If
 
     End Sub
 End Class
