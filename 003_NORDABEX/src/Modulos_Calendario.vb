@@ -475,6 +475,7 @@ Module Modulos_Calendario
                 aux1 = Trim(Variables_Globales.sFecFinCompe)
                 auxFecha = aux
                 ' Each item shows dd-mm-yyyy and carries yyyymmdd as its value.
+                cbFec.Items.Clear()
                 cbFec.Items.Add(New addListaChar(Mid(auxFecha, 7, 2) & "-" & Mid(auxFecha, 5, 2) & "-" & Mid(auxFecha, 1, 4), auxFecha))
                 While auxFecha <> aux1
                     ' Day + 1 lets DateSerial roll over. For example, month 1, day 32 becomes
