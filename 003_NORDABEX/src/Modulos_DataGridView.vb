@@ -119,11 +119,11 @@ Module Modulos_DataGridView
                                   ByVal nbColumn As String)
 
         Dim longitud As Integer
-        longitud = Len(sBuscar)
+        longitud = Len(Trim(sBuscar))
 
         Dim i As Integer
         For i = 0 To dgv.Rows.Count - 1
-            If UCase(Mid(dgv.Rows(i).Cells(nbColumn).Value.ToString(), 1, longitud)) = UCase(Trim(sBuscar)) Then
+            If UCase(Mid(Convert.ToString(dgv.Rows(i).Cells(nbColumn).Value), 1, longitud)) = UCase(Trim(sBuscar)) Then
                 ' If scrolling to a matching row throws, the search goes on to later rows.
                 Try
                     dgv.FirstDisplayedScrollingRowIndex = i
