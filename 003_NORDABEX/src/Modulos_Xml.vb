@@ -123,7 +123,7 @@ Module Modulos_Xml
 
         Select Case iDep
             Case 12, 112, 212, 19, 119, 219, 72, 172, 272
-                Select Case iTipoCompe
+                Select Case iTipCom
                     Case 8
 
                     Case Else
@@ -1148,6 +1148,7 @@ Module Modulos_Xml
         ' A single library instance is reused for every table in the loop.
         dll_Xml_MySQL = New OE_DLL_XML_MYSQL.Generar
 
+        Try
         Do While Not rs.EOF
 
 
@@ -1189,6 +1190,10 @@ Module Modulos_Xml
 
             rs.MoveNext()
         Loop
+        Finally
+            rs.Close()
+            rs = Nothing
+        End Try
         dll_Xml_MySQL = Nothing
 
     End Sub
