@@ -16,6 +16,7 @@ Module Modulos_sql_Compe
 
 
         Dim iDeportePrevio As Short = 0
+        Dim bPrimero As Boolean = True
 
         controlCombo.Items.Clear()
 
@@ -52,9 +53,9 @@ Module Modulos_sql_Compe
 
         While Not R.EOF
             ' The query is ordered by idDeporte first, so each sport's competitions arrive
-            ' together and its header is added once. iDeportePrevio starts at 0, so the first
+            ' together and its header is added once. bPrimero starts as True, so the first
             ' sport always counts as a change.
-            If iDeportePrevio <> R!idDeporte Then
+            If bPrimero OrElse iDeportePrevio <> R!idDeporte Then
                 '//........Añadimos Deporte
                 If iDep < 0 Then
                     ' Sport headers are shown only when iDep is negative. A header's value is the
@@ -66,6 +67,7 @@ Module Modulos_sql_Compe
 
             controlCombo.Items.Add(New addLista(Trim(R!nbCompe), R!idCompe, R!Temporada))
             iDeportePrevio = R!idDeporte
+            bPrimero = False
             R.MoveNext()
         End While
 
