@@ -180,7 +180,7 @@ Module Modulos_sql_deportes
         sql = "SELECT DISTINCT DEP.nbConcepto as nbDeporte"
         sql += ", COM.idDeporte"
         sql += ", DEP.abrConcepto as abrDeporte"
-        sql += " FROM Servicios SER"
+        sql += " FROM Servicios CAL"
         sql += " LEFT OUTER JOIN Competiciones COM ON COM.idCompe = CAL.idCompe"
         sql += " LEFT OUTER JOIN Conceptos DEP ON DEP.idConcepto = COM.idDeporte "
         sql += "                              AND DEP.idTipo      = 4"
