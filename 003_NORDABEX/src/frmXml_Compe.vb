@@ -302,6 +302,9 @@ Public Class frmXml_Compe
         Dim linea As Short
 
         linea = e.RowIndex
+        If linea < 0 Then
+            Exit Sub
+        End If
 
         dgvTrans.Visible = False
         txtMaquinaTrans.Text = dgvTrans.Item("Maquina", linea).Value
@@ -446,9 +449,13 @@ Public Class frmXml_Compe
 
                     Case COL_COM_IDCOM
                         Cargar_Calendario_Compe_DataGrid(dgvCom, CodigoDeporte, txtFechaTareas.Text, "", "idDeporte, idCompe", iFinalizado)
+                        iNroCheckCom = 0
+                        txtChkCom.Text = Trim(CStr(iNroCheckCom))
 
                     Case COL_COM_COM
                         Cargar_Calendario_Compe_DataGrid(dgvCom, CodigoDeporte, txtFechaTareas.Text, "", "idDeporte, nbCompe", iFinalizado)
+                        iNroCheckCom = 0
+                        txtChkCom.Text = Trim(CStr(iNroCheckCom))
 
                 End Select
 
@@ -554,6 +561,8 @@ Public Class frmXml_Compe
     Private Sub dgvCom_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles dgvCom.CellFormatting
 
         Dim iTipoClf As Integer
+
+        If e.RowIndex < 0 Then Exit Sub
 
         Select Case iTipoXml
 
@@ -740,6 +749,9 @@ Public Class frmXml_Compe
             End If
         Next
 
+        dgvClf.DataSource = Nothing
+        btnModificar.Visible = False
+
         Select Case iTipoFase
             Case 0, 3   'FASE DE LIGA - GRUPOS O MIXTA
                 '_SELECCIONACMOS_LAS_JORNADAS_EN_FUNCION_DE_LA_FASE
@@ -911,6 +923,8 @@ Public Class frmXml_Compe
 
         Dim Columnas As Short
 
+        If e.RowIndex < 0 Then Exit Sub
+
         ' resalto columnas no aceptadas para tenis
         Select Case iTipoXml
 
@@ -937,6 +951,11 @@ Public Class frmXml_Compe
 
         '_SACAR_PUBNTEROS_A_FASE_Y_JORNADA
         Dim iFaseFrom As Short
+
+        If cbFases.SelectedIndex < 0 Then
+            MsgBox("DEBES DE ELEGIR UNA FASE", vbExclamation)
+            Exit Sub
+        End If
 
         iFaseFrom = cbFases.SelectedItem.indice
 
