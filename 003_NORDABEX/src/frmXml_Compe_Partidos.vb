@@ -232,6 +232,8 @@ Public Class frmXml_Compe_Partidos
                 dgvPar.Item("chkPar", f).Style.BackColor = System.Drawing.Color.LimeGreen
             End If
         Next
+        iNroCheckPar = If(chkMarcar.Checked, dgvPar.RowCount, 0)
+        txtChkPar.Text = Trim(iNroCheckPar)
         '
     End Sub
     '
@@ -454,6 +456,7 @@ Public Class frmXml_Compe_Partidos
         '
         rs.Close()
         rs = Nothing
+        bBuscar = True
     End Function
     '
     Private Sub btnPF_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPRF.Click
@@ -492,6 +495,7 @@ Public Class frmXml_Compe_Partidos
     Private Sub dgvPar_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgvPar.CellFormatting
         Dim sArbitro As String
         '
+        If e.RowIndex < 0 Then Exit Sub
         sArbitro = Trim(dgvPar.Item("nbArbitro", e.RowIndex).Value)
         ' The red colour is never reset here, so it stays until the grid is rebuilt. Rows with
         ' GSDirecto "0" are not painted, although for sport id 1 Comprobar_Si_Arbitros still
@@ -504,6 +508,7 @@ Public Class frmXml_Compe_Partidos
     '
     Private Sub chkMarcarDTO_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkMarcarDTO.CheckedChanged
         Dim f As Short
+        iNroCheckPar = 0
         For f = 0 To dgvPar.RowCount - 1
             dgvPar.Item("chkPar", f).Style.BackColor = System.Drawing.Color.White
             ' Only rows whose GSDirecto is not "0" change their tick; every row is recoloured from
@@ -513,8 +518,10 @@ Public Class frmXml_Compe_Partidos
             End If
             If dgvPar.Item("chkPar", f).Value = True Then
                 dgvPar.Item("chkPar", f).Style.BackColor = System.Drawing.Color.LimeGreen
+                iNroCheckPar += 1
             End If
         Next
+        txtChkPar.Text = Trim(iNroCheckPar)
         '
     End Sub
     '
