@@ -276,8 +276,12 @@ Public Class frmXml_Equipaciones
             pic_equipacion(indiceEQU, indiceGRP, indicePIC).Image = picModelo.Image
             pic_equipacion(indiceEQU, indiceGRP, indicePIC).BackColor = picModelo.BackColor
         Else
-            pic_equipacion(indiceEQU, indiceGRP, indicePIC).Image = Nothing
-            pic_equipacion(indiceEQU, indiceGRP, indicePIC).BackColor = System.Drawing.ColorTranslator.FromHtml("#" & txt_equipacion(indiceEQU, indiceGRP, indicePIC).Text)
+            Try
+                pic_equipacion(indiceEQU, indiceGRP, indicePIC).BackColor = System.Drawing.ColorTranslator.FromHtml("#" & txt_equipacion(indiceEQU, indiceGRP, indicePIC).Text)
+                pic_equipacion(indiceEQU, indiceGRP, indicePIC).Image = Nothing
+            Catch ex As Exception
+                MsgBox(ex.Message)
+            End Try
         End If
 
     End Sub
@@ -469,6 +473,8 @@ Public Class frmXml_Equipaciones
             txt_equipacion(indEqu, idEquipacion, idPrenda).Text = CStr(Cod)
             rs.MoveNext()
         End While
+        rs.Close()
+        rs = Nothing
 
     End Sub
 
