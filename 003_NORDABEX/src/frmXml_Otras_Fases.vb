@@ -115,6 +115,7 @@ Public Class frmXml_Otras_Fases
 
         btnXml.Enabled = True
         dgvClf.Enabled = True
+        btnEliminar.Enabled = False
 
         Dim s As Int16
 
@@ -415,6 +416,8 @@ Public Class frmXml_Otras_Fases
     ''' </summary>
     Private Sub dgvClf_CellFormatting(sender As System.Object, e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgvClf.CellFormatting
 
+        If e.RowIndex < 0 Then Exit Sub
+
         Select Case iTipoXml
             Case 5
 
@@ -542,6 +545,8 @@ Public Class frmXml_Otras_Fases
     Private Sub btnTodosEquipos_Click(sender As System.Object, e As System.EventArgs) Handles btnTodosEquipos.Click
 
         Cargar_Equipos_Competicion()
+
+        Borrar_Equipos_Clf()
 
     End Sub
 
@@ -683,6 +688,8 @@ Public Class frmXml_Otras_Fases
         dgvClf.Item("idEquipo", dgvClf.RowCount - 1).Value = cbEqu.SelectedItem.indice
         dgvClf.Item("GrupoPuesto", dgvClf.RowCount - 1).Value = cbGru.SelectedItem.nombre + "-" + cbEqu.SelectedItem.nombre
 
+        btnEliminar.Enabled = False
+
         dgvClf.Sort(dgvClf.Columns("GrupoPuesto"), System.ComponentModel.ListSortDirection.Ascending)
 
         Poner_Puestos_Clf()
@@ -712,20 +719,18 @@ Public Class frmXml_Otras_Fases
     End Sub
 
     ''' <summary>
-    ''' Stops at the first item with this id. RemoveAt shifts the later items down while the loop
-    ''' bound stays fixed, so going on would read past the end. Any second copy of the same id stays
-    ''' in the list.
+    ''' Removes every item with this id. The list is walked from the end, so RemoveAt only shifts
+    ''' items that were already checked.
     ''' </summary>
     Sub Borrar_Equipo_Combo(ByVal iEqu As Integer)
 
         Dim s As Int16
 
-        For s = 0 To cbEqu.Items.Count - 1 Step 1
+        For s = cbEqu.Items.Count - 1 To 0 Step -1
 
             If cbEqu.Items(s).indice = iEqu Then
 
                 cbEqu.Items.RemoveAt(s)
-                Exit For
 
             End If
 
