@@ -173,7 +173,7 @@ Public Class frmXml_Sistemas
         btn_Aceptar(idTipoEquipo, iTot).Top = iY - 20
         btn_Aceptar(idTipoEquipo, iTot).Width = 26
         btn_Aceptar(idTipoEquipo, iTot).Height = 20
-        btn_Aceptar(idTipoEquipo, iTot).Visible = True
+        btn_Aceptar(idTipoEquipo, iTot).Visible = False
         btn_Aceptar(idTipoEquipo, iTot).BackColor = frmCompe.btnXml.BackColor
         btn_Aceptar(idTipoEquipo, iTot).Image = ImageList1.Images(0)
 
@@ -188,7 +188,7 @@ Public Class frmXml_Sistemas
         btn_Eliminar(idTipoEquipo, iTot).Top = iY - 20
         btn_Eliminar(idTipoEquipo, iTot).Width = 20
         btn_Eliminar(idTipoEquipo, iTot).Height = 20
-        btn_Eliminar(idTipoEquipo, iTot).Visible = True
+        btn_Eliminar(idTipoEquipo, iTot).Visible = False
         btn_Eliminar(idTipoEquipo, iTot).BackColor = frmCompe.btnXml.BackColor
         btn_Eliminar(idTipoEquipo, iTot).Image = ImageList1.Images(1)
 
@@ -240,6 +240,8 @@ Public Class frmXml_Sistemas
                     txtTotal = txtTitulares_Vis
                     iIndexRow = iRowJugador_Vis
             End Select
+
+            If Not dgvAux.Rows(iIndexRow).Visible Then Exit Sub
 
             ' Grid columns used here: 2 is the name, 4 is the player id and 8 is the position
             ' within the system.
@@ -368,6 +370,7 @@ Public Class frmXml_Sistemas
             btn_Eliminar(idTipoEquipo, CInt(rst.Fields("idPosicionCampo").Value)).Visible = True
             rst.MoveNext()
         Loop
+        rst.Close()
 
     End Sub
 
@@ -442,6 +445,7 @@ Public Class frmXml_Sistemas
         Else
             GetPosicionCampo = -1
         End If
+        rst.Close()
 
     End Function
 
