@@ -87,9 +87,9 @@ Module Modulos_Generales
                 If iInstr0 = 0 Then
                     sFound = True
                 Else
-                    ' Search resumes at iInstr0 + Len + 1. A 3-character name found at 1 leaves
-                    ' the text from position 5.
-                    sTextoFicRes = Mid(sTextoFicRes, iInstr0 + Len(aNamesNodosIni(i)) + 1)
+                    ' Search resumes at iInstr0 + Len. A 3-character name found at 1 leaves
+                    ' the text from position 4.
+                    sTextoFicRes = Mid(sTextoFicRes, iInstr0 + Math.Max(Len(aNamesNodosIni(i)), 1))
                     aNumsNodosIni(i) = aNumsNodosIni(i) + 1
                 End If
 
@@ -111,7 +111,7 @@ Module Modulos_Generales
                 If iInstr0 = 0 Then
                     sFound = True
                 Else
-                    sTextoFicRes = Mid(sTextoFicRes, iInstr0 + Len(aNamesNodosFin(i)) + 1)
+                    sTextoFicRes = Mid(sTextoFicRes, iInstr0 + Math.Max(Len(aNamesNodosFin(i)), 1))
                     aNumsNodosFin(i) = aNumsNodosFin(i) + 1
                 End If
             Loop  'While 
