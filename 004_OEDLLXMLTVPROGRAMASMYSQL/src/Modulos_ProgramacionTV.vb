@@ -366,6 +366,18 @@ Module Modulos_ProgramacionTV
         Catch exc As Exception
             ' The message box stops the run until it is dismissed. The code -3000 and the
             ' exception text go back to the caller.
+            If Not streamWriter Is Nothing Then
+                streamWriter.Close()
+                streamWriter = Nothing
+            End If
+
+            If Not rsConsulta Is Nothing Then
+                If rsConsulta.State <> ObjectStateEnum.adStateClosed Then
+                    rsConsulta.Close()
+                End If
+                rsConsulta = Nothing
+            End If
+
             MsgBox(exc.ToString, MsgBoxStyle.Critical, "Atención")
 
             PTV_Generar = -3000
