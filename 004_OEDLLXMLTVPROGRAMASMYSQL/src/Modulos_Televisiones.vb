@@ -134,7 +134,11 @@ Module Modulos_Televisiones
 
                         ' This drops the first and last character of idsTelevisiones. For example,
                         ' ",3,7," becomes "3,7".
-                        sLinea = sLinea & " CTVS=""" & Mid(rsConsulta.Fields("idsTelevisiones").Value, 2, Len(rsConsulta.Fields("idsTelevisiones").Value) - 2) & """"
+                        If IsDBNull(rsConsulta.Fields("idsTelevisiones").Value) = False AndAlso Len(rsConsulta.Fields("idsTelevisiones").Value) >= 2 Then
+                            sLinea = sLinea & " CTVS=""" & Mid(rsConsulta.Fields("idsTelevisiones").Value, 2, Len(rsConsulta.Fields("idsTelevisiones").Value) - 2) & """"
+                        Else
+                            sLinea = sLinea & " CTVS="""""
+                        End If
                 End Select
 
                 sLinea = sLinea & "></TELE>"
@@ -221,6 +225,16 @@ Module Modulos_Televisiones
             ' The message box stops the run until it is dismissed. The full exception text is also
             ' returned in sMensaje.
             MsgBox(exc.ToString, MsgBoxStyle.Critical, "Atención")
+
+            If Not streamWriter Is Nothing Then
+                streamWriter.Close()
+                streamWriter = Nothing
+            End If
+
+            If Not rsConsulta Is Nothing AndAlso (rsConsulta.State And ObjectStateEnum.adStateOpen) <> 0 Then
+                rsConsulta.Close()
+            End If
+            rsConsulta = Nothing
 
             TTV_Generar = -3000
             sMensaje = exc.ToString

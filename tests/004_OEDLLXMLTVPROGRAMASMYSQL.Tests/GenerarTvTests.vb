@@ -26,6 +26,28 @@ Public Class GenerarTvTests
     End Sub
 
     <Fact>
+    Public Sub TTV_Tematica_Sin_Canales_Y_Nombre_Con_Ampersand()
+        Using con As New OdbcConnection(CADENA)
+            con.Open()
+            Dim cmd As New OdbcCommand("INSERT INTO Televisiones (idTV, nbTV, abrTV, idTipo, idClase, idsTelevisiones) VALUES (4004, ?, 'T&4', 2, 1, NULL)", con)
+            cmd.Parameters.AddWithValue("?", "Cine & Deporte 004")
+            cmd.ExecuteNonQuery()
+            ' Closes the MsgBox that a failed generation opens, so a failure returns -3000 instead of waiting.
+            Dim tmr As New Windows.Forms.Timer With {.Interval = 200}
+            AddHandler tmr.Tick, Sub() Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
+            tmr.Start()
+            Try
+                Assert.Equal(0S, gen.Generar_Xml(ado, "TTV", "", BASE, "\Flash\", BASE, "\OnLine\", "COM=9999", s))
+                Dim tele = Leer("Flash/09999/TTV_09999.Xml").Element("Teles").Elements("TELE").Single(Function(t) t.@ID = "4004")
+                Assert.Equal({"Cine & Deporte 004", "T&4", ""}, {tele.@NB, tele.@NC, tele.@CTVS})
+            Finally
+                tmr.Stop()
+                Call New OdbcCommand("DELETE FROM Televisiones WHERE idTV = 4004", con).ExecuteNonQuery()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PTV_Del_Rango_De_Fechas_Queda_En_La_Cola_Remota()
         Dim antes As Integer = Contar()
         Assert.Equal(0S, gen.Generar_Xml(ado, "PTV", "", BASE, "\Flash\", "", "REMOTO", "COM=9999&FECHAINI=20260301&FECHAFIN=20260302", s))
