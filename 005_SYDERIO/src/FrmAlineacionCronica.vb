@@ -87,6 +87,9 @@ Public Class FrmAlineacionCronica
         Dim i As Short
         Dim j As Short
 
+        ComprobarNombresAlineacion(strEquipos(0).idEquipo, dgvEql)
+        ComprobarNombresAlineacion(strEquipos(1).idEquipo, dgvEqV)
+
         ' ver si los datos son correctos
         Dim sCheck As String = ComprobarDatos()
 
@@ -181,7 +184,7 @@ Public Class FrmAlineacionCronica
                 dgv.Rows.Add()
 
                 For Each c As String In ColumnData
-                    dgv.Item(j, i).Value = Trim(c)
+                    If j < dgv.ColumnCount Then dgv.Item(j, i).Value = Trim(c)
                     j = j + 1
                 Next
 
@@ -400,11 +403,11 @@ Public Class FrmAlineacionCronica
                     ' When there is no ";m." inside the brackets, iPos2 is 0 and Mid throws. The
                     ' catch then stops parsing at this entry.
                     strAlineacionX(j).nbJugador = Trim(Mid(sJug2, 1, iPos2 - 1))
-                    ' The +4 skips ";m." and the following space. The same minute is written to
+                    ' The +3 skips ";m." and Trim drops any following space. The same minute is written to
                     ' the substitute (entering) and the starter (leaving).
-                    strAlineacionX(j).MinES = Trim(Mid(sJug2, iPos2 + 4))
+                    strAlineacionX(j).MinES = Trim(Mid(sJug2, iPos2 + 3))
 
-                    strAlineacionX(k).MinES = Trim(Mid(sJug2, iPos2 + 4))
+                    strAlineacionX(k).MinES = Trim(Mid(sJug2, iPos2 + 3))
 
                     j = j + 1
                 Else
@@ -546,10 +549,11 @@ Public Class FrmAlineacionCronica
                         End Select
                     Next j
 
-                    ' The typed name is compared, ignoring case, with the ncJugador element. On a
+                    ' The typed name is compared, ignoring case, with the ncJugador element, or with
+                    ' nbJugador when the check runs again on a name it already put in. On a
                     ' match the cell takes the nbJugador text, which the variable ncJugador holds.
                     ' The first match wins.
-                    If UCase(sNombre) = UCase(sNcNombre) Then
+                    If UCase(sNombre) = UCase(sNcNombre) Or UCase(sNombre) = UCase(ncJugador) Then
 
                         dg1.Item(0, k).Value = ncJugador
                         dg1.Item(8, k).Value = idJugador
