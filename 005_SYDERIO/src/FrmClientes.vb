@@ -142,8 +142,9 @@ Public Class FrmClientes
                 ListarClientes()
 
                 BtnAceptar.Visible = False
-                BtnServicio.Enabled = True
-                BtnBuscar.Visible = False
+                BtnServicio.Enabled = False
+                BtnBuscar.Visible = True
+                BtnBuscar.Enabled = True
                 LstClientes.Enabled = True
         End Select
 
