@@ -86,8 +86,8 @@ Public Class FrmCronica
             nbCompeSel = CbCompe.SelectedItem.nombre
 
             Frame4.Visible = True
-            ' The match list stays hidden until a date is picked for the new competition.
-            cbPar.Visible = False
+            ' The match list is loaded for the date already shown, as when a date is picked.
+            DateTimePicker1_ValueChanged(DateTimePicker1, EventArgs.Empty)
 
         End If
     End Sub

@@ -25,6 +25,7 @@ Public Class FrmPartidoCro
             nbCompeSel = CbCompe.SelectedItem.nombre
 
             Frame4.Visible = True
+            DateTimePicker1_ValueChanged(DateTimePicker1, EventArgs.Empty)
 
         End If
     End Sub
