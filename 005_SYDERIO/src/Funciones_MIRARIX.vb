@@ -286,8 +286,8 @@ Module Funciones_MIRARIX
     ''' sCond is a WHERE clause without the keyword; an empty string loads every machine.
     ''' </summary>
     Sub CargarMaquinas(ByVal CbCombo As System.Windows.Forms.ComboBox, ByVal sCond As String)
-        Dim bdACCESS As ADODB.Connection
-        Dim rsMaquina As ADODB.Recordset
+        Dim bdACCESS As ADODB.Connection = Nothing
+        Dim rsMaquina As ADODB.Recordset = Nothing
         Dim sSQL As String
         Try
             If sCond = "" Then
@@ -309,6 +309,8 @@ Module Funciones_MIRARIX
             rsMaquina.Close()
             bdACCESS.Close()
         Catch ex As Exception
+            If rsMaquina IsNot Nothing AndAlso (rsMaquina.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then rsMaquina.Close()
+            If bdACCESS IsNot Nothing AndAlso (bdACCESS.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then bdACCESS.Close()
             MsgBox("Error: " & ex.ToString(), MsgBoxStyle.Critical, "Atención")
         End Try
     End Sub
