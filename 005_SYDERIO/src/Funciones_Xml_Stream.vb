@@ -90,7 +90,7 @@ Module Funciones_Xml_Stream
             ' There is no ORDER BY, so protagonists come out in whatever order MySQL returns them.
             Do While Not rsEnvios.EOF()
                 sLinea = "<Protagonista id-protagonista=" & Chr(34) & Trim$(rsEnvios.Fields("idProtagonista").Value) & Chr(34)
-                sLinea = sLinea & " DES=" & Chr(34) & Trim$(rsEnvios.Fields("nbProtagonista").Value) & Chr(34)
+                sLinea = sLinea & " DES=" & Chr(34) & System.Security.SecurityElement.Escape(Trim$(rsEnvios.Fields("nbProtagonista").Value)) & Chr(34)
                 sLinea = sLinea & ">"
                 sLinea = sLinea & "</Protagonista>"
                 streamWriter.WriteLine(Chr(9) & Chr(9) & sLinea)
@@ -285,10 +285,6 @@ Module Funciones_Xml_Stream
             Do While Not rsNot.EOF()
 
                 sLinea = "<news-item id=" & Chr(34) & Trim$(rsNot.Fields("idNoticia").Value) & Chr(34)
-                If rsNot.Fields("idNoticia").Value = 3723 Then
-                    sLinea = sLinea & " id-accion=" & Chr(34) & Trim$(rsNot.Fields("idAccion").Value) & Chr(34)
-
-                End If
                 sLinea = sLinea & " id-accion=" & Chr(34) & Trim$(rsNot.Fields("idAccion").Value) & Chr(34)
                 sLinea = sLinea & " id-section=" & Chr(34) & Trim$(rsNot.Fields("idSeccion").Value) & Chr(34)
                 sLinea = sLinea & " id-revision=" & Chr(34) & Trim$(rsNot.Fields("idRevision").Value) & Chr(34)
@@ -327,7 +323,7 @@ Module Funciones_Xml_Stream
                 rsEnvios.Open(sql, bdMySQL)
                 Do While Not rsEnvios.EOF()
                     sLinea = "<Protagonista id-protagonista=" & Chr(34) & Trim$(rsEnvios.Fields("idProtagonista").Value) & Chr(34)
-                    sLinea = sLinea & " DES=" & Chr(34) & Trim$(rsEnvios.Fields("nbProtagonista").Value) & Chr(34)
+                    sLinea = sLinea & " DES=" & Chr(34) & System.Security.SecurityElement.Escape(Trim$(rsEnvios.Fields("nbProtagonista").Value)) & Chr(34)
                     sLinea = sLinea & ">"
                     sLinea = sLinea & "</Protagonista>"
                     streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
@@ -482,9 +478,6 @@ Module Funciones_Xml_Stream
                 Do While Not rsNot.EOF()
                     bRegistros = True
                     sLinea = "<news-item id=" & Chr(34) & Trim$(rsNot.Fields("idNoticia").Value) & Chr(34)
-                    If rsNot.Fields("idNoticia").Value = 3723 Then
-                        sLinea = sLinea & " id-accion=" & Chr(34) & Trim$(rsNot.Fields("idAccion").Value) & Chr(34)
-                    End If
                     sLinea = sLinea & " id-accion=" & Chr(34) & Trim$(rsNot.Fields("idAccion").Value) & Chr(34)
                     sLinea = sLinea & " id-section=" & Chr(34) & Trim$(rsNot.Fields("idSeccion").Value) & Chr(34)
                     sLinea = sLinea & " id-revision=" & Chr(34) & Trim$(rsNot.Fields("idRevision").Value) & Chr(34)
@@ -519,7 +512,7 @@ Module Funciones_Xml_Stream
                     rsEnvios.Open(sql, bdMySQL)
                     Do While Not rsEnvios.EOF()
                         sLinea = "<Protagonista id-protagonista=" & Chr(34) & Trim$(rsEnvios.Fields("idProtagonista").Value) & Chr(34)
-                        sLinea = sLinea & " DES=" & Chr(34) & Trim$(rsEnvios.Fields("nbProtagonista").Value) & Chr(34)
+                        sLinea = sLinea & " DES=" & Chr(34) & System.Security.SecurityElement.Escape(Trim$(rsEnvios.Fields("nbProtagonista").Value)) & Chr(34)
                         sLinea = sLinea & ">"
                         sLinea = sLinea & "</Protagonista>"
                         streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
@@ -668,10 +661,10 @@ Module Funciones_Xml_Stream
                     streamWriter.WriteLine(Chr(9) & Chr(9) & "<tipo></tipo>")
                     streamWriter.WriteLine(Chr(9) & Chr(9) & "<img></img>")
                     streamWriter.WriteLine(Chr(9) & Chr(9) & "<fecha>" & Trim$(rsNot.Fields("FechaCreacion").Value) & "</fecha>")
-                    ' The title and body are written without CDATA, and only the cleanup in
-                    ' Xml_Limpiar_Noticia is applied to them.
-                    streamWriter.WriteLine(Chr(9) & Chr(9) & "<header>" & Xml_Limpiar_Noticia(szTit) & "</header>")
-                    streamWriter.WriteLine(Chr(9) & Chr(9) & "<texto>" & Xml_Limpiar_Noticia(Trim$(szNot)) & "</texto>")
+                    ' The title and body are written without CDATA; after the cleanup in
+                    ' Xml_Limpiar_Noticia their markup characters are escaped.
+                    streamWriter.WriteLine(Chr(9) & Chr(9) & "<header>" & System.Security.SecurityElement.Escape(Xml_Limpiar_Noticia(szTit)) & "</header>")
+                    streamWriter.WriteLine(Chr(9) & Chr(9) & "<texto>" & System.Security.SecurityElement.Escape(Xml_Limpiar_Noticia(Trim$(szNot))) & "</texto>")
                     streamWriter.WriteLine(Chr(9) & "</Noticia>")
                     iCont = iCont + 1
                     ' The exit happens after the count passes 20, so each language file holds at
