@@ -45,8 +45,8 @@ Module Mdl_Cronicas
     Public strEquipos(2) As DATOS_EQUIPO
 
     ''' <summary>
-    ''' Slots 0 to 20 exist, but the clearing and copy-back loops only touch 0 to 19. A sort can
-    ''' write slot 20, but that slot is never copied back.
+    ''' Slots 0 to 20 exist, but the clearing and copy-back loops only touch 0 to 19. A sort
+    ''' writes only slots 0 to 19.
     ''' </summary>
     Public strAlineacionL(20) As DATOS_ALINEACION
     Public strAlineacionV(20) As DATOS_ALINEACION
@@ -518,9 +518,8 @@ Module Mdl_Cronicas
 
     ''' <summary>
     ''' Reorders each lineup, keeping the original order within each group. Starters (Titular
-    ''' neither "" nor "0") fill slots 0 upward and the rest fill slots 11 upward. The layout
-    ''' expects at most 11 starters. Every slot 0 to 19 is rewritten only when there are exactly 11
-    ''' starters.
+    ''' neither "" nor "0") fill slots 0 upward and the rest follow them, from slot 11 when there
+    ''' are 11 starters. The layout expects at most 11 starters. Every slot 0 to 19 is rewritten.
     ''' </summary>
     Public Sub OrdenarAlineaciones()
 
@@ -530,9 +529,15 @@ Module Mdl_Cronicas
         '
 
         x = 0
-        ' Example: starters found at slots 2 and 5 land in X(0) and X(1). Non-starters go from 11
-        ' onward; more than 10 of them push y past 20 and raise an index error.
-        y = 11
+        For i = 0 To 19
+            If strAlineacionL(i).Titular <> "" And strAlineacionL(i).Titular <> "0" Then
+                x += 1
+            End If
+        Next
+        ' Example: starters found at slots 2 and 5 land in X(0) and X(1). Non-starters go from the
+        ' slot after the last starter, so the 20 entries fill slots 0 to 19.
+        y = x
+        x = 0
         For i = 0 To 19
             If strAlineacionL(i).Titular <> "" And strAlineacionL(i).Titular <> "0" Then
                 strAlineacionX(x).nbJugador = strAlineacionL(i).nbJugador
@@ -569,9 +574,15 @@ Module Mdl_Cronicas
 
         '
         x = 0
+        For i = 0 To 19
+            If strAlineacionV(i).Titular <> "" And strAlineacionV(i).Titular <> "0" Then
+                x += 1
+            End If
+        Next
         ' Same split for the away lineup. It reuses X, which still holds the home layout from the
         ' pass above.
-        y = 11
+        y = x
+        x = 0
         For i = 0 To 19
             If strAlineacionV(i).Titular <> "" And strAlineacionV(i).Titular <> "0" Then
                 strAlineacionX(x).nbJugador = strAlineacionV(i).nbJugador
