@@ -445,6 +445,8 @@ Public Class frmConsulta
                     strNoticia.idIdm = 0
                 End If
 
+                rsNot.Close()
+
                 fMantenimiento = New frmNoticias
 
                 ' iProcedencia is shared and is left at 2 after the dialog closes; 2 falls under
