@@ -5,6 +5,7 @@
 Public Class frmNoticias
 
     Private bActivateN As Boolean
+    Private bNoticiaNoEncontrada As Boolean
     Private Sub frmNoticias_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.CenterToParent()
 
@@ -574,6 +575,7 @@ Public Class frmNoticias
 
 
         Me.Cursor = Cursors.WaitCursor
+        Try
         Select Case iProcedencia
             Case 1
                 Actualizar_Noticia_Alta()
@@ -584,6 +586,7 @@ Public Class frmNoticias
 
             Case 2
                 Actualizar_Noticia_Modificar()
+                If bNoticiaNoEncontrada Then Exit Sub
 
                 Call Xml_Noticias_Stream(idNoticia)
                 MsgBox("NOTICIA MODIFICADA", MsgBoxStyle.Information, "")
@@ -594,7 +597,7 @@ Public Class frmNoticias
         '-Creamos los XML
         Dim sCodSport As String
         For fila As Short = 0 To ChkLstClientes.CheckedItems.Count - 1
-            If ChkLstClientes.CheckedItems(fila).indice = 101 Then
+            If ChkLstClientes.CheckedItems(fila).indice = 101 AndAlso cbCompe.SelectedIndex >= 0 Then
                 ' Feed generation runs only when client 101 is checked, and only once because of
                 ' Exit For.
                 Select Case cbDeportes.Items(cbDeportes.SelectedIndex).indice
@@ -624,12 +627,16 @@ Public Class frmNoticias
 
         Grabar_Log_Tiempo("--------------------------------------")
 
-        streamWriterLog.Flush()
-        streamWriterLog.Close()
-        streamWriterLog = Nothing
+        Finally
+            If streamWriterLog IsNot Nothing Then
+                streamWriterLog.Flush()
+                streamWriterLog.Close()
+                streamWriterLog = Nothing
+            End If
 
 
-        Me.Cursor = Cursors.Default
+            Me.Cursor = Cursors.Default
+        End Try
 
         Select Case iProcedencia
             Case 1
@@ -757,10 +764,11 @@ Public Class frmNoticias
 
 
         ' The fields below expect the item row read back from Noticias.
+        bNoticiaNoEncontrada = rsNot.EOF
         If rsNot.EOF Then
             MsgBox("ERROR. No encuentra la Noticia con id: " & Trim(strNoticia.idNot), 16, "")
             rsNot.Close()
-
+            Exit Sub
         End If
 
 
@@ -824,6 +832,8 @@ Public Class frmNoticias
                 Grabar_Protagonistas_Equipos_Jugadores(strNoticia.idNot)
             Case 4 '-Jugador
                 Grabar_Protagonistas_Equipos_Jugadores(strNoticia.idNot)
+            Case 6 '-Para Quavizo, paises
+                Grabar_Protagonistas_Paises(strNoticia.idNot)
 
         End Select
         Grabar_Log_Tiempo("graba protagonistas")
@@ -892,9 +902,11 @@ Public Class frmNoticias
 
         Cod_Com_5 = String.Format("{0:00000}", Trim(cbCompe.Items(cbCompe.SelectedIndex).indice))
         sql = "SELECT * FROM Calendario"
-        ' The match saved is the selected row, not the checked one. The one-match rule in
-        ' lstProta_SelectedIndexChanged keeps the two in step.
-        sql = sql & " WHERE idCal = " & Trim(lstProta.Items(lstProta.SelectedIndex).indice)
+        ' The match saved is the checked row. The selected row is used only when no row is
+        ' checked.
+        Dim iFilaPartido As Integer = lstProta.SelectedIndex
+        If lstProta.CheckedIndices.Count > 0 Then iFilaPartido = lstProta.CheckedIndices(0)
+        sql = sql & " WHERE idCal = " & Trim(lstProta.Items(iFilaPartido).indice)
 
         bdADO = New ADOconnection
         bdAcc_Info_FUTBOL = bdADO.OpenDatabase(Unidad_Servidor, "\Drasara\BasesDatos\", Cod_Com_5, 1)
@@ -904,7 +916,7 @@ Public Class frmNoticias
         rsAcc_InfoCalendario.Open(sql, bdAcc_Info_FUTBOL)
 
         If rsAcc_InfoCalendario.EOF Then
-            MsgBox("ERROR. No encuentra el partido con id = " & Trim(lstProta.Items(lstProta.SelectedIndex).indice) & " en la BB.DD." & Chr(13) & Chr(13) & Cod_Com_5, 16)
+            MsgBox("ERROR. No encuentra el partido con id = " & Trim(lstProta.Items(iFilaPartido).indice) & " en la BB.DD." & Chr(13) & Chr(13) & Cod_Com_5, 16)
             rsAcc_InfoCalendario.Close()
             bdAcc_Info_FUTBOL.Close()
             Exit Sub

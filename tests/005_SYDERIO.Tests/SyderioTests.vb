@@ -94,6 +94,9 @@ Public Class SyderioTests
                 Elegir(f.CbTipo, "producto NOT")
                 Elegir(f.LstCMaster, "URL ftp nuevo 005")
                 f.BtnAceptar.PerformClick()
+                ' The list is rebuilt with no client selected: add-service waits for one, add-client is back.
+                f.BtnServicio.PerformClick()
+                Assert.True(f.BtnBuscar.Visible AndAlso f.BtnBuscar.Enabled)
             End Sub)
         Assert.Equal(1, CInt(Valor("SELECT idServicios FROM Noticias_Clientes WHERE idClienteMaster = 5003")))
         Assert.Equal("NOT 97 5003", CStr(Valor("SELECT CONCAT(siglasProducto, ' ', idProducto, ' ', idEquipo) FROM Servicios WHERE idCliente = 5003")))
@@ -156,6 +159,86 @@ Public Class SyderioTests
         Assert.Equal("Defensa Dos", strAlineacionL(1).nbJugador)
         Dim jug = Xml.Linq.XElement.Load(IO.Directory.GetFiles("/Drasara", "plantilla_05011.Xml", IO.SearchOption.AllDirectories).Single()).Elements("Jugador").Last()
         Assert.Equal("3|Suplente Tres", jug.Attribute("idJugador").Value & "|" & jug.Element("nbJugador").Value)
+    End Sub
+
+    ''' <summary>
+    ''' The line-up editor: a minute right after "m." keeps all its digits; a squad player found by his short name is not
+    ''' added again at saving; a name changed after the check goes to the squad as typed.
+    ''' </summary>
+    <Fact>
+    Public Sub Alineacion_guarda_el_minuto_y_los_nombres_cambiados_tras_la_comprobacion()
+        For Each x In IO.Directory.GetFiles("/Drasara", "plantilla_0501?.Xml", IO.SearchOption.AllDirectories)
+            IO.File.Delete(x)
+        Next
+        Responder(Of FrmCronica)(Sub() Menu().btnCronica.PerformClick(),
+            Sub(f)
+                Partido_Cronica(f)
+                DarDeAltaXMlPlantillaEquipo(5011, "Pepe", "Pepe Gomez")
+                f.TxtEqL.Text = "Pepe (Suplente Tres,m.75)"
+                f.TxtEqV.Text = "Visitante Uno"
+                Responder(Of FrmAlineacionCronica)(Sub() f.CmdAdd.PerformClick(),
+                    Sub(a)
+                        a.Button1.PerformClick()
+                        a.Button2.PerformClick()
+                        a.dgvEql.Item(0, 1).Value = "Suplente Cuatro"
+                        a.BtnSalvar.PerformClick()
+                    End Sub)
+            End Sub)
+        Assert.Equal("Pepe Gomez|75|Suplente Cuatro|75", String.Join("|", strAlineacionL(0).nbJugador, strAlineacionL(0).MinES, strAlineacionL(1).nbJugador, strAlineacionL(1).MinES))
+        Dim plantilla = Xml.Linq.XElement.Load(IO.Directory.GetFiles("/Drasara", "plantilla_05011.Xml", IO.SearchOption.AllDirectories).Single())
+        Assert.Equal({"1|Pepe Gomez|Pepe", "2|Suplente Cuatro|Suplente Cuatro"},
+                     plantilla.Elements("Jugador").Select(Function(j) j.Attribute("idJugador").Value & "|" & j.Element("nbJugador").Value & "|" & j.Element("ncJugador").Value))
+    End Sub
+
+    ''' <summary>A news item on a team whose name holds an ampersand: its XML file is well-formed and gives the name back.</summary>
+    <Fact>
+    Public Sub Alta_de_un_equipo_con_ampersand_escribe_un_xml_valido()
+        Borrar("Alta 005 equipo")
+        Sql("INSERT IGNORE INTO `05001`.Equipos (Codigo, Nombre) VALUES (5003, 'Atletico & Cia 005')")
+        Responder(Of frmNoticias)(Sub() Menu().btnAlta.PerformClick(),
+            Sub(f)
+                Dim tr = Abierta(Of FrmTransmisor)()
+                Elegir(tr.cbTra, "c:")
+                tr.btnAceptar.PerformClick()
+                Elegir(f.cbSecciones, "Deportes")
+                Elegir(f.cbDeportes, "Deporte 005")
+                Elegir(f.cbCompe, "Liga 005")
+                Elegir(f.cbIdm, "Español")
+                Elegir(f.cbTipoProta, "Equipos")
+                For i = 0 To f.lstProta.Items.Count - 1
+                    If f.lstProta.Items(i).ToString() = "Atletico & Cia 005" Then f.lstProta.SetItemChecked(i, True)
+                Next
+                f.txtTitulo.Text = "Alta 005 equipo"
+                For i = 0 To f.ChkLstClientes.Items.Count - 1
+                    If f.ChkLstClientes.Items(i).ToString().StartsWith("Cliente NO") Then f.ChkLstClientes.SetItemChecked(i, True)
+                Next
+                f.btnAceptar.PerformClick()
+            End Sub)
+        Sql("DELETE FROM `05001`.Equipos WHERE Codigo = 5003")
+        Dim id = CInt(Valor("SELECT idNoticia FROM Noticias WHERE Titulo = 'Alta 005 equipo'"))
+        Dim fich = Fichero("Noticias", "NOT_09999_" & Format(Now, "dd_MM_yyyy") & "_" & Format(id, "00000") & ".Xml")
+        Borrar("Alta 005 equipo")
+        Assert.Equal("Atletico & Cia 005", Xml.Linq.XElement.Load(fich).Descendants("Protagonista").Single().Attribute("DES").Value)
+    End Sub
+
+    ''' <summary>Saving an edited news item whose row is gone meanwhile: the message, and nothing written.</summary>
+    <Fact>
+    Public Sub Modificar_una_noticia_que_ya_no_esta_lo_avisa()
+        ' Either window's answerer may take the message box.
+        Dim textos = ""
+        textos &= Responder(Of frmConsulta)(Sub() Menu().btnNoticias.PerformClick(),
+            Sub(f)
+                Elegir(f.cbDeportes, "Deporte 005")
+                Elegir(f.cbFec, "15-01-2024")
+                f.btnBuscar.PerformClick()
+                textos &= Responder(Of frmNoticias)(Sub() Clic(f.dgvNOT, 0, COL_FLEXNOT_TITU),
+                    Sub(n)
+                        Sql("DELETE FROM Noticias WHERE idNoticia = 5001")
+                        n.btnAceptar.PerformClick()
+                    End Sub)
+            End Sub)
+        Cargar_Sql("db", "005_SYDERIO.sql")
+        Assert.Equal("ERROR. No encuentra la Noticia con id: 5001", textos.Trim())
     End Sub
 
     ''' <summary>
