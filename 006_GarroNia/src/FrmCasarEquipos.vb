@@ -131,13 +131,13 @@ Public Class FrmCasarEquipos
     End Sub
 
     Private Sub DG1_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG1.CellClick
-        iRowSDAPISel = DG1.CurrentRow.Index
+        If DG1.CurrentRow IsNot Nothing Then iRowSDAPISel = DG1.CurrentRow.Index
     End Sub
     Private Sub DG1_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG1.CellContentClick
     End Sub
 
     Private Sub DG2_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG2.CellClick
-        iRowGarbetoSel = DG2.CurrentRow.Index
+        If DG2.CurrentRow IsNot Nothing Then iRowGarbetoSel = DG2.CurrentRow.Index
     End Sub
     Private Sub DG2_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG2.CellContentClick
     End Sub
