@@ -3,7 +3,7 @@ Public Class FrmCasarMotor
     ''' Index of the chosen row in DG1, or -1 when none is chosen. The buttons refuse to work while
     ''' it is -1.
     ''' </summary>
-    Dim OldSelRow As Integer
+    Dim OldSelRow As Integer = -1
     Dim sdeporte As String
     Dim idDeporteSel As Integer
 
@@ -180,6 +180,7 @@ Public Class FrmCasarMotor
         Dim color As Drawing.Color
         ' Clicking a cell's content raises both CellClick and CellContentClick. Both handlers
         ' apply the same highlight, so running twice leaves the same result.
+        If Me.DG1.CurrentRow Is Nothing Then Exit Sub
         fila = Me.DG1.CurrentRow.Index
         ' The previous row is painted white before the new one is painted yellow, so only one row
         ' stays marked.
@@ -207,6 +208,7 @@ Public Class FrmCasarMotor
         Dim i As Integer
         Dim fila As Integer
         Dim color As Drawing.Color
+        If Me.DG1.CurrentRow Is Nothing Then Exit Sub
         fila = Me.DG1.CurrentRow.Index
         If OldSelRow > -1 Then
             color = Drawing.Color.White
@@ -285,6 +287,7 @@ Public Class FrmCasarMotor
                               e As System.EventArgs) _
         Handles Button4.Click
 
+        If Cb1.SelectedItem Is Nothing Then Exit Sub
         Call SacarXmlDeDeporte(Cb1.SelectedItem.indicealfa)
 
     End Sub
