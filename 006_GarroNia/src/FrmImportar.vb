@@ -53,6 +53,7 @@ Public Class FrmImportar
             WriteLog("Arranca el proceso de importar partidos")
             WriteLog("Disco base: " & Trim(Unidad_Servidor))
             WriteLog("Máquina desde donde se importan: " & Trim(PathArchivos))
+            DiscoOnline = Unidad_Online
             WriteLog("Disco Online: " & Trim(DiscoOnline))
             ContadorTiempo = 0
             ContadorTiempoBasket = 0
@@ -114,7 +115,7 @@ Public Class FrmImportar
             LbUltProcesado.Text = "Fech/Hora ultimo procesado: " & TimeUltimoProcesado
             LbGenerados.Text = "Nº CR3 Generados = " & Trim(NGenerados)
             LbGenerados.Refresh()
-            LbCndProc.Text = "Nº Veces genero CND's = " & Trim(NGenerados)
+            LbCndProc.Text = "Nº Veces genero CND's = " & Trim(NGeneradosCND)
             LbCndProc.Refresh()
 
             ' When the log changes, old files are purged and CR3 generation is flagged.
