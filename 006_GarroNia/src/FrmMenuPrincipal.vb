@@ -686,7 +686,7 @@ Public Class FrmMenuPrincipal
             NombreArchivo = Dir(PathArchivos & "*tenis_partido_*.Xml")
         Catch ex As Exception
             MsgBox("ERROR, " & ex.ToString, MsgBoxStyle.Critical)
-            Exit Sub
+            NombreArchivo = ""
         End Try
         Dim iFicheros As Int16 = 0
         ' The search is restarted with the pattern after every file. The loop ends only when no
@@ -696,10 +696,11 @@ Public Class FrmMenuPrincipal
             iFicheros = iFicheros + 1
             CargarFicheroPartido(bdMySqlM, PathArchivos & NombreArchivo)
             Try
-                ' A failed delete is swallowed silently.
+                ' A failed delete is reported and ends the loop.
                 My.Computer.FileSystem.DeleteFile(PathArchivos & NombreArchivo)
             Catch ex As Exception
-
+                MsgBox("ERROR, " & ex.ToString, MsgBoxStyle.Critical)
+                Exit Do
             End Try
             Try
                 NombreArchivo = Dir(PathArchivos & "*tenis_partido_*.Xml")
