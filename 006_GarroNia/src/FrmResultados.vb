@@ -37,6 +37,8 @@ Public Class FrmResultados
 
     Private Sub BtnAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnAceptar.Click
 
+        If CbDep.SelectedItem Is Nothing Then Exit Sub
+
         Me.Cursor = Cursors.WaitCursor
 
         Select Case Proveedor ' los proveedores SDAPI y PERFORM usan el mismo planteamiento
@@ -106,7 +108,7 @@ Public Class FrmResultados
                         Case 2050
                             Call CargarCalendarioStats(strSTATS.idDeporte, strSTATS.nbDeporte, strSTATS.idCompeSTATS, 1, 0, "")
                         Case 2052
-                            Call CargarClasificacionSDAPI(strSDAPI.nbDeporte, strSDAPI.idCompeSDAPI, strSDAPI.idCompe)
+                            Call CargarClasificacionSDAPI(strSTATS.nbDeporte, strSTATS.idCompeSTATS, strSTATS.idCompe)
                     End Select
                 Next
             Case Else
@@ -240,7 +242,8 @@ Public Class FrmResultados
             Rec1 = Nothing
 
         Catch ex As Exception
-
+            Lst1.Items.Clear()
+            MsgBox(ex.Message, vbOKOnly + vbExclamation, "Atención")
         End Try
 
     End Sub
