@@ -253,6 +253,11 @@ Public Class FrmTorneos
 
             Case 1200 '  descargamos los resultados directamente , desde acá
 
+                If cbTemporada.SelectedIndex < 0 Then
+                    MsgBox("Hay que elegir una temporada", MsgBoxStyle.Critical, "Atención")
+                    Exit Sub
+                End If
+
                 Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
                 ' The season comes from cbTemporada's indice, the same value used to download the
                 ' season calendar.
@@ -271,6 +276,7 @@ Public Class FrmTorneos
 
                     sFichero = Dir(Mdl_Globales.PathArchivos & "*tenis_partido_*.Xml", vbNormal)
                 Catch ex As Exception
+                    Me.Cursor = System.Windows.Forms.Cursors.Default
                     MsgBox("ERROR, " & ex.ToString, MsgBoxStyle.Critical)
                     Exit Sub
                 End Try
