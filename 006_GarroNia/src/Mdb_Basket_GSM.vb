@@ -203,11 +203,11 @@ Module Mdb_Basket_GSM
                         strNBA.idCompe = 30157
                         strNBA.bPlayoff = True
                         CargarCalendarioNBA_RS(XmlEvents.Item(i))
-                    Case "EASTERN CONFERENCE FINAL"
+                    Case "EASTERN CONFERENCE FINAL", "EASTERN CONFERENCE FINALS"
                         strNBA.idCompe = 30157
                         strNBA.bPlayoff = True
                         CargarCalendarioNBA_RS(XmlEvents.Item(i))
-                    Case "WESTERN CONFERENCE FINAL"
+                    Case "WESTERN CONFERENCE FINAL", "WESTERN CONFERENCE FINALS"
                         strNBA.idCompe = 30157
                         strNBA.bPlayoff = True
                         CargarCalendarioNBA_RS(XmlEvents.Item(i))
@@ -222,7 +222,8 @@ Module Mdb_Basket_GSM
             Next
             XmlFileEv = Nothing
         Catch e As Exception
-
+            WriteLogFutbol("Error, Gsm_CargarCalendario_NBA, Err: " + e.ToString)
+            Enviarcorreo("", "Importar archivos Gsm NBA , Error importando", "Error importando el archivo: " + szFile + ". Gsm_CargarCalendario_NBA. ERR: " + e.ToString, 2)
         End Try
 
 
@@ -369,9 +370,20 @@ Module Mdb_Basket_GSM
             rs.Close()
             rs = Nothing
         Catch e As Exception
+            CerrarRecordset(rs)
             ' Insert or update errors are mailed and the loop continues with the next match.
             Enviarcorreo("", "Error casando calendario NBA de GSM", e.ToString, 1)
         End Try
+    End Sub
+    Private Sub CerrarRecordset(ByRef rs As ADODB.Recordset)
+        Try
+            If rs IsNot Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then
+                If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
+                rs.Close()
+            End If
+        Catch
+        End Try
+        rs = Nothing
     End Sub
     ''' <summary>
     ''' Clears per-match state so no value leaks from the previous match. idEstado is not cleared
@@ -1129,10 +1141,10 @@ Module Mdb_Basket_GSM
     Public Function ActualizarEnCalendarioGs() As Boolean
 
         Dim bActualizar As Boolean = False
+        Dim rs As ADODB.Recordset = Nothing
 
         Try
             Dim sSQL As String
-            Dim rs As ADODB.Recordset
 
             sSQL = "SELECT * FROM Calendario WHERE idCompe = " + Trim(strNBA.idCompe)
             sSQL = sSQL + " AND idCalGsm = " + Trim(strParNBA.game_id)
@@ -1242,10 +1254,7 @@ Module Mdb_Basket_GSM
                     ' The old matchday is captured before the field is overwritten, so the change
                     ' mail below can report both values.
                     iJorAnt = rs.Fields("Jornada").Value
-                    ' The competition id here comes from strCompeGSM_Garbeto, not strNBA. The
-                    ' matchday lookup may search a different competition than the row being
-                    ' updated.
-                    rs.Fields("Jornada").Value = Sacar_Jornada_NBA_USA(strCompeGSM_Garbeto.idCompe, rs.Fields("Fecha").Value, sHora, rs.Fields("Jornada").Value, sFechaAntNBA)
+                    rs.Fields("Jornada").Value = Sacar_Jornada_NBA_USA(strNBA.idCompe, rs.Fields("Fecha").Value, sHora, rs.Fields("Jornada").Value, sFechaAntNBA)
                     rs.Fields("FechaNBA").Value = sFechaAntNBA
                     ' Mail is sent only when the matchday number changes. A new time on the same
                     ' matchday is saved silently.
@@ -1274,6 +1283,7 @@ Module Mdb_Basket_GSM
             ActualizarEnCalendarioGs = bActualizar
 
         Catch e As Exception
+            CerrarRecordset(rs)
             WriteLogFutbol("Error importando resultados de la NBA, error: " + e.ToString)
             Enviarcorreo("", "Importer de Resultados . Error importando resultados de la NBA, ActualizarEnCalendarioGs, err:", e.ToString, 2)
         End Try
@@ -1453,9 +1463,9 @@ Module Mdb_Basket_GSM
         End Try
         If iJor <> 0 Then
 
-            ' The year, month, day, hour and minute parsed above are taken as UTC and shifted into
-            ' Eastern time, with daylight saving applied.
-            dateUTC = New DateTime(CInt(sFechaD), CInt(sFechaM), CInt(sFechaA), CInt(sFechaH), CInt(sFechaMi), CInt(sFechaS))
+            ' The year, month, day, hour and minute parsed above are taken as local time, converted
+            ' to UTC and shifted into Eastern time, with daylight saving applied.
+            dateUTC = New DateTime(CInt(sFechaD), CInt(sFechaM), CInt(sFechaA), CInt(sFechaH), CInt(sFechaMi), CInt(sFechaS), DateTimeKind.Local).ToUniversalTime()
             dateEst = TimeZoneInfo.ConvertTimeFromUtc(dateUTC, easternTimeZone)
             Dim offset As TimeSpan
             offset = easternTimeZone.GetUtcOffset(dateEst)
@@ -1484,6 +1494,8 @@ Module Mdb_Basket_GSM
             rs.Close()
             rs = Nothing
         Else
+            rs.Close()
+            rs = Nothing
             ' When no row shares the Eastern date and iJor is not 0, nothing is assigned, so the
             ' function returns 0.
             If iJor = 0 Then
