@@ -333,6 +333,7 @@ Module MdlFutbolCalendarios
         strF1.Loc = ""
         strF1.Vis = ""
         strF1.iEstadoPrevio = 0
+        strF1.Venue = ""
     End Sub
 
     ''' <summary>
@@ -398,8 +399,8 @@ Module MdlFutbolCalendarios
                 Rs.Open(sCad, bdMySqlM)
                 If Not Rs.EOF Then
                     GetIdTipoCompe = Rs.Fields("idTipoCompe").Value
-                    Rs.Close()
                 End If
+                Rs.Close()
             Catch ex As Exception
 
             End Try
@@ -1220,12 +1221,12 @@ Module MdlFutbolCalendarios
         Dim PenalesLoc As Short
         Dim PenalesVis As Short
 
-        ' Counts every finished game between the two teams, in either home/away order, up to the
-        ' current phase and matchday. Each game's goals include its shoot-out score, so a 1-1
+        ' Counts every finished game between the two teams, in either home/away order, in the
+        ' current phase up to the current matchday. Each game's goals include its shoot-out score, so a 1-1
         ' decided 4-3 on penalties counts as 5-4.
         sCad = "SELECT * FROM Calendario "
         sCad = sCad & " WHERE idCompe = " & Trim(strF1.idCompe)
-        sCad = sCad & "   AND CodFase <= " & Trim(strF1.CodFase)
+        sCad = sCad & "   AND CodFase = " & Trim(strF1.CodFase)
         sCad = sCad & "   AND Jornada <= " & Trim(strF1.Jornada)
         sCad = sCad & "   AND idEstado = 7"
 
@@ -1285,7 +1286,8 @@ Module MdlFutbolCalendarios
                 CalcularResultadoPlayOffMySql = "V"
             End If
         Catch ex As Exception
-
+            bConexionMySql = False
+            WriteLogFutbol("CalcularResultadoPlayOffMySql, error: " & ex.ToString)
         End Try
 
 
@@ -1544,7 +1546,7 @@ Module MdlFutbolCalendarios
                 '  - Competición Con Jornadas eliminatorias
                 '    Busca Alineación x Clf  Segun enfrentamientos
                 '----------------------------------------------------
-                ActualizarClfSiNecesarioMySqlF26 = CalcularResultadoPlayOff(bdMySqlM, NVictorias)
+                ActualizarClfSiNecesarioMySqlF26 = CalcularResultadoPlayOffF26MySql(bdMySqlM, NVictorias)
             Case Else
                 '--------------------
                 '- Sin Clasificación
