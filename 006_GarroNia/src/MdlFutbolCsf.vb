@@ -83,8 +83,8 @@ Module MdlFutbolCsf
                         ' import has already been logged and mailed above.
                         MoverArchivoDirectorioProcesadosF1(szDocRenom)
                     Case 3
-                        ' A standings file is only archived here, and nothing in this branch reads
-                        ' its content.
+                        ' A standings file is loaded into the database here and then archived.
+                        Call CargarClfElvitra(bdMySqlM, bConexionMySql, szDocRenom)
                         MoverArchivoDirectorioProcesadosF3(szDocRenom)
 
                     Case Else
@@ -390,6 +390,19 @@ Module MdlFutbolCsf
         Catch ex As Exception
             WriteLogFutbol("GrabarEquipoClasificacion. Err: " & ex.ToString)
             Enviarcorreo("", "Importer Tenis/basket/F13/F1/F3/F4. GrabarEquipoClasificacion", ex.ToString, 1)
+            CerrarRecordset(RsEquiposF)
+            CerrarRecordset(RsEquipos)
+        End Try
+    End Sub
+    Private Sub CerrarRecordset(ByVal Rs As ADODB.Recordset)
+        Try
+            If Not Rs Is Nothing Then
+                If Rs.State = ADODB.ObjectStateEnum.adStateOpen Then
+                    If Rs.EditMode <> ADODB.EditModeEnum.adEditNone Then Rs.CancelUpdate()
+                    Rs.Close()
+                End If
+            End If
+        Catch ex As Exception
         End Try
     End Sub
     Public Function CheckTipoClasificacion() As Boolean
@@ -618,6 +631,7 @@ Module MdlFutbolCsf
             Else
                 idEqGs = 0
                 GetNbEquipoGs = ""
+                Rs.Close()
             End If
         Catch ex As Exception
             WriteLogFutbol("GetNbEquipoGs, err: " & ex.ToString)
@@ -971,6 +985,9 @@ LABEL_FIN:
             RsEnvios = Nothing
         Catch ex As Exception
             szParametrosLlamada = "ComprobarEnviosPendientes, Esta fallando el acceso a Base de datos, sentencia SQL" & strSql & "."
+            WriteLogFutbol(szParametrosLlamada & " Err: " & ex.ToString)
+            Enviarcorreo("", "Importer de Resultados : ComprobarEnviosPendientes", szParametrosLlamada & " Err: " & ex.ToString, 1)
+            CerrarRecordset(RsEnvios)
         End Try
     End Sub
     Public Sub ComprobarEnviosPendientesAmplios()
@@ -1025,7 +1042,7 @@ LABEL_FIN:
                                            Tipo & ". Parametros: " & cabParametros & ". NO SE ENVIA EL ARCHIVO. " & _
                                            "Error: llamadas a OE_DllGenerador.Generar_Xml,  " & _
                                            szParametrosLlamada & ControlChars.CrLf & _
-                                           ". Err: " & szMensaje, 1)
+                                           ". Err: " & szDocRespuesta, 1)
                     If RsEnvios.Fields("Finalizado").Value = 3 Then
                         RsEnvios.Fields("Finalizado").Value = 104
                     Else
@@ -1054,6 +1071,9 @@ LABEL_FIN:
             RsEnvios = Nothing
         Catch ex As Exception
             szParametrosLlamada = "ComprobarEnviosPendientesAmplios. Esta fallando el acceso a Base de datos, sentencia SQL" & strSql & "."
+            WriteLogFutbol(szParametrosLlamada & " Err: " & ex.ToString)
+            Enviarcorreo("", "Importer de Resultados : ComprobarEnviosPendientesAmplios", szParametrosLlamada & " Err: " & ex.ToString, 1)
+            CerrarRecordset(RsEnvios)
         End Try
     End Sub
     Public Sub GenerarQuiniela()

@@ -79,6 +79,76 @@ Public Class ImportadorTests
     End Sub
 
     ''' <summary>
+    ''' Job 1 with a standings file: the 35-second pass loads an Elvitra srml*standings* file of a competition whose
+    ''' standings come from the feed (idTipoClasificacion 10000) into Clasificacion and ClasificacionFin, and files it
+    ''' under Procesados\F3\<feed competition>.
+    ''' </summary>
+    <Fact>
+    Public Sub Importar_carga_la_clasificacion_Elvitra()
+        Dim frm = Menu()
+        Recargar()
+        Sql("UPDATE Competiciones SET idTipoClasificacion = 10000 WHERE idCompe = 6001")
+        Try
+            IO.Directory.CreateDirectory("/Drasara/Elvitra/recibidos")
+            IO.File.WriteAllText("/Drasara/Elvitra/recibidos/srml-8-2024-standings.xml",
+                "<?xml version=""1.0"" encoding=""utf-8""?><SoccerFeed><SoccerDocument competition_id=""8"" season_id=""2024"" competition_name=""Liga 8"" Round=""0"">" &
+                "<Competition><TeamStandings Matchday=""1""><TeamRecord TeamRef=""t6011""><Standing><Position>1</Position><Points>3</Points><Played>1</Played></Standing></TeamRecord>" &
+                "<TeamRecord TeamRef=""t6012""><Standing><Position>2</Position><Points>0</Points><Played>1</Played></Standing></TeamRecord></TeamStandings></Competition></SoccerDocument></SoccerFeed>")
+            Dialogos(Sub()
+                         Clic(frm.MnImportar)
+                         Esperar(3000, Function() Convert.ToString(Valor("SELECT COUNT(*) FROM Seguridad WHERE FinCopia LIKE 'IMP-%-Res'")) = "1")
+                         ContadorTiempoCalendariosClasificaciones = 31
+                         Esperar(8000, Function() IO.Directory.GetFiles("/Drasara/Elvitra/recibidos", "srml*").Length = 0)
+                     End Sub)
+            Clic(frm.MnDetener)
+            For Each tabla In {"Clasificacion", "ClasificacionFin"}
+                Assert.Equal("60011:0:1:1:3,60012:0:1:2:0", Convert.ToString(Valor("SELECT GROUP_CONCAT(idEquipo, ':', CodFase, ':', Jornada, ':', Puesto, ':', NPuntos ORDER BY idEquipo) FROM " & tabla & " WHERE idCompe = 6001")))
+            Next
+            Assert.NotEmpty(IO.Directory.GetFiles("c:\Drasara\Elvitra\procesados\F3\8", "srml-8-2024-standings*"))
+        Finally
+            Sql("UPDATE Competiciones SET idTipoClasificacion = 0 WHERE idCompe = 6001")
+            Sql("DELETE FROM Clasificacion WHERE idCompe = 6001")
+            Sql("DELETE FROM ClasificacionFin WHERE idCompe = 6001")
+            For Each d In {"8", "0"}
+                If IO.Directory.Exists("c:\Drasara\Elvitra\procesados\F3\" & d) Then
+                    For Each f In IO.Directory.GetFiles("c:\Drasara\Elvitra\procesados\F3\" & d, "srml-8-2024-standings*")
+                        IO.File.Delete(f)
+                    Next
+                End If
+            Next
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Buttons pressed before a sport, a competition or a season is chosen: STATS › Actualizar Resultados (Aceptar),
+    ''' Listar Competiciones por deporte (Button2, the sport XML button Button4) and
+    ''' Tenis › Descargar partidos de un torneo with the season cleared leave their window as it was, or say what is missing.
+    ''' </summary>
+    <Fact>
+    Public Sub Botones_sin_deporte_ni_temporada_no_fallan()
+        Dim frm = Menu()
+        Recargar()
+        Clic(frm.ActualizarResultadosToolStripMenuItem1)
+        Dim res = frm.MdiChildren.OfType(Of FrmResultados)().Single()
+        res.BtnAceptar.PerformClick()
+        res.Close()
+        Clic(frm.ListarCompeticionesPorDeporteToolStripMenuItem1)
+        Dim casar = frm.MdiChildren.OfType(Of FrmCasarMotor)().Single()
+        Assert.Contains("Hay que elegir una competicion", Dialogos(Sub()
+                                                                       casar.Button2.PerformClick()
+                                                                       casar.Button4.PerformClick()
+                                                                   End Sub))
+        casar.Close()
+        ConFeeds(Sub()
+                     Dim tor = Torneos(frm.TenisDescargarPartidosDeUnTorneo)
+                     Fila(tor.DG1, 4, "600")
+                     tor.cbTemporada.SelectedIndex = -1
+                     Assert.Contains("Hay que elegir una temporada", Dialogos(Sub() tor.BtnCasar.PerformClick()))
+                     tor.Close()
+                 End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Job 2: the import's background thread loads the tennis match files of c:\Drasara\Tenis\ and sends the queued
     ''' EnviosPendientes rows through OE_DLL_XML_MYSQL (CAL: CNC_06001.Xml in c:\Drasara\Flash\06001\, copied to Online).
     ''' </summary>
@@ -278,4 +348,47 @@ Public Class ImportadorTests
                "<TeamData Side=""Home"" TeamRef=""t6011"" Score=""2"" PenaltyScore=""0"" /><TeamData Side=""Away"" TeamRef=""t6012"" Score=""1"" PenaltyScore=""0"" />" &
                "</MatchData></SoccerDocument></SoccerFeed>"
     End Function
+
+    ''' <summary>Job 8: STATS › Actualizar Calendario for the ticked competition loads the season's box feed and queues the CAL and CSF sends.</summary>
+    <Fact>
+    Public Sub Stats_actualizar_calendario_encola_los_envios()
+        Dim frm = Menu()
+        Recargar()
+        Clic(frm.ActualizarCalendarioToolStripMenuItem1)
+        Dim res = frm.MdiChildren.OfType(Of FrmResultados)().Single()
+        Elegir(res.CbDep, 3)
+        For i = 0 To res.LstCompe.Items.Count - 1
+            res.LstCompe.SetItemChecked(i, res.LstCompe.Items(i).indice = 6003)
+        Next
+        Assert.Contains("Proceso finalizado", Dialogos(Sub() ConFeeds(Sub() res.BtnAceptar.PerformClick())))
+        res.Close()
+        Assert.Equal("CAL,CSF", Valor("SELECT GROUP_CONCAT(DISTINCT Siglas ORDER BY Siglas) FROM EnviosPendientes WHERE idCompe = 6003 AND Enviado = 0"))
+    End Sub
+
+    ''' <summary>
+    ''' Job 8 (SDAPI): Cargar Clasificacion for an NBA-type league (6006, feed sdapi6c) whose one conference holds two
+    ''' divisions, each with a leader: every team's games behind (GB, in hundredths) is measured from the conference leader.
+    ''' </summary>
+    <Fact>
+    Public Sub Sdapi_clasificacion_mide_GB_desde_el_lider_del_grupo()
+        Dim frm = Menu()
+        Recargar()
+        Sql("INSERT INTO Competiciones (idCompe, nbCompe, idDeporte, Temporada, idTipoCompe, opcResultados, idCompeSDAPI) VALUES (6006, 'Liga SDAPI NBA 06', 1, 2024, 4, 5, 'sdapi6c')")
+        Sql("INSERT INTO Equipos (idEquipo, nbEquipo, idDeporte, Grupo, idEquipoSDAPI) VALUES (60061, 'A1', 1, '1', 't6061'), (60062, 'A2', 1, '1', 't6062'), (60063, 'B1', 1, '1', 't6063'), (60064, 'B2', 1, '1', 't6064')")
+        Try
+            Clic(frm.CargarClasificacionToolStripMenuItem)
+            Dim res = frm.MdiChildren.OfType(Of FrmResultados)().Single()
+            Elegir(res.CbDep, 1)
+            For i = 0 To res.LstCompe.Items.Count - 1
+                res.LstCompe.SetItemChecked(i, res.LstCompe.Items(i).indice = 6006)
+            Next
+            Dialogos(Sub() ConFeeds(Sub() res.BtnAceptar.PerformClick()))
+            res.Close()
+            Assert.Equal("60061:0,60062:400,60063:200,60064:600", Valor("SELECT GROUP_CONCAT(idEquipo, ':', GB ORDER BY idEquipo) FROM Clasificacion WHERE idCompe = 6006"))
+        Finally
+            Sql("DELETE FROM Clasificacion WHERE idCompe = 6006")
+            Sql("DELETE FROM Equipos WHERE idEquipo BETWEEN 60061 AND 60064")
+            Sql("DELETE FROM Competiciones WHERE idCompe = 6006")
+        End Try
+    End Sub
 End Class
