@@ -196,7 +196,8 @@ Module Mdl_Baseball_GSM
             XmlFileEv = Nothing
 
         Catch ex As Exception
-
+            WriteLogFutbol("Error, Gsm_CargarCalendarioMLB, Err: " & ex.ToString)
+            Enviarcorreo(szFile, "Importar archivos Gsm MLB , Error importando", "Error importando el archivo: " & szFile & ". Gsm_CargarCalendarioMLB. ERR: " & ex.ToString, 2)
         End Try
 
 
@@ -277,8 +278,8 @@ Module Mdl_Baseball_GSM
     End Sub
     ''' <summary>
     ''' A game is identified by idCompe plus the feed match id. An existing row is never changed
-    ''' here, even when its date or teams differ from the feed. Any error is swallowed, so a failed
-    ''' insert leaves no log or mail.
+    ''' here, even when its date or teams differ from the feed. Any error is logged and mailed, and
+    ''' the game is not inserted.
     ''' </summary>
     Public Sub CasarEnCalendarioGS_SinHora()
         'IMPORTAMOS EN EL CALENDARIO DE ELVITRA EL PARTIDO
@@ -354,6 +355,10 @@ Module Mdl_Baseball_GSM
             oRs.Close()
             oRs = Nothing
         Catch ex As Exception
+            CerrarRecordset(oRs)
+            oRs = Nothing
+            WriteLogFutbol("Error, CasarEnCalendarioGS_SinHora, partido GSM " & Trim(strParNBA.game_id) & ", Err: " & ex.ToString)
+            Enviarcorreo("", "Importer de Resultados : Error insertando partido MLB", "CasarEnCalendarioGS_SinHora, partido GSM " & Trim(strParNBA.game_id) & ", err: " & ex.ToString, 2)
         End Try
 
     End Sub
@@ -767,6 +772,8 @@ Module Mdl_Baseball_GSM
         Catch ex As Exception
             WriteLogFutbol("Error importando resultados de " & strNBA.compeOE & ", error: " & ex.ToString)
             Enviarcorreo("", "Importer de Resultados " & ". Error importando resultados de  " & strNBA.compeOE & " ActualizarResultado, err:", ex.ToString, 2)
+            CerrarRecordset(oRs)
+            oRs = Nothing
 
         End Try
 
@@ -1164,7 +1171,7 @@ Module Mdl_Baseball_GSM
                     ' be compared afterwards. Sacar_Jornada_NBA_USA receives the Fecha just
                     ' written to the row.
                     i = CShort(oRs("Jornada").Value)
-                    oRs("Jornada").Value = Sacar_Jornada_NBA_USA(strCompeGSM_Garbeto.idCompe, oRs("Fecha").Value, horari, CShort(oRs("Jornada").Value), nFechaNBa)
+                    oRs("Jornada").Value = Sacar_Jornada_NBA_USA(strNBA.idCompe, oRs("Fecha").Value, horari, CShort(oRs("Jornada").Value), nFechaNBa)
                     oRs("FechaNBA").Value = nFechaNBa
                     ' A date change that keeps the same round is saved without a mail.
                     If Not (i = oRs("Jornada").Value) Then
@@ -1211,4 +1218,16 @@ Module Mdl_Baseball_GSM
         oCmd.Parameters.Append(oCmd.CreateParameter("idCalGsm", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, Math.Max(1, idCalGsm.Length), idCalGsm))
         Return oCmd
     End Function
+    ''' <summary>
+    ''' Cancels any pending edit and closes the recordset when it is still open.
+    ''' </summary>
+    Private Sub CerrarRecordset(ByVal oRs As ADODB.Recordset)
+        Try
+            If oRs Is Nothing Then Exit Sub
+            If (oRs.State And ADODB.ObjectStateEnum.adStateOpen) = 0 Then Exit Sub
+            If oRs.EditMode <> ADODB.EditModeEnum.adEditNone Then oRs.CancelUpdate()
+            oRs.Close()
+        Catch
+        End Try
+    End Sub
 End Module
