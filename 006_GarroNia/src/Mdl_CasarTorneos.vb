@@ -233,11 +233,11 @@ Module Mdl_CasarTorneos
             DgTmpFila = New DataGridViewRow
             curCelda = New DataGridViewTextBoxCell : curCelda.Value = Trim(hRs.Fields("nbCompe").Value)
             DgTmpFila.Cells.Add(curCelda)
-            curCelda = New DataGridViewTextBoxCell : curCelda.Value = Trim(hRs.Fields("FechaFin").Value)
+            curCelda = New DataGridViewTextBoxCell : curCelda.Value = If(IsDBNull(hRs.Fields("FechaFin").Value), "", Trim(hRs.Fields("FechaFin").Value))
             DgTmpFila.Cells.Add(curCelda)
             curCelda = New DataGridViewTextBoxCell : curCelda.Value = Trim(hRs.Fields("idCompe").Value)
             DgTmpFila.Cells.Add(curCelda)
-            curCelda = New DataGridViewTextBoxCell : curCelda.Value = Trim(hRs.Fields("idCompeElvitra").Value)
+            curCelda = New DataGridViewTextBoxCell : curCelda.Value = If(IsDBNull(hRs.Fields("idCompeElvitra").Value), "", Trim(hRs.Fields("idCompeElvitra").Value))
             DgTmpFila.Cells.Add(curCelda)
             DgTmp.Rows.Add(DgTmpFila)
             hRs.MoveNext()
