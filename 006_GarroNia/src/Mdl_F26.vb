@@ -50,7 +50,7 @@ Module Mdl_F26
             Next
         Catch ex As Exception
             Call FuncionesComunes.WriteLog("Error Intentando acceder a " & PathArchivosF26 & ".  Err:" & ex.ToString)
-            Call Enviarcorreo("", "Importer de archivos Elvitra,: Error accediendo a máquina donde buscar archivos", "Comprueba si esta accesible : " & PathArchivosMensajesF4 & ". Error: " & ex.ToString, 1)
+            Call Enviarcorreo("", "Importer de archivos Elvitra,: Error accediendo a máquina donde buscar archivos", "Comprueba si esta accesible : " & PathArchivosF26 & ". Error: " & ex.ToString, 1)
         End Try
 
     End Sub
