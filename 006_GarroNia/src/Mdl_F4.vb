@@ -412,6 +412,8 @@ Module Mdl_F4
                         stream = File.OpenWrite(FicheroXmlMensajeF4)
                     Catch ex As Exception
                         WriteLogMensajes("Error abriendo el archivo " & FicheroXmlMensajeF4 & ". Err: " & ex.ToString)
+                        Rs.MoveNext()
+                        Continue While
                     End Try
 
                     ' Type 2 writes with the system ANSI code page and passes the comment
@@ -521,6 +523,8 @@ Module Mdl_F4
                             stream = File.OpenWrite(FicheroXmlMensajeF4)
                         Catch ex As Exception
                             WriteLogMensajes("Error abriendo el archivo " & FicheroXmlMensajeF4 & ". Err: " & ex.ToString)
+                            Rs.MoveNext()
+                            Continue While
                         End Try
 
                         Select Case iEncodingType
@@ -542,7 +546,7 @@ Module Mdl_F4
                             Case 1
                                 Linea += "<message lang=" & Chr(34) & Trim(Rs.Fields("lang_id").Value) & Chr(34) & " encoding=" & Chr(34) & "utf8" & Chr(34)
                             Case 2
-                                Linea += "<message lang=" & Chr(34) & Trim(Rs.Fields("lang_id").Value) & Chr(34) & " encoding=" & Chr(34) & "ascii" & Chr(34)
+                                Linea += "<message lang=" & Chr(34) & Trim(Rs.Fields("lang_id").Value) & Chr(34) & " encoding=" & Chr(34) & "ISO8859_1" & Chr(34)
                             Case Else
                                 Linea += "<message lang=" & Chr(34) & Trim(Rs.Fields("lang_id").Value) & Chr(34) & " encoding=" & Chr(34) & "utf8" & Chr(34)
                         End Select
@@ -580,7 +584,7 @@ Module Mdl_F4
                         If Res = True Then
                             Res = EnviarMensajes(strUrlEnvio.url, strUrlEnvio.user, strUrlEnvio.password, FicheroXmlMensajeF4, szResultado, iEncodingType)
                             If Res Then
-                                Rs.Fields("Enviado").Value = 1
+                                If Rs.Fields("Enviado").Value = 0 Then Rs.Fields("Enviado").Value = 1
                                 Rs.Update()
                                 WriteLogMensajes(" EnviarMensajesPartido, mensaje enviado: url: " & strUrlEnvio.url)
 
@@ -589,7 +593,7 @@ Module Mdl_F4
                                 WriteLogMensajes("ERROR, EnviarMensajesF4, mensaje de trivia NO enviado: url: " & strUrlEnvio.url & ". Mensaje: " & Trim(Rs.Fields("comment").Value) & ". Resultado de envio: " & szResultado)
 
                                 Enviarcorreo("", "Tenis/basket/F13/F4 Importer. Mensajes Quavizo, mensaje de trivia NO Enviado.", "Si el problema es por un mensaje con algún caracter raro vuelve a meter la noticia para que se envie. URL: " & strUrlEnvio.url & ". Mensaje: " & Trim(Rs.Fields("comment").Value) & " ERROR: " & szResultado, 2)
-                                Rs.Fields("Enviado").Value = 2
+                                If Rs.Fields("Enviado").Value = 0 Then Rs.Fields("Enviado").Value = 2
                                 Rs.Update()
                             End If
                         End If
@@ -608,6 +612,17 @@ Module Mdl_F4
 
         Catch ex As Exception
             Call Enviarcorreo("", "Tenis/basket/F13/F4/F1/F3 Importer. Mensajes Quavizo, error comprobando si hay mensajes que enviar", "Error intentando comprobar si hay mensajes de trivia que enviar,  URL: " & strUrlEnvio.url & " ERROR: " & ex.ToString, 2)
+            Try
+                If Not streamWriter Is Nothing Then streamWriter.Close()
+                streamWriter = Nothing
+                If Not stream Is Nothing Then stream.Close()
+                If Rs.State = ObjectStateEnum.adStateOpen Then
+                    If Rs.EditMode <> EditModeEnum.adEditNone Then Rs.CancelUpdate()
+                    Rs.Close()
+                End If
+            Catch ex2 As Exception
+                WriteLogMensajes("EnviarMensajesF4, error cerrando recursos. Err: " & ex2.ToString)
+            End Try
         End Try
 
         Rs = Nothing
