@@ -382,6 +382,8 @@ Module Mdl_FuncionesLog
             End Try
         Catch ex As Exception
             WriteLog("Error sending mail about an error. " & sTema & " " & ex.ToString)
+        Finally
+            MiMail.Dispose()
         End Try
 
     End Sub
@@ -610,6 +612,7 @@ Module Mdl_FuncionesLog
             ' from Unidad_Servidor point at the local disk.
             If Not My.Computer.FileSystem.DirectoryExists(sDirectorio) Then
                 Unidad_Servidor = "c:"
+                Enviarcorreo("", "Importer de Resultados . Cambio de Unidad_Servidor", " Se ha cambiado el disco de trabajo a " & Unidad_Servidor & ". por estar inaccesible la anterior", 1)
             End If
         Catch ex As Exception
             Unidad_Servidor = "c:"
