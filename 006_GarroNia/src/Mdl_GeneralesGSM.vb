@@ -524,9 +524,7 @@ Module Mdl_GeneralesGSM
                 rs.Update()
 
             Else
-                ' Set before AddNew, so the function reports an insert even when a later
-                ' assignment or Update throws and the Catch below mails the error.
-                CasarCalendarioGsmGs = True
+                ' The insert is reported only once Update has succeeded.
                 rs.AddNew()
                 rs.Fields("idCompe").Value = strNBA.idCompe
                 rs.Fields("idCalGsm").Value = strParNBA.game_id
@@ -558,6 +556,7 @@ Module Mdl_GeneralesGSM
                 rs.Fields("usrAlta").Value = usr
 
                 rs.Update()
+                CasarCalendarioGsmGs = True
 
                 fecha2 = vbCrLf & "Partido no casado, competicion " & strNBA.compeOE & vbCrLf
                 fecha2 = fecha2 & "FechaUTC: " & strParNBA.dateUTC & vbCrLf
@@ -576,6 +575,13 @@ Module Mdl_GeneralesGSM
             rs = Nothing
 
         Catch ex As Exception
+            If Not rs Is Nothing Then
+                If (rs.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then
+                    If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
+                    rs.Close()
+                End If
+                rs = Nothing
+            End If
             Enviarcorreo("", "Importer de Resultados : Error casando un partido de calendario de GSM", "CasarCalendarioGsmGs" & vbCrLf & szMensaje & "SQL: " & szSQL & vbCrLf & ex.ToString, 1)
         End Try
 
