@@ -202,7 +202,8 @@ Module Mdl_Hockey_GSM
             XmlFileEv = Nothing
 
         Catch ex As Exception
-
+            WriteLogFutbol("Error, Gsm_CargarCalendarioNHL, Err: " & ex.ToString)
+            Mdl_FuncionesLog.Enviarcorreo("", "Importar archivos Gsm NHL , Error importando", "Error importando el archivo: " & szFile & ". Gsm_CargarCalendarioNHL. ERR: " & ex.ToString, 2)
         End Try
 
 
@@ -322,8 +323,8 @@ Module Mdl_Hockey_GSM
                 rec.Fields("PaisLoc").Value = "USA"
                 rec.Fields("PaisVis").Value = "USA"
                 rec.Fields("idEstado").Value = 0
-                ' CInt needs a numeric stadium id. Otherwise the exception is caught below without
-                ' a log and the new row is never saved.
+                ' CInt needs a numeric stadium id. Otherwise the exception is caught and logged
+                ' below and the new row is never saved.
                 rec.Fields("idEstadio").Value = CInt(GetAttrEquipoGs(strParNBA.idLoc, "idEstadio"))
                 rec.Fields("FechaNBA").Value = Mdb_Basket_GSM.FechaNBA(strParNBA.dateUTC)
                 rec.Fields("CodFase").Value = 0
@@ -351,7 +352,12 @@ Module Mdl_Hockey_GSM
             End If
 
         Catch ex As Exception
-
+            WriteLogFutbol("Error, CasarEnCalendarioGS_SinHora, partido " & Trim(strParNBA.game_id) & ", Err: " & ex.ToString)
+            If rec IsNot Nothing AndAlso rec.State = ObjectStateEnum.adStateOpen Then
+                If rec.EditMode <> EditModeEnum.adEditNone Then rec.CancelUpdate()
+                rec.Close()
+            End If
+            rec = Nothing
         End Try
 
 
@@ -1325,7 +1331,7 @@ Module Mdl_Hockey_GSM
                     ' be reported below. A date change that keeps the same round sends no mail but
                     ' is still saved.
                     jorOld = rec.Fields("Jornada").Value
-                    rec.Fields("Jornada").Value = Mdb_Basket_GSM.Sacar_Jornada_NBA_USA(strCompeGSM_Garbeto.idCompe, CStr(rec.Fields("Fecha").Value), StrTm, _
+                    rec.Fields("Jornada").Value = Mdb_Basket_GSM.Sacar_Jornada_NBA_USA(strNBA.idCompe, CStr(rec.Fields("Fecha").Value), StrTm, _
                                                                                                CShort(rec.Fields("Jornada").Value), StrNbjor)
                     rec.Fields("FechaNBA").Value = StrNbjor
                     If jorOld <> rec.Fields("Jornada").Value Then
