@@ -110,6 +110,7 @@ Module Mdl_Mensajes
 
         Try
             bConexionMySql = False
+            If Not IsNothing(bdMySqlM) Then bdMySqlM.Close()
         Catch ex As Exception
             bConexionMySql = False
         End Try
@@ -577,6 +578,8 @@ Module Mdl_Mensajes
 
         Catch ex As Exception
             bConexionMySql = False
+            WriteLogMensajes("MarcarEventosPartido: Err: " & ex.ToString)
+            Throw
         End Try
 
     End Sub
@@ -584,8 +587,8 @@ Module Mdl_Mensajes
 
     ''' <summary>
     ''' Inserts or refreshes one event row in Quavizo_Mensajes from strPartidoF13 and
-    ''' strMensajeF13, which must be filled before the call. Errors clear bConexionMySql and return
-    ''' without a log entry.
+    ''' strMensajeF13, which must be filled before the call. Errors clear bConexionMySql, are
+    ''' logged and are passed on to the caller.
     ''' </summary>
     Sub GrabarEvento()
 
@@ -675,6 +678,8 @@ Module Mdl_Mensajes
 
         Catch ex As Exception
             bConexionMySql = False
+            WriteLogMensajes("GrabarEvento: Err: " & ex.ToString)
+            Throw
         End Try
 
     End Sub
@@ -735,7 +740,7 @@ Module Mdl_Mensajes
 
                 End Select
 
-                Linea = Linea & "<xml>"
+                Linea = "<xml>"
                 Linea = Linea & "<match team1=" & """" & Trim(matches.Fields("home_team_short").Value) & """"
                 Linea = Linea & " team2=" & """" & Trim(matches.Fields("away_team_short").Value) & """"
                 Linea = Linea & ">"
@@ -789,9 +794,12 @@ Module Mdl_Mensajes
                         Linea = Linea & Trim(matches.Fields("comment").Value)
                 End Select
 
+                Linea = Linea & "]]></message>"
                 Linea = Linea & "</event>"
                 Linea = Linea & "</match>"
                 Linea = Linea & "</xml>"
+
+                escritor.Write(Linea)
 
                 'Cerramos el writer
                 escritor.Close()
@@ -1099,9 +1107,13 @@ Module Mdl_Mensajes
         Catch ex
             MsgBox("No se puede abrir  " & Unidad_Servidor & "\Drasara\Basesdatos\drasaracalendario.mdb. Err:" & ex.ToString)
             Enviarcorreo("", "Tenis/basket/F13 Importer, ERROR generando calendario para QuaviZo", "Tenis/basket/F13 Importer, ERROR generando calendario para QuaviZo. error: " & ex.ToString, 2)
+            escritor.Close()
+            escritor = Nothing
+            flujo.Close()
             Exit Sub
         End Try
 
+        Try
         'Obtenemos las competiciones que tenemos activas en las tabla de quavizo
         sSql = "SELECT DISTINCT competition_id, season_id FROM  Quavizo_Mensajes_Clientes WHERE competition_id > 0"
         ' One tournament element is written per distinct competition and season among the
@@ -1179,6 +1191,12 @@ Module Mdl_Mensajes
 
         sCadena = "</schedule>"
         escritor.WriteLine(sCadena)
+        Catch ex
+            escritor.Close()
+            flujo.Close()
+            If Not IsNothing(bdInfCal) Then bdInfCal.Close()
+            Throw
+        End Try
 
         'Cerramos el writer
         escritor.Close()
@@ -1187,7 +1205,8 @@ Module Mdl_Mensajes
         'Cerramos el flujo
         flujo.Close()
 
-        bdI = Nothing
+        If Not IsNothing(bdInfCal) Then bdInfCal.Close()
+        bdIC = Nothing
 
         ' The calendar client is looked up as message_type 1 with competition_id -1 and no
         ' language filter. The competition query above asks for competition_id > 0, so this row
