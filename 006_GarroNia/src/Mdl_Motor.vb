@@ -8,6 +8,7 @@ Module Mdl_Motor
 
     Dim PathSalvado As String
     Dim OE_DllGenerador As OE_DLL_XML_MYSQL.Generar
+    Dim bJugadorGsmOk As Boolean
 
     ''' <summary>
     ''' Fills the list with every championship in the feed. Each item carries the championship name
@@ -426,8 +427,8 @@ Module Mdl_Motor
         usr = fAct & "-" & FHora & "-" & Maquina & "-AUTO de GSM"
 
         Dim rsCompe As ADODB.Recordset
-        Dim rsCal As ADODB.Recordset
-        Dim rsPruebas As ADODB.Recordset
+        Dim rsCal As ADODB.Recordset = Nothing
+        Dim rsPruebas As ADODB.Recordset = Nothing
         Dim Sql As String
 
         ' Only active competitions (idEstado = 0) that are already linked to a feed championship
@@ -493,6 +494,9 @@ Module Mdl_Motor
             rsCompe.Close()
             rsCompe = Nothing
         Catch ex As Exception
+            If rsPruebas IsNot Nothing AndAlso rsPruebas.State = ADODB.ObjectStateEnum.adStateOpen Then rsPruebas.Close()
+            If rsCal IsNot Nothing AndAlso rsCal.State = ADODB.ObjectStateEnum.adStateOpen Then rsCal.Close()
+            If rsCompe IsNot Nothing AndAlso rsCompe.State = ADODB.ObjectStateEnum.adStateOpen Then rsCompe.Close()
             Call Enviarcorreo("", "Importer de Resultados Error actualizando clasificación Etapa/Gran Premio(Motor)", "Error (ActualizarCompeticionesMotor): " & ex.ToString, 1)
         End Try
     End Sub
@@ -576,9 +580,10 @@ Module Mdl_Motor
                 XmlEvents = Nothing
 
             Catch ex As Exception
-                ' Any parse or database error in the loop ends the method here without logging or
-                ' email, and the classification files below are not regenerated.
-                Exit Sub
+                ' Any parse or database error in the loop stops the import here; it is logged and
+                ' emailed, and the classification files below are still regenerated.
+                WriteLogFutbol("Error, ActualizarResultadosMotor, Err: " + ex.ToString)
+                Call Enviarcorreo("", "Importer de Resultados Error actualizando clasificación Etapa/Gran Premio(Motor)", "Error (ActualizarResultadosMotor): " & ex.ToString, 1)
             End Try
             XmlFileEv = Nothing
 
@@ -638,6 +643,7 @@ Module Mdl_Motor
 
         ''Buscamos jugador
         basura = CasarJugadorGsm()
+        If Not basura Then Exit Sub
 
         Dim rsClasificacion As ADODB.Recordset
         Dim Sql As String
@@ -694,8 +700,10 @@ Module Mdl_Motor
             If Not rsJugador.EOF Then
                 strPuesto.idJugador = rsJugador.Fields("idJugador").Value
                 rsJugador.Update()
+                CasarJugadorGsm = True
             Else
                 Call CasarJugadorGSmPorNombre()
+                CasarJugadorGsm = bJugadorGsmOk
             End If
             rsJugador.Close()
             rsJugador = Nothing
@@ -709,6 +717,7 @@ Module Mdl_Motor
     ''' </summary>
     Public Sub CasarJugadorGSmPorNombre()
 
+        bJugadorGsmOk = False
         Try
             Dim rsJugador As New ADODB.Recordset
             Dim sql As String
@@ -767,13 +776,14 @@ Module Mdl_Motor
                 WriteLog("Piloto Dado de alta (Mysql): Deporte: " & Trim(rsJugador.Fields("idDeporte").Value) & ",  idJugador = " & Trim(rsJugador.Fields("idJugador").Value) & ", Piloto = " & Trim(rsJugador.Fields("nbJugador").Value) & ", idGSM = " & Trim(rsJugador.Fields("idJugadorGsm").Value))
 
                 aviso = "Piloto Dado de alta (Mysql): Deporte: " & Trim(rsJugador.Fields("idDeporte").Value) & ",  idJugador = " & Trim(rsJugador.Fields("idJugador").Value) & ", Piloto = " & Trim(rsJugador.Fields("nbJugador").Value) & ", idGSM = " & Trim(rsJugador.Fields("idJugadorGsm").Value)
+                rsJugador.Update()
+
                 ' Staff are asked by email to complete the new driver's country and birth year.
                 Call Enviarcorreo("", "Importer de Resultados Alta de Piloto (Motor)", "Completa sus datos y comprueba que tiene los datos completos (Pais, año nacimiento,  etc.): " & aviso, 1)
-
-                rsJugador.Update()
             End If
             rsJugador.Close()
             rsJugador = Nothing
+            bJugadorGsmOk = True
         Catch ex As Exception
             Call WriteLog("CasarJugadorGSmPorNombre. Err: " & ex.ToString)
         End Try
@@ -990,12 +1000,12 @@ Module Mdl_Motor
         r.Cells.Add(c)
 
         Dim Tiempo As String
-        ' Each part is padded to two digits. Hours 1, minutes 23, seconds 5 and tenths 4 display
-        ' as "01:23:05.04".
+        ' Hours, minutes and seconds are padded to two digits and tenths use one digit. Hours 1,
+        ' minutes 23, seconds 5 and tenths 4 display as "01:23:05.4".
         Tiempo = String.Format("{0:00}", CShort(strPuesto.Tiempo_hor))
         Tiempo = Tiempo & ":" & String.Format("{0:00}", CShort(strPuesto.Tiempo_min))
         Tiempo = Tiempo & ":" & String.Format("{0:00}", CShort(strPuesto.Tiempo_sec))
-        Tiempo = Tiempo & "." & String.Format("{0:00}", CShort(strPuesto.Tiempo_dec))
+        Tiempo = Tiempo & "." & String.Format("{0:0}", CShort(strPuesto.Tiempo_dec))
         c = New DataGridViewTextBoxCell
         c.Value = Trim(Tiempo)
         r.Cells.Add(c)
@@ -1028,11 +1038,13 @@ Module Mdl_Motor
             Sql = Sql & " AND session_id_GSM = -1"
 
             rsCal.Open(Sql, bdMySqlM, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
-            cb1.Items.Clear()
+            Dim nuevos As New System.Collections.Generic.List(Of Object)
             While Not rsCal.EOF
-                cb1.Items.Add(New ELista(Trim(rsCal.Fields("nbPrueba").Value), rsCal.Fields("idPrueba").Value, Trim(-1 * rsCal.Fields("idPruebaUnico").Value)))
+                nuevos.Add(New ELista(Trim(rsCal.Fields("nbPrueba").Value), rsCal.Fields("idPrueba").Value, Trim(-1 * rsCal.Fields("idPruebaUnico").Value)))
                 rsCal.MoveNext()
             End While
+            cb1.Items.Clear()
+            cb1.Items.AddRange(nuevos.ToArray())
             rsCal.Close()
             rsCal = Nothing
         Catch ex As Exception
