@@ -78,11 +78,11 @@ Module Mdl_OMO
                 .OMO_Password = Trim(vNodeLst.Item(intCon).SelectSingleNode("@PWD").Value)
 
                 'Montamos las URI con los parametros de configuación
-                .OMO_COMPE = "/competition.php?competition=CCC&amp;season_id=SSSS&amp;feed_type=TT&amp;user=OMO_USER&amp;psw=OMO_PASSWORD"
-                .OMO_PARTIDO = "/?game_id=GGG&amp;feed_type=TT&amp;user=OMO_USER&amp;psw=OMO_PASSWORD"
-                .OMO_EQUIPO = "/team_competition.php?season_id=SSSS&amp;team_id=EE&amp;competition=CCC&amp;feed_type=TT&amp;user=OMO_USER&amp;psw=OMO_PASSWORD"
-                .OMO_IDIOMA = "/?game_id=GGG&amp;feed_type=F13&amp;language=LL&amp;user=OMO_USER&amp;psw=OMO_PASSWORD"
-                .OMO_TEAM_GAME = "/team_game.php?game_id=GGG&amp;feed_type=TT&amp;team_id=EE&amp;user=OMO_USER&amp;psw=OMO_PASSWORD"
+                .OMO_COMPE = "/competition.php?competition=CCC&season_id=SSSS&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
+                .OMO_PARTIDO = "/?game_id=GGG&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
+                .OMO_EQUIPO = "/team_competition.php?season_id=SSSS&team_id=EE&competition=CCC&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
+                .OMO_IDIOMA = "/?game_id=GGG&feed_type=F13&language=LL&user=OMO_USER&psw=OMO_PASSWORD"
+                .OMO_TEAM_GAME = "/team_game.php?game_id=GGG&feed_type=TT&team_id=EE&user=OMO_USER&psw=OMO_PASSWORD"
 
                 'Miramos los parametros a cargar para realizar las consultas
                 vSubNodeLst = vNodeLst.Item(intCon).ChildNodes
@@ -235,6 +235,7 @@ Module Mdl_OMO
             ' This catch only sees query or recordset errors, since each download logs its own. A
             ' null provider id or season also lands here and ends the loop early.
             bConexionMySqlTmp = False
+            If rdoSql IsNot Nothing AndAlso rdoSql.State = ADODB.ObjectStateEnum.adStateOpen Then rdoSql.Close()
         End Try
 
     End Sub
@@ -292,6 +293,7 @@ Module Mdl_OMO
         Catch ex As Exception
             WriteLogFutbol("BajarResultadosElvitra: Error, sentencia SQl = " & sSql & ". Err:" & ex.ToString)
             bConexionMySqlTmp = False
+            If rdoSql IsNot Nothing AndAlso rdoSql.State = ADODB.ObjectStateEnum.adStateOpen Then rdoSql.Close()
         End Try
 
         ' The second pass uses a cutoff 105 minutes in the past, so run at 18:00 UTC it picks
@@ -329,6 +331,7 @@ Module Mdl_OMO
         Catch ex As Exception
             WriteLogFutbol("BajarResultadosElvitra: Error, sentencia SQl = " & sSql & ". Err:" & ex.ToString)
             bConexionMySqlTmp = False
+            If rdoSql IsNot Nothing AndAlso rdoSql.State = ADODB.ObjectStateEnum.adStateOpen Then rdoSql.Close()
         End Try
 
     End Sub
