@@ -37,6 +37,7 @@ Module Mdl_Pruebas
 
 
         sRutayNombreDellXMLContinua = "\\fileserver.example\DiscoC\Proyectos_Flash\_CLIENTE MARCADORES\Baloncesto\Marcador 2012\_xml\GS_IDIOMAS_BC_4.Xml"
+        Try
         ' Append is False, so every run replaces the whole file. Encoding.UTF8 writes a byte order
         ' mark, and the header declares UTF-8 to match it.
         streamWriter = New System.IO.StreamWriter(sRutayNombreDellXMLContinua, False, System.Text.Encoding.UTF8)
@@ -293,5 +294,12 @@ Module Mdl_Pruebas
         streamWriter.Flush()
         streamWriter.Close()
         streamWriter = Nothing
+        Finally
+            If streamWriter IsNot Nothing Then
+                streamWriter.Close()
+                streamWriter = Nothing
+            End If
+            conn.Close()
+        End Try
     End Sub
 End Module
