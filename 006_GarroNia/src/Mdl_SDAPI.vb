@@ -731,6 +731,7 @@ Module Mdl_SDAPI
             For i = 0 To xmlPar.Count - 1
 
                 ResetStrParSDAPI()
+                bAddPartido = False
 
 
                 ' The competition and phase are reset for every match, so a stage that fails to
@@ -928,14 +929,14 @@ Module Mdl_SDAPI
 
                                 CargarGrupoDePartidosSDAPI = True
                                 ' InStr is used to avoid listing a competition id twice.
-                                If InStr(SDAPI_CompeticionesCambiadas, Trim(strSDAPI.idCompe)) = 0 Then
+                                If InStr("," + SDAPI_CompeticionesCambiadas, "," + Trim(strSDAPI.idCompe) + ",") = 0 Then
                                     SDAPI_CompeticionesCambiadas = SDAPI_CompeticionesCambiadas + Trim(strSDAPI.idCompe) + ","
                                 End If
                             End If
                         End If
-                        If bAnadidos Then
+                        If bAddPartido Then
 
-                            If InStr(SDAPI_CompeticionesPartidosAnadidos, Trim(strSDAPI.idCompe)) = 0 Then
+                            If InStr("," + SDAPI_CompeticionesPartidosAnadidos, "," + Trim(strSDAPI.idCompe) + ",") = 0 Then
                                 SDAPI_CompeticionesPartidosAnadidos = SDAPI_CompeticionesPartidosAnadidos + Trim(strSDAPI.idCompe) + ","
                             End If
                         End If
@@ -1188,6 +1189,7 @@ Module Mdl_SDAPI
                     sDlg = sDlg + " YA EXISTE UN PARTIDO CON ESTOS EQUIPOS Y ESTA FECHA. Su idCalSDAPI = " + Trim(rs.Fields("idCalSDAPI").Value) + ". El nuevo idCalSDAPI = + " + Trim(strParSDAPI.game_id)
                     ' CUIDADO CON ESTO. En las competiciones con eliminatorias es posible que encontremos varios partidos
                     SDAPI_PartidosNoCasados = SDAPI_PartidosNoCasados + vbCrLf + sDlg
+                    rs.Close()
                 End If
 
 
@@ -1877,7 +1879,7 @@ Module Mdl_SDAPI
 
                 End If
                 rs.Update()
-                If strNBA.bPlayoff = True And strParSDAPI.idEstado = 7 Then
+                If strSDAPI.bPlayoff = True And strParSDAPI.idEstado = 7 Then
 
 
                     strF1.idCompe = strSDAPI.idCompe
@@ -1886,6 +1888,7 @@ Module Mdl_SDAPI
                     strF1.idLoc = rs.Fields("idLoc").Value
                     strF1.idVis = rs.Fields("idVis").Value
                     rs.Fields("Clf").Value = CalcularResultadoPlayOffMySql(strSDAPI.nVictorias)
+                    rs.Update()
                 End If
 
             End If
@@ -1949,7 +1952,7 @@ Module Mdl_SDAPI
                 CogerResultadoBalonmano(xmlScore)
             Case 1, 101, 16, 116
                 CogerResultadoFutbol(xmlScore)
-            Case 50, 51
+            Case 50, 150
                 CogerResultadoHockeyHielo(xmlScore)
             Case 5, 105
                 CogerResultadoVolley(xmlScore)
@@ -2049,7 +2052,6 @@ Module Mdl_SDAPI
                 Case "pen"
                     strParSDAPI.home_penalty_score = XmlScores(i).SelectSingleNode("@home").Value
                     strParSDAPI.away_penalty_score = XmlScores(i).SelectSingleNode("@away").Value
-                    strParSDAPI.fs_B = XmlScores(i).SelectSingleNode("@away").Value
 
             End Select
 

@@ -609,14 +609,14 @@ Module Mdl_Stats
                             est = True
                             ' Each id is appended once with a trailing comma. The later Split
                             ' leaves an empty last element, which the IsNumeric checks skip.
-                            If InStr(SDAPI_CompeticionesCambiadas, Trim(strSDAPI.idCompe)) = 0 Then
+                            If InStr("," & SDAPI_CompeticionesCambiadas, "," & Trim(strSDAPI.idCompe) & ",") = 0 Then
                                 SDAPI_CompeticionesCambiadas = SDAPI_CompeticionesCambiadas & Trim(strSDAPI.idCompe) & ","
                             End If
                         End If
                     End If
                 Next gameid
                 If ResultadosXML Then
-                    If InStr(SDAPI_CompeticionesPartidosAnadidos, Trim(strSDAPI.idCompe)) = 0 Then
+                    If InStr("," & SDAPI_CompeticionesPartidosAnadidos, "," & Trim(strSDAPI.idCompe) & ",") = 0 Then
                         SDAPI_CompeticionesPartidosAnadidos = SDAPI_CompeticionesPartidosAnadidos & Trim(strSDAPI.idCompe) & ","
                     End If
                 End If
