@@ -1227,7 +1227,9 @@ Module Mdl_SDAPI2
             rs = New Recordset
             rs.Open(sSQL, bdMySqlM)
             If rs.EOF = False Then
-                Orden = rs.Fields(0).Value
+                If IsDBNull(rs.Fields(0).Value) = False Then
+                    Orden = rs.Fields(0).Value
+                End If
             End If
             rs.Close()
             rs = Nothing
@@ -1442,6 +1444,8 @@ Module Mdl_SDAPI2
             sNbDeporteSDAPI = GetNbDeporteSDAPI(rs.Fields("idDeporte").Value)
 
             If sIdCompeSDAPI = "" Then
+                rs.Close()
+                rs = Nothing
                 Exit Sub
             End If
 
