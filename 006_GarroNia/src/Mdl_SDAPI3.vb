@@ -159,7 +159,7 @@ Module Mdl_SDAPI3
 							blHayQueActu = True
 						End If
 					End If
-					If IsNumeric(strParSDAPI.eps_A) Then
+					If IsNumeric(strParSDAPI.eps_A) AndAlso Not IsNumeric(strParSDAPI.p5s_A) Then
 						If tablaRes.Rows(0).Item("ResL5") <> CInt(strParSDAPI.eps_A) Then
 							sSqlTmp &= ",ResL5=" & Trim(CInt(strParSDAPI.eps_A))
 							blHayQueActu = True
@@ -195,7 +195,7 @@ Module Mdl_SDAPI3
 							blHayQueActu = True
 						End If
 					End If
-					If IsNumeric(strParSDAPI.eps_B) Then
+					If IsNumeric(strParSDAPI.eps_B) AndAlso Not IsNumeric(strParSDAPI.p5s_B) Then
 						If tablaRes.Rows(0).Item("ResV5") <> CInt(strParSDAPI.eps_B) Then
 							sSqlTmp &= ",ResV5=" & Trim(CInt(strParSDAPI.eps_B))
 							blHayQueActu = True
@@ -281,6 +281,7 @@ Module Mdl_SDAPI3
 						' MsgBox is modal, so an automatic run stops until someone closes it.
 						MsgBox(ex.ToString)
 					End Try
+					OdbcComm.Dispose()
 					OdbcComm = Nothing
 				Else
 
