@@ -68,7 +68,7 @@ Module Mdl_SDAPI_Clfs
                 ' The order matters. CargarNodoLiga creates the rows, and the conference and
                 ' division steps only update rows that already exist. The division step then
                 ' overwrites Puesto with the division rank, and CalculoGB must run last because it
-                ' finds each group's leader from that Puesto.
+                ' reads the won and lost counts written by the steps above.
                 CargarNodoLiga(Mdl_Globales.strSDAPI.idCompe, Jornada, XmlFileEv)
                 CargarNodoConferencia(Mdl_Globales.strSDAPI.idCompe, Jornada, XmlFileEv)
                 CargarNodoDivision(Mdl_Globales.strSDAPI.idCompe, Jornada, XmlFileEv)
@@ -260,19 +260,19 @@ Module Mdl_SDAPI_Clfs
         Dim GB As Integer
         Dim GanadosPrimero As Integer = 0
         Dim PerdidosPrimero As Integer = 0
+        Dim EsPrimero As Boolean = True
 
         Dim rsAux As Recordset
         Dim sql As String
 
-        sql = "SELECT * FROM Clasificacion WHERE idCompe = " & Trim(idCompe) & " AND Jornada = " & Trim(Jornada) & " AND Grupo = " & Trim(iGrupo) & " ORDER BY Puesto"
+        sql = "SELECT * FROM Clasificacion WHERE idCompe = " & Trim(idCompe) & " AND Jornada = " & Trim(Jornada) & " AND Grupo = " & Trim(iGrupo) & " ORDER BY (NPartidosGanados - NPartidosPerdidos) DESC, Puesto"
         rsAux = New Recordset
         rsAux.Open(sql, bdMySqlM, 2, 3)
         Do While Not rsAux.EOF
-            ' Rows come ordered by Puesto, so the leader is read before the teams that trail it.
-            ' If no row in the group has Puesto 1, the leader values stay 0 and GB becomes (losses
-            ' - wins) * 50, which can be negative. If two rows share Puesto 1, the later one
-            ' becomes the leader.
-            If rsAux.Fields("Puesto").Value = 1 Then        ' Primer clasificado
+            ' Rows come ordered by wins minus losses, so the group's leader is read first and
+            ' every other team is measured against it. A team tied with the leader gets GB 0.
+            If EsPrimero Then        ' Primer clasificado
+                EsPrimero = False
                 GanadosPrimero = rsAux.Fields("NPartidosGanados").Value
                 PerdidosPrimero = rsAux.Fields("NPartidosPerdidos").Value
                 rsAux.Fields("GB").Value = 0
