@@ -114,6 +114,7 @@ Module Mdl_Stats
         Catch ex As Exception
             ' Any exception in the loop, not only a database one, marks the MySQL connection as
             ' down.
+            If rs IsNot Nothing AndAlso rs.State <> ObjectStateEnum.adStateClosed Then rs.Close()
             bConexionMySql = False
             MdlFutbolCsf.WriteLogFutbol("CargarCompeticionesSTATS, Error: " & ex.ToString)
         End Try
@@ -173,7 +174,7 @@ Module Mdl_Stats
                 strSTATS.idTipoCompe = strSDAPI.idTipoCompe
                 If NDiasCalendario = 0 Then
                     For j = 0 To UBound(arrCompeIdEventTypePartido)
-                        szFechaGet = Mdl_Stats2.StatsCrearURLDescarga(strSTATS.nbDeporte, strSTATS.idCompeSTATS, "box", "eventTypeId=" & Trim(arrCompeIdEventTypePartido(0)) & "&season=" & Trim(strSTATS.idSeasonSTATS))
+                        szFechaGet = Mdl_Stats2.StatsCrearURLDescarga(strSTATS.nbDeporte, strSTATS.idCompeSTATS, "box", "eventTypeId=" & Trim(arrCompeIdEventTypePartido(j)) & "&season=" & Trim(strSTATS.idSeasonSTATS))
                         Hoy = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year)
                         Hoy = Hoy & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month)
                         Hoy = Hoy & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
@@ -187,10 +188,11 @@ Module Mdl_Stats
                         XmlFileEv.Load(szFechaGet)
                         XmlFileEv.Save(Fichero)
                         XmlEvents = XmlFileEv.SelectNodes("//event")
-                        ' A nonzero Count is treated as True. On this full-season path est is
-                        ' never set, so the publishing block at the end does not run.
+                        ' A nonzero Count is treated as True. est is set when the file held
+                        ' events, so the publishing block at the end runs.
                         If XmlEvents.Count Then
                             Call CargarGrupoDePartidosSTATS(idDeporte, XmlFileEv, iTipoAct, idEventTypeString)
+                            est = True
                         End If
                         XmlEvents = Nothing
                     Next
@@ -226,7 +228,7 @@ Module Mdl_Stats
                                 XmlFileEv.Save(Fichero)
                                 XmlEvents = XmlFileEv.SelectNodes("//event")
                                 If XmlEvents.Count Then
-                                    Call CargarGrupoDePartidosSTATS(idDeporte, XmlFileEv, iTipoAct, arrCompeIdEventTypePartido(j))
+                                    Call CargarGrupoDePartidosSTATS(idDeporte, XmlFileEv, iTipoAct, idEventTypeString)
                                     est = True
                                 End If
                             Catch ex As Exception
@@ -264,7 +266,7 @@ Module Mdl_Stats
                             XmlFileEv.Save(Fichero)
                             XmlEvents = XmlFileEv.SelectNodes("//event")
                             If XmlEvents.Count Then
-                                Call CargarGrupoDePartidosSTATS(idDeporte, XmlFileEv, iTipoAct, arrCompeIdEventTypePartido(j))
+                                Call CargarGrupoDePartidosSTATS(idDeporte, XmlFileEv, iTipoAct, idEventTypeString)
                                 est = True
                             End If
                         Catch ex As Exception
