@@ -447,7 +447,7 @@ lbl_Salir:
 
         rs = New Recordset
 
-        ' Any error is swallowed, so an unknown id and a failed query both return "".
+        ' Any error is logged and the name stays "", so an unknown id and a failed query both return "".
         Try
 
             rs.Open(SQL, bdMySqlM)
@@ -460,7 +460,11 @@ lbl_Salir:
 
 
         Catch ex As Exception
-
+            WriteLogFutbol("GetNbDeporteStats, error: " & ex.ToString)
+            If rs IsNot Nothing AndAlso rs.State = ObjectStateEnum.adStateOpen Then
+                rs.Close()
+            End If
+            rs = Nothing
         End Try
 
         GetNbDeporteStats = nbConcepto
