@@ -895,7 +895,21 @@ Procesado:
             WriteLog("Error, ActualizarResultado, Err: " & ex.ToString)
             ActualizarLog("Error procesando archivo", "Error, ActualizarResultado, Err: " & ex.ToString)
         End Try
+        CerrarRecordset(rs)
         rs = Nothing
+    End Sub
+
+    Private Sub CerrarRecordset(ByVal rsTmp As Recordset)
+        Try
+            If rsTmp.State <> ObjectStateEnum.adStateClosed Then
+                If rsTmp.EditMode <> EditModeEnum.adEditNone Then
+                    rsTmp.CancelUpdate()
+                End If
+                rsTmp.Close()
+            End If
+        Catch ex As Exception
+            WriteLog("Error cerrando recordset. Err: " & ex.ToString)
+        End Try
     End Sub
 
     ''' <summary>
@@ -907,7 +921,7 @@ Procesado:
 
 
         sTemp = Trim(lCodC)
-        If InStr(sGenerarCalendario, sTemp) = 0 Then
+        If InStr("," & sGenerarCalendario, "," & sTemp & ",") = 0 Then
             sGenerarCalendario = sGenerarCalendario & sTemp & ","
         End If
     End Sub
@@ -922,7 +936,7 @@ Procesado:
         'Antes generaba cr2 y ahora lo quieren directamente en la cr3
 
         sTemp = Trim(lCodC)
-        If InStr(sGenerarCalendarioDirecto, sTemp) = 0 Then
+        If InStr("," & sGenerarCalendarioDirecto, "," & sTemp & ",") = 0 Then
             sGenerarCalendarioDirecto = sGenerarCalendarioDirecto & sTemp & ","
         End If
     End Sub
@@ -960,7 +974,8 @@ Procesado:
 
     ''' <summary>
     ''' iCodLV 1 is the first entry (player slots 0 and 1), and 2 is the second entry (slots 2 and
-    ''' 3). Errors are ignored here, and the caller continues with whatever fields were filled.
+    ''' 3). Errors are logged and clear the side's feed id, so the caller stores 0 and the side is
+    ''' matched again on the next file.
     ''' </summary>
     Public Sub CasarEquipoJugador(ByVal bdMySqlTmp As Connection, ByVal iCodLV As Short)
         Dim iCod As Short
@@ -985,7 +1000,7 @@ Procesado:
                             Nid1 = GetNidJugadorNuevoMySql(bdMySqlTmp, strPartido.idDep)
                             AnadirJugadorMySql(bdMySqlTmp, Nid1, iCodJugAux + iCod)
                         Else 'Tenis Mixto
-                            szTempQ = "Jugador IdElvitra = " & Trim(strJugador(iCodJugAux).NidElvitra) & ", Nombre: " & Trim(strJugador(iCodJugAux).NbCElvitra) & "." & vbCrLf
+                            szTempQ = "Jugador IdElvitra = " & Trim(strJugador(iCodJugAux + iCod).NidElvitra) & ", Nombre: " & Trim(strJugador(iCodJugAux + iCod).NbCElvitra) & "." & vbCrLf
                             szTempQ = szTempQ & "¡¡¡¡IMPORTANTE!!!!   Casa el correspondiente jugador(a) de Garbeto con el id de Elvitra y revisa que el partido este bien en el calendario."
                             EnviarCorreo("", "GARRONIA Tenis Mixto. No es posible casar un jugador/jugadora", szTempQ, 1)
                         End If
@@ -1040,7 +1055,13 @@ Procesado:
 
             End If
         Catch ex As Exception
-
+            WriteLog("Error, CasarEquipoJugador, Err: " & ex.ToString)
+            ActualizarLog("Error procesando archivo", "Error, CasarEquipoJugador, Err: " & ex.ToString)
+            If iCodLV = 1 Then
+                strPartido.idEq1Elvitra = 0
+            Else
+                strPartido.idEq2Elvitra = 0
+            End If
         End Try
     End Sub
 
@@ -1870,6 +1891,7 @@ Procesado:
         Catch ex As Exception
             WriteLog("Error, CasarJugadores. Err: " & ex.ToString)
             ActualizarLog("Error procesando archivo", ex.ToString)
+            CerrarRecordset(rsCal)
         End Try
 
     End Sub
