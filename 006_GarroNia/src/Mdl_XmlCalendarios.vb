@@ -100,6 +100,7 @@ Module Mdl_XmlCalendarios
                                 ' below fail, so the procedure returns here with sFecMenos2
                                 ' unchanged.
                                 If Trim(sFecMay) = "" Then
+                                    rs.Close()
                                     Exit Sub
                                 End If
                                 ' For any gap of three days or more, sFecMenos2 is set exactly
@@ -125,6 +126,7 @@ Module Mdl_XmlCalendarios
                                 End While
                         End Select
                     End If
+                    rs.Close()
 
                 End If
             ' Phase-based types read JornadaFase and CodFase instead of Jornada. Only rows with
@@ -255,6 +257,7 @@ Module Mdl_XmlCalendarios
 
                     End If
                 End If
+                rs.Close()
         End Select
 
     End Sub
@@ -626,7 +629,7 @@ Module Mdl_XmlCalendarios
             ' With no sets at all, only an Estado 7 row with a retirement gets text: "-ab" for Clf
             ' "L" and "ab-" for Clf "V". Otherwise the result is empty.
             If rsTmp.Fields("Estado").Value = 7 Then
-                If rsTmp.Fields("Abandono").Value <> 0 Then
+                If iAbd <> 0 Then
                     If rsTmp.Fields("Clf").Value = "L" Then
                         sRes = "-ab"
                     End If
