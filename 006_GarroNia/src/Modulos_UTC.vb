@@ -71,9 +71,9 @@ Module Modulos_UTC
         dLocal = New DateTime(CShort(Mid(sFecha, 1, 4)), CShort(Mid(sFecha, 5, 2)), CShort(Mid(sFecha, 7, 2)), CShort(Mid(sHora, 1, 2)), CShort(Mid(sHora, 3, 2)), 0)
 
         ' A DateTime of unspecified kind is treated as local time on the machine running this, not
-        ' in the stadium's zone. A time inside that machine zone's spring-forward gap makes
-        ' ConvertTimeToUtc throw.
-        dUtc = TimeZoneInfo.ConvertTimeToUtc(dLocal)
+        ' in the stadium's zone. A time inside that machine zone's spring-forward gap is
+        ' converted without an error.
+        dUtc = dLocal.ToUniversalTime()
 
         sD = String.Format("{0:0000}", dUtc.Year) & "-" & String.Format("{0:00}", dUtc.Month) & "-" & String.Format("{0:00}", dUtc.Day)
         sH = String.Format("{0:00}", dUtc.Hour) & ":" & String.Format("{0:00}", dUtc.Minute) & ":" & String.Format("{0:00}", dUtc.Second)
@@ -194,7 +194,7 @@ Module Modulos_UTC
                 ' Sessions whose zone offset comes back empty are left unchanged.
                 If sDesp <> "" Then
                     Dim sFechaUTC As String
-                    sFechaUTC = CacularFechaHoraConDesplazamiento(Trim(nRegistros.Fields("Fecha").Value), Trim(nRegistros.Fields("Hora").Value), "-" & sDesp)
+                    sFechaUTC = CacularFechaHoraConDesplazamiento(Trim(nRegistros.Fields("Fecha").Value), Trim(nRegistros.Fields("Hora").Value), NegarDesplazamiento(sDesp))
                     nRegistros.Fields("FechaUTC").Value = sFechaUTC
                     nRegistros.Fields("DesUTC").Value = sDesplazamiento
                     nRegistros.Update()
@@ -207,6 +207,18 @@ Module Modulos_UTC
         nRegistros.Close()
         nRegistros = Nothing
     End Sub
+
+    Private Function NegarDesplazamiento(sDes As String) As String
+        Dim sT As String
+        sT = Trim(sDes)
+        If Mid(sT, 1, 1) = "-" Then
+            NegarDesplazamiento = Mid(sT, 2)
+        ElseIf Mid(sT, 1, 1) = "+" Then
+            NegarDesplazamiento = "-" & Mid(sT, 2)
+        Else
+            NegarDesplazamiento = "-" & sT
+        End If
+    End Function
 
     Public Function GetDesplazamientoUTCDeZH(idZonaHoraria As Integer, FechaPartido As String) As String
         Dim sFecha As String
