@@ -19,9 +19,9 @@ Public Class ODBCconnection
         strOdbcConn = Sacar_String_ConexionOdbc(sUnidadDisco, sDirectorioBD, sNombreBD, iTipoConexion, sTipoAcceso, bIs64BitProcess, sUser)
 
         odbcConn = New System.Data.Odbc.OdbcConnection(strOdbcConn)
-        odbcConn.Open()
 
         Try
+            odbcConn.Open()
             Return odbcConn
         Catch ex As Exception
             Return Nothing
