@@ -94,13 +94,14 @@ Module Mdl_OMO
         Dim sFormat As String
 
         ' UTC date as yyyyMMdd: a four-digit year, then month and day zero-padded, e.g. month 3,
-        ' day 7 gives "0307". Each part reads the clock again.
+        ' day 7 gives "0307". The date parts come from one clock reading.
+        Dim dGmtFecha As Date = My.Computer.Clock.GmtTime
         sFormat = "{0:0000}"
-        sDateServer = String.Format(sFormat, My.Computer.Clock.GmtTime.Year)
+        sDateServer = String.Format(sFormat, dGmtFecha.Year)
         sFormat = "{0:00}"
-        sDateServer += String.Format(sFormat, My.Computer.Clock.GmtTime.Month)
+        sDateServer += String.Format(sFormat, dGmtFecha.Month)
         sFormat = "{0:00}"
-        sDateServer += String.Format(sFormat, My.Computer.Clock.GmtTime.Day)
+        sDateServer += String.Format(sFormat, dGmtFecha.Day)
 
         sFormat = "{0:00}"
         sTimeServer = String.Format(sFormat, My.Computer.Clock.GmtTime.Hour)
@@ -205,6 +206,7 @@ Module Mdl_OMO
         Catch ex As Exception
             Grabar_Log_Errores("BajarCalendariosElvitra: Error, sentencia SQl = " & sSql & ". Err:" & ex.ToString)
             bConexionMySqlTmp = False
+            If rsTmp IsNot Nothing AndAlso rsTmp.State = ADODB.ObjectStateEnum.adStateOpen Then rsTmp.Close()
         End Try
     End Sub
     ''' <summary>
@@ -268,6 +270,7 @@ Module Mdl_OMO
         Catch ex As Exception
             Grabar_Log_Errores("BajarCalendariosElvitra: Error, sentencia SQl = " & sSql & ". Err:" & ex.ToString)
             bConexionMySqlTmp = False
+            If rsTmp IsNot Nothing AndAlso rsTmp.State = ADODB.ObjectStateEnum.adStateOpen Then rsTmp.Close()
         End Try
 
     End Sub
