@@ -7,10 +7,10 @@ Module Modulos_Carrusel_F26_BD
         Dim sMensaje As String
         Dim idEstado As Short
 
-        For i As Short = 1 To 50
+        For i As Short = 1 To UBound(estr_F26)
 
             ' estr_F26 is filled from index 1, and a game_id of 0 marks the end of the loaded
-            ' matches. At most 50 are processed.
+            ' matches. Every loaded match is processed.
             If estr_F26(i).game_id = 0 Then Exit For
 
             sTexto = String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) & ":"
@@ -75,18 +75,18 @@ Module Modulos_Carrusel_F26_BD
                                                 ' Returns the idAccion written to Carrusel, a state
                                                 ' code plus 1000 (for example 1003). It returns -1
                                                 ' when the period is not recorded or the insert
-                                                ' fails. The code is stored in datos_Partido so that
+                                                ' fails. Any other code is stored in datos_Partido so that
                                                 ' later steps can tell a change by the value being >
                                                 ' 1000.
                                                 idEstado = F26_Actualizar_Carrusel_Estado(i, 0)
-                                                datos_Partido(i).idEstado = idEstado
+                                                If idEstado <> -1 Then datos_Partido(i).idEstado = idEstado
                                                 Call Grabar_Log_Pruebas(i, vbTab & ">>> CAMBIO A ESTADO " & Trim(idEstado))
                                             Case Else
                                                 Call Grabar_Log_Pruebas(i, vbTab & "ESTADO ELVITRA MENOR QUE ESTADO GS. No actualizo")
                                         End Select
                                     Case Is < estr_F26(i).game_statusGS
                                         idEstado = F26_Actualizar_Carrusel_Estado(i, 0)
-                                        datos_Partido(i).idEstado = idEstado
+                                        If idEstado <> -1 Then datos_Partido(i).idEstado = idEstado
                                         Call Grabar_Log_Pruebas(i, vbTab & ">>> CAMBIO A ESTADO " & Trim(idEstado))
                                 End Select
 
@@ -436,8 +436,16 @@ Module Modulos_Carrusel_F26_BD
 
         Catch ex As Exception
 
-            ' Any failure mails alert 103 and returns -1. rsCrr is module-level and is not closed
-            ' on this path.
+            ' Any failure mails alert 103 and returns -1. rsCrr is module-level and is closed
+            ' on this path, discarding any pending new row.
+            Try
+                If rsCrr IsNot Nothing AndAlso rsCrr.State = ADODB.ObjectStateEnum.adStateOpen Then
+                    If rsCrr.EditMode <> ADODB.EditModeEnum.adEditNone Then rsCrr.CancelUpdate()
+                    rsCrr.Close()
+                End If
+            Catch ex2 As Exception
+            End Try
+            rsCrr = Nothing
             Call F26_Rellenar_Correo(" ERROR[" & ex.GetHashCode().ToString() & "] !!!!. " & ex.Message.ToString(), 103, indF26, 0, 0)
             F26_Actualizar_Carrusel_Estado = -1
 
@@ -448,7 +456,7 @@ Module Modulos_Carrusel_F26_BD
 
     Public Sub F26_Actualizar_Calendario_MySQL(ByVal indF26 As Short, ByVal iRes As Short)
 
-        Dim rsCAL As ADODB.Recordset
+        Dim rsCAL As ADODB.Recordset = Nothing
         Dim bEnviarCorreo As Boolean = False
         Dim sMensaje As String = ""
         Dim ResLoc As Short
@@ -569,6 +577,15 @@ Module Modulos_Carrusel_F26_BD
             rsCAL = Nothing
 
         Catch ex As Exception
+
+            Try
+                If rsCAL IsNot Nothing AndAlso rsCAL.State = ADODB.ObjectStateEnum.adStateOpen Then
+                    If rsCAL.EditMode <> ADODB.EditModeEnum.adEditNone Then rsCAL.CancelUpdate()
+                    rsCAL.Close()
+                End If
+            Catch ex3 As Exception
+            End Try
+            rsCAL = Nothing
 
             ' Errors are reported twice: alert 102 and a mail with the SQL. The inner Try keeps a
             ' mail failure from escaping this Sub.
