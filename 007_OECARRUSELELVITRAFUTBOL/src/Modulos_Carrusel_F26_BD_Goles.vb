@@ -114,11 +114,11 @@ Module Modulos_Carrusel_F26_BD_Goles
                     Grabar_Log_Pruebas(indF26, vbTab & ">>> COMPRUEBA GOLEADORES GS > OP (" & estr_F26(indF26).game_teams(i).team_name & ")")
 
                     ' Sobran goles que hay que eliminar
-                    Call F26_Regrabar_Carrusel_Goles(indF26, i, estr_F26(indF26).game_teams(i).team_score, 1, False)
-
                     Grabar_Log_Pruebas(indF26, vbTab & ">>> BAJA GOLEADORES GS > OP (" & estr_F26(indF26).game_teams(i).team_name & ")")
 
                     F26_Eliminar_Carrusel_Goles(indF26, i, estr_F26(indF26).game_teams(i).team_score, 1)
+
+                    Call F26_Regrabar_Carrusel_Goles(indF26, i, estr_F26(indF26).game_teams(i).team_score, 1, False)
 
             End Select
 
@@ -201,8 +201,9 @@ Module Modulos_Carrusel_F26_BD_Goles
 
             ' FechaReal is yyyyMMdd and HoraReal is HHmmss, both taken from the local clock of the
             ' machine running this.
-            rsCrr.Fields("FechaReal").Value = Format(My.Computer.Clock.LocalTime.Year, "0000") & Format(My.Computer.Clock.LocalTime.Month, "00") & Format(My.Computer.Clock.LocalTime.Day, "00")
-            rsCrr.Fields("HoraReal").Value = Format(My.Computer.Clock.LocalTime.Hour, "00") & Format(My.Computer.Clock.LocalTime.Minute, "00") & Format(My.Computer.Clock.LocalTime.Second, "00")
+            Dim ahoraReal As Date = My.Computer.Clock.LocalTime
+            rsCrr.Fields("FechaReal").Value = Format(ahoraReal.Year, "0000") & Format(ahoraReal.Month, "00") & Format(ahoraReal.Day, "00")
+            rsCrr.Fields("HoraReal").Value = Format(ahoraReal.Hour, "00") & Format(ahoraReal.Minute, "00") & Format(ahoraReal.Second, "00")
             existeCampo = True   ' Si llega a este punto desde la rutina del gestor ya existe el campo
 
             Call Actualizar_Carrusel_Campos_Comunes(rsCrr, indF26, Trim(array_gol.goal_timestamp))
@@ -356,6 +357,7 @@ Module Modulos_Carrusel_F26_BD_Goles
         Catch ex As Exception
 
             ' On error, an email of type 101 is sent and 99 is returned. No retry is made.
+            Call Cerrar_rsCrr()
             Call F26_Rellenar_Correo(" ERROR[" & ex.GetHashCode.ToString & "] !!!!. " & ex.Message.ToString, 101, indF26, indEqu, indGol)
             F26_Alta_Carrusel_Goles = 99
 
@@ -508,6 +510,7 @@ Salir_F26_Alta_Carrusel_Goles:
         Dim jug As Integer
         Dim dorsal As Int16
         Dim cadena As String
+        Dim bJugadorCambiado As Boolean
 
         jugCrr = ""
         cadMsgError = ""
@@ -587,6 +590,7 @@ Salir_F26_Alta_Carrusel_Goles:
                     ' en cualquier caso comprobamos si ha cambiado de equipo y miramos qué hay que hacer
                     If bDatoValidoCampo = True Then
 
+                        bJugadorCambiado = False
                         cadena = " Gol número " & Trim(CStr(iCont2)) & " equipo " & Trim(estr_F26(indF26).game_teams(indEqu).team_name)
                         cadena = cadena & " parte [" & Trim(rsCrr.Fields("Parte").Value)
                         cadena = cadena & " por " & Trim(CStr(estr_F26(indF26).game_teams(indEqu).team_goal(iCont2).goal_periodGS)) & "]"
@@ -658,12 +662,7 @@ Salir_F26_Alta_Carrusel_Goles:
                                     cadena = cadena & "Equipo" & vbTab & " = " & vbTab & datos_Partido(indF26).nbVis
                             End Select
 
-                            ' sacar los goleadores del partido...
-                            If datos_Partido(indF26).idCompeUnico = 199 Then
-                                cadena = cadena & F26_Carrusel_Sacar_Goleadores_Partido("G", indF26)
-                                cadena = cadena & F26_Carrusel_Sacar_Goleadores_Partido("T", indF26)
-                                Enviar_Correo("[Carrusel elvitra] MODIFICACIÓN GOL  ........  " & cadMsgError, cadena)
-                            End If
+                            bJugadorCambiado = True
 
                         End If
 
@@ -678,6 +677,13 @@ Salir_F26_Alta_Carrusel_Goles:
                                                         Nid_Usuario & "-" & Maquina
 
                         rsCrr.Update()
+
+                        ' sacar los goleadores del partido...
+                        If bJugadorCambiado AndAlso datos_Partido(indF26).idCompeUnico = 199 Then
+                            cadena = cadena & F26_Carrusel_Sacar_Goleadores_Partido("G", indF26)
+                            cadena = cadena & F26_Carrusel_Sacar_Goleadores_Partido("T", indF26)
+                            Enviar_Correo("[Carrusel elvitra] MODIFICACIÓN GOL  ........  " & cadMsgError, cadena)
+                        End If
 
                         Call Marcar_Ficheros_Xml(datos_Partido(indF26).idCompe, 1003, 0, False)
 
@@ -702,6 +708,8 @@ Salir_F26_Alta_Carrusel_Goles:
             rsCrr = Nothing
 
         Catch ex As Exception
+
+            Call Cerrar_rsCrr()
 
             ' If the error email fails, that failure is swallowed, and the function still returns
             ' -100.
@@ -819,6 +827,7 @@ Salir_F26_Alta_Carrusel_Goles:
             rsCrr = Nothing
 
         Catch ex As Exception
+            Call Cerrar_rsCrr()
             Try
                 ' The failing query is included in the error email. Rows already marked before the
                 ' error keep their 999.
@@ -832,5 +841,18 @@ Salir_F26_Alta_Carrusel_Goles:
         End Try
 
     End Function
+
+    Private Sub Cerrar_rsCrr()
+        Try
+            If rsCrr IsNot Nothing Then
+                If rsCrr.State <> ADODB.ObjectStateEnum.adStateClosed Then
+                    If rsCrr.EditMode <> ADODB.EditModeEnum.adEditNone Then rsCrr.CancelUpdate()
+                    rsCrr.Close()
+                End If
+            End If
+        Catch exCierre As Exception
+        End Try
+        rsCrr = Nothing
+    End Sub
 
 End Module
