@@ -212,12 +212,13 @@ Module Modulos_Carrusel_F26_BD_Tarjetas
 
             Next
 
-            rsCrr.Fields("FechaReal").Value = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) &
-                                                    String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) &
-                                                    String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
-            rsCrr.Fields("HoraReal").Value = String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) &
-                                                    String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) &
-                                                    String.Format("{0:00}", My.Computer.Clock.LocalTime.Second)
+            Dim Ahora As Date = My.Computer.Clock.LocalTime
+            rsCrr.Fields("FechaReal").Value = String.Format("{0:0000}", Ahora.Year) &
+                                                    String.Format("{0:00}", Ahora.Month) &
+                                                    String.Format("{0:00}", Ahora.Day)
+            rsCrr.Fields("HoraReal").Value = String.Format("{0:00}", Ahora.Hour) &
+                                                    String.Format("{0:00}", Ahora.Minute) &
+                                                    String.Format("{0:00}", Ahora.Second)
 
 
             lPasa1 = True
@@ -338,6 +339,11 @@ Module Modulos_Carrusel_F26_BD_Tarjetas
 
         Catch ex As Exception
             F26_Rellenar_Correo(" ERROR[" & ex.GetHashCode().ToString & "] !!!!. " & ex.Message.ToString(), 101, indF26, indEqu, indTar)
+            If rsCrr IsNot Nothing AndAlso rsCrr.State <> ADODB.ObjectStateEnum.adStateClosed Then
+                If rsCrr.EditMode <> ADODB.EditModeEnum.adEditNone Then rsCrr.CancelUpdate()
+                rsCrr.Close()
+            End If
+            rsCrr = Nothing
             F26_Alta_Carrusel_Tarjeta = CShort(99)
         End Try
 
