@@ -29,10 +29,11 @@ Module Modulos_Carrusel_F26_CargaXml
             Exit Function
         End Try
 
-        ' Indices 1 to 50 are used and slot 0 is left empty, since indF26 is raised before each
-        ' write.
-        ReDim estr_F26(50)
-        ReDim datos_Partido(50)
+        ' Indices from 1 up to the result count (at least 50 slots) are used and slot 0 is left
+        ' empty, since indF26 is raised before each write.
+        Dim iMaxF26 As Integer = Math.Max(50, xmlFile.SelectNodes("feed/content.item/content.body/results/result").Count)
+        ReDim estr_F26(iMaxF26)
+        ReDim datos_Partido(iMaxF26)
         indF26 = 0
         Dim equ As Short
         Dim i, j, k, m, n As Integer
@@ -86,6 +87,7 @@ Module Modulos_Carrusel_F26_CargaXml
 
                     Case "home-team" : equ = 1
                     Case "away-team" : equ = 2
+                    Case Else : Continue For
 
                 End Select
 
@@ -157,7 +159,7 @@ Module Modulos_Carrusel_F26_CargaXml
                                 Select Case xmlScorers.Item(m).Name
                                     Case "scorer"
                                         Dim Periodo As String
-                                        Periodo = xmlScorers.Item(m).SelectSingleNode("@period").Value
+                                        Periodo = CType(xmlScorers.Item(m), XmlElement).GetAttribute("period")
                                         If Periodo = "" OrElse Periodo = "ShootOut" Then
                                             ' A scorer whose period is empty or "ShootOut" goes
                                             ' into team_pen_goal and is not counted in indF26Gol,
@@ -242,6 +244,8 @@ Module Modulos_Carrusel_F26_CargaXml
 
                     End Select
                 Next
+
+                estr_F26(indF26).game_teams(equ).team_total = indF26Gol
 
                 xmlEquipo = Nothing
 
