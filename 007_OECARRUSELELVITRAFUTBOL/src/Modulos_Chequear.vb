@@ -143,7 +143,7 @@ Module Modulos_Chequear
 
         dataGrid.Columns(COL_PAR_LOC).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
         dataGrid.Columns(COL_PAR_VIS).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-        dataGrid.Columns(COL_PAR_CAMRES).DefaultCellStyle.Alignment = DataGridViewContentAlignment.TopLeft
+        dataGrid.Columns(COL_PAR_CAMRES).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
         dataGrid.Columns(COL_PAR_CAMEST).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
 
         'Si se está utilizando el carrusel para chequear, ocultamos la columna que hace referencia a si actualizar o no el partido
