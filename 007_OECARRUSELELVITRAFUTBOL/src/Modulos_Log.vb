@@ -217,6 +217,7 @@ Module Modulos_Log
             FileClose(2)
 
         Catch ex As Exception
+            FileClose(2)
             Dim sBody As String
             '*** Mandar un mail notificando el error
             sBody = " ERROR[" + ex.GetHashCode.ToString + "] !!!!. " + ex.Message.ToString + "<BR><BR><BR>"
