@@ -472,6 +472,7 @@ Public Class frmCarrusel
 
         Dir_Ini_Recepcion = Unidad_XmlOrigen & "\Drasara\F26\"
         Dir_Path = Dir_Ini_Recepcion & "*football_results*.xml"
+        lstFicFeeds.Items.Clear()
 
 
         Dir_Name = Dir(Dir_Path, FileAttribute.Normal)
@@ -491,8 +492,8 @@ Public Class frmCarrusel
             Dir_Name = Dir()
         End While
 
-        ' lstFicFeeds is not cleared before this sweep, so it can still hold names from the
-        ' previous processing pass. The FileExists check below skips any name that is not in the
+        ' lstFicFeeds is cleared before this sweep, so it holds only names read from the
+        ' reception folder. The FileExists check below skips any name that is not in the
         ' reception folder.
         For i = 0 To lstFicFeeds.Items.Count - 1
 
@@ -509,11 +510,11 @@ Public Class frmCarrusel
                     sNombreFichero = sNombreFichero & "." & T_PARAM(2) & ".xml"
                     T_PARAM = Split(sNombreFichero, ".")
                     T_PREFIX = Split(T_PARAM(0), "_")
-                    ' CShort accepts only values up to 32767, and larger ids throw. Nothing in
-                    ' this loop catches that, so the exception ends the sweep and reaches the
-                    ' handler in F26_Recorrer_Directorio_XmlOrigen. Padding gives six digits, e.g.
+                    ' CInt accepts ids above 32767. Nothing in this loop catches a conversion
+                    ' error, so such an exception ends the sweep and reaches the handler in
+                    ' F26_Recorrer_Directorio_XmlOrigen. Padding gives six digits, e.g.
                     ' 23 becomes "000023".
-                    iCompeElvitra = String.Format("{0:000000}", CShort(T_PARAM(1)))
+                    iCompeElvitra = String.Format("{0:000000}", CInt(T_PARAM(1)))
                 Else
                     T_PARAM = Split(lstFicFeeds.Items(i).ToString, ".")
                     ' This branch depends on fixed character positions: 8 characters from position
@@ -522,12 +523,12 @@ Public Class frmCarrusel
                     sNombreFichero = Mid(T_PARAM(0), 5, 8) & Mid(T_PARAM(0), 20, 16) & "." & T_PARAM(1) & "." & T_PARAM(2) & ".xml"
                     T_PARAM = Split(sNombreFichero, ".")
                     T_PREFIX = Split(T_PARAM(0), "_")
-                    iCompeElvitra = String.Format("{0:000000}", CShort(T_PARAM(1)))
+                    iCompeElvitra = String.Format("{0:000000}", CInt(T_PARAM(1)))
                 End If
             Else
                 T_PARAM = Split(lstFicFeeds.Items(i).ToString, ".")
                 T_PREFIX = Split(T_PARAM(0), "_")
-                iCompeElvitra = String.Format("{0:000000}", CShort(T_PARAM(1)))
+                iCompeElvitra = String.Format("{0:000000}", CInt(T_PARAM(1)))
             End If
 
             bGrabar = True

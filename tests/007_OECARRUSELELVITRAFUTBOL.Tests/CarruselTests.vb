@@ -250,4 +250,76 @@ Public Class CarruselTests
         Assert.Equal("20240228", Sumar_Restar_a_la_Fecha("20240302", -3))
     End Sub
 
+    ''' <summary>Reception of a feed of competition 40000 (discarded), then a feed of 52 results (the two of db/007 last) on
+    ''' a match with two goals stored and one in the feed: the goal kept is the first, moved to the feed's time.</summary>
+    <Fact>
+    Public Sub Automatico_feeds_grandes_y_gol_sobrante()
+        Dim frm = DirectCast(Arrancar(True), frmCarrusel)
+        Responder(Sub() frm.btnComenzar.PerformClick())  ' makes the log folders, then a first pass with no feed
+        frm.btnDetener.PerformClick()
+        Dim sFeed = IO.File.ReadAllText(IO.Path.Combine(Raiz, "config", "007_F26", "competition.php"))
+        IO.Directory.CreateDirectory("/Drasara/F26")
+        IO.File.WriteAllText("/Drasara/F26/football_results.40000." & sFechaCarrusel & ".xml", sFeed)
+        frm.F26_Recorrer_Directorio_Recepcion()
+        Assert.Single(IO.Directory.GetFiles("/Drasara/Carrusel/F26/Descartados/040000"))
+
+        Dim sOtros As String = ""
+        For i = 7601 To 7650
+            sOtros &= "<result game-id=""" & i & """ period=""PreMatch"" match-status=""PRE-MATCH"" />"
+        Next
+        Sql("UPDATE Calendario SET ResLoc = 2 WHERE idCompe = 7001 AND idCal = 7001")
+        Sql("INSERT INTO Carrusel (idCarrusel, idCompe, idCal, idAccion, Parte, Minuto, Segundo, idEquipo, idJugador, nbJugador, idJugadorElvitra, idEstado) VALUES " &
+            "(7901, 7001, 7001, 1, 1, 10, 0, 7001, 7001, 'Ruiz', 7401, 0), (7902, 7001, 7001, 1, 1, 30, 0, 7001, 7001, 'Ruiz', 7401, 0)")
+        IO.File.WriteAllText("/Drasara/Carrusel/F26/F26_007101_20240101_FRfootball_FC20240101_T000001_football_results.xml",
+                             sFeed.Replace("<results comp-id=""7101"">", "<results comp-id=""7101"">" & sOtros))
+        frm.F26_Recorrer_Directorio_A_Procesar()
+        Assert.Equal("1-0-3", CStr(Valor("SELECT CONCAT(ResLoc, '-', ResVis, '-', idEstado) FROM Calendario WHERE idCompe = 7001 AND idCal = 7001")))
+        Assert.Equal("1-1-7", CStr(Valor("SELECT CONCAT(ResLoc, '-', ResVis, '-', idEstado) FROM Calendario WHERE idCompe = 7001 AND idCal = 7002")))
+        Assert.Equal("7901:2", CStr(Valor("SELECT GROUP_CONCAT(idCarrusel, ':', Parte) FROM Carrusel WHERE idCompe = 7001 AND idCal = 7001 AND idAccion = 1 AND idEstado = 0")))
+        Cargar_Sql("db", "007_OECARRUSELELVITRAFUTBOL.sql")
+    End Sub
+
+    ''' <summary>Manual corrections on a match 2-0 with a goal and an own goal stored: state 6 (penalties); in frmGoles, with the
+    ''' calendar ticked, the goal's minute changed, the own goal deleted and a red card added for a visiting player.</summary>
+    <Fact>
+    Public Sub Manual_corrige_estado_goles_y_roja()
+        Dim frm = DirectCast(Arrancar(False), frmChequear)
+        Sql("UPDATE Calendario SET ResLoc = 2 WHERE idCompe = 7001 AND idCal = 7001")
+        Sql("INSERT INTO Carrusel (idCarrusel, idCompe, idCal, idAccion, Parte, Minuto, Segundo, idEquipo, idJugador, nbJugador, idCalElvitra, idEstado) VALUES " &
+            "(7901, 7001, 7001, 1, 1, 10, 0, 7001, 7001, 'Ruiz', 0, 0), (7902, 7001, 7001, 3, 1, 20, 0, 7001, 7002, 'Gómez', 0, 0)")
+        frm.btnPartidos.PerformClick()
+        Responder(Sub() Clic(frm.dgvPar, 0, COL_PAR_BTNEST, "OnCellContentClick"),
+                  Sub(dlg)
+                      DirectCast(dlg, frmEstado).cbEst.SelectedIndex = 6
+                      DirectCast(dlg, frmEstado).btnAceptar.PerformClick()
+                  End Sub)
+        Assert.Equal(6, CInt(Valor("SELECT idEstado FROM Calendario WHERE idCompe = 7001 AND idCal = 7001")))
+
+        Responder(Sub() Clic(frm.dgvPar, 0, COL_PAR_RES, "OnCellContentClick"),
+                  Sub(dlg)
+                      Dim gol = DirectCast(dlg, frmGoles)
+                      Dim Pulsar = Sub(sIdCrr As String, iCol As Integer)
+                                       Dim iFila = (From r As DataGridViewRow In gol.dgvGoles.Rows Where CStr(r.Cells(COL_GOL_PAR_IDCRR).Value) = sIdCrr Select r.Index).First()
+                                       gol.dgvGoles.CurrentCell = gol.dgvGoles(iCol, iFila)
+                                       Clic(gol.dgvGoles, iFila, iCol)
+                                       gol.chkCAL.Checked = True
+                                   End Sub
+                      Pulsar("7901", COL_GOL_PAR_BTNMOD)
+                      gol.cbMin.Value = 15
+                      gol.btnModificar.PerformClick()
+                      Pulsar("7902", COL_GOL_PAR_BTNDEL)
+                      gol.btnEliminar.PerformClick()
+                      Pulsar("0", COL_GOL_PAR_BTNMOD)
+                      gol.cbAcc.SelectedIndex = 3
+                      gol.cbEqu.SelectedIndex = 1
+                      gol.cbJug.SelectedIndex = 0
+                      gol.cbPar.SelectedIndex = 0
+                      gol.cbMin.Value = 30
+                      gol.btnAñadir.PerformClick()
+                  End Sub)
+        Assert.Equal("1-0", CStr(Valor("SELECT CONCAT(ResLoc, '-', ResVis) FROM Calendario WHERE idCompe = 7001 AND idCal = 7001")))
+        Assert.Equal("1:Ruiz:7001:15,2:Gómez:7002:30", CStr(Valor("SELECT GROUP_CONCAT(CONCAT(idAccion, ':', nbJugador, ':', idEquipo, ':', Minuto) ORDER BY idAccion) FROM Carrusel WHERE idCompe = 7001 AND idCal = 7001 AND idAccion < 1000 AND idEstado = 0")))
+        Cargar_Sql("db", "007_OECARRUSELELVITRAFUTBOL.sql")
+    End Sub
+
 End Class
