@@ -166,8 +166,8 @@ Public Class frmChequear
         'marcamos o desmarco todas
 
         For iCon = 0 To dgvCompe.RowCount - 1
-            ' Overwrites every row's tick, discarding individual choices.
-            dgvCompe.Item(COL_COM_ACT, iCon).Value = chkMarcar.Checked
+            ' Overwrites every row's tick, discarding individual choices. Rows without teams stay unticked.
+            dgvCompe.Item(COL_COM_ACT, iCon).Value = chkMarcar.Checked AndAlso Trim(dgvCompe.Item(COL_COM_LSTEQU, iCon).Value) <> ""
         Next
 
     End Sub
@@ -907,6 +907,8 @@ Public Class frmChequear
             dgvPar.Item(COL_PAR_CAMEST, I).Style.BackColor = Color.White
 
             IdEstado = 0
+            ResLoc = CShort(dgvPar.Item(COL_PAR_RESL, I).Value)
+            ResVis = CShort(dgvPar.Item(COL_PAR_RESV, I).Value)
             sHoraSacada = ""
             sPartido = dgvPar.Item(COL_PAR_LOC, I).Value + " - " + dgvPar.Item(COL_PAR_VIS, I).Value
 
@@ -942,7 +944,7 @@ Public Class frmChequear
             End If
 
             ' comparamos el estado
-            If IdEstado <> CShort(dgvPar.Item(COL_PAR_IDEST, I).Value) Then
+            If IdEstado >= 0 AndAlso IdEstado <> CShort(dgvPar.Item(COL_PAR_IDEST, I).Value) Then
                 dgvPar.Item(COL_PAR_CAMEST, I).Style.BackColor = Color.Yellow
                 dgvPar.Item(COL_PAR_EST, I).Value = sHoraSacada
                 dgvPar.Item(COL_PAR_IDEST, I).Value = IdEstado
@@ -1149,8 +1151,8 @@ Public Class frmChequear
         rsCrr.Fields("idDeleted").Value = 0
         rsCrr.Fields("idEstado").Value = 0
 
-        ' idAccion is 1000 plus the chosen state for states 1 to 5 and 7, while state 6 writes
-        ' 1005. States 6 and 7 leave Parte at its initialized value.
+        ' idAccion is 1000 plus the chosen state for states 1 to 7. States 6 and 7 leave Parte at
+        ' its initialized value.
         Select Case iEstadoNuevo
             Case 1
                 rsCrr.Fields("Parte").Value = 1
@@ -1178,7 +1180,7 @@ Public Class frmChequear
                 rsCrr.Fields("Minuto").Value = 1
                 rsCrr.Fields("Segundo").Value = 0
             Case 6
-                rsCrr.Fields("idAccion").Value = 1005
+                rsCrr.Fields("idAccion").Value = 1006
                 rsCrr.Fields("Minuto").Value = 1
                 rsCrr.Fields("Segundo").Value = 0
             Case 7
