@@ -126,8 +126,16 @@ Public Class frmEstado
                     Exit Sub
                 End If
 
+                Dim iCOMPROBAR As Short
+                If Not Short.TryParse(Mid$(txtHora_MAS.Text, 1, 2), iCOMPROBAR) OrElse Not Short.TryParse(Mid$(txtHora_MAS.Text, 3, 4), iCOMPROBAR) Then
+                    MsgBox("DEBE INDICAR LA HORA DE COMIENZO DEL PARTIDO CON 4 DÍGITOS", MsgBoxStyle.Exclamation, "")
+                    cbEst.SelectedIndex = -1
+                    cbEst.Text = ""
+                    Exit Sub
+                End If
+
                 ' Mid$ from position 3 takes the rest of the text. For "2030": 20*3600 + 30*60 =
-                ' 73800 s. Non-digits make CShort throw.
+                ' 73800 s. Text that is not numeric is rejected above.
                 iSEGUNDOS_PARTIDO = CShort(Mid$(txtHora_MAS.Text, 1, 2)) * 3600
                 iSEGUNDOS_PARTIDO += CShort(Mid$(txtHora_MAS.Text, 3, 4)) * 60
 
