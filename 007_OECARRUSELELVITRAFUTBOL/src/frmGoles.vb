@@ -1,5 +1,7 @@
 Public Class frmGoles
 
+    Private bErrorResultado As Boolean
+
     Private Sub frmGoles_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
 
         Me.Top = frmCHK.Top + (frmCHK.Height - Me.Height) / 2
@@ -91,7 +93,7 @@ Public Class frmGoles
             ' The state code is used as an index into array_EST_GS for the label shown.
             Me.dgvGoles(COL_GOL_JOR_EST, Me.dgvGoles.Rows.Count - 1).Value = Trim(array_EST_GS(rsCal.Fields("idEstado").Value))
             Me.dgvGoles.Rows(Me.dgvGoles.Rows.Count - 1).DefaultCellStyle = amarillo_CellStyle
-            Me.dgvGoles.Rows(Me.dgvGoles.Rows.Count - 1).Cells(3).InheritedStyle.BackColor = Color.Red
+            Me.dgvGoles.Rows(Me.dgvGoles.Rows.Count - 1).Cells(3).Style.BackColor = Color.Red
             ' Each match row is followed straight away by its active goals and red cards.
             Call Sacar_Partidos_Calendario_Goleadores(rsCal)
             rsCal.MoveNext()
@@ -825,6 +827,7 @@ Public Class frmGoles
             MsgBox("ERROR. No encuentra el Gol con ID " & Trim(Me.dgvGoles(COL_GOL_PAR_IDCRR, iLineaGol).Value), MsgBoxStyle.Critical, "")
             rsGol.Close()
             rsGol = Nothing
+            Exit Sub
         End If
 
         rsGol.Fields("idEstado").Value = 999
@@ -838,9 +841,9 @@ Public Class frmGoles
                                         "-ELVITRA-BAJA_MANUAL-" & Nid_Usuario & "-" & Maquina
 
         sNbJug = Trim(rsGol.Fields("nbJugador").Value)
-        ' Read before the recordset is closed. The team is taken from the combo, not from the
-        ' stored row.
-        idEquipo = Trim(Me.cbEqu.Items(cbEqu.SelectedIndex).indice)
+        ' Read before the recordset is closed. The team is taken from the stored row, not from
+        ' the combo.
+        idEquipo = rsGol.Fields("idEquipo").Value
 
         rsGol.Update()
         rsGol.Close()
@@ -933,6 +936,7 @@ Public Class frmGoles
             MsgBox("ERROR. No encuentra el Gol con ID " & Trim(Me.dgvGoles(COL_GOL_PAR_IDCRR, iLineaGol).Value), MsgBoxStyle.Critical, "")
             rsCrrUpd.Close()
             rsCrrUpd = Nothing
+            Exit Sub
         End If
 
         sql = "SELECT * FROM Carrusel"
@@ -973,9 +977,12 @@ Public Class frmGoles
                 sDescrip = "Gol Propia Puerta"
             Case COD_ACCION_TARJETA_ROJA
                 iReoc = COD_ACCION_ELIMINAR_ACCION_ROJA
-                idEquipo = Me.cbEqu.Items(cbEqu.SelectedIndex).indice2
+                idEquipo = Me.cbEqu.Items(cbEqu.SelectedIndex).indice
                 sDescrip = "Tarjeta Roja"
         End Select
+
+        rsCrrNew.Fields("idAccion").Value = Trim(Me.cbAcc.Items(cbAcc.SelectedIndex).indice)
+        rsCrrNew.Fields("idEquipo").Value = Trim(idEquipo)
 
         Select Case cbOpcJug.SelectedItem.indice
             Case 4
@@ -1013,6 +1020,10 @@ Public Class frmGoles
         '   ACTUALIZAR CALENDARIO    ACTUALIZAR CALENDARIO
         '--------------------------------------------------------------------------------------
         sDesPar = String.Format("{0:00000}", CInt(frmCHK.dgvPar(COL_PAR_IDCOMPE, iLineaParti).Value))
+        ' The original goal is taken off first, from the team stored in its row.
+        If chkCAL.Checked = True And rsCrrUpd.Fields("idAccion").Value <> COD_ACCION_TARJETA_ROJA Then
+            bActuPosiCla = Actualizar_Calendario_MySQL(frmCHK.dgvPar(COL_PAR_IDCOMPE, iLineaParti).Value, rsCrrUpd.Fields("idEquipo").Value, -1)
+        End If
         Select Case cbAcc.Items(cbAcc.SelectedIndex).indice
             Case COD_ACCION_TARJETA_ROJA
                 iReoc = COD_ACCION_ELIMINAR_ACCION_ROJA
@@ -1021,7 +1032,7 @@ Public Class frmGoles
                     iReoc = COD_ACCION_ELIMINAR_ACCION_GOL
                     ' +1 goes to the team chosen now, using idEquipo worked out from the action
                     ' above.
-                    bActuPosiCla = Actualizar_Calendario_MySQL(frmCHK.dgvPar(COL_PAR_IDCOMPE, iLineaParti).Value, idEquipo, 1)
+                    bActuPosiCla = Actualizar_Calendario_MySQL(frmCHK.dgvPar(COL_PAR_IDCOMPE, iLineaParti).Value, idEquipo, 1) Or bActuPosiCla
                 Else
                     iReoc = COD_ACCION_BORRADO_NO_MARCA_RESULTADO
                 End If
@@ -1074,11 +1085,11 @@ Public Class frmGoles
         sDescOri &= " ]"
         Call Grabar_Log_Goleadores(sDescOri)
 
-        Select Case idEquiOri
+        Select Case cbAcc.Items(cbAcc.SelectedIndex).indice
             Case COD_ACCION_TARJETA_ROJA
-                sDescOri = "-MODIF-BAJA-T.ROJA-MANUAL-"
+                sDescOri = "-MODIF-ALTA-T.ROJA-MANUAL-"
             Case Else
-                sDescOri = "-MODIF-BAJA-GOL-MANUAL-"
+                sDescOri = "-MODIF-ALTA-GOL-MANUAL-"
         End Select
         sDescOri += frmCHK.dgvPar(COL_PAR_LOC, iLineaParti).Value + " - "
         sDescOri += frmCHK.dgvPar(COL_PAR_VIS, iLineaParti).Value
@@ -1169,13 +1180,13 @@ Public Class frmGoles
                 idEquipo = Me.cbEqu.Items(cbEqu.SelectedIndex).indice
                 sDescrip = "Gol Tanda de Penaltis"
             Case COD_ACCION_GOL_PROPIA_PUERTA
-                ' For own goals and red cards the record stores indice2, the opponent of the team
+                ' For own goals the record stores indice2, the opponent of the team
                 ' picked in cbEqu. The own-goal branch in dgvGoles_CellClick depends on this and
                 ' selects the team that differs from the stored one.
                 idEquipo = Me.cbEqu.Items(cbEqu.SelectedIndex).indice2
                 sDescrip = "Gol Propia Puerta"
             Case COD_ACCION_TARJETA_ROJA
-                idEquipo = Me.cbEqu.Items(cbEqu.SelectedIndex).indice2
+                idEquipo = Me.cbEqu.Items(cbEqu.SelectedIndex).indice
                 sDescrip = "Tarjeta Roja"
         End Select
 
@@ -1562,6 +1573,11 @@ Public Class frmGoles
 
         bCambio = Actualizar_Resultado_MySQL(frmCHK.dgvPar(COL_PAR_IDCOMPE, iLineaParti).Value)
 
+        If bErrorResultado = True Then
+            MsgBox("ERROR. NO SE HA PODIDO ACTUALIZAR EL RESULTADO", MsgBoxStyle.Critical, "")
+            Exit Sub
+        End If
+
         Call Marcar_Ficheros_Xml(frmCHK.dgvPar(COL_PAR_IDCOMPE, iLineaParti).Value, iReoc, 0, bCambio)
 
         Call Sacar_Ficheros_Xml(frmCHK.lstXmlGen)
@@ -1623,6 +1639,7 @@ Public Class frmGoles
         ' The catch block leaves this initial True in place, so any failure still reports a change
         ' to the caller.
         Actualizar_Resultado_MySQL = True
+        bErrorResultado = False
 
         Try
 
@@ -1708,6 +1725,18 @@ Public Class frmGoles
                 Call Enviar_Correo_MySQL("[Carrusel elvitra] Error en la llamada A Actualizar_Calendario_MySQL", sDesc)
             Catch
             End Try
+
+            bErrorResultado = True
+            Try
+                If rsCal IsNot Nothing AndAlso rsCal.State = ADODB.ObjectStateEnum.adStateOpen Then
+                    If rsCal.EditMode <> ADODB.EditModeEnum.adEditNone Then
+                        rsCal.CancelUpdate()
+                    End If
+                    rsCal.Close()
+                End If
+            Catch
+            End Try
+            rsCal = Nothing
         End Try
 
     End Function
