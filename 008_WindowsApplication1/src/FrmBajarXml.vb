@@ -79,9 +79,11 @@ Public Class FrmBajarXml
                     Me.CbFases.Visible = True
                     Me.CbJornada.Visible = True
                     Me.FrameJ.Text = "Selecciona Fase - Jornada"
+                    Me.FrameJ.Visible = True
                     Me.DateTimePicker1.Visible = True
                 Case 3 ' son partidos
                     Me.Frame4.Visible = True
+                    Me.LstPar.Visible = True
                     Me.DateTimePicker1.Visible = False
                     Me.FrameJ.Visible = False
                     BajarArchivoTipoCompeticion(lIdCElvitraSel, iTemporadaSel, "f1")
@@ -148,9 +150,11 @@ Public Class FrmBajarXml
 
     Private Sub CbJornada_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CbJornada.SelectedIndexChanged
         If Me.CbJornada.SelectedIndex > -1 Then
+            Dim sFase As String = ""
+            If Me.CbFases.SelectedIndex > -1 Then sFase = Me.CbFases.SelectedItem.indicealfa
             Me.LstPar.Visible = True
             Me.BtnAceptar.Visible = True
-            DSListarPartidos(Me.LstPar, "", "", "")
+            DSListarPartidos(Me.LstPar, "", sFase, Me.CbJornada.SelectedItem.indicealfa)
         End If
     End Sub
 
