@@ -51,8 +51,8 @@ Public Class FrmCasarArbitros
     Sub CasarPresidentesEntrenadores()
 
         Dim rc As ADODB.Recordset
-        Dim rcElvitra As ADODB.Recordset
-        Dim rw As ADODB.Recordset
+        Dim rcElvitra As ADODB.Recordset = Nothing
+        Dim rw As ADODB.Recordset = Nothing
         Dim mySQL As String
         Dim msg As String
         Dim nbGarbeto As String
@@ -74,6 +74,7 @@ Public Class FrmCasarArbitros
         rc = New ADODB.Recordset
         rc.Open(mySQL, bdMySQL)
 
+        Try
         While rc.EOF = False
 
             ' Entrenador
@@ -100,7 +101,7 @@ Public Class FrmCasarArbitros
                 iResp = MsgBoxResult.No
                 If UCase(nbGarbeto) = UCase(nbElvitra) Then
                     iResp = MsgBoxResult.Yes
-                ElseIf InStr(UCase(nbElvitra), UCase(nbGarbeto)) <> 0 Then
+                ElseIf nbGarbeto <> "" AndAlso InStr(UCase(nbElvitra), UCase(nbGarbeto)) <> 0 Then
                     iResp = MsgBoxResult.Yes
                 Else
                     iResp = MsgBox("NbGarbeto = " & Trim(nbGarbeto) & ", ---  nbElvitra = " & Trim(nbElvitra) & ". ¿Casar?", MsgBoxStyle.YesNo, "Atención")
@@ -123,6 +124,8 @@ Public Class FrmCasarArbitros
 
             End If
 
+            rcElvitra.Close()
+
             ' Presidente
             mySQL = "SELECT TCO.team_id, TCO.coach_id, COA.id,  COA.coach_first_name, COA.coach_middle_name, COA.coach_last_name FROM Team_Coach TCO, Coach COA"
             mySQL = mySQL & " WHERE TCO.team_id = " & Trim(rc.Fields("idEquipoElvitra").Value)
@@ -142,7 +145,7 @@ Public Class FrmCasarArbitros
                 iResp = MsgBoxResult.No
                 If UCase(nbGarbeto) = UCase(nbElvitra) Then
                     iResp = MsgBoxResult.Yes
-                ElseIf InStr(UCase(nbElvitra), UCase(nbGarbeto)) <> 0 Then
+                ElseIf nbGarbeto <> "" AndAlso InStr(UCase(nbElvitra), UCase(nbGarbeto)) <> 0 Then
                     iResp = MsgBoxResult.Yes
                 Else
                     iResp = MsgBox("NbGarbeto = " & Trim(nbGarbeto) & ", ---  nbElvitra = " & Trim(nbElvitra) & ". ¿Casar?", MsgBoxStyle.YesNo, "Atención")
@@ -164,6 +167,8 @@ Public Class FrmCasarArbitros
             End If
 
 
+            rcElvitra.Close()
+
             rc.MoveNext()
 
         End While
@@ -171,6 +176,11 @@ Public Class FrmCasarArbitros
 
         rc.Close()
         rc = Nothing
+        Finally
+            If rw IsNot Nothing AndAlso rw.State <> ADODB.ObjectStateEnum.adStateClosed Then rw.Close()
+            If rcElvitra IsNot Nothing AndAlso rcElvitra.State <> ADODB.ObjectStateEnum.adStateClosed Then rcElvitra.Close()
+            If rc IsNot Nothing AndAlso rc.State <> ADODB.ObjectStateEnum.adStateClosed Then rc.Close()
+        End Try
 
         ' The message shows the number of links written in this run.
         msg = "Fin de proceso, Casados: " & Trim(iCasados)
