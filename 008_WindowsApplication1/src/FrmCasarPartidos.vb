@@ -92,6 +92,13 @@ Public Class FrmCasarPartidos
         CargarPartidosF1(sPath)
         StrAux = ""
         DSListarPartidosListBox(Lst2, StrAux, StrAux, StrAux)
+        If iTipo = 1 Then
+            For i As Integer = Lst2.Items.Count - 1 To 0 Step -1
+                If CheckIfPartidoCasado_MySQl(Lst2.Items(i).indice) Then
+                    Lst2.Items.RemoveAt(i)
+                End If
+            Next
+        End If
     End Sub
 
     Public Function CheckIfPartidoCasado_MySQl(ByVal idParElvitra As Long) As Boolean
