@@ -26,6 +26,9 @@ Public Class FrmConfiguracion
 
         ' Requires a selected server. A different server is loaded and reopened; the same server
         ' is reopened only when not already open.
+        If Me.CbServidores.SelectedItem Is Nothing Then
+            Exit Sub
+        End If
         If Me.CbServidores.SelectedItem.indice <> StrServidorBDActivo.idServidor Then
             GetDatosServidorBDMySql(CShort(Me.CbServidores.SelectedItem.indice))
             bBaseElvitraAbierta = AbrirBaseElvitra()
