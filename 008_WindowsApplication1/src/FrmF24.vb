@@ -67,6 +67,7 @@ Public Class FrmF24
                         Me.BtnQuitar.Visible = True
                     Else
                         Me.Cb2.Visible = True
+                        Me.Lb2.Visible = True
                         Me.Lb2.Text = "Day"
                         Me.Cb2.Items.Clear()
                         Me.Cb2.Items.Add(New ELista("All", 0, ""))
@@ -210,6 +211,7 @@ Public Class FrmF24
                     bCopiarFicheros = False
                 End If
             Else
+                bObtenerFicheros = False
                 bCopiarFicheros = False
             End If
         Else
