@@ -49,8 +49,8 @@ Public Class FrmImportar
                             Me.DG1.Rows.Add(Row)
                             i = i + 1
                         End If
-                        Me.DG1.AllowUserToAddRows = False
                     Next
+                    Me.DG1.AllowUserToAddRows = False
 
                 Case 2003
                     Me.Text = "Importing F24 files"
@@ -65,8 +65,8 @@ Public Class FrmImportar
                             Me.DG1.Rows.Add(Row)
                             i = i + 1
                         End If
-                        Me.DG1.AllowUserToAddRows = False
                     Next
+                    Me.DG1.AllowUserToAddRows = False
             End Select
         End If
     End Sub
@@ -153,6 +153,7 @@ Public Class FrmImportar
                 ' loop.
                 Globales.bd2 = New DaoBase
                 Globales.bdOPGSCal = Globales.bd2.OpenDatabase(Globales.DiscoBase & "\" & "Drasara\BasesDatos\PrivoTecCalendarios.mdb")
+                Try
                 For i = 0 To Me.DG1.RowCount - 1
                     Fichero = Trim(Me.DG1.Rows(i).Cells(0).Value)
                     CargarFicheroEventos(Fichero, Fichero, 1)
@@ -172,8 +173,11 @@ Public Class FrmImportar
                         DG1.Rows(i).Cells(1).Value = "Error moviendo a procesados"
                     End Try
                 Next
+                Finally
                 Globales.bd2.CloseDatabase(Globales.bdOPGSCal)
                 Globales.bd2 = Nothing
+                Me.Cursor = Cursors.Default
+                End Try
         End Select
         Me.Cursor = Cursors.Default
         MsgBox("Archivos procesados", MsgBoxStyle.Information, "Atención")
