@@ -422,10 +422,10 @@ Salida_Sacar_Equipo_Nombre:
         ' When several local teams share the feed id, only the first row returned is used.
         If rec.EOF = False Then
             array_EQUIPOS(ind).NIDGS = rec.Fields("idEquipo").Value
-            array_EQUIPOS(ind).NOMGS = rec.Fields("nbEquipo").Value
-            array_EQUIPOS(ind).CESTGS = rec.Fields("idEstadio").Value
-            array_EQUIPOS(ind).NESTGS = rec.Fields("nbEstadio").Value
-            array_EQUIPOS(ind).PAIS = rec.Fields("Pais").Value
+            If Not IsDBNull(rec.Fields("nbEquipo").Value) Then array_EQUIPOS(ind).NOMGS = rec.Fields("nbEquipo").Value
+            If Not IsDBNull(rec.Fields("idEstadio").Value) Then array_EQUIPOS(ind).CESTGS = rec.Fields("idEstadio").Value
+            If Not IsDBNull(rec.Fields("nbEstadio").Value) Then array_EQUIPOS(ind).NESTGS = rec.Fields("nbEstadio").Value
+            If Not IsDBNull(rec.Fields("Pais").Value) Then array_EQUIPOS(ind).PAIS = rec.Fields("Pais").Value
         End If
 
         rec.Close()
@@ -799,6 +799,7 @@ Salir_Graba:
 
         Me.Cursor = Cursors.WaitCursor
 
+        btnCargarCal.Enabled = False
         Sacar_Calendario_Elvitra()
 
         iNumPartidos = 0
@@ -835,8 +836,6 @@ Salir_Graba:
                     MsgBox("ESTA COMPETICIÓN YA TIENE CALENDARIO", MsgBoxStyle.Exclamation, "")
             End Select
         End If
-
-        btnCargarCal.Enabled = True
 
     End Sub
 

@@ -40,6 +40,21 @@ Public Class ElvitraTests
         Assert.Equal(808001, CInt(Valor("SELECT idCalElvitra FROM Calendario WHERE idCompe = 8001 AND idCal = 1")))
     End Sub
 
+    ''' <summary>Casar a mano lists only the feed games not yet paired: game 808001, already the fixture's, is not offered again.</summary>
+    <Fact>
+    Public Sub Casar_a_mano_no_ofrece_los_partidos_del_feed_ya_casados()
+        Recargar()
+        Sql("UPDATE Calendario SET idCalElvitra = 808001 WHERE idCompe = 8001 AND idCal = 1")
+        Dim ofrecidos As New List(Of Integer)
+        ConFeed(Sub() Responder(Sub() EnDialogo(Of FrmCasarPartidos)(
+            Sub() Lista(3013, 8001).Close(),
+            Sub(f)
+                Application.DoEvents()
+                ofrecidos.AddRange(f.Lst2.Items.Cast(Of Object).Select(Function(i) CInt(i.indice)))
+            End Sub)))
+        Assert.DoesNotContain(808001, ofrecidos)
+    End Sub
+
     ''' <summary>Bajar archivos Xml (FrmBajarXml): match files of a competition's game, saved under its season and type.</summary>
     <Fact>
     Public Sub Bajar_xml_guarda_los_archivos_del_partido_elegido()
@@ -69,13 +84,44 @@ Public Class ElvitraTests
         Dim texto = ""
         ConFeed(Sub() texto = Responder(Sub() EnDialogo(Of FrmImportarCal)(
             Sub() Lista(3120, 8002).Close(),
-            Sub(f)
-                f.cbTipoPartidos.SelectedIndex = f.cbTipoPartidos.Items.Cast(Of Object).ToList.FindIndex(Function(i) i.indice = 8001)
-                f.btnCargar.PerformClick()
-                f.btnCargarCal.PerformClick()
-            End Sub)))
+            AddressOf Cargar_y_grabar_calendario)))
         Assert.Contains("número de partidos dados de alta 1", texto)
         Assert.Equal("8001-8002-1", CStr(Valor("SELECT CONCAT(idLoc, '-', idVis, '-', Jornada) FROM Calendario WHERE idCompe = 8002 AND idCalElvitra = 808001")))
+    End Sub
+
+    ''' <summary>Importar calendario of a home team with no stadium (idEstadio 0: the join gives a null name): the calendar loads and is written.</summary>
+    <Fact>
+    Public Sub Importar_calendario_de_un_equipo_sin_estadio()
+        Recargar()
+        Sql("UPDATE Equipos SET idEstadio = 0 WHERE idEquipo = 8001")
+        Try
+            Dim texto = ""
+            ConFeed(Sub() texto = Responder(Sub() EnDialogo(Of FrmImportarCal)(
+                Sub() Lista(3120, 8002).Close(),
+                AddressOf Cargar_y_grabar_calendario)))
+            Assert.Contains("número de partidos dados de alta 1", texto)
+            Assert.Equal("8001-8002", CStr(Valor("SELECT CONCAT(idLoc, '-', idVis) FROM Calendario WHERE idCompe = 8002 AND idCalElvitra = 808001")))
+        Finally
+            Sql("UPDATE Equipos SET idEstadio = 8001 WHERE idEquipo = 8001")
+        End Try
+    End Sub
+
+    ''' <summary>FrmImportarCal, once its start (Activated) has shown the feed competition: the feed's games loaded, then saved.</summary>
+    Private Sub Cargar_y_grabar_calendario(f As FrmImportarCal)
+        For i = 1 To 100
+            If f.txtIdCompeOP.Text <> "" Then Exit For
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        Next
+        f.cbTipoPartidos.SelectedIndex = f.cbTipoPartidos.Items.Cast(Of Object).ToList.FindIndex(Function(i) i.indice = 8001)
+        f.btnCargar.PerformClick()
+        f.btnCargarCal.PerformClick()
+    End Sub
+
+    ''' <summary>A shot high (y over 42.0) between 45.2 and 48.2 of the goal width is zone 11, the mirror of zone 9.</summary>
+    <Fact>
+    Public Sub Zona_de_porteria_11_de_un_remate_alto()
+        Assert.Equal(11S, GetZonaPorteriaConCoordenadasElvitra(470, 450))
     End Sub
 
     ''' <summary>Datos gráfico (3141): the F24 of each checked match gives per-team figures in PartidosFutbol.</summary>
