@@ -330,6 +330,9 @@ Public Class FrmLst
                                 End If
                             Catch ex As Exception
                                 WriteLog("Error generando: " & sNbBaseGenerando & ". Error: " & ex.ToString(), 1)
+                                If bdPartidoADO IsNot Nothing AndAlso bdPartidoADO.State = ADODB.ObjectStateEnum.adStateOpen Then
+                                    bdPartidoADO.Close()
+                                End If
                             End Try
 
                         End If
