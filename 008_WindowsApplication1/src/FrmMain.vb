@@ -312,6 +312,7 @@ Public Class FrmMain
 
         DirectorioOrigen = DiscoBase & "\Drasara\Partidos\" & String.Format("{0:00000}", CodCompeticionOrigen)
         DirectorioDestino = DiscoBase & "\Drasara\Partidos\" & String.Format("{0:00000}", CodCompeticionDestino)
+        If My.Computer.FileSystem.DirectoryExists(DirectorioOrigen) = False Then Exit Sub
         If My.Computer.FileSystem.DirectoryExists(DirectorioDestino) = False Then _
             My.Computer.FileSystem.CreateDirectory(DirectorioDestino)
 
@@ -336,6 +337,7 @@ Public Class FrmMain
                 My.Computer.FileSystem.CopyFile(sArchivo, DirectorioDestino & "\" & sNombreArchivo, True)
             Catch ex As Exception
                 WriteLog("No se ha podido copiar " & sArchivo & " en " & DirectorioDestino & "\" & sNombreArchivo, 1)
+                Continue For
             End Try
             CambiarBasePartido(DirectorioDestino & "\" & sNombreArchivo, CodCompeticionOrigen, CodCompeticionDestino)
         Next
@@ -394,9 +396,9 @@ Public Class FrmMain
 
         Dim cmd As New MySQLCommand()
         cmd.Connection = DBCon
-        ' Birth date comes back prefixed with "F". The query is limited to one player id.
+        ' Birth date comes back prefixed with "F".
         cmd.CommandText = "SELECT id, CONCAT('F', birth_date), player_known_name, player_first_name, player_last_name, height, weight, preferred_foot, affiliation_id" _
-                & " FROM Player WHERE id = 167404"
+                & " FROM Player"
         cmd.CommandType = CommandType.Text
 
         Try
@@ -415,6 +417,8 @@ Public Class FrmMain
             r = Nothing
         Catch ex As Exception
 
+        Finally
+            If r IsNot Nothing Then r.Close()
         End Try
     End Sub
 
