@@ -78,7 +78,7 @@ Module Globales
     ''' argument. {dbpath} and {xmlpath} are literal text and must be replaced before the line is
     ''' run.
     ''' </summary>
-    Public Const COMMAND_LINE_BY_DEFAULT As String = "--database=""{dbpath}"" --feed = ""{xmlpath}"""
+    Public Const COMMAND_LINE_BY_DEFAULT As String = "--database=""{dbpath}"" --feed=""{xmlpath}"""
     Public F24URL As String
     Public ProgramParser As String
     Public CommandLineModel As String
