@@ -112,11 +112,12 @@ Partial Module MdlEventos
             If BorrarJugada(bdTmp, CInt(rs.Fields("IDjugada").Value)) = True Then
 
                 WriteLogPartido("Info.: CheckAcciones, The move (ID: " + Trim(CStr(IDJugada)) + ") has been deleted because it has an invalid Back Number (Dor = " + Trim(CStr(Dor)) + ")", 1)
+                rs.Close()
+                rs = bdTmp.OpenRecordset(sSql, DAO.RecordsetTypeEnum.dbOpenDynaset)
             Else
                 Ok = False
+                rs.MoveNext()
             End If
-
-            rs.MoveNext()
         Loop
         rs.Close()
 
@@ -227,7 +228,7 @@ Partial Module MdlEventos
                     sJugada(iAct).iDor = CShort(rsAlineacion.Fields("Dor").Value)
                     sJugada(iAct).iFl = CShort(rsAlineacion.Fields("Fl").Value)
                     sJugada(iAct).iPx = CShort(rsAlineacion.Fields("Px").Value)
-                    sJugada(iAct).iPx = CShort(rsAlineacion.Fields("Py").Value)
+                    sJugada(iAct).iPy = CShort(rsAlineacion.Fields("Py").Value)
                     sJugada(iAct).iRd = CShort(rsAlineacion.Fields("RDir").Value)
                     sJugada(iAct).iRes = CShort(rsAlineacion.Fields("Res").Value)
                     sJugada(iAct).iRx = CShort(rsAlineacion.Fields("Rx").Value)
@@ -389,7 +390,7 @@ Partial Module MdlEventos
             Try
                 My.Computer.FileSystem.CopyFile(szDirOriGen + sFicheroPOP, szDirDestino + sFicheroPOP, True)
             Catch ex As Exception
-                ArchivosErrores = "Error copiando " + szDirOriGen + sFicheroPOP + " a " + szDirDestino + sFicheroPOP + ". Err: " + ex.ToString + vbCrLf
+                ArchivosErrores = ArchivosErrores + "Error copiando " + szDirOriGen + sFicheroPOP + " a " + szDirDestino + sFicheroPOP + ". Err: " + ex.ToString + vbCrLf
             End Try
 
             If Trim(PathWebServer <> "") Then
@@ -405,7 +406,7 @@ Partial Module MdlEventos
             Try
                 My.Computer.FileSystem.CopyFile(szDirOriGen + sFicheroPOL, szDirDestino + sFicheroPOL, True)
             Catch ex As Exception
-                ArchivosErrores = "Error copiando " + szDirOriGen + sFicheroPOL + " a " + szDirDestino + sFicheroPOL + ". Err: " + ex.ToString + vbCrLf
+                ArchivosErrores = ArchivosErrores + "Error copiando " + szDirOriGen + sFicheroPOL + " a " + szDirDestino + sFicheroPOL + ". Err: " + ex.ToString + vbCrLf
             End Try
         End If
 
@@ -419,7 +420,7 @@ Partial Module MdlEventos
                 Try
                     My.Computer.FileSystem.CopyFile(szDirOriGen + sDocumentos(Contador), szDirDestino + sDocumentos(Contador), True)
                 Catch ex As Exception
-                    ArchivosErrores = "Error copiando " + szDirOriGen + sDocumentos(Contador) + " a " + szDirDestino + sDocumentos(Contador) + ". Err: " + ex.ToString + vbCrLf
+                    ArchivosErrores = ArchivosErrores + "Error copiando " + szDirOriGen + sDocumentos(Contador) + " a " + szDirDestino + sDocumentos(Contador) + ". Err: " + ex.ToString + vbCrLf
                 End Try
             Next
         End If
