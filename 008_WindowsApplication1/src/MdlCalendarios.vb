@@ -59,6 +59,8 @@ Module MdlCalendarios
         Else
             WriteLog("CasarCalendario: El archivo no es de calendario, no tiene nodo SoccerFeed: " & szFileCalendarioElvitra, 1)
             MsgBox("CasarCalendario: El archivo no es de calendario, no tiene nodo SoccerFeed: " & szFileCalendarioElvitra, 16, "Atención")
+            bdCal.CloseDatabase(bdCalendariosOP)
+            bdCal = Nothing
             Exit Sub
         End If
 
@@ -73,7 +75,7 @@ Module MdlCalendarios
         ' Only the leading run of MatchData children is processed. The walk stops at the first
         ' child with another name, so match nodes must come before any other child of
         ' SoccerDocument.
-        Do While XmlCalendario(iNodos).Name = "MatchData"
+        Do While iNodos < iNodosPartidos AndAlso XmlCalendario(iNodos).Name = "MatchData"
 
             'Tomar parejas de equipos del partido
             sGameRef = Trim(XmlCalendario(iNodos).SelectSingleNode("@uID").Value)
@@ -308,7 +310,9 @@ Module MdlCalendarios
                         rs.MoveNext()
                         reg += 1
                     Loop
-                    GetCodigoFaseFromElvitra_MySQL = rs.Fields("CodFase").Value
+                    If Not rs.EOF Then
+                        GetCodigoFaseFromElvitra_MySQL = rs.Fields("CodFase").Value
+                    End If
                     rs.Close()
             End Select
         End If
@@ -586,7 +590,9 @@ Module MdlCalendarios
                         rs.MoveNext()
                         reg += 1
                     Loop
-                    GetCodigoFaseFromElvitraRoundTypeNumeric_MySQL = rs.Fields("CodFase").Value
+                    If Not rs.EOF Then
+                        GetCodigoFaseFromElvitraRoundTypeNumeric_MySQL = rs.Fields("CodFase").Value
+                    End If
                     rs.Close()
             End Select
         End If
@@ -613,6 +619,7 @@ Module MdlCalendarios
 
         bdCal = New DaoBase()
         bdCalendariosOP = bdCal.OpenDatabase(DiscoBase & "\Drasara\BasesDatos\PrivoTecCalendarios.mdb")
+        bdC = Nothing
 
         ' Any failure while reading games stops the loop without a log entry. The databases are
         ' still closed afterwards.
@@ -651,9 +658,10 @@ Module MdlCalendarios
                 objComEq.CommandText = "SELECT name FROM Team WHERE id = " & Trim(dataReaderCalen("home_team"))
                 objComEq.CommandType = CommandType.Text
                 dataReaderEq = objComEq.ExecuteReader()
-                dataReaderEq.Read()
+                If dataReaderEq.Read() Then
 
-                CheckIfExisteEquipo(bdOPGS, dataReaderCalen("home_team"), dataReaderEq("name"))
+                    CheckIfExisteEquipo(bdOPGS, dataReaderCalen("home_team"), dataReaderEq("name"))
+                End If
 
                 dataReaderEq.Close()
                 dataReaderEq = Nothing
@@ -665,8 +673,9 @@ Module MdlCalendarios
                 objComEq.CommandText = "SELECT name FROM Team WHERE id = " & Trim(dataReaderCalen("away_team"))
                 objComEq.CommandType = CommandType.Text
                 dataReaderEq = objComEq.ExecuteReader()
-                dataReaderEq.Read()
-                CheckIfExisteEquipo(bdOPGS, dataReaderCalen("away_team"), dataReaderEq("name"))
+                If dataReaderEq.Read() Then
+                    CheckIfExisteEquipo(bdOPGS, dataReaderCalen("away_team"), dataReaderEq("name"))
+                End If
 
                 dataReaderEq.Close()
 
@@ -679,7 +688,7 @@ Module MdlCalendarios
         Catch x As Exception
         End Try
 
-        bdC.CloseDatabase(bdComp)
+        If Not bdC Is Nothing Then bdC.CloseDatabase(Globales.bdCompeticion)
         bdCal.CloseDatabase(bdCalendariosOP)
         bdCal = Nothing
         bdC = Nothing
