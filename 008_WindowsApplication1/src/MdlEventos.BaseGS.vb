@@ -35,6 +35,7 @@ Partial Module MdlEventos
             strPartidosActivos(IndiceStr).sPartido = ""
             WriteLog("El idPartidoElvitra = " & Trim(lIdParElvitra) & " no existe en el calendario", 1)
         End If
+        rs.Close()
     End Sub
     Public Sub DarDeBajaPartidoEnLaBasePartidos(ByVal szBasePartidos As String, ByVal szPartido As String)
         Dim bd As DAO.Database
