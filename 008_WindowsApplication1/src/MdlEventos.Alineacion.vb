@@ -369,6 +369,7 @@ Partial Module MdlEventos
         Else
             GetAliasFromDrasara = " "
         End If
+        rsdao.Close()
     End Function
 
 End Module
