@@ -375,8 +375,8 @@ Partial Module MdlEventos
     Public Function GetStateFromElvitraBase(ByVal idElvitraMatch As Integer, ByVal FicheroLog As String) As Short
         Dim GComando As New MySQLDriverCS.MySQLCommand
         Dim GComando1 As MySQLDriverCS.MySQLCommand
-        Dim GRecVar As IDataReader
-        Dim GRecVar1 As IDataReader
+        Dim GRecVar As IDataReader = Nothing
+        Dim GRecVar1 As IDataReader = Nothing
         Dim strSql As String
 
         ' La obtención de datos se realiza en bases de datos separadas. Por tanto, a efectos de no tener que 
@@ -457,6 +457,8 @@ Partial Module MdlEventos
                     GRecVar = Nothing
 
                 Catch ex As Exception
+                    If GRecVar1 IsNot Nothing Then GRecVar1.Close()
+                    If GRecVar IsNot Nothing Then GRecVar.Close()
                     ElvitraState = -1
                     ElvitraStateQualifier = -1
                     strEquipos(0).kit = 1
@@ -558,6 +560,7 @@ Partial Module MdlEventos
         Else
             GetNumeroJugadas = 0
         End If
+        GRec.Close()
 
     End Function
 
