@@ -393,6 +393,7 @@ Partial Module MdlEventos
                 ' Preparamos los datos del partido.
                 InicializarTablaEquipos(bd3, iCodEqLoc, iCodEqVis)
                 bd4.CloseDatabase(bd3)
+                bd3 = Nothing
                 bd4 = Nothing
                 WriteLog("Info: End process of create database" & DiscoBase & "\Drasara\BasesDatos\Partidos" & String.Format("{0:00000}", lCodCSel) & ".mdb", 2)
             Else
@@ -459,6 +460,7 @@ Partial Module MdlEventos
                         WriteLog(ex.ToString, 1)
                         MensajeError = "Calculando las estadisticas, GsEstMix: " & ex.ToString
                         CargarFicheroEventosMySql = 1
+                        iCodError = 1
                     End Try
                     szBaseCompeticion = DiscoBase & "\Drasara\BasesDatos\" & String.Format("{0:00000}", lCodCSel) & ".mdb"
 
@@ -491,14 +493,19 @@ Partial Module MdlEventos
                 MsgBox("The program " & ProgramParser & " doesn't exist", MsgBoxStyle.Critical, "")
             End If
 
-            CargarFicheroEventosMySql = 0
+            CargarFicheroEventosMySql = iCodError
 
         Catch ex As Exception
             CargarFicheroEventosMySql = 1
-            ' Every exception after the feed was loaded returns 1 with this same message, whatever
-            ' its cause.
-            WriteLog("The file " & szFile & " doesn't exist", 1)
-            szStringSQL = "The file " & szFile & " doesn't exist"
+            If bd3 IsNot Nothing Then
+                bd4.CloseDatabase(bd3)
+                bd3 = Nothing
+                bd4 = Nothing
+            End If
+            ' Every exception after the feed was loaded returns 1 with this message and the
+            ' exception details.
+            WriteLog("The file " & szFile & " doesn't exist. Err: " & ex.ToString, 1)
+            MensajeError = "The file " & szFile & " doesn't exist. Err: " & ex.ToString
             CargarFicheroEventosMySql = 1
         End Try
     End Function
