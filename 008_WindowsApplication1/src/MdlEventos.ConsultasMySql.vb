@@ -91,8 +91,8 @@ Partial Module MdlEventos
         ' Any error is swallowed, so a missing or locked table stays as it is and the caller is
         ' not told. The other tables in VaciarTablasDao are still tried, because each call has its
         ' own handler.
+        Dim rdTmp As DAO.Recordset = Nothing
         Try
-            Dim rdTmp As DAO.Recordset
             Dim sQ As String
             sQ = "SELECT * FROM " & Tabla
             rdTmp = bdTmp.OpenRecordset(sQ, DAO.RecordsetTypeEnum.dbOpenDynaset)
@@ -100,8 +100,10 @@ Partial Module MdlEventos
                 rdTmp.Delete()
                 rdTmp.MoveNext()
             End While
-            rdTmp.Close()
         Catch ex As Exception
+
+        Finally
+            If rdTmp IsNot Nothing Then rdTmp.Close()
 
         End Try
     End Sub
