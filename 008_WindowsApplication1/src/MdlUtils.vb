@@ -128,7 +128,7 @@ Module MdlUtils
             szIdTexto = szIdTexto & String.Format("{0:00}", objRstPel.Fields("Codigo3").Value)
             ' Zones are grouped into the last two digits. Zones outside these lists, and a zone
             ' with no value, all map to "00".
-            Select Case objRstPel.Fields("Zona").Value
+            Select Case If(IsDBNull(objRstPel.Fields("Zona").Value), 0, objRstPel.Fields("Zona").Value)
                 Case 7, 8, 12, 13
                     szIdTexto = szIdTexto & "01"
                 Case 9, 10, 11
