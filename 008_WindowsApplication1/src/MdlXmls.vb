@@ -133,13 +133,14 @@ Module MdlXmls
         Catch ex As Exception
 
             ' An unreadable file is deleted and replaced by the default one, which loses every
-            ' saved setting. Errors here are ignored.
+            ' saved setting. Errors here are logged and the setting is not saved.
             Try
                 My.Computer.FileSystem.DeleteFile(sFicheroCONFIG)
                 CrearArchivoConfiguracion(sFicheroCONFIG)
                 xmlConfig.Load(sFicheroCONFIG)
             Catch ex_2 As Exception
-
+                WriteLog("ERROR: SalvarParametroConfiguracion, No se pudo recrear el archivo de configuración. Err: " & ex_2.ToString, 1)
+                Exit Sub
             End Try
 
         End Try
@@ -168,7 +169,7 @@ Module MdlXmls
         szSalvar = Chr(239) & Chr(187) & Chr(191) & "<?xml version=""1.0"" encoding =""UTF-8"" standalone=""yes""?>"
         PrintLine(8, szSalvar)
 
-        szSalvar = "<Mirarix>"
+        szSalvar = "<OPTAES>"
         PrintLine(8, szSalvar)
 
         szSalvar = "<DG FN=""OPT_CNF_00001.Xml"" FG=""OPT_CNF_00001.Xml"" />"
@@ -186,7 +187,7 @@ Module MdlXmls
         szSalvar = "</F24>"
         PrintLine(8, szSalvar)
 
-        szSalvar = "</Mirarix>"
+        szSalvar = "</OPTAES>"
         PrintLine(8, szSalvar)
 
         FileClose(8)
