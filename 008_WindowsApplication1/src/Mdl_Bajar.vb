@@ -990,8 +990,9 @@ Module Mdl_Bajar
 
         szVis = ""
         Try
-            stream = System.IO.File.OpenWrite(szFile)
+            stream = System.IO.File.Create(szFile)
         Catch ex As Exception
+            MsgBox("SacarListadoExcelPartidos: No se ha podido abrir el archivo: " & szFile & ". Err:" & ex.ToString, MsgBoxStyle.Critical, "Atención")
             Exit Sub
         End Try
 
@@ -1066,8 +1067,9 @@ Module Mdl_Bajar
 
         szVis = ""
         Try
-            stream = System.IO.File.OpenWrite(szFile)
+            stream = System.IO.File.Create(szFile)
         Catch ex As Exception
+            MsgBox("SacarListadoExcelEquiposDeCompeticion: No se ha podido abrir el archivo: " & szFile & ". Err:" & ex.ToString, MsgBoxStyle.Critical, "Atención")
             Exit Sub
         End Try
 
@@ -1105,8 +1107,9 @@ Module Mdl_Bajar
 
         szVis = ""
         Try
-            stream = System.IO.File.OpenWrite(szFile)
+            stream = System.IO.File.Create(szFile)
         Catch ex As Exception
+            MsgBox("ListarJugadoresCompeticion: No se ha podido abrir el archivo: " & szFile & ". Err:" & ex.ToString, MsgBoxStyle.Critical, "Atención")
             Exit Sub
         End Try
 
