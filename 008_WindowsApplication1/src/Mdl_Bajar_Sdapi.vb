@@ -75,7 +75,7 @@ Module Mdl_Bajar_Sdapi
             dta.Dispose()
 
         Catch ex As Exception
-            WriteLog(", sqltmp = " & Globales.sql & ". Err: " & ex.ToString, 1)
+            WriteLog(", sqltmp = " & sql & ". Err: " & ex.ToString, 1)
             ' On a query failure the error is logged and the list is left as it was, not cleared.
             Exit Sub
         End Try
@@ -460,16 +460,18 @@ Module Mdl_Bajar_Sdapi
         XmlFileEv = New XmlDocument
         XmlFileEv.XmlResolver = Nothing
 
-        ' A failed load is swallowed and leaves the document empty. Any error from the following
-        ' Save is swallowed too.
+        ' A failed load is logged and leaves the document empty. Any error from the following
+        ' Save is logged too.
         Try
             XmlFileEv.Load(urlRss)
         Catch ex As Exception
+            WriteLog(", SDAPI xml load " & FicheroDestino & ". Err: " & ex.ToString, 1)
         End Try
 
         Try
             XmlFileEv.Save(FicheroDestino)
         Catch ex As Exception
+            WriteLog(", SDAPI xml save " & FicheroDestino & ". Err: " & ex.ToString, 1)
         End Try
 
         XmlEvents = Nothing
@@ -491,6 +493,7 @@ Module Mdl_Bajar_Sdapi
             ' overwritten.
             My.Computer.Network.DownloadFile(urlRss, FicheroDestino, "", "", False, 30000, True)
         Catch ex As Exception
+            WriteLog(", SDAPI json download " & FicheroDestino & ". Err: " & ex.ToString, 1)
         End Try
 
     End Sub
