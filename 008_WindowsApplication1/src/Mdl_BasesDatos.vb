@@ -22,10 +22,10 @@ Module Mdl_BasesDatos
         Try
             ' dbLangSpanish sets the collating order that Jet uses to sort and compare text in
             ' this file. If CreateDatabase raises, for example because the file already exists,
-            ' the error is dropped and the steps below run against whatever Globales.bdPar already
-            ' held.
+            ' the method returns without creating any table.
             Globales.bdPar = DAODBEngine_definst.Workspaces(0).CreateDatabase(NombreBD, DAO.LanguageConstants.dbLangSpanish)
         Catch ex As Exception
+            Exit Sub
         End Try
 
         ' None of these tables are linked to one another by indexes or relations, so the order
@@ -1382,6 +1382,7 @@ Module Mdl_BasesDatos
         Try
             Globales.bdPar = DAODBEngine_definst.Workspaces(0).CreateDatabase(NombreBD, DAO.LanguageConstants.dbLangSpanish)
         Catch ex As Exception
+            Exit Sub
         End Try
 
         ' Create a table definition.
@@ -1867,6 +1868,7 @@ Module Mdl_BasesDatos
         Try
             Globales.bdPar = DAODBEngine_definst.Workspaces(0).CreateDatabase(NombreBD, DAO.LanguageConstants.dbLangSpanish)
         Catch ex As Exception
+            Exit Sub
         End Try
 
 
@@ -2172,6 +2174,7 @@ Module Mdl_BasesDatos
         End If
 
         rs = bdTmp.OpenRecordset(SQLTemp, DAO.RecordsetTypeEnum.dbOpenDynaset)
+        Try
         While rs.EOF = False
             rs.Edit()
             ' Text and memo columns get sValue with its outer spaces trimmed. An all-space sValue
@@ -2190,7 +2193,9 @@ Module Mdl_BasesDatos
             rs.MoveNext()
 
         End While
-        rs.Close()
+        Finally
+            rs.Close()
+        End Try
 
 
     End Sub
@@ -2253,6 +2258,7 @@ Module Mdl_BasesDatos
             rs.Close()
         Catch ex As Exception
             WriteLog("Error updating database. Err: " & ex.ToString, 1)
+            If rs IsNot Nothing Then rs.Close()
         End Try
 
     End Sub
@@ -2316,6 +2322,7 @@ Module Mdl_BasesDatos
             rs.Close()
         Catch ex As Exception
             WriteLog("Error ActualizarTabla. Err: " & ex.ToString, 1)
+            If rs IsNot Nothing Then rs.Close()
         End Try
 
     End Function
