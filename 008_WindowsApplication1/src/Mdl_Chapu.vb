@@ -24,9 +24,10 @@ Module Mdl_Chapu
 
         ' If either file cannot be opened, the routine exits and nothing is generated.
         Try
-            stream = File.OpenWrite(nbFicheroXml)
             streamR = File.OpenRead(FicheroCSV)
+            stream = File.Create(nbFicheroXml)
         Catch ex As Exception
+            If streamR IsNot Nothing Then streamR.Close()
             Exit Sub
         End Try
 
@@ -46,15 +47,18 @@ Module Mdl_Chapu
             'lee primera línea contenido del fichero  y vacía el stream
             Line = streamReader.ReadLine()
             Dim campos() As String
-            While Not streamReader.EndOfStream
+            While Line IsNot Nothing
                 ' Each line needs at least 8 tab-separated fields (columns 0, 2, 3, 6 and 7 are
-                ' read). Otherwise the outer Catch ends the run silently.
+                ' read). Otherwise the outer Catch removes the partial file and passes the error on.
                 campos = Split(Line, vbTab)
                 IDIdioma = Trim(campos(0))
                 Item = Trim(campos(2))
                 ID = Trim(campos(3))
                 ABR = Trim(campos(6))
                 TEXTO = Trim(campos(7))
+                campos(3) = System.Security.SecurityElement.Escape(campos(3))
+                campos(6) = System.Security.SecurityElement.Escape(campos(6))
+                campos(7) = System.Security.SecurityElement.Escape(campos(7))
 
                 ' Item values are matched case-sensitively, and unknown values produce no output.
                 Select Case Item
@@ -145,7 +149,17 @@ Module Mdl_Chapu
             stream.Close()
 
         Catch ex As Exception
-
+            If streamWriter IsNot Nothing Then streamWriter.Close()
+            streamWriter = Nothing
+            stream.Close()
+            File.Delete(nbFicheroXml)
+            Throw
+        Finally
+            If streamReader IsNot Nothing Then streamReader.Close()
+            streamReader = Nothing
+            streamR.Close()
+            If bdHan IsNot Nothing AndAlso bdHan.State <> ADODB.ObjectStateEnum.adStateClosed Then bdHan.Close()
+            bdHan = Nothing
         End Try
 
     End Sub
