@@ -147,6 +147,7 @@ Module Mdl_Estadios
             rsQuery.Close()
             rsQuery = Nothing
         Catch ex As Exception
+            If rsQuery IsNot Nothing Then rsQuery.Close()
             GetDatosEstadioFromElvitraBase = 0
             szCiudadElvitra = ""
             Exit Function
@@ -278,6 +279,7 @@ Module Mdl_Estadios
         Try
             bdInf = oDaoBase.OpenDatabase(szComp)
         Catch ex As Exception
+            bdIntervalos.Close()
             Exit Sub
         End Try
 
@@ -298,6 +300,9 @@ Module Mdl_Estadios
                 Exit Sub
             End If
         Catch ex As Exception
+            CerrarRecordset(rsPartido)
+            CerrarBase(bdIntervalos)
+            CerrarBase(bdInf)
             Exit Sub
         End Try
 
@@ -382,9 +387,27 @@ Module Mdl_Estadios
             bdIntervalos.Close()
 
         Catch ex1 As Exception
-
+            CerrarRecordset(rsPartido)
+            CerrarRecordset(rsComp)
+            CerrarBase(bdInf)
+            CerrarBase(bdIntervalos)
+            WriteLog("ActualizarTablaAlineaciones: " & szPartido & ". Err: " & ex1.ToString, 1)
         End Try
 
+    End Sub
+
+    Private Sub CerrarRecordset(ByVal rs As DAO.Recordset)
+        Try
+            If rs IsNot Nothing Then rs.Close()
+        Catch
+        End Try
+    End Sub
+
+    Private Sub CerrarBase(ByVal bd As DAO.Database)
+        Try
+            If bd IsNot Nothing Then bd.Close()
+        Catch
+        End Try
     End Sub
 
 End Module
