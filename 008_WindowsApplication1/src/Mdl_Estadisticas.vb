@@ -114,6 +114,18 @@ Module Mdl_Estadisticas
             Call ActualizarTabla(bdPar, "JugadoresFlow", "NPasesTotales", "0", "")
             Call ActualizarTabla(bdPar, "JugadoresFlow", "NPasesBuenos", "0", "")
             Call ActualizarTabla(bdPar, "JugadoresFlow", "NPasesMalos", "0", "")
+            Call ActualizarTabla(bdPar, "EquiposFlow", "PLS", "0", "")
+            Call ActualizarTabla(bdPar, "EquiposFlow", "PLSOK", "0", "")
+            Call ActualizarTabla(bdPar, "EquiposFlow", "PLSMal", "0", "")
+            Call ActualizarTabla(bdPar, "EquiposFlow", "TKLS", "0", "")
+            Call ActualizarTabla(bdPar, "EquiposFlow", "TKLSOK", "0", "")
+            Call ActualizarTabla(bdPar, "EquiposFlow", "TKLSMal", "0", "")
+            Call ActualizarTabla(bdPar, "JugadoresFlow", "PLS", "0", "")
+            Call ActualizarTabla(bdPar, "JugadoresFlow", "PLSOK", "0", "")
+            Call ActualizarTabla(bdPar, "JugadoresFlow", "PLSMal", "0", "")
+            Call ActualizarTabla(bdPar, "JugadoresFlow", "TKLS", "0", "")
+            Call ActualizarTabla(bdPar, "JugadoresFlow", "TKLSOK", "0", "")
+            Call ActualizarTabla(bdPar, "JugadoresFlow", "TKLSMal", "0", "")
 
             ' These tables are refilled by AnadirCorner, AnadirFueraJuego and AnadirFaltaPenalty
             ' below; emptying them first keeps a second run from duplicating rows. RematePuerta is
@@ -461,7 +473,7 @@ Module Mdl_Estadisticas
     Public Sub CheckFicheroEventos(ByVal szFile As String, ByVal XmlFileName As String, ByVal iDirecto As Short)
 
         Dim sqlCal As String
-        Dim rsCal As DAO.Recordset  'Recordset para los datos del partido
+        Dim rsCal As DAO.Recordset = Nothing  'Recordset para los datos del partido
         Dim XmlDoc As Xml.XmlDocument
         Dim XmlNode As Xml.XmlNodeList
         Dim IdPartido As Integer
@@ -527,6 +539,7 @@ Module Mdl_Estadisticas
 
             End If
             rsCal.Close()
+            rsCal = Nothing
 
             If Not My.Computer.FileSystem.DirectoryExists(DiscoBase & "\Drasara\Partidos\" & Format(lCodCSel, "00000")) Then
                 My.Computer.FileSystem.CreateDirectory(DiscoBase & "\Drasara\Partidos\" & Format(lCodCSel, "00000"))
@@ -557,6 +570,7 @@ Module Mdl_Estadisticas
 
         Catch ex As Exception
             ' Any error above ends here without a message and without running the check.
+            If rsCal IsNot Nothing Then rsCal.Close()
             Exit Sub
         End Try
         XmlDoc = Nothing
@@ -1608,7 +1622,7 @@ Module Mdl_Estadisticas
             End If
 
             ' Unknown assistant ids store -1. This call overwrites sEq and iCLV with the
-            ' assistant's values, and the closing log line reads that sEq.
+            ' assistant's values.
             Rec.Fields("NumJugAsistente").Value = GetDatosJugador(bdTmp, idJugAsist, iCodEq, sEq, iCLV)
 
             Select Case idType
@@ -1669,8 +1683,8 @@ Module Mdl_Estadisticas
 
             Call ContarRematePorZona(bdTmp, xmlNodo)
 
+            Call WriteLogPartido("Remate añadido . Equipo receptor: " & Trim(Rec.Fields("EquipoReceptor").Value) & " Parte: " & Trim(iPeriod) & " Minuto: " & Trim(Rec.Fields("MinutoPartido").Value) & ":" & Format(Rec.Fields("SegundoPartido").Value, "00"), 2)
             Rec.Update()
-            Call WriteLogPartido("Remate añadido . Equipo receptor: " & Trim(sEq) & " Parte: " & Trim(iPeriod) & " Minuto: " & Trim(Rec.Fields("MinutoPartido").Value) & ":" & Format(Rec.Fields("SegundoPartido").Value, "00"), 2)
             Rec.Close()
 
         Catch ex As Exception
@@ -1871,6 +1885,11 @@ Module Mdl_Estadisticas
             'Fuera de juego a favor
             Call ActualizarTabla(bdPar, "Equipos", "NumFueraJuegoAFavor", "0", "")
 
+            Call ActualizarTabla(bdPar, "Equipos", "NumPenaltyEnContra", "0", "")
+            Call ActualizarTabla(bdPar, "Equipos", "NumPenaltyAFavor", "0", "")
+            Call ActualizarTabla(bdPar, "Alineacion", "NPC", "0", "")
+            Call ActualizarTabla(bdPar, "Alineacion", "NPF", "0", "")
+
             Call ActualizarTabla(bdPar, "Equipos", "NPLOK", "0", "")
 
             Call ActualizarTabla(bdPar, "Equipos", "NPLMAL", "0", "")
@@ -2069,7 +2088,7 @@ Module Mdl_Estadisticas
                                 Call IncrementarColTabla(bdPar, "Equipos", "NPLOK", 1, "idElvitra = " & IdElvitraFiltro(XmlNode.Item(Prg).Attributes("team_id").Value))
                                 Call IncrementarColTabla(bdPar, "Alineacion", "NPLOK", 1, "idElvitra = " & IdElvitraFiltro(XmlNode.Item(Prg).Attributes("player_id").Value))
                             Else
-                                Call IncrementarColTabla(bdPar, "Equipos", "NPLMAL", 1, "idElvitra <> " & IdElvitraFiltro(XmlNode.Item(Prg).Attributes("team_id").Value))
+                                Call IncrementarColTabla(bdPar, "Equipos", "NPLMAL", 1, "idElvitra = " & IdElvitraFiltro(XmlNode.Item(Prg).Attributes("team_id").Value))
                                 Call IncrementarColTabla(bdPar, "Alineacion", "NPLMAL", 1, "idElvitra = " & IdElvitraFiltro(XmlNode.Item(Prg).Attributes("player_id").Value))
                             End If
                         End If
@@ -2198,7 +2217,7 @@ Module Mdl_Estadisticas
             GetZonaPorteriaConCoordenadasElvitra = 10
             Exit Function
         End If
-        If iPx > 407 And iPx <= 418 And iPy > 420 Then
+        If iPx > 452 And iPx <= 482 And iPy > 420 Then
             GetZonaPorteriaConCoordenadasElvitra = 11
             Exit Function
         End If

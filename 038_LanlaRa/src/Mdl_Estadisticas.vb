@@ -225,7 +225,7 @@ Module Mdl_Estadisticas
                                 IncrementarColTabla(bdPar, "Equipos", "NPLOK", 1, "idElvitra = " + Trim(oXmlNodes.Item(i).Attributes("team_id").Value))
                                 IncrementarColTabla(bdPar, "Alineacion", "NPLOK", 1, "idElvitra = " + Trim(oXmlNodes.Item(i).Attributes("player_id").Value))
                             Else
-                                IncrementarColTabla(bdPar, "Equipos", "NPLMAL", 1, "idElvitra <> " + Trim(oXmlNodes.Item(i).Attributes("team_id").Value))
+                                IncrementarColTabla(bdPar, "Equipos", "NPLMAL", 1, "idElvitra = " + Trim(oXmlNodes.Item(i).Attributes("team_id").Value))
                                 IncrementarColTabla(bdPar, "Alineacion", "NPLMAL", 1, "idElvitra = " + Trim(oXmlNodes.Item(i).Attributes("player_id").Value))
                             End If
                         End If
@@ -1570,7 +1570,7 @@ EOT:
             End If
         End If
 
-        If iPx > 407 And iPx <= 418 Then
+        If iPx > 452 And iPx <= 482 Then
             If iPy > 420 Then
                 GetZonaPorteriaConCoordenadasElvitra = 11
                 Exit Function
