@@ -72,7 +72,7 @@ Module Mdl_F40
                 strJugador.idEquipoElvitra = ""
                 ' Every "t" is removed from the team id, e.g. "t43" becomes "43".
                 strJugador.idEquipoElvitra = Replace(XmlEvents.Item(j).SelectSingleNode("@uID").Value, "t", "")
-                strJugador.nbEquipo = XmlEvents.Item(j).SelectSingleNode("Name").Value
+                strJugador.nbEquipo = XmlEvents.Item(j).SelectSingleNode("Name").InnerText
 
                 xmlDatos = XmlEvents.Item(j).SelectNodes("Player")
 
@@ -245,7 +245,11 @@ Module Mdl_F40
 
 
         Catch ex As Exception
-
+            If rs IsNot Nothing AndAlso rs.State = ObjectStateEnum.adStateOpen Then
+                If rs.EditMode <> EditModeEnum.adEditNone Then rs.CancelUpdate()
+                rs.Close()
+            End If
+            rs = Nothing
         End Try
     End Sub
 
@@ -274,7 +278,7 @@ Module Mdl_F40
 
                 strJugador.idEquipoElvitra = ""
                 strJugador.idEquipoElvitra = Replace(XmlEvents.Item(j).SelectSingleNode("@uID").Value, "t", "")
-                strJugador.nbEquipo = XmlEvents.Item(j).SelectSingleNode("Name").Value
+                strJugador.nbEquipo = XmlEvents.Item(j).SelectSingleNode("Name").InnerText
 
                 xmlDatos = XmlEvents.Item(j).SelectNodes("Player")
 
@@ -291,7 +295,7 @@ Module Mdl_F40
                     strJugador.Alt = ""
                     strJugador.Dorsal = ""
                     strJugador.Demar = ""
-                    strJugador.nbEquipo = ""
+                    strJugador.nbEquipo = XmlEvents.Item(j).SelectSingleNode("Name").InnerText
 
                     strJugador.idJugElvitra = Trim(xmlDatos.Item(i).SelectSingleNode("@uID").Value)
 
