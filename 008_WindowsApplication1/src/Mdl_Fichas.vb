@@ -618,7 +618,7 @@ Module Mdl_Fichas
             If rsTmp.EOF = False Then
                 rsTmp.Edit()
                 rsTmp.Fields("CEqui").Value = rsTmpDG.Fields("LEqui").Value
-                rsTmp.Fields("Sis").Value = rsTmpDG.Fields("VSis").Value
+                rsTmp.Fields("Sis").Value = rsTmpDG.Fields("LSis").Value
                 rsTmp.Update()
             End If
             rsTmp.Close()
@@ -710,9 +710,9 @@ Module Mdl_Fichas
                 End Select
                 rsTmp.Update()
             Next i
-            rsTmp.Close()
-            rsTmpDG.Close()
         End If
+        rsTmp.Close()
+        rsTmpDG.Close()
         ' The renumbering runs whether or not markers were added. IDs restart at 1 in Parte,
         ' Minuto, Segundo order, and rows sharing the same second keep the order the engine
         ' returns.
