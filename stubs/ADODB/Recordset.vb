@@ -221,6 +221,14 @@ Namespace ADODB
             End If
         End Sub
 
+        ''' <summary>Whether the current row has changes not yet written: a new row, or edited fields.</summary>
+        Public ReadOnly Property EditMode As EditModeEnum
+            Get
+                If _nueva IsNot Nothing Then Return EditModeEnum.adEditAdd
+                Return If(_cambiada, EditModeEnum.adEditInProgress, EditModeEnum.adEditNone)
+            End Get
+        End Property
+
         Public Sub CancelUpdate()
             If _nueva IsNot Nothing Then
                 _nueva = Nothing
