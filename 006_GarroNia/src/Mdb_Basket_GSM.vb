@@ -375,16 +375,6 @@ Module Mdb_Basket_GSM
             Enviarcorreo("", "Error casando calendario NBA de GSM", e.ToString, 1)
         End Try
     End Sub
-    Private Sub CerrarRecordset(ByRef rs As ADODB.Recordset)
-        Try
-            If rs IsNot Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then
-                If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
-                rs.Close()
-            End If
-        Catch
-        End Try
-        rs = Nothing
-    End Sub
     ''' <summary>
     ''' Clears per-match state so no value leaks from the previous match. idEstado is not cleared
     ''' here; each caller sets it before use.

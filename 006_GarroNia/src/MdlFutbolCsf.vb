@@ -394,17 +394,6 @@ Module MdlFutbolCsf
             CerrarRecordset(RsEquipos)
         End Try
     End Sub
-    Private Sub CerrarRecordset(ByVal Rs As ADODB.Recordset)
-        Try
-            If Not Rs Is Nothing Then
-                If Rs.State = ADODB.ObjectStateEnum.adStateOpen Then
-                    If Rs.EditMode <> ADODB.EditModeEnum.adEditNone Then Rs.CancelUpdate()
-                    Rs.Close()
-                End If
-            End If
-        Catch ex As Exception
-        End Try
-    End Sub
     Public Function CheckTipoClasificacion() As Boolean
         Dim strSql As String
         Dim Rs As ADODB.Recordset

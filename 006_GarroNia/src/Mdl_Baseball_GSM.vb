@@ -1218,16 +1218,4 @@ Module Mdl_Baseball_GSM
         oCmd.Parameters.Append(oCmd.CreateParameter("idCalGsm", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, Math.Max(1, idCalGsm.Length), idCalGsm))
         Return oCmd
     End Function
-    ''' <summary>
-    ''' Cancels any pending edit and closes the recordset when it is still open.
-    ''' </summary>
-    Private Sub CerrarRecordset(ByVal oRs As ADODB.Recordset)
-        Try
-            If oRs Is Nothing Then Exit Sub
-            If (oRs.State And ADODB.ObjectStateEnum.adStateOpen) = 0 Then Exit Sub
-            If oRs.EditMode <> ADODB.EditModeEnum.adEditNone Then oRs.CancelUpdate()
-            oRs.Close()
-        Catch
-        End Try
-    End Sub
 End Module

@@ -575,13 +575,7 @@ Module Mdl_GeneralesGSM
             rs = Nothing
 
         Catch ex As Exception
-            If Not rs Is Nothing Then
-                If (rs.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then
-                    If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
-                    rs.Close()
-                End If
-                rs = Nothing
-            End If
+            CerrarRecordset(rs)
             Enviarcorreo("", "Importer de Resultados : Error casando un partido de calendario de GSM", "CasarCalendarioGsmGs" & vbCrLf & szMensaje & "SQL: " & szSQL & vbCrLf & ex.ToString, 1)
         End Try
 

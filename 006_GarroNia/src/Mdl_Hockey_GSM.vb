@@ -353,11 +353,7 @@ Module Mdl_Hockey_GSM
 
         Catch ex As Exception
             WriteLogFutbol("Error, CasarEnCalendarioGS_SinHora, partido " & Trim(strParNBA.game_id) & ", Err: " & ex.ToString)
-            If rec IsNot Nothing AndAlso rec.State = ObjectStateEnum.adStateOpen Then
-                If rec.EditMode <> EditModeEnum.adEditNone Then rec.CancelUpdate()
-                rec.Close()
-            End If
-            rec = Nothing
+            CerrarRecordset(rec)
         End Try
 
 
