@@ -176,4 +176,19 @@ Module Modulos_ADOBD
         End Select
 
     End Function
+
+    ''' <summary>
+    ''' Cancels any pending edit, closes the recordset when it is still open and lets it go. Used
+    ''' on error paths: a failure to close is ignored.
+    ''' </summary>
+    Public Sub Cerrar_Recordset(ByRef rs As ADODB.Recordset)
+        Try
+            If rs IsNot Nothing AndAlso rs.State <> ADODB.ObjectStateEnum.adStateClosed Then
+                If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
+                rs.Close()
+            End If
+        Catch
+        End Try
+        rs = Nothing
+    End Sub
 End Module

@@ -438,14 +438,7 @@ Module Modulos_Carrusel_F26_BD
 
             ' Any failure mails alert 103 and returns -1. rsCrr is module-level and is closed
             ' on this path, discarding any pending new row.
-            Try
-                If rsCrr IsNot Nothing AndAlso rsCrr.State = ADODB.ObjectStateEnum.adStateOpen Then
-                    If rsCrr.EditMode <> ADODB.EditModeEnum.adEditNone Then rsCrr.CancelUpdate()
-                    rsCrr.Close()
-                End If
-            Catch ex2 As Exception
-            End Try
-            rsCrr = Nothing
+            Call Cerrar_Recordset(rsCrr)
             Call F26_Rellenar_Correo(" ERROR[" & ex.GetHashCode().ToString() & "] !!!!. " & ex.Message.ToString(), 103, indF26, 0, 0)
             F26_Actualizar_Carrusel_Estado = -1
 
@@ -578,14 +571,7 @@ Module Modulos_Carrusel_F26_BD
 
         Catch ex As Exception
 
-            Try
-                If rsCAL IsNot Nothing AndAlso rsCAL.State = ADODB.ObjectStateEnum.adStateOpen Then
-                    If rsCAL.EditMode <> ADODB.EditModeEnum.adEditNone Then rsCAL.CancelUpdate()
-                    rsCAL.Close()
-                End If
-            Catch ex3 As Exception
-            End Try
-            rsCAL = Nothing
+            Call Cerrar_Recordset(rsCAL)
 
             ' Errors are reported twice: alert 102 and a mail with the SQL. The inner Try keeps a
             ' mail failure from escaping this Sub.

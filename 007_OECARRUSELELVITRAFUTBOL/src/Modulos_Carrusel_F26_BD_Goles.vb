@@ -357,7 +357,7 @@ Module Modulos_Carrusel_F26_BD_Goles
         Catch ex As Exception
 
             ' On error, an email of type 101 is sent and 99 is returned. No retry is made.
-            Call Cerrar_rsCrr()
+            Call Cerrar_Recordset(rsCrr)
             Call F26_Rellenar_Correo(" ERROR[" & ex.GetHashCode.ToString & "] !!!!. " & ex.Message.ToString, 101, indF26, indEqu, indGol)
             F26_Alta_Carrusel_Goles = 99
 
@@ -709,7 +709,7 @@ Salir_F26_Alta_Carrusel_Goles:
 
         Catch ex As Exception
 
-            Call Cerrar_rsCrr()
+            Call Cerrar_Recordset(rsCrr)
 
             ' If the error email fails, that failure is swallowed, and the function still returns
             ' -100.
@@ -827,7 +827,7 @@ Salir_F26_Alta_Carrusel_Goles:
             rsCrr = Nothing
 
         Catch ex As Exception
-            Call Cerrar_rsCrr()
+            Call Cerrar_Recordset(rsCrr)
             Try
                 ' The failing query is included in the error email. Rows already marked before the
                 ' error keep their 999.
@@ -841,18 +841,5 @@ Salir_F26_Alta_Carrusel_Goles:
         End Try
 
     End Function
-
-    Private Sub Cerrar_rsCrr()
-        Try
-            If rsCrr IsNot Nothing Then
-                If rsCrr.State <> ADODB.ObjectStateEnum.adStateClosed Then
-                    If rsCrr.EditMode <> ADODB.EditModeEnum.adEditNone Then rsCrr.CancelUpdate()
-                    rsCrr.Close()
-                End If
-            End If
-        Catch exCierre As Exception
-        End Try
-        rsCrr = Nothing
-    End Sub
 
 End Module

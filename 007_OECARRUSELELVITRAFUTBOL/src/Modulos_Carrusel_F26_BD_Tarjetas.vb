@@ -339,11 +339,7 @@ Module Modulos_Carrusel_F26_BD_Tarjetas
 
         Catch ex As Exception
             F26_Rellenar_Correo(" ERROR[" & ex.GetHashCode().ToString & "] !!!!. " & ex.Message.ToString(), 101, indF26, indEqu, indTar)
-            If rsCrr IsNot Nothing AndAlso rsCrr.State <> ADODB.ObjectStateEnum.adStateClosed Then
-                If rsCrr.EditMode <> ADODB.EditModeEnum.adEditNone Then rsCrr.CancelUpdate()
-                rsCrr.Close()
-            End If
-            rsCrr = Nothing
+            Call Cerrar_Recordset(rsCrr)
             F26_Alta_Carrusel_Tarjeta = CShort(99)
         End Try
 

@@ -1727,16 +1727,7 @@ Public Class frmGoles
             End Try
 
             bErrorResultado = True
-            Try
-                If rsCal IsNot Nothing AndAlso rsCal.State = ADODB.ObjectStateEnum.adStateOpen Then
-                    If rsCal.EditMode <> ADODB.EditModeEnum.adEditNone Then
-                        rsCal.CancelUpdate()
-                    End If
-                    rsCal.Close()
-                End If
-            Catch
-            End Try
-            rsCal = Nothing
+            Call Cerrar_Recordset(rsCal)
         End Try
 
     End Function
