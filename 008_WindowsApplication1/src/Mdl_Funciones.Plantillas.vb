@@ -54,6 +54,7 @@ Partial Module Mdl_Funciones
 
         Else
             ' Existe
+            rsTar.Edit()
             rsTar.Fields("Borrado").Value = 0
         End If
         rsTar.Update()
@@ -108,7 +109,7 @@ Partial Module Mdl_Funciones
                 ' half-time (Parte 1).
                 If strEstado.Time >= 105 Then
                     rsTmp.Fields("NSegundos1Parte").Value = 2700
-                    iSegundoIni = strEstado.Time - 115
+                    iSegundoIni = strEstado.Time - 105
                     rsTmp.Fields("NSegundos2Parte").Value = (90 + iSegundoIni) * 60
                     rsTmp.Fields("NSegundos3Parte").Value = 900
                     rsTmp.Fields("NSegundos4Parte").Value = 0
@@ -257,6 +258,9 @@ Partial Module Mdl_Funciones
                         iTitu = XmlData.Count
                         strNom = ""
                         strApo = ""
+                        iPeso = 0
+                        iAlt = 0
+                        iDorsal = 0
                         If iTitu <> 0 Then
                             strApo = Trim(XmlData.Item(0).InnerText)
                         End If
@@ -290,38 +294,38 @@ Partial Module Mdl_Funciones
                             strTmp = Trim(XmlData.Item(iTar).SelectSingleNode("@Type").Value)
                             Select Case strTmp
                                 Case "birth_date"
-                                    strFecTemp = Trim(XmlData.Item(iTar).Value)
+                                    strFecTemp = Trim(XmlData.Item(iTar).InnerText)
                                     ' The hyphens are removed, so YYYY-MM-DD becomes YYYYMMDD.
                                     strFecTemp = Replace(strFecTemp, "-", "")
                                 Case "first_name"
                                     ' first_name and last_name are joined with a space in the
                                     ' order their Stat nodes appear.
-                                    strNom = Trim(strNom) & " " & Trim(XmlData.Item(iTar).Value)
+                                    strNom = Trim(strNom) & " " & Trim(XmlData.Item(iTar).InnerText)
                                 Case "last_name"
-                                    strNom = Trim(strNom) & " " & Trim(XmlData.Item(iTar).Value)
+                                    strNom = Trim(strNom) & " " & Trim(XmlData.Item(iTar).InnerText)
                                 Case "known_name"
                                     ' A non-empty known_name replaces the Name element text as the
                                     ' player's alias.
-                                    If Trim(XmlData.Item(iTar).Value) <> "" Then
-                                        strApo = Trim(XmlData.Item(iTar).Value)
+                                    If Trim(XmlData.Item(iTar).InnerText) <> "" Then
+                                        strApo = Trim(XmlData.Item(iTar).InnerText)
                                     End If
                                 Case "weight"
                                     ' A non-numeric weight, height or jersey number is stored as
                                     ' 0. A numeric value above 32767 makes CShort throw.
-                                    If IsNumeric(Trim(XmlData.Item(iTar).Value)) Then
-                                        iPeso = CShort(Trim(XmlData.Item(iTar).Value))
+                                    If IsNumeric(Trim(XmlData.Item(iTar).InnerText)) Then
+                                        iPeso = CShort(Trim(XmlData.Item(iTar).InnerText))
                                     Else
                                         iPeso = 0
                                     End If
                                 Case "height"
-                                    If IsNumeric(Trim(XmlData.Item(iTar).Value)) Then
-                                        iAlt = CShort(Trim(XmlData.Item(iTar).Value))
+                                    If IsNumeric(Trim(XmlData.Item(iTar).InnerText)) Then
+                                        iAlt = CShort(Trim(XmlData.Item(iTar).InnerText))
                                     Else
                                         iAlt = 0
                                     End If
                                 Case "jersey_num"
-                                    If IsNumeric(Trim(XmlData.Item(iTar).Value)) Then
-                                        iDorsal = CShort(Trim(XmlData.Item(iTar).Value))
+                                    If IsNumeric(Trim(XmlData.Item(iTar).InnerText)) Then
+                                        iDorsal = CShort(Trim(XmlData.Item(iTar).InnerText))
                                     Else
                                         iDorsal = 0
                                     End If
@@ -458,6 +462,7 @@ Partial Module Mdl_Funciones
 
         rs.Update()
         rs.Close()
+        objDao.CloseDatabase(bdTmp)
 
 
     End Sub
