@@ -175,6 +175,7 @@ Partial Module Mdl_Funciones
                 rs.Fields("IDArbitro").Value   = rs2.Fields("Nid_Arbitro").Value
                 rs.Fields("Nombre").Value      = Trim(rs2.Fields("Arbitro").Value)
                 rs.Update()
+                rs.Close()
                 bArbitroIncluido = True
             Else
                 bArbitroIncluido = False
@@ -184,6 +185,9 @@ Partial Module Mdl_Funciones
             DarDeAltaPartidoEnBasePartidos(rs2, sNbBaseParSel)
             ' rs2 is closed only after DarDeAltaPartidoEnBasePartidos, which receives the open
             ' calendar row.
+            rs2.Close()
+        Else
+            rs.Close()
             rs2.Close()
         End If
     End Sub
