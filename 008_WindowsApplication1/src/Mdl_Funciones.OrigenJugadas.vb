@@ -208,7 +208,7 @@ Partial Module Mdl_Funciones
                                             If sJugada(iNAccion - 2).iAcc < 12 And Not (sJugada(iNAccion - 1).iDor = sJugada(iNAccion - 2).iDor) Then
                                                 A1 = 1
                                             Else
-                                                If sJugada(iNAccion - 2).iAcc = 17 Or sJugada(iNAccion - 1).iAcc = 14 Then
+                                                If sJugada(iNAccion - 2).iAcc = 17 Or sJugada(iNAccion - 2).iAcc = 14 Then
                                                     ' iNAccion - 3 is read only behind this guard, to
                                                     ' keep the index at or above zero.
                                                     If iNAccion >= 3 Then

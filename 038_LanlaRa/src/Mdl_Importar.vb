@@ -1010,7 +1010,7 @@ CloseAndEnd:
 
                                 If sJugada(iNAccion - 2).iAcc < 12 And Not (sJugada(iNAccion - 1).iDor = sJugada(iNAccion - 2).iDor) Then
                                     sAmb = 1
-                                ElseIf (sJugada(iNAccion - 2).iAcc = 17 Or sJugada(iNAccion - 1).iAcc = 14) AndAlso iNAccion >= 3 AndAlso (sJugada(iNAccion - 3).iAcc < 12 And Not (sJugada(iNAccion - 1).iDor = sJugada(iNAccion - 3).iDor)) Then
+                                ElseIf (sJugada(iNAccion - 2).iAcc = 17 Or sJugada(iNAccion - 2).iAcc = 14) AndAlso iNAccion >= 3 AndAlso (sJugada(iNAccion - 3).iAcc < 12 And Not (sJugada(iNAccion - 1).iDor = sJugada(iNAccion - 3).iDor)) Then
                                     sAmb = 1
                                 End If
 
