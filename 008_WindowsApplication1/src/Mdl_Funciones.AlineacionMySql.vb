@@ -49,6 +49,7 @@ Partial Module Mdl_Funciones
             lIdParSel = Rst.Fields("idCal").Value
         Else
             MsgBox("Este partido no eta casado!!!!", vbOKOnly + vbCritical, "")
+            Rst.Close()
             CargarAlineacionElvitraTradicionalMySql = False
             GoTo Salir
         End If
@@ -123,6 +124,8 @@ Partial Module Mdl_Funciones
             WriteLog("CargarAlineacionElvitraTradicionalMySql: No se ha podido cargar el archivo: " & szFileXmlElvitra & " Err:" & ex.ToString, 1)
             CargarAlineacionElvitraTradicionalMySql = False
             MsgBox(StringError, vbCritical + vbOKOnly, "Atención")
+            a.CloseDatabase(Bdb)
+            a = Nothing
 
             GoTo Salir
 
@@ -275,6 +278,8 @@ Partial Module Mdl_Funciones
 
                     MsgBox("ERROR: jugador sin nombre (First, Last), idElvitra = " & Trim(CStr(lNumJug)) & ". No se puede continuar con este partido. Corrigelo y vuelve a cargar el partido")
                     CargarAlineacionElvitraTradicionalMySql = False
+                    a.CloseDatabase(Bdb)
+                    a = Nothing
                     Exit Function
                 End If
                 AnadirJugadorAlineacion(Bdb, lNumJug, stgTime, siCodLV, iCodDem)
