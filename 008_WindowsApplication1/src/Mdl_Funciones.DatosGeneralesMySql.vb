@@ -227,6 +227,7 @@ Partial Module Mdl_Funciones
 
         Else
             WriteLog("Error: RellenarDatosGeneralesMySql: No existe en calendario ", 1)
+            rs.Close()
         End If
     End Sub
 
@@ -236,9 +237,8 @@ Partial Module Mdl_Funciones
     ''' </summary>
     Public Function GetEntrenadorMySql(ByVal lCodEqGs As Integer, ByRef sNbEntr As String) As Integer
         Dim iCodEntr As Integer
+        Dim rs As ADODB.Recordset = Nothing
         Try
-
-            Dim rs As ADODB.Recordset
 
             Dim Sql As String
 
@@ -262,6 +262,7 @@ Partial Module Mdl_Funciones
 
         Catch ex As Exception
             WriteLog("Error, Error en GetEntrenadormysql: " & PartidoActivo & ": " & ex.ToString, 1)
+            If rs IsNot Nothing AndAlso rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
             sNbEntr = ""
             iCodEntr = 0
         End Try
@@ -390,6 +391,7 @@ Partial Module Mdl_Funciones
         'Asumimos que nunca dará de alta de una base existente
         rs.Update()
         rs.Close()
+        bd.Close()
 
     End Sub
 End Module
