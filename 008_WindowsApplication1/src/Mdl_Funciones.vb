@@ -31,6 +31,7 @@ Partial Module Mdl_Funciones
         Catch ex As Exception
             ' A file that cannot be loaded is logged as an alert, and nothing is imported from it.
             WriteLog("CargarXMlElvitra: No se ha podido cargar el archivo: " & szFile & " Err:" & ex.ToString, 1)
+            bd.Close()
             Exit Sub
         End Try
 
@@ -102,6 +103,7 @@ Partial Module Mdl_Funciones
             Rs.Close()
         Next
         ''*************************************************
+        bd.Close()
     End Sub
     Public Sub WriteLog(ByVal Texto As String, ByVal iCat As Short)
 
@@ -397,11 +399,11 @@ Partial Module Mdl_Funciones
                     Case 1 'Descanso del primer tiempo
                         Rs.Fields("NSegundos1Parte").Value = strEstado.Time * 60
                     Case 2 'Descanso del segundo tiempo
-                        Rs.Fields("NSegundos1Parte").Value = (strEstado.Time * 60) - Rs.Fields("NSegundos1Parte").Value
+                        Rs.Fields("NSegundos2Parte").Value = (strEstado.Time * 60) - Rs.Fields("NSegundos1Parte").Value
                     Case 3 'Descanso del primer tiempo extra. Venimos de un tiempo extra >> La prórroga del descanso debe estar inicializada
                         ' This subtracts both halves already stored, so those fields must hold
                         ' values from earlier feeds or from InicializarTiempoPartesSegunEstado.
-                        Rs.Fields("NSegundos1Parte").Value = (strEstado.Time * 60) - Rs.Fields("NSegundos1Parte").Value - Rs.Fields("NSegundos2Parte").Value
+                        Rs.Fields("NSegundos3Parte").Value = (strEstado.Time * 60) - Rs.Fields("NSegundos1Parte").Value - Rs.Fields("NSegundos2Parte").Value
 
                 End Select
             Case "EXTRAFIRSTHALF"
