@@ -94,7 +94,7 @@ Module Mdl_Herraminetas
                 WriteLog(" **********************************   Partido sin finalizar: " & sNbPartido, 1)
                 WriteLog(" ******************************", 1)
 
-                IDCAL = rst.Fields("IDPAR").Value
+                IDCAL = 0
 
                 PartidoAbierto = True
             End If
@@ -114,8 +114,6 @@ Module Mdl_Herraminetas
 
                     idCalElvitra = rst.Fields("idCalElvitra").Value
 
-                    idCalElvitra = 459522
-
                     sNbXmlElvitra = "http://omo.akamai.elvitra.net/?game_id=GGG&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
                     ' The leading "=" keeps the replacement to the parameter value.
                     sNbXmlElvitra = Replace(sNbXmlElvitra, "=GGG", "=" & Trim(idCalElvitra))
@@ -124,11 +122,12 @@ Module Mdl_Herraminetas
                     sNbXmlElvitra = Replace(sNbXmlElvitra, "OMO_USER", OMO_USER)
                     sNbXmlElvitra = Replace(sNbXmlElvitra, "OMO_PASSWORD", OMO_PASSWORD)
 
-                    sNbXmlEventos = "f24-" & Trim(21) & "-" & Trim(2012) & "-" & Trim(459522) & "-eventdetails.xml"
+                    sNbXmlEventos = "f24-" & Trim(21) & "-" & Trim(2012) & "-" & Trim(idCalElvitra) & "-eventdetails.xml"
 
                     iTotalEventos = CargarFicheroEventos(sNbXmlElvitra, sNbXmlEventos, 1)
 
                 End If
+                rst.Close()
 
             End If
 
