@@ -183,6 +183,7 @@ Module Mdl_Jugadores
             rJugador.MoveNext()
 
         End While
+        rJugador.Close()
 
 
     End Sub
@@ -229,6 +230,7 @@ Module Mdl_Jugadores
             rArb.Close()
 
         End If
+        rArbOp.Close()
 
 
     End Sub
@@ -484,6 +486,7 @@ Module Mdl_Jugadores
                 GetTiempoPartidoDeEstado = 0
                 iMin = 0
         End Select
+        rParte.Close()
 
         iSeg = 0
     End Function
@@ -962,6 +965,8 @@ Module Mdl_Jugadores
 
                 Select Case rAl.Fields("CodPuesto").Value
 
+                    Case 7, 8, 14 'Ya estaba expulsado
+
                     Case 1 'Aqui estaba titular (luego expulsado)
 
                         rAl.Fields("CodPuesto").Value = 5
@@ -1275,6 +1280,7 @@ Module Mdl_Jugadores
             DRdata.Close()
 
         Catch err As Exception
+            If DRdata IsNot Nothing AndAlso Not DRdata.IsClosed Then DRdata.Close()
             GetDemarcacionElvitra = 3
             sNomEq = "Desconocido"
             idGsTeam = 881
@@ -1441,6 +1447,7 @@ Module Mdl_Jugadores
             DRData = Nothing
 
         Catch err As Exception
+            WriteLog("Error al traer los nuevos jugadores de ELVITRA. Error: " & err.ToString, 1)
 
         End Try
     End Sub
@@ -1531,7 +1538,7 @@ Module Mdl_Jugadores
 
 
         Msg.Subject = sTema
-        Msg.Body = sTexto
+        Msg.Body = sCuerpo
         Msg.IsBodyHtml = True
         ' An attachment is added only for a non-blank path.
         If Trim(szArchivo) <> "" Then
@@ -1557,6 +1564,7 @@ Module Mdl_Jugadores
             WriteLog("Error sending mail about an error. " & sTema & " " & ex.ToString, 2)
 
         End Try
+        Msg.Dispose()
 
     End Sub
     ''' <summary>
