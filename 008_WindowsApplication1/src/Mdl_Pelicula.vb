@@ -87,6 +87,9 @@ Module Mdl_Pelicula
                 If Not My.Computer.FileSystem.DirectoryExists(DiscoBase + "\Drasara\Partidos\" + String.Format("{0:00000}", RdoCnf.Fields("idCompe").Value)) Then
                     My.Computer.FileSystem.CreateDirectory(DiscoBase + "\Drasara\Partidos\" + String.Format("{0:00000}", RdoCnf.Fields("idCompe").Value))
                 End If
+            Else
+                RdoCnf.Close()
+                Throw New Exception("No existe en calendario el partido " + strF24.idParElvitra)
             End If
             RdoCnf.Close()
             RdoCnf = Nothing
@@ -107,8 +110,18 @@ Module Mdl_Pelicula
                         CargarTextosPelicula("c:\drasara\config\GS_FUTBOL_IDIOMAS_0.Xml")
                     End If
                     RellenarDatosGeneralesMySqlAdo(bdPartidoADO)
+                    Dim RdoChk As New ADODB.Recordset
+                    RdoChk.Open("SELECT * FROM DatosGenerales", bdPartidoADO)
+                    Dim bHayDatos As Boolean = Not RdoChk.EOF
+                    RdoChk.Close()
                     bdPartidoADO.Close()
+                    If Not bHayDatos Then
+                        ' Without general data the database is removed, so a later import creates it again.
+                        My.Computer.FileSystem.DeleteFile(strF24.nbBasePar)
+                        Exit Sub
+                    End If
                 Catch ex As Exception
+                    If Not IsNothing(bdPartidoADO) AndAlso (bdPartidoADO.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then bdPartidoADO.Close()
                     WriteLogPartido("No se puede abrir: " + strF24.nbBasePar + ". Error: " + ex.ToString, 1)
                     EnviarcorreoElvitraEs("", "Error importando partido " + strF24.PartidoActivo, "ImportarF24 " + sFicheroProcesar + " Creando y rellenando los datos generales. Err: " + ex.ToString)
                     Exit Sub
@@ -155,7 +168,7 @@ Module Mdl_Pelicula
     ''' </summary>
     Public Sub RellenarDatosGeneralesMySqlAdo(ByVal bdPart As ADODB.Connection)
         Dim sSql As String
-        Dim RdoCnf As ADODB.Recordset
+        Dim RdoCnf As ADODB.Recordset = Nothing
         Dim i As Int16
 
         Try
@@ -338,6 +351,8 @@ Module Mdl_Pelicula
         Catch ex As Exception
             WriteLogPartido("Error: RellenarDatosGeneralesMySqlAdo: " + ex.ToString, 1)
             EnviarcorreoElvitraEs("", "Error Importando partido", "Error: RellenarDatosGeneralesMySqlAdo: " + ex.ToString)
+        Finally
+            If Not IsNothing(RdoCnf) AndAlso (RdoCnf.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then RdoCnf.Close()
         End Try
     End Sub
 
@@ -438,6 +453,7 @@ Module Mdl_Pelicula
                     ' function then ends with 1000.
                     If ActualizarAlineaciones(idLocVis) = 0 Then
                         iNumEquipos = iNumEquipos + 1
+                        iCodRet = 0
                     Else
                         iCodRet = 1000
                     End If
@@ -649,6 +665,8 @@ Module Mdl_Pelicula
                     RdoJug = Nothing
                     Return idJugGs
                 Else
+                    RdoJug.Close()
+                    RdoJug = Nothing
                     'El jugador no está en la base de datos. Informamos por correo.
                     EnviarcorreoElvitraEs("", "PrivoTec. Error. No existe Jugador en la base de datos: " + PartidoActivo, "En la de datos de datos Elvitra el jugador cuyo IdElvitra es: " + Trim(idJugadorElvitra) + ". Comprueba si es cierto.")
 
@@ -1386,9 +1404,9 @@ Module Mdl_Pelicula
 
                     End Select
                     RdoJugAli.Update()
-                    RdoJugAli.Close()
-                    RdoJugAli = Nothing
                 End If
+                RdoJugAli.Close()
+                RdoJugAli = Nothing
             End If
         Catch ex As Exception
             WriteLogPartido("Error: ActualizarEnAlineacion: " + ex.ToString, 1)

@@ -536,10 +536,9 @@ Module Mdl_Pelicula
     ' Lee las alineaciones del F24 y las guarda en la base del partido
     ' --------------------------------------------------
     Public Function ProcesarAlineaciones(ByVal XmlF24 As XmlDocument) As Integer
-        ' Returns 0 when two lineups were stored, 1000 when fewer than two were stored or any one
-        ' failed, and 3000 on an exception. EquiposPel is refreshed and the goal and film tables
-        ' are emptied only once two lineups succeeded, even if the result is still 1000 from a
-        ' failed one.
+        ' Returns 0 when two lineups were stored, 1000 when fewer than two were stored, and 3000
+        ' on an exception. EquiposPel is refreshed and the goal and film tables are emptied only
+        ' once two lineups succeeded.
         Dim XmlEv As XmlNodeList
         Dim szErr As String
         Dim i As Short
@@ -586,6 +585,7 @@ Module Mdl_Pelicula
 
                     If ActualizarAlineaciones(IdLV) = 0 Then
                         Contador = Contador + 1
+                        iBorro = 0
                     Else
                         iBorro = 1000
                     End If
