@@ -95,6 +95,8 @@ Module Mdl_Plantillas_NBA
                     XmlFileEv.Load(objSportsURL)
                 Catch ex As Exception
                     MsgBox("BajarPlantillasNBA: No se ha podido cargar el archivo: " & objSportsURL & ". Err:" & ex.ToString, MsgBoxStyle.Critical, "Atención")
+                    rs.Close()
+                    rs = Nothing
                     Exit Sub
                 End Try
 
@@ -154,13 +156,19 @@ Module Mdl_Plantillas_NBA
                                         shirtNum = "0"
                                     End Try
 
+                                    StrPlayer = New STR_STATS_PLAYER
+                                    StrPlayer.nbJugador = nbJugador
+                                    StrPlayer.apellidos = nbJugador
+
                                     idJugador = CasarDefinirJugador(idEquipo, idJugadorSDAPI, nbJugador, pais, posicion, shirtNum)
 
                                     If idJugador = -1 Then
                                         idJugador = DefinirJugador(idEquipo, idJugadorSDAPI, nbJugador, pais, posicion, shirtNum)
                                     End If
 
-                                    AnadirAPlantillaTemporada(idCompe, idEquipo, idJugador, shirtNum)
+                                    If idJugador <> -3 Then
+                                        AnadirAPlantillaTemporada(idCompe, idEquipo, idJugador, shirtNum)
+                                    End If
 
                                 End If
 
@@ -482,7 +490,7 @@ Module Mdl_Plantillas_NBA
             Case "Point Guard"
                 idDemarcacion = 2
             Case "Small Forward"
-                idDemarcacion = 2
+                idDemarcacion = 3
             Case Else
                 idDemarcacion = 3
         End Select
@@ -719,6 +727,7 @@ Module Mdl_Plantillas_NBA
         XmlJug = XmlDoc.SelectNodes("//player")
 
         For k = 0 To XmlJug.Count - 1
+            Try
             ' StrPlayer is filled completely before CasarDefinirJugador runs, because its name
             ' fallback reads these fields.
             StrPlayer.idJugadorElvitra = Trim(XmlJug(k).SelectSingleNode("playerId").InnerText)
@@ -800,15 +809,19 @@ Module Mdl_Plantillas_NBA
             'Datos para crear id de jugador
             StrPlayer.idJugador = Trim(CasarDefinirJugador(idEquipo, StrPlayer.idJugadorElvitra, StrPlayer.nbJugador, StrPlayer.Pais, StrPlayer.demarcacion, CStr(CInt(StrPlayer.Dorsal))))
 
-            ' Only -1 triggers creation; a -3 (ambiguous) result is passed on as the squad's
-            ' player id.
+            ' Only -1 triggers creation; a -3 (ambiguous) result adds no squad row.
             If CDbl(StrPlayer.idJugador) = -1 Then
                 StrPlayer.idJugador = StatsDefinirJugador(idEquipo, StrPlayer.idJugadorElvitra)
             End If
 
 
-            AnadirAPlantillaTemporada(idCompe, idEquipo, StrPlayer.idJugador, CStr(CInt(StrPlayer.Dorsal)))
+            If CDbl(StrPlayer.idJugador) <> -3 Then
+                AnadirAPlantillaTemporada(idCompe, idEquipo, StrPlayer.idJugador, CStr(CInt(StrPlayer.Dorsal)))
+            End If
 
+            Catch ex As Exception
+                MsgBox("StatsCargarJugadoresPlantilla: Error al cargar un jugador del equipo " & Trim(idEquipo) & ". Err:" & ex.ToString, MsgBoxStyle.Critical, "Atención")
+            End Try
 
         Next k
 
