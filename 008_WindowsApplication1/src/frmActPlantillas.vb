@@ -80,6 +80,7 @@ Public Class frmActPlantillas
         If sListaEquipos = "" Then
             MsgBox("NO HAY EQUIPOS EN ESTA COMPETICIÓN. Generala incluyendo los equipos que participan.", MsgBoxStyle.Critical, "Atención")
 
+            Me.Cursor = Cursors.Default
             Exit Sub
         End If
 
@@ -302,6 +303,7 @@ Public Class frmActPlantillas
                         dgvJugNoExiste(14, dgvJugNoExiste.Rows.Count - 1).Value = Trim(dgvEqu(5, iEq).Value)
 
                     End If
+                    rsJug_mysql.Close()
                     'siguiente jugador
                 Next
             End If
@@ -1152,6 +1154,10 @@ Public Class frmActPlantillas
             rsJugadores_mysql.MoveNext()
         Loop
 
+        rsJugadores_mysql.Close()
+        rsTipoColumnas_mysql.Close()
+        rsTabla_Access.Close()
+
     End Sub
 
     ''' <summary>
@@ -1204,9 +1210,9 @@ Public Class frmActPlantillas
             dgv.Rows(i).DefaultCellStyle.BackColor = Color.White
             dgv.Rows(i).DefaultCellStyle.ForeColor = Color.Black
 
-            ' Example: team 345, dorsal 7 gives "00000345_00000007". CInt throws on an empty or
-            ' non-numeric cell. Two players with dorsal 0 in the same team count as duplicates.
-            dgv.Item(sCol, i).Value = String.Format("{0:00000000}", CInt(dgv.Item(5, i).Value)) & "_" & String.Format("{0:00000000}", CInt(dgv.Item(6, i).Value)) 'dorsal
+            ' Example: team 345, dorsal 7 gives "00000345_00000007". Val reads an empty dorsal as
+            ' 0. Two players with dorsal 0 in the same team count as duplicates.
+            dgv.Item(sCol, i).Value = String.Format("{0:00000000}", CInt(dgv.Item(5, i).Value)) & "_" & String.Format("{0:00000000}", Val(dgv.Item(6, i).Value)) 'dorsal
         Next
 
         For Each oColumn In dgv.Columns
