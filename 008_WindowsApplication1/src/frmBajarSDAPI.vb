@@ -66,7 +66,8 @@ Public Class frmBajarSDAPI
                 Case 2
 
                     Frame4.Visible = True
-                    ' The match list stays hidden until a phase or a date fills it.
+                    ' The match list is emptied and stays hidden until a phase or a date fills it.
+                    LstPar.Items.Clear()
                     LstPar.Visible = False
                     CargarFasesSDAPI(CbFases)
                     CbFases.Visible = True
@@ -211,6 +212,8 @@ Public Class frmBajarSDAPI
 
         Dim MiCadena As String
         Dim MiFormato As String
+
+        If Lst1.SelectedIndex < 0 Then Exit Sub
 
         MiFormato = "{0:0000}"
         ' The year is padded to four digits and the month and day to two, so year 7, month 3, day
