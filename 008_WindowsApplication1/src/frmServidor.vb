@@ -60,6 +60,7 @@ Public Class FrmServidor
 
         StrNombreBd = Globales.DiscoBase & "\Drasara\BasesDatos\DrasaraCentros.mdb"
         Db = oDaoDatos.OpenDatabase(StrNombreBd)
+        Try
 
 
         Select Case Globales.iFormatoProcedencia
@@ -85,6 +86,7 @@ Public Class FrmServidor
                 recNovedad.Fields("database").Value = Trim(TxtBD.Text)
                 recNovedad.Fields("user").Value = Trim(TxtUser.Text)
                 recNovedad.Fields("port").Value = Trim(TxtPort.Text)
+                recNovedad.Fields("password").Value = TxtPass.Text
                 recNovedad.Fields("idServidor").Value = Trim(CStr(Sid))
                 recNovedad.Update()
                 recNovedad.Close()
@@ -104,6 +106,7 @@ Public Class FrmServidor
                     recNovedad.Fields("database").Value = Trim(TxtBD.Text)
                     recNovedad.Fields("user").Value = Trim(TxtUser.Text)
                     recNovedad.Fields("port").Value = Trim(TxtPort.Text)
+                    recNovedad.Fields("password").Value = TxtPass.Text
                     recNovedad.Update()
                     MsgBox("Datos modificados", vbInformation, "Atención")
                 End If
@@ -111,8 +114,10 @@ Public Class FrmServidor
 
         End Select
 
-        'Cerrar base de datos
-        oDaoDatos.CloseDatabase(Db)
+        Finally
+            'Cerrar base de datos
+            oDaoDatos.CloseDatabase(Db)
+        End Try
         oDaoDatos = Nothing
         Close()
     End Sub
