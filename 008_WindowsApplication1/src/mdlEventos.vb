@@ -79,6 +79,11 @@ Partial Module MdlEventos
                 iJorSel = rsCalendario!Jornada.Value + rsCalendario!JornadaFase.Value
                 lCodLSel = rsCalendario!CodigoLocal.Value
                 lCodVSel = rsCalendario!CodigoVisitante.Value
+            Else
+                rsCalendario.Close()
+                MensajeError = "The game " & Trim(CStr(nID)) & " is not in Calendario"
+                CargarFicheroEventos = 1
+                Exit Function
             End If
 
             rsCalendario.Close()
@@ -181,6 +186,7 @@ Partial Module MdlEventos
 
                 bd4 = New DaoBase
                 bd2 = bd4.OpenDatabase(sNbBaseParSel)
+                Try
 
                 InsertarDatosGeneralesDesdeCalendarioDeGS(bd2)
                 '-- Comprobamos si el campo sentido de juego está a 1 para los equipos.
@@ -190,6 +196,10 @@ Partial Module MdlEventos
                 Mdl_Estadisticas.SalvarDireccionesAtaque(XmlFileEv, bd2, LocalTeamID)
 
                 InicializarTablaEquipos(bd2, LocalTeamID, AwayTeamID)
+                Catch eX2
+                    bd4.CloseDatabase(bd2)
+                    Throw
+                End Try
 
                 ' The base is closed before the copy below, so the copy is taken from the closed
                 ' file.
@@ -321,6 +331,8 @@ Partial Module MdlEventos
                         Catch eX9
                             MsgBox(eX9.ToString, MsgBoxStyle.Critical, "")
                             WriteLog(eX9.ToString, 1)
+                            MensajeError = "Creando los ficheros Xml, GsPartXml: " & eX9.ToString
+                            CargarFicheroEventos = 1
 
                         End Try
                     End If
@@ -330,7 +342,7 @@ Partial Module MdlEventos
                 MsgBox("The program " & ProgramParser & " doesn't exist", MsgBoxStyle.Critical, "")
             End If
 
-            CargarFicheroEventos = 0
+            If CargarFicheroEventos <> 1 Then CargarFicheroEventos = 0
 
         Catch eX
             CargarFicheroEventos = 1
@@ -364,6 +376,7 @@ Partial Module MdlEventos
             End If
         End If
 
+        rsCalendario.Close()
         Return szNombreBase
 
     End Function
