@@ -236,10 +236,10 @@ Public Class FrmAgendaCompleta
                 If DG1.Rows(DG1.RowCount - 1).Cells.Count > DG1.ColumnCount Then DG1.Rows(DG1.RowCount - 1).Cells.RemoveAt(COL_FLEXAGE_ESP + 1)
             End If
 
-            ' Directo is written again here without a null check, and the icon is added only when
+            ' Directo is written again here when it is not null, and the icon is added only when
             ' it equals 1.
-            DG1.Rows(DG1.RowCount - 1).Cells(COL_FLEXAGE_IDDTO).Value = Trim(rowsResult(i)("Directo"))
-            If rowsResult(i)("Directo") = 1 Then
+            If Not IsDBNull(rowsResult(i)("Directo")) Then DG1.Rows(DG1.RowCount - 1).Cells(COL_FLEXAGE_IDDTO).Value = Trim(rowsResult(i)("Directo"))
+            If Not IsDBNull(rowsResult(i)("Directo")) AndAlso rowsResult(i)("Directo") = 1 Then
                 Dim imgCell As New DataGridViewImageCell
                 imgCell.Value = labelDTO.Image
                 DG1.Item(COL_FLEXAGE_DTO, DG1.RowCount - 1) = imgCell
@@ -457,9 +457,10 @@ Public Class FrmAgendaCompleta
         If cbDep.SelectedIndex >= 0 Then
             idTipoDeporte = GetTipoDeporteOlimpico(cbDep.Items(cbDep.SelectedIndex).indice)
             Dim idtm As Short = GetModalidadDeporteOlimpico(cbDep.Items(cbDep.SelectedIndex).indice)
-            ' The modality is cleared before reloading, so an old modality is not kept with a new
-            ' sport.
+            ' The modality and event are cleared before reloading, so an old modality or event is
+            ' not kept with a new sport.
             cbMod.SelectedIndex = -1
+            cbPru.SelectedIndex = -1
             Cargar_Combo_Modalidad(idtm, cbMod)
         End If
     End Sub
