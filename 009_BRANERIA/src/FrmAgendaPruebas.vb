@@ -139,6 +139,7 @@ Public Class FrmAgendaPruebas
     Limpiar_Campos()
     Cargar_Pruebas(cbDep.Items(cbDep.SelectedIndex).indice, Nothing, cbPru, "C")
 
+    cbFechas.Items.Clear()
     Cargar_Fechas(cbDep.Items(cbDep.SelectedIndex).indice)
 
     Cargar_Estadios(Nothing, CbEstadios, "C", cbDep.SelectedItem.indice)
@@ -213,8 +214,8 @@ Public Class FrmAgendaPruebas
     sql = sql & "   AND Fecha        = ?"
     sql = sql & "   AND Hora         = ?"
 
-    Dim strFechaBus As String = Trim(cbFechas.Items(cbFechas.SelectedIndex).indice)
-    Dim strHoraBus As String = txtHora.Text
+    Dim strFechaBus As String = GetFechaHoraSinGuiones(txtHora.Text, 1)
+    Dim strHoraBus As String = GetFechaHoraSinGuiones(txtHora.Text, 2)
 
     Dim cmdEvento As ADODB.Command = New ADODB.Command
     cmdEvento.ActiveConnection = bdMySQL
@@ -300,7 +301,7 @@ Public Class FrmAgendaPruebas
     If chkDTO.Checked Then
       strDatosPrueba = "1"
     Else
-      strDatosPrueba = "1"
+      strDatosPrueba = "0"
     End If
 
     '24/06/2010 CALENDARIO. ESTADO DE LA PRUEBA. OBSOLETO.
@@ -314,7 +315,8 @@ Public Class FrmAgendaPruebas
       strDatosPrueba = strDatosPrueba & "#0"
     End If
 
-    strDatosPrueba = strDatosPrueba & "#" & Trim(Rs_Evento.Fields("id").Value)
+    Dim strDatosCabecera As String = strDatosPrueba
+    strDatosPrueba = ""
     strDatosPrueba = strDatosPrueba & "#" & Trim(CbSerie.SelectedItem.indice)
 
     strDatosPrueba = strDatosPrueba & "#" & Trim(CbEstadios.SelectedItem.indice)
@@ -328,8 +330,10 @@ Public Class FrmAgendaPruebas
     ' nbPrueba holds "#"-separated fields: 0 live flag, 1 TV id, 2 this row's id, 3 series id, 4
     ' venue id, 5 participant type. Sacar_Calendario_Pruebas reads them by position, so the order
     ' must not change. For example, "1#59#120#0#7#2" gives TV 59, series 0 and venue 7.
-    Rs_Evento.Fields("nbPrueba").Value = strDatosPrueba
+    Rs_Evento.Fields("nbPrueba").Value = strDatosCabecera & "#0" & strDatosPrueba
 
+    Rs_Evento.Update()
+    Rs_Evento.Fields("nbPrueba").Value = strDatosCabecera & "#" & Trim(Rs_Evento.Fields("id").Value) & strDatosPrueba
     Rs_Evento.Update()
 
     Rs_Evento.Close()
@@ -423,11 +427,13 @@ Public Class FrmAgendaPruebas
   Public Sub Sacar_Calendario_Pruebas()
     'SACAR EL CALENDARIO DE LAS PRUEBAS QUE CUMPLEN LOS ARGUMENTOS RECIBIDOS
 
+    Dim rs_CA As ADODB.Recordset = Nothing
     Try
       Dim strFecha, idxml, idTVDto As String
       Dim arrayDto() As String
 
       iOldselRow = -1
+      iRowAnterior = -1
       DG1.Rows.Clear()
 
       Dim mnuItem As DataGridViewImageCell
@@ -467,7 +473,7 @@ Public Class FrmAgendaPruebas
       sql = sql & " AND CON.idConcepto = CPR.idPrueba"
       sql = sql & " ORDER BY CPR.Fecha, CPR.Hora, CPR.session_id_GSM, CPR.idPrueba, CPR.idPruebaUnico"
 
-      Dim rs_CA As ADODB.Recordset = New ADODB.Recordset
+      rs_CA = New ADODB.Recordset
       rs_CA.Open(sql, bdMySQL)
       Do While Not rs_CA.EOF
 
@@ -570,8 +576,8 @@ Public Class FrmAgendaPruebas
 
           Dim iPos As Short
           ' Appends " / " plus the name of the cbNroFinal item whose indice equals Orden. The
-          ' search starts at item 1.
-          For iPos = 1 To cbNroFinal.Items.Count - 1
+          ' search starts at item 0.
+          For iPos = 0 To cbNroFinal.Items.Count - 1
             If cbNroFinal.Items(iPos).indice = rs_CA.Fields("Orden").Value Then
               DG1.Rows(DG1.RowCount - 1).Cells(COL_FLEXCAL_TXT).Value = DG1.Rows(DG1.RowCount - 1).Cells(COL_FLEXCAL_TXT).Value + " / " + cbNroFinal.Items(iPos).nombre
               Exit For
@@ -642,6 +648,7 @@ Public Class FrmAgendaPruebas
     Catch ex As Exception
       ' Shows the full exception and leaves the grid with the rows loaded before the failure.
       MsgBox(ex.ToString())
+      If rs_CA IsNot Nothing AndAlso rs_CA.State = ADODB.ObjectStateEnum.adStateOpen Then rs_CA.Close()
     End Try
 
     ' After any reload the buttons return to add mode, unless the form is in update mode (4).
@@ -722,6 +729,7 @@ Salir:
         dFechaHora = dFechaHora.AddHours(NumericUpDownH.Value) 'HORA LOCAL
 
         txtHora.Text = Trim(dFechaHora.Year) & "-" & String.Format("{0:00}", dFechaHora.Month) & "-" & String.Format("{0:00}", dFechaHora.Day) & "T" & String.Format("{0:00}", dFechaHora.Hour) & ":" & String.Format("{0:00}", dFechaHora.Minute)
+        Txt_Utc.Text = PonerFechaHoraUTC(Trim(CStr(dFechaHora.Year)) & String.Format("{0:00}", dFechaHora.Month) & String.Format("{0:00}", dFechaHora.Day), String.Format("{0:00}", dFechaHora.Hour) & String.Format("{0:00}", dFechaHora.Minute))
       End If
     End If
 
@@ -736,8 +744,8 @@ Salir:
 
     'PONE EL COLOR DE FONDO
     If iRowAnterior > -1 Then
-      ' Only the previous row is repainted white. Limpiar_Campos sets iRowAnterior to -1 after
-      ' each reload, so an index from the old grid is not repainted.
+      ' Only the previous row is repainted white. Limpiar_Campos and each grid reload set
+      ' iRowAnterior to -1, so an index from the old grid is not repainted.
       For ID = 0 To DG1.Columns.Count - 1
         DG1(ID, iRowAnterior).Style.BackColor = Color.White
       Next ID
@@ -947,7 +955,7 @@ Salir:
       End If
     Next iBus
 
-    iOpcionCal = 2
+    If iOpcionCal <> 4 Then iOpcionCal = 2
     Activar_Desactivar_Botones()
     If chkDTO.Checked Then btnDirecto.Visible = True
 
