@@ -159,7 +159,7 @@ Partial Public Class FrmAgendaPruebasStats
                 ' The TV id, dto flag, M value and event name are all read from the nbPrueba field
                 ' by key.
                 sCadena = GetCampoResultado(Trim(tbTmp.Rows(ilinea)("nbPrueba")), "idTv")
-                DG1.Rows(DG1.RowCount - 1).Cells(COL_FLEXCAL_TV).Value = GetNbTVFromMySql(sCadena)
+                DG1.Rows(DG1.RowCount - 1).Cells(COL_FLEXCAL_TV).Value = GetNbTVFromMySql(Val(sCadena))
                 DG1.Rows(DG1.RowCount - 1).Cells(COL_FLEXCAL_IDTV).Value = Trim(sCadena)
 
                 sDto = GetCampoResultado(Trim(tbTmp.Rows(ilinea)("nbPrueba")), "dto")
@@ -217,7 +217,7 @@ Partial Public Class FrmAgendaPruebasStats
 
                 ' The scoring icon is added only when ChkPuntua is 1. Other rows keep the column's
                 ' default cell.
-                If tbTmp.Rows(ilinea)("ChkPuntua") = 1 Then
+                If IsDBNull(tbTmp.Rows(ilinea)("ChkPuntua")) = False AndAlso tbTmp.Rows(ilinea)("ChkPuntua") = 1 Then
                     ' A new image cell replaces the existing one, so the icon applies only to this
                     ' row.
                     Dim imgCellBan As DataGridViewImageCell = New DataGridViewImageCell

@@ -151,7 +151,7 @@ Partial Public Class FrmAgendaPruebasStats
         sIndice = Trim(DG1.Item(COL_FLEXCAL_IDTV, iRowActual).Value)
         ' There is no Exit For here, so the last item whose index matches is selected.
         For i = 0 To CbTv.Items.Count - 1
-            If CbTv.Items(i).indice = CInt(sIndice) Then
+            If CbTv.Items(i).indice = CInt(Val(sIndice)) Then
                 CbTv.SelectedIndex = i
             End If
         Next
