@@ -48,7 +48,7 @@ Partial Public Class FrmAgendaPruebasStats
         DG1.Columns(Globales.COL_FLEXCAL_IDTV).Width = 50
         DG1.Columns(Globales.COL_FLEXCAL_TV).Width = 100
         DG1.Columns(Globales.COL_FLEXCAL_IDSERIE).Width = 50
-        DG1.Columns(Globales.COL_FLEXCAL_IDSERIE).Width = 50
+        DG1.Columns(Globales.COL_FLEXCAL_SERIE).Width = 50
         DG1.Columns(Globales.COL_FLEXCAL_IDESTADIO).Width = 50
         DG1.Columns(Globales.COL_FLEXCAL_ESTADIO).Width = 50
 
@@ -108,7 +108,7 @@ Partial Public Class FrmAgendaPruebasStats
                 txtHora.Text = Txt_Utc.Text
                 Exit Sub
             Else
-
+                Try
                 Dim Minutos As String = Mid(txtHorPek.Text, 1, 2)
                 Dim Segundos As String = Mid(txtHorPek.Text, 3, 2)
                 ' indice is read as yyyyMMdd text. The first two characters of txtHorPek become
@@ -131,6 +131,8 @@ Partial Public Class FrmAgendaPruebasStats
                 Txt_Utc.Text = PonerFechaHoraUTC(Trim(fecha.Year) & String.Format("{0:00}", fecha.Month) & _
                                                      String.Format("{0:00}", fecha.Day), String.Format("{0:00}", fecha.Hour) & String.Format("{0:00}", fecha.Minute))
 
+                Catch ex As Exception
+                End Try
             End If
         End If
 
