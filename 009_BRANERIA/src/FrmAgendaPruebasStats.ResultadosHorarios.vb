@@ -33,9 +33,13 @@ Partial Public Class FrmAgendaPruebasStats
         strPruebaSel.idPrueba = cbPru.Items(cbPru.SelectedIndex).indice
         Dim strPrueba As String = cbPru.SelectedItem.indicealfa
 
-        ' SelectedItem is Nothing when no match type is chosen, and the late-bound .indice call
-        ' then raises an error. BtnActHora wraps the same read in a Try and falls back to 0.
-        strPruebaSel.idTipoEnfrentamiento = CbEnf.SelectedItem.indice
+        ' SelectedItem is Nothing when no match type is chosen, so the late-bound .indice call
+        ' is skipped and this falls back to 0, as BtnActHora does.
+        If CbEnf.SelectedIndex > -1 Then
+            strPruebaSel.idTipoEnfrentamiento = CbEnf.SelectedItem.indice
+        Else
+            strPruebaSel.idTipoEnfrentamiento = 0
+        End If
         strPruebaSel.idTipoParticipante = GetCampoResultado(strPrueba, "idTipoParticipante")
 
         ' EL campo fase  siempre esta informado tiene un valor por defecto
