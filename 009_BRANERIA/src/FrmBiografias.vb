@@ -59,10 +59,12 @@ Public Class FrmBiografias
             Frame3.Visible = False
             If cbPais.SelectedIndex > -1 Then
                 Frame3.Visible = True
+                cbJug.Items.Clear()
+                cbJug.Text = ""
                 Dim iDep As Integer = cbDep.SelectedItem.indice
                 Dim Num_Deportistas As Integer = Numero_Deportistas_Pais_Deporte(cbDep.SelectedItem.indice, cbPais.SelectedItem.indicealfa, "")
                 ' The full list is only loaded when the count is 500 or less. For larger sets the
-                ' combo stays as it is, and the user must search by name.
+                ' combo is left empty, and the user must search by name.
                 If Num_Deportistas < 501 Then
                     Call Cargar_Deportistas_Pais_Deporte_Nombre(Nothing, Me.cbJug, "C", iDep, iTipoDep, cbPais.SelectedItem.indice, "")
                 End If
@@ -179,6 +181,11 @@ Public Class FrmBiografias
             txtTitulo.Text = Trim(tbPaisesPdecimos.Rows(0).Item("Titulo"))
             txtBio.Text = Trim(tbPaisesPdecimos.Rows(0).Item("Noticia"))
             GetBiografiaJugador = True
+        Else
+            cbOlimpiada.SelectedIndex = -1
+            cbOlimpiada.Text = ""
+            txtTitulo.Text = ""
+            txtBio.Text = ""
         End If
         tbPaisesPdecimos = Nothing
     End Function
@@ -190,8 +197,9 @@ Public Class FrmBiografias
 
         ' The audit stamp has the form yyyy-MM-ddTHHmm, followed by the user id and the machine
         ' name, joined by hyphens.
-        sUsuario = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) + "-" + String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) + "-" + String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
-        sUsuario = sUsuario + "T" + String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) + String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute)
+        Dim dtAhora As DateTime = My.Computer.Clock.LocalTime
+        sUsuario = String.Format("{0:0000}", dtAhora.Year) + "-" + String.Format("{0:00}", dtAhora.Month) + "-" + String.Format("{0:00}", dtAhora.Day)
+        sUsuario = sUsuario + "T" + String.Format("{0:00}", dtAhora.Hour) + String.Format("{0:00}", dtAhora.Minute)
         sUsuario = sUsuario + "-" + Nid_Usuario + "-" + Maquina
 
 
@@ -311,8 +319,8 @@ Public Class FrmBiografias
                 End Try
             End If
 
-            ' After a successful save, the editor and the athlete selection are cleared. Clearing
-            ' cbJug does not hide the editor, because its handler only acts on a selection.
+            ' After a successful save, the editor and the athlete selection are cleared, and the
+            ' editor is hidden until another athlete is picked.
             cbOlimpiada.SelectedIndex = -1
             cbOlimpiada.Text = ""
             txtTitulo.Text = ""
@@ -320,6 +328,9 @@ Public Class FrmBiografias
 
             cbJug.SelectedIndex = -1
             cbJug.Text = ""
+            BtnAceptar.Visible = False
+            BtnCancelar.Visible = False
+            Frame5.Visible = False
 
         Else
             MsgBox("HAY QUE ELEGIR LA OLIMPIADA EN LA QUE SE INCLUYE LA BIOGRAFIA.", MsgBoxStyle.Critical)
