@@ -127,7 +127,7 @@ Public Class FrmCategorias
         Dim sql = ""
         Dim Dt_Temp As DataTable
 
-        If Trim(txtIdCat.Text) = "" Then
+        If Trim(txtIdCat.Text) = "" OrElse lstCat.SelectedItem Is Nothing Then
             MsgBox("NO HA SELECCIONADO NINGUNA CATEGORÍA", vbExclamation, "")
 
             Exit Sub
@@ -139,9 +139,10 @@ Public Class FrmCategorias
             End If
         End If
 
-        ' Any row with this description blocks the update, including the selected category itself.
-        ' So every update must also change the description.
+        ' Any other row with this description blocks the update. The selected category itself is
+        ' excluded, so its options can change without renaming it.
         sql = "SELECT * FROM Conceptos WHERE idTipo = " & Trim(41) & " AND nbConcepto = ?"
+        sql += " AND idConcepto <> " & Trim(lstCat.SelectedItem.indice)
 
         Dt_Temp = New DataTable
 
