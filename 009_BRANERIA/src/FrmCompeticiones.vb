@@ -60,6 +60,8 @@ Public Class FrmCompeticiones
 
         ' The triple order sport, mode, competition must match the order parsed in
         ' Cargar_Competiciones. All three combos need a selection here.
+        If cbDep.SelectedIndex = -1 OrElse cbMod.SelectedIndex = -1 OrElse cbCompe.SelectedIndex = -1 Then Exit Sub
+
         sParam = Trim(cbDep.SelectedItem.indice)
         sParam = sParam & "," & Trim(cbMod.SelectedItem.indice)
         sParam = sParam & "," & Trim(cbCompe.SelectedItem.indice)
