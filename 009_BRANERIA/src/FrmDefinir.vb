@@ -82,7 +82,7 @@ Public Class FrmDefinir
                 ' Comprobar_Datos_Entrada.
                 sqlCad = sqlCad & ",FechaInicio='" & Mid(txtFecIni.Text, 7, 4) & Mid(txtFecIni.Text, 4, 2) & Mid(txtFecIni.Text, 1, 2) & "'"
                 sqlCad = sqlCad & ",FechaFin='" & Mid(txtFecFin.Text, 7, 4) & Mid(txtFecFin.Text, 4, 2) & Mid(txtFecFin.Text, 1, 2) & "'"
-                sqlCad = sqlCad & ",InfoAdicional='" & FormatMysqlText(FormatMysqlText(strCadenaInfoAdicional)) & "'"
+                sqlCad = sqlCad & ",InfoAdicional='" & FormatMysqlText(strCadenaInfoAdicional) & "'"
                 ' Stamp is today-HHMM-user-machine, with hour and minute padded to two digits,
                 ' e.g. 9:05 gives "0905".
                 sqlCad = sqlCad & ",usrModif='" & sFechaHoy & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) & "-" & Nid_Usuario & "-" & Maquina & "'"
@@ -97,11 +97,15 @@ Public Class FrmDefinir
                     Exit Sub
                 End Try
 
+            Else
+                MsgBox("EL CAMPEONATO NO EXISTE", vbExclamation, "")
+                Exit Sub
             End If
             rsTmp = Nothing
 
         Catch ex As Exception
             MsgBox(ex.ToString)
+            Exit Sub
         End Try
 
         Limpiar_Campos()
