@@ -131,6 +131,7 @@ Public Class FrmDeportesCal
             Catch ex As Exception
                 ' Returns without writing this row or any later one. Rows already saved in earlier
                 ' iterations stay saved.
+                Cursor = Cursors.Default
                 MsgBox(", sqltmp = " & sqlTMp & ". Err: " & ex.ToString)
                 Exit Sub
             End Try
@@ -175,6 +176,7 @@ Public Class FrmDeportesCal
 
                 cmd.ExecuteNonQuery()
             Catch ex As Exception
+                Cursor = Cursors.Default
                 MsgBox("sql = " & Trim(sqlTMp) & ", Err: " & ex.ToString)
                 Exit Sub
             End Try
