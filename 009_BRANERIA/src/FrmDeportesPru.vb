@@ -337,14 +337,14 @@ Cargo_Combo_Y_Salgo:    'Busca en la lista de deportes el registro que hay que m
         If rsTmp.Rows.Count() > 0 Then
             tipoParticipante = rsTmp.Rows(0).Item("idTipoParticipante")
             where_in = Trim(rsTmp.Rows(0).Item("Where_In"))
-            i = CInt(GetCampoResultado(where_in, "Orden"))
-            ' When Orden is 0, sub-pruebas are not loaded and the sub-prueba box is unchecked.
+            i = CInt(Split(where_in, "#")(3))
+            ' When the SubPruebas flag is 0, sub-pruebas are not loaded and the sub-prueba box is unchecked.
             If i <> 0 Then
                 chkPru.Checked = True
                 Call Cargar_SubPruebas(cbDep.Items(cbDep.SelectedIndex).indice, txtIdPru.Text, lstSubPru, Nothing, "L")
                 ' The stored Orden is used as a list position, so any value other than 0 or 1
                 ' would throw when assigned to SelectedIndex.
-                cbClf.SelectedIndex = CInt(GetCampoResultado(where_in, "Orden"))
+                cbClf.SelectedIndex = CInt(Split(where_in, "#")(5))
             Else
                 chkPru.Checked = False
             End If
@@ -541,6 +541,7 @@ Cargo_Combo_Y_Salgo:    'Busca en la lista de deportes el registro que hay que m
 
             sql = "UPDATE Conceptos SET "
             sql = sql & "idConceptoElvitra=" & Trim(cbDep.Items(cbDep.SelectedIndex).indice)
+            sql = sql & ",nbConcepto=?"
             ' This reuses the columns the same way as the insert does, and must stay in step with
             ' btnAñadirSub_Click.
             sql = sql & ",idTipoParticipante=" & Trim(CInt(Trim(txtIdPru.Text)))
@@ -560,6 +561,7 @@ Cargo_Combo_Y_Salgo:    'Busca en la lista de deportes el registro que hay que m
 
             Try
                 Dim comando As OdbcCommand = New OdbcCommand(sql, odbcMysql)
+                comando.Parameters.AddWithValue("@nbConcepto", Trim(txtSubPru.Text))
                 comando.Parameters.AddWithValue("@idConcepto", Trim(txtIdSubPru.Text))
                 comando.ExecuteNonQuery()
             Catch ex As Exception
@@ -674,6 +676,7 @@ Cargo_Combo_Y_Salgo:    'Busca en la lista de deportes el registro que hay que m
             sql = "UPDATE Conceptos SET "
 
             sql = sql & "Where_In='" & FormatMysqlText(where_in) & "'"
+            sql = sql & ",nbConcepto=?"
             sql = sql & ",idConceptoElvitra=" & Trim(cbDep.Items(cbDep.SelectedIndex).indice)
             ' An edit always resets idTipoParticipante to 0, the same value the insert writes.
             sql = sql & ",idTipoParticipante=0"
@@ -682,6 +685,7 @@ Cargo_Combo_Y_Salgo:    'Busca en la lista de deportes el registro que hay que m
 
             Try
                 Dim comando As OdbcCommand = New OdbcCommand(sql, odbcMysql)
+                comando.Parameters.AddWithValue("@nbConcepto", Trim(TxtSerie.Text))
                 comando.Parameters.AddWithValue("@idConcepto", Trim(txtIdSerie.Text))
                 comando.ExecuteNonQuery()
             Catch ex As Exception
@@ -720,7 +724,7 @@ Cargo_Combo_Y_Salgo:    'Busca en la lista de deportes el registro que hay que m
         End Try
 
         'Busca en la lista de deportes por pruebas el registro que hay que modificar
-        lstSubPru.Items.Clear()
+        LstSeries.Items.Clear()
         Call Cargar_SeriesGrupos(cbDep.Items(cbDep.SelectedIndex).indice, Trim(txtIdPru.Text), LstSeries, Nothing, "L")
         Call Limpiar_CamposSerie()
         BtnAnadirSerie.Enabled = True
