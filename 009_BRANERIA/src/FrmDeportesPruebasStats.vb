@@ -346,6 +346,7 @@ Public Class FrmDeportesPruebasStats
         cbFase.SelectedIndex = -1
         cbFase.Text = ""
         TxtFase.Text = ""
+        FrameSerie.Visible = False
         BtnAnadirFase.Visible = True
         BtnModifFase.Visible = False
 
