@@ -38,6 +38,7 @@ Public Class FrmDeportista
 
         ' Adding stays disabled after any search until btnCancel_Click resets the form.
         Me.btnAnadir.Enabled = False
+        Me.btnSel.Enabled = False
 
         ' Rewriting the box itself turns the user's '*' into the SQL LIKE wildcard, so "Gar*"
         ' becomes "Gar%" and is later passed unchanged, matching names that start with Gar.
@@ -93,7 +94,7 @@ Public Class FrmDeportista
 
         dtblTmp = New System.Data.DataTable
         Try
-            Dim da As New OdbcDataAdapter(sqltmp, odbcMysql)
+            Using da As New OdbcDataAdapter(sqltmp, odbcMysql), cmd As OdbcCommand = da.SelectCommand
 
             ' ODBC binds '?' by position, not by the "@" names, so parameters must be added in the
             ' same order the placeholders were appended: name first, then country.
@@ -116,6 +117,7 @@ Public Class FrmDeportista
 
             'Clean up resources
             da.Dispose()
+            End Using
         Catch ex As Exception
             ' On failure the grid stays as the caller cleared it and the SQL text is shown with
             ' the error.
@@ -159,6 +161,15 @@ Public Class FrmDeportista
                 Me.dgvJug.Columns(2).HeaderText = "Pais"
                 Me.dgvJug.Columns(3).Width = 100
                 Me.dgvJug.Columns(3).HeaderText = "idDeportista"
+            Case 3 'Es una prueba de grupo / equipo y ponemos cabeceras para los Equipos
+                Me.dgvJug.Columns(0).Width = 300
+                Me.dgvJug.Columns(0).HeaderText = "Nombre Equipo"
+                Me.dgvJug.Columns(1).Width = 300
+                Me.dgvJug.Columns(1).HeaderText = "Nombre Completo"
+                Me.dgvJug.Columns(2).Width = 100
+                Me.dgvJug.Columns(2).HeaderText = "Pais"
+                Me.dgvJug.Columns(3).Width = 100
+                Me.dgvJug.Columns(3).HeaderText = "idEquipo"
         End Select
 
 
@@ -259,7 +270,7 @@ Public Class FrmDeportista
 
         dtblTmp = New System.Data.DataTable
         Try
-            Dim da As New OdbcDataAdapter(sqltmp, odbcMysql)
+            Using da As New OdbcDataAdapter(sqltmp, odbcMysql), cmd As OdbcCommand = da.SelectCommand
 
             If Trim$(nbEquipo) <> "" Then
                 If InStr(nbEquipo, "%") > 0 Then
@@ -278,6 +289,7 @@ Public Class FrmDeportista
 
             'Clean up resources
             da.Dispose()
+            End Using
         Catch ex As Exception
             MsgBox(", sqltmp = " & sqltmp & ". Err: " & ex.ToString)
             Exit Sub
