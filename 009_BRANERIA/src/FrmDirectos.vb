@@ -172,6 +172,7 @@ Public Class FrmDirectos
 
         ' The grid is cleared before the query, so on failure it stays empty.
         DG1.Rows.Clear()
+        Globales.iRowAnteriorDTO = -1
         sqlTmp = "SELECT * FROM Noticias WHERE idSeccion = " & Trim(CStr(7000))
 
         sqlTmp &= " AND idCompe = " & Trim(CStr(Globales.iCodCampeonato))
@@ -481,6 +482,9 @@ Public Class FrmDirectos
         bhaycelda = False
 
         ' Almaceno la fila que estoy viendo
+        If DG1.CurrentRow Is Nothing Then
+            Exit Sub
+        End If
         Globales.iRowActualDTO = DG1.CurrentRow.Index
 
         ' Clearing the old highlight first lets a second click on the same row remove it.
@@ -501,7 +505,7 @@ Public Class FrmDirectos
             Globales.iRowAnteriorDTO = Globales.iRowActualDTO
 
             ' The type is read back from the grid text, not from the stored Prioridad.
-            If UCase(DG1(1, Globales.iRowActualDTO).Value) = "TUIT" Then
+            If UCase(DG1(1, Globales.iRowActualDTO).Value) = "TUIT" AndAlso CbTipo.Items.Count > 1 Then
                 CbTipo.SelectedIndex = 1
             Else
                 CbTipo.SelectedIndex = 0
