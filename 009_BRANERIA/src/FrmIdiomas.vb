@@ -50,6 +50,10 @@ Public Class FrmIdiomas
         Catch ex As Exception
 
             ' If the query fails, the message shows the SQL and the list keeps its previous items.
+            If adaptador IsNot Nothing Then
+                If adaptador.SelectCommand IsNot Nothing Then adaptador.SelectCommand.Dispose()
+                adaptador.Dispose()
+            End If
             MsgBox(", sqltmp = " & sqltmp & ". Err: " & ex.ToString)
             Exit Sub
 
@@ -106,8 +110,9 @@ Public Class FrmIdiomas
             sql = sql & " AND idConcepto = " & Trim(ChkLstIdiomas.Items(i).indice)
 
             Try
-                Dim sqlMyCmd = New Odbc.OdbcCommand(sql, odbcMysql)
-                sqlMyCmd.ExecuteNonQuery()
+                Using sqlMyCmd = New Odbc.OdbcCommand(sql, odbcMysql)
+                    sqlMyCmd.ExecuteNonQuery()
+                End Using
 
             Catch ex As Exception
 
