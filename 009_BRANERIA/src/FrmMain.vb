@@ -139,8 +139,13 @@ Public Class FrmMain
         iTam1 = 0
         ' Each button is 60 high with a 15 gap, so tops are 35, 110, 185 and so on. In the
         ' 484-high FrameCamp six buttons fit: the sixth ends at 470 and a seventh would start at
-        ' 485. A GroupBox does not scroll.
-        iTop = 35
+        ' 485. A GroupBox does not scroll, so the buttons go in a scrolling panel inside its frame,
+        ' below its caption; the tops are measured from the panel, so they are moved up by its top.
+        Dim pnlMenu As New Panel
+        pnlMenu.Bounds = Me.FrameCamp.DisplayRectangle
+        pnlMenu.AutoScroll = True
+        Me.FrameCamp.Controls.Add(pnlMenu)
+        iTop = 35 - pnlMenu.Top
         Mydata = New DataTable
         Try
             Dim da As New OdbcDataAdapter(sSql, odbcMysql)
@@ -154,7 +159,7 @@ Public Class FrmMain
         For I = 0 To Mydata.Rows.Count - 1
             btnMenu(iTam1) = New Button
             btnMenu(iTam1).Text = Trim(Mydata.Rows(I)("nbCompe"))
-            Me.FrameCamp.Controls.Add(btnMenu(iTam1))
+            pnlMenu.Controls.Add(btnMenu(iTam1))
             AddHandler btnMenu(iTam1).Click, AddressOf btnMenuClick
             ' The Tag carries idCompe as a trimmed string; btnMenuClick reads it back.
             btnMenu(iTam1).Tag = Trim(Mydata.Rows(I)("idCompe"))

@@ -142,7 +142,7 @@ Friend Module Entorno
                   End Sub,
                   Acceso(),
                   Paso(Of FrmMain)(Function(f)
-                                       Dim b = f.FrameCamp.Controls.OfType(Of Button)().FirstOrDefault(Function(x) CStr(x.Tag) = "9001")
+                                       Dim b = f.FrameCamp.Controls.Cast(Of Control)().SelectMany(Function(c) c.Controls.OfType(Of Button)()).FirstOrDefault(Function(x) CStr(x.Tag) = "9001")
                                        If b Is Nothing Then Return False
                                        ' Job 3, right after the login: the language files back into Conceptos (Button3); then
                                        ' (level 99) the DB texts exported to c:\drasara\config\<yyyymmdd>\.
