@@ -84,11 +84,14 @@ Public Class FrmMedalleroHistorico
         MsgBox("Datos actualizados", vbInformation, "Atención")
 
         '---------2 PASO---------------------------------------------------------------------------------'
-        Frame3.Visible = False
         ' Setting -1 raises SelectedIndexChanged again, but that handler ignores -1, so the edit
         ' boxes are not refilled.
         CbPais.SelectedIndex = -1
         CbPais.Text = ""
+        ' Hidden after the Text reset, which selects a country listed with a blank name and so
+        ' shows them again.
+        Frame3.Visible = False
+        BtnAceptar.Visible = False
 
         '-----1 Listarmos las medallas de los siguientes paises------'
         ListarMedallas(CbOlimpiada.SelectedItem.indice)
