@@ -28,6 +28,7 @@ Public Class FrmPgmLondres
         ' With no matching concept, the list keeps its previous contents.
         If rsX.EOF = True Then
             MsgBox("NO EXISTE EL DEPORTE EN 'DRASARA GENERAL' CON ID=" & Trim(Me.cbDep.Items(Me.cbDep.SelectedIndex).indice), MsgBoxStyle.Critical, "")
+            rsX.Close()
             Exit Sub
         End If
 
