@@ -53,7 +53,7 @@ Partial Public Class FrmResultados
 					Exit For
 				End If
 			Next
-			cbPru.Enabled = False
+			cbSubPru.Enabled = False
 
 			Cargar_SeriesGrupos(strPruebaSel.idDeporte, strPruebaSel.idPrueba, Nothing, CbSerie, "C")
 			For i = 0 To CbSerie.Items.Count - 1
@@ -62,9 +62,9 @@ Partial Public Class FrmResultados
 					Exit For
 				End If
 			Next
-			' The series stays editable only when the preset series has indice 0; any other series
-			' stays locked like the fields above it.
-			If CbSerie.SelectedItem.indice = 0 Then
+			' The series stays editable when the preset series has indice 0 or is not in the list;
+			' any other series stays locked like the fields above it.
+			If CbSerie.SelectedItem Is Nothing OrElse CbSerie.SelectedItem.indice = 0 Then
 				CbSerie.Enabled = True
 			Else
 				CbSerie.Enabled = False
