@@ -162,6 +162,7 @@ Partial Public Class FrmResultados
         ' optimistic locking is what allows AddNew and Update, and the matching rows are never
         ' read.
         r.Open(cmd, , CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        Try
         r.AddNew()
 
         r.Fields("idNoticia").Value = Funciones.Sacar_Maximo_id_Tabla("Noticias", "idNoticia")  '  CGCODIGO
@@ -317,6 +318,12 @@ Partial Public Class FrmResultados
 
         r.Update()
         r.Close()
+        Finally
+            If r.State = ObjectStateEnum.adStateOpen Then
+                If r.EditMode <> EditModeEnum.adEditNone Then r.CancelUpdate()
+                r.Close()
+            End If
+        End Try
         r = Nothing
         ' Only reached after Update; there is no error handler, so a failure raises instead of
         ' returning False.
