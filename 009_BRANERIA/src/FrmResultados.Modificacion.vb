@@ -41,6 +41,7 @@ Partial Public Class FrmResultados
             idNoticia = Trim(RegistroRes.Fields("Noticia").Value)
 
             ' Borramos los puestos si estaban clasificados
+            Try
             cCampo = GetCampoResultado(idNoticia, "idClasificadoLoc")
             ' CInt raises if the stored value is not numeric. Only places 1 to 3 are medals,
             ' so only those are taken off the table.
@@ -53,6 +54,10 @@ Partial Public Class FrmResultados
                 Case 1, 2, 3
                     Medallero_Borrar(CInt(cCampo), TIPO_VISITANTE)
             End Select
+            Catch
+                RegistroRes.Close()
+                Throw
+            End Try
 
             ' Grabamos los datos modificados
             cNoticiaNueva = ""
@@ -265,16 +270,21 @@ Partial Public Class FrmResultados
         If Not Registro.EOF Then
             cNoticia = Trim(Registro.Fields("Noticia").Value)
             ' Borramos los puestos si estaban clasificados
-            cCampo = GetCampoResultado(cNoticia, "ClasificadoLOC")
+            Try
+            cCampo = GetCampoResultado(cNoticia, "idClasificadoLOC")
             Select Case (CInt(cCampo))
                 Case 1, 2, 3
                     Medallero_Borrar(CInt(cCampo), TIPO_LOCAL)
             End Select
-            cCampo = GetCampoResultado(cNoticia, "ClasificadoVIS")
+            cCampo = GetCampoResultado(cNoticia, "idClasificadoVIS")
             Select Case (CInt(cCampo))
                 Case 1, 2, 3
                     Medallero_Borrar(CInt(cCampo), TIPO_VISITANTE)
             End Select
+            Catch
+                Registro.Close()
+                Throw
+            End Try
 
             Registro.Delete()
         Else
@@ -368,7 +378,7 @@ Partial Public Class FrmResultados
 
     ''' <summary>
     ''' Only rows whose local classification code is "4" are renumbered. The value written is
-    ''' the zero-based grid row index, so the row at index 2 gets "2". Rows with any other code
+    ''' the one-based grid position, so the row at index 2 gets "3". Rows with any other code
     ''' keep their position.
     ''' </summary>
     Sub Renumerar_Puestos()
@@ -376,7 +386,7 @@ Partial Public Class FrmResultados
         Dim iFila As Short
         For iFila = 0 To DG1.Rows.Count - 1
             If Trim(CStr(DG1.Item(COL_FLEXRES_IDCLFLOC, iFila).Value)) = "4" Then
-                DG1.Item(COL_FLEXRES_PUESTO, iFila).Value = Trim(CStr(CInt(iFila)))
+                DG1.Item(COL_FLEXRES_PUESTO, iFila).Value = Trim(CStr(CInt(iFila) + 1))
             End If
         Next
 
