@@ -343,7 +343,7 @@ Partial Public Class FrmResultados
         obj.ShowDialog()
         obj = Nothing
 
-        If idDeporteSeleccionado <> -1 Then
+        If idDeportistaSeleccionado <> -1 Then
             ' The athlete goes into both lists so it can be chosen as winner or loser.
             cbLOC.Items.Add(New EListaIntChar(nbDeportistaSeleccionado, idDeportistaSeleccionado, PaisSeleccionado))
             cbVIS.Items.Add(New EListaIntChar(nbDeportistaSeleccionado, idDeportistaSeleccionado, PaisSeleccionado))
@@ -377,8 +377,9 @@ Partial Public Class FrmResultados
 
 
         sql = "SELECT * FROM ClasificacionPruebas"
-        ' The country row is looked up by idEquipo alone.
+        ' The country row is looked up by idEquipo within this championship's country rows.
         sql = sql & " WHERE idEquipo =" & Trim(idPaisIso)
+        sql = sql & " AND idClf = " & Trim(10001) & " AND idCompe = " & Trim(iCodCampeonato)
 
 
         ' BUSCAR SI YA TENEMOS ELRANEX EN LA TABLA DE MEDALLERO
@@ -454,6 +455,7 @@ Partial Public Class FrmResultados
         rcCPD.Open(sql, bdMySQL, _
                   CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
 
+        rcCPD.Close()
         rcCPD = New ADODB.Recordset
         rcCPD.Open(sql, bdMySQL, _
                            CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
