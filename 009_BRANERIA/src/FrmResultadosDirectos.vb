@@ -16,6 +16,7 @@ Public Class FrmResultadosDirectos
         ' ShowDialog blocks until the chosen screen is closed, so this chooser closes only
         ' afterwards.
         objResultadosStats.ShowDialog()
+        objResultadosStats.Dispose()
         Me.Close()
 
     End Sub
@@ -24,6 +25,7 @@ Public Class FrmResultadosDirectos
 
         Dim objResultadosDirectos As New FrmDirectos
         objResultadosDirectos.ShowDialog()
+        objResultadosDirectos.Dispose()
         Me.Close()
 
     End Sub
