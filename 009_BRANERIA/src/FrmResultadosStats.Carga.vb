@@ -308,6 +308,7 @@ Partial Public Class FrmResultadosStats
 
         Dim row As Integer
         Dim index As Short
+        If Me.DG1.CurrentCell Is Nothing Then Exit Sub
         row = Me.DG1.CurrentCell.RowIndex
 
         Dim equDep As String
