@@ -297,11 +297,6 @@ Partial Public Class FrmResultadosStats
                     MsgBox("Resultado ELIMINADO", vbInformation)
                 End If
 
-                'SACAR LOS RESULTADOS
-                Sacar_Resultados(DG1)
-
-                LimpiarCampos()
-
             End If
 
             ' The list is refreshed and the fields are cleared even when no record was found.
