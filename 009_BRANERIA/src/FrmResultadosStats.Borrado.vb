@@ -92,6 +92,7 @@ Partial Public Class FrmResultadosStats
                             strPruebaSel.idAgenda = valor
                             ' A heat added from here has no stats event, so its id is 0.
                             strPruebaSel.idEventStats = 0
+                            strPruebaSel.idSerie = CbSerie.SelectedItem.indice
                             MsgBox("Serie  añadida  a la Agenda, pon la hora correcta desde el correspondiente menú", MsgBoxStyle.Information)
                         End If
                         ' The grid is emptied whether or not the add succeeded, because the new
@@ -115,10 +116,6 @@ Partial Public Class FrmResultadosStats
 
         Me.Cursor = Cursors.WaitCursor
 
-        ' Medals go first, because they are read from the grid rows that Sacar_Resultados replaces
-        ' after the delete.
-        ElimnarMedallasSiHay()
-
 
         ' Results are the Noticias rows of section 5000 for this championship, keyed by
         ' FechaCreacion holding the agenda id.
@@ -132,9 +129,14 @@ Partial Public Class FrmResultadosStats
         Try
             cmd.ExecuteNonQuery()
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             MsgBox("sql = " & Trim(sql) & ", Err: " & ex.ToString)
             Exit Sub
         End Try
+
+        ' Medals are removed only once the delete succeeds, and before Sacar_Resultados replaces
+        ' the grid rows they are read from.
+        ElimnarMedallasSiHay()
 
         Sacar_Resultados(DG1)
         Me.Cursor = Cursors.Default

@@ -309,9 +309,6 @@ Partial Public Class FrmResultadosStats
             If MsgBox("Esta acción eliminara todos los resultados que hay actualmente introducidos para este evento. ¿Quieres continuar con la carga?", MsgBoxStyle.YesNo, "Atención") = MsgBoxResult.No Then Exit Sub
 
 
-            ' Runs before the DELETE, while this event's result rows still exist.
-            Call ElimnarMedallasSiHay()
-
             'Borramos los anuales para meter los nuevos
             sqltmp = "DELETE FROM Noticias WHERE idSeccion = " & Trim(5000) & " AND idCompe = " & Trim(iCodCampeonato)
             ' Result rows of one event are matched by the agenda id, which is stored in
@@ -330,6 +327,10 @@ Partial Public Class FrmResultadosStats
                 Exit Sub
 
             End Try
+
+            ' Medals are removed only once the delete succeeds; they are read from the grid rows,
+            ' which stay until Sacar_Resultados below.
+            Call ElimnarMedallasSiHay()
 
         End If
 
