@@ -8,16 +8,18 @@ Public Class FrmStats
 
         TipoDescarga = 1000
 
-        Dim Frm As New FrmStatsDescarga
-        Frm.ShowDialog()
+        Using Frm As New FrmStatsDescarga
+            Frm.ShowDialog()
+        End Using
 
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         TipoDescarga = 1001
 
-        Dim Frm As New FrmStatsDescarga
-        Frm.ShowDialog()
+        Using Frm As New FrmStatsDescarga
+            Frm.ShowDialog()
+        End Using
 
     End Sub
 
@@ -25,8 +27,9 @@ Public Class FrmStats
         'ojo el 1002 no existe
         TipoDescarga = 1003
 
-        Dim Frm As New FrmStatsDescarga
-        Frm.ShowDialog()
+        Using Frm As New FrmStatsDescarga
+            Frm.ShowDialog()
+        End Using
 
     End Sub
 
@@ -56,8 +59,9 @@ Public Class FrmStats
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
         TipoDescarga = 1005
 
-        Dim Frm As New FrmStatsDescarga
-        Frm.ShowDialog()
+        Using Frm As New FrmStatsDescarga
+            Frm.ShowDialog()
+        End Using
 
     End Sub
 
@@ -66,8 +70,9 @@ Public Class FrmStats
         ' not follow the button order.
         TipoDescarga = 1004
 
-        Dim Frm As New FrmStatsDescarga
-        Frm.ShowDialog()
+        Using Frm As New FrmStatsDescarga
+            Frm.ShowDialog()
+        End Using
 
     End Sub
 End Class
