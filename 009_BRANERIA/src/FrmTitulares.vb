@@ -406,6 +406,7 @@ salir:
         ' Grid rows are rebuilt for the new date, so the stored row positions are reset first.
         iRowActual = -1
         iRowAnterior = -1
+        iRowSel = -1
         Call Limpiar_Campos()
         Call Sacar_Titulares()
 
@@ -459,6 +460,7 @@ salir:
         cbCat.SelectedIndex = -1
         cbDep.SelectedIndex = -1
         chkESP.Checked = False
+        chkMED.Checked = False
         txtHora.Text = ""
         Try
             ' Setting index 0 on an empty list throws, hence the fallback to -1.
@@ -531,7 +533,7 @@ salir:
                 sql = sql & ",FechaRevision='0'"
             End If
 
-            sql = sql & ",idIdioma=0"
+            sql = sql & ",idIdioma=" & Trim(cbIdioma.SelectedItem.indice)
 
             ' Putting idRevision back to 0 marks an edited line as new again, the same state a
             ' fresh insert gets.
@@ -652,8 +654,8 @@ salir:
             Next
         End If
 
-        ' Clicking the selected row again deselects it and returns without clearing the fields or
-        ' switching the buttons.
+        ' Clicking the selected row again deselects it and returns without clearing the fields,
+        ' putting the buttons back to Add.
         If iRowSel <> i Then
             For r = 0 To DG1.ColumnCount - 1
                 DG1.Item(r, i).Style.BackColor = Color.LemonChiffon
@@ -661,20 +663,38 @@ salir:
             iRowSel = i
         Else
             iRowSel = -1
+            btnAñadir.Visible = True
+            btnModificar.Visible = False
+            btnEliminar.Visible = False
             Exit Sub
+        End If
+
+        ''Fecha
+        Dim sIdTit As String = Trim(DG1.Item(COL_FLEXTIT_IDTIT, iRowSel).Value)
+        Dim sIdFec As String = Trim(DG1.Item(COL_FLEXTIT_IDFEC, iRowSel).Value)
+        For r = 0 To cbFec.Items.Count - 1
+            If cbFec.Items(r).indice = sIdFec Then
+                cbFec.SelectedIndex = r
+            End If
+        Next
+        ' A date change reloads the grid, so the clicked line is found again by its id.
+        If iRowSel = -1 Then
+            For r = 0 To DG1.RowCount - 1
+                If Trim(DG1.Item(COL_FLEXTIT_IDTIT, r).Value) = sIdTit Then
+                    iRowSel = r
+                    Exit For
+                End If
+            Next
+            If iRowSel = -1 Then Exit Sub
+            For r = 0 To DG1.ColumnCount - 1
+                DG1.Item(r, iRowSel).Style.BackColor = Color.LemonChiffon
+            Next
         End If
 
         ''Deporte
         For r = 0 To cbDep.Items.Count - 1
             If cbDep.Items(r).indice = Trim(DG1.Item(COL_FLEXTIT_IDDEP, iRowSel).Value) Then
                 cbDep.SelectedIndex = r
-            End If
-        Next
-
-        ''Fecha
-        For r = 0 To cbFec.Items.Count - 1
-            If cbFec.Items(r).indice = Trim(DG1.Item(COL_FLEXTIT_IDFEC, iRowSel).Value) Then
-                cbFec.SelectedIndex = r
             End If
         Next
         ''Categoria
@@ -687,6 +707,12 @@ salir:
         For r = 0 To cbTipo.Items.Count - 1
             If cbTipo.Items(r).indice = Trim(DG1.Item(COL_FLEXTIT_IDTIP, iRowSel).Value) Then
                 cbTipo.SelectedIndex = r
+            End If
+        Next
+        ''Idioma (the grid shows its name), so an edit keeps the line's language
+        For r = 0 To cbIdioma.Items.Count - 1
+            If cbIdioma.Items(r).nombre = Trim(DG1.Item(COL_FLEXTIT_IDM, iRowSel).Value) Then
+                cbIdioma.SelectedIndex = r
             End If
         Next
 
