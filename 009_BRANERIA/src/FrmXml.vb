@@ -127,6 +127,7 @@ Public Class FrmXml
 
                     'VELDATRO
                     LblTxt.Text = "Generando Archivos de resultados (Veldatro). Idioma = " & Trim(strIdiomas(iOrden).Idioma)
+                    Me.Refresh()
 
                     Sacar_Xml_Veldatro(idIdioma, -1, 0, "")
 
