@@ -53,6 +53,7 @@ Partial Module Funciones
 				sSql = sSql & " AND idCal = " & Trim(idDeporte)
 
 			Case 4	'Olimpicos
+				If Trim(sidCompesDrasara) = "" Then sidCompesDrasara = "NULL"
 				sSql = "SELECT DISTINCT (Fecha) FROM Calendario WHERE idCompe IN (" & sidCompesDrasara & ")"
 
 		End Select
