@@ -126,6 +126,7 @@ Partial Module Funciones
         Dim iS1 As Integer
         Dim iS2 As Integer
         Dim resultado As Boolean
+        Dim iAnio As Integer
 
         ' Positions are 1-based for Mid. iP1 is the day, iP2 the month, iP3 the year, and iS1/iS2
         ' are the "-" positions. A value of 0 means that part is absent.
@@ -208,12 +209,12 @@ Partial Module Funciones
                 End If
             Case "02"
                 If iP1 > 0 Then
-                    If Mid(sFecha, iP1, 2) < "30" Then
+                    If Mid(sFecha, iP1, 2) >= "01" And Mid(sFecha, iP1, 2) < "30" Then
                         If Mid(sFecha, iP1, 2) = "29" Then
                             ' 29 February is accepted only when the four-digit year at iP3 is
                             ' divisible by 4, e.g. "29022024" in DMA 8 passes and "29022023"
                             ' fails.
-                            If CInt(Trim(Mid(sFecha, iP3, 4))) Mod 4 = 0 Then
+                            If Integer.TryParse(Trim(Mid(sFecha, iP3, 4)), iAnio) AndAlso iAnio Mod 4 = 0 Then
                                 resultado = True
                             End If
                         Else

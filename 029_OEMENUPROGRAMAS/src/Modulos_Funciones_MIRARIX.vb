@@ -518,9 +518,9 @@ Module Modulos_Funciones_MIRARIX
                     End If
                 Case "02"
                     If iPosDia > 0 Then
-                        If Mid(sFecha, iPosDia, 2) < "30" Then
+                        If Mid(sFecha, iPosDia, 2) >= "01" And Mid(sFecha, iPosDia, 2) < "30" Then
                             If Mid(sFecha, iPosDia, 2) = "29" Then
-                                If CShort(Trim(Mid(sFecha, iPosAño, 4))) Mod 4 = 0 Then
+                                If IsNumeric(Trim(Mid(sFecha, iPosAño, 4))) AndAlso CShort(Trim(Mid(sFecha, iPosAño, 4))) Mod 4 = 0 Then
                                     bCorrecto = True
                                 End If
                             Else

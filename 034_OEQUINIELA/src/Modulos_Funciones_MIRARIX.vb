@@ -629,10 +629,13 @@ Module Modulos_Funciones_MIRARIX
                         If iPosDia > 0 Then
                             ' In February, day "29" is accepted only when the year is divisible by
                             ' 4. Every other day below "30" is accepted without a year check.
-                            If Mid(sFecha, iPosDia, 2) < "30" Then
+                            If Mid(sFecha, iPosDia, 2) >= "01" And Mid(sFecha, iPosDia, 2) < "30" Then
                                 If Mid(sFecha, iPosDia, 2) = "29" Then
-                                    iAnoTmp = Trim(Mid(sFecha, iPosAno, 4))
-                                    iResto = iAnoTmp Mod 4
+                                    iResto = 1
+                                    If IsNumeric(Trim(Mid(sFecha, iPosAno, 4))) Then
+                                        iAnoTmp = Trim(Mid(sFecha, iPosAno, 4))
+                                        iResto = iAnoTmp Mod 4
+                                    End If
                                     'bisiesto
                                     If iResto = 0 Then
                                         bCorrecto = True
