@@ -41,18 +41,8 @@ Partial Module Funciones
                 Dim iModComp As Integer = CInt(Trim(aReg(0)))
                 Dim iCom As Integer = CInt(Trim(aReg(1)))
 
-                ' Every existing row of this competition is first marked with idTV = 1000. Rows
-                ' the load below refreshes get their real idTV back. Rows still holding 1000
-                ' afterwards are deleted as stale.
-                iden = "IdAgenda LIKE 'X_" & String.Format("{0:00000}", aReg(2)) & "%'"
-                dRows = dTable.Select(iden)
-
-                For z = 0 To dRows.Count - 1
-                    dRows(z).Item("idTV") = 1000
-                Next
-
                 sSql = "SELECT CAL.*, IFNULL(EST.nbEstadio,'') as nbEstadio, IFNULL(TVS.nbTV, '') as nbTV, CON.nbConcepto as nbDeporte, IFNULL(CO1.nbConcepto, '') as nbFase, IFNULL(CO2.nbConcepto,'')  as nbModalidad,"
-                sSql = sSql & " IFNULL(PAI.idPaisISO,0) as idPaisISOLoc, IFNULL(PAI.PaisINT,'') as PaisCOILoc, IFNULL(PA1.idPaisISO,0) as idPaisISOVis, IFNULL(PAI.PaisINT, '') as PaisCOIVis"
+                sSql = sSql & " IFNULL(PAI.idPaisISO,0) as idPaisISOLoc, IFNULL(PAI.PaisINT,'') as PaisCOILoc, IFNULL(PA1.idPaisISO,0) as idPaisISOVis, IFNULL(PA1.PaisINT, '') as PaisCOIVis"
                 sSql = sSql & " FROM Calendario CAL"
                 sSql = sSql & " LEFT JOIN Estadios EST  ON EST.idEstadio = CAL.idEstadio"
                 sSql = sSql & " LEFT JOIN Televisiones TVS  ON TVS.idTv = CAL.idTv"
@@ -84,9 +74,19 @@ Partial Module Funciones
                 Catch ex As Exception
                     MsgBox(", sqltmp = " & sSql & ". Err: " & ex.ToString)
                     ' A failed query ends the whole load. Later competitions are skipped, and this
-                    ' competition's rows keep the 1000 marker without being deleted.
+                    ' competition's rows are not marked yet, so they keep their idTV.
                     Exit Sub
                 End Try
+
+                ' Every existing row of this competition is first marked with idTV = 1000. Rows
+                ' the load below refreshes get their real idTV back. Rows still holding 1000
+                ' afterwards are deleted as stale.
+                iden = "IdAgenda LIKE 'X_" & String.Format("{0:00000}", CInt(aReg(2))) & "%'"
+                dRows = dTable.Select(iden)
+
+                For z = 0 To dRows.Count - 1
+                    dRows(z).Item("idTV") = 1000
+                Next
 
                 ' LECTURA DE PARTIDOS DE LA FEDERACION 1
 
@@ -314,12 +314,12 @@ Partial Module Funciones
 
                                 CadLoc = Trim(tbTemp.Rows(i).Item("nbLoc"))
                                 If tbTemp.Rows(i).Item("idLoc2") > 0 Then
-                                    CadLoc = CadLoc & "#" & Trim(tbTemp.Rows(i).Item("nbLoc2"))
+                                    CadLoc = CadLoc & "/" & Trim(tbTemp.Rows(i).Item("nbLoc2"))
                                 End If
 
                                 CadVis = Trim(tbTemp.Rows(i).Item("nbVis"))
                                 If tbTemp.Rows(i).Item("idVis2") > 0 Then
-                                    CadVis = CadVis & "#" & Trim(tbTemp.Rows(i).Item("NbVis2"))
+                                    CadVis = CadVis & "/" & Trim(tbTemp.Rows(i).Item("NbVis2"))
                                 End If
 
                                 NewRow.Item("Prueba") = CadLoc & " - " & CadVis
