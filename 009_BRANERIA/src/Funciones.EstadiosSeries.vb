@@ -464,7 +464,7 @@ Partial Module Funciones
             Exit Function
         End Try
         For i = 0 To tblTmp.Rows.Count - 1
-            If Trim(tblTmp.Rows(i).Item("nbConcepto")) = UCase(nbSerie) Then
+            If UCase(Trim(tblTmp.Rows(i).Item("nbConcepto"))) = UCase(nbSerie) Then
                 CheckIfExisteSerieGrupo = True
             End If
         Next
