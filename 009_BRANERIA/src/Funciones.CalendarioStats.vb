@@ -5,16 +5,6 @@ Partial Module Funciones
         Dim Tbl As DataTable = DsBaseDatos.Tables("CalendarioTmp")
         Dim sQuery As String = ""
         Dim iCont As Integer
-        ' In a DataTable filter the underscore is literal, so this matches only agenda ids
-        ' starting with "P_", the prefix this loader gives every event.
-        sQuery = "IdAgenda LIKE 'P_%'"
-        RRw = Tbl.Select(sQuery)
-        For iCont = 0 To RRw.Count - 1
-            ' Every P_ row is tagged with idTV 1000 so that the rows this load does not refresh
-            ' keep the tag and are deleted at the end. Refreshed rows lose the tag when idTV is
-            ' reassigned, so a real idTV of 1000 would also get a row deleted.
-            RRw(iCont)("idTV") = 1000 'Esto es para eliminarlos luego
-        Next
         'Cargamos los eventos de los deportes de Stats
         '----------------------------------------------
         Dim DtTemp As DataTable, I As Integer
@@ -64,6 +54,16 @@ Partial Module Funciones
             MsgBox(", sqltmp = " & sQuery & ". Err: " & ex.ToString)
             Exit Sub
         End Try
+        ' In a DataTable filter the underscore is literal, so this matches only agenda ids
+        ' starting with "P_", the prefix this loader gives every event.
+        sQuery = "IdAgenda LIKE 'P_%'"
+        RRw = Tbl.Select(sQuery)
+        For iCont = 0 To RRw.Count - 1
+            ' Every P_ row is tagged with idTV 1000 so that the rows this load does not refresh
+            ' keep the tag and are deleted at the end. Refreshed rows lose the tag when idTV is
+            ' reassigned, so a real idTV of 1000 would also get a row deleted.
+            RRw(iCont)("idTV") = 1000 'Esto es para eliminarlos luego
+        Next
         If Not DtTemp Is Nothing Then
             For I = 0 To DtTemp.Rows.Count - 1
                 ' The agenda key is "P_" followed by the id from CalendarioPruebas, so each
@@ -110,7 +110,7 @@ Partial Module Funciones
                     End If
                     ' Assigning idTV here also overwrites the 1000 tag, which keeps this row from
                     ' being deleted.
-                    RRw(0)("idTV") = GetCampoResultado(sNbPrueba, "idtv")
+                    RRw(0)("idTV") = CInt(Val(GetCampoResultado(sNbPrueba, "idtv")))
                     RRw(0)("TV") = GetNbTVFromMySql(RRw(0)("idTV"))
                     RRw(0)("TextoEvento") = DtTemp.Rows(I)("abrPrueba")
                     RRw(0)("Estado") = DtTemp.Rows(I)("idEstado")
@@ -183,7 +183,7 @@ Partial Module Funciones
                     If NewRow("Directo") = 1 Then
                         NewRow("FicheroDirecto") = "JOB_" & sCodCampeonato & "_" & String.Format("{0:000000}", Mid(NewRow("idAgenda"), 3))
                     End If
-                    NewRow("idTV") = CInt(GetCampoResultado(sNbPrueba, "idTV"))
+                    NewRow("idTV") = CInt(Val(GetCampoResultado(sNbPrueba, "idTV")))
                     NewRow("TV") = GetNbTVFromMySql(NewRow("idTV"))
 
                     NewRow("TextoEvento") = ""
@@ -348,7 +348,7 @@ Partial Module Funciones
         '---------------------------------------------------------------------------
         Dim sQuery As String = "SELECT  COUNT(*) FROM Jugadores " & _
                                " WHERE idDeporte IN (" & Trim(idDeporte) & "," & _
-                                                         Trim(iDeporteSel + 100) & ")"
+                                                         Trim(idDeporte + 100) & ")"
         sQuery &= " AND Pais = ?"
         If nbJug <> "" Then
             ' The name filter checks both name columns. Its two placeholders follow Pais, so they
