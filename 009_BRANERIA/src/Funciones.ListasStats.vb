@@ -468,13 +468,13 @@ Partial Module Funciones
                         ' The next identifier is one past the current maximum, with a floor per
                         ' type. For example, a maximum of 57012 gives 57013, and a maximum of 300
                         ' gives 57000.
-                        If ds1.Rows(0).Item(0) > 57000 Then
+                        If ds1.Rows(0).Item(0) > 56999 Then
                             GetIdConceptoOlimpicoDefinidaEnGarbeto = ds1.Rows(0).Item(0) + 1
                         Else
                             GetIdConceptoOlimpicoDefinidaEnGarbeto = 57000
                         End If
                     Case TipoConceptos.FasesStats
-                        If ds1.Rows(0).Item(0) > 20000 Then
+                        If ds1.Rows(0).Item(0) > 19999 Then
                             GetIdConceptoOlimpicoDefinidaEnGarbeto = ds1.Rows(0).Item(0) + 1
                         Else
                             GetIdConceptoOlimpicoDefinidaEnGarbeto = 20000
