@@ -361,6 +361,13 @@ Partial Module Funciones
     ''' </summary>
     Sub Cargar_Titulares_Categorias(ByVal controlLista As ListBox, ByVal controlCombo As ComboBox, ByVal sTipo As String)
 
+        Select Case UCase(sTipo)
+            Case "L"
+                controlLista.Items.Clear()
+            Case "C"
+                controlCombo.Items.Clear()
+        End Select
+
         Dim sqltmp As String
         sqltmp = "SELECT * FROM Conceptos WHERE idTipo = " & Trim(CStr(41))
         sqltmp = sqltmp & " ORDER BY  idConcepto"
