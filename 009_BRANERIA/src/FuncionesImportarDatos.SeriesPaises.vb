@@ -42,6 +42,7 @@ Partial Module FuncionesImportarDatos
 
             sql = "UPDATE   Noticias SET  FechaRevision='" & Trim(idSerieEn) & "'"
             sql = sql & " WHERE idCompe =  " & Trim(idCompe) & " AND  idSeccion = 5000"
+            sql = sql & " AND idNoticia = " & Trim(DtResultados.Rows(i).Item("idNoticia"))
 
             Try
                 Dim cmd As OdbcCommand = New OdbcCommand(sql, odbcMysql)
@@ -207,6 +208,7 @@ Partial Module FuncionesImportarDatos
                 sql = "UPDATE CalendarioPruebas  SET nbPrueba='" & Funciones_MIRARIX.FormatMysqlText(Texto) & "'"
                 sql = sql & " WHERE (idCompe = 11017 OR idCompe = 11006) AND  abrPrueba = ?"
                 sql = sql & " AND idCal = " & Trim(DtResultados.Rows(i).Item("idConceptoElvitra"))
+                sql = sql & " AND id = " & Trim(idAgenda)
                 Try
                     Dim cmd As OdbcCommand = New OdbcCommand(sql, odbcMysql)
                     cmd.Parameters.AddWithValue("@abrPrueba", Trim(DtResultados.Rows(i).Item("nbConcepto")))
