@@ -46,6 +46,8 @@ Partial Module FuncionesImportarDatos
             Catch ex As Exception
                 MsgBox("sql = " & Trim(sqltmp) & ", Err: " & ex.ToString)
                 Exit Sub
+            Finally
+                sqlInsert.Dispose()
             End Try
         Next
         tbltmp = Nothing
