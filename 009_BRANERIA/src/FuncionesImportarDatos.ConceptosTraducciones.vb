@@ -54,11 +54,12 @@ Partial Module FuncionesImportarDatos
 
 
                 Try
-                    Dim cmd As New OdbcCommand(sql, odbcMysql)
-                    ' ODBC binds "?" by position, not by name, so this single parameter fills the
-                    ' only "?" in the statement.
-                    cmd.Parameters.AddWithValue("idConcepto", Trim(dt.Rows(i).Item("idConcepto")))
-                    cmd.ExecuteNonQuery()
+                    Using cmd As New OdbcCommand(sql, odbcMysql)
+                        ' ODBC binds "?" by position, not by name, so this single parameter fills the
+                        ' only "?" in the statement.
+                        cmd.Parameters.AddWithValue("idConcepto", Trim(dt.Rows(i).Item("idConcepto")))
+                        cmd.ExecuteNonQuery()
+                    End Using
                 Catch ex As Exception
                     MsgBox("sql = " & Trim(sql) & ", Err: " & ex.ToString)
                     ' Each row is committed on its own, so stopping here leaves the earlier rows
@@ -122,9 +123,10 @@ Partial Module FuncionesImportarDatos
 
 
                 Try
-                    Dim cmd As New OdbcCommand(sql, odbcMysql)
-                    cmd.Parameters.AddWithValue("idConcepto", Trim(dt.Rows(i).Item("idConcepto")))
-                    cmd.ExecuteNonQuery()
+                    Using cmd As New OdbcCommand(sql, odbcMysql)
+                        cmd.Parameters.AddWithValue("idConcepto", Trim(dt.Rows(i).Item("idConcepto")))
+                        cmd.ExecuteNonQuery()
+                    End Using
                 Catch ex As Exception
                     MsgBox("sql = " & Trim(sql) & ", Err: " & ex.ToString)
                     Exit Sub
@@ -173,9 +175,10 @@ Partial Module FuncionesImportarDatos
 
 
                 Try
-                    Dim cmd As New OdbcCommand(sql, odbcMysql)
-                    cmd.Parameters.AddWithValue("idConcepto", Trim(dt.Rows(i).Item("idConcepto")))
-                    cmd.ExecuteNonQuery()
+                    Using cmd As New OdbcCommand(sql, odbcMysql)
+                        cmd.Parameters.AddWithValue("idConcepto", Trim(dt.Rows(i).Item("idConcepto")))
+                        cmd.ExecuteNonQuery()
+                    End Using
                 Catch ex As Exception
                     MsgBox("sql = " & Trim(sql) & ", Err: " & ex.ToString)
                     Exit Sub
@@ -228,9 +231,10 @@ Partial Module FuncionesImportarDatos
                 sql += " WHERE idTipo= " & Trim(idTipo) & " AND idConcepto = ?"
 
                 Try
-                    Dim cmd As New OdbcCommand(sql, odbcMysql)
-                    cmd.Parameters.AddWithValue("idConcepto", Trim(dt.Rows(i).Item("idConcepto")))
-                    cmd.ExecuteNonQuery()
+                    Using cmd As New OdbcCommand(sql, odbcMysql)
+                        cmd.Parameters.AddWithValue("idConcepto", Trim(dt.Rows(i).Item("idConcepto")))
+                        cmd.ExecuteNonQuery()
+                    End Using
                 Catch ex As Exception
                     MsgBox("sql = " & Trim(sql) & ", Err: " & ex.ToString)
                     Exit Sub
@@ -279,9 +283,10 @@ Partial Module FuncionesImportarDatos
 
 
                 Try
-                    Dim cmd As New OdbcCommand(sql, odbcMysql)
-                    cmd.Parameters.AddWithValue("idConcepto", Trim(dt.Rows(i).Item("idConcepto")))
-                    cmd.ExecuteNonQuery()
+                    Using cmd As New OdbcCommand(sql, odbcMysql)
+                        cmd.Parameters.AddWithValue("idConcepto", Trim(dt.Rows(i).Item("idConcepto")))
+                        cmd.ExecuteNonQuery()
+                    End Using
 
                 Catch ex As Exception
                     MsgBox("sql = " & Trim(sql) & ", Err: " & ex.ToString)
@@ -335,10 +340,11 @@ Partial Module FuncionesImportarDatos
             szSql += " AND idConcepto = ?"
 
             Try
-                Dim cmd As New OdbcCommand(szSql, odbcMysql)
-                cmd.Parameters.AddWithValue("idConcepto", Trim(szIdConcepto))
-                ' An idFase with no matching row updates nothing and raises no error.
-                cmd.ExecuteNonQuery()
+                Using cmd As New OdbcCommand(szSql, odbcMysql)
+                    cmd.Parameters.AddWithValue("idConcepto", Trim(szIdConcepto))
+                    ' An idFase with no matching row updates nothing and raises no error.
+                    cmd.ExecuteNonQuery()
+                End Using
 
             Catch ex As Exception
                 MsgBox("sql = " & Trim(szSql) & ", Err: " & ex.ToString)
@@ -385,9 +391,10 @@ Partial Module FuncionesImportarDatos
             szSql += " AND idConcepto = ?"
 
             Try
-                Dim cmd As New OdbcCommand(szSql, odbcMysql)
-                cmd.Parameters.AddWithValue("idConcepto", Trim(szIdConcepto))
-                cmd.ExecuteNonQuery()
+                Using cmd As New OdbcCommand(szSql, odbcMysql)
+                    cmd.Parameters.AddWithValue("idConcepto", Trim(szIdConcepto))
+                    cmd.ExecuteNonQuery()
+                End Using
 
             Catch ex As Exception
                 MsgBox("sql = " & Trim(szSql) & ", Err: " & ex.ToString)
@@ -435,9 +442,10 @@ Partial Module FuncionesImportarDatos
             szSql += " AND idConcepto = ?"
 
             Try
-                Dim cmd As New OdbcCommand(szSql, odbcMysql)
-                cmd.Parameters.AddWithValue("idConcepto", Trim(szIdConcepto))
-                cmd.ExecuteNonQuery()
+                Using cmd As New OdbcCommand(szSql, odbcMysql)
+                    cmd.Parameters.AddWithValue("idConcepto", Trim(szIdConcepto))
+                    cmd.ExecuteNonQuery()
+                End Using
 
             Catch ex As Exception
                 MsgBox("sql = " & Trim(szSql) & ", Err: " & ex.ToString)
@@ -530,15 +538,15 @@ Partial Module FuncionesImportarDatos
 
                         szSql += ",?"
 
-                        szSql += ",'" & FormatMysqlText(drIdioma(i).Item("nbPais")) & "'"
-
                         szSql += ",'" & FormatMysqlText(drIdioma(i).Item("PaisIso")) & "'"
+
+                        szSql += ",'" & FormatMysqlText(drIdioma(i).Item("nbPais")) & "'"
 
                         szSql += ",0"
 
                         szSql += ",'" & FormatMysqlText(drIdioma(i).Item("PaisGarbeto")) & "'"
 
-                        szSql += ",'" & FormatMysqlText(drIdioma(i).Item("PaisIso")) & "'"
+                        szSql += ",'" & FormatMysqlText(drIdioma(i).Item("PaisCoi")) & "'"
 
                         ' Fixed text, the same for every inserted country and not taken from the
                         ' row.
@@ -557,12 +565,13 @@ Partial Module FuncionesImportarDatos
                     End If
 
                     Try
-                        Dim cmd As New OdbcCommand(szSql, odbcMysql)
-                        ' Both the UPDATE and the INSERT contain exactly one "?", so this one
-                        ' parameter fits whichever statement was built. A new "?" needs a
-                        ' parameter added in matching order.
-                        cmd.Parameters.AddWithValue("idConcepto", Trim(drIdioma(i).Item("idPaisIso")))
-                        cmd.ExecuteNonQuery()
+                        Using cmd As New OdbcCommand(szSql, odbcMysql)
+                            ' Both the UPDATE and the INSERT contain exactly one "?", so this one
+                            ' parameter fits whichever statement was built. A new "?" needs a
+                            ' parameter added in matching order.
+                            cmd.Parameters.AddWithValue("idConcepto", Trim(drIdioma(i).Item("idPaisIso")))
+                            cmd.ExecuteNonQuery()
+                        End Using
 
                     Catch ex As Exception
                         MsgBox("sql = " & Trim(szSql) & ", Err: " & ex.ToString)
