@@ -101,8 +101,9 @@ Partial Module FuncionesImportarDatos
                 End If
 
                 Try
-                    Dim comando = New Odbc.OdbcCommand(Where, odbcMysql)
-                    Call comando.ExecuteNonQuery()
+                    Using comando = New Odbc.OdbcCommand(Where, odbcMysql)
+                        Call comando.ExecuteNonQuery()
+                    End Using
                 Catch ex As Exception
                     MsgBox("sql = " & Trim(Where) & ", Err: " & ex.ToString)
                     Exit Sub
