@@ -186,8 +186,8 @@ Partial Module FuncionesImportarDatos
                     Return
                 End Try
 
-                iNum += 1
                 sSql30 = "UPDATE CalendarioPruebas SET Orden = " & Trim(iNum) & "  WHERE idCompe = " & 11057 & " AND Orden = " & Trim(ii)
+                iNum += 1
                 Try
                     Dim icmd As New OdbcCommand(sSql30, odbcMysql)
                     R = icmd.ExecuteNonQuery()
@@ -377,9 +377,11 @@ Partial Module FuncionesImportarDatos
                     End If
 
                     If tb100.Columns(c).ColumnName <> "idCompe" Then
-                        ' Only String columns are quoted and escaped; other types are written as
-                        ' their plain text form.
-                        If tb100.Columns(c).DataType Is System.Type.GetType("System.String") Then
+                        ' A null is written as NULL; other String values are quoted and escaped,
+                        ' and other types are written as their plain text form.
+                        If IsDBNull(tb100.Rows(i)(c)) Then
+                            sValues &= "NULL"
+                        ElseIf tb100.Columns(c).DataType Is System.Type.GetType("System.String") Then
                             sValues &= "'" & FormatMysqlText(tb100.Rows(i)(c)) & "'"
                         Else
                             sValues &= Trim(tb100.Rows(i)(c))
