@@ -1,4 +1,5 @@
 Imports System.Data.Odbc
+Imports System.Globalization
 
 Partial Module FuncionesImportarDatos
     ''' <summary>
@@ -58,12 +59,13 @@ Partial Module FuncionesImportarDatos
                     sqlcampos &= Tbl_tmp.Columns(j).ColumnName
                     If sqlvalores <> "" Then sqlvalores &= ","
                     If Tbl_tmp.Columns(j).ColumnName <> "idCompe" Then
-                        ' Only String columns are quoted and passed through FormatMysqlText. Every
-                        ' other type is written unquoted as its text.
-                        If Tbl_tmp.Columns(j).DataType Is System.Type.GetType("System.String") Then
+                        ' Only non-null String values are quoted and passed through FormatMysqlText.
+                        ' Every other value is written by FormatoValorSql as an invariant-culture
+                        ' literal, or NULL.
+                        If Tbl_tmp.Columns(j).DataType Is System.Type.GetType("System.String") AndAlso Not IsDBNull(Tbl_tmp.Rows(i).Item(j)) Then
                             sqlvalores &= "'" & FormatMysqlText(Tbl_tmp.Rows(i).Item(j)) & "'"
                         Else
-                            sqlvalores &= Trim(Tbl_tmp.Rows(i).Item(j))
+                            sqlvalores &= FormatoValorSql(Tbl_tmp.Rows(i).Item(j))
                         End If
                     Else
                         ' Every copy is placed under idCompeDest, whatever idCompe the source row
@@ -138,10 +140,10 @@ Partial Module FuncionesImportarDatos
                         ' The copy gets idAgendaNew. The source row keeps idAgendaOld.
                         Case "FechaCreacion" : sqlvalores &= "'" & Trim(idAgendaNew) & "'"
                         Case Else
-                            If Tbl_tmp.Columns(j).DataType Is System.Type.GetType("System.String") Then
+                            If Tbl_tmp.Columns(j).DataType Is System.Type.GetType("System.String") AndAlso Not IsDBNull(Tbl_tmp.Rows(i).Item(j)) Then
                                 sqlvalores &= "'" & FormatMysqlText(Tbl_tmp.Rows(i).Item(j)) & "'"
                             Else
-                                sqlvalores &= Trim(Tbl_tmp.Rows(i).Item(j))
+                                sqlvalores &= FormatoValorSql(Tbl_tmp.Rows(i).Item(j))
                             End If
                     End Select
 
@@ -202,10 +204,10 @@ Partial Module FuncionesImportarDatos
                     sqlcampos &= Tbl_tmp.Columns(j).ColumnName
                     If sqlvalores <> "" Then sqlvalores &= ","
                     If Tbl_tmp.Columns(j).ColumnName <> "idCompe" Then
-                        If Tbl_tmp.Columns(j).DataType Is System.Type.GetType("System.String") Then
+                        If Tbl_tmp.Columns(j).DataType Is System.Type.GetType("System.String") AndAlso Not IsDBNull(Tbl_tmp.Rows(i).Item(j)) Then
                             sqlvalores &= "'" & FormatMysqlText(Tbl_tmp.Rows(i).Item(j)) & "'"
                         Else
-                            sqlvalores &= Trim(Tbl_tmp.Rows(i).Item(j))
+                            sqlvalores &= FormatoValorSql(Tbl_tmp.Rows(i).Item(j))
                         End If
                     Else
                         sqlvalores &= Trim(idCompeDest)
@@ -268,10 +270,10 @@ Partial Module FuncionesImportarDatos
                     sqlcampos &= Tbl_tmp.Columns(j).ColumnName
                     If sqlvalores <> "" Then sqlvalores &= ","
                     If Tbl_tmp.Columns(j).ColumnName <> "idCompe" Then
-                        If Tbl_tmp.Columns(j).DataType Is System.Type.GetType("System.String") Then
+                        If Tbl_tmp.Columns(j).DataType Is System.Type.GetType("System.String") AndAlso Not IsDBNull(Tbl_tmp.Rows(i).Item(j)) Then
                             sqlvalores &= "'" & FormatMysqlText(Tbl_tmp.Rows(i).Item(j)) & "'"
                         Else
-                            sqlvalores &= Trim(Tbl_tmp.Rows(i).Item(j))
+                            sqlvalores &= FormatoValorSql(Tbl_tmp.Rows(i).Item(j))
                         End If
                     Else
                         sqlvalores &= Trim(idCompeDest)
@@ -338,10 +340,10 @@ Partial Module FuncionesImportarDatos
                         Case "idCompe" : sqlvalores &= Trim(idCompeDest)
                         Case "FechaCreacion" : sqlvalores &= "'" & Trim(idAgendaNew) & "'"
                         Case Else
-                            If Tbl_tmp.Columns(j).DataType Is System.Type.GetType("System.String") Then
+                            If Tbl_tmp.Columns(j).DataType Is System.Type.GetType("System.String") AndAlso Not IsDBNull(Tbl_tmp.Rows(i).Item(j)) Then
                                 sqlvalores &= "'" & FormatMysqlText(Tbl_tmp.Rows(i).Item(j)) & "'"
                             Else
-                                sqlvalores &= Trim(Tbl_tmp.Rows(i).Item(j))
+                                sqlvalores &= FormatoValorSql(Tbl_tmp.Rows(i).Item(j))
                             End If
 
                     End Select
@@ -405,10 +407,10 @@ Partial Module FuncionesImportarDatos
                 If sqlvalores <> "" Then sqlvalores &= ","
                 ' idCompe is the only column rewritten. All others keep the source values.
                 If Tbl_tmp.Columns(j).ColumnName <> "idCompe" Then
-                    If Tbl_tmp.Columns(j).DataType Is System.Type.GetType("System.String") Then
+                    If Tbl_tmp.Columns(j).DataType Is System.Type.GetType("System.String") AndAlso Not IsDBNull(Tbl_tmp.Rows(i).Item(j)) Then
                         sqlvalores &= "'" & FormatMysqlText(Tbl_tmp.Rows(i).Item(j)) & "'"
                     Else
-                        sqlvalores &= Trim(Tbl_tmp.Rows(i).Item(j))
+                        sqlvalores &= FormatoValorSql(Tbl_tmp.Rows(i).Item(j))
                     End If
                 Else
                     sqlvalores &= Trim(idCompeDest)
@@ -428,5 +430,12 @@ Partial Module FuncionesImportarDatos
 
         Tbl_tmp = Nothing
     End Sub
+
+    Private Function FormatoValorSql(valor As Object) As String
+        If valor Is Nothing OrElse IsDBNull(valor) Then Return "NULL"
+        If TypeOf valor Is Date Then Return "'" & CDate(valor).ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture) & "'"
+        If TypeOf valor Is IFormattable Then Return CType(valor, IFormattable).ToString(Nothing, CultureInfo.InvariantCulture)
+        Return Trim(valor)
+    End Function
 
 End Module
