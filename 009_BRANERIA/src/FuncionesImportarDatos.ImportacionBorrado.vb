@@ -6,22 +6,6 @@ Partial Module FuncionesImportarDatos
         Dim DtbTmp As DataTable
         Dim regtmp As Integer, idx As Integer
 
-        '   Borramos el medallero de la competicion de destino
-        sql_tmp = "DELETE  FROM ClasificacionPruebas" _
-                & " WHERE idClf = " & Trim(CStr(10001)) _
-                & " AND idCompe = " & Trim(CStr(idCompeDest))
-
-        ' The destination rows are deleted first, so if the read or any insert below fails, the
-        ' destination is left empty or with only some rows copied.
-        Try
-            Dim cmd As New Odbc.OdbcCommand(sql_tmp, odbcMysql)
-            cmd.ExecuteNonQuery()
-        Catch ex As Exception
-            MsgBox("sql = " & Trim(sql_tmp) & ", Err:       " & ex.ToString)
-            Exit Sub
-        End Try
-
-
         sql_tmp = "SELECT * FROM ClasificacionPruebas" _
                 & " WHERE idClf = " & Trim(CStr(10001)) _
                 & " AND idCompe = " & Trim(CStr(idCompeOri))
@@ -35,8 +19,23 @@ Partial Module FuncionesImportarDatos
             MsgBox(", sqltmp = " & sql_tmp & ". Err: " & ex.ToString)
             Exit Sub
         End Try
-        ' Copying a competition onto itself leaves its table empty, because its rows were deleted
-        ' before this select read them.
+
+        '   Borramos el medallero de la competicion de destino
+        sql_tmp = "DELETE  FROM ClasificacionPruebas" _
+                & " WHERE idClf = " & Trim(CStr(10001)) _
+                & " AND idCompe = " & Trim(CStr(idCompeDest))
+
+        ' The source rows are read before the destination rows are deleted, so if any insert
+        ' below fails, the destination is left with only some rows copied.
+        Try
+            Dim cmd As New Odbc.OdbcCommand(sql_tmp, odbcMysql)
+            cmd.ExecuteNonQuery()
+        Catch ex As Exception
+            MsgBox("sql = " & Trim(sql_tmp) & ", Err:       " & ex.ToString)
+            Exit Sub
+        End Try
+
+        ' Copying a competition onto itself writes back the rows read before the delete.
         For regtmp = 0 To DtbTmp.Rows.Count - 1
             sqlValues = ""
             sqlFields = ""
@@ -50,12 +49,17 @@ Partial Module FuncionesImportarDatos
                 ' Every column is copied as read, except idCompe, which is replaced by the
                 ' destination competition.
                 If DtbTmp.Columns(idx).ColumnName <> "idCompe" Then
-                    ' Only string columns are quoted and passed through FormatMysqlText; all other
-                    ' values are written as their text form.
-                    If DtbTmp.Columns(idx).DataType Is System.Type.GetType("System.String") Then
+                    ' Nulls are written as NULL; string columns are quoted and passed through
+                    ' FormatMysqlText, dates are quoted, and all other values are written as their
+                    ' invariant text form.
+                    If IsDBNull(DtbTmp.Rows(regtmp)(idx)) Then
+                        sqlValues = sqlValues & "NULL"
+                    ElseIf DtbTmp.Columns(idx).DataType Is System.Type.GetType("System.String") Then
                         sqlValues = sqlValues & "'" & FormatMysqlText(CStr(DtbTmp.Rows(regtmp)(idx))) & "'"
+                    ElseIf TypeOf DtbTmp.Rows(regtmp)(idx) Is Date Then
+                        sqlValues = sqlValues & "'" & CDate(DtbTmp.Rows(regtmp)(idx)).ToString("yyyy-MM-dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "'"
                     Else
-                        sqlValues = sqlValues & Trim(CStr(DtbTmp.Rows(regtmp)(idx)))
+                        sqlValues = sqlValues & Trim(Convert.ToString(DtbTmp.Rows(regtmp)(idx), Globalization.CultureInfo.InvariantCulture))
                     End If
                 Else
                     sqlValues = sqlValues & Trim(CStr(idCompeDest))
@@ -247,7 +251,7 @@ Partial Module FuncionesImportarDatos
             Next idx
             fich = "c:\Drasara\Config\"
             fich = fich & "\IDM_OLIMPICOS_SERIES_STATS_" & String.Format("{0:00}", idIdioma) & ".Xml"
-            DsBaseIdiomasPruebasStats.WriteXml(fich)
+            DsBaseIdiomasSeriesStats.WriteXml(fich)
 
         Catch ex As Exception
             MsgBox(ex.ToString)
