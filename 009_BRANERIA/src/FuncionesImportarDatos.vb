@@ -362,7 +362,7 @@ Partial Module FuncionesImportarDatos
                     ' These three values fill the nbEquipo, abrEquipo and usrAlta marks in that
                     ' order. The country is written into the text, not bound, so it takes no value
                     ' here.
-                    AnadirParametros(comand, {nombre, sSiglas, usrAlta})
+                    AnadirParametros(comand, {Trim(Replace(Replace(nombre, "'", " "), "✓", "")), sSiglas, usrAlta})
                     comand.ExecuteNonQuery()
                 Catch exc As Exception
                     MsgBox("sql = " & Trim(sSql) & ", Err: " & exc.ToString)
@@ -546,7 +546,7 @@ Partial Module FuncionesImportarDatos
             ' Each run adds "#0#0" to the end of the name, and nothing checks whether the suffix
             ' is already there, so running it twice adds it twice.
             sSql = "UPDATE  CalendarioPruebas SET  nbPrueba='" & FormatMysqlText(Trim(recordAccess.Rows(iCont)("nbPrueba")) & "#0#0") & "'"
-            sSql = sSql & " WHERE idCompe = 11017 OR idCompe = 11006"
+            sSql = sSql & " WHERE id = " & Trim(recordAccess.Rows(iCont)("id"))
 
             Try
                 Dim comand As New Odbc.OdbcCommand(sSql, odbcMysql)
