@@ -395,7 +395,8 @@ Module FuncionesMedallero
     ''' <summary>
     ''' Returns the previous edition's gold count and writes silver to iPlata and bronze to iBronce.
     ''' The previous edition is the other idCompe of the same idCompeUnico with the highest
-    ''' Temporada in CompeticionesUID_Detalle. If there is none, -1 is looked up, nothing matches
+    ''' Temporada below the current one in CompeticionesUID_Detalle (the current one's own, else its Temporada in
+    ''' Competiciones). If there is none, -1 is looked up, nothing matches
     ''' and all counts are 0.
     ''' </summary>
     Public Function GetMedallasAnterior(idCompe As Integer, idPaisISO As Integer, ByRef iPlata As Integer, ByRef iBronce As Integer) As Integer
@@ -408,6 +409,8 @@ Module FuncionesMedallero
         iPlata = 0
         'obtener la olimpiada anterior
         sqlTmp = "SELECT idCompe FROM CompeticionesUID_Detalle" & " WHERE idCompeUnico = " & Trim(idCompeUnico) & " AND idCompe <> " & Trim(idCompe)
+        sqlTmp &= " AND Temporada < COALESCE((SELECT MAX(Temporada) FROM CompeticionesUID_Detalle WHERE idCompeUnico = " & Trim(idCompeUnico) & " AND idCompe = " & Trim(idCompe) & ")"
+        sqlTmp &= ", (SELECT Temporada FROM Competiciones WHERE idCompe = " & Trim(idCompe) & "))"
         sqlTmp &= " ORDER BY Temporada DESC"
         dtTable = New DataTable
         Try
@@ -455,6 +458,8 @@ Module FuncionesMedallero
         Dim idCompeAnterior As Integer = -1
 
         sqlTmp = "SELECT idCompe FROM CompeticionesUID_Detalle" & " WHERE idCompeUnico = " & Trim(idCompeUnico) & " AND idCompe <> " & Trim(idCompe)
+        sqlTmp &= " AND Temporada < COALESCE((SELECT MAX(Temporada) FROM CompeticionesUID_Detalle WHERE idCompeUnico = " & Trim(idCompeUnico) & " AND idCompe = " & Trim(idCompe) & ")"
+        sqlTmp &= ", (SELECT Temporada FROM Competiciones WHERE idCompe = " & Trim(idCompe) & "))"
         sqlTmp &= " ORDER BY Temporada DESC"
         dtTable = New DataTable
         Try
@@ -484,7 +489,9 @@ Module FuncionesMedallero
         Dim sPais As String = Nothing
 
         sqlTmp = "SELECT * FROM ClasificacionPruebas"
-        sqlTmp &= " WHERE idEquipo =" & Trim(idPaisIso)
+        sqlTmp &= " WHERE idClf = " & Trim(10001)
+        sqlTmp &= " AND idCompe = " & Trim(iCodCampeonato)
+        sqlTmp &= " AND idEquipo =" & Trim(idPaisIso)
 
         dtTable = New DataTable
         Try
@@ -507,7 +514,9 @@ Module FuncionesMedallero
                 Case 3
                     sqlTmp &= ",Tiempo_seg=" & Trim(dtTable.Rows(0).Item("Tiempo_seg") + 1)
             End Select
-            sqlTmp &= " WHERE idEquipo =" & Trim(idPaisIso)
+            sqlTmp &= " WHERE idClf = " & Trim(10001)
+            sqlTmp &= " AND idCompe = " & Trim(iCodCampeonato)
+            sqlTmp &= " AND idEquipo =" & Trim(idPaisIso)
         Else
             sqlTmp = "INSERT INTO ClasificacionPruebas ("
             sqlTmp &= "idCompe"
@@ -851,7 +860,7 @@ Module FuncionesMedallero
 
     ''' <summary>
     ''' Removes medals of one event, matched by sport, event and modality, subtracting each from its
-    ''' country's totals first. iMedallas 1 to 3 picks that medal, and 100 uses the Puntos &lt; 3
+    ''' country's totals first. iMedallas 1 to 3 picks that medal, and 100 uses the Puntos &lt;= 3
     ''' filter. Any other value adds no medal filter, so every row of the event is counted and
     ''' deleted.
     ''' </summary>
@@ -871,7 +880,7 @@ Module FuncionesMedallero
             Case 1, 2, 3
                 sqlTmp &= " AND Puntos = " & Trim(iMedallas)
             Case 100 'borrar todas las medallas
-                sqlTmp &= " AND Puntos < 3"
+                sqlTmp &= " AND Puntos <= 3"
         End Select
         dtTable = New DataTable
         Try
@@ -898,7 +907,7 @@ Module FuncionesMedallero
             Case 1, 2, 3
                 sqlTmp &= " AND Puntos = " & Trim(iMedallas)
             Case 100 'borrar todas las medallas
-                sqlTmp &= " AND Puntos < 3"
+                sqlTmp &= " AND Puntos <= 3"
         End Select
         Try
             Dim cmdw As New Odbc.OdbcCommand(sqlTmp, odbcMysql)
@@ -910,7 +919,7 @@ Module FuncionesMedallero
     End Sub
     ''' <summary>
     ''' Adds or removes one medal (1 gold, 2 silver, 3 bronze) in a country's totals row for
-    ''' iCodCampeonato. When the country has no row yet, one is created with that single medal, the
+    ''' iCodCampeonato. When the country has no row yet, one is created with that single medal (1, or -1 when removing), the
     ''' country name, the next key and the previous edition's counts.
     ''' </summary>
     Public Sub StatsAnadirBorrarMedallaPais(idPaisIso As Integer, iMedalla As Short, AnadirBorrar As Short)
@@ -992,19 +1001,20 @@ Module FuncionesMedallero
             sqlTmp &= "," & Trim(GetMedallasAnterior(iCodCampeonato, idPaisIso, iOroA, iPlataA))
             sqlTmp &= "," & Trim(iOroA)
             sqlTmp &= "," & Trim(iPlataA)
+            Dim sUno As String = If(AnadirBorrar = MEDALLA_ANADIR, ",1", ",-1")
             Select Case iMedalla
                 Case 1
-                    sqlTmp &= ",1"
+                    sqlTmp &= sUno
                     sqlTmp &= ",0"
                     sqlTmp &= ",0"
                 Case 2
                     sqlTmp &= ",0"
-                    sqlTmp &= ",1"
+                    sqlTmp &= sUno
                     sqlTmp &= ",0"
                 Case 3
                     sqlTmp &= ",0"
                     sqlTmp &= ",0"
-                    sqlTmp &= ",1"
+                    sqlTmp &= sUno
 
             End Select
             sqlTmp &= ")"
