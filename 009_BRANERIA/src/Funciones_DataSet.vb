@@ -873,7 +873,10 @@ Module Funciones_DataSet
 
         Catch ex As Exception
             MsgBox(ex.ToString)
-            tableSelectCmd.WriteXml("c:\drasara\clfmal.xml")
+            Try
+                tableSelectCmd.WriteXml("c:\drasara\clfmal.xml")
+            Catch exWrite As Exception
+            End Try
         End Try
     End Function
     '###############################################################################################
@@ -1156,6 +1159,7 @@ Module Funciones_DataSet
         End Try
 
         For iii = 0 To tableSelectCmd.Rows.Count - 1
+            If bSoloNuevo = True AndAlso tableInsertCmd.Select("idFase =" & Trim(tableSelectCmd.Rows(iii).Item("idConcepto"))).Count > 0 Then Continue For
             Select Case idIdioma
                 Case 0
                     insertNewWrow = tableInsertCmd.NewRow()
@@ -1461,7 +1465,7 @@ Module Funciones_DataSet
                             insertNewWrow("idFase") = CInt(Trim(tableSelectCmd.Rows(iii).Item("HistoricoRes")))
 
                             insertNewWrow("nbSerieING") = Trim(tableSelectCmd.Rows(iii).Item("nbConceptoING"))
-                            insertNewWrow("nbSerieAbr") = Trim(tableSelectCmd.Rows(iii).Item("abrConcepto"))
+                            insertNewWrow("nbSerieAbr") = Trim(tableSelectCmd.Rows(iii).Item("abrConcepto").ToString)
 
                             If IsDBNull(tableSelectCmd.Rows(iii).Item("abrConcepto")) Then
                                 insertNewWrow("nbSerieAbr") = ""
@@ -1484,7 +1488,7 @@ Module Funciones_DataSet
                         insertNewWrow("idFase") = CInt(Trim(tableSelectCmd.Rows(iii).Item("HistoricoRes")))
 
                         insertNewWrow("nbSerieING") = Trim(tableSelectCmd.Rows(iii).Item("nbConceptoING"))
-                        insertNewWrow("nbSerieAbr") = Trim(tableSelectCmd.Rows(iii).Item("abrConcepto"))
+                        insertNewWrow("nbSerieAbr") = Trim(tableSelectCmd.Rows(iii).Item("abrConcepto").ToString)
 
                         If IsDBNull(tableSelectCmd.Rows(iii).Item("abrConcepto")) Then
                             insertNewWrow("nbSerieAbr") = ""
@@ -2128,9 +2132,10 @@ Module Funciones_DataSet
             ' Cleared for the same reason as in the phase routine: ReadXml appends.
             DsBaseIdiomasPruebasStats.Clear()
             sUnidad = "c:\Drasara\Config\IDM_OLIMPICOS_PRUEBAS_STATS_" & String.Format("{0:00}", tableSelectCmd2.Rows(iii).Item("idConcepto")) & ".Xml"
-            DsBaseIdiomasPruebasStats.ReadXml(sUnidad)
 
             If My.Computer.FileSystem.FileExists(sUnidad) Then
+
+                DsBaseIdiomasPruebasStats.ReadXml(sUnidad)
 
                 'Conceptos
                 selectCmd = "SELECT * FROM Conceptos WHERE idTipo = " & Trim(53)
