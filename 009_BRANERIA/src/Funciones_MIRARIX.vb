@@ -202,6 +202,9 @@ Module Funciones_MIRARIX
             Catch e As Exception
             End Try
         Catch e As Exception
+        Finally
+            oMsg.Dispose()
+            If smtp IsNot Nothing Then smtp.Dispose()
         End Try
     End Sub
 
