@@ -63,13 +63,14 @@ Partial Module Funciones_Xml
         sLinea = sLinea & " IDM=""" & Trim$(idIdioma) & """"
         ' Local time written as 14 digits (year, month, day, hour, minute, second), each part
         ' zero-padded.
+        Dim dtAhora As Date = My.Computer.Clock.LocalTime
         sLinea = sLinea & " TS=""" & _
-           String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) & _
-           String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) & _
-           String.Format("{0:00}", My.Computer.Clock.LocalTime.Day) & _
-           String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) & _
-           String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) & _
-           String.Format("{0:00}", My.Computer.Clock.LocalTime.Second) & _
+           String.Format("{0:0000}", dtAhora.Year) & _
+           String.Format("{0:00}", dtAhora.Month) & _
+           String.Format("{0:00}", dtAhora.Day) & _
+           String.Format("{0:00}", dtAhora.Hour) & _
+           String.Format("{0:00}", dtAhora.Minute) & _
+           String.Format("{0:00}", dtAhora.Second) & _
            """"
         sLinea = sLinea & "></DG>"
 
@@ -114,6 +115,8 @@ Partial Module Funciones_Xml
             da.Dispose()
         Catch ex As Exception
             MsgBox(", sqltmp = " & si & ". Err: " & ex.ToString)
+            streamWriter.Close()
+            streamWriter = Nothing
             Exit Sub
         End Try
 
@@ -174,6 +177,8 @@ Partial Module Funciones_Xml
                 da.Dispose()
             Catch ex As Exception
                 MsgBox(", sqltmp = " & si & ". Err: " & ex.ToString)
+                streamWriter.Close()
+                streamWriter = Nothing
                 Exit Sub
             End Try
 
@@ -237,6 +242,8 @@ Partial Module Funciones_Xml
             da.Dispose()
         Catch ex As Exception
             MsgBox(", sqltmp = " & si & ". Err: " & ex.ToString)
+            streamWriter.Close()
+            streamWriter = Nothing
             Exit Sub
         End Try
 
@@ -297,6 +304,8 @@ Partial Module Funciones_Xml
             da.Dispose()
         Catch ex As Exception
             MsgBox(", sqltmp = " & si & ". Err: " & ex.ToString)
+            streamWriter.Close()
+            streamWriter = Nothing
             Exit Sub
         End Try
 
@@ -362,6 +371,8 @@ Partial Module Funciones_Xml
                     da.Dispose()
                 Catch ex As Exception
                     MsgBox(", sqltmp = " & si & ". Err: " & ex.ToString)
+                    streamWriter.Close()
+                    streamWriter = Nothing
                     Exit Sub
                 End Try
 
@@ -489,6 +500,7 @@ Partial Module Funciones_Xml
             If SalvarFicheroAEnviar(Unidad_OnLine, Unidad_Servidor & DIR_FLASH & sfich, res) <> 0 Then
                 res = "ERROR al guardar en Envios Remotos el archivo " & Unidad_Servidor & DIR_FLASH & sfich & " en la base de datos (Envios_resultados, Envios_Ficheros)." &
                       " Error: " & res
+                MsgBox(res)
                 Exit Sub
             End If
         Else
