@@ -49,12 +49,13 @@ Partial Module Funciones_Xml
         ' TEMP is the year part of sFechaDesde (characters 7-10).
         sLinea = sLinea & " TEMP=""" & Mid(sFechaDesde, 7, 4) & """"
         ' TS is local time written as yyyyMMddHHmmss.
-        sLinea = sLinea & " TS=" & """" & String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) _
-                                 & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) _
-                                 & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day) _
-                                 & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) _
-                                 & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) _
-                                 & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second) & """"
+        Dim dtTS As DateTime = My.Computer.Clock.LocalTime
+        sLinea = sLinea & " TS=" & """" & String.Format("{0:0000}", dtTS.Year) _
+                                 & String.Format("{0:00}", dtTS.Month) _
+                                 & String.Format("{0:00}", dtTS.Day) _
+                                 & String.Format("{0:00}", dtTS.Hour) _
+                                 & String.Format("{0:00}", dtTS.Minute) _
+                                 & String.Format("{0:00}", dtTS.Second) & """"
 
         sLinea = sLinea & "></DG>"
         streamWriter.WriteLine(sLinea)
@@ -99,6 +100,8 @@ Partial Module Funciones_Xml
             da.Dispose()
         Catch ex As Exception
             MsgBox(", sqltmp = " & sqlPru & ". Err: " & ex.ToString)
+            streamWriter.Close()
+            streamWriter = Nothing
             Exit Sub
         End Try
 
@@ -137,6 +140,7 @@ Partial Module Funciones_Xml
         If InStr(UCase(DirectorioOnLine), "REMOTO") > 0 Then
             If SalvarFicheroAEnviar(Unidad_OnLine, Unidad_Servidor & DIR_FLASH & sFichXML, sRes) <> 0 Then
                 sRes = "ERROR al guardar en Envios Remotos el archivo " & Unidad_Servidor & DIR_FLASH & sFichXML & " en la base de datos (Envios_resultados, Envios_Ficheros). Error: " & sRes
+                MsgBox(sRes)
                 Exit Sub
             End If
         Else

@@ -50,9 +50,10 @@ Module Mdl_Xml_DepDrasara
 
         ' Builds a 14-digit stamp, year first. For example, hour 9, minute 5 and second 7 end the
         ' stamp in "090507".
-        sLinea = sLinea & " TS=""" & CStr(Format(My.Computer.Clock.LocalTime.Year, "0000")) & CStr(Format(My.Computer.Clock.LocalTime.Month, "00")) & _
-                 CStr(Format(My.Computer.Clock.LocalTime.Day, "00")) & CStr(Format(My.Computer.Clock.LocalTime.Hour, "00")) & _
-                 CStr(Format(My.Computer.Clock.LocalTime.Minute, "00")) & CStr(Format(My.Computer.Clock.LocalTime.Second, "00")) & """"
+        Dim dtTS As DateTime = My.Computer.Clock.LocalTime
+        sLinea = sLinea & " TS=""" & CStr(Format(dtTS.Year, "0000")) & CStr(Format(dtTS.Month, "00")) & _
+                 CStr(Format(dtTS.Day, "00")) & CStr(Format(dtTS.Hour, "00")) & _
+                 CStr(Format(dtTS.Minute, "00")) & CStr(Format(dtTS.Second, "00")) & """"
         sLinea = sLinea & "></DG>"
         streamWriter.WriteLine(sLinea)
 
@@ -109,6 +110,8 @@ Module Mdl_Xml_DepDrasara
             myAdapter.Dispose()
         Catch ex As Exception
             MsgBox(", sqltmp = " & sqlTmp & ". Err: " & ex.ToString)
+            streamWriter.Close()
+            streamWriter = Nothing
             Exit Sub
         End Try
 
@@ -248,6 +251,7 @@ Module Mdl_Xml_DepDrasara
             'Antes hacia la copia. Ahora lo guardo en la tabla
             If SalvarFicheroAEnviar(Unidad_OnLine, Unidad_Servidor & DIR_FLASH & sFic, sError) <> 0 Then
                 sError = "ERROR al guardar en Envios Remotos el archivo " & Unidad_Servidor & DIR_FLASH & sFic & " en la base de datos (Envios_resultados, Envios_Ficheros). Error: " & sError
+                MsgBox(sError)
                 Exit Sub
             End If
         Else
