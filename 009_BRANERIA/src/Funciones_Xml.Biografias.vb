@@ -169,7 +169,8 @@ Partial Module Funciones_Xml
         ' dd/mm/yyyy form.
         sLinea = sLinea & " TEMP=" & Chr(34) & Mid(sFechaDesde, 7, 4) & Chr(34)
         ' TS is a 14-digit yyyyMMddHHmmss stamp of local time.
-        sLinea = sLinea & " TS=" & Chr(34) & String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second) & Chr(34)
+        Dim dtAhora As DateTime = My.Computer.Clock.LocalTime
+        sLinea = sLinea & " TS=" & Chr(34) & String.Format("{0:0000}", dtAhora.Year) & String.Format("{0:00}", dtAhora.Month) & String.Format("{0:00}", dtAhora.Day) & String.Format("{0:00}", dtAhora.Hour) & String.Format("{0:00}", dtAhora.Minute) & String.Format("{0:00}", dtAhora.Second) & Chr(34)
         sLinea = sLinea & "></DG>"
         streamWriter.WriteLine(sLinea)
 
@@ -214,6 +215,8 @@ Partial Module Funciones_Xml
             DaTemporal.Fill(tbBiografiaDepor) : DaTemporal.Dispose()
         Catch ex As Exception
             MsgBox(", sqltmp = " & sqltmp & ". Err: " & ex.ToString)
+            streamWriter.Close()
+            streamWriter = Nothing
             Exit Sub
         End Try
         With tbBiografiaDepor
@@ -309,6 +312,7 @@ Partial Module Funciones_Xml
             ' A non-zero return from SalvarFicheroAEnviar means the file was not queued.
             If SalvarFicheroAEnviar(Unidad_OnLine, Unidad_Servidor & DIR_FLASH & sTxt_Servicio, sMsgError) <> 0 Then
                 sMsgError = "ERROR al guardar en Envios Remotos el archivo " & Unidad_Servidor & DIR_FLASH & sTxt_Servicio & " en la base de datos (Envios_resultados, Envios_Ficheros). Error: " & sMsgError
+                MsgBox(sMsgError)
                 Exit Sub
             End If
         Else
