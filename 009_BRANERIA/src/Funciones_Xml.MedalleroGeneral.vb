@@ -73,13 +73,13 @@ Partial Module Funciones_Xml
             Else
                 'Añadimos la fila
                 Try
-                    drIns = dt.NewRow
+                    drIns = dttmp.NewRow
                     drIns("idEquipo") = (Trim(drTmp(j)("idEquipo")))
                     drIns("Oro") = drTmp(j)("Oro")
                     drIns("Plata") = drTmp(j)("Plata")
                     drIns("Bronce") = drTmp(j)("Bronce")
 
-                    dt.Rows.Add(drIns)
+                    dttmp.Rows.Add(drIns)
                 Catch ex As Exception
 
                 End Try
@@ -173,7 +173,8 @@ Partial Module Funciones_Xml
 
         ' TS is fourteen digits of local time, in the order year, month, day, hour, minute,
         ' second.
-        sLinea = sLinea & " TS=" & Chr(34) & String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second) & Chr(34)
+        Dim dtAhora As DateTime = My.Computer.Clock.LocalTime
+        sLinea = sLinea & " TS=" & Chr(34) & String.Format("{0:0000}", dtAhora.Year) & String.Format("{0:00}", dtAhora.Month) & String.Format("{0:00}", dtAhora.Day) & String.Format("{0:00}", dtAhora.Hour) & String.Format("{0:00}", dtAhora.Minute) & String.Format("{0:00}", dtAhora.Second) & Chr(34)
 
         sLinea = sLinea & "></DG>"
         streamWriter.WriteLine(sLinea)
@@ -216,6 +217,8 @@ Partial Module Funciones_Xml
 
         Catch ex As Exception
             MsgBox(", sqltmp = " & sql & ". Err: " & ex.ToString)
+            streamWriter.Close()
+            streamWriter = Nothing
             Exit Sub
         End Try
 
@@ -253,6 +256,8 @@ Partial Module Funciones_Xml
 
             Catch ex As Exception
                 MsgBox(", sqltmp = " & sql & ". Err: " & ex.ToString)
+                streamWriter.Close()
+                streamWriter = Nothing
                 Exit Sub
             End Try
 
@@ -300,6 +305,7 @@ Partial Module Funciones_Xml
             ' A non-zero return from SalvarFicheroAEnviar is treated as failure.
             If SalvarFicheroAEnviar(Unidad_OnLine, Unidad_Servidor & DIR_FLASH & sNbArchivo, nbUpdate) <> 0 Then
                 nbUpdate = "ERROR al guardar en Envios Remotos el archivo " & Unidad_Servidor & DIR_FLASH & sNbArchivo & " en la base de datos (Envios_resultados, Envios_Ficheros). Error: " & nbUpdate
+                MsgBox(nbUpdate)
                 Exit Sub
             End If
 
@@ -310,7 +316,7 @@ Partial Module Funciones_Xml
                 My.Computer.FileSystem.CopyFile(Unidad_Servidor & DIR_FLASH & sNbArchivo, Unidad_OnLine & DirectorioOnLine & sNbArchivo, True)
 
             Catch ex As Exception
-
+                MsgBox("ERROR al copiar el archivo " & Unidad_Servidor & DIR_FLASH & sNbArchivo & ". Err: " & ex.ToString)
             End Try
 
 
