@@ -70,7 +70,8 @@ Partial Module Funciones_Xml
             sLinea = sLinea & " IDM=""" & Trim(CStr(idIdioma)) & """"
             ' TS is local time as yyyyMMddHHmmss, 14 digits, so a time of 9:05:03 on day 7 of
             ' month 3 gives "...0307090503".
-            sLinea = sLinea & " TS=""" & String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second) & """"
+            Dim dtAhora As DateTime = My.Computer.Clock.LocalTime
+            sLinea = sLinea & " TS=""" & String.Format("{0:0000}", dtAhora.Year) & String.Format("{0:00}", dtAhora.Month) & String.Format("{0:00}", dtAhora.Day) & String.Format("{0:00}", dtAhora.Hour) & String.Format("{0:00}", dtAhora.Minute) & String.Format("{0:00}", dtAhora.Second) & """"
 
             sLinea = sLinea & "></DG>"
 
@@ -116,6 +117,8 @@ Partial Module Funciones_Xml
                 da.Dispose()
             Catch ex As Exception
                 MsgBox(", sqltmp = " & sSql & ". Err: " & ex.ToString)
+                streamWriter.Close()
+                streamWriter = Nothing
                 ' Leaving here also skips the closing tags and the delivery step.
                 Exit Sub
             End Try
@@ -127,11 +130,13 @@ Partial Module Funciones_Xml
                 ' double-quoted attribute.
                 sLiteralCPN = Replace(sLiteralCPN, """", "'")
                 sLiteralCPN = Replace(sLiteralCPN, "&", " ")
+                sLiteralCPN = Replace(sLiteralCPN, "<", "&lt;")
 
                 sLinea = sLinea & " TXT1=""" & sLiteralCPN & """"
                 sLiteralCPN = Trim(CStr(dtNoticias.Rows(it).Item("Noticia")))
                 sLiteralCPN = Replace(sLiteralCPN, """", "'")
                 sLiteralCPN = Replace(sLiteralCPN, "&", " ")
+                sLiteralCPN = Replace(sLiteralCPN, "<", "&lt;")
                 sLinea = sLinea & " TXT2=""" & sLiteralCPN & """>"
                 streamWriter.WriteLine(sLinea)
                 sLinea = "</PEL>"
@@ -152,6 +157,11 @@ Partial Module Funciones_Xml
 
         Catch ex As Exception
             MsgBox(ex.ToString)
+            If streamWriter IsNot Nothing Then
+                streamWriter.Close()
+                streamWriter = Nothing
+            End If
+            Exit Sub
         End Try
 
         Msg = ""
@@ -162,6 +172,7 @@ Partial Module Funciones_Xml
             If SalvarFicheroAEnviar(Unidad_OnLine, Unidad_Servidor & DIR_FLASH & sServicio, Msg) <> 0 Then
                 Msg = "ERROR al guardar en Envios Remotos el archivo " & Unidad_Servidor & DIR_FLASH & _
                       sServicio & " en la base de datos (Envios_resultados, Envios_Ficheros). Error: " & Msg
+                MsgBox(Msg)
                 Exit Sub
             End If
         Else
