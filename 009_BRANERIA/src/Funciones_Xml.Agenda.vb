@@ -63,7 +63,8 @@ Partial Module Funciones_Xml
             sLinea = sLinea & " TEMP=""" & Trim(idTemporada) & """"
             sLinea = sLinea & " IDM=""" & Trim(idIdioma) & """"
             ' TS is the local time as 14 digits, from the four-digit year down to the seconds.
-            sLinea = sLinea & " TS=""" & Format(My.Computer.Clock.LocalTime.Year, "0000") & Format(My.Computer.Clock.LocalTime.Month, "00") & Format(My.Computer.Clock.LocalTime.Day, "00") & Format(My.Computer.Clock.LocalTime.Hour, "00") & Format(My.Computer.Clock.LocalTime.Minute, "00") & Format(My.Computer.Clock.LocalTime.Second, "00") & """"
+            Dim dAhora As DateTime = My.Computer.Clock.LocalTime
+            sLinea = sLinea & " TS=""" & Format(dAhora.Year, "0000") & Format(dAhora.Month, "00") & Format(dAhora.Day, "00") & Format(dAhora.Hour, "00") & Format(dAhora.Minute, "00") & Format(dAhora.Second, "00") & """"
             sLinea = sLinea & "></DG>"
             streamWriter.WriteLine(sLinea)
 
@@ -126,6 +127,7 @@ Partial Module Funciones_Xml
                                  """ FECHA=""" & GetYearMesDia(iFechaAnterior - 1) & _
                                  """>"
                         streamWriter.WriteLine(sLinea)
+                        UltimaFecha = dtRows(iCont).Item("Fecha")
                     End If
 
                     ' IDA is idAgenda from its third character on. Its first character selects
@@ -259,8 +261,10 @@ Partial Module Funciones_Xml
                 End Try
             Next
 
-            sLinea = "</DIA>"
-            streamWriter.WriteLine(sLinea)
+            If UltimaFecha <> "" Then
+                sLinea = "</DIA>"
+                streamWriter.WriteLine(sLinea)
+            End If
 
             sLinea = "</AGENDA>"
             streamWriter.WriteLine(sLinea)
@@ -286,6 +290,7 @@ Partial Module Funciones_Xml
                 If SalvarFicheroAEnviar(Unidad_OnLine, Unidad_Servidor & DIR_FLASH & sNbFichero, sError) <> 0 Then
                     sError = "ERROR al guardar en Envios Remotos el archivo " & Unidad_Servidor & DIR_FLASH & sNbFichero & _
                              " en la base de datos (Envios_resultados, Envios_Ficheros). Error: " & sError
+                    MsgBox(sError)
                     Exit Sub
                 End If
             Else
