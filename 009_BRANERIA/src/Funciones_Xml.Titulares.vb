@@ -98,7 +98,8 @@ Partial Module Funciones_Xml
         sLinea = sLinea & " TEMP=" & """" & Trim(idTemporada) & """"
         sLinea = sLinea & " IDM=" & """" & Trim(idIdioma) & """"
         ' The timestamp is 14 digits of local time, yyyyMMddHHmmss, with each part zero-padded.
-        sLinea = sLinea & " TS=" & """" & String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second) & """"
+        Dim dtAhora As DateTime = My.Computer.Clock.LocalTime
+        sLinea = sLinea & " TS=" & """" & String.Format("{0:0000}", dtAhora.Year) & String.Format("{0:00}", dtAhora.Month) & String.Format("{0:00}", dtAhora.Day) & String.Format("{0:00}", dtAhora.Hour) & String.Format("{0:00}", dtAhora.Minute) & String.Format("{0:00}", dtAhora.Second) & """"
         sLinea = sLinea & "></DG>"
         streamWriter.WriteLine(sLinea)
 
@@ -135,6 +136,8 @@ Partial Module Funciones_Xml
             dataAdapater.Dispose()
         Catch ex As Exception
             MsgBox(", sqltmp = " & sqltmp & ". Err: " & ex.ToString)
+            streamWriter.Close()
+            streamWriter = Nothing
             Exit Sub
         End Try
 
@@ -187,6 +190,7 @@ Partial Module Funciones_Xml
             ' A nonzero result ends the routine, so the work-name copy is not queued either.
             If SalvarFicheroAEnviar(Unidad_OnLine, RutaFicheroCompleta, sErrores) <> 0 Then
                 sErrores = "ERROR al guardar en Envios Remotos el archivo " & Unidad_Servidor & DIR_FLASH & RutaFichero & " en la base de datos (Envios_resultados, Envios_Ficheros). Error: " & sErrores
+                MsgBox(sErrores)
                 Exit Sub
             End If
         Else
@@ -211,6 +215,7 @@ Partial Module Funciones_Xml
             strDatosEnvio.SiglasServicioEnHeader = CodServicioWork
             If SalvarFicheroAEnviar(Unidad_OnLine, Unidad_Servidor & DIR_FLASH & RutaFichero, sErrores) <> 0 Then
                 sErrores = "ERROR al guardar en Envios Remotos el archivo " & Unidad_Servidor & DIR_FLASH & RutaFichero & " en la base de datos (Envios_resultados, Envios_Ficheros). Error: " & sErrores
+                MsgBox(sErrores)
                 Exit Sub
             End If
         Else
@@ -247,6 +252,8 @@ Partial Module Funciones_Xml
             dataAdapater.Dispose()
         Catch ex As Exception
             MsgBox(", sqltmp = " & sqltmp & ". Err: " & ex.ToString)
+            sLinea = "<" + "/" + "CATEGORIAS" + ">"
+            streamWriter.WriteLine(sLinea)
             Exit Sub
         End Try
         For f = 0 To tmptabla.Rows.Count - 1
