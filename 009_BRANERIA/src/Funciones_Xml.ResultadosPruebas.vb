@@ -58,14 +58,15 @@ Partial Module Funciones_Xml
         sLinea = sLinea & " TEM=""" & Trim(idTemporada) & """"
         sLinea = sLinea & " TEMP=""" & Trim(idTemporada) & """"
         sLinea = sLinea & " IDM=""" & Trim(idIdioma) & """"
-        ' TS is local time as 14 digits, yyyyMMddHHmmss. Each part reads the clock again, so the
-        ' parts come from separate reads.
-        sLinea = sLinea & " TS=""" & String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) _
-                         & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) _
-                         & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day) _
-                         & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) _
-                         & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) _
-                         & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second) _
+        ' TS is local time as 14 digits, yyyyMMddHHmmss. All parts come from a single read of the
+        ' clock.
+        Dim dtAhora As DateTime = My.Computer.Clock.LocalTime
+        sLinea = sLinea & " TS=""" & String.Format("{0:0000}", dtAhora.Year) _
+                         & String.Format("{0:00}", dtAhora.Month) _
+                         & String.Format("{0:00}", dtAhora.Day) _
+                         & String.Format("{0:00}", dtAhora.Hour) _
+                         & String.Format("{0:00}", dtAhora.Minute) _
+                         & String.Format("{0:00}", dtAhora.Second) _
                          & """"
 
         sLinea = sLinea & "></DG>"
@@ -104,6 +105,8 @@ Partial Module Funciones_Xml
         Catch ex As Exception
             ErrorLabel = ", sqltmp = " & sSQL & ". Err: " & ex.ToString()
             MsgBox(ErrorLabel)
+            streamWriter.Close()
+            streamWriter = Nothing
             Exit Sub
         End Try
 
@@ -150,6 +153,7 @@ Partial Module Funciones_Xml
             If (SalvarFicheroAEnviar(Unidad_OnLine, Unidad_Servidor & DIR_FLASH & sNomArchivo, ErrDescrip) <> 0) Then
                 ErrDescrip = "ERROR al guardar en Envios Remotos el archivo " & Unidad_Servidor & DIR_FLASH & sNomArchivo _
                       & " en la base de datos (Envios_resultados, Envios_Ficheros). Error: " & ErrDescrip
+                MsgBox(ErrDescrip)
                 Exit Sub
             End If
         Else
@@ -184,7 +188,7 @@ Partial Module Funciones_Xml
         Dim pos1 As Short
         Dim altResultados As Short
         Dim idTipoParticipante As Short
-        Dim Id_Hist_Res As Short
+        Dim Id_Hist_Res As Integer
         Dim idCompeDeporteOlimpico As Integer
 
         sSQL = "SELECT * FROM Competiciones WHERE idCompe = " & Trim(iCodCampeonato)
@@ -383,12 +387,13 @@ Partial Module Funciones_Xml
             sLinea = sLinea & " IDUNICO=""" & Trim(idCompeUnico) & """"
             sLinea = sLinea & " TEMP=""" & Trim(idTemporada) & """"
             sLinea = sLinea & " IDM=""" & Trim(idIdioma) & """"
-            sLinea = sLinea & " TS=""" & String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) _
-                             & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) _
-                             & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day) _
-                             & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) _
-                             & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) _
-                             & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second) _
+            Dim dtAhora As DateTime = My.Computer.Clock.LocalTime
+            sLinea = sLinea & " TS=""" & String.Format("{0:0000}", dtAhora.Year) _
+                             & String.Format("{0:00}", dtAhora.Month) _
+                             & String.Format("{0:00}", dtAhora.Day) _
+                             & String.Format("{0:00}", dtAhora.Hour) _
+                             & String.Format("{0:00}", dtAhora.Minute) _
+                             & String.Format("{0:00}", dtAhora.Second) _
                              & """"
 
             sLinea = sLinea & "></DG>"
@@ -440,6 +445,8 @@ Partial Module Funciones_Xml
             Catch ex As Exception
                 ErrorLabel = ", sqltmp = " & sSQL & ". Err: " & ex.ToString()
                 MsgBox(ErrorLabel)
+                streamWriter.Close()
+                streamWriter = Nothing
                 Exit Sub
             End Try
 
@@ -464,7 +471,7 @@ Partial Module Funciones_Xml
                 sLinea = "</TXT2>"
                 streamWriter.WriteLine(sLinea)
 
-                sLinea = "></PEL>"
+                sLinea = "</PEL>"
                 streamWriter.WriteLine(sLinea)
 
             Next
@@ -484,6 +491,11 @@ Partial Module Funciones_Xml
         Catch ex As Exception
 
             MsgBox(ex.ToString)
+            If streamWriter IsNot Nothing Then
+                streamWriter.Close()
+                streamWriter = Nothing
+            End If
+            Exit Sub
 
         End Try
 
@@ -494,6 +506,7 @@ Partial Module Funciones_Xml
             If (SalvarFicheroAEnviar(Unidad_OnLine, Unidad_Servidor & DIR_FLASH & sNomArchivo, ErrDescrip) <> 0) Then
                 ErrDescrip = "ERROR al guardar en Envios Remotos el archivo " & Unidad_Servidor & DIR_FLASH & sNomArchivo _
                       & " en la base de datos (Envios_resultados, Envios_Ficheros). Error: " & ErrDescrip
+                MsgBox(ErrDescrip)
                 Exit Sub
             End If
         Else
