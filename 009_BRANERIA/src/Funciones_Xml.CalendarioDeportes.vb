@@ -99,7 +99,8 @@ Partial Module Funciones_Xml
             Next i
             Globales.sLinea = Globales.sLinea & " DIAS=" & Chr(34) & sDias & Chr(34)
             ' TS is the local time as yyyyMMddHHmmss, fourteen digits with no separators.
-            Globales.sLinea = Globales.sLinea & " TS=" & Chr(34) & String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second) & Chr(34)
+            Dim dAhora As DateTime = My.Computer.Clock.LocalTime
+            Globales.sLinea = Globales.sLinea & " TS=" & Chr(34) & String.Format("{0:0000}", dAhora.Year) & String.Format("{0:00}", dAhora.Month) & String.Format("{0:00}", dAhora.Day) & String.Format("{0:00}", dAhora.Hour) & String.Format("{0:00}", dAhora.Minute) & String.Format("{0:00}", dAhora.Second) & Chr(34)
             Globales.sLinea = Globales.sLinea & "></DG>"
             Globales.streamWriter.WriteLine(Globales.sLinea)
 
@@ -138,6 +139,8 @@ Partial Module Funciones_Xml
                 mysqlDatos.Dispose()
             Catch ex As Exception
                 MsgBox(", sqltmp = " & sqltmp & ". " & "Err: " & ex.ToString)
+                Globales.streamWriter.Close()
+                Globales.streamWriter = Nothing
                 Exit Sub
             End Try
 
@@ -283,7 +286,7 @@ Partial Module Funciones_Xml
                         ' For types 1 and 3, RES has one entry per modality, in the same order as
                         ' MOD. Types other than 1, 3 and 4 get no RES attribute at all.
                         Case 1, 3 'Hay que mirar en Resultados si existen resultados para cargar en el fichero de Prueba
-                            strModorg = sModalidades.Split(CChar(","))
+                            strModorg = sModalidades.Split(New Char() {CChar(",")}, StringSplitOptions.RemoveEmptyEntries)
                             sTmp = ""
                             For i = 0 To strModorg.Length - 1
                                 If sTmp <> "" Then sTmp = sTmp & ","
@@ -374,6 +377,8 @@ Partial Module Funciones_Xml
                         mysqlDatos.Dispose()
                     Catch ex As Exception
                         MsgBox(", sqltmp = " & sqltmp & ". " & "Err: " & ex.ToString)
+                        Globales.streamWriter.Close()
+                        Globales.streamWriter = Nothing
                         Exit Sub
                     End Try
 
@@ -414,6 +419,8 @@ Partial Module Funciones_Xml
                             mysqlDatos.Dispose()
                         Catch ex As Exception
                             MsgBox(", sqltmp = " & sqltmp & ". " & "Err: " & ex.ToString)
+                            Globales.streamWriter.Close()
+                            Globales.streamWriter = Nothing
                             Exit Sub
                         End Try
 
@@ -502,6 +509,7 @@ Partial Module Funciones_Xml
                 ' error text, and the routine returns without copying the file.
                 If SalvarFicheroAEnviar(Globales.Unidad_OnLine, Globales.Unidad_Servidor & Globales.DIR_FLASH & sNbFichero, resultado) <> 0 Then
                     resultado = "ERROR al guardar en Envios Remotos el archivo " & Globales.Unidad_Servidor & Globales.DIR_FLASH & sNbFichero & " en la base de datos (Envios_resultados, Envios_Ficheros). Error: " & resultado
+                    MsgBox(resultado)
                     Exit Sub
                 End If
             Else
