@@ -102,12 +102,13 @@ Partial Module Funciones_Xml
 
         ' Builds a yyyyMMddHHmmss stamp from local time, with each part zero-padded, so month 3
         ' becomes "03".
-        sLinea = sLinea & " TS=""" & String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) & _
-                                String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) & _
-                                String.Format("{0:00}", My.Computer.Clock.LocalTime.Day) & _
-                                String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) & _
-                                String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) & _
-                                String.Format("{0:00}", My.Computer.Clock.LocalTime.Second) & """"
+        Dim dtTS As DateTime = My.Computer.Clock.LocalTime
+        sLinea = sLinea & " TS=""" & String.Format("{0:0000}", dtTS.Year) & _
+                                String.Format("{0:00}", dtTS.Month) & _
+                                String.Format("{0:00}", dtTS.Day) & _
+                                String.Format("{0:00}", dtTS.Hour) & _
+                                String.Format("{0:00}", dtTS.Minute) & _
+                                String.Format("{0:00}", dtTS.Second) & """"
         sLinea = sLinea & "></DG>"
         streamWriter.WriteLine(sLinea)
 
@@ -152,6 +153,8 @@ Partial Module Funciones_Xml
             DaLiga.Dispose()
         Catch ex As Exception
             MsgBox(", sqltmp = " & sqtmp & ". Err: " & ex.ToString)
+            streamWriter.Close()
+            streamWriter = Nothing
             Exit Sub
         End Try
 
@@ -190,6 +193,7 @@ Partial Module Funciones_Xml
             ' A non-zero return means the save failed.
             If SalvarFicheroAEnviar(Unidad_OnLine, Unidad_Servidor & DIR_FLASH & sNomFich, sErrorEnvio) <> 0 Then
                 sErrorEnvio = "ERROR al guardar en Envios Remotos el archivo " & Unidad_Servidor & DIR_FLASH & sNomFich & " en la base de datos (Envios_resultados, Envios_Ficheros). Error: " & sErrorEnvio
+                MsgBox(sErrorEnvio)
                 Exit Sub
             End If
         Else
