@@ -56,10 +56,11 @@ Partial Module Funciones_Xml
             sLinea &= " TEM=" & Chr(34) & Mid(sFechaDesde, 7, 4) & Chr(34)
             sLinea &= " TEMP=" & Chr(34) & Mid(sFechaDesde, 7, 4) & Chr(34)
             ' TS is the local time written as yyyyMMddHHmmss.
-            sLinea &= " TS=" & Chr(34) & String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) &
-        String.Format("{0:00}", My.Computer.Clock.LocalTime.Day) &
-        String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) &
-        String.Format("{0:00}", My.Computer.Clock.LocalTime.Second) & Chr(34)
+            Dim dtAhora As DateTime = My.Computer.Clock.LocalTime
+            sLinea &= " TS=" & Chr(34) & String.Format("{0:0000}", dtAhora.Year) & String.Format("{0:00}", dtAhora.Month) &
+        String.Format("{0:00}", dtAhora.Day) &
+        String.Format("{0:00}", dtAhora.Hour) & String.Format("{0:00}", dtAhora.Minute) &
+        String.Format("{0:00}", dtAhora.Second) & Chr(34)
 
             sLinea &= "></DG>"
             streamWriter.WriteLine(sLinea)
@@ -107,6 +108,8 @@ Partial Module Funciones_Xml
                 ' When the query fails, the SQL and the error are shown and nothing is queued or
                 ' copied.
                 MsgBox(", sqltmp = " & sqltmp & ". Err: " & ex.ToString)
+                streamWriter.Close()
+                streamWriter = Nothing
                 Exit Sub
             End Try
 
@@ -156,6 +159,7 @@ Partial Module Funciones_Xml
                 ' Si se envia de forma remota 
                 If SalvarFicheroAEnviar(Unidad_OnLine, Unidad_Servidor & DIR_FLASH & NomArchivo, ArchivoAEnviar) <> 0 Then
                     ArchivoAEnviar = "ERROR al guardar en Envios Remotos el archivo " & Unidad_Servidor & DIR_FLASH & NomArchivo & " en la base de datos (Envios_resultados, Envios_Ficheros). Error: " & ArchivoAEnviar
+                    MsgBox(ArchivoAEnviar)
                     Exit Sub
                 End If
             Else
