@@ -84,12 +84,12 @@ Module Funciones_Xml_Veldatro
         streamWriter.WriteLine("<evento>")
 
         sLinea = "<DG ID=""" & sCodCampeonato & """"
-        sLinea = sLinea & " DES=""" & sCampeonato & """"
+        sLinea = sLinea & " DES=""" & System.Security.SecurityElement.Escape(sCampeonato) & """"
         ' The header DEP is fixed at 999, like strDatosEnvio.idDep below, and the real sport code
         ' goes in IDDEP. Keep the two 999 values in step.
         sLinea = sLinea & " DEP=""" & "999" & """"
         sLinea = sLinea & " IDDEP=""" & VB.Trim(iDep) & """"
-        sLinea = sLinea & " DEPDES=""" & GetNbDeporteIdioma(idIdioma, iDep) & """"
+        sLinea = sLinea & " DEPDES=""" & System.Security.SecurityElement.Escape(GetNbDeporteIdioma(idIdioma, iDep)) & """"
         ' FN and FG both carry the file name, as do strDatosEnvio.FN and FG below.
         sLinea = sLinea & " FN=""" & nbFichero & """"                    'Nombre del fichero
         sLinea = sLinea & " FG=""" & nbFichero & """"                    'Nombre del fichero
@@ -157,6 +157,7 @@ Module Funciones_Xml_Veldatro
             'Si es online remoto -> CopiarFicheroRemoto
             If SalvarFicheroAEnviar(Globales.Unidad_OnLine, Globales.Unidad_Servidor & DIR_FLASH & sFichero, sError) Then
                 sError = "ERROR al guardar en Envios Remotos el archivo " & Globales.Unidad_Servidor & DIR_FLASH & sFichero & " en la base de datos (Envios_resultados, Envios_Ficheros). Error: " & sError
+                MsgBox(sError)
                 Exit Sub
             End If
         Else
