@@ -507,7 +507,7 @@ Module Funciones_Xml_Veldatro_COM
 
             Select Case iDep
                 Case 12, 19                                                         ' RK Y BSK 3x3
-                    If odrTmp.Rows(i)("idEstado") > 0 AndAlso sResAux <> "1" Then
+                    If odrTmp.Rows(i)("idEstado") > 0 And odrTmp.Rows(i)("idEstado") < 8 AndAlso sResAux <> "1" Then
                         For j As Int16 = 1 To 5
                             If IsDBNull(odrTmp.Rows(i)("ResL" & Trim(j))) Then
                                 Exit For
@@ -964,7 +964,7 @@ Module Funciones_Xml_Veldatro_COM
                         sLinea = "<nom><![CDATA[" & FormatearCaracteresRaros(Trim(odrTmp.Rows(i)("nbLoc"))) & "]]></nom>"
                         streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
                     Case 3, 4, 5, 6 ' DOBLES
-                        sLinea = "<nom><![CDATA[" & Trim(odrTmp.Rows(i)("PaisCOI")) & "]]></nom>"
+                        sLinea = "<nom><![CDATA[" & Trim(odrTmp.Rows(i)("nbPais")) & "]]></nom>"
                         streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
                         streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "<integrantes>")
                         sLinea = "<inte><![CDATA[" & Trim(odrTmp.Rows(i)("nbLoc")) & "]]></inte>"
