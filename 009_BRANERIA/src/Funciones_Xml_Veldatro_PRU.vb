@@ -38,9 +38,12 @@ Module Funciones_Xml_Veldatro_PRU
         Catch ex As Exception
             ' A failed query shows the SQL and the error and leaves before any event is written.
             MsgBox(", sqltmp = " & sql & ". Err: " & ex.ToString)
+            streamWriter.Close()
+            streamWriter = Nothing
             Exit Sub
         End Try
 
+        Try
         For i As Integer = 0 To dtPruebas.Rows.Count - 1
             ' Trim returns a string, and the assignment to an Integer converts it implicitly. Text
             ' that is not numeric throws here.
@@ -50,6 +53,11 @@ Module Funciones_Xml_Veldatro_PRU
             idTipoParticipante = Trim(dtPruebas.Rows(i)("idTipoParticipante"))
             VeldaTro_PRU_Sacar_Xml_Pruebas(idIdioma, iDeporte, idPrueba, iModalidad, sTexto, idTipoParticipante)
         Next
+        Catch ex As Exception
+            streamWriter.Close()
+            streamWriter = Nothing
+            Throw
+        End Try
 
         dtPruebas = Nothing
 
@@ -66,12 +74,14 @@ Module Funciones_Xml_Veldatro_PRU
         Dim sTex As String
         Dim sTexto As String
         Dim iClasificacionAcumulada As Integer
+        Dim iAbiertos As Integer = 0
 
         Try
             sLinea = "<comp id_comp=" & Chr(34) & Trim(idPrueba) & Chr(34)
             sLinea += " id_moda=" & Chr(34) & Trim(idModalidad) & Chr(34)
             sLinea += ">"
             streamWriter.WriteLine(vbTab & vbTab & sLinea)
+            iAbiertos = 1
             sLinea = "<desc_comp><![CDATA[" & Trim(nbPrueba) & "]]></desc_comp>"
             streamWriter.WriteLine(vbTab & vbTab & vbTab & sLinea)
             Call VeldaTro_PRU_Sacar_Seccion_Participantes(idIdioma, iDeporte, idPrueba, idTipoParticipante)
@@ -79,6 +89,7 @@ Module Funciones_Xml_Veldatro_PRU
             Call VeldaTro_Sacar_Seccion_Datos_Res_PRU(idIdioma, iDeporte, 1)
 
             streamWriter.WriteLine(vbTab & vbTab & vbTab & "<fases>")
+            iAbiertos = 2
 
             ' NULL HistoricoRes becomes '0'. Phases without a Conceptos row are still listed
             ' because of the LEFT JOIN. Phases are ordered by HistoricoRes first and only then by
@@ -100,6 +111,8 @@ Module Funciones_Xml_Veldatro_PRU
                 da.Dispose()
             Catch ex As Exception
                 MsgBox(", sqltmp = " & sql & ". Err: " & ex.ToString)
+                streamWriter.WriteLine(vbTab & vbTab & vbTab & "</fases>")
+                streamWriter.WriteLine(vbTab & vbTab & "</comp>")
                 Exit Sub
             End Try
 
@@ -116,6 +129,7 @@ Module Funciones_Xml_Veldatro_PRU
 
                 streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & sLinea)
 
+                iAbiertos = 3
                 sTex = Trim(dtFase.Rows(i)("clfGeneral"))
 
                 ' An empty value is stored as "0", so the phase description lookup always receives
@@ -128,6 +142,7 @@ Module Funciones_Xml_Veldatro_PRU
                 Call VeldaTro_PRU_Sacar_Seccion_Grupos(idIdioma, iDeporte, idPrueba, idModalidad, dtFase.Rows(i)("idFase"), iClasificacionAcumulada)
 
                 streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & "</fase>")
+                iAbiertos = 2
             Next
 
             dtFase = Nothing
@@ -137,6 +152,9 @@ Module Funciones_Xml_Veldatro_PRU
 
         Catch Excep As Exception
             MsgBox(Excep.ToString)
+            If iAbiertos >= 3 Then streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & "</fase>")
+            If iAbiertos >= 2 Then streamWriter.WriteLine(vbTab & vbTab & vbTab & "</fases>")
+            If iAbiertos >= 1 Then streamWriter.WriteLine(vbTab & vbTab & "</comp>")
         End Try
 
     End Sub
@@ -219,7 +237,7 @@ Module Funciones_Xml_Veldatro_PRU
         ' The heats are the CalendarioPruebas rows whose Orden lies outside the accumulated
         ' classification range.
         sql += "   AND (Orden  <  " & Trim(1000000)
-        sql += " OR Orden  > " & Trim(1500000) & ")"
+        sql += " OR Orden  >= " & Trim(1500000) & ")"
         sql += " ORDER BY FechaUTC, Orden"
 
         streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<partidos>")
@@ -232,6 +250,7 @@ Module Funciones_Xml_Veldatro_PRU
             da.Dispose()
         Catch ex As Exception
             MsgBox(", sqltmp = " & sql & ". Err: " & ex.ToString)
+            streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "</partidos>")
             Exit Sub
         End Try
 
@@ -331,6 +350,7 @@ Module Funciones_Xml_Veldatro_PRU
         Dim sRes As String
         Dim sSta As String
         Dim sLinUno As String
+        Dim bPartic As Boolean
 
 
         sql = "SELECT * FROM Noticias"
@@ -369,6 +389,7 @@ Module Funciones_Xml_Veldatro_PRU
 
             ' An error on one row shows a message and the loop goes on with the next row.
             Try
+                bPartic = False
 
                 If Not IsDBNull(dtPar.Rows(iCon)("Noticia")) Then
                     sLinUno = Trim(dtPar.Rows(iCon)("Noticia"))
@@ -406,6 +427,7 @@ Module Funciones_Xml_Veldatro_PRU
 
                 sLinea += ">"
                 streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
+                bPartic = True
 
                 sRes = GetCampoResultado(sLinUno, "Resultado")
                 sSta = ""
@@ -446,6 +468,7 @@ Module Funciones_Xml_Veldatro_PRU
 
             Catch Excep As Exception
                 MsgBox(Excep.ToString)
+                If bPartic Then streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "</partic>")
             End Try
 
         Next
@@ -470,6 +493,7 @@ Module Funciones_Xml_Veldatro_PRU
         Dim arrIntegrantes() As String
         Dim Lista_partics As String
         Dim nbPartic As String
+        Dim bPartic As Boolean
 
         ' Types 1, 2 and 3 map to I, E and G. Any other value is treated as type 1, both here and
         ' in the queries below.
@@ -529,12 +553,14 @@ Module Funciones_Xml_Veldatro_PRU
             da.Dispose()
         Catch ex As Exception
             MsgBox(", sqltmp = " & sql & ". Err: " & ex.ToString)
+            streamWriter.WriteLine(vbTab & vbTab & vbTab & "</participantes>")
             Exit Sub
         End Try
 
         For i = 0 To dtParti.Rows.Count - 1
 
             Try
+                bPartic = False
 
                 sLinea = "<partic id_partic=" & Chr(34) & Trim(dtParti.Rows(i)("Subtitulo")) & Chr(34)
                 sLinea += " id_pais=" & Chr(34) & Trim(dtParti.Rows(i)("PaisINT")) & Chr(34)
@@ -543,6 +569,7 @@ Module Funciones_Xml_Veldatro_PRU
                 sLinea += " idPaisISO=" & Chr(34) & Trim(dtParti.Rows(i)("idPaisISO")) & Chr(34)
                 sLinea += ">"
                 streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & sLinea)
+                bPartic = True
 
                 If Lista_partics <> "" Then
                     Lista_partics = Lista_partics + ","
@@ -587,6 +614,7 @@ Module Funciones_Xml_Veldatro_PRU
 
             Catch Excep As Exception
                 MsgBox(Excep.ToString)
+                If bPartic Then streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & "</partic>")
             End Try
 
 
@@ -614,9 +642,10 @@ Module Funciones_Xml_Veldatro_PRU
                 sql += "   AND NT.idCompe = " & Trim(iCodCampeonato)
                 sql += "   AND NT.idDeporte = " & Trim(iDeporte)
                 sql += "   AND NT.Titulo = '" & Trim(idPrueba) & "'"
+                sql += "   AND NT.idRevision = PAI.idPaisISO"
                 sql += "   AND NT.idRevision > -1"
                 If Lista_partics <> "" Then
-                    sql += "   AND NT.idRevision = PAI.idPaisISO"
+                    sql += "   AND NT.idRevision NOT IN (" & Lista_partics & ")"
                 End If
             Case 3
                 sql = "SELECT DISTINCT (NT.idRevision), EQU.nbEquipo as nbJugador, EQU.Pais, PAI.idPaisISO, PAI.PaisINT FROM Noticias NT, Equipos EQU, Paises PAI"
@@ -652,6 +681,7 @@ Module Funciones_Xml_Veldatro_PRU
             da.Dispose()
         Catch ex As Exception
             MsgBox(", sqltmp = " & sql & ". Err: " & ex.ToString)
+            streamWriter.WriteLine(vbTab & vbTab & vbTab & "</participantes>")
             Exit Sub
         End Try
 
