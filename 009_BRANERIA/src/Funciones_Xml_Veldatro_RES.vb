@@ -33,10 +33,11 @@ Module Funciones_Xml_Veldatro_RES
             da.Fill(tbl)
             da.Dispose()
         Catch ex As Exception
-            MsgBox(", sqltmp = " & sSql & ". Err: " & ex.ToString) : Exit Sub
+            MsgBox(", sqltmp = " & sSql & ". Err: " & ex.ToString) : streamWriter.Close() : streamWriter = Nothing : Exit Sub
         End Try
 
         Dim iCap%
+        Try
         For i = 0 To tbl.Rows.Count - 1
             ' session_id_GSM is passed on as the modality id and becomes id_moda. Assigning it to
             ' an Integer requires a numeric value.
@@ -44,6 +45,11 @@ Module Funciones_Xml_Veldatro_RES
             'Competiciones
             VeldaTro_RES_Sacar_Xml_Competiciones(idIdioma, iDep, tbl.Rows(i).Item("idPrueba"), iCap, tbl.Rows(i).Item("idTipoParticipante"))
         Next
+        Catch ex As Exception
+            streamWriter.Close()
+            streamWriter = Nothing
+            Throw
+        End Try
         tbl = Nothing
 
         'Cierra el fichero
@@ -90,7 +96,10 @@ Module Funciones_Xml_Veldatro_RES
             da.Fill(tbl)
             da.Dispose()
         Catch ex As Exception
-            MsgBox(", sqltmp = " & sSql & ". Err: " & ex.ToString) : Exit Sub
+            MsgBox(", sqltmp = " & sSql & ". Err: " & ex.ToString)
+            streamWriter.WriteLine(vbTab & vbTab & vbTab & "</fases>")
+            streamWriter.WriteLine(vbTab & vbTab & "</comp>")
+            Exit Sub
         End Try
 
         Dim sNbFase$, sTipoEnfrentamientoEtapa$
@@ -157,7 +166,10 @@ Module Funciones_Xml_Veldatro_RES
             da.Fill(tbl)
             da.Dispose()
         Catch ex As Exception
-            MsgBox(", sqltmp = " & sSql & ". Err: " & ex.ToString) : Exit Sub
+            MsgBox(", sqltmp = " & sSql & ". Err: " & ex.ToString)
+            streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "</grupo>")
+            streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "</grupos>")
+            Exit Sub
         End Try
         For iz = 0 To tbl.Rows.Count - 1
             ' An Orden of 0 is written and looked up as round 1, so its dates and agenda are read
@@ -285,7 +297,9 @@ Module Funciones_Xml_Veldatro_RES
             da.Fill(tbl)
             da.Dispose()
         Catch ex As Exception
-            MsgBox(", sqltmp = " & sSql & ". Err: " & ex.ToString) : Exit Sub
+            MsgBox(", sqltmp = " & sSql & ". Err: " & ex.ToString)
+            streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "</partidos>")
+            Exit Sub
         End Try
         For iz = 0 To tbl.Rows.Count - 1
             ' id_partido is a running count from 1 within this list, not a stored id, so it shifts
@@ -640,6 +654,7 @@ Module Funciones_Xml_Veldatro_RES
     ''' then the visitors (idRevision) not already listed.
     ''' </summary>
     Public Sub VeldaTro_RES_Sacar_Seccion_Participantes_Individual(ByVal idIdioma As Int32, ByVal iDeporte As Int32, ByVal idPrueba As Int32, idTipoParticipante As Int32)
+        Dim bParticAbierto As Boolean = False
         Try
             Dim tbl As DataTable, sSql$, i%, idPart$
 
@@ -659,7 +674,7 @@ Module Funciones_Xml_Veldatro_RES
 
             sSql = ""
             Select Case idTipoParticipante
-                Case 1
+                Case 1, Is < 1, Is > 3
                     ' Subtitulo is stored as text, so it is cast to unsigned to join the numeric
                     ' player, country or team id.
                     sSql = "SELECT DISTINCT (NT.Subtitulo), JUG.nbJugador, JUG.Pais, PAI.idPaisISO, PAI.PaisINT , PAI.AlfaISO3 as PaisISO FROM Noticias NT, Jugadores JUG, Paises PAI"
@@ -693,7 +708,9 @@ Module Funciones_Xml_Veldatro_RES
                 da.Fill(tbl)
                 da.Dispose()
             Catch ex As Exception
-                MsgBox(", sqltmp = " & sSql & ". Err: " & ex.ToString) : Exit Sub
+                MsgBox(", sqltmp = " & sSql & ". Err: " & ex.ToString)
+                streamWriter.WriteLine(vbTab & vbTab & vbTab & "</participantes>")
+                Exit Sub
             End Try
             For i = 0 To tbl.Rows.Count - 1
                 sLinea = "<partic id_partic=" & Chr(34) & Trim(tbl.Rows(i).Item("Subtitulo")) & Chr(34)
@@ -703,6 +720,7 @@ Module Funciones_Xml_Veldatro_RES
                 sLinea = sLinea & " idPaisISO=" & Chr(34) & Trim(tbl.Rows(i).Item("idPaisISO")) & Chr(34)
                 sLinea = sLinea & ">"
                 streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & sLinea)
+                bParticAbierto = True
 
                 ' Collects every Subtitulo already written for the NOT IN filter of the visitor
                 ' query. The first id goes in without a leading comma.
@@ -714,12 +732,13 @@ Module Funciones_Xml_Veldatro_RES
                 streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
 
                 streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & "</partic>")
+                bParticAbierto = False
             Next
             tbl = Nothing
 
             sSql = ""
             Select Case idTipoParticipante
-                Case 1
+                Case 1, Is < 1, Is > 3
                     sSql = "SELECT DISTINCT (NT.idRevision), JUG.nbJugador, JUG.Pais, PAI.idPaisISO, PAI.PaisINT, PAI.AlfaISO3 as PaisISO FROM Noticias NT, Jugadores JUG, Paises PAI"
                     sSql = sSql & " WHERE NT.idSeccion = " & Trim(5000)
                     sSql = sSql & "   AND NT.idCompe = " & Trim(iCodCampeonato)
@@ -758,7 +777,9 @@ Module Funciones_Xml_Veldatro_RES
                 da.Fill(tbl)
                 da.Dispose()
             Catch ex As Exception
-                MsgBox(", sqltmp = " & sSql & ". Err: " & ex.ToString) : Exit Sub
+                MsgBox(", sqltmp = " & sSql & ". Err: " & ex.ToString)
+                streamWriter.WriteLine(vbTab & vbTab & vbTab & "</participantes>")
+                Exit Sub
             End Try
             For i = 0 To tbl.Rows.Count - 1
                 sLinea = "<partic id_partic=" & Chr(34) & Trim(tbl.Rows(i).Item("idRevision")) & Chr(34)
@@ -768,18 +789,22 @@ Module Funciones_Xml_Veldatro_RES
                 sLinea = sLinea & " idPaisISO=" & Chr(34) & Trim(tbl.Rows(i).Item("idPaisISO")) & Chr(34)
                 sLinea = sLinea & ">"
                 streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & sLinea)
+                bParticAbierto = True
 
                 'nombre del jugador
                 sLinea = "<nom><![CDATA[" & Trim(tbl.Rows(i).Item("nbJugador")) & "]]></nom>"
                 streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
 
                 streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & "</partic>")
+                bParticAbierto = False
             Next
             tbl = Nothing
 
             streamWriter.WriteLine(vbTab & vbTab & vbTab & "</participantes>")
         Catch ex As Exception
             WriteLog(ex.ToString)
+            If bParticAbierto Then streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & "</partic>")
+            streamWriter.WriteLine(vbTab & vbTab & vbTab & "</participantes>")
         End Try
     End Sub
     ''' <summary>
