@@ -105,7 +105,7 @@ Module Globales
     ''' The leading comma makes Split(sLetras, ",") return 27 entries with an empty one at index 0.
     ''' Entry n is therefore the nth item of the list, for n from 1 to 26.
     ''' </summary>
-    Public sLetras As String = ",A,B,C,D,E,F,G,H,I,J,K,L,M,N,0,P,Q,R,S,T,U,V,W,X,Y,Z"
+    Public sLetras As String = ",A,B,C,D,E,F,G,H,I,J,K,L,M,N,O,P,Q,R,S,T,U,V,W,X,Y,Z"
 
     Public iNroDias As Int16
     Public bConsultar As Boolean

@@ -21,7 +21,7 @@ Public Class frmMenu
         sFechaHoy = sFechaHoy + String.Format("{0:00}", My.Computer.Clock.LocalTime.Month)
         sFechaHoy = sFechaHoy + String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
 
-        T_LETRAS = {"", "A", "B", "C", "D", "E", "F", "G", "H", "I", "J", "K", "L", "M", "N", "0", "P", "Q", "R", "S", "T", "U", "V", "W", "X", "Y", "Z"}
+        T_LETRAS = {"", "A", "B", "C", "D", "E", "F", "G", "H", "I", "J", "K", "L", "M", "N", "O", "P", "Q", "R", "S", "T", "U", "V", "W", "X", "Y", "Z"}
         Nivel_Usuario = -1
 
         LineaComandos = Command()

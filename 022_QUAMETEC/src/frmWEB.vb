@@ -20,7 +20,7 @@ Public Class frmWEB
 
 
         'Para grabar los resultados a MySQL
-        varibles_Publices.T_LETRAS = New Object() {"", "A", "B", "C", "D", "E", "F", "G", "H", "I", "J", "K", "L", "M", "N", "0", "P",
+        varibles_Publices.T_LETRAS = New Object() {"", "A", "B", "C", "D", "E", "F", "G", "H", "I", "J", "K", "L", "M", "N", "O", "P",
                             "Q", "R", "S", "T", "U", "V", "W", "X", "Y", "Z"}
 
 
