@@ -39,13 +39,14 @@ Module Mdl_Envios
 
             '-- idfichero
             Dim idFichero As String
-            sFechaEnvio = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year)
-            sFechaEnvio = sFechaEnvio & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month)
-            sFechaEnvio = sFechaEnvio & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
-            sTimeStamp = String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour)
-            sTimeStamp = sTimeStamp & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute)
-            sTimeStamp = sTimeStamp & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second)
-            sTimeStamp = sTimeStamp & String.Format("{0:000}", My.Computer.Clock.LocalTime.Millisecond)
+            Dim dtAhora As DateTime = My.Computer.Clock.LocalTime
+            sFechaEnvio = String.Format("{0:0000}", dtAhora.Year)
+            sFechaEnvio = sFechaEnvio & String.Format("{0:00}", dtAhora.Month)
+            sFechaEnvio = sFechaEnvio & String.Format("{0:00}", dtAhora.Day)
+            sTimeStamp = String.Format("{0:00}", dtAhora.Hour)
+            sTimeStamp = sTimeStamp & String.Format("{0:00}", dtAhora.Minute)
+            sTimeStamp = sTimeStamp & String.Format("{0:00}", dtAhora.Second)
+            sTimeStamp = sTimeStamp & String.Format("{0:000}", dtAhora.Millisecond)
 
             If Not IsNumeric(idMaquina) Then
                 idMaquina = 0
@@ -55,15 +56,14 @@ Module Mdl_Envios
             ' example, a time of 09:05:03.042 contributes "090503042" after the eight date digits.
             idFichero = sFechaEnvio & sTimeStamp & String.Format("{0:000}", idMaquina)
 
-            ' The clock is read again for FechaEnvio, so it can differ from the instant inside
-            ' idFichero. It has no milliseconds.
-            sFechaEnvio = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year)
-            sFechaEnvio = sFechaEnvio & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month)
-            sFechaEnvio = sFechaEnvio & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
+            ' FechaEnvio is the same instant as idFichero, without milliseconds.
+            sFechaEnvio = String.Format("{0:0000}", dtAhora.Year)
+            sFechaEnvio = sFechaEnvio & "-" & String.Format("{0:00}", dtAhora.Month)
+            sFechaEnvio = sFechaEnvio & "-" & String.Format("{0:00}", dtAhora.Day)
 
-            sFechaEnvio = sFechaEnvio & "T" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour)
-            sFechaEnvio = sFechaEnvio & ":" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute)
-            sFechaEnvio = sFechaEnvio & ":" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second)
+            sFechaEnvio = sFechaEnvio & "T" & String.Format("{0:00}", dtAhora.Hour)
+            sFechaEnvio = sFechaEnvio & ":" & String.Format("{0:00}", dtAhora.Minute)
+            sFechaEnvio = sFechaEnvio & ":" & String.Format("{0:00}", dtAhora.Second)
 
             Dim lstValores As New List(Of String)
             sSql = "INSERT INTO Envios_Ficheros ("
@@ -90,9 +90,9 @@ Module Mdl_Envios
 
             Catch ex As Exception
                 WriteLog("sql = " & Trim(sSql) & ", Err: " & ex.ToString)
-                ' On a SQL failure the function returns 0 with an empty sMensaje, and the error is
-                ' only logged. The second insert is not attempted.
-                Exit Function
+                ' On a SQL failure the error is logged and rethrown, so the function returns -5300
+                ' with the error in sMensaje. The second insert is not attempted.
+                Throw
             End Try
 
             ' Each entry has the form "KEY"="value", and entries are joined by ###. Integer ids
@@ -202,15 +202,15 @@ Module Mdl_Envios
 
             Catch ex As Exception
                 WriteLog("sql = " & Trim(sSql) & ", Err: " & ex.ToString)
-                Exit Function
+                Throw
             End Try
 
             sMensaje = "FICHEROS GENERADOS Y GUARDADOS EN LA BASE DE DATOS PARA SU ENVIO"
 
         Catch ex As Exception
             sMensaje = ex.ToString
-            ' This code is returned only for exceptions outside the inner SQL blocks, such as a
-            ' failure reading szFile.
+            ' This code is returned for any exception, such as a failure reading szFile or a SQL
+            ' failure rethrown by the inner blocks.
             lError = -5300
         End Try
 
@@ -252,6 +252,7 @@ Module Mdl_Envios
         strDatosEnvio.idDep = 0
         strDatosEnvio.idLoc = 0
         strDatosEnvio.idTabla = 0
+        strDatosEnvio.idTemp = 0
         strDatosEnvio.idVis = 0
         strDatosEnvio.nbServicio = ""
         strDatosEnvio.SiglasServicio = ""

@@ -84,14 +84,15 @@ Module Mdl_Envios
                 'voy añadiendo nuevo fichero
 
 
-                sfechaenvio = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year)
-                sfechaenvio = sfechaenvio & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month)
-                sfechaenvio = sfechaenvio & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
+                Dim dtAhora As DateTime = My.Computer.Clock.LocalTime
+                sfechaenvio = String.Format("{0:0000}", dtAhora.Year)
+                sfechaenvio = sfechaenvio & String.Format("{0:00}", dtAhora.Month)
+                sfechaenvio = sfechaenvio & String.Format("{0:00}", dtAhora.Day)
 
-                sHoraenvio = String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour)
-                sHoraenvio = sHoraenvio & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute)
-                sHoraenvio = sHoraenvio & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second)
-                sHoraenvio = sHoraenvio & String.Format("{0:000}", My.Computer.Clock.LocalTime.Millisecond)
+                sHoraenvio = String.Format("{0:00}", dtAhora.Hour)
+                sHoraenvio = sHoraenvio & String.Format("{0:00}", dtAhora.Minute)
+                sHoraenvio = sHoraenvio & String.Format("{0:00}", dtAhora.Second)
+                sHoraenvio = sHoraenvio & String.Format("{0:000}", dtAhora.Millisecond)
 
                 ' A non-numeric machine id is replaced by 0 so the key stays numeric.
                 If Not IsNumeric(idMaquina) Then
@@ -108,12 +109,12 @@ Module Mdl_Envios
                 'TIMSTAMP PARA SERVICIO HTTP
                 '------------------------------------------------------------------
 
-                sfechaenvio = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year)
-                sfechaenvio = sfechaenvio & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month)
-                sfechaenvio = sfechaenvio & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
-                sfechaenvio = sfechaenvio & "T" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour)
-                sfechaenvio = sfechaenvio & ":" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute)
-                sfechaenvio = sfechaenvio & ":" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second)
+                sfechaenvio = String.Format("{0:0000}", dtAhora.Year)
+                sfechaenvio = sfechaenvio & "-" & String.Format("{0:00}", dtAhora.Month)
+                sfechaenvio = sfechaenvio & "-" & String.Format("{0:00}", dtAhora.Day)
+                sfechaenvio = sfechaenvio & "T" & String.Format("{0:00}", dtAhora.Hour)
+                sfechaenvio = sfechaenvio & ":" & String.Format("{0:00}", dtAhora.Minute)
+                sfechaenvio = sfechaenvio & ":" & String.Format("{0:00}", dtAhora.Second)
 
                 'metemos en tabla de  hist de envios
                 rCp = New Recordset
@@ -255,6 +256,7 @@ Module Mdl_Envios
         strDatosEnvio.idDep = 0
         strDatosEnvio.idLoc = 0
         strDatosEnvio.idTabla = 0
+        strDatosEnvio.idTemp = 0
         strDatosEnvio.idVis = 0
         strDatosEnvio.nbServicio = ""
         strDatosEnvio.SiglasServicio = ""

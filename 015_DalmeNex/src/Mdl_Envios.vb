@@ -42,28 +42,29 @@ Module Mdl_Envios
             Dim intAfectados As Integer
             Dim szCabeceraHeader As String
             strSql = ""
-            Dim sCreated As String = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year)
-            sCreated = sCreated & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month)
-            sCreated = sCreated & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
-            Dim shora As String = String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour)
-            shora = shora & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute)
-            shora = shora & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second)
-            shora = shora & String.Format("{0:000}", My.Computer.Clock.LocalTime.Millisecond)
+            Dim dtAhora As DateTime = My.Computer.Clock.LocalTime
+            Dim sCreated As String = String.Format("{0:0000}", dtAhora.Year)
+            sCreated = sCreated & String.Format("{0:00}", dtAhora.Month)
+            sCreated = sCreated & String.Format("{0:00}", dtAhora.Day)
+            Dim shora As String = String.Format("{0:00}", dtAhora.Hour)
+            shora = shora & String.Format("{0:00}", dtAhora.Minute)
+            shora = shora & String.Format("{0:00}", dtAhora.Second)
+            shora = shora & String.Format("{0:000}", dtAhora.Millisecond)
             If IsNumeric(idMaquina) = False Then idMaquina = CStr(0)
             ' The send key is the date (8 digits), then the time down to milliseconds (9 digits),
             ' then idMaquina as text. The same key is stored with the file body and, as TipoEnvio,
             ' with the header row, which is what links the two rows.
             Dim idEnvio As String = sCreated & shora & String.Format("{0:000}", idMaquina)
-            sCreated = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year)
-            sCreated = sCreated & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month)
-            sCreated = sCreated & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
-            sCreated = sCreated & "T" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour)
-            sCreated = sCreated & ":" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute)
-            sCreated = sCreated & ":" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second)
+            sCreated = String.Format("{0:0000}", dtAhora.Year)
+            sCreated = sCreated & "-" & String.Format("{0:00}", dtAhora.Month)
+            sCreated = sCreated & "-" & String.Format("{0:00}", dtAhora.Day)
+            sCreated = sCreated & "T" & String.Format("{0:00}", dtAhora.Hour)
+            sCreated = sCreated & ":" & String.Format("{0:00}", dtAhora.Minute)
+            sCreated = sCreated & ":" & String.Format("{0:00}", dtAhora.Second)
 
             ' The file body is inserted first, so a failure here means the header row is never
-            ' written. A failed insert is only logged: the function still returns 0 and sMensaje
-            ' stays empty, so success shows only in sMensaje being set.
+            ' written. A failed insert is logged and rethrown, so the function returns -5300 with
+            ' the error in sMensaje.
             strSql = "INSERT INTO Envios_Ficheros ("
             strSql = strSql & "idFicheroEnviado"
             strSql = strSql & ",FicheroEnviado"
@@ -79,7 +80,7 @@ Module Mdl_Envios
             Catch ex As Exception
                 MyCommand2 = Nothing
                 WriteLog("sql = " & Trim(strSql) & ", Err: " & ex.ToString)
-                Exit Function
+                Throw
             End Try
 
             'Mount the new Header:
@@ -232,7 +233,7 @@ Module Mdl_Envios
             Catch ex As Exception
                 MyCommand2 = Nothing
                 WriteLog("sql = " & Trim(strSql) & ", Err: " & ex.ToString)
-                Exit Function
+                Throw
             End Try
             sMensaje = "FICHEROS GENERADOS Y GUARDADOS EN LA BASE DE DATOS PARA SU ENVIO"
         Catch ex As Exception
@@ -285,6 +286,7 @@ Module Mdl_Envios
         strDatosEnvio.idDep = 0
         strDatosEnvio.idLoc = 0
         strDatosEnvio.idTabla = 0
+        strDatosEnvio.idTemp = 0
         strDatosEnvio.idVis = 0
         strDatosEnvio.nbServicio = ""
         strDatosEnvio.SiglasServicio = ""
