@@ -244,6 +244,7 @@ Module Mdl_Stats2
                 cmd.ExecuteNonQuery()
             Catch ex As Exception
                 MsgBox("sql = " & Trim(sqltmp) + ", Err: " + ex.ToString)
+                StatsGetIdEstadioGarbeto = 0
                 Exit Function
             End Try
         End If
@@ -743,7 +744,7 @@ Module Mdl_Stats2
                 NbPrueba = Trim(dt.Rows(0)("nbPrueba"))
                 dto = GetCampoResultado(NbPrueba, "dto")
                 Ñ = GetCampoResultado(NbPrueba, "Ñ")
-                nbEstadio = GetCampoResultado(NbPrueba, "clfG")
+                nbEstadio = GetCampoResultado(NbPrueba, "bClfG")
                 M = GetCampoResultado(NbPrueba, "idTV")
                 ndpt = GetCampoResultado(NbPrueba, "nbPrb")
                 NbPrueba = """dto""=" & """" + dto + """" & "##"
@@ -988,7 +989,7 @@ Module Mdl_Stats2
             End Try
 
             Try
-                strStatsResult.lineScore = Trim(XmlNodo.SelectSingleNode("linescores/<linescore").InnerText)
+                strStatsResult.lineScore = Trim(XmlNodo.SelectSingleNode("linescores/linescore").InnerText)
             Catch ex As Exception
                 strStatsResult.lineScore = ""
             End Try
@@ -1056,6 +1057,7 @@ Module Mdl_Stats2
 
             DarDeAltaResultado()
         Catch ex As Exception
+            MsgBox(ex.ToString)
         End Try
     End Sub
     ' Obtienes los resutados de los deportes en los que el deportestas no renuncia a su nacinalidad
@@ -1083,7 +1085,7 @@ Module Mdl_Stats2
                 strStatsResult.result = Trim(XmlNodo.SelectSingleNode("irm/irmName").InnerText)
             End Try
             Try
-                strStatsResult.lineScore = Trim(XmlNodo.SelectSingleNode("linescores/<linescore").InnerText)
+                strStatsResult.lineScore = Trim(XmlNodo.SelectSingleNode("linescores/linescore").InnerText)
             Catch ex As Exception
                 strStatsResult.lineScore = ""
             End Try
@@ -1240,8 +1242,8 @@ Module Mdl_Stats2
                         iIndPerd = 0
                     Case Else
                         If rank1 > rank2 Then
-                            iIndGanad = 0
-                            iIndPerd = 1
+                            iIndGanad = 1
+                            iIndPerd = 0
                         Else
                             iIndGanad = 0
                             iIndPerd = 1
@@ -1254,6 +1256,7 @@ Module Mdl_Stats2
             strStatsResult.nbPlayerStats = Trim(XmlNodos(iIndGanad).SelectSingleNode("player/firstName").InnerText) + " " + Trim(XmlNodos(iIndGanad).SelectSingleNode("player/lastName").InnerText)
             strStatsResult.idPaisStats = Trim(XmlNodos(iIndGanad).SelectSingleNode("country/abbreviation").InnerText)
             strStatsResult.nbPaisStats = Trim(XmlNodos(iIndGanad).SelectSingleNode("country/name").InnerText)
+            strStatsResult.isWinner = GetIsWinner(XmlNodos(iIndGanad))
             Try
                 strStatsResult.metric = Trim(XmlNodos(iIndGanad).SelectSingleNode("resultMetric/id").InnerText)
             Catch ex As Exception
@@ -1286,6 +1289,7 @@ Module Mdl_Stats2
             strStatsResult2.nbPlayerStats = Trim(XmlNodos(iIndPerd).SelectSingleNode("player/firstName").InnerText) + " " + Trim(XmlNodos(iIndPerd).SelectSingleNode("player/lastName").InnerText)
             strStatsResult2.idPaisStats = Trim(XmlNodos(iIndPerd).SelectSingleNode("country/abbreviation").InnerText)
             strStatsResult2.nbPaisStats = Trim(XmlNodos(iIndPerd).SelectSingleNode("country/name").InnerText)
+            strStatsResult2.isWinner = GetIsWinner(XmlNodos(iIndPerd))
             Try
                 strStatsResult2.metric = Trim(XmlNodos(iIndPerd).SelectSingleNode("resultMetric/id").InnerText)
             Catch ex As Exception
@@ -1352,6 +1356,7 @@ Module Mdl_Stats2
             strStatsResult.result = strStatsResult.result & " - " & strStatsResult2.result
             DarDeAltaResultado()
         Catch ex As Exception
+            MsgBox(ex.ToString)
         End Try
     End Sub
     ' Pyeonchang 2018 tratamiento de deportes K.O, Lucha, judo etc en olimpiaResults/result
@@ -1384,6 +1389,7 @@ Module Mdl_Stats2
         Try
             strStatsResult.idPaisStats = Trim(XmlNodos(iIndGanad).SelectSingleNode("country/abbreviation").InnerText) 'countrycode/string
             strStatsResult.nbPaisStats = Trim(XmlNodos(iIndGanad).SelectSingleNode("country/name").InnerText)
+            strStatsResult.isWinner = GetIsWinner(XmlNodos(iIndGanad))
 
             Try
                 strStatsResult.metric = Trim(XmlNodos(iIndGanad).SelectSingleNode("resultMetric/id").InnerText)
@@ -1447,6 +1453,7 @@ Module Mdl_Stats2
 
             strStatsResult2.idPaisStats = Trim(XmlNodos(iIndPerd).SelectSingleNode("country/abbreviation").InnerText) 'countrycode/string
             strStatsResult2.nbPaisStats = Trim(XmlNodos(iIndPerd).SelectSingleNode("country/name").InnerText)
+            strStatsResult2.isWinner = GetIsWinner(XmlNodos(iIndPerd))
             Try
                 strStatsResult2.metric = Trim(XmlNodos(iIndPerd).SelectSingleNode("resultMetric/id").InnerText)
             Catch ex As Exception
@@ -2107,6 +2114,13 @@ Module Mdl_Stats2
             GetResultadoFromLineScore = Trim(Res)
         Catch ex As Exception
             GetResultadoFromLineScore = ""
+        End Try
+    End Function
+    Private Function GetIsWinner(ByVal xmlNodo As Xml.XmlNode) As String
+        Try
+            GetIsWinner = Trim(xmlNodo.SelectSingleNode("isWinner").InnerText)
+        Catch ex As Exception
+            GetIsWinner = "false"
         End Try
     End Function
 End Module
