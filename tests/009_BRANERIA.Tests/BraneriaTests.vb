@@ -102,6 +102,31 @@ Public Class BraneriaTests
     End Sub
 
     <Fact>
+    Public Sub Medallero_ElXmlTraeLaEdicionAnteriorNoLaSiguiente()
+        Menu()
+        ' Two other editions of the Games of 9001 (idCompeUnico 9001, 2020): 98401 of 2024 and 98402 of 2016, each with
+        ' a country's medals (countries 98401 and 98402, with none in 9001).
+        Sql("DELETE FROM CompeticionesUID_Detalle WHERE idCompe IN (98401, 98402)")
+        Sql("DELETE FROM ClasificacionPruebas WHERE idCompe IN (98401, 98402)")
+        Sql("INSERT INTO CompeticionesUID_Detalle (idCompe, idCompeUnico, Temporada) VALUES (98401, 9001, 2024), (98402, 9001, 2016)")
+        Sql("INSERT INTO ClasificacionPruebas (idCompe, idClf, idEquipo, Tiempo_hor, Tiempo_min, Tiempo_seg) VALUES (98401, 10001, 98401, 5, 0, 0), (98402, 10001, 98402, 4, 0, 0)")
+        Try
+            Dim m = Guion(Sub() Menu().btnMedallero.PerformClick(),
+                          Paso(Of FrmMedallero)(Function(f)
+                                                    f.btnXml.PerformClick()
+                                                    f.Close()
+                                                    Return True
+                                                End Function), Transmisor())
+            ' The previous edition's medal table (2016) follows the current one, not that of 2024.
+            Dim jom = IO.File.ReadAllText("/Drasara/Flash/09001/JOM_09001.Xml")
+            Assert.True(jom.Contains("IDPAISISO=""98402""") AndAlso Not jom.Contains("IDPAISISO=""98401"""), m)
+        Finally
+            Sql("DELETE FROM CompeticionesUID_Detalle WHERE idCompe IN (98401, 98402)")
+            Sql("DELETE FROM ClasificacionPruebas WHERE idCompe IN (98401, 98402)")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Mantenimiento_ModificaElCampeonatoYAnadeUnaCategoriaYUnRecord()
         Menu()
         Sql("DELETE FROM Conceptos WHERE idTipo = 41 AND nbConcepto = 'CATEGORIA 9001'")
@@ -228,6 +253,44 @@ Public Class BraneriaTests
     End Sub
 
     <Fact>
+    Public Sub Agendas_MuestranLaPruebaSinTelevision()
+        Menu()
+        ' An agenda row whose nbPrueba names no TV (as row 9701 of db/009): the search shows it, the first time and again.
+        Sql("REPLACE INTO CalendarioPruebas (id, idCompe, idCal, idPrueba, session_id_GSM, Jornada, Orden, Fecha, Hora, DesUTC, idEstado, abrPrueba, nbPrueba) " &
+            "VALUES (98101, 9001, 9001, 9001, '1', 9001, 9001, '20200727', '1030', '1', 0, '9001', '""dto""=""0""##""M""=""0""##""nbPrb""=""100 m libre""')")
+        Try
+            Dim filas As New List(Of Integer)
+            Dim m = Guion(Sub() Menu().btnAgeCom.PerformClick(),
+                          Paso(Of FrmAgendaCompleta)(Function(f)
+                                                         f.cbFec.SelectedIndex = f.cbFec.Items.Cast(Of Object).ToList().FindIndex(Function(x) CStr(x.indice) = "20200727")
+                                                         For i = 1 To 2
+                                                             f.btnBuscar.PerformClick()
+                                                             filas.Add(f.DG1.RowCount)
+                                                         Next
+                                                         f.Close()
+                                                         Return True
+                                                     End Function))
+            Assert.True(filas.SequenceEqual({1, 1}), m)
+            ' And in the agenda (job 5): the day's grid, and the row clicked.
+            m = Guion(Sub() Menu().btnCal.PerformClick(),
+                      Paso(Of FrmAgendaPruebasStats)(Function(f)
+                                                         If f.cbDep.SelectedIndex < 0 Then Return False
+                                                         f.cbFechas.SelectedIndex = f.cbFechas.Items.Cast(Of Object).ToList().FindIndex(Function(x) CStr(x.indice) = "20200727")
+                                                         f.btnBuscar.PerformClick()
+                                                         filas.Add(f.DG1.RowCount)
+                                                         f.DG1.CurrentCell = f.DG1.Item(COL_FLEXCAL_IDCAL, 0)
+                                                         GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+                                                             Invoke(f.DG1, {New DataGridViewCellEventArgs(COL_FLEXCAL_IDCAL, 0)})
+                                                         f.Close()
+                                                         Return True
+                                                     End Function))
+            Assert.True(filas.Last() = 1 AndAlso Not m.Contains("Exception"), m)
+        Finally
+            Sql("DELETE FROM CalendarioPruebas WHERE id = 98101")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Titulares_GuardaElTitularYEncolaElJOT()
         Menu()
         Sql("DELETE FROM Noticias WHERE idSeccion = 7001 AND idCompe = 9001")
@@ -246,6 +309,38 @@ Public Class BraneriaTests
         Assert.True("Oro en 100 m libre" = CStr(Valor("SELECT Noticia FROM Noticias WHERE idSeccion = 7001 AND idCompe = 9001 AND FechaCreacion = '20200725' AND idAccion = 9001")), m)
         Assert.True(Encolados("JOT") > antes, m)
         Assert.Contains("Oro en 100 m libre", IO.File.ReadAllText("/Drasara/Flash/09001/JOT_09001_20_07_25.Xml"))
+    End Sub
+
+    <Fact>
+    Public Sub Titulares_ElegidoEnTodasLasFechasModificaEseTitular()
+        Menu()
+        ' Two headlines of 27 July (Titular 98401 at 23:58, Titular 98402 at 00:01) and one of 28 July (23:59).
+        Sql("DELETE FROM Noticias WHERE idSeccion = 7001 AND idCompe = 9001 AND Noticia LIKE 'Titular 9840%'")
+        Sql("INSERT INTO Noticias (idSeccion, idCompe, FechaCreacion, HoraCreacion, idDeporte, Titulo, Prioridad, idAccion, Noticia, " &
+            "HoraRevision, FechaRevision, idIdioma, idRevision) VALUES " &
+            "(7001, 9001, '20200727', '2358', 9001, 'Natación', 0, 9001, 'Titular 98401', '0', '0', 0, 0), " &
+            "(7001, 9001, '20200727', '0001', 9001, 'Natación', 0, 9001, 'Titular 98402', '0', '0', 0, 0), " &
+            "(7001, 9001, '20200728', '2359', 9001, 'Natación', 0, 9001, 'Titular 98403', '0', '0', 0, 0)")
+        Try
+            Dim m = Guion(Sub() Menu().btnTitulares.PerformClick(),
+                          Paso(Of FrmTitulares)(Function(f)
+                                                    f.cbTra.SelectedIndex = f.cbTra.Items.Cast(Of Object).ToList().FindIndex(Function(x) x.ToString() = "TRANSMISOR 9001")
+                                                    ' All the dates; the click on Titular 98401 takes its date to the combo (and the grid).
+                                                    f.cbFec.SelectedIndex = 0
+                                                    Dim fila = f.DG1.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(COL_FLEXTIT_TIT).Value) = "Titular 98401").Index
+                                                    f.DG1.CurrentCell = f.DG1.Item(0, fila)
+                                                    GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+                                                        Invoke(f.DG1, {New DataGridViewCellEventArgs(0, fila)})
+                                                    f.txtTitular.Text = "Titular 98401 corregido"
+                                                    f.btnModificar.PerformClick()
+                                                    f.Close()
+                                                    Return True
+                                                End Function))
+            Assert.True("Titular 98401 corregido|Titular 98402" = CStr(Valor("SELECT GROUP_CONCAT(Noticia ORDER BY HoraCreacion DESC SEPARATOR '|') FROM Noticias " &
+                                                                               "WHERE idSeccion = 7001 AND idCompe = 9001 AND FechaCreacion = '20200727' AND Noticia LIKE 'Titular 9840%'")), m)
+        Finally
+            Sql("DELETE FROM Noticias WHERE idSeccion = 7001 AND idCompe = 9001 AND Noticia LIKE 'Titular 9840%'")
+        End Try
     End Sub
 
     <Fact>

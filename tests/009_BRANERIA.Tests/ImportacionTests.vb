@@ -109,4 +109,37 @@ Public Class ImportacionTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Stats_LaCargaActualizaLaPruebaYaEnLaAgendaSinPerderSuClasificacionGeneral()
+        Menu()
+        LimpiarStats()
+        ' The final of event 9601 already in the agenda (row 98202), marked as a general classification ("bClfG").
+        Sql("INSERT INTO CalendarioPruebas (id, idCompe, idCal, idPrueba, session_id_GSM, Jornada, Orden, Fecha, Hora, FechaUTC, DesUTC, idEstado, abrPrueba, nbPrueba) " &
+            "VALUES (98202, 9001, 9601, 9601, '1', 9601, 9601, '20200731', '2130', '2020-07-31T12:30:00', '1', 0, '', '""dto""=""0""##""Ñ""=""0""##""idTV""=""0""##""bClfG""=""true""##""M""=""1""##""nbPrb""=""10000 m""')")
+        Dim cultura = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-ES")
+        Try
+            ' The event downloaded by itself (FrmStats "by sport and event", as the whole-season load asks for a competition with events).
+            Dim m = Guion(Sub() Menu().Button5.PerformClick(),
+                          Paso(Of FrmStats)(Function(f)
+                                                f.Button5.PerformClick()
+                                                f.Close()
+                                                Return True
+                                            End Function),
+                          Paso(Of FrmStatsDescarga)(Function(f)
+                                                        f.cbDep.SelectedIndex = Indice(f.cbDep, 9601)
+                                                        f.cbPru.SelectedIndex = Indice(f.cbPru, 9601)
+                                                        f.btnDescargar.PerformClick()
+                                                        f.Close()
+                                                        Return True
+                                                    End Function))
+            ' Its state comes from Stats (state 3, finished: 1); the flag stays.
+            Dim fila = CStr(Valor("SELECT CONCAT(idEstado, '|', nbPrueba) FROM CalendarioPruebas WHERE id = 98202"))
+            Assert.True(fila IsNot Nothing AndAlso fila.StartsWith("1|") AndAlso fila.Contains("""bClfG""=""true"""), fila & " | " & m)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = cultura
+            LimpiarStats()
+        End Try
+    End Sub
+
 End Class

@@ -68,14 +68,32 @@ Public Class ResultadosTests
         Dim dia = "/Drasara/Config/" & Now.ToString("yyyyMMdd") & "/IDM_OLIMPICOS_"
         IO.File.Delete(dia & "FASES_STATS_00.Xml")
         IO.File.Delete(dia & "SERIES_STATS_00.Xml")
-        Dim m = Guion(Sub() BRANERIA.My.MyProject.Forms.FrmMain.ShowDialog(), Acceso(),
-                      Paso(Of FrmMain)(Function(f)
-                                           If bActivateMain OrElse Application.OpenForms.OfType(Of FrmAcceso)().Any() Then Return False
-                                           f.Button1.PerformClick()
-                                           f.Button2.PerformClick()
-                                           f.Close()
-                                           Return True
-                                       End Function))
+        ' A language with no files yet (Button1 skips it); of 11027, its calendar note as the sports calendar writes it (no
+        ' Prioridad), a medal and a medal detail with points: Button2 copies them in es-ES, as the program runs.
+        Sql("REPLACE INTO Conceptos (idTipo, idConcepto, nbConcepto) VALUES (46, 98300, 'Idioma 98300')")
+        Sql("UPDATE Noticias SET Prioridad = NULL WHERE idCompe = 11027 AND idSeccion = 3000")
+        Sql("INSERT INTO ClasificacionPruebas (idCompe, idClf, idEquipo, Puntos) VALUES (11027, 10001, 98300, 1.5)")
+        Sql("INSERT INTO ClasificacionPruebas (idCompe, idClf, idJugador, Puntos) VALUES (11027, 10002, 98300, 2.5)")
+        Dim cultura = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-ES")
+        Dim m As String, puntos As String
+        Try
+            m = Guion(Sub() BRANERIA.My.MyProject.Forms.FrmMain.ShowDialog(), Acceso(),
+                          Paso(Of FrmMain)(Function(f)
+                                               If bActivateMain OrElse Application.OpenForms.OfType(Of FrmAcceso)().Any() Then Return False
+                                               f.Button1.PerformClick()
+                                               f.Button2.PerformClick()
+                                               f.Close()
+                                               Return True
+                                           End Function))
+            puntos = CStr(Valor("SELECT GROUP_CONCAT(Puntos ORDER BY idClf SEPARATOR '|') FROM ClasificacionPruebas WHERE idCompe = 11021 AND 98300 IN (idEquipo, idJugador)"))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = cultura
+            Sql("DELETE FROM Conceptos WHERE idTipo = 46 AND idConcepto = 98300")
+            Sql("UPDATE Noticias SET Prioridad = 0 WHERE idCompe = 11027 AND idSeccion = 3000")
+            Sql("DELETE FROM ClasificacionPruebas WHERE idCompe IN (11021, 11027) AND 98300 IN (idEquipo, idJugador)")
+        End Try
+        Assert.DoesNotContain("Err:", m)
         ' Button1: phase and heat 9001 (db/009) are not in the downloaded files (config/009_BRANERIA/www): added.
         Assert.Contains("<idFase>9001</idFase>", IO.File.ReadAllText(dia & "FASES_STATS_00.Xml"))
         Assert.Contains("<idSerie>9001</idSerie>", IO.File.ReadAllText(dia & "SERIES_STATS_00.Xml"))
@@ -103,6 +121,109 @@ Public Class ResultadosTests
             Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM Noticias WHERE idCompe = 11021 AND idSeccion = " & seccion & " AND FechaCreacion = '" & id & "'")))
         Next
         Assert.Equal(3, CInt(Valor("SELECT COUNT(*) FROM Noticias WHERE idCompe = 11021 AND idSeccion IN (3000, 7001, 7002)")))
+        Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM Noticias WHERE idCompe = 11021 AND idSeccion = 3000 AND Prioridad IS NULL")))
+        Assert.Equal("1.50|2.50", puntos)
+    End Sub
+
+    <Fact>
+    Public Sub Directos_TrasBorrarElComentarioElegidoSeEligenOtroYUnTuit()
+        Menu()
+        Sql("REPLACE INTO CalendarioPruebas (id, idCompe, idCal, idPrueba, session_id_GSM, Jornada, Orden, Fecha, Hora, FechaUTC, DesUTC, idEstado, abrPrueba, nbPrueba) " &
+            "VALUES (9501, 9001, 9001, 9001, '1', 9001, 9001, '20200726', '1030', '2020-07-26T01:30:00', '1', 0, '9001', '""dto""=""1""##""idTv""=""9001""##""M""=""1""##""nbPrb""=""100 m libre""')")
+        Sql("DELETE FROM Noticias WHERE idSeccion = 7000 AND idCompe = 9001 AND FechaCreacion = '9501'")
+        ' A tweet of the event stored by another tool (Prioridad 2): the grid shows it as "Tuit".
+        Sql("INSERT INTO Noticias (idSeccion, idCompe, idDeporte, idAccion, Prioridad, Titulo, FechaCreacion, Subtitulo, Noticia, idIdioma, idRevision) " &
+            "VALUES (7000, 9001, 9001, 1, 2, '9001', '9501', '', 'Tuit 9501', 0, 0)")
+        Dim textos As New List(Of String)
+        Try
+            ' Job 5: the live texts of agenda row 9501 (btnDirecto); two comments added, the last one chosen and deleted, then
+            ' the other comment and the tweet chosen, clicked as the grid raises it.
+            Dim clic = Sub(dg As DataGridView, fila As Integer)
+                           dg.CurrentCell = dg.Item(1, fila)
+                           GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+                               Invoke(dg, {New DataGridViewCellEventArgs(1, fila)})
+                       End Sub
+            Dim m = Guion(Sub() Menu().btnCal.PerformClick(),
+                          Paso(Of FrmAgendaPruebasStats)(Function(f)
+                                                             If f.cbDep.SelectedIndex < 0 Then Return False
+                                                             f.btnBuscar.PerformClick()
+                                                             Dim fila = f.DG1.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(COL_FLEXCAL_IDCAL).Value) = "9501").Index
+                                                             f.DG1.CurrentCell = f.DG1.Item(COL_FLEXCAL_IDCAL, fila)
+                                                             GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+                                                                 Invoke(f.DG1, {New DataGridViewCellEventArgs(COL_FLEXCAL_IDCAL, fila)})
+                                                             f.btnDirecto.PerformClick()
+                                                             f.Close()
+                                                             Return True
+                                                         End Function),
+                          Paso(Of FrmDirectos)(Function(f)
+                                                   ' Its first Paint asks for a transmitter (a message box over it): after that.
+                                                   If f.CbColumnas.Items.Count = 0 OrElse Application.OpenForms.Cast(Of Form)().Any(Function(x) x.GetType().Name.Contains("MessageBox")) Then Return False
+                                                   f.cbTra.SelectedIndex = f.cbTra.Items.Cast(Of Object).ToList().FindIndex(Function(x) x.ToString() = Environment.MachineName.ToUpper())
+                                                   f.CbColumnas.SelectedIndex = 0
+                                                   For Each t In {"Salida 1", "Salida 2"}
+                                                       f.txtTitular.Text = t
+                                                       f.btnAñadir.PerformClick()
+                                                   Next
+                                                   clic(f.DG1, 2)
+                                                   f.btnEliminar.PerformClick()
+                                                   ' Back to this window after the question: Mono closes no window while another modal one is the active one.
+                                                   f.Activate()
+                                                   Return True
+                                               End Function),
+                          Paso(Of FrmDirectos)(Function(f)
+                                                   For Each fila In {1, 0}
+                                                       clic(f.DG1, fila)
+                                                       textos.Add(f.txtTitular.Text)
+                                                   Next
+                                                   f.Close()
+                                                   Return True
+                                               End Function))
+            Assert.True("Salida 1|Tuit 9501" = String.Join("|", textos), m)
+            Assert.Equal("Salida 2", CStr(Valor("SELECT Noticia FROM Noticias WHERE idSeccion = 7000 AND idCompe = 9001 AND FechaCreacion = '9501' AND idRevision = 100")))
+        Finally
+            Sql("DELETE FROM Noticias WHERE idSeccion = 7000 AND idCompe = 9001 AND FechaCreacion = '9501'")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Resultados_LaSerieAnadidaDesdeResultadosGuardaSuResultadoConEsaSerie()
+        Menu()
+        ' Row 9501 of db/009 (heat 9001 of event 9001's phase 9001), and a second heat of that phase, 98201, not in the agenda.
+        Sql("REPLACE INTO CalendarioPruebas (id, idCompe, idCal, idPrueba, session_id_GSM, Jornada, Orden, Fecha, Hora, FechaUTC, DesUTC, idEstado, abrPrueba, nbPrueba) " &
+            "VALUES (9501, 9001, 9001, 9001, '1', 9001, 9001, '20200726', '1030', '2020-07-26T01:30:00', '1', 0, '9001', '""dto""=""1""##""idTv""=""9001""##""M""=""1""##""nbPrb""=""100 m libre""')")
+        Sql("REPLACE INTO Conceptos (idTipo, idConcepto, nbConcepto, abrConcepto, nbConceptoING, idConceptoElvitra, nbConceptoGsm, HistoricoRes, idTipoParticipante, Where_In) " &
+            "VALUES (57, 98201, 'Serie 98201', 'S98201', 'Heat 98201', 9001, '9001', '9001', 0, '')")
+        Try
+            Dim m = Guion(Sub() Menu().btnCal.PerformClick(),
+                          Paso(Of FrmAgendaPruebasStats)(Function(f)
+                                                             If f.cbDep.SelectedIndex < 0 Then Return False
+                                                             f.btnBuscar.PerformClick()
+                                                             Dim fila = f.DG1.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(COL_FLEXCAL_IDCAL).Value) = "9501").Index
+                                                             f.DG1.CurrentCell = f.DG1.Item(COL_FLEXCAL_IDCAL, fila)
+                                                             GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+                                                                 Invoke(f.DG1, {New DataGridViewCellEventArgs(COL_FLEXCAL_IDCAL, fila)})
+                                                             f.btnResultados.PerformClick()
+                                                             f.Close()
+                                                             Return True
+                                                         End Function),
+                          Paso(Of FrmResultadosStats)(Function(f)
+                                                          ' Job 6: heat 98201 chosen, added to the agenda (Yes), and a result entered in it.
+                                                          f.CbSerie.SelectedIndex = f.CbSerie.Items.Cast(Of Object).ToList().FindIndex(Function(x) CStr(x.indice) = "98201")
+                                                          f.cbPais.SelectedIndex = f.cbPais.Items.Cast(Of Object).ToList().FindIndex(Function(x) CStr(x.indice) = "9002")
+                                                          f.cbD.SelectedIndex = 0
+                                                          f.cbMedalla.SelectedIndex = f.cbMedalla.Items.Cast(Of Object).ToList().FindIndex(Function(x) CStr(x.indice) = "0")
+                                                          f.txtMarca.Text = "48.10" : f.TxtPto.Text = "2"
+                                                          f.BtnAnadir1.PerformClick()
+                                                          f.Close()
+                                                          Return True
+                                                      End Function))
+            Dim res = CStr(Valor("SELECT N.Noticia FROM Noticias N, CalendarioPruebas C WHERE N.idSeccion = 5000 AND N.idCompe = 9001 AND N.FechaCreacion = C.id AND C.idCompe = 9001 AND C.Orden = 98201"))
+            Assert.True(res IsNot Nothing AndAlso res.Contains("""idSerie""=""98201"""), res & " | " & m)
+        Finally
+            Sql("DELETE FROM Noticias WHERE idSeccion = 5000 AND idCompe = 9001 AND FechaCreacion IN (SELECT id FROM CalendarioPruebas WHERE idCompe = 9001 AND Orden = 98201)")
+            Sql("DELETE FROM CalendarioPruebas WHERE idCompe = 9001 AND Orden = 98201")
+            Sql("DELETE FROM Conceptos WHERE idTipo = 57 AND idConcepto = 98201")
+        End Try
     End Sub
 
 End Class
