@@ -169,6 +169,24 @@ Public Class ElvitraTests
         Assert.Equal("9999-14-9", Equipo_y_dorsales())
     End Sub
 
+    ''' <summary>Actualizar plantillas (3100) from an F40 (season 2025) whose player 8201 has no shirt number (no jersey_num):
+    ''' the update runs and he is on his team.</summary>
+    <Fact>
+    Public Sub Plantillas_dan_de_alta_un_jugador_del_F40_sin_dorsal()
+        Recargar()
+        Dim omo = IO.Path.Combine(Raiz, "config", "008_WindowsApplication1", "www", "omo")
+        Dim f40 = IO.Path.Combine(omo, "F40_8023_2025.Xml")
+        IO.File.WriteAllText(f40, IO.File.ReadAllText(IO.Path.Combine(omo, "F40_8023_2024.Xml")).Replace("<Stat Type=""jersey_num"">1</Stat>", ""))
+        Sql("UPDATE Competiciones SET idSeasonElvitra = 2025 WHERE idCompe = 8001")
+        Try
+            Dim texto = Actualizar_plantillas(3100, Sub(f) Application.DoEvents())
+            Assert.EndsWith("FIN DEL PROCESO. JUGADORES ACTUALIZADOS", texto.TrimEnd())
+            Assert.Equal("Juan Portero-8001", CStr(Valor("SELECT CONCAT(nbJugador, '-', idEquipo) FROM Jugadores WHERE idJugadorElvitra = 8201")))
+        Finally
+            IO.File.Delete(f40)
+        End Try
+    End Sub
+
     ''' <summary>frmActPlantillas of competition 8001 for the option (3100, 3101): once shown, marcar, then Comprobar and Actualizar.</summary>
     Private Function Actualizar_plantillas(opcion As Short, marcar As Action(Of frmActPlantillas)) As String
         Dim texto = ""
@@ -212,6 +230,25 @@ Public Class ElvitraTests
         Assert.Contains("Fin de Proceso", texto)
         Assert.Equal("8301-7 8302-15", CStr(Valor("SELECT GROUP_CONCAT(CONCAT(idJugador, '-', Dorsal) ORDER BY idJugador SEPARATOR ' ') FROM JugadoresTemporadas WHERE idCompe = 8003 AND idEquipo = 8003")))
         Assert.Equal("Pivot Nuevo-8402-211-110-20010304-5", CStr(Valor("SELECT CONCAT(nbJugador, '-', idJugadorWeb, '-', Altura, '-', Peso, '-', FechaNac, '-', idDemarcacion) FROM Jugadores WHERE idJugador = 8302")))
+    End Sub
+
+    ''' <summary>Plantillas NBA (Button6) of a second team (8004, STATS 8104) whose first player has no number (no uniform): the
+    ''' team's squad, emptied first, still gets its other player.</summary>
+    <Fact>
+    Public Sub Plantillas_NBA_cargan_el_resto_del_equipo_tras_un_jugador_sin_dorsal()
+        Dim frm = Recargar()
+        IO.Directory.CreateDirectory("/Drasara/stats")
+        Sql("INSERT INTO Equipos (idEquipo, nbEquipo, idDeporte, idEquipoElvitra, idTipoEquipo) VALUES (8004, 'Baloncesto 008 B', 3, 8104, 1)")
+        Sql("INSERT INTO EquiposTemporadas (idCompe, idEquipo, idDeporte, nbEquipo, idEquipoElvitra) VALUES (8003, 8004, 3, 'Baloncesto 008 B', 8104)")
+        Dim equipo = IO.Path.Combine(Raiz, "config", "008_WindowsApplication1", "www", "v1", "stats", "basketball", "nba", "participants", "teams", "8104")
+        IO.File.WriteAllText(equipo, "<apiResults><league><players><player><playerId>8403</playerId><firstName>Alero</firstName><lastName>Sin Dorsal</lastName>" &
+                             "</player><player><playerId>8404</playerId><firstName>Escolta</firstName><lastName>Segundo</lastName><uniform>11</uniform></player></players></league></apiResults>")
+        Try
+            ConFeed(Sub() Responder(Sub() frm.Button6.PerformClick()), 8093)
+            Assert.Equal("Escolta Segundo-11", CStr(Valor("SELECT IFNULL(GROUP_CONCAT(J.nbJugador, '-', T.Dorsal), '') FROM JugadoresTemporadas T, Jugadores J WHERE T.idCompe = 8003 AND T.idEquipo = 8004 AND J.idJugador = T.idJugador")))
+        Finally
+            IO.File.Delete(equipo)
+        End Try
     End Sub
 
     ''' <summary>Mover partidos (BtnMover, hidden): the bases of competition 8004 (db/008) are copied with their rows as those of 8002,
