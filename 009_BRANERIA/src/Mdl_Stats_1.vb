@@ -41,7 +41,7 @@ Module Mdl_Stats_1
             xmlFileCfg = Nothing
 
         Catch ex As Exception
-
+            MsgBox("ERROR AL LEER EL FICHERO DE CONFIGURACIÓN" & Chr(13) & Chr(13) & "C:\Drasara\Config\CFG_MYSQL_CONNECTION.Xml" & Chr(13) & Chr(13) & ex.Message, MsgBoxStyle.Critical, "")
         End Try
     End Sub
     Public Sub Stats_CargarDeportes(cb1 As ComboBox)
@@ -63,7 +63,7 @@ Module Mdl_Stats_1
         End Try
 
         For cRow = 0 To rsTmp.Rows.Count - 1
-            cb1.Items.Add(New EListaIntChar(Trim(rsTmp.Rows(cRow).Item("nbConcepto")), CInt(rsTmp.Rows(cRow).Item("idConcepto")), Trim(rsTmp.Rows(cRow).Item("nbConcepto"))))
+            cb1.Items.Add(New EListaIntChar(Trim(rsTmp.Rows(cRow).Item("nbConcepto")), CInt(rsTmp.Rows(cRow).Item("idConcepto")), Trim(rsTmp.Rows(cRow).Item("nbConceptoGsm"))))
         Next
         rsTmp = Nothing
 
@@ -1051,7 +1051,7 @@ Module Mdl_Stats_1
 
         strStatsDG.idDeporteOlimpico = CStr(idDeporte)
         strStatsDG.idDeporteGarbeto = GetDeporteGarbeto(idDeporte, CInt(strStatsDG.idGender))
-        sDir = Unidad_Servidor & "\Drasara\stats\JO\" & Trim(CStr(strPruebaSel.idSeason)) & "\results\"
+        sDir = Unidad_Servidor & "\Drasara\stats\JO\" & Trim(CStr(idSeason)) & "\results\"
         CrearDirectoriosNecesarios(sDir)
 
         Dim cryptojs_sha256 As String = SHA.GenerateSHA256String(StatsAccess.key & StatsAccess.secret & SecondsFrom1970())
@@ -1124,7 +1124,7 @@ Module Mdl_Stats_1
                     Dim rsTmp As New Data.DataTable
                     Try
                         Dim dataAdapter As New OdbcDataAdapter(sqlTmp, odbcMysql)
-                        dataAdapter.SelectCommand.Parameters.AddWithValue("@idConcepto", Trim(strStatsPrueba.phaseId))
+                        dataAdapter.SelectCommand.Parameters.AddWithValue("@idConcepto", Trim(sCodeFase))
                         dataAdapter.Fill(rsTmp)
                         dataAdapter.Dispose()
                     Catch ex As Exception
@@ -1136,15 +1136,15 @@ Module Mdl_Stats_1
                     If rsTmp.Rows.Count > 0 Then
                         sqlTmp = "UPDATE Conceptos  SET "
                         sqlTmp = sqlTmp & "nbConceptoGSM=?"
-                        sqlParams.Add(New OdbcParameter("@nbConceptoGSM", Trim(strStatsDG.idPrueba)))
-                        sqlTmp = sqlTmp & ",nbConceptoING='" & FormatMysqlText(Trim(strStatsPrueba.phaseName)) & "'"
+                        sqlParams.Add(New OdbcParameter("@nbConceptoGSM", Trim(sCode)))
+                        sqlTmp = sqlTmp & ",nbConceptoING='" & FormatMysqlText(Trim(sNameEvent)) & "'"
                         sqlTmp = sqlTmp & ",HistoricoRes='" & FormatMysqlText(Trim(sPhaseTypeId)) & "'"
                         If IsNumeric(idTipoParticipante) Then
                             sqlTmp = sqlTmp & ",idTipoParticipante=" & Trim(idTipoParticipante)
                         End If
                         sqlTmp = sqlTmp & " WHERE idTipo = " & Trim(CStr(56))
                         sqlTmp = sqlTmp & " AND idConcepto= ?"
-                        sqlParams.Add(New OdbcParameter("@idConcepto", Trim(strStatsPrueba.phaseId)))
+                        sqlParams.Add(New OdbcParameter("@idConcepto", Trim(sCodeFase)))
                     Else
                         sqlTmp = "INSERT INTO Conceptos ("
                         sqlTmp = sqlTmp & "idTipo"
@@ -1230,7 +1230,7 @@ Module Mdl_Stats_1
                     Dim rsTmp As New Data.DataTable
                     Try
                         Dim dataAdapter As New OdbcDataAdapter(sqlTmp, odbcMysql)
-                        dataAdapter.SelectCommand.Parameters.AddWithValue("@idConcepto", Trim(strStatsPrueba.phaseId))
+                        dataAdapter.SelectCommand.Parameters.AddWithValue("@idConcepto", Trim(sCodeFase))
                         dataAdapter.Fill(rsTmp)
                         dataAdapter.Dispose()
                     Catch ex As Exception
@@ -1242,15 +1242,15 @@ Module Mdl_Stats_1
                     If rsTmp.Rows.Count > 0 Then
                         sqlTmp = "UPDATE Conceptos  SET "
                         sqlTmp = sqlTmp & "nbConceptoGSM=?"
-                        sqlParams.Add(New OdbcParameter("@nbConceptoGSM", Trim(strStatsDG.idPrueba)))
-                        sqlTmp = sqlTmp & ",nbConceptoING='" & FormatMysqlText(Trim(strStatsPrueba.phaseName)) & "'"
+                        sqlParams.Add(New OdbcParameter("@nbConceptoGSM", Trim(sCode)))
+                        sqlTmp = sqlTmp & ",nbConceptoING='" & FormatMysqlText(Trim(sNameEvent)) & "'"
                         sqlTmp = sqlTmp & ",HistoricoRes='" & FormatMysqlText(Trim(sPhaseTypeId)) & "'"
                         If IsNumeric(idTipoParticipante) Then
                             sqlTmp = sqlTmp & ",idTipoParticipante=" & Trim(idTipoParticipante)
                         End If
                         sqlTmp = sqlTmp & " WHERE idTipo = " & Trim(CStr(56))
                         sqlTmp = sqlTmp & " AND idConcepto= ?"
-                        sqlParams.Add(New OdbcParameter("@idConcepto", Trim(strStatsPrueba.phaseId)))
+                        sqlParams.Add(New OdbcParameter("@idConcepto", Trim(sCodeFase)))
                     Else
                         sqlTmp = "INSERT INTO Conceptos ("
                         sqlTmp = sqlTmp & "idTipo"
@@ -1354,7 +1354,9 @@ Module Mdl_Stats_1
             sqlTmp = "UPDATE Conceptos  SET "
             sqlTmp = sqlTmp & "abrConceptoElvitra='" & FormatMysqlText(rsTmp.Rows(0).Item("nbConcepto")) & "'"
             sqlTmp = sqlTmp & ",nbConceptoING='" & FormatMysqlText(nbPrb) & "'"
-            sqlTmp = sqlTmp & ",Where_In='" & FormatMysqlText(Trim(rsTmp.Rows(0).Item("Where_In")) & "#" & sTemp & "-") & "'"
+            Dim sWherein As String = Trim(rsTmp.Rows(0).Item("Where_In"))
+            If InStr(sWherein, sTemp & "-") = 0 Then sWherein = sWherein & "#" & sTemp & "-"
+            sqlTmp = sqlTmp & ",Where_In='" & FormatMysqlText(sWherein) & "'"
             sqlTmp = sqlTmp & ",descripcion='" & FormatMysqlText(nbPrb) & "'"
             sqlTmp = sqlTmp & "   WHERE idTipo = " & Trim(CStr(53)) _
                 & " AND idConcepto= ?"
