@@ -139,6 +139,7 @@ Public Class FrmRecords
                     odbcAdaptertmp.Dispose()
                 Catch ex As Exception
                     MsgBox(", sqltmp = " & sqlTmp & ". Err: " & ex.ToString)
+                    Me.Cursor = Cursors.Default
                     Exit Sub
                 End Try
 

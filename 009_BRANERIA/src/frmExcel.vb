@@ -174,6 +174,7 @@ Public Class frmExcel
 
         Dim ErroresPrueba As Boolean = False
         Me.Cursor = Cursors.WaitCursor
+        Try
         Comprobar_Datos_Pegados = ErroresPrueba
 
         ' All six column boxes must be filled, and "-1" counts as filled. The points box is not
@@ -318,6 +319,7 @@ Public Class frmExcel
 
                                 Dim ifrmTMP As New FrmTransmisor
                                 ifrmTMP.ShowDialog()
+                                ifrmTMP.Dispose()
                                 iProcedencia = 0
                                 dgv.Item(COL_FLEXRES_PAILOC_GARBETO, iRow).Value = siglasPaisDeportista
                                 dgv.Item(COL_FLEXRES_IDPAISLOC_ISO, iRow).Value = idIsoPaisDeportista
@@ -362,6 +364,7 @@ Public Class frmExcel
 
                                 Dim ifrmTMP As New FrmTransmisor
                                 ifrmTMP.ShowDialog()
+                                ifrmTMP.Dispose()
                                 iProcedencia = 0
                                 dgv.Item(COL_FLEXRES_PAILOC_GARBETO, iRow).Value = siglasPaisDeportista
                                 dgv.Item(COL_FLEXRES_IDPAISLOC_ISO, iRow).Value = idIsoPaisDeportista
@@ -399,6 +402,7 @@ Public Class frmExcel
 
                             Dim ifrmTMP As New FrmTransmisor
                             ifrmTMP.ShowDialog()
+                            ifrmTMP.Dispose()
                             iProcedencia = 0
                             dgv.Item(COL_FLEXRES_PAILOC_GARBETO, iRow).Value = siglasPaisDeportista
                             dgv.Item(COL_FLEXRES_IDPAISLOC_ISO, iRow).Value = idIsoPaisDeportista
@@ -413,11 +417,12 @@ Public Class frmExcel
             End If
 
             If CInt(TxtColMedalla.Text) <> "-1" Then
-                ' The cell value is upper-cased before matching. The first ten cases write a code
+                ' The cell value is upper-cased before matching, except the lowercase "(q)" marker,
+                ' which is kept as it is. The first ten cases write a code
                 ' from 1 to 10 into COL_FLEXRES_IDCLFLOC. Example: "gold " becomes "ORO" with code
                 ' "1". Any other text blanks the medal cell and writes code "0", so running the
                 ' check a second time finds that cell empty.
-                Select Case UCase(Trim(dgv.Item(CInt(Trim(TxtColMedalla.Text)), iRow).Value))
+                Select Case If(Trim(dgv.Item(CInt(Trim(TxtColMedalla.Text)), iRow).Value) = "(q)", "(q)", UCase(Trim(dgv.Item(CInt(Trim(TxtColMedalla.Text)), iRow).Value)))
                     'CLASIFICADO LOCAL
                     Case "ORO", "GOLD"
                         dgv.Item(CInt(Trim(TxtColMedalla.Text)), iRow).Value = "ORO"
@@ -432,7 +437,7 @@ Public Class frmExcel
                         dgv.Item(CInt(Trim(TxtColMedalla.Text)), iRow).Value = "Q"
                         dgv.Item(COL_FLEXRES_IDCLFLOC, iRow).Value = "4"
                     Case "(DNF)"
-                        dgv.Item(CInt(Trim(TxtColMedalla.Text)), iRow).Value = "DNQ"
+                        dgv.Item(CInt(Trim(TxtColMedalla.Text)), iRow).Value = "DNF"
                         dgv.Item(COL_FLEXRES_IDCLFLOC, iRow).Value = "5"
                     Case "(q)"
                         dgv.Item(CInt(Trim(TxtColMedalla.Text)), iRow).Value = "q"
@@ -466,7 +471,9 @@ Public Class frmExcel
 
         ' Returns True only when no cell was marked red.
         Comprobar_Datos_Pegados = Not ErroresPrueba
+        Finally
         Me.Cursor = Cursors.Default
+        End Try
     End Function
 
     Private Sub btnGrabar_Click(sender As Object, e As EventArgs) Handles btnGrabar.Click
