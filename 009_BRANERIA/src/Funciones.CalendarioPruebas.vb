@@ -392,7 +392,7 @@ Partial Module Funciones
         End Try
 
         If dtTabla.Rows.Count > 0 Then
-            If dtTabla.Rows(0)(0) = sFec Then
+            If Not IsDBNull(dtTabla.Rows(0)(0)) AndAlso dtTabla.Rows(0)(0) = sFec Then
                 sMaxFec = sFec
             End If
         End If
