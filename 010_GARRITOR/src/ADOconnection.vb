@@ -27,6 +27,7 @@ Public Class ADOconnection
             End Select
 
         Catch ex As Exception
+            Throw
         End Try
         ' Create leaves the catalog's connection open; closing it releases the new file.
         CType(CatalogClass.ActiveConnection, Connection).Close()
