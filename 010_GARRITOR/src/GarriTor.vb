@@ -584,9 +584,12 @@ Public Class GARRITOR
 
                 'ACTUALIZAR BBDD Y GRABAR FICHEROS XML.
                 Call WriteToFileDataTable("ClasificacionCompleta", DsClasificacion, "ClasificacionTmp")
-                ' Its return value is replaced by the XML step below and is not tested, so a
-                ' failed save does not stop the NBA load or the feed.
+                ' A failed save returns its code and stops the NBA load and the feed.
                 iTipoSalidaXML = ActualizarClasificacionEnBase(sMensaje)    'IMPORTANTE: SOLO AQUI, DESPUES DE GENERAR EL FICHERO XML DE CLASIFICACION.
+                If iTipoSalidaXML <> 0 Then
+                    Generar_Clasificacion = iTipoSalidaXML
+                    Exit Function
+                End If
 
                 ' The NBA stats load runs after the save, only for this idCompeUnico. Its
                 ' outcome does not affect the return value.

@@ -494,10 +494,10 @@ Public Class QUABEFEN
         WriteToFileDataTable("ClasificacionCompleta", DsClasificacion, "ClasificacionTmp")
 
 
-        ' The export below runs whatever this call returns. iError is then replaced by the export
-        ' result, or the method returns 0, so a nonzero value from here is never returned. Any
-        ' text it puts in sMensaje stays there.
+        ' A failed save returns its code (sMensaje holds its text); the NBA load and the export
+        ' then do not run.
         iError = ActualizarClasificacionEnBase(sMensaje)
+        If iError <> 0 Then Return iError
 
         ' This extra load runs only for this idCompeUnico, not for idCompe.
         If strCompe.idCompeUnico = 6202 Then
