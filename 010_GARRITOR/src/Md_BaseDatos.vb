@@ -230,7 +230,7 @@ Module Md_BaseDatos
 
                 ' comprobamos el tipo de campo.-
 
-                If rsTmp.Fields(i).Type = ADODB.DataTypeEnum.adChar Or rsTmp.Fields(i).Type = ADODB.DataTypeEnum.adWChar Or rsTmp.Fields(i).Type = ADODB.DataTypeEnum.adVarWChar Then
+                If rsTmp.Fields(i).Type = ADODB.DataTypeEnum.adChar Or rsTmp.Fields(i).Type = ADODB.DataTypeEnum.adVarChar Or rsTmp.Fields(i).Type = ADODB.DataTypeEnum.adWChar Or rsTmp.Fields(i).Type = ADODB.DataTypeEnum.adVarWChar Then
 
                     ' Campo de tipo string.-
 
@@ -264,7 +264,7 @@ Module Md_BaseDatos
 
         Dim i As Short          ' contador
         Dim iJorTmp As Short        ' Almacena la jornada en la que nos encontramos processando esta clasificación.-
-        Dim rsTmp As ADODB.Recordset
+        Dim rsTmp As ADODB.Recordset = Nothing
         Dim rows() As DataRow
         Dim szOrden As String
         Dim szCriterio As String
@@ -289,6 +289,8 @@ Module Md_BaseDatos
         'Si no es modo manual, no devido, que de cara al futuro hemos cambiado la forma de cargar los datos en la tabla de Clasificacion, haciendo inserts por cada equipo
         '¿la conseouencia? que ¡NO SE BORRAN LAS CLASIFICACIONES ANTERIORES! lo que nos dará impares los días de partidos.
 
+        Try
+
         If strClf.bManual = False Then
 
             If Datos_Param.iClfFin = 1 Then
@@ -304,8 +306,6 @@ Module Md_BaseDatos
             End If
 
         End If
-
-        Try
 
             szCriterio = "idCompe = " & Trim(strCompe.idCompe)
 
@@ -425,6 +425,11 @@ Module Md_BaseDatos
             Return 0
 
         Catch ex As Exception
+
+            If rsTmp IsNot Nothing AndAlso rsTmp.State = ADODB.ObjectStateEnum.adStateOpen Then
+                If rsTmp.EditMode <> ADODB.EditModeEnum.adEditNone Then rsTmp.CancelUpdate()
+                rsTmp.Close()
+            End If
 
             ' 1000 signals failure, and sMensaje carries the exception text.
             ActualizarClasificacionEnBase = 1000
@@ -551,6 +556,9 @@ Module Md_BaseDatos
             rsTmp = Nothing
 
         Catch ex As Exception
+
+            WriteLog(ex.ToString)
+            Throw
 
         End Try
 

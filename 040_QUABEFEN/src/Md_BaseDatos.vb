@@ -19,6 +19,7 @@ Module Md_BaseDatos
 
         sMensaje = ""
 
+        Try
         ' En modo manual se conservan las filas (y su Puesto); si no, se borran las de la fase y jornada (toda la competición en ClasificacionFin).
         If strClf.bManual = False Then
             If Datos_Param.iClfFin = 1 Then
@@ -28,7 +29,6 @@ Module Md_BaseDatos
             End If
         End If
 
-        Try
             rows = DsClasificacion.Tables("ClasificacionTmp").Select("idCompe = " & Trim(strCompe.idCompe), "Puesto")
 
             For i = 0 To UBound(rows)
@@ -148,6 +148,7 @@ Module Md_BaseDatos
             cmd.ExecuteNonQuery()
         Catch ex As Exception
             WriteLog(ex.ToString)
+            Throw
         End Try
 
     End Sub
