@@ -34,6 +34,8 @@ Module Mdl_Calculos
                     Else
                         strClf.iCodFase = 0
                     End If
+                    rsAux.Close()
+                    rsAux = Nothing
                 Else
                     strClf.iCodFase = Datos_Param.iCodFase
                 End If
@@ -70,6 +72,8 @@ Module Mdl_Calculos
                     Else
                         strClf.iJorFin = 0
                     End If
+                    rsAux.Close()
+                    rsAux = Nothing
                 Else
                     strClf.iJorFin = Datos_Param.iJorFin
                 End If
@@ -94,6 +98,8 @@ Module Mdl_Calculos
                     Else
                         strClf.iCodFase = 0
                     End If
+                    rsAux.Close()
+                    rsAux = Nothing
                 Else
                     strClf.iCodFase = Datos_Param.iCodFase
                 End If
@@ -126,13 +132,15 @@ Module Mdl_Calculos
                     Else
                         strClf.iJorFin = 0
                     End If
+                    rsAux.Close()
+                    rsAux = Nothing
                 Else
                     strClf.iJorFin = Datos_Param.iJorFin
                 End If
 
         End Select
 
-        If Datos_Param.iJorIni > Datos_Param.iJorFin Then
+        If Datos_Param.iJorIni > strClf.iJorFin Then
             BuscarFaseJornada = 100
             Exit Function
         End If

@@ -195,7 +195,7 @@ Module Mdl_Calculos
         End Select
 
         ' A starting jornada beyond the last one leaves no range to count, so 100 is returned.
-        If Datos_Param.iJorIni > Datos_Param.iJorFin Then BuscarFaseJornada = 100
+        If Datos_Param.iJorIni > strClf.iJorFin Then BuscarFaseJornada = 100
 
     End Function
     ''' <summary>
