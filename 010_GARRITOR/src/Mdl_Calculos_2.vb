@@ -452,9 +452,10 @@ Module Mdl_Calculos_2
             rsFase = New ADODB.Recordset
             rsFase.Open(szSQL, bdMySQL)
 
-            ' MAX over no rows still returns one row holding NULL. Assigning that to Int16 throws,
-            ' so an empty calendar ends in the catch and returns -1.
-            If Not rsFase.EOF Then
+            ' MAX over no rows still returns one row holding NULL, so an empty calendar returns -1.
+            If Not rsFase.EOF AndAlso IsDBNull(rsFase.Fields(0).Value) Then
+                GetFaseMasAlta = -1
+            ElseIf Not rsFase.EOF Then
                 GetFaseMasAlta = rsFase.Fields(0).Value
             Else
                 GetFaseMasAlta = 0
