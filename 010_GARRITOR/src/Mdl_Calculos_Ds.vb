@@ -67,6 +67,7 @@ Module Mdl_Calculos_Ds
                     szSQL = szSQL & "SELECT DISTINCT CAL.idVis as idEq, EQ.Grupo as Gr, 0 as idDobles  FROM Calendario CAL, Equipos EQ"
                     szSQL = szSQL & " WHERE idCompe =" & Trim(strCompe.idCompe)
                     szSQL = szSQL & " AND idVis > 0"
+                    szSQL = szSQL & " AND idEstado <> 100"
                     szSQL = szSQL & " AND CodFase = " & Trim(iCodFase)
                     szSQL = szSQL & " AND EQ.idEquipo = CAL.idVis"
 
@@ -240,9 +241,9 @@ Module Mdl_Calculos_Ds
                     szQuery = "SELECT ""PL"" as LV, IFNULL(COUNT(*), 0) AS NPJ, IFNULL(SUM(ResLoc),0) AS NGF, IFNULL(SUM(ResVis),0) AS NGC FROM " & szCalendario
                     szQuery = szQuery & " WHERE idCompe = " & Trim(strCompe.idCompe)
                     szQuery = szQuery & " AND " & szCampoEq1 & " = " & Trim(drsEquipos(i).Item("idEquipo"))
-                    szQuery = szQuery & " AND CodFase = " & Trim(strClf.iCodFase)
-                    szQuery = szQuery & " AND Jornada >= " & Trim(strClf.iJorIni)
-                    szQuery = szQuery & " AND Jornada <= " & Trim(strClf.iJorFin)
+                    szQuery = szQuery & " AND CodFase = " & Trim(iCodFase)
+                    szQuery = szQuery & " AND Jornada >= " & Trim(iJorInicial)
+                    szQuery = szQuery & " AND Jornada <= " & Trim(iJorFinal)
                     ' With iClfFin = 1 only matches in state 7 count. Otherwise states 1 to 7
                     ' count, so matches still in states 1 to 6 already add to the totals.
                     If Datos_Param.iClfFin = 1 Then
@@ -256,9 +257,9 @@ Module Mdl_Calculos_Ds
                     szQuery = szQuery & "SELECT ""PV"" as LV, IFNULL(COUNT(*), 0) AS NPJ, IFNULL(SUM(ResVis),0) AS NGF, IFNULL(SUM(ResLoc),0) AS NGC FROM " & szCalendario
                     szQuery = szQuery & " WHERE idCompe = " & Trim(strCompe.idCompe)
                     szQuery = szQuery & " AND " & szCampoEq2 & " = " & Trim(drsEquipos(i).Item("idEquipo"))
-                    szQuery = szQuery & " AND CodFase = " & Trim(strClf.iCodFase)
-                    szQuery = szQuery & " AND Jornada >= " & Trim(strClf.iJorIni)
-                    szQuery = szQuery & " AND Jornada <= " & Trim(strClf.iJorFin)
+                    szQuery = szQuery & " AND CodFase = " & Trim(iCodFase)
+                    szQuery = szQuery & " AND Jornada >= " & Trim(iJorInicial)
+                    szQuery = szQuery & " AND Jornada <= " & Trim(iJorFinal)
                     If Datos_Param.iClfFin = 1 Then
                         szQuery = szQuery & " AND idEstado = 7"
                     Else
@@ -270,9 +271,9 @@ Module Mdl_Calculos_Ds
                     szQuery = szQuery & "SELECT ""GL"" as LV, IFNULL(COUNT(*), 0) AS NPJ, IFNULL(SUM(ResLoc),0) AS NGF, IFNULL(SUM(ResVis),0) AS NGC FROM " & szCalendario
                     szQuery = szQuery & " WHERE idCompe = " & Trim(strCompe.idCompe)
                     szQuery = szQuery & " AND " & szCampoEq1 & " = " & Trim(drsEquipos(i).Item("idEquipo"))
-                    szQuery = szQuery & " AND CodFase = " & Trim(strClf.iCodFase)
-                    szQuery = szQuery & " AND Jornada >= " & Trim(strClf.iJorIni)
-                    szQuery = szQuery & " AND Jornada <= " & Trim(strClf.iJorFin)
+                    szQuery = szQuery & " AND CodFase = " & Trim(iCodFase)
+                    szQuery = szQuery & " AND Jornada >= " & Trim(iJorInicial)
+                    szQuery = szQuery & " AND Jornada <= " & Trim(iJorFinal)
                     If Datos_Param.iClfFin = 1 Then
                         szQuery = szQuery & " AND idEstado = 7"
                     Else
@@ -284,9 +285,9 @@ Module Mdl_Calculos_Ds
                     szQuery = szQuery & "SELECT ""GV"" as LV, IFNULL(COUNT(*), 0) AS NPJ, IFNULL(SUM(ResVis),0) AS NGF, IFNULL(SUM(ResLoc),0) AS NGC FROM " & szCalendario
                     szQuery = szQuery & " WHERE idCompe = " & Trim(strCompe.idCompe)
                     szQuery = szQuery & " AND " & szCampoEq2 & " = " & Trim(drsEquipos(i).Item("idEquipo"))
-                    szQuery = szQuery & " AND CodFase = " & Trim(strClf.iCodFase)
-                    szQuery = szQuery & " AND Jornada >= " & Trim(strClf.iJorIni)
-                    szQuery = szQuery & " AND Jornada <= " & Trim(strClf.iJorFin)
+                    szQuery = szQuery & " AND CodFase = " & Trim(iCodFase)
+                    szQuery = szQuery & " AND Jornada >= " & Trim(iJorInicial)
+                    szQuery = szQuery & " AND Jornada <= " & Trim(iJorFinal)
                     If Datos_Param.iClfFin = 1 Then
                         szQuery = szQuery & " AND idEstado = 7"
                     Else
@@ -298,9 +299,9 @@ Module Mdl_Calculos_Ds
                     szQuery = szQuery & "SELECT ""EL"" as LV, IFNULL(COUNT(*), 0) AS NPJ, IFNULL(SUM(ResLoc),0) AS NGF, IFNULL(SUM(ResVis),0) AS NGC FROM " & szCalendario
                     szQuery = szQuery & " WHERE idCompe = " & Trim(strCompe.idCompe)
                     szQuery = szQuery & " AND " & szCampoEq1 & " = " & Trim(drsEquipos(i).Item("idEquipo"))
-                    szQuery = szQuery & " AND CodFase = " & Trim(strClf.iCodFase)
-                    szQuery = szQuery & " AND Jornada >= " & Trim(strClf.iJorIni)
-                    szQuery = szQuery & " AND Jornada <= " & Trim(strClf.iJorFin)
+                    szQuery = szQuery & " AND CodFase = " & Trim(iCodFase)
+                    szQuery = szQuery & " AND Jornada >= " & Trim(iJorInicial)
+                    szQuery = szQuery & " AND Jornada <= " & Trim(iJorFinal)
                     If Datos_Param.iClfFin = 1 Then
                         szQuery = szQuery & " AND idEstado = 7"
                     Else
@@ -312,9 +313,9 @@ Module Mdl_Calculos_Ds
                     szQuery = szQuery & "SELECT ""EV"" as LV, IFNULL(COUNT(*), 0) AS NPJ, IFNULL(SUM(ResVis),0) AS NGF, IFNULL(SUM(ResLoc),0) AS NGC FROM " & szCalendario
                     szQuery = szQuery & " WHERE idCompe = " & Trim(strCompe.idCompe)
                     szQuery = szQuery & " AND " & szCampoEq2 & " = " & Trim(drsEquipos(i).Item("idEquipo"))
-                    szQuery = szQuery & " AND CodFase = " & Trim(strClf.iCodFase)
-                    szQuery = szQuery & " AND Jornada >= " & Trim(strClf.iJorIni)
-                    szQuery = szQuery & " AND Jornada <= " & Trim(strClf.iJorFin)
+                    szQuery = szQuery & " AND CodFase = " & Trim(iCodFase)
+                    szQuery = szQuery & " AND Jornada >= " & Trim(iJorInicial)
+                    szQuery = szQuery & " AND Jornada <= " & Trim(iJorFinal)
                     If Datos_Param.iClfFin = 1 Then
                         szQuery = szQuery & " AND idEstado = 7"
                     Else
@@ -414,11 +415,11 @@ Module Mdl_Calculos_Ds
                         ' current value.
                         If Datos_Param.iClfFin = 0 Then
 
-                            szQuery = "SELECT  IFNULL(COUNT(*), 0) AS NPST FROM Calendario"
+                            szQuery = "SELECT  IFNULL(COUNT(*), 0) AS NPST FROM " & szCalendario
                             szQuery = szQuery & " WHERE idCompe = " & Trim(strCompe.idCompe)
-                            szQuery = szQuery & " AND CodFase = " & Trim(strClf.iCodFase)
-                            szQuery = szQuery & " AND Jornada >= " & Trim(strClf.iJorIni)
-                            szQuery = szQuery & " AND Jornada <= " & Trim(strClf.iJorFin)
+                            szQuery = szQuery & " AND CodFase = " & Trim(iCodFase)
+                            szQuery = szQuery & " AND Jornada >= " & Trim(iJorInicial)
+                            szQuery = szQuery & " AND Jornada <= " & Trim(iJorFinal)
                             szQuery = szQuery & " AND idEstado > 0 "
                             szQuery = szQuery & " AND idEstado < 7 "
                             szQuery = szQuery & " AND (" & szCampoEq1 & "= " & Trim(drsEquipos(i).Item("idEquipo")) & " OR " & szCampoEq2 & "= " & Trim(drsEquipos(i).Item("idEquipo")) & ")"
@@ -442,7 +443,7 @@ Module Mdl_Calculos_Ds
                     ' Sanction points come off Puntos only, so afterwards Puntos can be below
                     ' PuntosC + PuntosF. In the example above, a 2-point sanction leaves Puntos 5
                     ' with PuntosC 6 and PuntosF 1.
-                    drsEquipos(i).Item("Puntos") = drsEquipos(i).Item("Puntos") - GetPuntosSancion(strCompe.idCompe, drsEquipos(i).Item("idEquipo"), strClf.iCodFase, strClf.iJorFin, iSumaGc)
+                    drsEquipos(i).Item("Puntos") = drsEquipos(i).Item("Puntos") - GetPuntosSancion(strCompe.idCompe, drsEquipos(i).Item("idEquipo"), iCodFase, iJorFinal, iSumaGc)
                     drsEquipos(i).Item("GC") = drsEquipos(i).Item("GC") + iSumaGc
 
                 Next i

@@ -77,6 +77,7 @@ Module Mdl_Calculos_Ds
                     sSql = sSql & "SELECT DISTINCT CAL.idVis as idEq, EQ.Grupo as Gr, 0 as idDobles  FROM Calendario CAL, Equipos EQ"
                     sSql = sSql & " WHERE idCompe =" & Trim(strCompe.idCompe)
                     sSql = sSql & " AND idVis > 0"
+                    sSql = sSql & " AND idEstado <> 100"
                     sSql = sSql & " AND CodFase = " & Trim(idFase)
                     sSql = sSql & " AND EQ.idEquipo = CAL.idVis"
 
@@ -494,7 +495,7 @@ Module Mdl_Calculos_Ds
                     ' GetEquiposFromCalendarioDS.
                     If Datos_Param.iClfFin = 0 Then
 
-                        sSql = "SELECT  IFNULL(COUNT(*), 0) AS NPST FROM Calendario"
+                        sSql = "SELECT  IFNULL(COUNT(*), 0) AS NPST FROM " & szTablaCalendario
                         sSql = sSql & " WHERE idCompe = " & Trim(strCompe.idCompe)
                         sSql = sSql & " AND CodFase = " & Trim(strClf.iCodFase)
                         sSql = sSql & " AND Jornada >= " & Trim(strClf.iJorIni)
