@@ -34,9 +34,9 @@ Module Mdl_FuncionesNBA
                 sOrden = "Puntos DESC, PG DESC"
 
                 ' Rows(0) is the group leader: highest Puntos, then most wins. A group with no row
-                ' for this competition makes Rows empty. The outer Catch then swallows the error,
-                ' and every later group is left without GB.
+                ' for this competition makes Rows empty, and that group is skipped.
                 Rows = Equipo.Select(sWhere, sOrden)
+                If Rows.Length = 0 Then Continue For
 
                 sWhere = "idCompe = " & Trim(strCompe.idCompe)
                 sWhere = sWhere & " AND Grupo = '" & Trim(Grupos(i)) & "'"
