@@ -76,7 +76,7 @@ Module Mdl_Stats_NBA
         SQL = "SELECT MAX(Jornada) FROM Calendario WHERE idCompe = " & Trim(idCompe) & " AND idEstado = 7"
         TbBusca = New ADODB.Recordset
         TbBusca.Open(SQL, bdMySQL)  'forward sólo lectura
-        If Not TbBusca.EOF Then
+        If Not TbBusca.EOF AndAlso Not IsDBNull(TbBusca.Fields(0).Value) Then
             AdivinarJoranadaClf = TbBusca.Fields(0).Value
         End If
         TbBusca.Close()
@@ -171,6 +171,12 @@ Module Mdl_Stats_NBA
             Tb.Close()
             Tb = Nothing
         Catch ex As Exception
+            WriteLog("Error, ActualizaPuestClf, Err: " & ex.ToString)
+            If Tb IsNot Nothing AndAlso Tb.State = ADODB.ObjectStateEnum.adStateOpen Then
+                If Not (Tb.EOF Or Tb.BOF) AndAlso Tb.EditMode <> ADODB.EditModeEnum.adEditNone Then Tb.CancelUpdate()
+                Tb.Close()
+            End If
+            Tb = Nothing
             Exit Sub
         End Try
     End Sub
