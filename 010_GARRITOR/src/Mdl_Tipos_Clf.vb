@@ -258,7 +258,8 @@ Module Mdl_Tipos_Clf
 
 		' The gol-average pass runs over the whole table after every group has its positions, and
 		' it sits outside any Try.
-		intRet = ClasificacionGolAverage(szTabla, 0) ' Tipo=0 (Española)
+		Dim intGolAverage As Integer = ClasificacionGolAverage(szTabla, 0) ' Tipo=0 (Española)
+		If intRet = 0 Then intRet = intGolAverage
 
 		Return intRet
 	End Function
@@ -317,7 +318,7 @@ Module Mdl_Tipos_Clf
 
 		' The gol-average pass runs after all groups are numbered and outside the per-group Try.
 		intRespuesta = ClasificacionGolAverage(szTabla, 0) ' Tipo=0 (Española)
-		intRet = intRespuesta
+		If intRet = 0 Then intRet = intRespuesta
 
 		Return intRet
 	End Function
@@ -396,11 +397,11 @@ Module Mdl_Tipos_Clf
 		Next
 
 		' The gol-average pass runs after all groups are numbered and outside the per-group Try,
-		' and its result becomes the return value.
+		' and its result becomes the return value unless a group failed.
 		intRespuesta = ClasificacionGolAverageSelecciones(szTabla, 0) ' Tipo=0 (Española)
 
 		' Doble vuelta:   Puntos,  Dif Goles,  Dif Goles promedio,   GF, Nombre
-		intRet = intRespuesta
+		If intRet = 0 Then intRet = intRespuesta
 
 		Return intRet
 	End Function
@@ -451,6 +452,7 @@ Module Mdl_Tipos_Clf
 
 			intRespuesta = ClasificacionGolAverage(szTabla, 0) ' Tipo=0 (Española)
 			' Doble vuelta:   Puntos,  Dif Goles,  Dif Goles promedio,   GF, Nombre
+			intRet = intRespuesta
 
 		Catch ex As Exception
 			MensajeError = "ClasificacionTipo10, " & ex.ToString
@@ -564,7 +566,7 @@ Module Mdl_Tipos_Clf
 		intRespuesta = ClasificacionGolAverageSelecciones(szTabla, 0) ' Tipo=0 (Española)
 
 		' Doble vuelta:   Puntos,  Dif Goles,  Dif Goles promedio,   GF, Nombre
-		intRet = intRespuesta
+		If intRet = 0 Then intRet = intRespuesta
 
 		Return intRet
 	End Function
@@ -632,10 +634,10 @@ Module Mdl_Tipos_Clf
 		Next
 
 		' The gol-average pass runs after all groups are numbered, and its result becomes the
-		' return value.
+		' return value unless a group failed.
 		intRespuesta = ClasificacionGolAverageSelecciones(szTabla, 0) ' Tipo=0 (Española)
 
-		intRet = intRespuesta
+		If intRet = 0 Then intRet = intRespuesta
 
 		Return intRet
 	End Function
@@ -705,7 +707,7 @@ Module Mdl_Tipos_Clf
 
 		intRespuesta = ClasificacionGolAverageSelecciones(szTabla, 0) ' Tipo=0 (Española)
 
-		intRet = intRespuesta
+		If intRet = 0 Then intRet = intRespuesta
 
 		Return intRet
 	End Function
@@ -775,7 +777,7 @@ Module Mdl_Tipos_Clf
 
 		intRespuesta = ClasificacionGolAverageSelecciones(szTabla, 0) ' Tipo=0 (Española)
 
-		intRet = intRespuesta
+		If intRet = 0 Then intRet = intRespuesta
 
 		Return intRet
 	End Function
@@ -865,6 +867,7 @@ Module Mdl_Tipos_Clf
 			If CheckIfSegundaVuelta() Then
 				intRespuesta = ClasificacionGolAverage(szTabla, 0) ' Tipo=0 (Española)
 			End If
+			intRet = intRespuesta
 
 		Catch ex As Exception
 			MensajeError = "ClasificacionTipo17, " & ex.ToString
@@ -1029,7 +1032,7 @@ Module Mdl_Tipos_Clf
 		' De momento unas sola clasificación general ()
 		intRespuesta = ClasificacionGolAverage(szTabla, 0) ' Tipo=0 (Española)
 
-		intRet = intRespuesta
+		If intRet = 0 Then intRet = intRespuesta
 
 		Return intRet
 	End Function
@@ -1132,7 +1135,7 @@ Module Mdl_Tipos_Clf
 			End Try
 		Next
 
-		intRet = intRespuesta
+		If intRet = 0 Then intRet = intRespuesta
 
 		Return intRet
 	End Function
@@ -1186,7 +1189,8 @@ Module Mdl_Tipos_Clf
 		Next
 
 		' The gol-average pass runs after all groups are numbered and outside the per-group Try.
-		intRet = ClasificacionGolAverage(szTabla, 0) ' Tipo=0 (Española)
+		Dim intGolAverage As Integer = ClasificacionGolAverage(szTabla, 0) ' Tipo=0 (Española)
+		If intRet = 0 Then intRet = intGolAverage
 
 		Return intRet
 	End Function
@@ -1242,7 +1246,7 @@ Module Mdl_Tipos_Clf
 			End Try
 		Next
 
-		intRet = intRespuesta
+		If intRet = 0 Then intRet = intRespuesta
 
 		Return intRet
 	End Function
@@ -1929,7 +1933,7 @@ Module Mdl_Tipos_Clf
 
 		' The gol-average pass runs over the whole table after all groups are numbered.
 		intRespuesta = ClasificacionGolAverageSelecciones(szTabla, 0) ' Tipo=0 (Española)
-		intRet = intRespuesta
+		If intRet = 0 Then intRet = intRespuesta
 
 		Return intRet
 	End Function
@@ -1985,7 +1989,8 @@ Module Mdl_Tipos_Clf
 		Next
 
 		' The gol-average pass runs after all groups are numbered and outside the per-group Try.
-		intRet = ClasificacionGolAverage(szTabla, 0) ' Tipo=0 (Española)
+		Dim intGolAverage As Integer = ClasificacionGolAverage(szTabla, 0) ' Tipo=0 (Española)
+		If intRet = 0 Then intRet = intGolAverage
 
 		Return intRet
 	End Function
@@ -2047,7 +2052,8 @@ Module Mdl_Tipos_Clf
 		Next
 
 		' The gol-average pass runs after all groups are numbered and outside the per-group Try.
-		intRet = ClasificacionGolAverage(szTabla, 0) ' Tipo=0 (Española)
+		Dim intGolAverage As Integer = ClasificacionGolAverage(szTabla, 0) ' Tipo=0 (Española)
+		If intRet = 0 Then intRet = intGolAverage
 
 		Return intRet
 	End Function
@@ -2126,7 +2132,7 @@ Module Mdl_Tipos_Clf
 			End Try
 		Next
 
-		intRet = intRespuesta
+		If intRet = 0 Then intRet = intRespuesta
 		Return intRet
 	End Function
 

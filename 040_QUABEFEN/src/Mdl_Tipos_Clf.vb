@@ -366,8 +366,8 @@ Module Mdl_Tipos_Clf
                 MensajeError = "ClasificacionTipo7, " & ex.ToString
                 WriteLog(ex.ToString)
                 ' A failure in one group is logged and recorded as the return value, and the loop
-                ' goes on with the next group. The gol-average assignment below replaces this
-                ' value.
+                ' goes on with the next group. The gol-average result below does not replace
+                ' it.
                 ClasificacionTipo7 = 10000
             End Try
 
@@ -376,7 +376,8 @@ Module Mdl_Tipos_Clf
         '===================
         '  2º ORDENACION
         '===================
-        ClasificacionTipo7 = ClasificacionGolAverage(szTabla, 0)
+        Dim iGolAverage As Integer = ClasificacionGolAverage(szTabla, 0)
+        If ClasificacionTipo7 = 0 Then ClasificacionTipo7 = iGolAverage
         ' The gol-average step runs after every group has its first-pass positions. Its result is
         ' what the caller receives.
         Return (ClasificacionTipo7)
@@ -455,7 +456,7 @@ Module Mdl_Tipos_Clf
                 MensajeError = "ClasificacionTipo8, " & ex.ToString
                 WriteLog(ex.ToString)
                 ' The loop continues with the other groups. The gol-average result assigned below
-                ' replaces this value.
+                ' does not replace this value.
                 ClasificacionTipo8 = 10000
             End Try
 
@@ -465,7 +466,8 @@ Module Mdl_Tipos_Clf
         '  2º ORDENACION
         '===================
 
-        ClasificacionTipo8 = ClasificacionGolAverage(szTabla, 0)
+        Dim iGolAverage As Integer = ClasificacionGolAverage(szTabla, 0)
+        If ClasificacionTipo8 = 0 Then ClasificacionTipo8 = iGolAverage
         ' The value returned is the gol-average result.
         Return (ClasificacionTipo8)
 
@@ -579,7 +581,8 @@ Module Mdl_Tipos_Clf
         '  2º ORDENACION
         '===================
 
-        ClasificacionTipo9 = ClasificacionGolAverageSelecciones(szTabla, 0)
+        Dim iGolAverage As Integer = ClasificacionGolAverageSelecciones(szTabla, 0)
+        If ClasificacionTipo9 = 0 Then ClasificacionTipo9 = iGolAverage
 
         ' The value comes from the gol-average step and replaces any 10000 set by a failing group
         ' in the loop above.
@@ -922,7 +925,8 @@ Module Mdl_Tipos_Clf
         '  2º ORDENACION
         '===================
 
-        ClasificacionTipo13 = ClasificacionGolAverageSelecciones(szTabla, 0)
+        Dim iGolAverage As Integer = ClasificacionGolAverageSelecciones(szTabla, 0)
+        If ClasificacionTipo13 = 0 Then ClasificacionTipo13 = iGolAverage
 
         Return (ClasificacionTipo13)
 
@@ -1025,7 +1029,8 @@ Module Mdl_Tipos_Clf
         '  2º ORDENACION
         '===================
 
-        ClasificacionTipo14 = ClasificacionGolAverageSelecciones(szTabla, 0)
+        Dim iGolAverage As Integer = ClasificacionGolAverageSelecciones(szTabla, 0)
+        If ClasificacionTipo14 = 0 Then ClasificacionTipo14 = iGolAverage
 
         Return (ClasificacionTipo14)
     End Function
@@ -1128,7 +1133,8 @@ Module Mdl_Tipos_Clf
         '===================
         '  2º ORDENACION
         '===================
-        ClasificacionTipo15 = ClasificacionGolAverageSelecciones(szTabla, 0)
+        Dim iGolAverage As Integer = ClasificacionGolAverageSelecciones(szTabla, 0)
+        If ClasificacionTipo15 = 0 Then ClasificacionTipo15 = iGolAverage
         Return (ClasificacionTipo15)
 
     End Function
@@ -1708,7 +1714,8 @@ continuar:
         '  2º ORDENACION
         '===================
 
-        ClasificacionTipo23 = ClasificacionGolAverage(szTabla, 0)
+        Dim iGolAverage As Integer = ClasificacionGolAverage(szTabla, 0)
+        If ClasificacionTipo23 = 0 Then ClasificacionTipo23 = iGolAverage
         Return (ClasificacionTipo23)
     End Function
 
@@ -3351,7 +3358,8 @@ continuar:
         '  2º ORDENACION
         '===================
 
-        ClasificacionTipo41 = ClasificacionGolAverageSelecciones(szTabla, 0)
+        Dim iGolAverage As Integer = ClasificacionGolAverageSelecciones(szTabla, 0)
+        If ClasificacionTipo41 = 0 Then ClasificacionTipo41 = iGolAverage
 
         ' The gol-average result replaces any 10000 set in the loop above.
         Return (ClasificacionTipo41)
@@ -3902,7 +3910,8 @@ continuar:
 
         ' This assignment replaces any 10000 recorded by a failing group above, so the gol-average
         ' result is what the caller receives.
-        ClasificacionTipo45 = ClasificacionGolAverageSelecciones(szTabla, 0)
+        Dim iGolAverage As Integer = ClasificacionGolAverageSelecciones(szTabla, 0)
+        If ClasificacionTipo45 = 0 Then ClasificacionTipo45 = iGolAverage
 
         Return (ClasificacionTipo45)
 
