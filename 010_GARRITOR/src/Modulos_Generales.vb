@@ -25,6 +25,8 @@ Module Modulos_Generales
     ''' </summary>
     Function ObtenerDatosGeneralesCompeticion(ByRef szMensaje As String) As Short
 
+        Dim rsAux As New ADODB.Recordset
+
         Try
 
             ObtenerDatosGeneralesCompeticion = 0
@@ -33,7 +35,6 @@ Module Modulos_Generales
             sSQL = " SELECT * FROM Competiciones WHERE"
             sSQL = sSQL & " idCompe = " & Trim(Datos_Param.idCompe)
             '----------------------------------------------------------
-            Dim rsAux As New ADODB.Recordset
             '----------------------------------------------------------
 
             rsAux.Open(sSQL, bdMySQL)
@@ -78,7 +79,7 @@ Module Modulos_Generales
                 ObtenerDatosGeneralesCompeticion = 0
 
             Else
-                szMensaje = "No existe la competicción: " & Trim(strCompe.idCompe) & " en la base de datos general"
+                szMensaje = "No existe la competicción: " & Trim(Datos_Param.idCompe) & " en la base de datos general"
                 ObtenerDatosGeneralesCompeticion = 2001
             End If
 
@@ -89,6 +90,9 @@ Module Modulos_Generales
 
         Catch ex As Exception
 
+            If rsAux IsNot Nothing AndAlso rsAux.State = ADODB.ObjectStateEnum.adStateOpen Then
+                rsAux.Close()
+            End If
             szMensaje = "ERROR: " & ex.ToString
             WriteLog(szMensaje)
             ObtenerDatosGeneralesCompeticion = 2001
@@ -159,8 +163,10 @@ Module Modulos_Generales
         pos = InStr(path, "\\")
 
         If pos <> 0 Then
-            driver = Mid(path, 1, pos)
-            rootPath = Mid(path, pos + 2)
+            Dim posServer As Integer = InStr(pos + 2, path, "\")
+            If posServer = 0 Then posServer = Len(path) + 1
+            driver = Mid(path, 1, posServer - 1)
+            rootPath = Mid(path, posServer + 1)
         End If
 
         ' Checked after "\\", so a drive colon takes precedence. pos + 2 skips ":\", so "C:\a\b"
