@@ -60,6 +60,9 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
 
             Catch exc As Exception
                 WriteLog("IncluirEstadisticaJugadorListas, err: " & exc.ToString)
+                If rsYears.State <> ObjectStateEnum.adStateClosed Then
+                    rsYears.Close()
+                End If
             End Try
 
             rsYears = Nothing
@@ -92,6 +95,9 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
         Dim iEquipoAnt As Integer
         Dim strSQL As String
         Dim strNPJ, strGE, strTA, strTRo, strPA, strA, strR, strRP, strTP, strPB, strDE, strIn, strFC, strFR, strPC, strPR As String
+        Dim bCompeticionAbierta As Boolean = False
+
+        Try
 
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         ' Recuperar y mostrar los palmares por equipo, siempre las de un equipo, no de un compe
@@ -158,6 +164,7 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                 sLinea = "<competicion descripcion=""" & ANSI_To_UTF8(rsPalmares("nbCompe").Value) & """"
                 sLinea = sLinea & " id=""" & Trim(CStr(rsPalmares("idCompeUnico").Value)) & """>"
                 streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
+                bCompeticionAbierta = True
 
                 ' Goalkeepers get goals conceded here and saves further down; every other position
                 ' gets goals scored and assists. All remaining statistics are written for every
@@ -190,7 +197,7 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                     ' CInt to be summed. Every team statistic below follows this pattern.
                     If strGE = "" And strEstEq.NGC <= 0 Then
                         strEstEq.NGC = -1
-                    Else
+                    ElseIf strGE <> "" Then
                         strEstEq.NGC = strEstEq.NGC + CInt(strGE)
                     End If
 
@@ -213,7 +220,7 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
 
                     If strGE = "" And strEstEq.NGF <= 0 Then
                         strEstEq.NGF = -1
-                    Else
+                    ElseIf strGE <> "" Then
                         strEstEq.NGF = strEstEq.NGF + CInt(strGE)
                     End If
                 End If
@@ -235,7 +242,7 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                 sLinea = "<est name=""partidos"" tipo=""equipo"" value=""" & strNPJ & """></est>"
                 If strNPJ = "" And strEstEq.NPJ <= 0 Then
                     strEstEq.NPJ = -1
-                Else
+                ElseIf strNPJ <> "" Then
                     strEstEq.NPJ = strEstEq.NPJ + CInt(strNPJ)
                 End If
                 streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
@@ -268,7 +275,7 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                 streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
                 If strTA = "" And strEstEq.NTA <= 0 Then
                     strEstEq.NTA = -1
-                Else
+                ElseIf strTA <> "" Then
                     strEstEq.NTA = strEstEq.NTA + CInt(strTA)
                 End If
 
@@ -289,7 +296,7 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                 streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
                 If strTRo = "" And strEstEq.NTR <= 0 Then
                     strEstEq.NTR = -1
-                Else
+                ElseIf strTRo <> "" Then
                     strEstEq.NTR = strEstEq.NTR + CInt(strTRo)
                 End If
 
@@ -310,7 +317,7 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                     streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
                     If strPA = "" And strEstEq.NPA <= 0 Then
                         strEstEq.NPA = -1
-                    Else
+                    ElseIf strPA <> "" Then
                         strEstEq.NPA = strEstEq.NPA + CInt(strPA)
                     End If
                 Else
@@ -330,7 +337,7 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                     streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
                     If strA = "" And strEstEq.NAG <= 0 Then
                         strEstEq.NAG = -1
-                    Else
+                    ElseIf strA <> "" Then
                         strEstEq.NAG = strEstEq.NAG + CInt(strA)
                     End If
                 End If
@@ -351,7 +358,7 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                 streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
                 If strR = "" And strEstEq.NRT <= 0 Then
                     strEstEq.NRT = -1
-                Else
+                ElseIf strR <> "" Then
                     strEstEq.NRT = strEstEq.NRT + CInt(strR)
                 End If
 
@@ -371,7 +378,7 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                 streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
                 If strRP = "" And strEstEq.NRP <= 0 Then
                     strEstEq.NRP = -1
-                Else
+                ElseIf strRP <> "" Then
                     strEstEq.NRP = strEstEq.NRP + CInt(strRP)
                 End If
 
@@ -391,7 +398,7 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                 streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
                 If strTP = "" And strEstEq.NTP <= 0 Then
                     strEstEq.NTP = -1
-                Else
+                ElseIf strTP <> "" Then
                     strEstEq.NTP = strEstEq.NTP + CInt(strTP)
                 End If
 
@@ -411,7 +418,7 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                 streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
                 If strPB = "" And strEstEq.NPB <= 0 Then
                     strEstEq.NPB = -1
-                Else
+                ElseIf strPB <> "" Then
                     strEstEq.NPB = strEstEq.NPB + CInt(strPB)
                 End If
 
@@ -431,7 +438,7 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                 streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
                 If strDE = "" And strEstEq.NDE <= 0 Then
                     strEstEq.NDE = -1
-                Else
+                ElseIf strDE <> "" Then
                     strEstEq.NDE = strEstEq.NDE + CInt(strDE)
                 End If
 
@@ -451,7 +458,7 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                 streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
                 If strIn = "" And strEstEq.NIN <= 0 Then
                     strEstEq.NIN = -1
-                Else
+                ElseIf strIn <> "" Then
                     strEstEq.NIN = strEstEq.NIN + CInt(strIn)
                 End If
 
@@ -471,7 +478,7 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                 streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
                 If strFC = "" And strEstEq.NFC <= 0 Then
                     strEstEq.NFC = -1
-                Else
+                ElseIf strFC <> "" Then
                     strEstEq.NFC = strEstEq.NFC + CInt(strFC)
                 End If
 
@@ -493,7 +500,7 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                 streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
                 If strFR = "" And strEstEq.NFR <= 0 Then
                     strEstEq.NFR = -1
-                Else
+                ElseIf strFR <> "" Then
                     strEstEq.NFR = strEstEq.NFR + CInt(strFR)
                 End If
 
@@ -514,7 +521,7 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
 
                 If strPC = "" And strEstEq.NPC <= 0 Then
                     strEstEq.NPC = -1
-                Else
+                ElseIf strPC <> "" Then
                     strEstEq.NPC = strEstEq.NPC + CInt(strPC)
                 End If
 
@@ -535,7 +542,7 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                 streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
                 If strPR = "" And strEstEq.NPR <= 0 Then
                     strEstEq.NPR = -1
-                Else
+                ElseIf strPR <> "" Then
                     strEstEq.NPR = strEstEq.NPR + CInt(strPR)
                 End If
 
@@ -580,6 +587,7 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
 
                 sLinea = "</competicion>"
                 streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
+                bCompeticionAbierta = False
 
                 rsPalmares.MoveNext()
 
@@ -587,6 +595,7 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                     If bEquipoMostrado Then
                         sLinea = "</equipo>"
                         streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
+                        bEquipoMostrado = False
                     End If
                 End If
             Loop
@@ -664,6 +673,7 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                     sLinea = sLinea & " id=""" & Trim(CStr(rsPalmares("idCompeUnico").Value)) & """>"
 
                     streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
+                    bCompeticionAbierta = True
 
                     'Goles encajados
 
@@ -687,9 +697,9 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                         sLinea = "<est name=""goles encajados"" tipo=""equipo"" value=""" & strGE & """></est>"
                         streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
 
-                        If strGE = "" And strEstEq.NGC < 0 Then
+                        If strGE = "" And strEstEq.NGC <= 0 Then
                             strEstEq.NGC = -1
-                        Else
+                        ElseIf strGE <> "" Then
                             strEstEq.NGC = strEstEq.NGC + CInt(strGE)
                         End If
 
@@ -710,9 +720,9 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                         sLinea = "<est name=""goles"" tipo=""equipo"" value=""" & strGE & """></est>"
                         streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
 
-                        If strGE = "" And strEstEq.NGF < 0 Then
+                        If strGE = "" And strEstEq.NGF <= 0 Then
                             strEstEq.NGF = -1
-                        Else
+                        ElseIf strGE <> "" Then
                             strEstEq.NGF = strEstEq.NGF + CInt(strGE)
                         End If
                     End If
@@ -763,9 +773,9 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                     strTA = GetEstadisticaEquipo(bdTmp, "NTA", rsPalmares("idEquipo").Value, rsPalmares("idCompeUnico").Value, iYear)
                     sLinea = "<est name=""tarjetas amarillas"" tipo=""equipo"" value=""" & strTA & """></est>"
                     streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
-                    If strTA = "" And strEstEq.NTA < 0 Then
+                    If strTA = "" And strEstEq.NTA <= 0 Then
                         strEstEq.NTA = -1
-                    Else
+                    ElseIf strTA <> "" Then
                         strEstEq.NTA = strEstEq.NTA + CInt(strTA)
                     End If
 
@@ -784,9 +794,9 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                     strTRo = GetEstadisticaEquipo(bdTmp, "NTR", rsPalmares("idEquipo").Value, rsPalmares("idCompeUnico").Value, iYear)
                     sLinea = "<est name=""tarjetas rojas"" tipo=""equipo"" value=""" & strTRo & """></est>"
                     streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
-                    If strTRo = "" And strEstEq.NTR < 0 Then
+                    If strTRo = "" And strEstEq.NTR <= 0 Then
                         strEstEq.NTR = -1
-                    Else
+                    ElseIf strTRo <> "" Then
                         strEstEq.NTR = strEstEq.NTR + CInt(strTRo)
                     End If
 
@@ -807,7 +817,7 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                         streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
                         If strPA = "" And strEstEq.NPA <= 0 Then
                             strEstEq.NPA = -1
-                        Else
+                        ElseIf strPA <> "" Then
                             strEstEq.NPA = strEstEq.NPA + CInt(strPA)
                         End If
                     Else
@@ -825,9 +835,9 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                         strA = GetEstadisticaEquipo(bdTmp, "NAG", rsPalmares("idEquipo").Value, rsPalmares("idCompeUnico").Value, iYear)
                         sLinea = "<est name=""asistencias"" tipo=""equipo"" value=""" & strA & """></est>"
                         streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
-                        If strA = "" And strEstEq.NAG < 0 Then
+                        If strA = "" And strEstEq.NAG <= 0 Then
                             strEstEq.NAG = -1
-                        Else
+                        ElseIf strA <> "" Then
                             strEstEq.NAG = strEstEq.NAG + CInt(strA)
                         End If
                     End If
@@ -848,7 +858,7 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                     streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
                     If strR = "" And strEstEq.NRT <= 0 Then
                         strEstEq.NRT = -1
-                    Else
+                    ElseIf strR <> "" Then
                         strEstEq.NRT = strEstEq.NRT + CInt(strR)
                     End If
 
@@ -868,7 +878,7 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                     streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
                     If strRP = "" And strEstEq.NRP <= 0 Then
                         strEstEq.NRP = -1
-                    Else
+                    ElseIf strRP <> "" Then
                         strEstEq.NRP = strEstEq.NRP + CInt(strRP)
                     End If
 
@@ -888,7 +898,7 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                     streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
                     If strTP = "" And strEstEq.NTP <= 0 Then
                         strEstEq.NTP = -1
-                    Else
+                    ElseIf strTP <> "" Then
                         strEstEq.NTP = strEstEq.NTP + CInt(strTP)
                     End If
 
@@ -908,7 +918,7 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                     streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
                     If strPB = "" And strEstEq.NPB <= 0 Then
                         strEstEq.NPB = -1
-                    Else
+                    ElseIf strPB <> "" Then
                         strEstEq.NPB = strEstEq.NPB + CInt(strPB)
                     End If
 
@@ -929,7 +939,7 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                     streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
                     If strDE = "" And strEstEq.NDE <= 0 Then
                         strEstEq.NDE = -1
-                    Else
+                    ElseIf strDE <> "" Then
                         strEstEq.NDE = strEstEq.NDE + CInt(strDE)
                     End If
 
@@ -949,7 +959,7 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                     streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
                     If strIn = "" And strEstEq.NIN <= 0 Then
                         strEstEq.NIN = -1
-                    Else
+                    ElseIf strIn <> "" Then
                         strEstEq.NIN = strEstEq.NIN + CInt(strIn)
                     End If
 
@@ -967,9 +977,9 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                     strFC = GetEstadisticaEquipo(bdTmp, "NFC", rsPalmares("idEquipo").Value, rsPalmares("idCompeUnico").Value, iYear)
                     sLinea = "<est name=""faltas cometidas"" tipo=""equipo"" value=""" & strFC & """></est>"
                     streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
-                    If strFC = "" And strEstEq.NFC < 0 Then
+                    If strFC = "" And strEstEq.NFC <= 0 Then
                         strEstEq.NFC = -1
-                    Else
+                    ElseIf strFC <> "" Then
                         strEstEq.NFC = strEstEq.NFC + CInt(strFC)
                     End If
 
@@ -987,9 +997,9 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                     strFR = GetEstadisticaEquipo(bdTmp, "NFF", rsPalmares("idEquipo").Value, rsPalmares("idCompeUnico").Value, iYear)
                     sLinea = "<est name=""faltas recibidas"" tipo=""equipo"" value=""" & strFR & """></est>"
                     streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
-                    If strFR = "" And strEstEq.NFR < 0 Then
+                    If strFR = "" And strEstEq.NFR <= 0 Then
                         strEstEq.NFR = -1
-                    Else
+                    ElseIf strFR <> "" Then
                         strEstEq.NFR = strEstEq.NFR + CInt(strFR)
                     End If
 
@@ -1007,9 +1017,9 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                     strPC = GetEstadisticaEquipo(bdTmp, "NPC", rsPalmares("idEquipo").Value, rsPalmares("idCompeUnico").Value, iYear)
                     sLinea = "<est name=""penaltis cometidos"" tipo=""equipo"" value=""" & strPC & """></est>"
                     streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
-                    If strPC = "" And strEstEq.NPC < 0 Then
+                    If strPC = "" And strEstEq.NPC <= 0 Then
                         strEstEq.NPC = -1
-                    Else
+                    ElseIf strPC <> "" Then
                         strEstEq.NPC = strEstEq.NPC + CInt(strPC)
                     End If
 
@@ -1027,9 +1037,9 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                     strPR = GetEstadisticaEquipo(bdTmp, "NPF", rsPalmares("idEquipo").Value, rsPalmares("idCompeUnico").Value, iYear)
                     sLinea = "<est name=""penaltis recibidos"" tipo=""equipo"" value=""" & strPR & """></est>"
                     streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
-                    If strPR = "" And strEstEq.NPR < 0 Then
+                    If strPR = "" And strEstEq.NPR <= 0 Then
                         strEstEq.NPR = -1
-                    Else
+                    ElseIf strPR <> "" Then
                         strEstEq.NPR = strEstEq.NPR + CInt(strPR)
                     End If
 
@@ -1069,6 +1079,7 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
 
                     sLinea = "</competicion>"
                     streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
+                    bCompeticionAbierta = False
                 End If
 
                 rsPalmares.MoveNext()
@@ -1081,6 +1092,7 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
                     If bEquipoMostrado Then
                         sLinea = "</equipo>"
                         streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
+                        bEquipoMostrado = False
                     End If
                 End If
             Loop
@@ -1095,6 +1107,23 @@ Module Mdl_Listas_Jugadores_Mundiales_Chapuza
             sLinea = "</temporada>"
             streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & sLinea)
         End If
+
+        Catch exc As Exception
+            If bCompeticionAbierta Then
+                streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "</competicion>")
+            End If
+            If bEquipoMostrado Then
+                streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "</equipo>")
+            End If
+            If bTemporadaMonstrada Then
+                streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & "</temporada>")
+            End If
+            Throw
+        Finally
+            If rsPalmares IsNot Nothing AndAlso rsPalmares.State <> ObjectStateEnum.adStateClosed Then
+                rsPalmares.Close()
+            End If
+        End Try
 
     End Sub
 
