@@ -15,6 +15,9 @@ Module Modulo_ListasJugadores
         Dim iBucle As Short
         Dim sSQL As String
         Dim ex As Exception
+        Dim iRetCopia As Integer
+        Dim sMsgCopia As String = ""
+        Dim sErrores As String = ""
 
         '
         '   Vamos a obtener el parametro IdLista
@@ -51,6 +54,7 @@ Module Modulo_ListasJugadores
 
         'Recorremos todas las listas
 
+        If array_Listas Is Nothing Then array_Listas = New String() {}
         For nList = 0 To UBound(array_Listas)
             ' Each list id produces its own file, and that file is copied online before the next
             ' list starts.
@@ -79,6 +83,7 @@ Module Modulo_ListasJugadores
             ' StreamWriter does not create missing directories. Encoding.UTF8 writes a byte order
             ' mark before the declaration.
             streamWriter = New System.IO.StreamWriter(sPath, False, System.Text.Encoding.UTF8)
+            Try
             '... cabeceras XML...
             streamWriter.WriteLine("<?xml version=""1.0"" encoding=""UTF-8"" standalone=""yes""?>")
             streamWriter.WriteLine("<MIRARIX>")
@@ -167,14 +172,29 @@ Module Modulo_ListasJugadores
             streamWriter.Flush()
             streamWriter.Close()
             streamWriter = Nothing
+            Finally
+                If objRs IsNot Nothing Then
+                    If (objRs.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then objRs.Close()
+                    objRs = Nothing
+                End If
+                If streamWriter IsNot Nothing Then
+                    streamWriter.Close()
+                    streamWriter = Nothing
+                End If
+            End Try
 
-            ' Each list is copied as soon as its own file is closed. sMensaje is passed through by
-            ' reference.
-            CopiarDirectorioOnline(sPath, sFichero, sMensaje)
+            ' Each list is copied as soon as its own file is closed. A failed copy is recorded and
+            ' the loop carries on with the next list.
+            iRetCopia = CopiarDirectorioOnline(sPath, sFichero, sMsgCopia)
+            If iRetCopia <> 0 Then
+                nRetorno = CShort(iRetCopia)
+                If sErrores <> "" Then sErrores = sErrores & vbCrLf
+                sErrores = sErrores & sMsgCopia
+            End If
+            sMensaje = sErrores
         Next
 
-        ' nRetorno is never changed after being set to 0, so the function returns 0 whenever it
-        ' returns.
+        ' nRetorno holds the code of the last failed copy, or 0 when every copy succeeded.
         Return nRetorno
 
     End Function
@@ -238,6 +258,7 @@ Module Modulo_ListasJugadores
 
             Catch ex As Exception
                 WriteLog("IncluirEstadisticaJugadorListas, err: " & ex.ToString)
+                If objRs2.State <> ADODB.ObjectStateEnum.adStateClosed Then objRs2.Close()
             End Try
 
             ' The inner record set is released each season. A new one is created for the next
@@ -273,6 +294,9 @@ Module Modulo_ListasJugadores
         Dim sSQL As String
         Dim strDemo As String
         Dim sData As String
+        Dim bCompeticionAbierta As Boolean = False
+
+        Try
 
         sSQL = "SELECT Palmares_Jugadores.*, CompeticionesUID.nbCompe, Equipos.nbEquipo, Equipos.idEquipo, CompeticionesUID.idCompeUnico, Palmares_Orden.Orden FROM Palmares_Jugadores, CompeticionesUID, Equipos, Palmares_Orden"
         sSQL = sSQL & " WHERE idTipoProtagonista = 6 AND idProtagonista = " & Trim(CStr(idJugador))
@@ -360,6 +384,7 @@ Module Modulo_ListasJugadores
                     ' current <equipo>.
                     sLinea = sLinea & " id=" & Chr(34) & Trim(objRs.Fields("idCompeUnico").Value) & Chr(34) & ">"
                     streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
+                    bCompeticionAbierta = True
 
                     'Escribo las estadisticas Jugador
 
@@ -387,10 +412,10 @@ Module Modulo_ListasJugadores
                         sLinea = "<est name=" & Chr(34) & "goles encajados" & Chr(34) & " tipo=" & Chr(34) & "equipo" & Chr(34) & " value=" & Chr(34) & Valor & Chr(34) & "></est>"
                         streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
                         ' The team figure for this competition is added to the running team sum
-                        ' used by the Total block. The -1 branch is taken only when the figure is
-                        ' empty and the sum is already below zero. Every team statistic below
-                        ' follows this same rule.
-                        If Valor = "" And strEstEq.NGC < 0 Then strEstEq.NGC = -1 Else strEstEq.NGC = strEstEq.NGC + CInt(Valor)
+                        ' used by the Total block. The -1 branch is taken when the figure is
+                        ' empty or the sum is already below zero. Every team statistic below
+                        ' follows a similar rule.
+                        If Valor = "" Or strEstEq.NGC < 0 Then strEstEq.NGC = -1 Else strEstEq.NGC = strEstEq.NGC + CInt(Valor)
                     Else
 
                         If objRs.Fields("NGF").Value < 0 Then
@@ -404,7 +429,7 @@ Module Modulo_ListasJugadores
                         Valor = GetEstadisticaEquipo(bdTmp, "NGF", objRs.Fields("idEquipo").Value, objRs.Fields("idCompeUnico").Value, iYear)
                         sLinea = "<est name=" & Chr(34) & "goles" & Chr(34) & " tipo=" & Chr(34) & "equipo" & Chr(34) & " value=" & Chr(34) & Valor & Chr(34) & "></est>"
                         streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
-                        If Valor = "" And strEstEq.NGF < 0 Then strEstEq.NGF = -1 Else strEstEq.NGF = strEstEq.NGF + CInt(Valor)
+                        If Valor = "" Or strEstEq.NGF < 0 Then strEstEq.NGF = -1 Else strEstEq.NGF = strEstEq.NGF + CInt(Valor)
                     End If
                     If objRs.Fields("NPJ").Value < 0 Then
                         sLinea = "<est name=" & Chr(34) & "partidos" & Chr(34) & " tipo=" & Chr(34) & "jugador" & Chr(34) & " value=" & Chr(34) & Chr(34) & "></est>" : strEstJg.NPJ = -1
@@ -438,7 +463,7 @@ Module Modulo_ListasJugadores
                     Valor = GetEstadisticaEquipo(bdTmp, "NTA", objRs.Fields("idEquipo").Value, objRs.Fields("idCompeUnico").Value, iYear)
                     sLinea = "<est name=" & Chr(34) & "tarjetas amarillas" & Chr(34) & " tipo=" & Chr(34) & "equipo" & Chr(34) & " value=" & Chr(34) & Valor & Chr(34) & "></est>"
                     streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
-                    If Valor = "" And strEstEq.NTA < 0 Then strEstEq.NTA = -1 Else strEstEq.NTA = strEstEq.NTA + CInt(Valor)
+                    If Valor = "" Or strEstEq.NTA < 0 Then strEstEq.NTA = -1 Else strEstEq.NTA = strEstEq.NTA + CInt(Valor)
 
                     If objRs.Fields("NTR").Value < 0 Then
                         sLinea = "<est name=" & Chr(34) & "tarjetas rojas" & Chr(34) & " tipo=" & Chr(34) & "jugador" & Chr(34) & " value=" & Chr(34) & Chr(34) & "></est>" : strEstJg.NTR = -1
@@ -450,7 +475,7 @@ Module Modulo_ListasJugadores
                     Valor = GetEstadisticaEquipo(bdTmp, "NTR", objRs.Fields("idEquipo").Value, objRs.Fields("idCompeUnico").Value, iYear)
                     sLinea = "<est name=" & Chr(34) & "tarjetas rojas" & Chr(34) & " tipo=" & Chr(34) & "equipo" & Chr(34) & " value=" & Chr(34) & Valor & Chr(34) & "></est>"
                     streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
-                    If Valor = "" And strEstEq.NTR < 0 Then strEstEq.NTR = -1 Else strEstEq.NTR = strEstEq.NTR + CInt(Valor)
+                    If Valor = "" Or strEstEq.NTR < 0 Then strEstEq.NTR = -1 Else strEstEq.NTR = strEstEq.NTR + CInt(Valor)
 
                     ' Goalkeepers get "paradas" here, and everyone else gets "asistencias". This
                     ' mirrors the goals split above.
@@ -465,7 +490,7 @@ Module Modulo_ListasJugadores
                         Valor = GetEstadisticaEquipo(bdTmp, "NPA", objRs.Fields("idEquipo").Value, objRs.Fields("idCompeUnico").Value, iYear)
                         sLinea = "<est name=" & Chr(34) & "paradas" & Chr(34) & " tipo=" & Chr(34) & "equipo" & Chr(34) & " value=" & Chr(34) & Valor & Chr(34) & "></est>"
                         streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
-                        If Valor = "" And strEstEq.NPA < 0 Then strEstEq.NPA = -1 Else strEstEq.NPA = strEstEq.NPA + CInt(Valor)
+                        If Valor = "" Or strEstEq.NPA < 0 Then strEstEq.NPA = -1 Else strEstEq.NPA = strEstEq.NPA + CInt(Valor)
                     Else
                         If objRs.Fields("NAG").Value < 0 Then
                             sLinea = "<est name=" & Chr(34) & "asistencias" & Chr(34) & " tipo=" & Chr(34) & "jugador" & Chr(34) & " value=" & Chr(34) & Chr(34) & "></est>" : strEstJg.NAG = -1
@@ -477,7 +502,7 @@ Module Modulo_ListasJugadores
                         Valor = GetEstadisticaEquipo(bdTmp, "NAG", objRs.Fields("idEquipo").Value, objRs.Fields("idCompeUnico").Value, iYear)
                         sLinea = "<est name=" & Chr(34) & "asistencias" & Chr(34) & " tipo=" & Chr(34) & "equipo" & Chr(34) & " value=" & Chr(34) & Valor & Chr(34) & "></est>"
                         streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
-                        If Valor = "" And strEstEq.NAG < 0 Then strEstEq.NAG = -1 Else strEstEq.NAG = strEstEq.NAG + CInt(Valor)
+                        If Valor = "" Or strEstEq.NAG < 0 Then strEstEq.NAG = -1 Else strEstEq.NAG = strEstEq.NAG + CInt(Valor)
                     End If
 
                     If objRs.Fields("NRT").Value < 0 Then
@@ -490,7 +515,7 @@ Module Modulo_ListasJugadores
                     Valor = GetEstadisticaEquipo(bdTmp, "NRT", objRs.Fields("idEquipo").Value, objRs.Fields("idCompeUnico").Value, iYear)
                     sLinea = "<est name=" & Chr(34) & "remates" & Chr(34) & " tipo=" & Chr(34) & "equipo" & Chr(34) & " value=" & Chr(34) & Valor & Chr(34) & "></est>"
                     streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
-                    If Valor = "" And strEstEq.NRT < 0 Then strEstEq.NRT = -1 Else strEstEq.NRT = strEstEq.NRT + CInt(Valor)
+                    If Valor = "" Or strEstEq.NRT < 0 Then strEstEq.NRT = -1 Else strEstEq.NRT = strEstEq.NRT + CInt(Valor)
 
                     If objRs.Fields("NRP").Value < 0 Then
                         sLinea = "<est name=" & Chr(34) & "remates porteria" & Chr(34) & " tipo=" & Chr(34) & "jugador" & Chr(34) & " value=" & Chr(34) & Chr(34) & "></est>" : strEstJg.NRP = -1
@@ -502,7 +527,7 @@ Module Modulo_ListasJugadores
                     Valor = GetEstadisticaEquipo(bdTmp, "NRP", objRs.Fields("idEquipo").Value, objRs.Fields("idCompeUnico").Value, iYear)
                     sLinea = "<est name=" & Chr(34) & "remates porteria" & Chr(34) & " tipo=" & Chr(34) & "equipo" & Chr(34) & " value=" & Chr(34) & Valor & Chr(34) & "></est>"
                     streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
-                    If Valor = "" And strEstEq.NRP < 0 Then strEstEq.NRP = -1 Else strEstEq.NRP = strEstEq.NRP + CInt(Valor)
+                    If Valor = "" Or strEstEq.NRP < 0 Then strEstEq.NRP = -1 Else strEstEq.NRP = strEstEq.NRP + CInt(Valor)
 
                     If objRs.Fields("NTP").Value < 0 Then
                         sLinea = "<est name=" & Chr(34) & "pases" & Chr(34) & " tipo=" & Chr(34) & "jugador" & Chr(34) & " value=" & Chr(34) & Chr(34) & "></est>" : strEstJg.NTP = -1
@@ -514,7 +539,7 @@ Module Modulo_ListasJugadores
                     Valor = GetEstadisticaEquipo(bdTmp, "NTP", objRs.Fields("idEquipo").Value, objRs.Fields("idCompeUnico").Value, iYear)
                     sLinea = "<est name=" & Chr(34) & "pases" & Chr(34) & " tipo=" & Chr(34) & "equipo" & Chr(34) & " value=" & Chr(34) & Valor & Chr(34) & "></est>"
                     streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
-                    If Valor = "" And strEstEq.NTP < 0 Then strEstEq.NTP = -1 Else strEstEq.NTP = strEstEq.NTP + CInt(Valor)
+                    If Valor = "" Or strEstEq.NTP < 0 Then strEstEq.NTP = -1 Else strEstEq.NTP = strEstEq.NTP + CInt(Valor)
 
                     If objRs.Fields("NPB").Value < 0 Then
                         sLinea = "<est name=" & Chr(34) & "pases buenos" & Chr(34) & " tipo=" & Chr(34) & "jugador" & Chr(34) & " value=" & Chr(34) & Chr(34) & "></est>" : strEstJg.NPB = -1
@@ -526,7 +551,7 @@ Module Modulo_ListasJugadores
                     Valor = GetEstadisticaEquipo(bdTmp, "NPB", objRs.Fields("idEquipo").Value, objRs.Fields("idCompeUnico").Value, iYear)
                     sLinea = "<est name=" & Chr(34) & "pases buenos" & Chr(34) & " tipo=" & Chr(34) & "equipo" & Chr(34) & " value=" & Chr(34) & Valor & Chr(34) & "></est>"
                     streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
-                    If Valor = "" And strEstEq.NPB < 0 Then strEstEq.NPB = -1 Else strEstEq.NPB = strEstEq.NPB + CInt(Valor)
+                    If Valor = "" Or strEstEq.NPB < 0 Then strEstEq.NPB = -1 Else strEstEq.NPB = strEstEq.NPB + CInt(Valor)
 
 
                     If objRs.Fields("NDE").Value < 0 Then
@@ -539,7 +564,7 @@ Module Modulo_ListasJugadores
                     Valor = GetEstadisticaEquipo(bdTmp, "NDE", objRs.Fields("idEquipo").Value, objRs.Fields("idCompeUnico").Value, iYear)
                     sLinea = "<est name=" & Chr(34) & "despejes" & Chr(34) & " tipo=" & Chr(34) & "equipo" & Chr(34) & " value=" & Chr(34) & Valor & Chr(34) & "></est>"
                     streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
-                    If Valor = "" And strEstEq.NDE < 0 Then strEstEq.NDE = -1 Else strEstEq.NDE = strEstEq.NDE + CInt(Valor)
+                    If Valor = "" Or strEstEq.NDE < 0 Then strEstEq.NDE = -1 Else strEstEq.NDE = strEstEq.NDE + CInt(Valor)
 
 
                     If objRs.Fields("NIN").Value < 0 Then
@@ -552,7 +577,7 @@ Module Modulo_ListasJugadores
                     Valor = GetEstadisticaEquipo(bdTmp, "NIN", objRs.Fields("idEquipo").Value, objRs.Fields("idCompeUnico").Value, iYear)
                     sLinea = "<est name=" & Chr(34) & "intercepciones" & Chr(34) & " tipo=" & Chr(34) & "equipo" & Chr(34) & " value=" & Chr(34) & Valor & Chr(34) & "></est>"
                     streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
-                    If Valor = "" And strEstEq.NIN < 0 Then strEstEq.NIN = -1 Else strEstEq.NIN = strEstEq.NIN + CInt(Valor)
+                    If Valor = "" Or strEstEq.NIN < 0 Then strEstEq.NIN = -1 Else strEstEq.NIN = strEstEq.NIN + CInt(Valor)
 
 
                     If objRs.Fields("NFC").Value < 0 Then
@@ -565,7 +590,7 @@ Module Modulo_ListasJugadores
                     Valor = GetEstadisticaEquipo(bdTmp, "NFC", objRs.Fields("idEquipo").Value, objRs.Fields("idCompeUnico").Value, iYear)
                     sLinea = "<est name=" & Chr(34) & "faltas cometidas" & Chr(34) & " tipo=" & Chr(34) & "equipo" & Chr(34) & " value=" & Chr(34) & Valor & Chr(34) & "></est>"
                     streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
-                    If Valor = "" And strEstEq.NFC < 0 Then strEstEq.NFC = -1 Else strEstEq.NFC = strEstEq.NFC + CInt(Valor)
+                    If Valor = "" Or strEstEq.NFC < 0 Then strEstEq.NFC = -1 Else strEstEq.NFC = strEstEq.NFC + CInt(Valor)
 
 
                     If objRs.Fields("NFF").Value < 0 Then
@@ -582,7 +607,7 @@ Module Modulo_ListasJugadores
                     Valor = GetEstadisticaEquipo(bdTmp, "NFF", objRs.Fields("idEquipo").Value, objRs.Fields("idCompeUnico").Value, iYear)
                     sLinea = "<est name=" & Chr(34) & "faltas recibidas" & Chr(34) & " tipo=" & Chr(34) & "equipo" & Chr(34) & " value=" & Chr(34) & Valor & Chr(34) & "></est>"
                     streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
-                    If Valor = "" And strEstEq.NFR < 0 Then strEstEq.NFR = -1 Else strEstEq.NFR = strEstEq.NFR + CInt(Valor)
+                    If Valor = "" Or strEstEq.NFR < 0 Then strEstEq.NFR = -1 Else strEstEq.NFR = strEstEq.NFR + CInt(Valor)
 
 
                     If objRs.Fields("NPC").Value < 0 Then
@@ -595,7 +620,7 @@ Module Modulo_ListasJugadores
                     Valor = GetEstadisticaEquipo(bdTmp, "NPC", objRs.Fields("idEquipo").Value, objRs.Fields("idCompeUnico").Value, iYear)
                     sLinea = "<est name=" & Chr(34) & "penaltis cometidos" & Chr(34) & " tipo=" & Chr(34) & "equipo" & Chr(34) & " value=" & Chr(34) & Valor & Chr(34) & "></est>"
                     streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
-                    If Valor = "" And strEstEq.NPC < 0 Then strEstEq.NPC = -1 Else strEstEq.NPC = strEstEq.NPC + CInt(Valor)
+                    If Valor = "" Or strEstEq.NPC < 0 Then strEstEq.NPC = -1 Else strEstEq.NPC = strEstEq.NPC + CInt(Valor)
 
                     If objRs.Fields("NPF").Value < 0 Then
                         ' The same kind of mismatch applies here. The column NPF goes into
@@ -610,7 +635,7 @@ Module Modulo_ListasJugadores
                     Valor = GetEstadisticaEquipo(bdTmp, "NPF", objRs.Fields("idEquipo").Value, objRs.Fields("idCompeUnico").Value, iYear)
                     sLinea = "<est name=" & Chr(34) & "penaltis recibidos" & Chr(34) & " tipo=" & Chr(34) & "equipo" & Chr(34) & " value=" & Chr(34) & Valor & Chr(34) & "></est>"
                     streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
-                    If Valor = "" And strEstEq.NPR < 0 Then strEstEq.NPR = -1 Else strEstEq.NPR = strEstEq.NPR + CInt(Valor)
+                    If Valor = "" Or strEstEq.NPR < 0 Then strEstEq.NPR = -1 Else strEstEq.NPR = strEstEq.NPR + CInt(Valor)
 
 
                     ' NVC, NVE and NPT have no team line here or in the Total block. strEstEq has
@@ -643,6 +668,7 @@ Module Modulo_ListasJugadores
                     ' the Total block has been written.
                     sLinea = "</competicion>"
                     streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
+                    bCompeticionAbierta = False
 
                 End If
 
@@ -662,6 +688,7 @@ Module Modulo_ListasJugadores
                     If bSwitchEquipo = True Then
                         sLinea = "</equipo>"
                         streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
+                        bSwitchEquipo = False
                     End If
                 End If
 
@@ -749,6 +776,7 @@ Module Modulo_ListasJugadores
                     sLinea = "<competicion descripcion=" & Chr(34) & ANSI_To_UTF8(objRs.Fields("nbCompe").Value) & Chr(34)
                     sLinea = sLinea & " id=" & Chr(34) & Trim(objRs.Fields("idCompeUnico").Value) & Chr(34) & ">"
                     streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
+                    bCompeticionAbierta = True
 
                     'Escribo las estadisticas Jugador
                     '
@@ -767,7 +795,7 @@ Module Modulo_ListasJugadores
                         Valor = GetEstadisticaEquipo(bdTmp, "NGC", objRs.Fields("idEquipo").Value, objRs.Fields("idCompeUnico").Value, iYear)
                         sLinea = "<est name=" & Chr(34) & "goles encajados" & Chr(34) & " tipo=" & Chr(34) & "equipo" & Chr(34) & " value=" & Chr(34) & Valor & Chr(34) & "></est>"
                         streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
-                        If Valor = "" And strEstEq.NGC < 0 Then strEstEq.NGC = -1 Else strEstEq.NGC = strEstEq.NGC + CInt(Valor)
+                        If Valor = "" Or strEstEq.NGC < 0 Then strEstEq.NGC = -1 Else strEstEq.NGC = strEstEq.NGC + CInt(Valor)
                     Else
 
 
@@ -782,7 +810,7 @@ Module Modulo_ListasJugadores
                         Valor = GetEstadisticaEquipo(bdTmp, "NGF", objRs.Fields("idEquipo").Value, objRs.Fields("idCompeUnico").Value, iYear)
                         sLinea = "<est name=" & Chr(34) & "goles" & Chr(34) & " tipo=" & Chr(34) & "equipo" & Chr(34) & " value=" & Chr(34) & Valor & Chr(34) & "></est>"
                         streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
-                        If Valor = "" And strEstEq.NGF < 0 Then strEstEq.NGF = -1 Else strEstEq.NGF = strEstEq.NGF + CInt(Valor)
+                        If Valor = "" Or strEstEq.NGF < 0 Then strEstEq.NGF = -1 Else strEstEq.NGF = strEstEq.NGF + CInt(Valor)
                     End If
 
                     If objRs.Fields("NPJ").Value < 0 Then
@@ -815,7 +843,7 @@ Module Modulo_ListasJugadores
                     Valor = GetEstadisticaEquipo(bdTmp, "NTA", objRs.Fields("idEquipo").Value, objRs.Fields("idCompeUnico").Value, iYear)
                     sLinea = "<est name=" & Chr(34) & "tarjetas amarillas" & Chr(34) & " tipo=" & Chr(34) & "equipo" & Chr(34) & " value=" & Chr(34) & Valor & Chr(34) & "></est>"
                     streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
-                    If Valor = "" And strEstEq.NTA < 0 Then strEstEq.NTA = -1 Else strEstEq.NTA = strEstEq.NTA + CInt(Valor)
+                    If Valor = "" Or strEstEq.NTA < 0 Then strEstEq.NTA = -1 Else strEstEq.NTA = strEstEq.NTA + CInt(Valor)
 
                     If objRs.Fields("NTR").Value < 0 Then
                         sLinea = "<est name=" & Chr(34) & "tarjetas rojas" & Chr(34) & " tipo=" & Chr(34) & "jugador" & Chr(34) & " value=" & Chr(34) & Chr(34) & "></est>" : strEstJg.NTR = -1
@@ -827,7 +855,7 @@ Module Modulo_ListasJugadores
                     Valor = GetEstadisticaEquipo(bdTmp, "NTR", objRs.Fields("idEquipo").Value, objRs.Fields("idCompeUnico").Value, iYear)
                     sLinea = "<est name=" & Chr(34) & "tarjetas rojas" & Chr(34) & " tipo=" & Chr(34) & "equipo" & Chr(34) & " value=" & Chr(34) & Valor & Chr(34) & "></est>"
                     streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
-                    If Valor = "" And strEstEq.NTR < 0 Then strEstEq.NTR = -1 Else strEstEq.NTR = strEstEq.NTR + CInt(Valor)
+                    If Valor = "" Or strEstEq.NTR < 0 Then strEstEq.NTR = -1 Else strEstEq.NTR = strEstEq.NTR + CInt(Valor)
 
                     If idDemarcacion = 1 Then 'portero
                         If objRs.Fields("NPA").Value < 0 Then
@@ -840,7 +868,7 @@ Module Modulo_ListasJugadores
                         Valor = GetEstadisticaEquipo(bdTmp, "NPA", objRs.Fields("idEquipo").Value, objRs.Fields("idCompeUnico").Value, iYear)
                         sLinea = "<est name=" & Chr(34) & "paradas" & Chr(34) & " tipo=" & Chr(34) & "equipo" & Chr(34) & " value=" & Chr(34) & Valor & Chr(34) & "></est>"
                         streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
-                        If Valor = "" And strEstEq.NPA < 0 Then strEstEq.NPA = -1 Else strEstEq.NPA = strEstEq.NPA + CInt(Valor)
+                        If Valor = "" Or strEstEq.NPA < 0 Then strEstEq.NPA = -1 Else strEstEq.NPA = strEstEq.NPA + CInt(Valor)
                     Else
                         If objRs.Fields("NAG").Value < 0 Then
                             sLinea = "<est name=" & Chr(34) & "asistencias" & Chr(34) & " tipo=" & Chr(34) & "jugador" & Chr(34) & " value=" & Chr(34) & Chr(34) & "></est>" : strEstJg.NAG = -1
@@ -852,7 +880,7 @@ Module Modulo_ListasJugadores
                         Valor = GetEstadisticaEquipo(bdTmp, "NAG", objRs.Fields("idEquipo").Value, objRs.Fields("idCompeUnico").Value, iYear)
                         sLinea = "<est name=" & Chr(34) & "asistencias" & Chr(34) & " tipo=" & Chr(34) & "equipo" & Chr(34) & " value=" & Chr(34) & Valor & Chr(34) & "></est>"
                         streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
-                        If Valor = "" And strEstEq.NAG < 0 Then strEstEq.NAG = -1 Else strEstEq.NAG = strEstEq.NAG + CInt(Valor)
+                        If Valor = "" Or strEstEq.NAG < 0 Then strEstEq.NAG = -1 Else strEstEq.NAG = strEstEq.NAG + CInt(Valor)
                     End If
 
                     If objRs.Fields("NRT").Value < 0 Then
@@ -865,7 +893,7 @@ Module Modulo_ListasJugadores
                     Valor = GetEstadisticaEquipo(bdTmp, "NRT", objRs.Fields("idEquipo").Value, objRs.Fields("idCompeUnico").Value, iYear)
                     sLinea = "<est name=" & Chr(34) & "remates" & Chr(34) & " tipo=" & Chr(34) & "equipo" & Chr(34) & " value=" & Chr(34) & Valor & Chr(34) & "></est>"
                     streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
-                    If Valor = "" And strEstEq.NRT < 0 Then strEstEq.NRT = -1 Else strEstEq.NRT = strEstEq.NRT + CInt(Valor)
+                    If Valor = "" Or strEstEq.NRT < 0 Then strEstEq.NRT = -1 Else strEstEq.NRT = strEstEq.NRT + CInt(Valor)
 
                     If (objRs.Fields("NRP").Value < 0) Then
                         sLinea = "<est name=" & Chr(34) & "remates porteria" & Chr(34) & " tipo=" & Chr(34) & "jugador" & Chr(34) & " value=" & Chr(34) & Chr(34) & "></est>"
@@ -878,7 +906,7 @@ Module Modulo_ListasJugadores
                     Valor = GetEstadisticaEquipo(bdTmp, "NRP", objRs.Fields("idEquipo").Value, objRs.Fields("idCompeUnico").Value, iYear)
                     sLinea = "<est name=" & Chr(34) & "remates porteria" & Chr(34) & " tipo=" & Chr(34) & "equipo" & Chr(34) & " value=" & Chr(34) & Valor & Chr(34) & "></est>"
                     streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
-                    If Valor = "" And strEstEq.NRP < 0 Then strEstEq.NRP = -1 Else strEstEq.NRP = strEstEq.NRP + CInt(Valor)
+                    If Valor = "" Or strEstEq.NRP < 0 Then strEstEq.NRP = -1 Else strEstEq.NRP = strEstEq.NRP + CInt(Valor)
 
                     If objRs.Fields("NTP").Value < 0 Then
                         sLinea = "<est name=" & Chr(34) & "pases" & Chr(34) & " tipo=" & Chr(34) & "jugador" & Chr(34) & " value=" & Chr(34) & Chr(34) & "></est>" : strEstJg.NTP = -1
@@ -890,7 +918,7 @@ Module Modulo_ListasJugadores
                     Valor = GetEstadisticaEquipo(bdTmp, "NTP", objRs.Fields("idEquipo").Value, objRs.Fields("idCompeUnico").Value, iYear)
                     sLinea = "<est name=" & Chr(34) & "pases" & Chr(34) & " tipo=" & Chr(34) & "equipo" & Chr(34) & " value=" & Chr(34) & Valor & Chr(34) & "></est>"
                     streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
-                    If Valor = "" And strEstEq.NTP < 0 Then strEstEq.NTP = -1 Else strEstEq.NTP = strEstEq.NTP + CInt(Valor)
+                    If Valor = "" Or strEstEq.NTP < 0 Then strEstEq.NTP = -1 Else strEstEq.NTP = strEstEq.NTP + CInt(Valor)
 
                     If objRs.Fields("NPB").Value < 0 Then
                         sLinea = "<est name=" & Chr(34) & "pases buenos" & Chr(34) & " tipo=" & Chr(34) & "jugador" & Chr(34) & " value=" & Chr(34) & Chr(34) & "></est>" : strEstJg.NPB = -1
@@ -902,7 +930,7 @@ Module Modulo_ListasJugadores
                     Valor = GetEstadisticaEquipo(bdTmp, "NPB", objRs.Fields("idEquipo").Value, objRs.Fields("idCompeUnico").Value, iYear)
                     sLinea = "<est name=" & Chr(34) & "pases buenos" & Chr(34) & " tipo=" & Chr(34) & "equipo" & Chr(34) & " value=" & Chr(34) & Valor & Chr(34) & "></est>"
                     streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
-                    If Valor = "" And strEstEq.NPB < 0 Then strEstEq.NPB = -1 Else strEstEq.NPB = strEstEq.NPB + CInt(Valor)
+                    If Valor = "" Or strEstEq.NPB < 0 Then strEstEq.NPB = -1 Else strEstEq.NPB = strEstEq.NPB + CInt(Valor)
                     If objRs.Fields("NDE").Value < 0 Then
                         sLinea = "<est name=" & Chr(34) & "despejes" & Chr(34) & " tipo=" & Chr(34) & "jugador" & Chr(34) & " value=" & Chr(34) & Chr(34) & "></est>" : strEstJg.NDE = -1
                     Else
@@ -913,7 +941,7 @@ Module Modulo_ListasJugadores
                     Valor = GetEstadisticaEquipo(bdTmp, "NDE", objRs.Fields("idEquipo").Value, objRs.Fields("idCompeUnico").Value, iYear)
                     sLinea = "<est name=" & Chr(34) & "despejes" & Chr(34) & " tipo=" & Chr(34) & "equipo" & Chr(34) & " value=" & Chr(34) & Valor & Chr(34) & "></est>"
                     streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
-                    If Valor = "" And strEstEq.NDE < 0 Then strEstEq.NDE = -1 Else strEstEq.NDE = strEstEq.NDE + CInt(Valor)
+                    If Valor = "" Or strEstEq.NDE < 0 Then strEstEq.NDE = -1 Else strEstEq.NDE = strEstEq.NDE + CInt(Valor)
 
 
                     If objRs.Fields("NIN").Value < 0 Then
@@ -926,7 +954,7 @@ Module Modulo_ListasJugadores
                     Valor = GetEstadisticaEquipo(bdTmp, "NIN", objRs.Fields("idEquipo").Value, objRs.Fields("idCompeUnico").Value, iYear)
                     sLinea = "<est name=" & Chr(34) & "intercepciones" & Chr(34) & " tipo=" & Chr(34) & "equipo" & Chr(34) & " value=" & Chr(34) & Valor & Chr(34) & "></est>"
                     streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
-                    If Valor = "" And strEstEq.NIN < 0 Then strEstEq.NIN = -1 Else strEstEq.NIN = strEstEq.NIN + CInt(Valor)
+                    If Valor = "" Or strEstEq.NIN < 0 Then strEstEq.NIN = -1 Else strEstEq.NIN = strEstEq.NIN + CInt(Valor)
 
 
                     If objRs.Fields("NFC").Value < 0 Then
@@ -939,7 +967,7 @@ Module Modulo_ListasJugadores
                     Valor = GetEstadisticaEquipo(bdTmp, "NFC", objRs.Fields("idEquipo").Value, objRs.Fields("idCompeUnico").Value, iYear)
                     sLinea = "<est name=" & Chr(34) & "faltas cometidas" & Chr(34) & " tipo=" & Chr(34) & "equipo" & Chr(34) & " value=" & Chr(34) & Valor & Chr(34) & "></est>"
                     streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
-                    If Valor = "" And strEstEq.NFC < 0 Then strEstEq.NFC = -1 Else strEstEq.NFC = strEstEq.NFC + CInt(Valor)
+                    If Valor = "" Or strEstEq.NFC < 0 Then strEstEq.NFC = -1 Else strEstEq.NFC = strEstEq.NFC + CInt(Valor)
 
                     If objRs.Fields("NFF").Value < 0 Then
                         ' Same pairing as in the first pass: column NFF goes into accumulator NFR.
@@ -952,7 +980,7 @@ Module Modulo_ListasJugadores
                     Valor = GetEstadisticaEquipo(bdTmp, "NFF", objRs.Fields("idEquipo").Value, objRs.Fields("idCompeUnico").Value, iYear)
                     sLinea = "<est name=" & Chr(34) & "faltas recibidas" & Chr(34) & " tipo=" & Chr(34) & "equipo" & Chr(34) & " value=" & Chr(34) & Valor & Chr(34) & "></est>"
                     streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
-                    If Valor = "" And strEstEq.NFR < 0 Then strEstEq.NFR = -1 Else strEstEq.NFR = strEstEq.NFR + CInt(Valor)
+                    If Valor = "" Or strEstEq.NFR < 0 Then strEstEq.NFR = -1 Else strEstEq.NFR = strEstEq.NFR + CInt(Valor)
 
 
                     If objRs.Fields("NPC").Value < 0 Then
@@ -965,7 +993,7 @@ Module Modulo_ListasJugadores
                     Valor = GetEstadisticaEquipo(bdTmp, "NPC", objRs.Fields("idEquipo").Value, objRs.Fields("idCompeUnico").Value, iYear)
                     sLinea = "<est name=" & Chr(34) & "penaltis cometidos" & Chr(34) & " tipo=" & Chr(34) & "equipo" & Chr(34) & " value=" & Chr(34) & Valor & Chr(34) & "></est>"
                     streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
-                    If Valor = "" And strEstEq.NPC < 0 Then strEstEq.NPC = -1 Else strEstEq.NPC = strEstEq.NPC + CInt(Valor)
+                    If Valor = "" Or strEstEq.NPC < 0 Then strEstEq.NPC = -1 Else strEstEq.NPC = strEstEq.NPC + CInt(Valor)
 
 
                     If objRs.Fields("NPF").Value < 0 Then
@@ -979,7 +1007,7 @@ Module Modulo_ListasJugadores
                     Valor = GetEstadisticaEquipo(bdTmp, "NPF", objRs.Fields("idEquipo").Value, objRs.Fields("idCompeUnico").Value, iYear)
                     sLinea = "<est name=" & Chr(34) & "penaltis recibidos" & Chr(34) & " tipo=" & Chr(34) & "equipo" & Chr(34) & " value=" & Chr(34) & Valor & Chr(34) & "></est>"
                     streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
-                    If Valor = "" And strEstEq.NPR < 0 Then strEstEq.NPR = -1 Else strEstEq.NPR = strEstEq.NPR + CInt(Valor)
+                    If Valor = "" Or strEstEq.NPR < 0 Then strEstEq.NPR = -1 Else strEstEq.NPR = strEstEq.NPR + CInt(Valor)
 
 
                     If objRs.Fields("NVC").Value < 0 Then
@@ -1008,6 +1036,7 @@ Module Modulo_ListasJugadores
 
                     sLinea = "</competicion>"
                     streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
+                    bCompeticionAbierta = False
 
                 End If
 
@@ -1020,6 +1049,7 @@ Module Modulo_ListasJugadores
                     If bSwitchEquipo = True Then
                         sLinea = "</equipo>"
                         streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
+                        bSwitchEquipo = False
                     End If
                 End If
 
@@ -1037,6 +1067,23 @@ Module Modulo_ListasJugadores
             sLinea = "</temporada>"
             streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & sLinea)
         End If
+
+        Catch exc As Exception
+            If bCompeticionAbierta Then
+                streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "</competicion>")
+            End If
+            If bSwitchEquipo Then
+                streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "</equipo>")
+            End If
+            If bPresentado Then
+                streamWriter.WriteLine(Chr(9) & Chr(9) & Chr(9) & Chr(9) & "</temporada>")
+            End If
+            Throw
+        Finally
+            If objRs IsNot Nothing AndAlso objRs.State <> ADODB.ObjectStateEnum.adStateClosed Then
+                objRs.Close()
+            End If
+        End Try
 
     End Sub
 
