@@ -133,7 +133,8 @@ Module Modulos_EstadisticasF30
 
                 Catch ex As Exception
                     WriteLog("ActualizarEstadisticasCompeticionDesdeF30: No se ha podido cargar el archivo: " & szURL & ". Err:" & ex.ToString)
-                    Exit Sub
+                    rsFX.MoveNext()
+                    Continue Do
                 End Try
 
 
@@ -313,6 +314,7 @@ Module Modulos_EstadisticasF30
             Next i
 
             idJugador = GetIdJugadorGs(idJugadorElvitra)
+            If idJugador = 0 Then Continue For
 
             strSQL = "SELECT *  FROM Palmares_Jugadores WHERE idTipoProtagonista = 6"
             strSQL = strSQL & " AND idProtagonista = " & Trim(idJugador)
@@ -443,6 +445,7 @@ Module Modulos_EstadisticasF30
             Next i
         Else
             NumPortEnc = -1
+            strEst.NGC = -1
             strEst.NAG = -1
             strEst.NTA = -1
             strEst.NTR = -1

@@ -92,9 +92,9 @@ Module Mdl_BajarXml
                     XmlFileEv.Load(szFichaFeedXml)
                 Catch ex As Exception
                     MsgBox(" ActualizarEstadisticasCompeticionDesdeF30: No se ha podido cargar el archivo: " & szFichaFeedXml & ". Err:" & ex.ToString, vbCritical, "Atención")
-                    ' A failed download shows the message and ends the whole run, so the remaining
-                    ' teams are not processed.
-                    Return
+                    ' A failed download shows the message and the run goes on with the next team.
+                    rsT.MoveNext()
+                    Continue Do
                 End Try
                 szRutaArchivo = ""
                 Try
@@ -265,6 +265,7 @@ Module Mdl_BajarXml
             Next
             ' Buscamos el id del jugador en el sistema
             idJugadorGs = GetIdJugadorGs(idJugadorElvitra)
+            If idJugadorGs = 0 Then Continue For
             szCadena = "SELECT" & _
                    " *" & _
                    "  FROM Palmares_Jugadores" & _
@@ -416,6 +417,9 @@ Module Mdl_BajarXml
         Else
             ' -1 marks these figures as absent from the feed.
             nPaFutbolista = -1
+            strEst.NPJ = -1
+            strEst.NGF = -1
+            strEst.NGC = -1
             strEst.NAG = -1
             strEst.NTA = -1
             strEst.NTR = -1
