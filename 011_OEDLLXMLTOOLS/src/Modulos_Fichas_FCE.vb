@@ -29,6 +29,9 @@ Module Modulos_Fichas_FCE
 
     Dim dummies() As String
     Dim szNombreFichero As String
+        Dim iRet As Integer
+        Dim sMsgCopia As String = ""
+        Dim sErrores As String = ""
 
         ' Each parameter has the form "KEY=value". The first EQUIPOS entry wins, with its key
         ' matched case-insensitively after trimming. "EQUIPOS=12, 345" gives "12" and " 345",
@@ -50,7 +53,8 @@ Module Modulos_Fichas_FCE
 
         CrearDirectoriosFichas(Datos_DLL.Unidad_Almacen, Datos_DLL.Directorio_Almacen, Datos_Param.iCom)
 
-        ' ArrayEquipos stays Nothing when there is no EQUIPOS entry, and UBound then throws.
+        ' ArrayEquipos stays Nothing when there is no EQUIPOS entry; no file is then written.
+        If ArrayEquipos Is Nothing Then ArrayEquipos = New String() {}
         For item = 0 To UBound(ArrayEquipos)
 
             ' Team ids must be numeric for CInt; 345 gives "FCE_09999_00345.Xml".
@@ -72,6 +76,7 @@ Module Modulos_Fichas_FCE
             ' produce the element nesting. Append is False, so an existing file is overwritten.
             ' Encoding.UTF8 writes a byte order mark before the declaration.
             streamWriter = New System.IO.StreamWriter(szNombreFichero, False, System.Text.Encoding.UTF8)
+            Try
 
             streamWriter.WriteLine("<?xml version=""1.0"" encoding=""UTF-8"" standalone=""yes""?>")
             streamWriter.WriteLine("<MIRARIX>")
@@ -160,16 +165,27 @@ Module Modulos_Fichas_FCE
             streamWriter.Close()
 
             streamWriter = Nothing
+            Finally
+                If streamWriter IsNot Nothing Then
+                    streamWriter.Close()
+                    streamWriter = Nothing
+                End If
+            End Try
 
-            ' The return code is not checked; the loop carries on with the next team.
-            CopiarDirectorioOnline(szNombreFichero, sFichero, sMensaje)
+            ' A failed copy is recorded and the loop carries on with the next team.
+            iRet = CopiarDirectorioOnline(szNombreFichero, sFichero, sMsgCopia)
+            If iRet <> 0 Then
+                resultado = CShort(iRet)
+                If sErrores <> "" Then sErrores = sErrores & vbCrLf
+                sErrores = sErrores & sMsgCopia
+            End If
+            sMensaje = sErrores
 
         Next
 
 
-        ' resultado is never changed, so the function returns 0. Copy failures show only in
-        ' sMensaje. Each CopiarDirectorioOnline call resets sMensaje, so only the last team's
-        ' message remains.
+        ' resultado holds the code of the last failed copy, or 0 when every copy succeeded.
+        ' sMensaje collects the messages of all failed copies.
         FCE_Equipos = resultado
 
     End Function
@@ -213,7 +229,8 @@ Module Modulos_Fichas_FCE
 
     ''' <summary>
     ''' Writes the opening datos_entidad tag with the club data. All joins are inner, so a team
-    ''' missing its coach, stadium, president or country row yields no row and no tag. Errors are
+    ''' missing its coach, stadium, president or country row yields no row, and the tag is then
+    ''' written without attributes. Errors are
     ''' logged, not raised.
     ''' </summary>
     Public Sub WriteDatosEquipo(ByVal bdTmp As ADODB.Connection, idEquipo As Integer)
@@ -221,6 +238,7 @@ Module Modulos_Fichas_FCE
 
         Dim sSQL As String
     Dim oRs As ADODB.Recordset
+        Dim bAbierto As Boolean = False
 
         sSQL = "SELECT Equipos.*, Entrenadores.nbEntrenador, Estadios.nbEstadio, Presidentes.nbPresidente, Paises.nbPais FROM " _
              & "Equipos, Entrenadores, Estadios, Presidentes, Paises WHERE"
@@ -271,6 +289,7 @@ Module Modulos_Fichas_FCE
             End If
             sLinea = sLinea & ">"
             streamWriter.WriteLine(vbTab & vbTab & sLinea)
+            bAbierto = True
 
         End If
         oRs.Close()
@@ -281,6 +300,9 @@ Module Modulos_Fichas_FCE
 
     End Try
     oRs = Nothing
+        If bAbierto = False Then
+            streamWriter.WriteLine(vbTab & vbTab & "<datos_entidad>")
+        End If
 
     End Sub
 
@@ -577,14 +599,14 @@ Module Modulos_Fichas_FCE
 
             oRs.Close()
 
-            sLinea = "</plantilla>"
-            streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & sLinea)
-
         Catch ex As Exception
 
             WriteLog("IncluirPlantilla, err: " & ex.ToString)
 
         End Try
+
+        sLinea = "</plantilla>"
+        streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & sLinea)
         oRs = Nothing
 
     End Sub
@@ -1137,7 +1159,7 @@ Module Modulos_Fichas_FCE
         streamWriter.WriteLine(vbTab & vbTab & vbTab & sLinea)
 
         ' Buscamos las temporadas que ha ganado
-        sSQL = "SELECT DISTINCT PAL.idCompeUnico, abrCompeUnico, UID.incrementoYear, ifnull(Orden,0) as Orden FROM Palmares_Equipos PAL"
+        sSQL = "SELECT PAL.idCompeUnico, abrCompeUnico, UID.incrementoYear, MAX(ifnull(Orden,0)) as Orden FROM Palmares_Equipos PAL"
         sSQL = sSQL & " LEFT OUTER JOIN Palmares_Orden ORD ON  ORD.idCompeUnico = PAL.idCompeUnico"
         sSQL = sSQL & " LEFT OUTER JOIN CompeticionesUID UID ON  UID.idCompeUnico = PAL.idCompeUnico"
         sSQL = sSQL & " WHERE idEquipo = " & Trim$(CStr(idEquipo))
@@ -1146,6 +1168,7 @@ Module Modulos_Fichas_FCE
         sSQL = sSQL & " AND PAL.idDeporte = " & Trim(CStr(Datos_Compe.idDeporte))
         ' ifnull turns a missing Palmares_Orden row into 0, so such competitions are still listed
         ' and sort as order 0 under DESC.
+        sSQL = sSQL & " GROUP BY PAL.idCompeUnico, abrCompeUnico, UID.incrementoYear"
         sSQL = sSQL & " ORDER BY Orden DESC"
 
         oRs = New ADODB.Recordset
