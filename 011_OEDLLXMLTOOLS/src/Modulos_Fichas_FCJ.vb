@@ -13,6 +13,9 @@ Module Modulos_Fichas_FCJ
         Dim iPos As Integer = 0
         Dim iTipoEquipo As Short
         Dim sDir, sNameFile, sSQL As String
+        Dim iRetCopia As Integer
+        Dim sMsgCopia As String = ""
+        Dim sErrores As String = ""
 
         ' The parameters are scanned for the first "EQUIPOS=..." entry. Its value is split on
         ' commas into team ids, and Exit For ignores any later EQUIPOS entry. iNE only records
@@ -50,6 +53,7 @@ Module Modulos_Fichas_FCJ
             iTipoEquipo = GetTipoEquipo(bdMySQL, arrayEquipos(0))
         End If
 
+        If arrayEquipos Is Nothing Then arrayEquipos = New String() {}
         For iCount = 0 To UBound(arrayEquipos)
 
             ' Team ids are zero-padded to five digits. Team 123 gives FCJ_09999_00123.Xml. A
@@ -71,6 +75,7 @@ Module Modulos_Fichas_FCJ
             ' so they may only run between this open and the close below.
             streamWriter = New System.IO.StreamWriter(sDir, False, System.Text.Encoding.UTF8) 'True=Append False=Create 
 
+            Try
             'Estructura XML
             streamWriter.WriteLine("<?xml version=""1.0"" encoding=""UTF-8"" standalone=""yes""?>")
             streamWriter.WriteLine("<MIRARIX>")
@@ -146,12 +151,28 @@ Module Modulos_Fichas_FCJ
             streamWriter.Flush()
             streamWriter.Close()
             streamWriter = Nothing
+            Finally
+                If oRs IsNot Nothing Then
+                    If (oRs.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then oRs.Close()
+                    oRs = Nothing
+                End If
+                If streamWriter IsNot Nothing Then
+                    streamWriter.Close()
+                    streamWriter = Nothing
+                End If
+            End Try
 
             ' The copy runs only after the writer is closed, so the published file is complete.
-            CopiarDirectorioOnline(sDir, sNameFile, sMensaje)
+            iRetCopia = CopiarDirectorioOnline(sDir, sNameFile, sMsgCopia)
+            If iRetCopia <> 0 Then
+                iRet = CShort(iRetCopia)
+                If sErrores <> "" Then sErrores = sErrores & vbCrLf
+                sErrores = sErrores & sMsgCopia
+            End If
+            sMensaje = sErrores
         Next iCount
 
-        ' iRet is never changed after it is set to 0, so the function always returns 0.
+        ' iRet holds the code of the last failed copy, or 0 when every copy succeeded.
         FCE_Jugadores = iRet
     End Function
 
