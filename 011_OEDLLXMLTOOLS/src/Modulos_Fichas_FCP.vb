@@ -67,6 +67,7 @@ Module Modulos_Fichas_FCP
         dblHistorico = oADOHistorico.OpenDatabase(Datos_DLL.Unidad_Servidor, _
                                                  "\Drasara\BasesDatos\", _
                                                  "HistoricoF1", 1)
+        Try
         '
         ' Abrir fichero
         '
@@ -219,12 +220,20 @@ Module Modulos_Fichas_FCP
         '
         ' Copiar el directorio online
         '
-        Call CopiarDirectorioOnline(sFicheroDestinoCom, sFicheroDestinoComAux, sMensaje)
+        FCP_Pilotos = CopiarDirectorioOnline(sFicheroDestinoCom, sFicheroDestinoComAux, sMensaje)
         '
         ' Cerrar bases de datos de históricos
         '
-        dblHistorico.Close()
-        oADOHistorico = Nothing
+        Finally
+            If rs IsNot Nothing AndAlso (rs.State And ObjectStateEnum.adStateOpen) <> 0 Then rs.Close()
+            rs = Nothing
+            If streamWriter IsNot Nothing Then
+                streamWriter.Close()
+                streamWriter = Nothing
+            End If
+            dblHistorico.Close()
+            oADOHistorico = Nothing
+        End Try
 
     End Function
 
@@ -448,14 +457,13 @@ Module Modulos_Fichas_FCP
         While rs.EOF = False
             ' Each qualifying row gets its own temporada element, so a season with two such rows
             ' appears twice.
-            sLinea = "<temporada>"
-            streamWriter.WriteLine(vbTab & vbTab + vbTab + vbTab & sLinea)
             '
             ' 14-08-2013: Cambiamos la manera de sacar estos datos porque los puestos estaban mal
             '
             iTemporada = rs.Fields("Temporada").Value
             sLinea = "<temporada id=" & Chr(34) & Trim(iTemporada) & Chr(34)
-            sLinea = sLinea & " descripcion=" & Chr(34) & Trim(iTemporada) & Chr(34)
+            sLinea = sLinea & " descripcion=" & Chr(34) & Trim(iTemporada) & Chr(34) & ">"
+            streamWriter.WriteLine(vbTab & vbTab + vbTab + vbTab & sLinea)
             sLinea = "<equipo id=" & Chr(34) & Trim(rs.Fields("NidEquipo").Value) & Chr(34)
             sLinea = sLinea & " nombre=" & Chr(34) & ANSI_To_UTF8(Trim(rs.Fields("Equipo").Value)) & Chr(34) & ">"
             streamWriter.WriteLine(vbTab & vbTab + vbTab + vbTab + vbTab & sLinea)
