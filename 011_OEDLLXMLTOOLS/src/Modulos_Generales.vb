@@ -117,6 +117,7 @@ Module Modulos_Generales
             rs.Close()
         Catch ex As Exception
             WriteLog(ex.ToString())
+            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
         End Try
         rs = Nothing
         Sacar_Datos_Competicion_Drasara = bRes
@@ -158,6 +159,7 @@ Module Modulos_Generales
             rs.Close()
         Catch ex As Exception
             WriteLog(ex.ToString())
+            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
         End Try
         rs = Nothing
         Sacar_Datos_Competicion_MySql = bRes
@@ -216,7 +218,7 @@ Module Modulos_Generales
                     salir = True
                 Else
                     'Cortar la frase y continuar buscando
-                    sFrase = Mid(sFrase, pos + Len(szNodosIni(iIn)) + 1)
+                    sFrase = Mid(sFrase, pos + Math.Max(Len(szNodosIni(iIn)), 1))
                     ' The counters are Short, so more than 32767 occurrences of one string
                     ' throws an overflow.
                     iNodosIni(iIn) = iNodosIni(iIn) + 1
@@ -240,7 +242,7 @@ Module Modulos_Generales
                     salir = True
                 Else
                     'Cortar la frase y continuar buscando
-                    sFrase = Mid(sFrase, pos + Len(szNodosFin(iFin)) + 1)
+                    sFrase = Mid(sFrase, pos + Math.Max(Len(szNodosFin(iFin)), 1))
                     iNodosFin(iFin) = iNodosFin(iFin) + 1
                 End If
             End While
