@@ -114,7 +114,7 @@ Public Class FrmAJg1
                     MsgBox(Mensajes(198), MsgBoxStyle.Critical, Mensajes(14))
                     Exit Sub
                 End If
-                If (Not (IsNumeric(TxtSet(0).Text)) Or Not (IsNumeric(TxtSet(1).Text))) Then
+                If (Not (IsNumeric(TxtSet(0).Text)) Or Not (IsNumeric(TxtSet(1).Text)) Or Not (IsNumeric(TxtSet(2).Text)) Or Not (IsNumeric(TxtSet(3).Text))) Then
                     MsgBox(Mensajes(199), MsgBoxStyle.Critical, Mensajes(14))
                     Exit Sub
                 End If
@@ -148,7 +148,7 @@ Public Class FrmAJg1
                     FilaV(0).Item("EstadoSet") = EstadoSet
                     FilaV(0).Item("JuegoLocal") = CInt(Trim(TxtSet(2).Text))
                     FilaV(0).Item("JuegoVisitante") = CInt(Trim(TxtSet(3).Text))
-                    If IsNumeric(Trim(TxtSet(4).Text)) Then
+                    If IsNumeric(Trim(TxtSet(4).Text)) AndAlso CInt(Trim(TxtSet(4).Text)) <> CInt(FilaV(0).Item("TDuracion")) \ 60 Then
                         FilaV(0).Item("TDuracion") = CInt(Trim(TxtSet(4).Text)) * 60
                     End If
                     If EstadoSet = 1 Then
