@@ -128,6 +128,7 @@ Public Class FrmCampo
                     ' Paint, so a repaint erases it.
                     Superficie.DrawLine(Lapiz, e.X, e.Y, e.X + 2, e.Y + 6)
                     Superficie.Dispose()
+                    Lapiz.Dispose()
 
                     ' The origin is mirrored only for the lower half (zones 5 to 8 and 10), so a
                     ' winning shot always starts at x <= 253 in the stored frame, while its result
@@ -277,6 +278,7 @@ Public Class FrmCampo
         End Select
 
         Superficie.Dispose()
+        Lapiz.Dispose()
     End Sub
 
     ''' <summary>
@@ -343,7 +345,7 @@ Public Class FrmCampo
                     If iNTanto Mod 2 <> 0 Then
                         Lapiz.Width = 8
                         Lapiz.Color = Color.Red
-                        Superficie.DrawLine(Lapiz, 120, 501, 120, 507)
+                        Superficie.DrawLine(Lapiz, 122, 501, 122, 507)
                         iZona = 3
                     Else
                         Lapiz.Width = 8
