@@ -1,5 +1,7 @@
 Public Class FrmCorregir
 
+    Private blnErrorActualizando As Boolean
+
     Private Sub FrmCorregir_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Inicializa el Formulario
         CenterToParent()
@@ -269,6 +271,7 @@ Public Class FrmCorregir
         If strMsg = "" Then
             ' Actualiza la BD con las Estadisticas
             ActualizarEstadisticas(cbSet.SelectedItem.indice)
+            If blnErrorActualizando Then Exit Sub
 
             ' Calcula las estadisiticas totales
             ActualizarTotales()
@@ -276,8 +279,7 @@ Public Class FrmCorregir
             ' genera los ficheros y su visualizaacion html
             GenerarArhivosXml()
 
-            ' This also appears after a failed save, because ActualizarEstadisticas catches and
-            ' reports its own errors, so execution continues here.
+            ' Only reached when ActualizarEstadisticas reported no error.
             MsgBox("Estadisticas actualizadas", vbInformation, "Atención")
             Me.Close()
         Else
@@ -366,6 +368,7 @@ Public Class FrmCorregir
         Dim i As Short
         Dim indice As Integer
 
+        blnErrorActualizando = False
 
         Try
 
@@ -429,6 +432,7 @@ Public Class FrmCorregir
         Catch ex As Exception
             ' Values assigned before the failure stay in the DataTable. They are not rolled back.
             MsgBox("Error actualizando estadisticas. ERR: " & ex.ToString, vbCritical, "Atención")
+            blnErrorActualizando = True
 
 
         End Try
