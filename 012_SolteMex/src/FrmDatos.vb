@@ -342,9 +342,8 @@ Public Class FrmDatos
             End If
         Next
 
-        ' Returns when the checked shot is already stored, which happens on the repeat
-        ' CheckedChanged of one click.
-        If strEvento.TGolpe = Golpe Then Exit Sub
+        ' Returns on the CheckedChanged of the button being cleared, so each click is taken once.
+        If Not CType(sender, RadioButton).Checked Then Exit Sub
         strEvento.TGolpe = Golpe
 
         iFormatoProcedencia = 337
@@ -409,7 +408,7 @@ Public Class FrmDatos
                 Exit For
             End If
         Next
-        If strEvento.RTanto = AResultado Then Exit Sub
+        If Not CType(sender, RadioButton).Checked Then Exit Sub
         strEvento.RTanto = AResultado
         iFormatoProcedencia = 337
         Frame4.Visible = False
@@ -520,6 +519,7 @@ Public Class FrmDatos
             ' Only entries 1..iLoaded2 exist. A count of 0 means nothing was built.
             For i = 1 To iLoaded2
                 Frame2.Controls.Remove(Option2(i))
+                Option2(i).Dispose()
                 Option2(i) = Nothing
             Next i
             Frame2.Controls.Clear()
@@ -534,6 +534,7 @@ Public Class FrmDatos
             Dim i As Integer
             For i = 1 To iLoaded4
                 Frame4.Controls.Remove(Option4(i))
+                Option4(i).Dispose()
                 Option4(i) = Nothing
             Next i
             Frame4.Controls.Clear()
@@ -550,6 +551,7 @@ Public Class FrmDatos
             Dim i As Integer
             For i = 1 To iLoaded5
                 Frame5.Controls.Remove(Option5(i))
+                Option5(i).Dispose()
                 Option5(i) = Nothing
             Next i
             Frame5.Controls.Clear()
@@ -567,6 +569,7 @@ Public Class FrmDatos
             Dim i As Integer
             For i = 1 To iLoaded6
                 Frame6.Controls.Remove(Option6(i))
+                Option6(i).Dispose()
                 Option6(i) = Nothing
             Next i
             Frame6.Controls.Clear()
