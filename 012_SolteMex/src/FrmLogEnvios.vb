@@ -14,11 +14,13 @@ Public Class FrmLogEnvios
             Dim sFile As String
             ' Dir with a pattern starts the search; each Dir() without arguments returns the next
             ' match, and "" ends it.
-            sFile = Dir(DiscoBase & "\drasara\log\SolteMex*.log", FileAttribute.Normal)
-            Do Until sFile = ""
-                List1.Items.Add(New ELista(sFile, 0, "0"))
-                sFile = Dir()
-            Loop
+            If List1.Items.Count = 0 Then
+                sFile = Dir(DiscoBase & "\drasara\log\SolteMex*.log", FileAttribute.Normal)
+                Do Until sFile = ""
+                    List1.Items.Add(New ELista(sFile, 0, "0"))
+                    sFile = Dir()
+                Loop
+            End If
 
         End If
 
@@ -42,6 +44,7 @@ Public Class FrmLogEnvios
 
         CFecha = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) & "_" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) & "_" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
 
+        bActivateLog = True
         List1.Visible = False
         RichTextBox1.Visible = True
         RichTextBox1.Enabled = True
