@@ -527,7 +527,7 @@ Public Class FrmPartido
             Frame1.Enabled = True
             Frame3.Enabled = True
         End If
-        MnSalir.Enabled = True
+        MnSalir.Enabled = bDetenido
     End Sub
 
     Private Sub MnSalir_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MnSalir.Click
@@ -857,7 +857,11 @@ Public Class FrmPartido
 
         LstJugadores(strServicio.iCodLV - 1).BackColor = Color.GreenYellow
         LstJugadores(EquipoContrario(strServicio.iCodLV) - 1).BackColor = Color.White
-        LbSaque.Text = Mensajes(145) & " " & strServicio.NbJug
+        If TipoJuego = 2 Then
+            LbSaque.Text = Mensajes(209) & " " & strServicio.NbJug
+        Else
+            LbSaque.Text = Mensajes(145) & " " & strServicio.NbJug
+        End If
 
         If TipoEnvio <> 1 Then
             LbOk.Text = "OK: " & Trim(NCopias(1))
@@ -1096,6 +1100,7 @@ Public Class FrmPartido
 
         If TipoEnvio = 1 Then
 
+            NumeroFicherosAEnviar = 0
             If ElvitraFormat = 1 Then
                 NumeroFicherosAEnviar = NumeroFicherosAEnviar + 1
             End If
