@@ -373,6 +373,8 @@ SalirSub:
         ' Cleared here because CargarPartidosFechas only appends dates not yet listed.
         CbFechas.Items.Clear()
         If Not My.Computer.FileSystem.FileExists(DiscoBase & "\Drasara\Directo\" & szArchivo) Then
+            List1.Items.Clear()
+            XmlCalendario = Nothing
             MsgBox(Mensajes(32), MsgBoxStyle.Critical, Mensajes(14))
         Else
             XmlCalendario = New XmlDocument()
