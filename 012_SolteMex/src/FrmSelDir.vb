@@ -293,6 +293,7 @@ Public Class FrmSelDir
                             Try
                                 My.Computer.FileSystem.CreateDirectory(DirectorioOnline)
                             Catch ex As Exception
+                                MsgBox(Globales.Mensajes(48) & " " & DirectorioOnline, vbExclamation, Globales.Mensajes(14))
                                 bTransmisionOnLine = False
                                 ' Exit Select skips Me.Close, so the dialog stays open with
                                 ' transmission off. The carousel settings below are left
