@@ -23,13 +23,19 @@ Public Class FrmTexto
         End If
         Me.Frame3.Text = Mensajes(138)
         If Globales.TipoPartido = 2 Then
-            LbJugador(0).Width = LbJugador(0).Width + 2500
-            LbJugador(1).Width = LbJugador(1).Width + 2500
+            ' The offset is 2500 twips (1440 per inch), converted to pixels for this screen.
+            Dim Desplaz As Integer
+            Using g As System.Drawing.Graphics = Me.CreateGraphics()
+                Desplaz = CInt(2500 * g.DpiX / 1440)
+            End Using
+            LbJugador(0).Width = LbJugador(0).Width + Desplaz
+            LbJugador(1).Width = LbJugador(1).Width + Desplaz
             For i = 0 To 9
-                LbSet(i).Left = LbSet(i).Left + 2500
+                LbSet(i).Left = LbSet(i).Left + Desplaz
             Next
-            LbJuego(0).Left = LbJuego(0).Left + 2500
-            LbJuego(1).Left = LbJuego(1).Left + 2500
+            LbJuego(0).Left = LbJuego(0).Left + Desplaz
+            LbJuego(1).Left = LbJuego(1).Left + Desplaz
+            Frame3.Width = Frame3.Width + Desplaz
         End If
         LbJugador(0).Text = strEquipos(0).Nombre
         LbJugador(1).Text = strEquipos(1).Nombre
