@@ -536,8 +536,9 @@ Public Class FrmTipoPartido
                             ' This changes the rows of the in-memory Alineacion table.
                             rwAux(j).Item("OrdenServicio") = 0
                         Next
+                        CheckIfServiciosBienDefinidos = False
                         NOrden = 1
-                        Label1.Text = Mensajes(140 + NOrden)
+                        Label1.Text = Mensajes(139 + NOrden)
                         ListarJugadoresServicio()
                     End If
             End Select
