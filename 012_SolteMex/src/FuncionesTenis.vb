@@ -287,7 +287,7 @@ Module FuncionesTenis
                 strMarcador(iCtr).Visitante = QRows(iFila).Item("Visitante")
                 strMarcador(iCtr).JuegoLocal = QRows(iFila).Item("JuegoLocal")
                 strMarcador(iCtr).JuegoVisitante = QRows(iFila).Item("JuegoVisitante")
-                strMarcador(iCtr).JuegoVisitante = QRows(iFila).Item("Tanto")
+                strMarcador(iCtr).NTanto = QRows(iFila).Item("Tanto")
                 ' Both fields take the stored duration. TJugado is then added to new elapsed time
                 ' in ActualizarMarcadorEnBD, so a reloaded match keeps counting from where it
                 ' stopped.
@@ -1180,7 +1180,7 @@ Module FuncionesTenis
 
         'Si venimos de atendido y hemos puesto un nuevo marcador,
         'cambiamos el equ sirviendo a partir de ese momento
-        If CurrentSet > 1 And strMarcador(CurrentSet - 1).Local = 0 And strMarcador(CurrentSet - 1).Visitante = 0 And strMarcador(CurrentSet - 1).JuegoLocal = 0 And strMarcador(CurrentSet - 1).JuegoVisitante = 0 Then
+        If CurrentSet > 1 AndAlso strMarcador(CurrentSet - 1).Local = 0 AndAlso strMarcador(CurrentSet - 1).Visitante = 0 AndAlso strMarcador(CurrentSet - 1).JuegoLocal = 0 AndAlso strMarcador(CurrentSet - 1).JuegoVisitante = 0 Then
             iSetGuardado = CurrentSet - 2
         Else
             iSetGuardado = CurrentSet - 1
