@@ -49,10 +49,15 @@ Module Funciones_Xml
             streamWriter.Close()
             streamWriter = Nothing
         Catch ex As Exception
-            ' A failure is only logged; the copy or remote queue below still runs with whatever
-            ' file is on disk.
+            ' A failure is logged, the writer is closed and the copy or remote queue below is
+            ' skipped.
             sMsg = "ERROR: GenerarPeliculaXml: No se puede abrir el archivo XML:" & ArchivoXml & ex.ToString
             WriteLog(sMsg)
+            If streamWriter IsNot Nothing Then
+                streamWriter.Close()
+                streamWriter = Nothing
+            End If
+            Exit Sub
         End Try
         ' Copiamos el archivo xml de la pelicula en el directorioOnLine
         If bTransmisionOnLine Then
@@ -442,17 +447,17 @@ Module Funciones_Xml
             Else
                 sMsg = sMsg & "Gr=" & Chr(34) & Chr(34) & " "
             End If
-            If IsDBNull(oRows(0).Item("Fecha")) Or Trim(oRows(0).Item("Fecha")) = "" Then
+            If IsDBNull(oRows(0).Item("Fecha")) OrElse Trim(oRows(0).Item("Fecha")) = "" Then
                 sMsg = sMsg & "FEC=" & Chr(34) & Chr(34) & " "
             Else
                 sMsg = sMsg & "FEC=" & Chr(34) & Trim(oRows(0).Item("Fecha")) & Chr(34) & " "
             End If
-            If IsDBNull(oRows(0).Item("Hora")) Or Trim(oRows(0).Item("Hora")) = "" Then
+            If IsDBNull(oRows(0).Item("Hora")) OrElse Trim(oRows(0).Item("Hora")) = "" Then
                 sMsg = sMsg & "HOR=" & Chr(34) & Chr(34) & " "
             Else
                 sMsg = sMsg & "HOR=" & Chr(34) & Trim(oRows(0).Item("Hora")) & Chr(34) & " "
             End If
-            If IsDBNull(oRows(0).Item("HRI")) Or Trim(oRows(0).Item("HRI")) = "" Then
+            If IsDBNull(oRows(0).Item("HRI")) OrElse Trim(oRows(0).Item("HRI")) = "" Then
                 sMsg = sMsg & "HRI=" & Chr(34) & Chr(34) & " "
             Else
                 ' HRI is split into its first two characters and the next two: "1930" becomes
@@ -498,9 +503,14 @@ Module Funciones_Xml
         strDatosEnvio.SiglasServicio = "POB"
         strDatosEnvio.nbServicio = sFileXml
         strDatosEnvio.SiglasServicioEnHeader = "POB"
+        If oRows.Count = 0 Then Exit Sub
         strDatosEnvio.idCompe = oRows(0).Item("CodCompeticion") 'Codigo de competicion
-        strDatosEnvio.idCompeUnico = Trim(oRows(0).Item("idUnico"))  'Codigo competicon unico
-        strDatosEnvio.idTemp = Trim(oRows(0).Item("Temporada")) 'Temporada
+        Try
+            strDatosEnvio.idCompeUnico = Trim(oRows(0).Item("idUnico"))  'Codigo competicon unico
+            strDatosEnvio.idTemp = Trim(oRows(0).Item("Temporada")) 'Temporada
+        Catch ex As Exception
+            ' Se mantienen los valores de ResetStrArchivoEnviar
+        End Try
         strDatosEnvio.idDep = Trim(oRows(0).Item("IdDeporte")) 'Codigo del deporte
         strDatosEnvio.idLoc = 0 'Local
         strDatosEnvio.idVis = 0 'Visitante
