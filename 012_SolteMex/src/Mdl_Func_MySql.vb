@@ -36,6 +36,7 @@ Module Mdl_Func_MySql
             Rst1 = Nothing
 
         Catch ex As Exception
+            If Rst1 IsNot Nothing AndAlso Rst1.State <> ADODB.ObjectStateEnum.adStateClosed Then Rst1.Close()
             MsgBox("Error tratando de listar competiciones: " & ex.ToString, MsgBoxStyle.Critical, Mensajes(14))
         End Try
 
@@ -78,6 +79,7 @@ Module Mdl_Func_MySql
 
         Catch ex As Exception
 
+            If Rst1 IsNot Nothing AndAlso Rst1.State <> ADODB.ObjectStateEnum.adStateClosed Then Rst1.Close()
             MsgBox("Error tratando de listar los partidos de la competición seleccionada" & _
                    " de la fecha " & szFecha & ", ERR: " & ex.ToString, MsgBoxStyle.Critical, _
                    Mensajes(14))
@@ -132,6 +134,7 @@ Module Mdl_Func_MySql
 
         Catch ex As Exception
 
+            If Rst1 IsNot Nothing AndAlso Rst1.State <> ADODB.ObjectStateEnum.adStateClosed Then Rst1.Close()
             MsgBox("Error tratando de listar los partidos de la competición seleccionada" & _
                     " de la fecha " & szFecha & ", ERR: " & ex.ToString, MsgBoxStyle.Critical, _
                     Mensajes(14))
@@ -251,6 +254,7 @@ Module Mdl_Func_MySql
 
         Catch ex As Exception
 
+            If Rst1 IsNot Nothing AndAlso Rst1.State <> ADODB.ObjectStateEnum.adStateClosed Then Rst1.Close()
             MsgBox("Error accediendo a los datos de partido en calendario: " & _
                    ex.ToString, MsgBoxStyle.Critical, Mensajes(14))
 
@@ -288,6 +292,7 @@ Module Mdl_Func_MySql
             Rst1 = Nothing
 
         Catch ex As Exception
+            If Rst1 IsNot Nothing AndAlso Rst1.State <> ADODB.ObjectStateEnum.adStateClosed Then Rst1.Close()
 
         End Try
 
@@ -313,11 +318,12 @@ Module Mdl_Func_MySql
         SzSel = SzSel & "   AND idTv        = " & idTV.ToString
 
         rsAux = New ADODB.Recordset
-        ' There is no Try here, so a query error goes to the caller; inside
+        ' Nothing is caught here, so a query error goes to the caller; inside
         ' RellenarDatosPartidoFromMySql it lands in that method's Catch and bEncontrado stays
         ' False.
         rsAux.Open(SzSel, bdMySql, ADODB.CursorTypeEnum.adOpenUnspecified, ADODB.LockTypeEnum.adLockUnspecified)
 
+        Try
         If Not rsAux.EOF Then
             ' This drops the first and last character of the stored list, so "(12,40)" becomes
             ' "12,40".
@@ -327,7 +333,9 @@ Module Mdl_Func_MySql
             CadTV = "0"
         End If
 
-        rsAux.Close()
+        Finally
+            rsAux.Close()
+        End Try
         rsAux = Nothing
         Get_CTVS = CadTV
 
