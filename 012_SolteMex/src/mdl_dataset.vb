@@ -335,6 +335,7 @@ Module Mdl_DataSet
         ' Uses file number 10 for the whole call, so that number must not already be open
         ' elsewhere.
         FileOpen(10, NbArchivo, OpenMode.Output)
+        Try
 
         ' The named table must exist in ds1.
         t1 = ds1.Tables.Item(szTable)
@@ -355,7 +356,9 @@ Module Mdl_DataSet
             Next
             PrintLine(10, Linea)
         Next
-        FileClose(10)
+        Finally
+            FileClose(10)
+        End Try
     End Sub
 
     ''' <summary>
@@ -397,8 +400,9 @@ Module Mdl_DataSet
     ''' </summary>
     Public Sub ActualizarFechaActualizacion()
         Try
-            Dim FechaUltActualizacion As String = String.Format("{0:0000}", My.Computer.Clock.GmtTime.Year)
-            FechaUltActualizacion = FechaUltActualizacion + String.Format("{0:00}", My.Computer.Clock.GmtTime.Month) + String.Format("{0:00}", My.Computer.Clock.GmtTime.Day) + String.Format("{0:00}", My.Computer.Clock.GmtTime.Hour) + String.Format("{0:00}", My.Computer.Clock.GmtTime.Minute) + String.Format("{0:00}", My.Computer.Clock.GmtTime.Second)
+            Dim Ahora As DateTime = My.Computer.Clock.GmtTime
+            Dim FechaUltActualizacion As String = String.Format("{0:0000}", Ahora.Year)
+            FechaUltActualizacion = FechaUltActualizacion + String.Format("{0:00}", Ahora.Month) + String.Format("{0:00}", Ahora.Day) + String.Format("{0:00}", Ahora.Hour) + String.Format("{0:00}", Ahora.Minute) + String.Format("{0:00}", Ahora.Second)
 
             Dim DsRows() As DataRow
             Dim dt As DataTable = DsBaseDatos.Tables.Item("DatosGenerales")

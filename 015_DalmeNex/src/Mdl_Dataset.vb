@@ -742,6 +742,7 @@ Module Mdl_Dataset
         ' File number 10 is fixed. A second dump cannot run while this one holds the number open.
         ' OpenMode.Output empties an existing file before writing.
         FileOpen(10, NombreFichero, OpenMode.Output)
+        Try
 
 
         wTable = ds1.Tables(szTable)
@@ -779,7 +780,9 @@ Module Mdl_Dataset
         Next i
         '
         '
-        FileClose(10)
+        Finally
+            FileClose(10)
+        End Try
     End Sub
     ''' <summary>
     ''' Gives every column of a row a starting value: "" for String columns and 0 for all others.
@@ -834,12 +837,13 @@ Module Mdl_Dataset
             ' The year is padded to four digits and every other field to two. For example, month 3
             ' becomes "03" and hour 7 becomes "07". GmtTime.Hour runs 0 to 23, so the value is on
             ' a 24-hour clock and needs no AM/PM part.
-            szFecha = String.Format("{0:0000}", My.Computer.Clock.GmtTime.Year())
-            szFecha = szFecha & String.Format("{0:00}", My.Computer.Clock.GmtTime.Month())
-            szFecha = szFecha & String.Format("{0:00}", My.Computer.Clock.GmtTime.Day())
-            szFecha = szFecha & String.Format("{0:00}", My.Computer.Clock.GmtTime.Hour())
-            szFecha = szFecha & String.Format("{0:00}", My.Computer.Clock.GmtTime.Minute())
-            szFecha = szFecha & String.Format("{0:00}", My.Computer.Clock.GmtTime.Second())
+            Dim Ahora As DateTime = My.Computer.Clock.GmtTime
+            szFecha = String.Format("{0:0000}", Ahora.Year())
+            szFecha = szFecha & String.Format("{0:00}", Ahora.Month())
+            szFecha = szFecha & String.Format("{0:00}", Ahora.Day())
+            szFecha = szFecha & String.Format("{0:00}", Ahora.Hour())
+            szFecha = szFecha & String.Format("{0:00}", Ahora.Minute())
+            szFecha = szFecha & String.Format("{0:00}", Ahora.Second())
             '
             Dim wTable As DataTable
             Dim szFiltro As String
