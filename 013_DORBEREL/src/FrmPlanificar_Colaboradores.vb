@@ -376,8 +376,8 @@ Public Class FrmPlanificar_Colaboradores
         frmPlan_MDI.dgvPla.Item("Observaciones", iRow).Value = Trim(txt_Obs.Text)
         frmPlan_MDI.dgvPla.Item("Km", iRow).Value = Trim(txt_Km.Text)
 
-        frmPlan_MDI.dgvPla.Item("Estado", iRowPla).Style.BackColor = ColorTranslator.FromHtml("#FFFF00")
-        frmPlan_MDI.dgvPla.Item("nbColaborador", iRowPla).Style.ForeColor = Color.DarkBlue
+        frmPlan_MDI.dgvPla.Item("Estado", iRow).Style.BackColor = ColorTranslator.FromHtml("#FFFF00")
+        frmPlan_MDI.dgvPla.Item("nbColaborador", iRow).Style.ForeColor = Color.DarkBlue
 
     End Sub
 
@@ -388,6 +388,7 @@ Public Class FrmPlanificar_Colaboradores
         sql += " WHERE idPlanificacion = " + Trim(CStr(iNew_IdPlan))
         Dim rs As New Recordset
         rs.Open(sql, bdMySQLWriter, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        Try
 
         If rs.EOF = True Then
             rs.AddNew()
@@ -462,6 +463,9 @@ Public Class FrmPlanificar_Colaboradores
         rs.Fields("porIRPF").Value = 15
 
         rs.Update()
+        Finally
+            rs.Close()
+        End Try
 
         frmPlan_MDI.dgvPla.Item("idPlanificacion", iRow).Value = Trim(iNew_IdPlan)
         frmPlan_MDI.dgvPla.Item("idEstado", iRow).Value = 1
@@ -471,7 +475,7 @@ Public Class FrmPlanificar_Colaboradores
         frmPlan_MDI.dgvPla.Item("Observaciones", iRow).Value = Trim(txt_Obs.Text)
         frmPlan_MDI.dgvPla.Item("Km", iRow).Value = Trim(txt_Km.Text)
 
-        frmPlan_MDI.dgvPla.Item("nbColaborador", iRowPla).Style.ForeColor = Color.DarkBlue
+        frmPlan_MDI.dgvPla.Item("nbColaborador", iRow).Style.ForeColor = Color.DarkBlue
 
     End Sub
 
