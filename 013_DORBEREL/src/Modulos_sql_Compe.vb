@@ -247,6 +247,7 @@ Module Modulos_sql_Compe
             connection.Close()
             connection = Nothing
         Catch exp
+            connection.Close()
             MessageBox.Show(exp.Message)
             Exit Sub
         End Try
