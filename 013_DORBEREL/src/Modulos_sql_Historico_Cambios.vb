@@ -27,7 +27,7 @@ Module Modulos_sql_Historico_Cambios
                         'Si lo son numéricos y el valor es el mismo, pero con diferente formato, no debería considerarse como cambio.
                         'El formato leído del DataGrid es el que está en Windows según la variable "Dim ci As System.Globalization.CultureInfo" declarada como Public en el módulo Modulo_Comunes.vb
                         'El formato siempre será el de una salida, del datatype String.
-                        If Trim(DataGrid.Item(j, iRow).Value) = Trim(rsTmp.Fields(i).Value) Then Exit For
+                        If Trim(Convert.ToString(DataGrid.Item(j, iRow).Value)) = Trim(rsTmp.Fields(i).Value) Then Exit For
                         'Si se llega aquí existen diferencias entre lo del DataGrid y lo contenido en rsTmp
                         bCambios = True
                         Select Case rsTmp.Fields(i).Type 'El tipo de datatype que tiene el campo de la recordset que se está comparando con el grid
@@ -36,7 +36,7 @@ Module Modulos_sql_Historico_Cambios
                             Case DataTypeEnum.adChar, DataTypeEnum.adVarChar, DataTypeEnum.adVarWChar, DataTypeEnum.adWChar
                                 ' For text fields, a blank grid cell is not logged, so clearing a
                                 ' text value leaves no history entry.
-                                If Trim(DataGrid.Item(j, iRow).Value) = "" Then bCambios = False
+                                If Trim(Convert.ToString(DataGrid.Item(j, iRow).Value)) = "" Then bCambios = False
                         End Select
                         If bCambios Then
                             rsHC.AddNew()
@@ -46,7 +46,7 @@ Module Modulos_sql_Historico_Cambios
                             ' The date is sFechaHoy, a dash, then the local time as HHmm without
                             ' seconds. For example, 9:05 gives "-0905".
                             rsHC.Fields("Fecha").Value = sFechaHoy & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute)
-                            rsHC.Fields("Valor").Value = Trim(DataGrid.Item(j, iRow).Value)
+                            rsHC.Fields("Valor").Value = Trim(Convert.ToString(DataGrid.Item(j, iRow).Value))
                             ' Usr is stored as "user-machine".
                             rsHC.Fields("Usr").Value = Trim(Nid_Usuario) & "-" & Trim(Maquina)
                             rsHC.Update()
@@ -162,13 +162,13 @@ Module Modulos_sql_Historico_Cambios
 
         For i = 0 To rsOri.Fields.Count - 1
             ' The comparison ignores case and outer spaces, so "abc" and " ABC" count as equal.
-            If UCase(Trim(CStr(rsOri.Fields(i).Value))) <> UCase(Trim(CStr(rsDes(i, 0)))) Then
+            If UCase(Trim(Convert.ToString(rsOri.Fields(i).Value))) <> UCase(Trim(Convert.ToString(rsDes(i, 0)))) Then
                 rsHC.AddNew()
                 rsHC.Fields("Tabla").Value = sTabla
                 rsHC.Fields("idxTabla").Value = Trim(sIdxTabla)
                 rsHC.Fields("Campo").Value = Trim(rsOri.Fields(i).Name)
                 rsHC.Fields("Fecha").Value = sFechaHoy & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute)
-                rsHC.Fields("Valor").Value = Trim(rsDes(i, 0))
+                rsHC.Fields("Valor").Value = Trim(Convert.ToString(rsDes(i, 0)))
                 rsHC.Fields("Usr").Value = Nid_Usuario & "-" & Maquina
                 ' Query stores the SQL that rsOri was opened with.
                 rsHC.Fields("Query").Value = Trim(rsOri.Source)

@@ -12,12 +12,12 @@ Module Modulos_sql_Historico_Cambios
         For contador_columnas As Int16 = 0 To DataGrid.ColumnCount - 1
             For columnas_tables As Int16 = 0 To wRow.Table.Columns.Count - 1
                 If DataGrid.Columns(contador_columnas).Name = wRow.Table.Columns(columnas_tables).ColumnName Then
-                    If Trim(DataGrid.Item(contador_columnas, iRow).Value) <> Trim(wRow.Item(columnas_tables)) Then
+                    If Trim(Convert.ToString(DataGrid.Item(contador_columnas, iRow).Value)) <> Trim(Convert.ToString(wRow.Item(columnas_tables))) Then
                         wActualizar = True
                         ' A string column cleared to blank in the grid is not logged. Non-string
                         ' columns are logged even when blank.
                         If wRow.Table.Columns(columnas_tables).DataType = Type.GetType("System.String") Then
-                            If Trim(DataGrid.Item(contador_columnas, iRow).Value) = "" Then
+                            If Trim(Convert.ToString(DataGrid.Item(contador_columnas, iRow).Value)) = "" Then
                                 wActualizar = False
                             End If
                         End If
@@ -36,7 +36,7 @@ Module Modulos_sql_Historico_Cambios
                             ' Fecha is sFechaHoy, a dash, then the hour and minute as two digits
                             ' each, so 9:05 gives "-0905" after the date.
                             sSql = sSql & "," & "'" & sFechaHoy & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) & "'"
-                            sSql = sSql & "," & "'" & FormatMysqlText(Trim(DataGrid.Item(contador_columnas, iRow).Value)) & "'"
+                            sSql = sSql & "," & "'" & FormatMysqlText(Trim(Convert.ToString(DataGrid.Item(contador_columnas, iRow).Value))) & "'"
                             ' Usr holds the user id and the machine joined by a dash.
                             sSql = sSql & "," & "'" & FormatMysqlText(Trim(Nid_Usuario)) & "-" & FormatMysqlText(Trim(Maquina)) & "'"
                             sSql = sSql & ")"
@@ -136,7 +136,7 @@ Module Modulos_sql_Historico_Cambios
         For contador_de_columnas As Int16 = 0 To wRowOri.Table.Columns.Count - 1
             ' The comparison ignores case and surrounding spaces, so a change only in letter case
             ' is not logged.
-            If UCase(Trim(wRowOri.Item(contador_de_columnas))) <> UCase(Trim(rsDes(contador_de_columnas, 0))) Then
+            If UCase(Trim(Convert.ToString(wRowOri.Item(contador_de_columnas)))) <> UCase(Trim(Convert.ToString(rsDes(contador_de_columnas, 0)))) Then
                 sSql = "INSERT INTO HistoricoCambios ("
                 sSql = sSql & "Tabla"
                 sSql = sSql & ",idxTabla"
@@ -150,7 +150,7 @@ Module Modulos_sql_Historico_Cambios
                 sSql = sSql & "," & "'" & FormatMysqlText(Trim(idxTablaVal)) & "'"
                 sSql = sSql & "," & "'" & FormatMysqlText(Trim(wRowOri.Table.Columns(contador_de_columnas).ColumnName)) & "'"
                 sSql = sSql & "," & "'" & sFechaHoy & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) & "'"
-                sSql = sSql & "," & "'" & FormatMysqlText(Trim(rsDes(contador_de_columnas, 0))) & "'"
+                sSql = sSql & "," & "'" & FormatMysqlText(Trim(Convert.ToString(rsDes(contador_de_columnas, 0)))) & "'"
                 sSql = sSql & "," & "'" & FormatMysqlText(Trim(Nid_Usuario)) & "-" & FormatMysqlText(Trim(Maquina)) & "'"
                 sSql = sSql & "," & "'" & FormatMysqlText(sqlSen) & "'"
                 sSql = sSql & ")"
