@@ -29,7 +29,7 @@ Module Variables_Excel
     ''' <summary>
     ''' This is distinct from xlThemeColorLight1, which is 2.
     ''' </summary>
-    Public Const xlThemeColorLight2 As Integer = 3
+    Public Const xlThemeColorLight2 As Integer = 4
 
     Public Const xlPortrait As Integer = 1
 
@@ -39,10 +39,10 @@ Module Variables_Excel
     Public Const xlOpenXMLWorkbook As Integer = 51
 
     'Tipos de ficheros
-    Public Const xlsx As Int16 = 52 ' Libro de Excel 2007-2010 (*.xlsx)
-    Public Const xlsm As Int16 = 53  'Libro de Excel 2007-2010 habilitados para macros (*.xlsm)
-    Public Const xlsb As Int16 = 51 ' Libro de Excel binario de 2007-2010 (*.xlsb)
-    Public Const xls As Int16 = 57 ' Libro de Excel 97-2003 (*.xls)
+    Public Const xlsx As Int16 = 51 ' Libro de Excel 2007-2010 (*.xlsx)
+    Public Const xlsm As Int16 = 52  'Libro de Excel 2007-2010 habilitados para macros (*.xlsm)
+    Public Const xlsb As Int16 = 50 ' Libro de Excel binario de 2007-2010 (*.xlsb)
+    Public Const xls As Int16 = 56 ' Libro de Excel 97-2003 (*.xls)
 
     ''' <summary>
     ''' Several of Excel's values are negative, such as xlNone at -4142. Pass them unchanged.
@@ -51,7 +51,7 @@ Module Variables_Excel
 
     Public Const xlDiagonalDown = 5
 
-    Public Const xlDiagonalUp = 5
+    Public Const xlDiagonalUp = 6
 
     Public Const xlNone = -4142
 
