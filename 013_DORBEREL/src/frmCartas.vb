@@ -115,6 +115,7 @@ Public Class frmCartas
             Exit Sub
         End If
 
+        Try
         'NOMBRE DEL COLABORADOR PARA EL NOMBRE DE L ARCHIVO-------------------
         sColaborador = ""
         ' This builds "Apellido1 Apellido2, Nombre" and leaves out blank parts.
@@ -156,13 +157,13 @@ Public Class frmCartas
 
             Select Case cb_Orden.SelectedItem.indice
                 Case 1  'Por NIF
-                    sDestino = sDirectorio & "\" & String.Format("{0:00000000}", CInt(sNIF)) & sLetraNIF & "_" & sColaborador & ".rtf"
+                    sDestino = sDirectorio & "\" & If(IsNumeric(sNIF), String.Format("{0:00000000}", CInt(sNIF)), sNIF) & sLetraNIF & "_" & sColaborador & ".rtf"
                 Case 2  'Apellidos,Nombre
                     sNombreRC = ""
                     If Trim(rsCOL.Fields("Apellido1").Value) <> "" Then sNombreRC = sNombreRC & Trim(rsCOL.Fields("Apellido1").Value) & " "
                     If Trim(rsCOL.Fields("Apellido2").Value) <> "" Then sNombreRC = sNombreRC & Trim(rsCOL.Fields("Apellido2").Value)
                     If Trim(rsCOL.Fields("Nombre").Value) <> "" Then sNombreRC = sNombreRC & ", " & Trim(rsCOL.Fields("Nombre").Value)
-                    sDestino = sDirectorio & "\" & sNombreRC & "_" & String.Format("{0:00000000}", CInt(sNIF)) & sLetraNIF & ".rtf"
+                    sDestino = sDirectorio & "\" & sNombreRC & "_" & If(IsNumeric(sNIF), String.Format("{0:00000000}", CInt(sNIF)), sNIF) & sLetraNIF & ".rtf"
 
                 Case 3  'Nombre Apellidos
                     sNombreRC = ""
@@ -170,7 +171,7 @@ Public Class frmCartas
                     If Trim(rsCOL.Fields("Nombre").Value) <> "" Then sNombreRC = Trim(rsCOL.Fields("Nombre").Value) & " "
                     If Trim(rsCOL.Fields("Apellido1").Value) <> "" Then sNombreRC = sNombreRC & Trim(rsCOL.Fields("Apellido1").Value) & " "
                     If Trim(rsCOL.Fields("Apellido2").Value) <> "" Then sNombreRC = sNombreRC & Trim(rsCOL.Fields("Apellido2").Value)
-                    sDestino = sDirectorio & "\" & sNombreRC & "_" & String.Format("{0:00000000}", CInt(sNIF)) & sLetraNIF & ".rtf"
+                    sDestino = sDirectorio & "\" & sNombreRC & "_" & If(IsNumeric(sNIF), String.Format("{0:00000000}", CInt(sNIF)), sNIF) & sLetraNIF & ".rtf"
             End Select
 
             '--------------------------------------------------------------------------------------------------------------------------------------------
@@ -192,7 +193,9 @@ Public Class frmCartas
             txtCarta.SaveFile(sDestino, RichTextBoxStreamType.RichText)
         End If
 
-        rsCOL.Close()
+        Finally
+            rsCOL.Close()
+        End Try
     End Sub
 
     Public Sub Buscar_Texto(ByVal sTextoBuscar As String, ByVal sTextoReemplazar As String)
