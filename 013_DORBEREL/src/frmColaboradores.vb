@@ -365,6 +365,11 @@ Public Class frmColaboradores
 
         Call Cargar_Colaboradores_Datagrid(dgvCOL, sql)
 
+        ' La fila seleccionada ya no es válida tras recargar el Datagrid
+        txt_idColaborador.ReadOnly = False
+        Activar_Desactivar_Botones(True)
+        btn_Cartas.Enabled = True
+
     End Sub
 
     Private Sub btnModificar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnModificar.Click
@@ -524,6 +529,7 @@ Public Class frmColaboradores
 
         ' Grabamos los datos del CLIENTE
         CargaColaboradores.Update()
+        CargaColaboradores.Close()
 
     End Sub
 
