@@ -392,6 +392,8 @@ Public Class frmEspeciales
         rsPla("usrAlta").Value = sUsr_Alta
 
         rsPla.Update()
+        rsPla.Close()
+        rsPla = Nothing
     End Sub
     Public Sub Mostar_Datos_Especial()
         '--- Fecha y hora
@@ -501,6 +503,11 @@ Public Class frmEspeciales
             If Hora_Correcta(txt_Hora.Text) = False Then
                 Exit Sub
             End If
+        End If
+
+        If cbCom.SelectedIndex < 0 Then
+            MsgBox("DEBE INTRODUCIR LA COMPETICIÓN", MsgBoxStyle.Exclamation, "")
+            Exit Sub
         End If
 
         ' Needs a competition selected in cbCom, whose indice2 is passed on.
