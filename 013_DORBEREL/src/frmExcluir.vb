@@ -57,6 +57,11 @@ Public Class frmExcluir
     Private Sub cbDep_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cbDep.SelectedIndexChanged
 
         If Me.cbDep.SelectedIndex < 0 Then Exit Sub
+        iRowSer = -1
+        iRowCal = -1
+        Me.dgvCAL.DataSource = Nothing
+        If Me.chk_Excluidos.Checked Then iRowExc = -1
+        Me.chk_Excluidos.Checked = False
         Sacar_Servicios_Clientes(Me.dgvSER)
 
     End Sub
@@ -425,7 +430,7 @@ Public Class frmExcluir
         dgv.AllowUserToAddRows = False
         dgv.AllowUserToDeleteRows = False
         dgv.AllowUserToOrderColumns = False
-        dgv.ReadOnly = False
+        dgv.ReadOnly = True
 
         dgv.Columns("abrDeporte").HeaderText = "Deporte"
         dgv.Columns("codFase").HeaderText = "Fase"
