@@ -11,6 +11,7 @@ Partial Public Class frmFacturacion
     Public Sub Facturacion_Colaboradores_Servicios_Cronicas()
         Dim ImporteColab As Decimal
         Dim Repetido As Boolean
+        Dim NuevoGrupo As Boolean
 
         ' ********************************************
         ' *****  MONTAR SQL FACTURACIÓN CRONICAS *****
@@ -46,21 +47,24 @@ Partial Public Class frmFacturacion
                 IDCompe = 0
                 IDCal = 0
                 Repetido = True
+                NuevoGrupo = True
             End If
-            ' The stored ids are reset on a new date, so the price is looked up again unless that
-            ' row's idCompe and idCal are both 0.
+            ' The stored ids are reset on a new date, and the price is always looked up again for
+            ' that row.
             If Fecha_Guardada <> miRs("Fecha").Value Then
                 IDCompe = 0
                 IDCal = 0
                 Repetido = True
+                NuevoGrupo = True
             End If
 
-            ' A price lookup happens only when the idCompe/idCal pair changes. It uses
-            ' idColaborador, the collaborator who did the job, while grouping uses
+            ' A price lookup happens only when a new group starts or the idCompe/idCal pair
+            ' changes. It uses idColaborador, the collaborator who did the job, while grouping uses
             ' idColaboradorPago, the one who is paid.
-            If Not (IDCompe = miRs("idCompe").Value And IDCal = miRs("idCal").Value) Then
+            If NuevoGrupo OrElse Not (IDCompe = miRs("idCompe").Value And IDCal = miRs("idCal").Value) Then
                 ImporteColab = Buscar_Precio_Colaborador(miRs("idColaborador").Value, miRs("Fecha").Value, miRs("idCompe").Value, miRs("idCal").Value, miRs("idTipoProducto").Value)
                 Repetido = True
+                NuevoGrupo = False
             End If
 
             Dim ConPicture As Boolean = False

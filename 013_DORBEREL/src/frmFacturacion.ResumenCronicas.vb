@@ -140,6 +140,7 @@ Partial Public Class frmFacturacion
     Public Sub Facturacion_Colaboradores_Resumen_Cronicas()
         Dim T_FacturacionInsertOK As Boolean
         Dim Primero As Boolean
+        Dim NuevoGrupo As Boolean
 
         Dim decPrecioColab As Decimal
         Dim IdColabo_Old As Integer
@@ -191,20 +192,23 @@ Partial Public Class frmFacturacion
                 idCompe_Old = 0
                 Cal_Old = 0
                 Primero = True
+                NuevoGrupo = True
             End If
 
             If FechaVisita_Old <> RSFac08!Fecha Then
                 idCompe_Old = 0
                 Cal_Old = 0
                 Primero = True
+                NuevoGrupo = True
             End If
 
             ' A new idCompe/idCal pair looks the price up again and opens a new group, as a change
             ' of payer or date does above.
-            If Not (idCompe_Old = RSFac08!idCompe And Cal_Old = RSFac08!idCal) Then
+            If NuevoGrupo OrElse Not (idCompe_Old = RSFac08!idCompe And Cal_Old = RSFac08!idCal) Then
                 decPrecioColab = Buscar_Precio_Colaborador(RSFac08!idColaborador, RSFac08!Fecha,
                                            RSFac08!idCompe, RSFac08!idCal, RSFac08!idTipoProducto)
                 Primero = True
+                NuevoGrupo = False
             End If
 
             If RSFac08!idColaborador = 610 Then
