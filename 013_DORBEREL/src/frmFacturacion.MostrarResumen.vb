@@ -88,8 +88,8 @@ Partial Public Class frmFacturacion
         StatusStrip_IRPF.Text = "IRPF: " & Trim(iTotalIRPF)
         StatusStrip_GASTOS.Text = "Gastos: " & Trim(iTotalGastos)
         StatusStrip_PAGAR.Text = "A Pagar: " & Trim(iTotalPagar)
-        ' This count includes the totals row at index 0 and every "NO PAGAR" row.
-        StatusStrip_COL.Text = "Colaboradores: " & Trim(dgvFac.RowCount)
+        ' This count leaves out the totals row at index 0 and every "NO PAGAR" row.
+        StatusStrip_COL.Text = "Colaboradores: " & Trim(dgvFac.RowCount - 1 - iTotalNoPagar)
         StatusStrip_NO.Text = "No Cobran: " & Trim(iTotalNoPagar)
 
         ' ordenamos por la cuenta

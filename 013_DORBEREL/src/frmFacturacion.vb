@@ -359,8 +359,8 @@ Partial Public Class frmFacturacion
 
         dgvFac.ClearSelection()
 
-        ' RowCount includes the TOTAL row and the subtotal rows.
-        StatusStrip_BASE.Text = "Servicios: " & Trim(dgvFac.RowCount)
+        ' dgvAUX holds the service rows alone, without the TOTAL row and the subtotal rows.
+        StatusStrip_BASE.Text = "Servicios: " & Trim(dgvAUX.RowCount)
         StatusStrip_IRPF.Text = "Colaboradores: " & Trim(datos_Totales.iTotalColab)
 
         StatusStrip_GASTOS.Text = "TOTAL: " & Trim(datos_Totales.iTotalPagar)
