@@ -222,6 +222,9 @@ Partial Public Class frmFacturacion
 
         Loop
 
+        Rst_FIJOS.Close()
+        Rst_FIJOS = Nothing
+
 
         ' Sorting on column 50 groups rows by client name and then by date, which the subtotal
         ' loop below depends on.
@@ -374,6 +377,9 @@ Partial Public Class frmFacturacion
 
             Rst.MoveNext()
         Loop
+
+        Rst.Close()
+        Rst = Nothing
 
         StatusStrip_BASE.Text = ""
         StatusStrip_IRPF.Text = ""
