@@ -4,6 +4,7 @@ Partial Public Class frmFacturacion
     Private Sub btn_Excel_Click(sender As Object, e As EventArgs) Handles btn_Excel.Click
         Dim sSufFechas As String
         Dim sRutaFich As String
+        Dim bGenerado As Boolean = False
 
         ' The end date joins the suffix only when it differs from the start date.
         sSufFechas = txt_FechaDesde.Text
@@ -11,8 +12,6 @@ Partial Public Class frmFacturacion
 
         ' This path is kept only when no case below matches the selected report.
         sRutaFich = "c:\Drasara\Doc\AGE_General"
-        sRutaFich = sRutaFich & "_" & txt_FechaDesde.Text
-        If txt_FechaDesde.Text <> txt_FechaHasta.Text Then sRutaFich = sRutaFich & "_" & txt_FechaHasta.Text
 
         Select Case iOpcion_Facturacion
             Case 4 '*** COLABORADORES
@@ -39,20 +38,21 @@ Partial Public Class frmFacturacion
         Select Case iOpcion_Facturacion
             Case 4
                 SELECT CASE  cbTiposFAC.SelectedItem.indice
-                    Case 202 : Excel_Facturacion_Servicios(sRutaFich)
+                    Case 202 : Excel_Facturacion_Servicios(sRutaFich) : bGenerado = True
                     Case 201, 206, 205, 190
                         Excel_Facturacion_Colaboradores_Resumen(sRutaFich)
+                        bGenerado = True
                     Case 204 ' Acumulado
                     Case 5, 6 ' *** Fichero Bancario
                 End SELECT
             Case 5
                 SELECT CASE  cbTiposFAC.SelectedItem.indice
-                    Case 1 : Excel_Facturacion_Servicios(sRutaFich)
-                    Case 2 : Excel_Facturacion_Servicios(sRutaFich)
+                    Case 1 : Excel_Facturacion_Servicios(sRutaFich) : bGenerado = True
+                    Case 2 : Excel_Facturacion_Servicios(sRutaFich) : bGenerado = True
                 End SELECT
         End Select
 
-        MsgBox("FICHERO GENERADO" & vbCr & vbCr & sRutaFich, MsgBoxStyle.Information, "")
+        If bGenerado Then MsgBox("FICHERO GENERADO" & vbCr & vbCr & sRutaFich, MsgBoxStyle.Information, "")
     End Sub
 
     Private Sub btn_Cartas_Click(sender As Object, e As EventArgs) Handles btn_Cartas.Click
