@@ -137,7 +137,7 @@ Partial Public Class frmFacturacion
             Case 205
                 ' The header grid follows the horizontal scroll only for the monthly view, so both
                 ' grids stay aligned.
-                dgvFacCAB.HorizontalScrollingOffset = e.NewValue
+                If e.ScrollOrientation = ScrollOrientation.HorizontalScroll Then dgvFacCAB.HorizontalScrollingOffset = e.NewValue
         End Select
     End Sub
 
@@ -193,7 +193,7 @@ Partial Public Class frmFacturacion
             ccs = ccs + 1
         Next
 
-        Call Excel_Ajustar_Tamaño_Celdas("A:" + T_LETRAS(4))
+        Call Excel_Ajustar_Tamaño_Celdas("A:" + T_LETRAS(4 + columnasExcel))
 
         Select Case iOpcion_Facturacion
             Case 4

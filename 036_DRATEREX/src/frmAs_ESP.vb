@@ -175,7 +175,7 @@ Public Class frmAs_ESP
 
     Private Sub dgvCLF_Scroll(sender As Object, e As ScrollEventArgs) Handles dgvCLF.Scroll
         ' This keeps the header grid dgvCAB scrolled horizontally in line with the data grid.
-        dgvCAB.HorizontalScrollingOffset = e.NewValue
+        If e.ScrollOrientation = ScrollOrientation.HorizontalScroll Then dgvCAB.HorizontalScrollingOffset = e.NewValue
     End Sub
 
     Private Sub btn_Generar_Click(sender As Object, e As EventArgs) Handles btn_Generar.Click
