@@ -993,6 +993,9 @@ Public Class frmPagosCobros
             datos_Servicio.chkPagarKm = 0
         End If
 
+        rs.Close()
+        rs = Nothing
+
     End Sub
 
     ''' <summary>
@@ -1351,7 +1354,7 @@ Public Class frmPagosCobros
         ' MM-YYYY is stored as YYYYMM.
         sql = sql & ", FechaPago = '" & Mid(txt_FechaPago.Text, 4, 4) & Mid(txt_FechaPago.Text, 1, 2) & "'"
         sql = sql & ", chkPagarKm = " & Trim(cb_PagarKm.SelectedItem.indice)
-        sql = sql & ", Km = " & Trim(txt_Km.Text)
+        sql = sql & ", Km = " & Replace(Trim(txt_Km.Text), ",", ".")
         sql = sql & ", ImporteKm = " & Replace(Trim(txt_Gastos.Text), ",", ".")
 
         sql = sql & " WHERE idColaborador = " & Trim(txt_id.Text)
