@@ -72,6 +72,8 @@ Public Class frmServicios_CLI
          Borrar_Cliente_Servicios(RsClientes.Fields("idCliente").Value)
          RsClientes.Delete(ADODB.AffectEnum.adAffectCurrent)
       End If
+      RsClientes.Close()
+      RsClientes = Nothing
    End Sub
 
    '>----------------------
@@ -87,6 +89,8 @@ Public Class frmServicios_CLI
          RsClientes.Delete(ADODB.AffectEnum.adAffectCurrent)
          RsClientes.MoveNext()
       End While
+      RsClientes.Close()
+      RsClientes = Nothing
    End Sub
 
    '>----------------------
