@@ -215,8 +215,8 @@ Partial Public Class frmCalendario
             PrintLine(10, FechaHoyLog & "-" & hhmisa & "-" & Trim(Nid_Usuario) & "-" & Trim(Maquina) & "-" & Trim(sCompe_ACTIVA) & "   >>>>> " & Motivo)
             FileClose(10)
             MsgBox("PROCESO TERMINADO", MsgBoxStyle.Information, "")
-            Cursor = Cursors.Default
         End If
+        Cursor = Cursors.Default
 
     End Sub
 
@@ -289,6 +289,7 @@ Partial Public Class frmCalendario
             da.Dispose()
         Catch SQLEX As Exception
             MsgBox(", sqltmp = " & sqltmp & ". Err: " & SQLEX.ToString)
+            Cursor = Cursors.Default
             Exit Sub
         End Try
         For iPuntero = 0 To rowCalendario.Rows.Count - 1
@@ -308,6 +309,7 @@ Partial Public Class frmCalendario
                 CMD.ExecuteNonQuery()
             Catch sqlErr As Exception
                 MsgBox("sql = " & Trim(sqltmp) & ", Err: " & sqlErr.ToString)
+                Cursor = Cursors.Default
                 Exit Sub
             End Try
 
@@ -452,6 +454,7 @@ Partial Public Class frmCalendario
                 CMD.ExecuteNonQuery()
             Catch sqlErr As Exception
                 MsgBox("sql = " & Trim(sqltmp) & ", Err: " & sqlErr.ToString)
+                Cursor = Cursors.Default
                 Exit Sub
             End Try
         End If
@@ -463,6 +466,7 @@ Partial Public Class frmCalendario
             CMD.ExecuteNonQuery()
         Catch sqlErr As Exception
             MsgBox("sql = " & Trim(sqltmp) & ", Err: " & sqlErr.ToString)
+            Cursor = Cursors.Default
             Exit Sub
         End Try
 
@@ -473,6 +477,7 @@ Partial Public Class frmCalendario
             CMD.ExecuteNonQuery()
         Catch sqlErr As Exception
             MsgBox("sql = " & Trim(sqltmp) & ", Err: " & sqlErr.ToString)
+            Cursor = Cursors.Default
             Exit Sub
         End Try
 
@@ -483,6 +488,7 @@ Partial Public Class frmCalendario
             CMD.ExecuteNonQuery()
         Catch sqlErr As Exception
             MsgBox("sql = " & Trim(sqltmp) & ", Err: " & sqlErr.ToString)
+            Cursor = Cursors.Default
             Exit Sub
         End Try
 
@@ -493,6 +499,7 @@ Partial Public Class frmCalendario
             CMD.ExecuteNonQuery()
         Catch sqlErr As Exception
             MsgBox("sql = " & Trim(sqltmp) & ", Err: " & sqlErr.ToString)
+            Cursor = Cursors.Default
             Exit Sub
         End Try
 
