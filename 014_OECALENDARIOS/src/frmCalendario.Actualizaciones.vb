@@ -46,6 +46,7 @@ Partial Public Class frmCalendario
         Catch ex As Exception
             MsgBox(", sqltmp = " & sqlTmp & ". Err: " & ex.ToString)
 
+            Me.Cursor = Cursors.Default
             Exit Sub
         End Try
 
@@ -81,6 +82,7 @@ Partial Public Class frmCalendario
                 Catch ex As Exception
                     MsgBox("sql = " & Trim(sqlTmp) & ", Err: " & ex.ToString)
 
+                    Me.Cursor = Cursors.Default
                     Exit Sub
                 End Try
 
@@ -186,9 +188,9 @@ Partial Public Class frmCalendario
 
                 sql = "UPDATE Calendario"
                 sql = sql & " SET PaisLoc = ?"
-                ' Filters on the player only, so every Calendario row with this idLoc, in any
-                ' competition, gets the country, even rows that already had one.
-                sql = sql & " WHERE idLoc = " & Trim(TbTmp.Rows(Reg).Item("idLoc"))
+                ' Filters on the player and on an empty or ZZZ country, so rows with this idLoc,
+                ' in any competition, get the country only when they had none.
+                sql = sql & " WHERE idLoc = " & Trim(TbTmp.Rows(Reg).Item("idLoc")) & " AND PaisLoc IN('ZZZ', '')"
 
                 Try                       'any, MENOS SELECT
                     Dim ComandUp = New OdbcCommand(sql, odbcMysql)
@@ -250,7 +252,7 @@ Partial Public Class frmCalendario
 
                 sql = "UPDATE Calendario"
                 sql = sql & " SET PaisVis = ?"
-                sql = sql & " WHERE idVis = " & Trim(TbTmp.Rows(Reg).Item("idVis"))
+                sql = sql & " WHERE idVis = " & Trim(TbTmp.Rows(Reg).Item("idVis")) & " AND PaisVis IN('ZZZ', '')"
 
                 Try                       'any, MENOS SELECT
                     Dim ComandUp = New OdbcCommand(sql, odbcMysql)
@@ -387,6 +389,7 @@ Partial Public Class frmCalendario
         Catch ex As Exception
             MsgBox(", sqltmp = " & sql & ". Err: " & ex.ToString)
 
+            Me.Cursor = Cursors.Default
             Exit Sub
         End Try
 
@@ -435,6 +438,7 @@ Partial Public Class frmCalendario
             Catch ex As Exception
                 MsgBox("sql = " & Trim(sql) & ", Err: " & ex.ToString)
 
+                Me.Cursor = Cursors.Default
                 Exit Sub
             End Try
 
