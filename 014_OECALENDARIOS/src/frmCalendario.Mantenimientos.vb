@@ -17,7 +17,13 @@ Partial Public Class frmCalendario
             Exit Sub
         End If
 
-        Calendario_Actualizar_Equipo_GSDirecto_TV(frmCal_CALEND.cbTV.SelectedItem.indice, frmCal_CALEND.cbDirecto.SelectedItem.indice, frmCal_CALEND.txtCodLoc.Text)
+        Dim idLoc As Integer
+        If Not Integer.TryParse(frmCal_CALEND.txtCodLoc.Text, idLoc) Then
+            MsgBox("Hay que indicar un equipo local", MsgBoxStyle.Critical, "Atención")
+            Exit Sub
+        End If
+
+        Calendario_Actualizar_Equipo_GSDirecto_TV(frmCal_CALEND.cbTV.SelectedItem.indice, frmCal_CALEND.cbDirecto.SelectedItem.indice, idLoc)
 
     End Sub
 
@@ -60,6 +66,7 @@ Partial Public Class frmCalendario
             MyDataAdapter.Dispose()
         Catch ex As Exception
             MsgBox(", sqltmp = " & sqltmp & ". Err: " & ex.ToString)
+            Me.Cursor = Cursors.Default
             Exit Sub
         End Try
 
@@ -85,6 +92,7 @@ Partial Public Class frmCalendario
                 cmd.ExecuteNonQuery()
             Catch ex As Exception
                 MsgBox("sql = " & Trim(sqltmp) & ", Err: " & ex.ToString)
+                Me.Cursor = Cursors.Default
                 Exit Sub
             End Try
         Next
@@ -186,6 +194,7 @@ Partial Public Class frmCalendario
             cmd.ExecuteNonQuery()
         Catch ex As Exception
             MsgBox("sql = " & Trim(sqltmp) & ", Err: " & ex.ToString)
+            Me.Cursor = Cursors.Default
             Exit Sub
         End Try
 
@@ -246,6 +255,7 @@ Partial Public Class frmCalendario
                 cmd.ExecuteNonQuery()
             Catch ex As Exception
                 MsgBox("sql = " & Trim(sqltmp) & ", Err: " & ex.ToString)
+                Me.Cursor = Cursors.Default
                 Exit Sub
             End Try
 
@@ -291,6 +301,7 @@ Partial Public Class frmCalendario
         Dim frm As New FrmCalATPWTA
         frm.ShowDialog()
         frm.Close()
+        frm.Dispose()
     End Sub
 #End Region
 
