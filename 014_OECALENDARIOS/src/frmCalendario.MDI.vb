@@ -416,12 +416,14 @@ Partial Public Class frmCalendario
             odb_adapter.Dispose()
         Catch ex As Exception
             MsgBox(", sqltmp = " & sSql & ". Err: " & ex.ToString)
+            Me.Cursor = Cursors.Default
             Exit Sub
         End Try
 
         ' Each team runs two separate UPDATE statements with no enclosing transaction. An error
         ' stops the loop, and fixtures already updated for earlier teams keep their new names.
         For iequipo As Integer = 0 To tblTmp.Rows.Count - 1
+            If IsDBNull(tblTmp.Rows(iequipo)("idEquipo")) Then Continue For
 
             '***********************************************************
             ' ACTUALIZAR EQUIPO LOCAL
@@ -446,7 +448,7 @@ Partial Public Class frmCalendario
                 Case 9, 10, 11, 109, 111, 211
                 Case Else
                     sSql = sSql & ", PaisLoc = ?"
-                    sPaisLoc = Trim(tblTmp.Rows(iequipo)("Pais"))
+                    sPaisLoc = Trim(tblTmp.Rows(iequipo)("Pais").ToString())
             End Select
 
             sSql = sSql & " WHERE idCompe = " & Trim(Variables_Globales.iCompe_ACTIVA)
@@ -467,6 +469,7 @@ Partial Public Class frmCalendario
                        & "Sql:" & sSql & vbCr & vbCr _
            & ex.Message,
            MsgBoxStyle.Critical, "")
+                Me.Cursor = Cursors.Default
                 Exit Sub
             End Try
 
@@ -490,7 +493,7 @@ Partial Public Class frmCalendario
                 Case 9, 10, 11, 109, 111, 211
                 Case Else
                     sSql = sSql & ", PaisVis = ?"
-                    sPaisVis = Trim(tblTmp.Rows(iequipo)("Pais"))
+                    sPaisVis = Trim(tblTmp.Rows(iequipo)("Pais").ToString())
             End Select
 
             sSql = sSql & " WHERE idCompe = " & Trim(Variables_Globales.iCompe_ACTIVA)
@@ -506,6 +509,7 @@ Partial Public Class frmCalendario
                        & "Sql:" & sSql & vbCr & vbCr _
            & ex.Message,
            MsgBoxStyle.Critical, "")
+                Me.Cursor = Cursors.Default
                 Exit Sub
             End Try
 
@@ -638,6 +642,7 @@ Partial Public Class frmCalendario
                 odb_comd = Nothing
             Catch ex As Exception
                 MsgBox("sql = " & Trim(sSql) & ", Err: " & ex.ToString)
+                Me.Cursor = Cursors.Default
                 Exit Sub
             End Try
 
