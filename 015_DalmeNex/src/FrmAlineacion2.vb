@@ -82,6 +82,13 @@ Public Class FrmAlineacion2
     Private Sub _LstEq_0_SelectedIndexChanged(sender As Object, e As EventArgs) Handles _LstEq_0.SelectedIndexChanged
         _TxtCount_0.Text = LstEq(0).CheckedIndices.Count
     End Sub
+    Private Sub _LstEq_1_ItemCheck(sender As Object, e As ItemCheckEventArgs) Handles _LstEq_1.ItemCheck
+        ' ItemCheck runs before the new state is applied, so the pending change is counted here.
+        _TxtCount_1.Text = LstEq(1).CheckedIndices.Count + If(e.NewValue = CheckState.Checked, 1, 0) - If(e.CurrentValue = CheckState.Checked, 1, 0)
+    End Sub
+    Private Sub _LstEq_0_ItemCheck(sender As Object, e As ItemCheckEventArgs) Handles _LstEq_0.ItemCheck
+        _TxtCount_0.Text = LstEq(0).CheckedIndices.Count + If(e.NewValue = CheckState.Checked, 1, 0) - If(e.CurrentValue = CheckState.Checked, 1, 0)
+    End Sub
     Private Sub _CmdAli_0_Click(sender As Object, e As EventArgs) Handles _CmdAli_0.Click
 
         LstEq(0).Enabled = True
@@ -113,9 +120,9 @@ Public Class FrmAlineacion2
 
     End Sub
     Private Sub _CmdAli_2_Click(sender As Object, e As EventArgs) Handles _CmdAli_2.Click
-        ' Both counters must hold a number here, so one of the load buttons has to have run first.
+        ' An empty counter counts as zero, so saving is blocked until a load button has run.
         ' Or evaluates both sides, and either team being short blocks saving.
-        If CShort(TxtCount(0).Text) < NumeroJugadoresPorEquipo Or CShort(TxtCount(1).Text) < NumeroJugadoresPorEquipo Then
+        If Val(TxtCount(0).Text) < NumeroJugadoresPorEquipo Or Val(TxtCount(1).Text) < NumeroJugadoresPorEquipo Then
             MsgBox(Mensajes(503), MsgBoxStyle.Critical, Mensajes(14))
         Else
             AnadirTablas()
@@ -165,7 +172,7 @@ Public Class FrmAlineacion2
                 MsgBox(Mensajes(16) & " " & FicheroTemporal, MsgBoxStyle.Critical, Mensajes(14))
             End Try
         End If
-        If My.Computer.FileSystem.FileExists("\Drasara\Directo\" & FicheroPartido) = True Then
+        If My.Computer.FileSystem.FileExists(NombrePartido) = True Then
             Try
                 XmlFichero = New System.Xml.XmlDocument
                 ' With no resolver, external references inside the file are not fetched while
@@ -175,6 +182,7 @@ Public Class FrmAlineacion2
             Catch excepcion As Exception
 
                 MsgBox(excepcion.ToString, MsgBoxStyle.Critical, Mensajes(14))
+                Exit Sub
             End Try
 
 
@@ -189,9 +197,9 @@ Public Class FrmAlineacion2
                 End If
                 xmlJugadores = XmlFichero.SelectNodes("*/" & sCadena & "/Jugador")
                 n = xmlJugadores.Count
-                iPos = xmlJugadores.Item(0).Attributes.Count
+                If n > 0 Then iPos = xmlJugadores.Item(0).Attributes.Count
                 For j = 0 To n - 1
-                    sValorCampo = String.Format("{0:00}", xmlJugadores.Item(j).SelectSingleNode("@Dorsal").Value)
+                    sValorCampo = Trim(xmlJugadores.Item(j).SelectSingleNode("@Dorsal").Value).PadLeft(2, "0"c)
                     sValorCampo = sValorCampo & " " & Trim(xmlJugadores.Item(j).SelectSingleNode("@Nb").Value)
                     nId = Trim(xmlJugadores.Item(j).SelectSingleNode("@NID").Value)
                     LstEq(i).Items.Add(New ELista(sValorCampo, nId, ""))
@@ -298,7 +306,7 @@ Public Class FrmAlineacion2
             adoAlineacionesPredefinidas = Nothing
             For j = 0 To registros.Rows.Count - 1
                 ' A numeric shirt number is padded to two digits, so 7 shows as "07".
-                sValorCampo = String.Format("{0:00}", registros.Rows(j).Item("Dorsal"))
+                sValorCampo = Trim(registros.Rows(j).Item("Dorsal")).PadLeft(2, "0"c)
                 sValorCampo = sValorCampo & " " & Trim(registros.Rows(j).Item("nbJugador"))
 
                 ' In handball (4 or 104), players whose demarcation is "1" are marked with " (P)".
@@ -369,7 +377,7 @@ Public Class FrmAlineacion2
             End Try
             adoAlineacionesPredefinidas = Nothing
             For j = 0 To registros.Rows.Count - 1
-                sValorCampo = String.Format("{0:00}", registros.Rows(j).Item("Dorsal"))
+                sValorCampo = Trim(registros.Rows(j).Item("Dorsal")).PadLeft(2, "0"c)
                 sValorCampo = sValorCampo & " " & Trim(registros.Rows(j).Item("nbJugador"))
 
                 Select Case DeporteElegido
@@ -407,11 +415,11 @@ Public Class FrmAlineacion2
         Dim nCod As Integer
 
         FicheroCmp = "CMP_" & String.Format("{0:00000}", CodigoCompeticion) & ".Xml"
-        If My.Computer.FileSystem.FileExists("\Drasara\Directo\" & FicheroCmp) = True Then
+        If My.Computer.FileSystem.FileExists(DiscoBase & "\Drasara\Directo\" & FicheroCmp) = True Then
             Try
                 XmlFichero = New System.Xml.XmlDocument
                 XmlFichero.XmlResolver = Nothing
-                XmlFichero.Load("\Drasara\Directo\" & FicheroCmp)
+                XmlFichero.Load(DiscoBase & "\Drasara\Directo\" & FicheroCmp)
             Catch excepcion As Exception
                 WriteLog("El archivo: \Drasara\Directo\" & FicheroCmp & ", no esta bien formado")
                 MsgBox(excepcion.ToString, MsgBoxStyle.Critical, Mensajes(14))
@@ -428,7 +436,7 @@ Public Class FrmAlineacion2
                 ' @CE team code.
                 xmlJugadores = XmlFichero.SelectNodes("*/Jugadores/Jg")
                 nDimension = xmlJugadores.Count
-                iPos = xmlJugadores.Item(0).Attributes.Count
+                If nDimension > 0 Then iPos = xmlJugadores.Item(0).Attributes.Count
                 If i = 0 Then
                     nCod = strEquipos(0).lCodEq
                 Else
@@ -437,7 +445,7 @@ Public Class FrmAlineacion2
                 For j = 0 To nDimension - 1
                     ' @CE must be numeric, or CInt throws here.
                     If CInt(Trim(xmlJugadores.Item(j).SelectSingleNode("@CE").Value)) = nCod Then
-                        sValorCampo = String.Format("{0:00}", xmlJugadores.Item(j).SelectSingleNode("@DO").Value)
+                        sValorCampo = Trim(xmlJugadores.Item(j).SelectSingleNode("@DO").Value).PadLeft(2, "0"c)
                         sValorCampo = sValorCampo & " " & Trim(xmlJugadores.Item(j).SelectSingleNode("@NB").Value)
 
                         Select Case DeporteElegido
