@@ -122,7 +122,7 @@ Public Class FrmCambiarDorsal2
         Select Case iFormatoProcedencia
             Case 110 'Modificar dorsal
                 ' Empty fields are ignored without a message; only non-numeric text is reported.
-                If Trim(TxtDorsalActual.Text) = "" Or Trim(TxtDorsalNuevo.Text) = "" Then
+                If Trim(TxtDorsalActual.Text) = "" Or Trim(TxtDorsalNuevo.Text) = "" Or LstJugadores.SelectedIndex < 0 Then
                     Exit Sub
                 ElseIf Not IsNumeric(TxtDorsalActual.Text) Or Not IsNumeric(TxtDorsalNuevo.Text) Then
                     MsgBox(Mensajes(265), MsgBoxStyle.Critical, Mensajes(14))
@@ -143,9 +143,9 @@ Public Class FrmCambiarDorsal2
 
                 TxtDorsalActual.Text = ""
                 TxtDorsalNuevo.Text = ""
-            Case 120
-                ' This box is filled only after a player is selected, so a selected item exists.
-                If Trim(TxtDorsalActual.Text) = "" Then
+            Case 102, 120
+                ' This box is filled only after a player is selected, but a list reload clears the selection.
+                If Trim(TxtDorsalActual.Text) = "" Or LstJugadores.SelectedIndex < 0 Then
                     Exit Sub
                 End If
                 JgdIndice = LstJugadores.SelectedItem.indice
@@ -153,17 +153,17 @@ Public Class FrmCambiarDorsal2
                 GetJugadores(LstJugadores, EquipoAModificar, 27)
             Case 600 'Baloncesto, cambiar mote del jugador
                 ' Non-numeric input is ignored without a message.
-                If IsNumeric(Trim(TxtDorsalActual.Text)) Then
+                If IsNumeric(Trim(TxtDorsalActual.Text)) And LstJugadores.SelectedIndex >= 0 Then
                     Dim result As Short = SetColInTabla("Alineacion", "NFC", "NIDJugador", LstJugadores.SelectedItem.indice, Trim(TxtDorsalActual.Text), 2)
                     GetJugadores(LstJugadores, EquipoAModificar, 27)
                 End If
             Case 3017 'Balonmano, cambiar dorsal
-                If IsNumeric(Trim(TxtDorsalActual.Text)) Then
+                If IsNumeric(Trim(TxtDorsalActual.Text)) And LstJugadores.SelectedIndex >= 0 Then
                     Dim result As Short = SetColInTabla("Alineacion", "C20", "NIDJugador", LstJugadores.SelectedItem.indice, Trim(TxtDorsalActual.Text), 2)
                     GetJugadores(LstJugadores, EquipoAModificar, 27)
                 End If
             Case 3019 'Hockey hierba, cambiar dorsal
-                If IsNumeric(Trim(TxtDorsalActual.Text)) Then
+                If IsNumeric(Trim(TxtDorsalActual.Text)) And LstJugadores.SelectedIndex >= 0 Then
                     Dim result As Short = SetColInTabla("Alineacion", "NP", "NIDJugador", LstJugadores.SelectedItem.indice, Trim(TxtDorsalActual.Text), 2)
                     GetJugadores(LstJugadores, EquipoAModificar, 27)
                 End If
