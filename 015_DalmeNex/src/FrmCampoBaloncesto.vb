@@ -94,8 +94,8 @@ Friend Class FrmCampoBaloncesto
 					LoadLabels()
 					Me.Label6.Font = New System.Drawing.Font("Microsoft Sans Serif", 14, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel)
 					CmdCancel.Enabled = True
-					' This enables the accept button, overriding the disabled state set in Load.
-					CmdAceptar1.Enabled = True
+					' The accept button stays disabled, as set in Load, until a team is picked.
+					CmdAceptar1.Enabled = False
 				Case Else
 					Me.Label6.Text = TextoAccion
 			End Select
@@ -217,6 +217,7 @@ Friend Class FrmCampoBaloncesto
 		
 		miRectangulo = New System.Drawing.Rectangle(472, 21, 324, 324)
 		Gráfico.DrawArc(Linea, miRectangulo, 100, 180)
+		Linea.Dispose()
 		
 		Gráfico.Dispose()
 		
@@ -248,6 +249,7 @@ Friend Class FrmCampoBaloncesto
 				Gráfico.DrawLine(Linea, 144, 0, 144, 144)
 				Gráfico.DrawLine(Linea, 0, 48, 216, 48)
 				Gráfico.DrawLine(Linea, 0, 96, 216, 96)
+				Linea.Dispose()
 				Gráfico.Dispose()
 				Label6.Text = Mensajes(294)
 			Case Else
@@ -357,6 +359,7 @@ Friend Class FrmCampoBaloncesto
 				
 				MiArco = New System.Drawing.Rectangle
 				
+				Linea.Dispose()
 				Gráfico.Dispose()
 		End Select
 	End Sub
