@@ -23,7 +23,7 @@ Public Class FrmConfiguracion2
                 Case 3, 103
                     Me.Frame1.Text = Mensajes(323) 'Creamos un mensaje para el caso, que tiempo de juego hay que poner en minutos y en la basepara los deportes que no usen
                     ' Stored values are seconds and integer division drops the remainder, so 630
-                    ' seconds shows as 10 and Aceptar then saves 600.
+                    ' seconds shows as 10; Aceptar keeps 630 unless the minutes are edited.
                     TxtDir(0).Text = Trim((TiempoParte \ 60))
                     TxtDir(1).Text = Trim((TiempoProrroga \ 60))
                     TxtDir(2).Text = Trim(NumeroMaximoFaltas)
@@ -83,17 +83,22 @@ Public Class FrmConfiguracion2
         If iFormatoProcedencia = 601 Then
 
             'Comprobar que los dos primeros campos son numericos y no vacios, y guardar los valores en la base de datos
-            If Not IsNumeric(Trim(TxtDir(0).Text)) Or Not IsNumeric(Trim(TxtDir(1).Text)) Or Not IsNumeric(Trim(TxtDir(2).Text)) Then
+            If Not IsNumeric(Trim(TxtDir(0).Text)) Or Not IsNumeric(Trim(TxtDir(1).Text)) Or Not IsNumeric(Trim(TxtDir(2).Text)) _
+                Or Not CabeEnShort(TxtDir(0).Text, 60) Or Not CabeEnShort(TxtDir(1).Text, 60) Or Not CabeEnShort(TxtDir(2).Text) Then
                 MsgBox(Mensajes(360), MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, Mensajes(14))
                 Exit Sub
             Else
                 'Pasamos a Segundos y lo guardamos en la Base
-                TiempoParte = CShort(TxtDir(0).Text) * 60
+                If Trim(TxtDir(0).Text) <> Trim((TiempoParte \ 60)) Then
+                    TiempoParte = CShort(TxtDir(0).Text) * 60
+                End If
                 ' Minutes entered are turned into seconds before being stored in P1, so 12 becomes
                 ' 720.
                 RdoSet = SetColInTabla("DatosGenerales", "P1", "CodCompeticion", CodigoCompeticion, Trim(TiempoParte), 2)
                 'Pasamos a Segundos y lo guardamos en la Base
-                TiempoProrroga = CShort(TxtDir(1).Text) * 60
+                If Trim(TxtDir(1).Text) <> Trim((TiempoProrroga \ 60)) Then
+                    TiempoProrroga = CShort(TxtDir(1).Text) * 60
+                End If
                 RdoSet = SetColInTabla("DatosGenerales", "P2", "CodCompeticion", CodigoCompeticion, Trim(TiempoProrroga), 2)
 
                 ' Only sports 3 and 103 leave this box visible, so P3 is written only for them.
@@ -124,4 +129,13 @@ Public Class FrmConfiguracion2
     Private Sub CmdCancelar_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CmdCancelar.Click
         Me.Close()
     End Sub
+
+    Private Function CabeEnShort(ByVal Texto As String, Optional ByVal Factor As Short = 1) As Boolean
+        Try
+            Dim Valor As Short = CShort(Trim(Texto)) * Factor
+            Return True
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
 End Class
