@@ -140,10 +140,8 @@ Public Class FrmDatos2
                             LoadFrameEquipos()
                     End Select
                 Case 4, 104
-                    ' LoadFrameEquipos already calls ComienzaEventoBalonmano for sports 4 and 104,
-                    ' so it runs twice on first paint.
+                    ' LoadFrameEquipos already calls ComienzaEventoBalonmano for sports 4 and 104.
                     LoadFrameEquipos()
-                    ComienzaEventoBalonmano()
             End Select
         End If
     End Sub
@@ -684,6 +682,7 @@ Public Class FrmDatos2
         ' run "1" to numElementos, so handlers get 1-based indexes. Labels start at
         ' Mensajes(iInicioMensajes): LoadOption1(3, 268) uses entries 268 to 270.
         ReDim Option1(numElementos)
+        iLoaded1 = numElementos
         LXTemp = INI_X
         LYTemp = INI_Y
         ' The height fits n rows 20 px apart starting at 15: 3 options give 3 × 20 + 15 = 75 px.
@@ -701,7 +700,7 @@ Public Class FrmDatos2
             Option1(I).Text = Mensajes(I + iInicioMensajes)
             Option1(I).Tag = Trim(I + 1)
             AddHandler Option1(I).CheckedChanged, AddressOf Option1_CheckedChanged
-            AddHandler Option1(I).Click, AddressOf Option1_CheckedChanged
+            If DeporteElegido = 3 Or DeporteElegido = 103 Then AddHandler Option1(I).Click, AddressOf Option1_CheckedChanged
         Next I
     End Sub
 	
@@ -710,6 +709,7 @@ Public Class FrmDatos2
         Dim I, LXTemp, LYTemp As Short
 
         ReDim Option2(numElementos)
+        iLoaded2 = numElementos
         LXTemp = INI_X
         LYTemp = INI_Y
         ' Stacks this frame 10 px below Frame2(0), using Frame2(0)'s current Height.
@@ -763,6 +763,7 @@ Public Class FrmDatos2
 
         ' Unlike the other loaders, this one leaves Frame5's position and height unchanged.
         ReDim Option5(numElementos)
+        iLoaded5 = numElementos
         LXTemp = INI_X
         LYTemp = INI_Y
         For I = 0 To numElementos - 1
@@ -1108,7 +1109,7 @@ Public Class FrmDatos2
                 VisualizarJugadores(LstJugadores(0), sJugada.iEqSel, 30)
                 Frame2(0).Text = Mensajes(439)
                 Frame2(0).Visible = True
-                VaciarFrame(1)
+                VaciarFrame(0)
                 LoadOption1(8, 426)
 
             Case 3002 ' Disparos
@@ -1120,7 +1121,7 @@ Public Class FrmDatos2
 
                 Frame2(0).Visible = True
                 Frame2(0).Text = Mensajes(439)
-                VaciarFrame(1)
+                VaciarFrame(0)
                 LoadOption1(8, 426)
 
             Case 3003 ' Cambios
@@ -1128,7 +1129,7 @@ Public Class FrmDatos2
                 sJugada.Eq = sEquipos(Index - 1).Equipo
                 Frame2(0).Visible = True
                 Frame2(0).Text = Mensajes(448)
-                VaciarFrame(1)
+                VaciarFrame(0)
                 LoadOption1(3, 469)
             Case 3004
                 Frame1(0).Visible = True
@@ -1151,7 +1152,7 @@ Public Class FrmDatos2
 
                 Frame2(0).Visible = True
                 Frame2(0).Text = Mensajes(485)
-                VaciarFrame(1)
+                VaciarFrame(0)
                 LoadOption1(8, 486)
 
             Case 3008 ' Tarjetas
@@ -1170,7 +1171,7 @@ Public Class FrmDatos2
                 sJugada.Eq = sEquipos(Index - 1).Equipo
                 Frame2(0).Visible = True
                 Frame2(0).Text = Mensajes(57)
-                VaciarFrame(1)
+                VaciarFrame(0)
                 LoadOption1(2, 521)
             Case 3011
                 sJugada.CodEq = sEquipos(Index - 1).iNidEq
@@ -1189,7 +1190,7 @@ Public Class FrmDatos2
                 sJugada.Eq = sEquipos(Index - 1).Equipo
                 Frame2(0).Visible = True
                 Frame2(0).Text = Mensajes(504)
-                VaciarFrame(1)
+                VaciarFrame(0)
                 LoadOption1(7, 505)
 
 
@@ -1204,7 +1205,7 @@ Public Class FrmDatos2
 
                 Frame2(0).Visible = True
                 Frame2(0).Text = Mensajes(439)
-                VaciarFrame(1)
+                VaciarFrame(0)
                 LoadOption1(4, 516)
 
         End Select
@@ -1448,7 +1449,7 @@ Public Class FrmDatos2
                 Dim ErrorBM As String
                 ErrorBM = BM_Aceptar()
                 ' Any nonempty text from BM_Aceptar is shown as an error and keeps the dialog
-                ' open. Format 3018 returns the score text after saving, so it also stays open.
+                ' open. Format 3018 shows the score itself after saving and returns no text.
                 If Trim(ErrorBM) = "" Then
                     DestruirObjetos()
                     Me.Close()
@@ -1542,20 +1543,20 @@ Public Class FrmDatos2
             'Determinamos las acciones que se ejecutarán en el primer caso
             'y las que se realizará en el resto
             If Not sBMDef.C1 = -1 Then
-                ' sBMDef.C1, C2 and C4 index the option arrays from 0, unlike the 1-based values
-                ' in sJugada. -1 means no default.
+                ' sBMDef.C1, C2 and C4 are 1-based like the option Tags, so option n is slot n - 1.
+                ' -1 means no default.
                 If iLoaded1 > 0 Then
-                    Option1(sBMDef.C1).Checked = True
+                    Option1(sBMDef.C1 - 1).Checked = True
                 End If
             End If
             If Not sBMDef.C2 = -1 Then
                 If iLoaded2 > 0 Then
-                    Option2(sBMDef.C2).Checked = True
+                    Option2(sBMDef.C2 - 1).Checked = True
                 End If
             End If
             If Not sBMDef.C4 = -1 Then
                 If iLoaded5 > 0 Then
-                    Option5(sBMDef.C4).Checked = True
+                    Option5(sBMDef.C4 - 1).Checked = True
                 End If
             End If
         End If
@@ -1690,7 +1691,7 @@ Public Class FrmDatos2
                     sJugada.NIDJA2 = BM_GetPortero(CodigoEquipoContrario(sJugada.CodEq), sJugada.JA2)
                     BM_GrabarJugada()
                     EnviarPartido()
-                    BM_Aceptar = Mensajes(520) & " " & Trim(sEquipos(0).nGolesP) & " - " & Trim(sEquipos(1).nGolesP)
+                    MsgBox(Mensajes(520) & " " & Trim(sEquipos(0).nGolesP) & " - " & Trim(sEquipos(1).nGolesP), MsgBoxStyle.Information, Mensajes(14))
                 Else
                     BM_Aceptar = Mensajes(515)
                 End If
@@ -1770,9 +1771,11 @@ Public Class FrmDatos2
         Select Case iFormatoProcedencia
             Case 602, 3005
                 Dim Cadena As String
-                Cadena = LstJugadores(0).SelectedItem.nombre
-                Cadena = QuitarDorsal(Cadena)
-                TxtTexto.Text = TxtTexto.Text & " " & Cadena & " "
+                If LstJugadores(0).SelectedItems.Count Then
+                    Cadena = LstJugadores(0).SelectedItem.nombre
+                    Cadena = QuitarDorsal(Cadena)
+                    TxtTexto.Text = TxtTexto.Text & " " & Cadena & " "
+                End If
             Case Else
                 If LstJugadores(0).SelectedItems.Count Then
                     sJugada.NIDJg = LstJugadores(0).SelectedItem.indice
@@ -1802,9 +1805,11 @@ Public Class FrmDatos2
         Select Case iFormatoProcedencia
             Case 602, 3005
                 Dim Cadena As String
-                Cadena = LstJugadores(1).SelectedItem.nombre
-                Cadena = QuitarDorsal(Cadena)
-                TxtTexto.Text = TxtTexto.Text & " " & Cadena & " "
+                If LstJugadores(1).SelectedItems.Count Then
+                    Cadena = LstJugadores(1).SelectedItem.nombre
+                    Cadena = QuitarDorsal(Cadena)
+                    TxtTexto.Text = TxtTexto.Text & " " & Cadena & " "
+                End If
             Case 201 '2002 - Posterior Delante de Ja
                 If sJugada.C4 = 2 Then
                     sJugada.CodEqA1 = sEquipos(sJugada.iEqSel - 1).iNidEq
