@@ -83,10 +83,10 @@ Public Class FrmDeportes
                     LabelHelp.Text = MensajesDeportes(108) ' (Ctrl[1-5] Para equipos. [F12] Pantalla global [F1][F2] Time_On[F9] Partido online)
 
                 Case 5, 105, 18, 118
-                    UDML.Value = sEquipos(0).NPuntosCuarto
-                    UDMV.Value = sEquipos(1).NPuntosCuarto
-                    UDPL.Value = sEquipos(0).NPuntos
-                    UDPV.Value = sEquipos(1).NPuntos
+                    UDML.Value = sEquipos(0).NPuntos
+                    UDMV.Value = sEquipos(1).NPuntos
+                    UDPL.Value = sEquipos(0).NPuntosCuarto
+                    UDPV.Value = sEquipos(1).NPuntosCuarto
                     LabelParte.Text = MensajesDeportes(12) ' Resultado parcial
 
                     UDparte.Text = Trim(Parte)
@@ -681,7 +681,8 @@ Public Class FrmDeportes
                         MnFinParte.Enabled = True
                         MnFin.Enabled = False
                         MnInicioParte.Enabled = False
-                        CodEstadoPartido = 0
+                        CodEstadoPartido = GetCodigoEstado(Parte)
+                        OtrDepManejarReloj(2)
                         JuegoParado = False
                         GB4.Enabled = True
                     ' In a tiebreak the clock is not started.
@@ -967,7 +968,7 @@ Public Class FrmDeportes
         Select Case DeporteElegido
             Case 5, 18, 105, 118
                 sEquipos(1).NPuntosCuarto = Convert.ToInt16(UDPV.Value)
-                SalvarSet(Parte, sEquipos(0).NPuntosCuarto, sEquipos(1).NPuntosCuarto, 7)
+                SalvarSet(Parte, sEquipos(0).NPuntosCuarto, sEquipos(1).NPuntosCuarto, 1)
             Case Else
                 sEquipos(1).nGolesP = Convert.ToInt16(UDPV.Value)
         End Select
