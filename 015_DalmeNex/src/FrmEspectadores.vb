@@ -10,7 +10,7 @@ Friend Class FrmEspectadores
                     Me.MaskEdNumero.Text = "0"
                 Else
                     Me.MaskEdNumero.Text = "000000"
-                    Me.MaskEdNumero.Text = Trim(CStr(CapacidadEstadio \ 100 * CShort(Me.CbPorcentaje.Text)))
+                    Me.MaskEdNumero.Text = Trim(CStr(CapacidadEstadio * CShort(Me.CbPorcentaje.Text) \ 100))
                 End If
             Else
                 Me.MaskEdNumero.Text = "0"
@@ -51,7 +51,7 @@ Friend Class FrmEspectadores
             If bjustDataRows.Count > 0 Then
                 bjustDataRows(0)("PorcentajeOcupacion") = CType(Me.CbPorcentaje.Text, Short)
                 bjustDataRows(0)("NumeroEspectadores") = CType(Me.MaskEdNumero.Text, Integer)
-                If CapacidadEstadio = 0 Then
+                If CapacidadEstadio = 0 AndAlso CShort(Me.CbPorcentaje.Text) <> 0 Then
                     ' Capacity is derived as count * 100 \ percentage; for example, 12000
                     ' spectators at 40 percent gives 30000.
                     CapacidadEstadio = CType((bjustDataRows(0)("NumeroEspectadores") * 100 \ bjustDataRows(0)("PorcentajeOcupacion")), Integer)
