@@ -18,6 +18,7 @@ Public Class FrmFPlaya
         Frame3.Visible = False
         Frame6.Visible = False
         Frame7.Visible = False
+        Frame8.Visible = False
 
         Me.Text = Mensajes(657)
         CargarDeTextos(Lst1, 642, 6) 'Cargando las posibles faltas de Futbol playa
@@ -44,11 +45,14 @@ Public Class FrmFPlaya
             ' only 1 and 2 load the later lists.
             strFpl.idEvento = Lst1.SelectedItem.indice  'tomo el idx para el RecodardoFrases
             FrameEq.Visible = True
+            RbEqL.Checked = False
+            RbEqV.Checked = False
             FrameJ.Visible = False
             Frame2.Visible = False
             Frame3.Visible = False
             Frame6.Visible = False
             Frame7.Visible = False
+            Frame8.Visible = False
 
             ' The caption is offset by the event; for example, idEvento 1 reads Mensajes(658).
             FrameEq.Text = Mensajes(657 + strFpl.idEvento)   'Selecciona equipo donde ocurre la falta:
@@ -82,6 +86,7 @@ Public Class FrmFPlaya
     Private Sub RbEqL_CheckedChanged(sender As Object, e As EventArgs) Handles RbEqL.CheckedChanged
         If RbEqL.Checked Then
             FrameJ.Visible = False
+            Frame8.Visible = False
             Frame2.Visible = True
             Frame3.Visible = False
             Frame6.Visible = False
@@ -120,6 +125,7 @@ Public Class FrmFPlaya
     Private Sub RbEqV_CheckedChanged(sender As Object, e As EventArgs) Handles RbEqV.CheckedChanged
         If RbEqV.Checked Then
             FrameJ.Visible = False
+            Frame8.Visible = False
             Frame2.Visible = True
             Frame3.Visible = False
             Frame6.Visible = False
@@ -133,12 +139,17 @@ Public Class FrmFPlaya
             iLVCSel = 1
             Select Case strFpl.idEvento
                 Case 1
+                    Frame2.Text = Mensajes(687)
                     CargarDeTextos(Lst2, 668, 5)
                 Case 2
+                    Frame2.Text = Mensajes(688)
                     CargarDeTextos(Lst2, 677, 5)
                 Case 3
+                    CargarDeTextos(Lst2, 642, 4)
                 Case 4
+                    CargarDeTextos(Lst2, 642, 4)
                 Case 5
+                    CargarDeTextos(Lst2, 642, 3)
             End Select
 
 
@@ -151,6 +162,7 @@ Public Class FrmFPlaya
         If Lst2.SelectedIndex > -1 Then
             FrameJ.Visible = True
             Frame3.Visible = False
+            Frame8.Visible = False
             Frame6.Visible = False
             Frame7.Visible = False
             ' C1 is the play kind; value 4 decides below which team's players are listed.
@@ -187,6 +199,7 @@ Public Class FrmFPlaya
         If LstJgP.SelectedIndex > -1 Then
             Frame3.Visible = True
             Frame6.Visible = False
+            Frame8.Visible = False
             Frame7.Visible = False
             strFpl.idJgP = LstJgP.SelectedItem.indice
             strFpl.JgP = LstJgP.SelectedItem.nombre
@@ -211,6 +224,7 @@ Public Class FrmFPlaya
     Private Sub Lst3_SelectedIndexChanged(sender As Object, e As EventArgs) Handles Lst3.SelectedIndexChanged
         If Lst3.SelectedIndex > -1 Then
             strFpl.C2 = Lst3.SelectedItem.indice  'tomo el idx para el RecodardoFrases
+            Frame8.Visible = False
             Select Case strFpl.idEvento
                 Case 1
                     Frame6.Visible = True  'Selecciona los tiros libres indirectos 
@@ -240,6 +254,7 @@ Public Class FrmFPlaya
         If Lst6.SelectedIndex > -1 Then
 
             strFpl.C3 = Lst6.SelectedItem.indice
+            Frame8.Visible = False
             Select Case strFpl.idEvento
                 Case 1
                     Frame7.Visible = True  'frames de frases donde se ha producido el tiro
@@ -295,7 +310,8 @@ Public Class FrmFPlaya
         Try
             FileOpen(6, Dir, OpenMode.Output)
         Catch ex As Exception
-
+            MsgBox(ex.ToString, MsgBoxStyle.Critical, "atención")
+            Exit Sub
         End Try
         ' The three leading characters carry the values of the UTF-8 byte order mark, written
         ' ahead of the XML declaration.
@@ -328,8 +344,8 @@ Public Class FrmFPlaya
                                 ' These offsets reuse the bases passed to CargarDeTextos in the
                                 ' handlers, so keep both in step if a base changes.
                                 strFecha = "Gol, #JA1(Goleador), #Eq1(equipo Goleador), " & Mensajes(641 + i1) & ", " & Mensajes(668 + i2) &
-                                       ", " & Mensajes(693 + i3) & ", " & Mensajes(737 + i4) & ", " & Mensajes(708 + l1)
-                                strLEn = strLEn & Chr(34) & strFecha & Chr(34)
+                                       ", " & Mensajes(737 + i3) & ", " & Mensajes(693 + i4) & ", " & Mensajes(708 + l1)
+                                strLEn = strLEn & Chr(34) & AsciiXml(strFecha) & Chr(34)
                                 strLEn = strLEn & ">" & "</PEL>"
                                 PrintLine(6, strLEn)
                             Catch ex As Exception
@@ -349,14 +365,14 @@ Public Class FrmFPlaya
                                 Try
                                     j += 1
                                     strLEn = "<PEL C=" & Chr(34) & Trim(j) & Chr(34) & " ID="
-                                    ' Same ID layout as the first block; l2 is not part of it.
-                                    strFecha = Trim(CStr(i1)) & Format(i2, "00") & Format(i3, "00") & Format(i4, "00") & Format(i2, "00") & Format(l1, "00")
+                                    ' Same ID layout as the first block, with l2 appended.
+                                    strFecha = Trim(CStr(i1)) & Format(i2, "00") & Format(i3, "00") & Format(i4, "00") & Format(i2, "00") & Format(l1, "00") & Format(l2, "00")
                                     strLEn = strLEn & Chr(34) & strFecha & Chr(34)
 
                                     strLEn = strLEn & " DES="
-                                    strFecha = "Remate, #JA1(rematador), #Eq1(equipo rematador), #JA2 (Portero) " & Mensajes(641 + i1) & ", " & Mensajes(668 + i2) &
-                                       ", " & Mensajes(693 + i3) & ", " & Mensajes(737 + i4) & ", " & Mensajes(708 + l1) & ", " & Mensajes(720 + l2)
-                                    strLEn = strLEn & Chr(34) & strFecha & Chr(34)
+                                    strFecha = "Remate, #JA1(rematador), #Eq1(equipo rematador), #JA2 (Portero) " & Mensajes(641 + i1) & ", " & Mensajes(677 + i2) &
+                                       ", " & Mensajes(737 + i3) & ", " & Mensajes(693 + i4) & ", " & Mensajes(708 + l1) & ", " & Mensajes(720 + l2)
+                                    strLEn = strLEn & Chr(34) & AsciiXml(strFecha) & Chr(34)
                                     strLEn = strLEn & ">" & "</PEL>"
                                     PrintLine(6, strLEn)
                                 Catch ex As Exception
@@ -375,4 +391,16 @@ Public Class FrmFPlaya
         ' File number 6 stays open from FileOpen until here.
         FileClose(6)  'cerramos el fichero
     End Sub
+    ' Escribe los caracteres no ASCII como referencias numéricas XML
+    Private Function AsciiXml(ByVal s As String) As String
+        Dim sb As New System.Text.StringBuilder
+        For Each c As Char In s
+            If AscW(c) > 127 Then
+                sb.Append("&#" & CStr(AscW(c)) & ";")
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString
+    End Function
 End Class
