@@ -95,7 +95,7 @@ Public Class FrmFPlaya2
 
         filtro = "IDM = " & Trim(idIdm)
         ' A type of 0 or less means the filter is on IDM only.
-        If iTipo > 0 Then filtro = filtro & "AND TIPO = " & Trim(iTipo)
+        If iTipo > 0 Then filtro = filtro & " AND TIPO = " & Trim(iTipo)
         campos = "ID"
 
 
@@ -147,7 +147,7 @@ Public Class FrmFPlaya2
         Me.DG1.Columns(3).HeaderText = "idTipo"
 
 
-        Me.DG1.Columns(1).Width = 100
+        Me.DG1.Columns(0).Width = 100
         Me.DG1.Columns(1).Width = 2000
         Me.DG1.Columns(2).Width = 50
         Me.DG1.Columns(3).Width = 50
@@ -161,7 +161,7 @@ Public Class FrmFPlaya2
 
 
         ' The returned row index is used for both the highlight and reading the phrase id.
-        N = DG1.CurrentRow.Index
+        N = e.RowIndex
         If N < 0 Then Exit Sub
 
         For i = 0 To Me.DG1.Columns.Count - 1
@@ -178,8 +178,8 @@ Public Class FrmFPlaya2
         ' again from the current team and player selections.
         TxtComentario.Text = GetFrase(FRASE, IdiomaNarracion)
 
-        If Lst2.SelectedIndex > 0 Then TxtComentario.Text = Replace(TxtComentario.Text, "#JA1", Lst2.SelectedItem.indicealfa)
-        If Lst3.SelectedIndex > 0 Then TxtComentario.Text = Replace(TxtComentario.Text, "#JA2", Lst3.SelectedItem.indicealfa)
+        If Lst2.SelectedIndex > -1 Then TxtComentario.Text = Replace(TxtComentario.Text, "#JA1", Lst2.SelectedItem.indicealfa)
+        If Lst3.SelectedIndex > -1 Then TxtComentario.Text = Replace(TxtComentario.Text, "#JA2", Lst3.SelectedItem.indicealfa)
 
         ' #EQ1 is always the acting team and #EQ2 the other one.
         If RbEqL.Checked Then

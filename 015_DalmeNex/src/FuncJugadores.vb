@@ -318,10 +318,10 @@ Module FuncJugadores
         ' Both lookups must find a row or nothing changes. The rows keep their Dorsal, CodPuesto
         ' and CodLV while the player identity fields move between them, so each player takes the
         ' other's shirt number and position.
-        strSql = "Dorsal =" & Trim(iDorsalTit) & "AND CodLV = " & Trim(iCodLV)
+        strSql = "Dorsal =" & Trim(iDorsalTit) & " AND CodLV = " & Trim(iCodLV)
         dRS2 = dT.Select(strSql)
 
-        strSql = "Dorsal =" & Trim(iDorsalRes) & "AND CodLV = " & Trim(iCodLV)
+        strSql = "Dorsal =" & Trim(iDorsalRes) & " AND CodLV = " & Trim(iCodLV)
         dRS = dT.Select(strSql)
 
         If dRS.Count > 0 And dRS2.Count > 0 Then
