@@ -41,6 +41,7 @@ Partial Friend Class FrmMainFlow
 		If TipoEnvio = 2 Then
 			Dim F As New FrmSelDir2
             F.ShowDialog()
+            F.Dispose()
             F = Nothing
         Else
 		End If
@@ -116,6 +117,7 @@ Partial Friend Class FrmMainFlow
 		Dim fNJug As New FrmNJugada
 		
         fNJug.ShowDialog()
+        fNJug.Dispose()
         fNJug = Nothing
 		
 		' FrmNJugada is modal, so the scoreboard is re-read from sEquipos only after it closes,
