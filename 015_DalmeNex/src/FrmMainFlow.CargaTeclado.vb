@@ -317,6 +317,7 @@ Partial Friend Class FrmMainFlow
 
                     formulario.ShowDialog()
 
+                    formulario.Dispose()
                     formulario = Nothing
 
                     ActualizarTiemposJuego()
@@ -373,6 +374,7 @@ Partial Friend Class FrmMainFlow
 
                                 formulario.ShowDialog()
 
+                                formulario.Dispose()
                                 formulario = Nothing
 
                                 ActualizarTiemposJuego()
@@ -405,6 +407,7 @@ Partial Friend Class FrmMainFlow
 
                                 formulario.ShowDialog()
 
+                                formulario.Dispose()
                                 formulario = Nothing
 
                                 TextEquipoPosesion.Focus()
@@ -426,6 +429,7 @@ Partial Friend Class FrmMainFlow
 
                                 formulario.ShowDialog()
 
+                                formulario.Dispose()
                                 formulario = Nothing
 
                                 TextEquipoPosesion.Focus()
@@ -445,6 +449,7 @@ Partial Friend Class FrmMainFlow
 
                                 formulario.ShowDialog()
 
+                                formulario.Dispose()
                                 formulario = Nothing
 
                                 TextEquipoPosesion.Focus()
@@ -464,6 +469,7 @@ Partial Friend Class FrmMainFlow
 
                                 formulario.ShowDialog()
 
+                                formulario.Dispose()
                                 formulario = Nothing
 
                                 TextEquipoPosesion.Focus()
@@ -485,6 +491,7 @@ Partial Friend Class FrmMainFlow
 
                                 formulario.ShowDialog()
 
+                                formulario.Dispose()
                                 formulario = Nothing
 
                                 TextEquipoPosesion.Focus()
@@ -506,6 +513,7 @@ Partial Friend Class FrmMainFlow
 
                                 formulario.ShowDialog()
 
+                                formulario.Dispose()
                                 formulario = Nothing
 
                                 TextEquipoPosesion.Focus()
@@ -527,6 +535,7 @@ Partial Friend Class FrmMainFlow
 
                                 formulario.ShowDialog()
 
+                                formulario.Dispose()
                                 formulario = Nothing
 
                                 TextEquipoPosesion.Focus()
@@ -542,6 +551,7 @@ Partial Friend Class FrmMainFlow
 
                                 formulario.ShowDialog()
 
+                                formulario.Dispose()
                                 formulario = Nothing
 
                                 TextEquipoPosesion.Focus()
@@ -558,6 +568,7 @@ Partial Friend Class FrmMainFlow
 
                                 formulario.ShowDialog()
 
+                                formulario.Dispose()
                                 formulario = Nothing
 
                                 TextEquipoPosesion.Focus()
@@ -574,6 +585,7 @@ Partial Friend Class FrmMainFlow
 
                                 formulario.ShowDialog()
 
+                                formulario.Dispose()
                                 formulario = Nothing
 
                                 TextEquipoPosesion.Focus()
@@ -590,6 +602,7 @@ Partial Friend Class FrmMainFlow
 
                                 formulario.ShowDialog()
 
+                                formulario.Dispose()
                                 formulario = Nothing
 
                                 TextEquipoPosesion.Focus()
@@ -605,6 +618,7 @@ Partial Friend Class FrmMainFlow
 
                                 formulario.ShowDialog()
 
+                                formulario.Dispose()
                                 formulario = Nothing
 
                                 TextEquipoPosesion.Focus()
@@ -621,6 +635,7 @@ Partial Friend Class FrmMainFlow
 
                                 formulario.ShowDialog()
 
+                                formulario.Dispose()
                                 formulario = Nothing
 
                                 TextEquipoPosesion.Focus()
@@ -640,6 +655,7 @@ Partial Friend Class FrmMainFlow
 
                                 formulario.ShowDialog()
 
+                                formulario.Dispose()
                                 formulario = Nothing
 
                                 TextEquipoPosesion.Focus()
@@ -661,6 +677,7 @@ Partial Friend Class FrmMainFlow
 
                                 formulario.ShowDialog()
 
+                                formulario.Dispose()
                                 formulario = Nothing
 
                                 TextEquipoPosesion.Focus()
@@ -681,6 +698,7 @@ Partial Friend Class FrmMainFlow
 
                                 formulario.ShowDialog()
 
+                                formulario.Dispose()
                                 formulario = Nothing
 
                                 TextEquipoPosesion.Focus()
@@ -700,6 +718,7 @@ Partial Friend Class FrmMainFlow
 
                                 formulario.ShowDialog()
 
+                                formulario.Dispose()
                                 formulario = Nothing
 
                                 TextEquipoPosesion.Focus()
@@ -717,6 +736,7 @@ Partial Friend Class FrmMainFlow
 
                                 formulario.ShowDialog()
 
+                                formulario.Dispose()
                                 formulario = Nothing
 
                                 TextEquipoPosesion.Focus()
@@ -738,6 +758,7 @@ Partial Friend Class FrmMainFlow
 
                                 formulario.ShowDialog()
 
+                                formulario.Dispose()
                                 formulario = Nothing
 
                                 TextEquipoPosesion.Focus()
@@ -755,6 +776,7 @@ Partial Friend Class FrmMainFlow
 
                                 formulario.ShowDialog()
 
+                                formulario.Dispose()
                                 formulario = Nothing
 
                                 TextEquipoPosesion.Focus()
@@ -770,6 +792,7 @@ Partial Friend Class FrmMainFlow
 
                                 formulario.ShowDialog()
 
+                                formulario.Dispose()
                                 formulario = Nothing
 
                                 TextEquipoPosesion.Focus()
@@ -789,6 +812,7 @@ Partial Friend Class FrmMainFlow
 
                                 formulario.ShowDialog()
 
+                                formulario.Dispose()
                                 formulario = Nothing
 
                                 TextEquipoPosesion.Focus()
@@ -806,6 +830,7 @@ Partial Friend Class FrmMainFlow
 
                                 formulario.ShowDialog()
 
+                                formulario.Dispose()
                                 formulario = Nothing
 
                                 TextEquipoPosesion.Focus()
@@ -822,6 +847,7 @@ Partial Friend Class FrmMainFlow
 
                                 formulario.ShowDialog()
 
+                                formulario.Dispose()
                                 formulario = Nothing
 
                                 TextEquipoPosesion.Focus()
@@ -871,6 +897,7 @@ Partial Friend Class FrmMainFlow
 
                             formulario.ShowDialog()
 
+                            formulario.Dispose()
                             formulario = Nothing
 
                             TextEquipoPosesion.Focus()
