@@ -619,10 +619,13 @@ Partial Friend Class FrmMainFlow
 
                         CodEstadoPartido = 5
                 End Select
-                ' Every part started from state 0 or 2 gets 1800, extra time included. The value
-                ' 600 is only used when resuming in state 4 or 5, or from state 8 on parts 3 and
-                ' 4.
-                TiempoInicial = 1800
+                ' Parts 1 and 2 started from state 0 or 2 get 1800, and extra-time parts 3 and 4
+                ' get 600, the same values used when resuming in state 4 or 5, or from state 8.
+                If Parte = 3 Or Parte = 4 Then
+                    TiempoInicial = 600
+                Else
+                    TiempoInicial = 1800
+                End If
                 ' Part points restart at zero for every new part, while the running totals in
                 ' NPuntos are left as they are.
                 sEquipos(0).NPuntosCuarto = 0
