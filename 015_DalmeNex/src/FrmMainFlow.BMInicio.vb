@@ -147,7 +147,7 @@ Partial Friend Class FrmMainFlow
 				TextEquipoPosesion.Focus()
 			Case 56
 				sBMDef.bD = True
-				sBMDef.C1 = 1
+				sBMDef.C1 = 8
 				sJugada.Hch = 1
 				iFormatoProcedencia = 3001
 				FrmNCanasta = New FrmDatos2
@@ -423,7 +423,7 @@ Partial Friend Class FrmMainFlow
 			
 			ListLocal.Location = ListVisitante.Location
 			ListVisitante.Location = cPos
-			cPos = ListLocal.Location
+			cPos = LabelLocal.Location
 			
 			LabelLocal.Location = LabelVisitante.Location
 			LabelVisitante.Location = cPos
