@@ -33,6 +33,7 @@ Partial Friend Class FrmMenu
 
             Dim dlgTipoPartido As New FrmTipoPartido2
             dlgTipoPartido.ShowDialog()
+            dlgTipoPartido.Dispose()
             dlgTipoPartido = Nothing
 
             ' The choice dialog is shown a second time, with another iFormatoProcedencia, when the
@@ -43,6 +44,7 @@ Partial Friend Class FrmMenu
 
                 dlgTipoPartido = New FrmTipoPartido2
                 dlgTipoPartido.ShowDialog()
+                dlgTipoPartido.Dispose()
                 dlgTipoPartido = Nothing
 
             End If
@@ -107,6 +109,7 @@ Partial Friend Class FrmMenu
 
             Dim FrmMod As New FrmModo
             FrmMod.ShowDialog()
+            FrmMod.Dispose()
             FrmMod = Nothing
 
             Nivel_Usuario = USUARIO_NIVEL_ADMIN
@@ -316,6 +319,7 @@ Partial Friend Class FrmMenu
         ' The menu is hidden only while the modal dialog is open.
         Me.Visible = False
         dlgForm.ShowDialog()
+        dlgForm.Dispose()
         dlgForm = Nothing
 
         Me.Visible = True
@@ -327,6 +331,7 @@ Partial Friend Class FrmMenu
 
         Dim dlgForm As New FrmSelDir2
         dlgForm.ShowDialog()
+        dlgForm.Dispose()
         dlgForm = Nothing
 
         ' DiscoBase may change in the dialog, so the folder tree is created for the new disk.
