@@ -286,16 +286,16 @@ Friend Class FrmNJugada
                     Select Case (sJugada.Hch)
                         Case 2, 5, 7, 9
                             BM_GrabarEstadistica(-1)
-                        ' Each goal here counts one point, so both the match total and the
-                        ' current-period total drop by exactly 1.
+                        ' Each goal here counts one point, so the match total drops by exactly 1,
+                        ' and the current-period total too when the goal was scored in it.
                         Case 1
                             BM_GrabarEstadistica(-1)
                             If (sJugada.CodEq = sEquipos(0).iNidEq) Then
                                 sEquipos(0).NPuntos = sEquipos(0).NPuntos - 1
-                                sEquipos(0).NPuntosCuarto = sEquipos(0).NPuntosCuarto - 1
+                                If (oReg(0).Item("Parte") = Parte) Then sEquipos(0).NPuntosCuarto = sEquipos(0).NPuntosCuarto - 1
                             Else
                                 sEquipos(1).NPuntos = sEquipos(1).NPuntos - 1
-                                sEquipos(1).NPuntosCuarto = sEquipos(1).NPuntosCuarto - 1
+                                If (oReg(0).Item("Parte") = Parte) Then sEquipos(1).NPuntosCuarto = sEquipos(1).NPuntosCuarto - 1
                             End If
                             EliminarDeEvolucionMarcador(lID)
                             If (iFormatoProcedencia <> 3) Then
@@ -773,14 +773,20 @@ Friend Class FrmNJugada
                     If i = 3 Then
                         If Not TiempoCorrecto(Trim(DG1(i, j).Value)) Then bCorrecto = False
                     Else
-                        If Not IsNumeric(DG1(i, j).Value) Then bCorrecto = False
+                        If Not CabeEnShort(DG1(i, j).Value) Then bCorrecto = False
                     End If
                 Else
-                    If Not IsNumeric(DG1(i, j).Value) Then bCorrecto = False
+                    If Not CabeEnShort(DG1(i, j).Value) Then bCorrecto = False
                 End If
             Next
         Next
         ComprobarSiDG1Numerico = bCorrecto
+    End Function
+
+    Private Function CabeEnShort(ByVal v As Object) As Boolean
+        If Not IsNumeric(v) Then Return False
+        Dim d As Double = Math.Round(CDbl(v))
+        Return d >= Short.MinValue AndAlso d <= Short.MaxValue
     End Function
 
 
