@@ -102,10 +102,12 @@ Public Class FrmRecuperarCopia
 				If My.Computer.FileSystem.FileExists(NombreBasePartido) = True Then
 					CopiaEnCasa = Replace(NombreBasePartido, ".Xml", "_" & Stamp & ".Xml")
 					
-                    ' A failed backup is ignored and the restore still goes ahead.
+                    ' If the backup fails, the restore does not go ahead.
                     Try
                         My.Computer.FileSystem.CopyFile(NombreBasePartido, CopiaEnCasa, True)
                     Catch exc As Exception
+                        MsgBox("NO SE HA PODIDO GUARDAR UNA COPIA DEL CONTENIDO ACTUAL. NO SE HA RECUPERADO LA COPIA.", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "ATENCION")
+                        Exit Sub
                     End Try
                 End If
 
