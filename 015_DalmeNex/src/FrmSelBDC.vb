@@ -192,14 +192,14 @@ Friend Class FrmSelBDC
                             String.Format("{0:00000}", strEquipos(0).lCodEq) + "_" + String.Format("{0:00000}", strEquipos(1).lCodEq) + ".crr"
                             NombreArchivoXmlElvitra = "PO2_" + String.Format("{0:00000}", CodigoCompeticion) + "_" + String.Format("{0:00}", gCodFase) + "_" + String.Format("{0:00}", gJornada) + "_" + _
                             String.Format("{0:00000}", strEquipos(0).lCodEq) + "_" + String.Format("{0:00000}", strEquipos(1).lCodEq) + ".Xml"
-                            ArchivoXmlElvitra = DirectorioDePartidos + NombreArchivoXml
+                            ArchivoXmlElvitra = DirectorioDePartidos + NombreArchivoXmlElvitra
 
                             ''''''''''''''''''''
                             ' Para Comentarios '
                             ''''''''''''''''''''
                             NombreArchivoXmlComentariosElvitra = "PC2_" + String.Format("{0:00000}", CodigoCompeticion) + "_" + String.Format("{0:00}", gCodFase) + "_" + String.Format("{0:00}", gJornada) + "_" + _
                             String.Format("{0:00000}", strEquipos(0).lCodEq) + "_" + String.Format("{0:00000}", strEquipos(1).lCodEq) + ".Xml"
-                            ArchivoXmlComentariosElvitra = DirectorioDePartidos + NombreArchivoXmlComentarios
+                            ArchivoXmlComentariosElvitra = DirectorioDePartidos + NombreArchivoXmlComentariosElvitra
 
                             ' para CRR 
                             FechaDia = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) + String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) + String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
