@@ -189,7 +189,7 @@ Public Class FrmSelDir2
                     End If
                 End If
 
-                If My.Computer.FileSystem.DirectoryExists(DirectorioOnLine) = False Then
+                If DirectorioOnLine <> "REMOTO" AndAlso My.Computer.FileSystem.DirectoryExists(DirectorioOnLine) = False Then
                     Try
                         My.Computer.FileSystem.CreateDirectory(DirectorioOnLine)
                     Catch ex As Exception
