@@ -59,7 +59,7 @@ Public Class FrmTexto
     FuncJugadores.GetJugadores(LstLocal, 1, 27)
     FuncJugadores.GetJugadores(LstVisitante, 2, 27)
 
-    GB1.Text = MensajesDeportes(69)
+    If iFormatoProcedencia <> 1001 Then GB1.Text = MensajesDeportes(69)
   End Sub
 
   Private Sub BtnAceptar_Click(sender As Object, e As EventArgs) Handles BtnAceptar.Click
@@ -132,9 +132,13 @@ Public Class FrmTexto
 
   Private Sub LstVisitante_SelectedIndexChanged(sender As Object, e As EventArgs) _
                                                 Handles LstVisitante.SelectedIndexChanged
-    Dim s1 As String
+    Dim s1 As String, i As Integer
     If LstVisitante.SelectedIndex >= 0 Then
       s1 = Mid(LstVisitante.SelectedItem.nombre, 4)
+      i = InStr(s1, "(")
+      If i Then 'Si la lista contiene el nif entre paréntsis, lo retiramos.
+        s1 = Mid(s1, 1, i - 1)
+      End If
       TxtTexto.Text = TxtTexto.Text + " " + s1 + " "
     End If
   End Sub
