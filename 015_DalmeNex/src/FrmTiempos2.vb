@@ -103,6 +103,7 @@ Public Class FrmTiempos2
                 End Try
                 Try
                     segundosjuego = CShort(Mid(MskTpoJuego.Text, 3, 2))
+                    If segundosjuego > 59 Then Throw New OverflowException()
                 Catch ex As Exception
                     MskTpoJuego.Focus()
                     MsgBox(Mensajes(211), MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, Mensajes(14))
