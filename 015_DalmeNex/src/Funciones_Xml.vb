@@ -42,34 +42,40 @@ Module Funciones_Xml
 
         ' Generar las líneas en el archivo para el partido
 
-        strFileOnLine = "<?xml version=""1.0"" encoding=""UTF-8"" standalone=""yes""?>"
-        streamWriter.WriteLine(strFileOnLine)
+        Try
+            strFileOnLine = "<?xml version=""1.0"" encoding=""UTF-8"" standalone=""yes""?>"
+            streamWriter.WriteLine(strFileOnLine)
 
-        strFileOnLine = "<Partido>"
-        streamWriter.WriteLine(strFileOnLine)
+            strFileOnLine = "<Partido>"
+            streamWriter.WriteLine(strFileOnLine)
 
-        ' Escribir las lineas correspondientes a los datos generales 
-        Xml_Datos_Generales()
+            ' Escribir las lineas correspondientes a los datos generales 
+            Xml_Datos_Generales()
 
-        ' Sections are written in this order, inside the Partido root that must be closed last.
-        If TipoNarracion = 0 Then
-            ' Escribir las lineas correspondientes a los equipos 
-            Xml_EquiposPOP()
-        End If
+            ' Sections are written in this order, inside the Partido root that must be closed last.
+            If TipoNarracion = 0 Then
+                ' Escribir las lineas correspondientes a los equipos 
+                Xml_EquiposPOP()
+            End If
 
-        ' Escribir las lineas correspondientes, escribir cronologico de hechos
-        Xml_Pelicula()
+            ' Escribir las lineas correspondientes, escribir cronologico de hechos
+            Xml_Pelicula()
 
-        If TipoNarracion = 0 Then
-            ' Escribir las lineas correspondientes a la evolucion tambien el agregado en el marcador
-            Xml_EvolucionMarcador()
+            If TipoNarracion = 0 Then
+                ' Escribir las lineas correspondientes a la evolucion tambien el agregado en el marcador
+                Xml_EvolucionMarcador()
 
-            ' Incluir los hechos borrados en el archivo XML
-            Xml_IncluirHechosBorrados()
-        End If
+                ' Incluir los hechos borrados en el archivo XML
+                Xml_IncluirHechosBorrados()
+            End If
 
-        strFileOnLine = "</Partido>"
-        streamWriter.WriteLine(strFileOnLine)
+            strFileOnLine = "</Partido>"
+            streamWriter.WriteLine(strFileOnLine)
+        Catch ex As Exception
+            streamWriter.Close()
+            streamWriter = Nothing
+            Throw
+        End Try
 
         ' The file must be closed before the copy or queue step below, which reads it from disk.
         streamWriter.Flush()
@@ -89,7 +95,7 @@ Module Funciones_Xml
                 ' sending through the database instead of copying it to a folder.
                 If InStr(UCase(DirectorioOnLine), "REMOTO") > 0 Then
                     szMensaje = ""
-                    iEstadoError = SalvarFicheroAEnviar(CStr(idTransmisor), ArchivoXml, szMensaje)
+                    iEstadoError = SalvarFicheroAEnviar(CStr(idTransmisor), szArchivoXmlCargado, szMensaje)
 
                     ' Any nonzero result from SalvarFicheroAEnviar is an error, and szMensaje then
                     ' carries its detail.
@@ -408,6 +414,7 @@ Module Funciones_Xml
         ' strDatosEnvio is reset and refilled on every call, after the DG line is written. It
         ' carries the same file name as FN.
         Call ResetStrArchivoEnviar()
+        If drDatosGenerales.Count = 0 Then Return
         strDatosEnvio.SiglasServicio = "POB"
         strDatosEnvio.nbServicio = szNombreServicio
         strDatosEnvio.SiglasServicioEnHeader = "POB"
@@ -535,7 +542,7 @@ Module Funciones_Xml
                         tipoequipo = tipoequipo + " >"
                 End Select
             Catch ex As Exception
-                '
+                tipoequipo = tipoequipo + " >"
             End Try
 
             streamWriter.WriteLine(tipoequipo)
@@ -947,7 +954,7 @@ Module Funciones_Xml
                 drEvoMarcador = dtEvoMarcador.Select(szFiltroSQL, szOrdenSQL)
                 If drEvoMarcador.Count > 0 Then
                     'Si el minuto es superior al anterior
-                    If count < drEvoMarcador(0).Item("Minuto") Then
+                    If count < drEvoMarcador(0).Item("Minuto") Or (count = drEvoMarcador(0).Item("Minuto") And drEvoMarcador(0).Item("Segundo") > 0) Then
                         szFileOnLine = "<EV ID=""" + Trim(drEvoMarcador(0).Item("ID")) + """ "
                         szFileOnLine = szFileOnLine + "Prt=""" + Trim(drEvoMarcador(0).Item("Parte")) + """ "
                         szFileOnLine = szFileOnLine + "Mn=""" + Trim(k) + """ "
