@@ -18,7 +18,8 @@ Module MdlDeportes
         'Obtiene el segundo del día que se está emitiendo
         'este dato dará problemas si el partido dura más de un día y cambiamos
         'el reloj del sistema a futuro
-        GetSegundosDia = My.Computer.Clock.LocalTime.Hour * 3600 + My.Computer.Clock.LocalTime.Minute * 60 + My.Computer.Clock.LocalTime.Second
+        Dim Ahora As Date = My.Computer.Clock.LocalTime
+        GetSegundosDia = Ahora.Hour * 3600 + Ahora.Minute * 60 + Ahora.Second
 
     End Function
 
@@ -123,7 +124,7 @@ Module MdlDeportes
 
             numJugs = XmlNodeList.Count 'cuantos jugadores hay???
 
-            ' With no Jg nodes, Item(0) throws. The empty Catch then leaves the lineup table
+            ' With no Jg nodes, Item(0) throws. The Catch then logs it and leaves the lineup table
             ' cleared and empty. Any later failure leaves the rows added so far.
             numnodos = XmlNodeList.Item(0).Attributes.Count 'nos indica cuantos atributos tiene el nodo, esto sirve para precargar el array
             IdOrden = 1
@@ -168,7 +169,7 @@ Module MdlDeportes
             XmlCMP = Nothing
 
         Catch ex As Exception
-
+            WriteLog("CargarJugadoresFromCmp: " & szFileCMP & ". Err: " & ex.ToString)
 
         End Try
 
@@ -573,6 +574,7 @@ Module MdlDeportes
                     odbcadtmp.Fill(dt)
                     odbcadtmp.Dispose()
                 Catch ex As Exception
+                    If odbcadtmp IsNot Nothing Then odbcadtmp.Dispose()
                     WriteLog(", sqltmp = " & SqlTmp & ". Err: " & ex.ToString)
                     ' A query error leaves the rows already added, so the local team may load
                     ' without the visitor.
@@ -605,6 +607,7 @@ Module MdlDeportes
             Next n
 
         Catch ex As Exception
+            WriteLog("CargarJugadoresFromMySql. Err: " & ex.ToString)
         End Try
 
 

@@ -355,7 +355,8 @@ Public Class FrmDaytona
                 FechaHoraInicio = FechaHoraInicio & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second)
                 sError = SetColInTabla("DatosGenerales", "HRI", "Jornada", Jornada, FechaHoraInicio, 1)
                 ' Seconds since midnight, e.g. 14:05:30 gives 50730.
-                TiempoInicioCarrera = My.Computer.Clock.LocalTime.Hour * 3600 + My.Computer.Clock.LocalTime.Minute * 60 + My.Computer.Clock.LocalTime.Second
+                Dim Ahora As Date = My.Computer.Clock.LocalTime
+                TiempoInicioCarrera = Ahora.Hour * 3600 + Ahora.Minute * 60 + Ahora.Second
                 sHora = String.Format("{0:00}", TimeOfDay.Hour) & ":" & String.Format("{0:00}", TimeOfDay.Minute) & ":" & String.Format("{0:00}", TimeOfDay.Second)
                 TimerDaytona.Enabled = True
                 If TipoNarracion = 2 Then

@@ -1063,9 +1063,10 @@ Module Mdl_Ciclismo
             ' 00.
             lSegsI = CShort(Mid(szHRI, 1, 2)) * 3600 + CShort(Mid(szHRI, 4, 2)) * 60
 
-            lSegsLCl = My.Computer.Clock.LocalTime.Hour * 3600
-            lSegsLCl = lSegsLCl + (My.Computer.Clock.LocalTime.Minute * 60)
-            lSegsLCl = lSegsLCl + My.Computer.Clock.LocalTime.Second
+            Dim Ahora As Date = My.Computer.Clock.LocalTime
+            lSegsLCl = Ahora.Hour * 3600
+            lSegsLCl = lSegsLCl + (Ahora.Minute * 60)
+            lSegsLCl = lSegsLCl + Ahora.Second
 
             ' A start time later than the current clock means the race crossed midnight, so a day
             ' is added. Example: start "23:30", now 00:15:10 gives 87310 - 84600 = 2710 seconds,

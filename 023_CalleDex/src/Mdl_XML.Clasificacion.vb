@@ -106,7 +106,8 @@ Partial Module Mdl_XML
             If sHFinal = "" Then
                 ' With no end time the session is treated as still running, and TC is measured up
                 ' to the current local clock time.
-                iPrimerTiempo = My.Computer.Clock.LocalTime.Hour * 3600 + My.Computer.Clock.LocalTime.Minute * 60 + My.Computer.Clock.LocalTime.Second
+                Dim Ahora As Date = My.Computer.Clock.LocalTime
+                iPrimerTiempo = Ahora.Hour * 3600 + Ahora.Minute * 60 + Ahora.Second
 
             Else
                 ' Times are read as "HH:MM" or "HH:MM:SS" by fixed positions. Example: "14:05:30"
