@@ -177,7 +177,7 @@ Module Mdl_Baloncesto
 
     ''' <summary>
     ''' iTipo 1 stores the trimmed text, and any other value stores CInt(sValue). Returns 0 when a
-    ''' row was found and written, 1 when no row matched.
+    ''' row was found and written, 1 when no row matched or the value could not be written.
     ''' </summary>
     Public Function SetColInTabla(ByVal szTabla As String, ByVal szCol As String, ByVal ColId As String, ByVal lId As Integer, ByVal sValue As String, ByVal iTipo As Short) As Short
 
@@ -200,7 +200,8 @@ Module Mdl_Baloncesto
             End If
 
         Catch ex As Exception
-
+            WriteLog(ex.ToString)
+            SetColInTabla = 1
         End Try
 
     End Function
@@ -2004,6 +2005,7 @@ Module Mdl_Baloncesto
             If aWRow(I).Item("Clave") = 1 Then
                 aWRow(I).Item("Borrado") = 1
             Else
+                If aWRow(I).Item("Clave") = 2 Then aWRow(I).Item("Clave") = CShort(1)
                 aWRow(I).Item("ParteSale") = 0
                 aWRow(I).Item("TiempoSale") = 0
 
