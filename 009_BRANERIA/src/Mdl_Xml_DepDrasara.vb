@@ -115,6 +115,7 @@ Module Mdl_Xml_DepDrasara
             Exit Sub
         End Try
 
+        Try
         For iIndice = 0 To RsTmp.Rows.Count - 1
 
             ' A change of phase closes the previous FA and opens a new one. This relies on the
@@ -220,6 +221,11 @@ Module Mdl_Xml_DepDrasara
 
             streamWriter.WriteLine(sLinea)
         Next
+        Catch ex As Exception
+            streamWriter.Close()
+            streamWriter = Nothing
+            Throw
+        End Try
 
         RsTmp = Nothing
 
@@ -357,7 +363,7 @@ Module Mdl_Xml_DepDrasara
             Campos = Split(Datos(iPos), ",")
             ' The comparison is between strings, so a field written with leading zeros does not
             ' match.
-            If Campos(0) = Trim(CStr(idDeporte)) And Campos(1) = Trim(CStr(idModalidad)) Then
+            If UBound(Campos) >= 1 AndAlso (Campos(0) = Trim(CStr(idDeporte)) And Campos(1) = Trim(CStr(idModalidad))) Then
                 GetIdCompeDeporteOlimpico = Campos(2)
                 Exit For
             End If
@@ -395,7 +401,7 @@ Module Mdl_Xml_DepDrasara
                     streamWriter.WriteLine(sLinea)
 
                     sqlTmp = "SELECT CLF.*, EQU.nbEquipo, EQU.Pais as PaisGarbeto, EQU.idTipoEquipo,"
-                    sqlTmp = sqlTmp & " PAI.PaisINT as PaisCoi, PAI.AlfaISO3 as PaisIso, PAI.idPaisIso as idPaisISO "
+                    sqlTmp = sqlTmp & " IFNULL(PAI.PaisINT,'') as PaisCoi, IFNULL(PAI.AlfaISO3,'') as PaisIso, IFNULL(PAI.idPaisIso, 0) as idPaisISO "
                     sqlTmp = sqlTmp & " FROM Clasificacion CLF, Equipos EQU"
                     sqlTmp = sqlTmp & " LEFT OUTER JOIN Paises PAI ON PAI.Pais= EQU.Pais"
 
@@ -415,6 +421,7 @@ Module Mdl_Xml_DepDrasara
                         myAdapter.Dispose()
                     Catch ex As Exception
                         MsgBox(", sqltmp = " & sqlTmp & ". Err: " & ex.ToString)
+                        streamWriter.WriteLine("</CLF>")
                         Exit Sub
                     End Try
 
