@@ -142,4 +142,21 @@ Public Class ImportacionTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Stats_LaFaseYaGuardadaTomaElNombreDeLasFasesDescargadas()
+        Menu()
+        Sql("REPLACE INTO Conceptos (idTipo, idConcepto, nbConcepto, nbConceptoING) VALUES (56, 8510001, 'Vieja', 'Vieja')")
+        Dim fic = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(fic, "<phases><discipline><disciplineId>9601</disciplineId><olympicEvents><olympicEvent><eventId>9601</eventId><phases><phase>" &
+                             "<phaseId>8510001</phaseId><name>Final A</name><code>FNA</code><phaseTypeId>1</phaseTypeId></phase></phases></olympicEvent></olympicEvents></discipline></phases>")
+        Try
+            ' The phases decode of FrmStatsDescarga (phases.xml) with a phase already in Conceptos.
+            Dim m = Guion(Sub() CargarStatsPhases(fic))
+            Assert.True("Final A|9601" = CStr(Valor("SELECT CONCAT(nbConceptoING, '|', nbConceptoGSM) FROM Conceptos WHERE idTipo = 56 AND idConcepto = 8510001")), m)
+        Finally
+            Sql("DELETE FROM Conceptos WHERE idTipo = 56 AND idConcepto = 8510001")
+            IO.File.Delete(fic)
+        End Try
+    End Sub
+
 End Class

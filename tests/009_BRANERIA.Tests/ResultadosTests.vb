@@ -226,4 +226,45 @@ Public Class ResultadosTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Resultados_PegadosGuardanLaQMinusculaYElDNF()
+        Menu()
+        Sql("REPLACE INTO CalendarioPruebas (id, idCompe, idCal, idPrueba, session_id_GSM, Jornada, Orden, Fecha, Hora, FechaUTC, DesUTC, idEstado, abrPrueba, nbPrueba) " &
+            "VALUES (9501, 9001, 9001, 9001, '1', 9001, 9001, '20200726', '1030', '2020-07-26T01:30:00', '1', 0, '9001', '""dto""=""1""##""idTv""=""9001""##""M""=""1""##""nbPrb""=""100 m libre""')")
+        Sql("DELETE FROM Noticias WHERE idSeccion = 5000 AND idCompe = 9001 AND FechaCreacion = '9501'")
+        Try
+            ' Job 6: the results pasted from a sheet (frmExcel): "(q)" is qualified by time (code 6), "(DNF)" did not finish.
+            Dim m = Guion(Sub() Menu().btnCal.PerformClick(),
+                          Paso(Of FrmAgendaPruebasStats)(Function(f)
+                                                             If f.cbDep.SelectedIndex < 0 Then Return False
+                                                             f.btnBuscar.PerformClick()
+                                                             Dim fila = f.DG1.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(COL_FLEXCAL_IDCAL).Value) = "9501").Index
+                                                             f.DG1.CurrentCell = f.DG1.Item(COL_FLEXCAL_IDCAL, fila)
+                                                             GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+                                                                 Invoke(f.DG1, {New DataGridViewCellEventArgs(COL_FLEXCAL_IDCAL, fila)})
+                                                             f.btnResultados.PerformClick()
+                                                             f.Close()
+                                                             Return True
+                                                         End Function),
+                          Paso(Of FrmResultadosStats)(Function(f)
+                                                          f.btnCopyPaste.PerformClick()
+                                                          f.Close()
+                                                          Return True
+                                                      End Function),
+                          Paso(Of frmExcel)(Function(f)
+                                                Clipboard.SetText("1" & vbTab & "Nadador 9501" & vbTab & "USA" & vbTab & "47.50" & vbTab & "(q)" & vbTab & "-" & vbCrLf &
+                                                                  "2" & vbTab & "Taro Yamada" & vbTab & "JPN" & vbTab & "-" & vbTab & "(DNF)" & vbTab & "-" & vbCrLf)
+                                                f.btnPegar.PerformClick()
+                                                f.btnComprobar.PerformClick()
+                                                f.btnGrabar.PerformClick()
+                                                Return True
+                                            End Function))
+            Dim res = CStr(Valor("SELECT GROUP_CONCAT(Noticia SEPARATOR '|') FROM Noticias WHERE idSeccion = 5000 AND idCompe = 9001 AND FechaCreacion = '9501'"))
+            Assert.True(res IsNot Nothing AndAlso res.Contains("""ClasificadoLOC""=""q""##""idClasificadoLOC""=""6""") AndAlso
+                        res.Contains("""ClasificadoLOC""=""DNF""##""idClasificadoLOC""=""5"""), res & " | " & m)
+        Finally
+            Sql("DELETE FROM Noticias WHERE idSeccion = 5000 AND idCompe = 9001 AND FechaCreacion = '9501'")
+        End Try
+    End Sub
+
 End Class

@@ -59,6 +59,13 @@ Public Class GarritorTests
         Assert.Null(Csf(91001))
     End Sub
 
+    ' JORINI=1 without JORFIN (the callers' "rounds 1 to n" with n 0) takes the last round with matches too.
+    <Fact>
+    Public Sub JorIni_Sin_JorFin_Calcula_La_Ultima_Jornada()
+        Assert.Equal(0S, Generar("COM=91001&FAS=0&JORINI=1&JORFIN=0&XMLCODUNICO=0&XML=0&CLFFIN=0"))
+        Assert.Equal(4, Filas("SELECT idEquipo FROM Clasificacion WHERE idCompe = 91001 AND Jornada = 3").Length)
+    End Sub
+
     ' Job 4: NBA conference ranks from the STATS feed (teams by idEquipoElvitra) and the copy of the feed kept.
     <Fact>
     Public Sub NBA_Toma_El_Puesto_De_Conferencia_Del_Feed_STATS()
@@ -86,6 +93,18 @@ Public Class GarritorTests
         Assert.Equal(0S, Generar("COM=91002&FAS=0&JORINI=0&JORFIN=0&XMLCODUNICO=0&XML=0&CLFFIN=0"))
         Assert.Equal(4, Filas("SELECT idEquipo FROM Clasificacion WHERE idCompe = 91002 AND PuestoC > 0").Length)
         Assert.Contains(File.ReadAllLines(sLog).Skip(antes), Function(l) l.Contains("Error, CargarClasificacionStats_NBA"))
+    End Sub
+
+    ' Job 4 with no NBA game finished yet (all in play): the ranks go to round 0 and the standings are still saved.
+    <Fact>
+    Public Sub NBA_Sin_Partidos_Terminados_Guarda_La_Clasificacion()
+        bd.Execute("UPDATE Calendario SET idEstado = 3 WHERE idCompe = 91002")
+        Try
+            Assert.Equal(0S, Generar("COM=91002&FAS=0&JORINI=0&JORFIN=0&XMLCODUNICO=0&XML=0&CLFFIN=0"))
+        Finally
+            bd.Execute("UPDATE Calendario SET idEstado = 7 WHERE idCompe = 91002")
+        End Try
+        Assert.Equal(4, Filas("SELECT idEquipo FROM Clasificacion WHERE idCompe = 91002 AND Jornada = 2").Length)
     End Sub
 
     ' Job 5: the CSF file of the new standings, only with XML=1 and a store drive; the copy to OnLine.

@@ -115,4 +115,39 @@ Public Class PlanificacionTests
                 Assert.Equal(1L, Valor("SELECT COUNT(*) FROM Agencia_PartidosExcluidos WHERE idCompe = 13001"))
             End Sub)
     End Sub
+
+    ''' <summary>Another sport empties the client's services and calendar: the service and match picked before no longer count.</summary>
+    <Fact>
+    Public Sub Excluir_otro_deporte_olvida_el_servicio_elegido()
+        Dim menu = Recargar()
+        EnDialogo(Of frmExcluir)(Sub() menu.btn_Excluir.PerformClick(),
+            Sub(exc)
+                Elegir(exc.cbCli, 13002)
+                Clic(exc.dgvSER, Fila(exc.dgvSER, "idEquipo", 13003))
+                Clic(exc.dgvCAL, Fila(exc.dgvCAL, "idCal", 2))
+                Elegir(exc.cbDep, 3)
+                exc.chkLoc.Checked = False
+                Assert.Contains("DEBES DE ELEGIR UN PARTIDO", Responder(Sub() exc.btn_Excluir.PerformClick()))
+                Assert.Equal(0L, Valor("SELECT COUNT(*) FROM Agencia_PartidosExcluidos WHERE idCompe = 13001"))
+            End Sub)
+    End Sub
+
+    ''' <summary>"Todos" assigns the collaborator to every service of the match; each row it assigns is marked, not the row opened.</summary>
+    <Fact>
+    Public Sub Asignar_a_todos_marca_cada_servicio_asignado()
+        Planificar(
+            Sub(pla)
+                Dim filas = Enumerable.Range(0, pla.dgvPla.RowCount).Where(Function(i) CStr(pla.dgvPla.Item("idCal", i).Value) = "2" AndAlso CStr(pla.dgvPla.Item("TP", i).Value) = "C").ToList()
+                Assert.Equal(2, filas.Count)
+                Opciones(pla, Fila(pla.dgvPla, "idCliente", 13002),
+                    Sub(opc) EnDialogo(Of FrmPlanificar_Colaboradores)(Sub() opc.btn_Colaborador.PerformClick(),
+                        Sub(col)
+                            Clic(col.dgvColabora, Fila(col.dgvColabora, "idColaborador", 13003))
+                            Assert.Contains("A 2 SERVICIOS", Responder(Sub() col.btnAceptarTodos.PerformClick()))
+                        End Sub))
+                For Each i In filas
+                    Assert.Equal(System.Drawing.Color.DarkBlue, pla.dgvPla.Item("nbColaborador", i).Style.ForeColor)
+                Next
+            End Sub)
+    End Sub
 End Class

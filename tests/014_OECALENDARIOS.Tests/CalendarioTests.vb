@@ -265,6 +265,30 @@ Public Class CalendarioTests
     End Sub
 
     <Fact>
+    Public Sub LosPaisesDeTenistasNoCambianLosPartidosQueYaTienenPais()
+        Dim frm = Elegir(14005, 12)
+        Sql("INSERT INTO Calendario (idCompe, idCal, idLoc, idVis, PaisLoc, PaisVis) VALUES (14004, 8510001, 14201, 14202, 'ARG', 'BRA')")
+        Try
+            Responder(Sub() frm.ActualizarPaiesJugadoresTenisToolStripMenuItem.PerformClick())
+            Assert.Equal("ARG|BRA", Cal("CONCAT(PaisLoc,'|',PaisVis) FROM Calendario WHERE idCompe = 14004 AND idCal = 8510001"))
+        Finally
+            Sql("DELETE FROM Calendario WHERE idCompe = 14004 AND idCal = 8510001")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ActualizaLosNombresAunqueUnEquipoInscritoNoEsteEnEquipos()
+        Dim frm = Elegir(14001)
+        Sql("INSERT IGNORE INTO EquiposTemporadas (idCompe, idEquipo) VALUES (14001, 8510001)")
+        Try
+            Responder(Sub() frm.Util_ActualizarNombres.PerformClick())
+            Assert.Equal("Atlético Norte|ESP", Cal("CONCAT(nbLoc,'|',PaisLoc) FROM Calendario WHERE idCompe = 14001 AND idCal = 1"))
+        Finally
+            Sql("DELETE FROM EquiposTemporadas WHERE idCompe = 14001 AND idEquipo = 8510001")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub BuscaLosPartidosDeUnEquipo()
         Dim frm = Elegir(14001)
         frm.menuFrmBUSCAR.PerformClick()
