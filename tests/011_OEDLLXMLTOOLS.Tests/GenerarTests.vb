@@ -55,6 +55,59 @@ Public Class GenerarTests
         Assert.Equal("1", est("victorias"))
     End Sub
 
+    ' Own rows 8530001 (competition, order rows item types 1 and 2 with different Orden) for the cases below.
+    Private Sub ConFilas(ByVal sPrueba As Action, ByVal ParamArray sFilas() As String)
+        Const BORRAR As String = "DELETE FROM Competiciones WHERE idCompe = 8530001;DELETE FROM CompeticionesUID WHERE idCompeUnico = 8530001;DELETE FROM Palmares_Orden WHERE idCompeUnico = 8530001;DELETE FROM Palmares_Equipos WHERE idCompeUnico = 8530001;DELETE FROM Palmares_Jugadores WHERE idCompeUnico = 8530001;DELETE FROM Palmares_Estadisticas_Equipos WHERE idCompeUnico = 8530001"
+        Try
+            For Each q In Split(BORRAR, ";").Concat({"INSERT INTO CompeticionesUID (idCompeUnico, nbCompe, abrCompeUnico, idDeporte) VALUES (8530001, 'Copa 853', 'C853', 1)",
+                                                   "INSERT INTO Palmares_Orden (idCompeUnico, idTipoItem, Orden) VALUES (8530001, 1, 5), (8530001, 2, 3)"}).Concat(sFilas)
+                con.Execute(q)
+            Next
+            sPrueba()
+        Finally
+            For Each q In Split(BORRAR, ";")
+                con.Execute(q)
+            Next
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FCE_Equipo_Sin_Entrenador_Abre_Datos_Entidad()
+        Dim s As String = ""
+        Assert.Equal(0S, Generar("FCE", "COM=11001&EQUIPOS=11002", s))
+        Assert.NotNull(XDocument.Load(BASE & "/Flash/09999/FICHAS_EQUIPOS/11001/FCE_09999_11002.Xml").Root.Element("ficha_equipo").Element("datos_entidad"))
+    End Sub
+
+    <Fact>
+    Public Sub FCE_Palmares_Lista_Cada_Competicion_Una_Vez()
+        ConFilas(Sub()
+                Dim s As String = ""
+                Assert.Equal(0S, Generar("FCE", "COM=11001&EQUIPOS=11001", s))
+                Dim x = XDocument.Load(BASE & "/Flash/09999/FICHAS_EQUIPOS/11001/FCE_09999_11001.Xml").Root.Element("ficha_equipo").Element("palmares")
+                Assert.Single(x.Elements("competicion").Where(Function(c) c.@idcompeticion = "8530001"))
+            End Sub, "INSERT INTO Palmares_Equipos (idEquipo, idCompeUnico, Year, idTitulo, idDeporte) VALUES (11001, 8530001, 2024, 11001, 1)")
+    End Sub
+
+    <Fact>
+    Public Sub FCL_Temporada_Con_Dato_De_Equipo_Vacio()
+        ' The team's goals for 2024 are missing (-1): the season is still written whole.
+        ConFilas(Sub()
+                Dim s As String = ""
+                Assert.Equal(0S, Generar("FCL", "COM=9998&idLista=11001", s))
+                Dim t = XDocument.Load(BASE & "/Flash/09999/FICHAS_JUGADORES/Listas/FCL_09998_11001.Xml").Root.Descendants("temporada").Single(Function(e) e.@id = "2024")
+                Assert.Equal({"8530001", "0"}, t.Descendants("competicion").Select(Function(c) c.@id).ToArray())
+            End Sub, "INSERT INTO Competiciones (idCompe, nbCompe, idDeporte, Temporada, idTipoEquipo, idCompeUnico, idCompeElvitra) VALUES (8530001, 'Copa 853', 1, 2024, 1, 8530001, 1)",
+                "INSERT INTO Palmares_Jugadores (idTipoProtagonista, idProtagonista, idEquipo, Year, idCompeUnico, Pais, NPJ, NGF) VALUES (6, 11001, 11001, 2024, 8530001, 'ESP', 2, 1)",
+                "INSERT INTO Palmares_Estadisticas_Equipos (idEquipo, Year, idCompeUnico, NPJ, NGF) VALUES (11001, 2024, 8530001, 3, -1)")
+    End Sub
+
+    <Fact>
+    Public Sub FCP_Palmares_Temporada_Con_Id()
+        Dim s As String = ""
+        Assert.Equal(0S, Generar("FCP", "COM=11002", s))
+        Assert.Equal("2025", XDocument.Load(BASE & "/Flash/11002/FCP_11002.Xml").Root.Descendants("palmares").Descendants("temporada").Single().@id)
+    End Sub
+
     <Fact>
     Public Sub Sin_COM_O_Con_Tipo_Desconocido_No_Genera()
         Dim s As String = ""
