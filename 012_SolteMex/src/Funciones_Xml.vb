@@ -594,20 +594,21 @@ Module Funciones_Xml
                 sReg = sReg & String.Format("{0:00}", oRows(i).Item("Local")) & ","
                 sReg = sReg & String.Format("{0:00}", oRows(i).Item("Visitante")) & ","
             Next
-            sFecha = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) & "_" & _
-                     String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) & "_" & _
-                     String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
+            Dim dtAhora As DateTime = My.Computer.Clock.LocalTime
+            sFecha = String.Format("{0:0000}", dtAhora.Year) & "_" & _
+                     String.Format("{0:00}", dtAhora.Month) & "_" & _
+                     String.Format("{0:00}", dtAhora.Day)
             ' The name has the form CRR_ccccc_yyyy_MM_dd_yyyyMMdd_ffffjjjj_0000_0000_HHmmss.crr,
             ' with competition, phase and matchday zero-padded and the date and time taken from
             ' the local clock.
             NombreArchivoCarrusel = "CRR_" & String.Format("{0:00000}", CodigoCompeticion) & "_" & sFecha
-            sFecha = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) & _
-                     String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) & _
-                     String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
+            sFecha = String.Format("{0:0000}", dtAhora.Year) & _
+                     String.Format("{0:00}", dtAhora.Month) & _
+                     String.Format("{0:00}", dtAhora.Day)
             NombreArchivoCarrusel = NombreArchivoCarrusel & "_" & sFecha & "_" & String.Format("{0:0000}", CodigoFase) & String.Format("{0:0000}", Jornada) & "_0000_0000"
-            NombreArchivoCarrusel = NombreArchivoCarrusel & "_" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) & _
-                                        String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) & _
-                                        String.Format("{0:00}", My.Computer.Clock.LocalTime.Second) & ".crr"
+            NombreArchivoCarrusel = NombreArchivoCarrusel & "_" & String.Format("{0:00}", dtAhora.Hour) & _
+                                        String.Format("{0:00}", dtAhora.Minute) & _
+                                        String.Format("{0:00}", dtAhora.Second) & ".crr"
             ArchivoCarrusel = DirectorioDePartidos & NombreArchivoCarrusel
             Try
                 ' File number 6 is fixed, so no other file may hold it open at this point. Output
@@ -752,7 +753,8 @@ Module Funciones_Xml
                 sMsg = sMsg & ",Clf=" & Trim(GetGanador())
             End If
             ' UTC time as yyyy-MM-ddTHH:mm:ss, used in both FechaFinUTC and usrModif.
-            sFecha = String.Format("{0:0000}", My.Computer.Clock.GmtTime.Year) & "-" & String.Format("{0:00}", My.Computer.Clock.GmtTime.Month) & "-" & String.Format("{0:00}", My.Computer.Clock.GmtTime.Day) & "T" & String.Format("{0:00}", My.Computer.Clock.GmtTime.Hour) & ":" & String.Format("{0:00}", My.Computer.Clock.GmtTime.Minute) & ":" & String.Format("{0:00}", My.Computer.Clock.GmtTime.Second)
+            Dim dtAhora As DateTime = My.Computer.Clock.GmtTime
+            sFecha = String.Format("{0:0000}", dtAhora.Year) & "-" & String.Format("{0:00}", dtAhora.Month) & "-" & String.Format("{0:00}", dtAhora.Day) & "T" & String.Format("{0:00}", dtAhora.Hour) & ":" & String.Format("{0:00}", dtAhora.Minute) & ":" & String.Format("{0:00}", dtAhora.Second)
             sMsg = sMsg & ",FechaFinUTC=" & Chr(39) & sFecha & Chr(39)
             sMsg = sMsg & ",usrModif=" & Chr(39) & "CRR_Remoto-" & sFecha & Chr(39)
             sMsg = sMsg & " WHERE idCompe = " & Trim(CStr(CodigoCompeticion))

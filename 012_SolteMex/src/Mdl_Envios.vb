@@ -209,6 +209,7 @@ Module Mdl_Envios
                 sMensaje = ex.ToString
                 MsgBox(ex.ToString)
                 Resultado = -5300
+                If rCp IsNot Nothing AndAlso rCp.State <> ObjectStateEnum.adStateClosed Then rCp.Close()
 
             End Try
         Else
@@ -387,6 +388,7 @@ Module Mdl_Envios
 
         Catch ex As Exception
             fichTrans = False
+            If stream IsNot Nothing Then stream.Close()
             MsgBox("ERROR ACCEDIENDO A LA BASE DE DATOS. NO SE PUEDE RECUPERAR BASE DEL PARTIDO SI EXISTIERA. ERROR: " & ex.ToString, MsgBoxStyle.Critical, "ATENCION")
             ' Marks the connection as lost so the next save calls AbrirBaseMySql again.
             bConexionMySql = False
@@ -429,8 +431,13 @@ Module Mdl_Envios
                     Else
                         ' Without questions the database copy always replaces the local one, even
                         ' when it is older.
-                        My.Computer.FileSystem.CopyFile(negocio_local, nbBasepartido, True)
-                        Resultado = 1
+                        Try
+                            My.Computer.FileSystem.CopyFile(negocio_local, nbBasepartido, True)
+                            Resultado = 1
+                        Catch ex As Exception
+                            MsgBox("NO SE PUEDE COPIAR LA BASE, SI NO QUIERES CONTINUAR CON LA COPIA ANTIGUA SAL DEL PROGRAMA: ERROR " + ex.ToString, MsgBoxStyle.Critical, "ATENCION")
+                            Resultado = 1
+                        End Try
                     End If
                 End If
             Else
@@ -470,12 +477,13 @@ Module Mdl_Envios
         Dim Resultado As Boolean
         Dim szFechaGmt As String
 
-        szFechaGmt = String.Format("{0:0000}", My.Computer.Clock.GmtTime.Year)
-        szFechaGmt = szFechaGmt & "-" & String.Format("{0:00}", My.Computer.Clock.GmtTime.Month)
-        szFechaGmt = szFechaGmt & "-" & String.Format("{0:00}", My.Computer.Clock.GmtTime.Day)
-        szFechaGmt = szFechaGmt & "T" & String.Format("{0:00}", My.Computer.Clock.GmtTime.Hour)
-        szFechaGmt = szFechaGmt & ":" & String.Format("{0:00}", My.Computer.Clock.GmtTime.Minute)
-        szFechaGmt = szFechaGmt & ":" & String.Format("{0:00}", My.Computer.Clock.GmtTime.Second)
+        Dim dtAhora As DateTime = My.Computer.Clock.GmtTime
+        szFechaGmt = String.Format("{0:0000}", dtAhora.Year)
+        szFechaGmt = szFechaGmt & "-" & String.Format("{0:00}", dtAhora.Month)
+        szFechaGmt = szFechaGmt & "-" & String.Format("{0:00}", dtAhora.Day)
+        szFechaGmt = szFechaGmt & "T" & String.Format("{0:00}", dtAhora.Hour)
+        szFechaGmt = szFechaGmt & ":" & String.Format("{0:00}", dtAhora.Minute)
+        szFechaGmt = szFechaGmt & ":" & String.Format("{0:00}", dtAhora.Second)
 
         ''Salvamos el partido
         writeBaseToXml()
@@ -526,10 +534,13 @@ Module Mdl_Envios
                 rsBusqueda.Fields("usrModif").Value = Maquina & "-" & szFechaGmt
 
                 rsBusqueda.Update()
+                Resultado = True
+                rsBusqueda.Close()
 
 
             Catch ex As Exception
                 MsgBox("NO SE PUEDE SALVAR EL PARTIDO EN LA BASE DE DATOS, queda copia en local err: " & ex.ToString, MsgBoxStyle.Critical, "Atención")
+                If rsBusqueda.State <> ObjectStateEnum.adStateClosed Then rsBusqueda.Close()
                 bConexionMySql = False
             End Try
 

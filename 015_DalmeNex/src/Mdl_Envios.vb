@@ -304,8 +304,9 @@ Module Mdl_Envios
 
         Dim strSql As String
         Dim FechaLocalArchivo As String = ""
-        FechaLocalArchivo = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) & "_" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) & "_" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
-        FechaLocalArchivo = FechaLocalArchivo & "_" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) & "_" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) & "_" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second)
+        Dim Ahora As Date = My.Computer.Clock.LocalTime
+        FechaLocalArchivo = String.Format("{0:0000}", Ahora.Year) & "_" & String.Format("{0:00}", Ahora.Month) & "_" & String.Format("{0:00}", Ahora.Day)
+        FechaLocalArchivo = FechaLocalArchivo & "_" & String.Format("{0:00}", Ahora.Hour) & "_" & String.Format("{0:00}", Ahora.Minute) & "_" & String.Format("{0:00}", Ahora.Second)
         Dim sFechamod As String = ""
         Dim sBaseHorasTemp As String
         Dim dFechaModificacion As Date
@@ -432,6 +433,7 @@ Module Mdl_Envios
             RecordsDepor_DataTable = Nothing
         Catch ex As Exception
             ExisteBaseparaSalvar = False
+            If stream IsNot Nothing Then stream.Close()
             MsgBox("ERROR ACCEDIENDO A LA BASE DE DATOS. NO SE PUEDE RECUPERAR BASE DEL PARTIDO SI EXISTIERA. ERROR: " & ex.ToString, MsgBoxStyle.Critical, "ATENCION")
             ' Marking the connection as closed makes SalvaPartidoEnLaBase reopen it before saving.
             bMySqlConnection = False
@@ -532,12 +534,13 @@ buscaErrores:
             Dim ErrorSalvado As String = ""
             ' GMT time in the same layout as sFechamod in GetArchivoFromBase, so a local file and
             ' a database copy saved at the same second compare as equal.
-            fechahora = String.Format("{0:0000}", My.Computer.Clock.GmtTime.Year)
-            fechahora = fechahora & "-" & String.Format("{0:00}", My.Computer.Clock.GmtTime.Month)
-            fechahora = fechahora & "-" & String.Format("{0:00}", My.Computer.Clock.GmtTime.Day)
-            fechahora = fechahora & "T" & String.Format("{0:00}", My.Computer.Clock.GmtTime.Hour)
-            fechahora = fechahora & ":" & String.Format("{0:00}", My.Computer.Clock.GmtTime.Minute)
-            fechahora = fechahora & ":" & String.Format("{0:00}", My.Computer.Clock.GmtTime.Second)
+            Dim Ahora As Date = My.Computer.Clock.GmtTime
+            fechahora = String.Format("{0:0000}", Ahora.Year)
+            fechahora = fechahora & "-" & String.Format("{0:00}", Ahora.Month)
+            fechahora = fechahora & "-" & String.Format("{0:00}", Ahora.Day)
+            fechahora = fechahora & "T" & String.Format("{0:00}", Ahora.Hour)
+            fechahora = fechahora & ":" & String.Format("{0:00}", Ahora.Minute)
+            fechahora = fechahora & ":" & String.Format("{0:00}", Ahora.Second)
             ' The file is read before connecting. A missing or empty file raises into the outer
             ' Catch, which shows the exception text.
             basepartido = GetFileInString3(NombreBasePartido)
@@ -614,6 +617,7 @@ buscaErrores:
                             MyCommand2 = New Odbc.OdbcCommand(strSql, odbcMysql)
                             Afectados = MyCommand2.ExecuteNonQuery()
                             MyCommand2 = Nothing
+                            SalvaPartidoEnLaBase = True
                         Catch ex As Exception
                             MyCommand2 = Nothing
                             WriteLog("sql = " & Trim(strSql) & ", Err: " & ex.ToString)
