@@ -234,4 +234,69 @@ Public Class SolteMexTests
         Assert.True(IO.File.Exists(pob), msgs)
     End Sub
 
+    ''' <summary>Un partido guardado se reanuda (CargarDatosIniciales) con los puntos del juego en curso del visitante.</summary>
+    <Fact>
+    Public Sub Reanudar_ConservaLosPuntosDelVisitante()
+        Menu()
+        Dim ds = DsBaseDatos
+        Try
+            DsBaseDatos = New DataSet()
+            AnadirTablas()
+            Globales.DeporteElegido = 12
+            Globales.strEquipos(0).Nombre = "Nadal" : Globales.strEquipos(1).Nombre = "Federer"
+            FuncionesBasesDatos.IncluirDatos()
+            DsBaseDatos.Tables("Marcador").Select("Set = 1")(0)("JuegoVisitante") = 30
+            FuncionesTenis.CargarDatosIniciales()
+            Assert.Equal(30, Globales.strMarcador(0).JuegoVisitante)
+        Finally
+            DsBaseDatos = ds
+        End Try
+    End Sub
+
+    ''' <summary>En FrmDatos, cambiar el resultado del punto de "2 - Error fuera" a "3 - Golpe ganador" se toma.</summary>
+    <Fact>
+    Public Sub Punto_CambiarElResultadoSeToma()
+        Menu()
+        Globales.TipoPartido = 1
+        Globales.strServicio.iCodLV = 1
+        Dim rTanto As Integer
+        Dim msgs = Guion(Sub() Call New FrmDatos().ShowDialog(),
+                         Paso(Of FrmDatos)(Sub(f)
+                                               Esperar(10)
+                                               f.OptionEquipo_0.Checked = True
+                                               Opcion(f, "2 - Error fuera").Checked = True
+                                               Opcion(f, "3 - Golpe ganador").Checked = True
+                                               rTanto = Globales.strEvento.RTanto
+                                               f.Close()
+                                           End Sub))
+        Assert.True(4 = rTanto, msgs)
+    End Sub
+
+    ''' <summary>Orden de saque de dobles con un jugador elegido dos veces: el cuarto orden queda repetido y no se acepta.</summary>
+    <Fact>
+    Public Sub OrdenDeSaque_RepetidoNoSeAcepta()
+        Menu()
+        Dim ds = DsBaseDatos
+        Try
+            DsBaseDatos = New DataSet()
+            AnadirTablas()
+            Globales.DeporteElegido = 12
+            Globales.strEquipos(0).Nombre = "Nadal#López" : Globales.strEquipos(0).lCodEq = 1
+            Globales.strEquipos(1).Nombre = "Federer#Wawrinka" : Globales.strEquipos(1).lCodEq = 2
+            FuncionesBasesDatos.IncluirDatos()
+            Globales.iFormatoProcedencia = 336
+            Dim msgs = Guion(Sub() Call New FrmTipoPartido().ShowDialog(),
+                             Paso(Of FrmTipoPartido)(Sub(f)
+                                                         For Each n In {"Nadal", "Nadal", "López", "Federer", "Wawrinka"}
+                                                             f.CbMaquinas.SelectedIndex = f.CbMaquinas.Items.Cast(Of Object).ToList().FindIndex(Function(x) x.ToString().EndsWith(" - " & n))
+                                                         Next
+                                                         f.CmdCancelar.PerformClick()
+                                                         If f.Visible Then f.Close()
+                                                     End Sub))
+            Assert.Contains("Defina antes el orden de saque", msgs)
+        Finally
+            DsBaseDatos = ds
+        End Try
+    End Sub
+
 End Class
