@@ -479,7 +479,8 @@ Friend Class FrmNJugada
 
             DG1.Rows.Add(lin)
         Next
-        DataGrid1.Columns(0).Width = 0
+        ' Ancho 0: .NET lo lleva a MinimumWidth y Mono lo rechaza; se pone ese mínimo.
+        DataGrid1.Columns(0).Width = DataGrid1.Columns(0).MinimumWidth
         DataGrid1.Columns(1).Width = 30
         DataGrid1.Columns(2).Width = 110
         For i = 3 To DataGrid1.ColumnCount - 1
@@ -679,7 +680,7 @@ Friend Class FrmNJugada
         DG1.Columns(0).HeaderText = "ID Jugador"
 
         DG1.Columns(0).Visible = False
-        DG1.Columns(0).Width = 0
+        DG1.Columns(0).Width = DG1.Columns(0).MinimumWidth
 
         DG1.Columns(1).HeaderText = "Dor."
         DG1.Columns(1).ReadOnly = True
@@ -828,7 +829,7 @@ Friend Class FrmNJugada
         DG1.ColumnCount = 14
         DG1.Columns(0).HeaderText = "ID Jugador"
         DG1.Columns(0).Visible = False
-        DG1.Columns(0).Width = 0
+        DG1.Columns(0).Width = DG1.Columns(0).MinimumWidth
 
         DG1.Columns(1).HeaderText = "Dor."
         DG1.Columns(1).ReadOnly = True
