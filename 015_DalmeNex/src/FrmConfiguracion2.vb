@@ -129,13 +129,4 @@ Public Class FrmConfiguracion2
     Private Sub CmdCancelar_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CmdCancelar.Click
         Me.Close()
     End Sub
-
-    Private Function CabeEnShort(ByVal Texto As String, Optional ByVal Factor As Short = 1) As Boolean
-        Try
-            Dim Valor As Short = CShort(Trim(Texto)) * Factor
-            Return True
-        Catch ex As Exception
-            Return False
-        End Try
-    End Function
 End Class

@@ -784,12 +784,6 @@ Friend Class FrmNJugada
         ComprobarSiDG1Numerico = bCorrecto
     End Function
 
-    Private Function CabeEnShort(ByVal v As Object) As Boolean
-        If Not IsNumeric(v) Then Return False
-        Dim d As Double = Math.Round(CDbl(v))
-        Return d >= Short.MinValue AndAlso d <= Short.MaxValue
-    End Function
-
 
     ''' <summary>
     ''' Column j of DG1 is saved to NombColumns(j). The order must stay the same as in

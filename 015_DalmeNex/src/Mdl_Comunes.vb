@@ -34,6 +34,16 @@ Module Mdl_Comunes
     Public Function FormatMysqlText(ByVal sTexto As String) As String
         Return Replace(sTexto, "'", "''")
     End Function
+
+    ''' <summary>
+    ''' True when the value is numeric and, rounded as CShort rounds it and times Factor, fits in a
+    ''' Short: the statistics grid's cells and the configuration's minutes (Factor 60) and seconds.
+    ''' </summary>
+    Public Function CabeEnShort(ByVal v As Object, Optional ByVal Factor As Short = 1) As Boolean
+        If Not IsNumeric(v) Then Return False
+        Dim d As Double = Math.Round(CDbl(v)) * Factor
+        Return d >= Short.MinValue AndAlso d <= Short.MaxValue
+    End Function
     Public Sub SalvarParametroConfiguracion(ByVal szCNFFile As String, ByVal xmlNode As String, ByVal sParametro As String, ByVal sValue As String)
         Try
             XmlCnf = New XmlDocument()
