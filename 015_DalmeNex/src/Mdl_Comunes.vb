@@ -102,7 +102,7 @@ Module Mdl_Comunes
                 ' Element names are matched case-insensitively.
                 Select Case UCase(XmlNCnf.Item(i).Name)
                     Case "IDIOMA"
-                        dato = XmlNCnf.Item(i).Value
+                        dato = XmlNCnf.Item(i).InnerText
                         If IsNumeric(dato) Then
                             Idioma = CShort(dato)
                         End If
@@ -205,7 +205,7 @@ Module Mdl_Comunes
         If Pos Then
             NombreBase = Mid(NombreBase, 1, Pos - 1)
         Else
-            NombreBase = szBase
+            NombreBase = Mid(szBase, InStrRev(szBase, "\") + 1)
         End If
 
 
@@ -463,6 +463,7 @@ Module Mdl_Comunes
                 End If
             Catch ex As Exception
                 ' digo que o me da la gana
+                WriteLog("No se ha podido salvar el archivo : " + ArchivoXml + " en " + ss + ". ERROR: " + ex.ToString)
             End Try
 
             ss = UnidadServidor & "\drasara\flash\" & String.Format("{0:00000}", CodigoCompeticion) & "\"
@@ -473,6 +474,7 @@ Module Mdl_Comunes
                 End If
             Catch ex As Exception
                 ' digo que o me da la gana
+                WriteLog("No se ha podido salvar el archivo : " + ArchivoXmlComentarios + " en " + ss + ". ERROR: " + ex.ToString)
             End Try
 
 
@@ -533,6 +535,7 @@ Module Mdl_Comunes
                 My.Computer.FileSystem.CopyFile(ArchivoXml, ss + "\" + NombreArchivoXml, True)
             Catch ex As Exception
                 ' digo que o me da la gana
+                WriteLog("No se ha podido salvar el archivo : " + ArchivoXml + " en " + ss + ". ERROR: " + ex.ToString)
             End Try
 
         Catch Exc As Exception
@@ -770,6 +773,9 @@ Module Mdl_Comunes
                 DaMaquinasMySql.Dispose()
             Catch Exc As Exception
                 WriteLog(Exc.ToString)
+                If bOpenedBBDD Then
+                    Cerrar_BBDD_MySQL_ODBC()
+                End If
                 GoTo SalirInf
             End Try
 

@@ -99,7 +99,7 @@ Module Mdl_Comunes
         If iPos <> 0 Then
             szNombreBase = Mid(szNombreBase, 1, iPos - 1)
         Else
-            szNombreBase = szBase
+            szNombreBase = Mid(szBase, InStrRev(szBase, "\") + 1)
         End If
 
         'Vemos si existe y cargamos los parametros

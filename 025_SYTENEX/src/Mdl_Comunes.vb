@@ -76,8 +76,6 @@ Module Mdl_Comunes
         iPos = InStr(UCase(sCadena), ".MDB")
         If iPos Then
             sCadena = Mid(sCadena, 1, iPos - 1)
-        Else
-            sCadena = szBase
         End If
 
         sWiski = sDisco & "\Drasara\Config\CFG_CLV.Xml"

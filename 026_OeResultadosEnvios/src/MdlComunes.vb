@@ -100,9 +100,8 @@ Module MdlComunes
         If ipos <> 0 Then
             sPath2 = Mid(sPath2, 1, ipos - 1)
         Else
-            ' Without ".MDB" the whole szBase, folders included, becomes the name compared with
-            ' @NB.
-            sPath2 = szBase
+            ' Without ".MDB" the file name, without its folders, is the name compared with @NB.
+            sPath2 = Mid(szBase, InStrRev(szBase, "\") + 1)
         End If
 
 
