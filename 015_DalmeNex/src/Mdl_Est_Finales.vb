@@ -56,6 +56,8 @@ Module Mdl_Est_Finales
                         adptmp.Dispose()
                     Catch ex As Exception
                         WriteLog(", sqltmp = " + sqltmp + ". Err: " + ex.ToString)
+                        sMensaje = ex.ToString
+                        iReturn = 0
                         Return iReturn
                     End Try
 
@@ -118,6 +120,8 @@ Module Mdl_Est_Finales
                         adptmp.Dispose()
                     Catch ex As Exception
                         WriteLog(", sqltmp = " + sqltmp + ". Err: " + ex.ToString)
+                        sMensaje = ex.ToString
+                        iReturn = 0
                         Return iReturn
                     End Try
 
