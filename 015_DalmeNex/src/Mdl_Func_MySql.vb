@@ -633,6 +633,7 @@ FinGet_CTVS:
             sqlTmp = sqlTmp & " AND idCom  > " & Trim(nBefore)
             sqlTmp = sqlTmp & " AND idPruebaUnico = " & Trim(IDPartidoCalendario)
             sqlTmp = sqlTmp & " AND idEstado = 0"
+            sqlTmp = sqlTmp & " ORDER BY idCom"
             dt = New DataTable
             Try
                 da = New OdbcDataAdapter(sqlTmp, odbcMysql)
