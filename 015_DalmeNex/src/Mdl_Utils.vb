@@ -67,7 +67,7 @@ Module Mdl_Utils
     '*****************************************************************************************/
     Public Function GetidJugador(ByVal idDeporte As Integer, ByVal nbJugador As String) As Integer
 
-        ' -1 is returned both when no player matches and when the query fails.
+        ' -1 is returned when no player matches; a query failure is logged and raised to the caller.
         Dim idjugador As Integer = -1
         Dim sqlTmp As String = "SELECT idJugador FROM Jugadores WHERE idDeporte = ? AND nbJugador = ?"
 
@@ -84,8 +84,8 @@ Module Mdl_Utils
             da.Dispose()
         Catch ex As Exception
             Call WriteLog(", sqltmp = " & sqlTmp & ". Err: " & ex.ToString())
-            ' On a query error no message box is shown; the error is only logged.
-            GoTo finpro
+            ' On a query error no message box is shown; the error is logged and raised again.
+            Throw
 
         End Try
 
