@@ -100,9 +100,10 @@ Module Mdl_Comentarios
 
                 Rst_Comentarios.Update()
 
-                Rst_Comentarios.Close()
-                Rst_Comentarios = Nothing
             End If
+
+            Rst_Comentarios.Close()
+            Rst_Comentarios = Nothing
 
         Catch objError
             MsgBox("Error modificando comentario. Error: " & objError.ToString(), MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Atención")
