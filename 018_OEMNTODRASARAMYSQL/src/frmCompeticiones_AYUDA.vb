@@ -61,9 +61,11 @@ Public Class frmCompeticiones_AYUDA
         Catch ex As Exception
             MsgBox(", sqltmp = " & sSQL & ". Err: " & ex.ToString) : Exit Sub
         End Try
-        ' With no matching row, the text of the previously selected type stays in the box.
+        ' With no matching row, the box is cleared.
         If dt.Rows.Count > 0 Then
             RichTextBox.Text = dt.Rows(0)("descripcion")
+        Else
+            RichTextBox.Text = ""
         End If
         dt = Nothing
 
