@@ -205,6 +205,7 @@ Public Class frmMenu
         '
         frmMenu = New frmMenuOtros
         frmMenu.ShowDialog()
+        frmMenu.Dispose()
         '
     End Sub
 
@@ -250,6 +251,7 @@ Public Class frmMenu
         '
         frmSanClas = New frmSanciones
         frmSanClas.ShowDialog()
+        frmSanClas.Dispose()
         '
     End Sub
 
@@ -273,6 +275,7 @@ Public Class frmMenu
         '
         frmMenuArreg = New frmMenuArreglos
         frmMenuArreg.ShowDialog()
+        frmMenuArreg.Dispose()
         '
     End Sub
 End Class
