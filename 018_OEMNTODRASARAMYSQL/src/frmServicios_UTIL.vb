@@ -84,10 +84,10 @@ Public Class frmServicios_UTIL
             MsgBox("DEBE DE ELEGIR EL CLIENTE DESTINO", MsgBoxStyle.Exclamation, "")
             Exit Sub
         End If
-        ' cbCom and cbComNew must already have a selection here, because their items are read
-        ' before their own checks below. The same client may be the destination when the
+        ' The competitions are compared only when cbCom and cbComNew both have a selection; their
+        ' own checks follow below. The same client may be the destination when the
         ' competition differs.
-        If cbCli.SelectedItem.INDICE = cbCliNew.SelectedItem.INDICE AndAlso cbCom.SelectedItem.indice = cbComNew.SelectedItem.indice Then
+        If cbCli.SelectedItem.INDICE = cbCliNew.SelectedItem.INDICE AndAlso cbCom.SelectedIndex >= 0 AndAlso cbComNew.SelectedIndex >= 0 AndAlso cbCom.SelectedItem.indice = cbComNew.SelectedItem.indice Then
             MsgBox("LOS CLIENTES ORIGEN Y DESTINO DEBEN DE SER DISTINTOS", MsgBoxStyle.Exclamation, "")
             Exit Sub
         End If
@@ -228,15 +228,16 @@ Public Class frmServicios_UTIL
                         wCampo <> "idProducto" AndAlso
                         wCampo <> "idCliente" AndAlso
                         wCampo <> "idEquipo" AndAlso
-                        wCampo <> "idTabla" Then
+                        wCampo <> "idTabla" AndAlso
+                        myTableServi.Columns.Contains(wCampo) Then
                         ' String values go in as ? markers with their text in lParametros. Other
                         ' types are written straight into the SQL text.
                         If myTableServiDet.Columns(wI).DataType = System.Type.GetType("System.String") Then
                             sSqlDet = sSqlDet & "," & myTableServiDet.Columns(wI).ColumnName & "=?"
-                            lParametros.Add(Trim(CStr(myTableServiDet.Rows(0).Item(wI))))
+                            lParametros.Add(Trim(CStr(myTableServi.Rows(I).Item(wCampo))))
                         Else
                             sSqlDet = sSqlDet & "," & myTableServiDet.Columns(wI).ColumnName & "=" &
-                                                Trim(CStr(myTableServiDet.Rows(0).Item(wI)))
+                                                Trim(CStr(myTableServi.Rows(I).Item(wCampo)))
                         End If
                     End If
                 Next
@@ -294,7 +295,7 @@ Public Class frmServicios_UTIL
                 ' above, one per listed column.
                 For wI = 0 To myTableServi.Columns.Count - 1
                     wCampo = myTableServi.Columns(wI).ColumnName
-                    If wCampo <> "idServicio" Then
+                    If wCampo <> "idServicio" AndAlso wCampo <> "usrAlta" Then
                         If wCampo = "idCompe" Then
                             If cbComNew.SelectedItem.indice = -99 Then
                                 sSqlDet = sSqlDet & "," & Trim(CStr(myTableServi.Rows(I).Item("idCompe")))
@@ -322,7 +323,9 @@ Public Class frmServicios_UTIL
                         Else
                             For wF = 0 To myTableServiDet.Columns.Count - 1
                                 If myTableServiDet.Columns(wF).ColumnName = myTableServi.Columns(wI).ColumnName Then
-                                    If myTableServiDet.Columns(wF).DataType = System.Type.GetType("System.String") Then
+                                    If IsDBNull(myTableServi.Rows(I).Item(wI)) Then
+                                        sSqlDet = sSqlDet & ",NULL"
+                                    ElseIf myTableServiDet.Columns(wF).DataType = System.Type.GetType("System.String") Then
                                         sSqlDet = sSqlDet & ",?"
                                         lParametros.Add(Trim(CStr(myTableServi.Rows(I).Item(wI))))
                                     Else
