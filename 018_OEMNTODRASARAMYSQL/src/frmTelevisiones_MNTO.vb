@@ -1,5 +1,8 @@
 Public Class frmTelevisiones_MNTO
 
+    Private bGrabado As Boolean
+    Private bErrorServicios As Boolean
+
     Private Sub frmTelevisiones_MNTO_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Sacar_Televisiones_DataGrid_Cabeceras(dgvTV)
         Sacar_Televisiones_DataGrid_Cabeceras(dgvTVcom)
@@ -78,6 +81,7 @@ Public Class frmTelevisiones_MNTO
 
         'guardamos la clase
         Call Grabar_Television("M")
+        If Not bGrabado Then Exit Sub
 
         MsgBox("TELEVISIÓN MODIFICADA", MsgBoxStyle.Information, "")
 
@@ -93,6 +97,8 @@ Public Class frmTelevisiones_MNTO
         Dim lstParam As New List(Of String)
 
         sServicios = ""
+        bGrabado = False
+        bErrorServicios = False
 
         Select Case sMovimiento
             Case "A"
@@ -196,6 +202,8 @@ Public Class frmTelevisiones_MNTO
             sSql = sSql & ")"
         End If
 
+        If bErrorServicios Then Exit Sub
+
         Dim odbCmd As Odbc.OdbcCommand = Nothing
         Try
             odbCmd = New Odbc.OdbcCommand(sSql, odbcMysql)
@@ -205,6 +213,7 @@ Public Class frmTelevisiones_MNTO
                 odbCmd.Parameters.AddWithValue("?", sParam)
             Next
             odbCmd.ExecuteNonQuery()
+            bGrabado = True
             odbCmd = Nothing
         Catch ex As Exception
             MsgBox("sql = " & Trim(sSql) & ", Err: " & ex.ToString)
@@ -227,6 +236,7 @@ Public Class frmTelevisiones_MNTO
 
         'guardamos la clase
         Call Grabar_Television("A")
+        If Not bGrabado Then Exit Sub
 
         MsgBox("TELEVISIÓN AÑADIDA", MsgBoxStyle.Information, "")
 
@@ -262,8 +272,8 @@ Public Class frmTelevisiones_MNTO
         For fin = 0 To arrayTVini.Length - 1
             If Trim(arrayTVini(fin)) <> "" Then
                 sSql = "SELECT * FROM Televisiones"
-                ' Unlike the rest of the form, this lookup reads rows with idClase 2.
-                sSql = sSql & " WHERE idClase = " & Trim(2)
+                ' Like the rest of the form, this lookup reads rows with idClase 1.
+                sSql = sSql & " WHERE idClase = " & Trim(1)
                 sSql = sSql & "   AND idTV    = ?"
                 tbTVtmp = New DataTable
                 Try
@@ -274,6 +284,7 @@ Public Class frmTelevisiones_MNTO
                     da = Nothing
                 Catch ex As Exception
                     MsgBox(", sqltmp = " & sSql & ". Err: " & ex.ToString)
+                    bErrorServicios = True
                     ' The function result was set to "" at the start, so a failed query returns an
                     ' empty list.
                     Exit Function
@@ -481,7 +492,7 @@ Public Class frmTelevisiones_MNTO
         Me.grpTVcom.Visible = False
 
         ' This uses the row index saved by the last dgvTV click.
-        Me.dgvTV.Item(0, indDGV_TV).Selected = False
+        If indDGV_TV >= 0 AndAlso indDGV_TV < Me.dgvTV.RowCount Then Me.dgvTV.Item(0, indDGV_TV).Selected = False
         Me.grpDes.Visible = True
 
         Me.btnAceptar.Enabled = True
