@@ -84,6 +84,7 @@ Public Class frmXml
             End If
             iNroCheckCom = 0
             chkTodas.Checked = True
+            Call chkTodas_CheckedChanged(chkTodas, EventArgs.Empty)
             ' The competition id stays in txt_idCmpe and is what the generation run uses.
             txt_idCmpe.Text = dgvCom.Item("idCompe", e.RowIndex).Value
         End If
@@ -194,7 +195,7 @@ Public Class frmXml
                 Dim iEr As Short = OE_DLL_XML_MYSQL.Generar_Xml(odbcMysql, "RKG", Variables_Comunes.Unidad_Servidor, Variables_Comunes.Unidad_Servidor,
                                                    "\Drasara\Flash\", Variables_Comunes.Unidad_OnLine, "\Drasara\Online\",
                                                      scadena, sValores)
-                Time_Fin(dgvXml, iTime_Ini, 0)
+                Time_Fin(dgvXml, iTime_Ini, iEr)
                 If iEr = 0 Then
 
                     If Trim(sValores) = "" Then
@@ -202,6 +203,7 @@ Public Class frmXml
                     End If
                 Else
                     sValores = "ERROR!!. " & sValores
+                    MsgBox(sValores, MsgBoxStyle.Critical, "")
                 End If
             End If
         Next
