@@ -583,9 +583,9 @@ Public Class frmEditor
         '==================================================================
         ' GRABAR DATOS
         '==================================================================
+        dgvCampos.Rows.Clear()
+        cb_OrderBy.Items.Clear()
         If wdt.Rows.Count > 0 Then
-            dgvCampos.Rows.Clear()
-            cb_OrderBy.Items.Clear()
             For i = 0 To wdt.Rows.Count - 1
                 ' With bCombo True, every catalogue column also becomes two sort choices in
                 ' cb_OrderBy.
@@ -631,7 +631,7 @@ Public Class frmEditor
         ' LEER
         '=========================================================================================================================
 
-        dgv(1, dgv.RowCount - 1).Value = Trim(wrow("nbDescri"))
+        dgv(1, dgv.RowCount - 1).Value = Trim(wrow("nbDescri").ToString())
         dgv(2, dgv.RowCount - 1).Value = txtBoton
         dgv(3, dgv.RowCount - 1).Value = wrow("Columna")
         dgv(4, dgv.RowCount - 1).Value = Trim(wrow("chkFlow"))
