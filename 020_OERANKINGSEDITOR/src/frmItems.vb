@@ -38,8 +38,8 @@ Public Class frmItems
                                                    )
 
                 ' Setting the index raises cb_Division_SelectedIndexChanged, which fills lstItems
-                ' with the teams. This branch has no other load of the available list, and it
-                ' requires at least one division entry.
+                ' with the teams. The list is loaded again once the selected teams are known, and
+                ' this requires at least one division entry.
                 cb_Division.SelectedIndex = 0
         End Select
 
@@ -58,6 +58,7 @@ Public Class frmItems
                                      , 1 _
                                      , frmEditor.txt_idEquipoLista.Text _
                                      )
+                    Call cb_Division_SelectedIndexChanged(cb_Division, EventArgs.Empty)
                 End If
         End Select
 
@@ -296,9 +297,20 @@ Public Class frmItems
     End Sub
 
     Private Sub cb_Division_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cb_Division.SelectedIndexChanged
+        Dim sWhereIN As String
+
+        sWhereIN = ""
+        For i As Int16 = 0 To lstItemsSEL.Items.Count - 1 Step 1
+            If Trim(sWhereIN) <> "" Then
+                sWhereIN = sWhereIN & ","
+            End If
+
+            sWhereIN = sWhereIN & Trim(lstItemsSEL.Items.Item(i).indice2)
+        Next
+
         Call Sacar_Equipos(lstItems _
                          , 2 _
-                         , frmEditor.txt_idEquipoLista.Text _
+                         , sWhereIN _
                          )
     End Sub
 End Class
