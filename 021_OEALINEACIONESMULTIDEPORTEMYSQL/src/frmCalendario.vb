@@ -66,6 +66,7 @@ Public Class frmCalendario
             dat.Dispose()
         Catch ex As Exception
             MsgBox(", sqltmp = " & sqltmp & ". Err: " & ex.ToString)
+            bBuscarCal = True
             Exit Sub
         End Try
         If dtsTMP.Rows.Count > 0 Then
