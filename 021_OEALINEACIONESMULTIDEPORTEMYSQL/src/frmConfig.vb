@@ -93,6 +93,9 @@ Public Class frmConfig
             Case 4, 104
                 GroupBox_11.Enabled = True
                 GroupBox_21.Enabled = True
+            Case Else
+                GroupBox_11.Enabled = False
+                GroupBox_21.Enabled = False
         End Select
 
     End Sub
