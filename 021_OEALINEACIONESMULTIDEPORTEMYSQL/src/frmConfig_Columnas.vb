@@ -369,15 +369,19 @@ Public Class frmConfig_Columnas
     End Sub
 
     ''' <summary>
-    ''' Only a grid that passes every check is saved. It is then reloaded from the database so that
-    ''' new rows get their stored id in column 14; otherwise a second save would insert them again.
+    ''' Only a grid that passes every check is saved. After a complete save it is reloaded from the
+    ''' database so that new rows get their stored id in column 14; otherwise a second save would
+    ''' insert them again.
     ''' </summary>
     Private Sub btnActualizar_Click(sender As Object, e As EventArgs) Handles btnActualizar.Click
         If Chequear_Datos_Datagrid(dgvCFG) Then
             Call Grabar_Configuracion_Columnas(dgvCFG)
-            Sacar_Configuracion_Estadisticas_W(dgvCFG, cb_idTipoEstadisticas.SelectedItem.indice, cb_idTipoJugador.SelectedItem.indice)
+            If grabacionCompleta Then
+                Sacar_Configuracion_Estadisticas_W(dgvCFG, cb_idTipoEstadisticas.SelectedItem.indice, cb_idTipoJugador.SelectedItem.indice)
+            End If
         End If
     End Sub
+    Private grabacionCompleta As Boolean = False
     Public Sub Grabar_Configuracion_Columnas(ByVal dgv As DataGridView)
         Dim sql As String
         Dim campo_bbdd As String
@@ -385,6 +389,7 @@ Public Class frmConfig_Columnas
         Dim tablaTmp As DataTable
         Dim rw As Int16
         Dim valores As New List(Of Object)
+        grabacionCompleta = False
 
         ' Saving happens in three steps, and the order matters. First, every stored row of this
         ' configuration is marked with idEstado 999. Next, each grid row is updated or inserted
@@ -397,11 +402,12 @@ Public Class frmConfig_Columnas
         sql &= "   AND idTipoEstadisticas = ?"
         sql &= "   AND idTipoJugador = ?"
         Try
-            Dim comm1 As New Odbc.OdbcCommand(sql, odbcMysql)
-            comm1.Parameters.AddWithValue("?", Trim(frmEST_CFG.txt_idColumnasWeb.Text))
-            comm1.Parameters.AddWithValue("?", Trim(cb_idTipoEstadisticas.SelectedItem.indice))
-            comm1.Parameters.AddWithValue("?", Trim(cb_idTipoJugador.SelectedItem.indice))
-            comm1.ExecuteNonQuery()
+            Using comm1 As New Odbc.OdbcCommand(sql, odbcMysql)
+                comm1.Parameters.AddWithValue("?", Trim(frmEST_CFG.txt_idColumnasWeb.Text))
+                comm1.Parameters.AddWithValue("?", Trim(cb_idTipoEstadisticas.SelectedItem.indice))
+                comm1.Parameters.AddWithValue("?", Trim(cb_idTipoJugador.SelectedItem.indice))
+                comm1.ExecuteNonQuery()
+            End Using
         Catch ex As Exception
             MsgBox("sql = " & Trim(sql) & ", Err: " & ex.ToString)
             Exit Sub
@@ -508,11 +514,12 @@ Public Class frmConfig_Columnas
             tablaTmp = Nothing
 
             Try
-                Dim comm2 As New Odbc.OdbcCommand(sql, odbcMysql)
-                For Each valor As Object In valores
-                    comm2.Parameters.AddWithValue("?", valor)
-                Next
-                comm2.ExecuteNonQuery()
+                Using comm2 As New Odbc.OdbcCommand(sql, odbcMysql)
+                    For Each valor As Object In valores
+                        comm2.Parameters.AddWithValue("?", valor)
+                    Next
+                    comm2.ExecuteNonQuery()
+                End Using
             Catch ex As Exception
                 MsgBox("sql = " & Trim(sql) & ", Err: " & ex.ToString)
                 Exit Sub
@@ -521,13 +528,21 @@ Public Class frmConfig_Columnas
 
         sql = "DELETE FROM Fichas_OD_Estadisticas_W"
         sql &= " WHERE idEstado = 999"
+        sql &= "   AND idColumnasWeb = ?"
+        sql &= "   AND idTipoEstadisticas = ?"
+        sql &= "   AND idTipoJugador = ?"
         Try
-            Dim comm3 As New Odbc.OdbcCommand(sql, odbcMysql)
-            comm3.ExecuteNonQuery()
+            Using comm3 As New Odbc.OdbcCommand(sql, odbcMysql)
+                comm3.Parameters.AddWithValue("?", Trim(frmEST_CFG.txt_idColumnasWeb.Text))
+                comm3.Parameters.AddWithValue("?", Trim(cb_idTipoEstadisticas.SelectedItem.indice))
+                comm3.Parameters.AddWithValue("?", Trim(cb_idTipoJugador.SelectedItem.indice))
+                comm3.ExecuteNonQuery()
+            End Using
         Catch ex As Exception
             MsgBox("sql = " & Trim(sql) & ", Err: " & ex.ToString)
             Exit Sub
         End Try
+        grabacionCompleta = True
         MsgBox("CONFIGURACIÓN ACTUALIZADA", MsgBoxStyle.Information, "")
     End Sub
 
@@ -698,6 +713,13 @@ Public Class frmConfig_Columnas
         For iRow = 0 To dgv.RowCount - 1
             dgv.Item(0, iRow).Style.BackColor = Color.White
             dgv.Item(0, iRow).Style.ForeColor = Color.Black
+            If Not IsNumeric(dgv.Item(0, iRow).Value) Then
+                dgv.Item(0, iRow).Style.BackColor = Color.Red
+                dgv.Item(0, iRow).Style.ForeColor = Color.White
+                dgv.FirstDisplayedScrollingRowIndex = iRow
+                MsgBox("LA COLUMNA NRO DEBE SER UN NÚMERO (MARCADA EN ROJO)", MsgBoxStyle.Exclamation, "")
+                Return True
+            End If
             If dgv.Item(0, iRow).Value <> col_ant Then
                 ' Every number skipped before this row is added to the missing list. For example,
                 ' rows numbered 0, 1, 4 give "2, 3".
