@@ -100,6 +100,7 @@ Public Class frmEstadisticas_BC
             Case 1
                 Call Cargar_Equipos_Competicion_Combo(cbEqu, cbCom.SelectedItem.indice)
             Case 2 ' Estadisticas de partido
+                cbEqu.Items.Clear()
                 cbEqu.Items.Add(New addLista(Trim(str_Partido.sLoc), str_Partido.iLoc, 0))
                 cbEqu.Items.Add(New addLista(Trim(str_Partido.sVis), str_Partido.iVis, 0))
         End Select
@@ -441,11 +442,11 @@ Public Class frmEstadisticas_BC
                 If str_Partido.bLoc And str_Partido.bVis Then
                     Listado = Sacar_Xml_Partido()
                     Listado = Listado + vbCr + vbCr + Sacar_Xml_Ranking(cbCom.SelectedItem.indice)
+                Else
+                    Listado = Sacar_Xml_Ranking(cbCom.SelectedItem.indice)
                 End If
 
         End Select
-
-        Listado = Sacar_Xml_Ranking(cbCom.SelectedItem.indice)
 
         Me.Cursor = Cursors.Default
 
@@ -586,6 +587,7 @@ Public Class frmEstadisticas_BC
         Dim iCel As Int16
 
         'Controles
+        If dgvEST.CurrentCell Is Nothing Then Exit Sub
         iRowJugador = dgvEST.CurrentCell.RowIndex
         iCel = dgvEST.CurrentCell.ColumnIndex
 
@@ -633,6 +635,7 @@ Public Class frmEstadisticas_BC
                     dgvEST.CurrentCell = dgvEST.Rows(e.RowIndex).Cells(e.ColumnIndex) 'selecciona la celda
                     dgvEST.Item(e.ColumnIndex, e.RowIndex).Selected = True 'selecciona la celda
 
+                    If dgvEST.ContextMenuStrip IsNot Nothing Then dgvEST.ContextMenuStrip.Dispose()
                     varibles_Publices.MenuStripDGV = New ContextMenuStrip
                     varibles_Publices.MenuStripDGV.Items.Add("Eliminar fila  ", frmMenu.ImageList2.Images(0), AddressOf DGV_EliminarFila)
                     varibles_Publices.MenuStripDGV.Items.Add("Buscar Corredor", frmMenu.ImageList2.Images(1), AddressOf DGV_BuscarJugador)
@@ -675,6 +678,7 @@ Public Class frmEstadisticas_BC
 
         Dim FormJugdores As New frmJugadoresEQU
         FormJugdores.ShowDialog()
+        FormJugdores.Dispose()
 
         'pasamos los datos al formulario 
         If iNidJugador <> -1 Then
