@@ -107,6 +107,7 @@ Public Class frmEstadisticas_BM
             Case 1
                 Cargar_Equipos_Competicion_Combo(cbEqu, cbCom.SelectedItem.indice)
             Case 2
+                cbEqu.Items.Clear()
                 cbEqu.Items.Add(New addLista(Trim(str_Partido.sLoc), str_Partido.iLoc, 0))
                 cbEqu.Items.Add(New addLista(Trim(str_Partido.sVis), str_Partido.iVis, 0))
         End Select
@@ -145,6 +146,8 @@ Public Class frmEstadisticas_BM
     End Sub
     Private Sub cbEqu_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbEqu.SelectedIndexChanged
 
+        btnGrabar.Enabled = False
+        btnGrabarGenerar.Enabled = False
         If cbEqu.SelectedIndex < 0 Then Exit Sub
 
         EST_Sacar_Cabeceras_DataGrid(dgvEST, False, 0)
@@ -180,6 +183,7 @@ Public Class frmEstadisticas_BM
         Dim iColTmpNomJugador As Int16
         Dim formTmp As frmJugadoresEQU
 
+        If dgvEST.CurrentCell Is Nothing Then Exit Sub
         iRowSel = dgvEST.CurrentCell.RowIndex
         iColSel = dgvEST.CurrentCell.ColumnIndex
         iRowJugador = iRowSel
@@ -213,6 +217,7 @@ Public Class frmEstadisticas_BM
 
                 formTmp = New frmJugadoresEQU
                 formTmp.ShowDialog()
+                formTmp.Dispose()
                 ' A value of -1 leaves the row untouched.
                 If iNidJugador <> -1 Then
                     dgvEST.Item(iColJugador, iRowJugador).Value = Trim(sNomJugador)
@@ -246,9 +251,12 @@ Public Class frmEstadisticas_BM
         Dim iColLanzam As Int16
         Dim iColSieteLanzam, iColPenaltiLanzam, iColCAtaqueLanzam, iColPivoteLanzam, iColPLateralLanzam, iColEspecialOfensLanzam As Int16
 
-        ' While the pasted grid is showing, its data has not yet been moved into dgvEST, and the
-        ' checks would run on the old rows.
-        If dgvPASTE.Visible Then
+        btnGrabar.Enabled = False
+        btnGrabarGenerar.Enabled = False
+
+        ' While a pasted grid is showing, its data has not yet been moved into dgvEST or dgvEST_POR,
+        ' and the checks would run on the old rows.
+        If dgvPASTE.Visible Or dgvPASTE_POR.Visible Then
             MsgBox("DEBE DE 'ASIGNAR / COMPROBAR' LOS DATOS PEGADOS", MsgBoxStyle.Exclamation, "")
             Exit Sub
         End If
@@ -539,7 +547,7 @@ Public Class frmEstadisticas_BM
         End If
 
         ' Saving is re-enabled only when a run reaches this point with no error. An earlier Exit
-        ' Sub leaves both buttons as they were.
+        ' Sub leaves both buttons disabled.
         btnGrabar.Enabled = False
         btnGrabarGenerar.Enabled = False
         If iErrorTMP = False Then
@@ -713,6 +721,7 @@ Public Class frmEstadisticas_BM
         Dim iColTmpNomJugador As Int16
         Dim formTmp As frmJugadoresEQU
 
+        If dgvEST_POR.CurrentCell Is Nothing Then Exit Sub
         iRowSel = dgvEST_POR.CurrentCell.RowIndex
         iColSel = dgvEST_POR.CurrentCell.ColumnIndex
         iRowJugador = iRowSel
@@ -734,11 +743,16 @@ Public Class frmEstadisticas_BM
             Case iColTmpNomJugador
                 iColJugador = iColTmpNomJugador
                 sNomJugador = dgvEST_POR.Item(iColJugador, iRowSel).Value
+                If cbEqu.SelectedIndex < 0 Then
+                    MsgBox("DEBES DE ELEGIR UN EQUIPO", MsgBoxStyle.Exclamation, "")
+                    Exit Sub
+                End If
                 iEquJugador = cbEqu.SelectedItem.indice
                 sEquJugador = cbEqu.SelectedItem.nombre
 
                 formTmp = New frmJugadoresEQU
                 formTmp.ShowDialog()
+                formTmp.Dispose()
                 If iNidJugador <> -1 Then
                     dgvEST_POR.Item(iColJugador, iRowJugador).Value = Trim(sNomJugador)
                     dgvEST_POR.Item(99, iRowJugador).Value = Trim(iNidJugador)
@@ -860,8 +874,7 @@ Public Class frmEstadisticas_BM
             Exit Sub
         End If
 
-        ' Pasar valores a las variables globales
-        Unidad_OnLine = cbTrans.SelectedItem.indice2
+        ' Unidad_OnLine is not set here. The value chosen in cbTrans_SelectedIndexChanged is used.
         MsgBox(Sacar_Xml_Partido(), MsgBoxStyle.Information, "")
 
     End Sub
