@@ -2,6 +2,8 @@ Imports System.Data.Odbc
 
 Public Class frmJugadoresEQU
 
+    Private bGrabado As Boolean = False
+
     Private Sub frmJugadoresEQU_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.Text = "JUGADORES    " & UCase(sEquJugador)
         lbNomJug.Text = sNomJugador
@@ -41,7 +43,7 @@ Public Class frmJugadoresEQU
                 Exit Sub
         End Select
         Grabar_Nombre_Jugador_Web()
-        Me.Close()
+        If bGrabado Then Me.Close()
 
     End Sub
 
@@ -49,11 +51,13 @@ Public Class frmJugadoresEQU
         Dim sql As String
         sql = "UPDATE Jugadores SET webJugador = ?"
         sql = sql & " WHERE idJugador = ?"
+        bGrabado = False
         Try
             Dim comm As New OdbcCommand(sql, odbcMysql)
             comm.Parameters.AddWithValue("@webJugador", Trim(lbNomJug.Text))
             comm.Parameters.AddWithValue("@idJugador", iNidJugador)
             comm.ExecuteNonQuery()
+            bGrabado = True
         Catch ex As Exception
             MsgBox("sql = " & Trim(sql) & ", Err: " & ex.ToString)
         End Try
@@ -63,6 +67,7 @@ Public Class frmJugadoresEQU
     Private Sub dgvJUG_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvJUG.CellClick
 
         Dim i1, i2 As Short
+        If dgvJUG.CurrentCell Is Nothing Then Exit Sub
         i1 = dgvJUG.CurrentCell.RowIndex
         i2 = dgvJUG.CurrentCell.ColumnIndex
         Select Case i2
