@@ -34,7 +34,9 @@ Module Modulos_Paste_Web
                     Try
                         dgv(colCount, dgv.Rows.Count - 1).Value = Replace(temp, "*", "")
                     Catch exColumnas As Exception
-                        dgv(colCount, dgv.Rows.Count - 1).Value = ""
+                        If colCount < dgv.Columns.Count Then
+                            dgv(colCount, dgv.Rows.Count - 1).Value = ""
+                        End If
                     End Try
 
                     colCount += 1
