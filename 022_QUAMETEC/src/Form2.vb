@@ -73,7 +73,8 @@ Public Class Form2
     Private Sub dgv_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles dgv.CellMouseDown
         ' pulsa con el boton derecho
         If e.Button = Windows.Forms.MouseButtons.Right Then
-            Dim hti = dgv.HitTest(e.X, e.Y)
+            Dim rc = dgv.GetCellDisplayRectangle(e.ColumnIndex, e.RowIndex, False)
+            Dim hti = dgv.HitTest(rc.X + e.X, rc.Y + e.Y)
             If hti.Type = DataGridViewHitTestType.Cell Then
                 If hti.RowIndex >= 0 Then
                     MsgBox("de tipo celda")
@@ -87,12 +88,15 @@ Public Class Form2
                 indice = e.RowIndex
                 dgv.CurrentCell = dgv.Rows(e.RowIndex).Cells(e.ColumnIndex)
                 dgv.Item(e.ColumnIndex, e.RowIndex).Selected = True
+                If menu2 IsNot Nothing Then menu2.Dispose()
                 menu2 = New System.Windows.Forms.ContextMenuStrip()
                 ' Needs frmMenu.ImageList2 to hold at least two images; the text box menu below
                 ' uses index 2, so three.
                 menu2.Items.Add("Eliminar fila  ", frmMenu.ImageList2.Images(0), AddressOf DGV_EliminarFila)
                 menu2.Items.Add("Buscar Corredor", frmMenu.ImageList2.Images(1), AddressOf DGV_BuscarJugador)
                 dgv.ContextMenuStrip = menu2
+            Else
+                dgv.ContextMenuStrip = Nothing
             End If
         End If
     End Sub
@@ -141,6 +145,7 @@ Public Class Form2
 
         If e.Button = Windows.Forms.MouseButtons.Right Then
 
+            If TextBox1.ContextMenuStrip IsNot Nothing Then TextBox1.ContextMenuStrip.Dispose()
             varibles_Publices.MenuStripTXT = New System.Windows.Forms.ContextMenuStrip()
             varibles_Publices.MenuStripTXT.Items.Add("Pegar", frmMenu.ImageList2.Images(2), AddressOf EliminarFila)
             TextBox1.ContextMenuStrip = varibles_Publices.MenuStripTXT
