@@ -47,11 +47,11 @@ Module Mdl_Tenis_OMO
             ' These templates hold the tokens CCC, SSSS, TT, OMO_USER and OMO_PASSWORD that
             ' BajarRankingTemporada replaces. A URI read from the file must keep the same "=CCC"
             ' style, because the replacement includes the equals sign.
-            strOMO.OMO_COMPE = "/competition.php?competition=CCC&amp;season_id=SSSS&amp;feed_type=TT&amp;user=OMO_USER&amp;psw=OMO_PASSWORD"
-            strOMO.OMO_PARTIDO = "/?game_id=GGG&amp;feed_type=TT&amp;user=OMO_USER&amp;psw=OMO_PASSWORD"
-            strOMO.OMO_EQUIPO = "/team_competition.php?season_id=SSSS&amp;team_id=EE&amp;competition=CCC&amp;feed_type=TT&amp;user=OMO_USER&amp;psw=OMO_PASSWORD"
-            strOMO.OMO_IDIOMA = "/?game_id=GGG&amp;feed_type=F13&amp;language=LL&amp;user=OMO_USER&amp;psw=OMO_PASSWORD"
-            strOMO.OMO_TEAM_GAME = "/team_game.php?game_id=GGG&amp;feed_type=TT&amp;team_id=EE&amp;user=OMO_USER&amp;psw=OMO_PASSWORD"
+            strOMO.OMO_COMPE = "/competition.php?competition=CCC&season_id=SSSS&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
+            strOMO.OMO_PARTIDO = "/?game_id=GGG&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
+            strOMO.OMO_EQUIPO = "/team_competition.php?season_id=SSSS&team_id=EE&competition=CCC&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
+            strOMO.OMO_IDIOMA = "/?game_id=GGG&feed_type=F13&language=LL&user=OMO_USER&psw=OMO_PASSWORD"
+            strOMO.OMO_TEAM_GAME = "/team_game.php?game_id=GGG&feed_type=TT&team_id=EE&user=OMO_USER&psw=OMO_PASSWORD"
 
             Dim nodoNieto As XmlNodeList
             Dim nT, mT As Int16

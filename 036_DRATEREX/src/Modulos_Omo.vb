@@ -35,13 +35,14 @@ Module Modulos_Omo
             strOMO.OMO_User = Trim(Node_Configuracion.Item(i).SelectSingleNode("@USER").Value)
             strOMO.OMO_Password = Trim(Node_Configuracion.Item(i).SelectSingleNode("@PWD").Value)
 
-            strOMO.OMO_COMPE = "/competition.php?competition=CCC&amp;season_id=SSSS&amp;feed_type=TT&amp;user=OMO_USER&amp;psw=OMO_PASSWORD"
-            strOMO.OMO_PARTIDO = "/?game_id=GGG&amp;feed_type=TT&amp;user=OMO_USER&amp;psw=OMO_PASSWORD"
-            strOMO.OMO_EQUIPO = "/team_competition.php?season_id=SSSS&amp;team_id=EE&amp;competition=CCC&amp;feed_type=TT&amp;user=OMO_USER&amp;psw=OMO_PASSWORD"
-            strOMO.OMO_IDIOMA = "/?game_id=GGG&amp;feed_type=F13&amp;language=LL&amp;user=OMO_USER&amp;psw=OMO_PASSWORD"
+            strOMO.OMO_COMPE = "/competition.php?competition=CCC&season_id=SSSS&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
+            strOMO.OMO_PARTIDO = "/?game_id=GGG&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
+            strOMO.OMO_EQUIPO = "/team_competition.php?season_id=SSSS&team_id=EE&competition=CCC&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
+            strOMO.OMO_IDIOMA = "/?game_id=GGG&feed_type=F13&language=LL&user=OMO_USER&psw=OMO_PASSWORD"
 
             Node_Datos = Node_Configuracion.Item(i).ChildNodes
             For j = 0 To Node_Datos.Count - 1
+                If Node_Datos.Item(j).SelectSingleNode("@ID") Is Nothing Then Continue For
                 Select Case Trim(Node_Datos.Item(j).SelectSingleNode("@ID").Value)
                     Case "COM"
                         strOMO.OMO_COMPE = Trim(Node_Datos.Item(j).SelectSingleNode("@URI").Value)
