@@ -333,7 +333,7 @@ Module Modulos_Calendario
                     dgvPar.Item(23, (dgvPar.Rows.Count - 1)).Value = "0" ' CALENDARIO GUARDADO EN LA TABLA CALENDARIO
             End Select
             '
-            dgvPar.Item(23, (dgvPar.Rows.Count - 1)).Value = iCompe_ACTIVA
+            dgvPar.Item(24, (dgvPar.Rows.Count - 1)).Value = iCompe_ACTIVA
             '
             dgvPar.Item(2, (dgvPar.Rows.Count - 1)).Value = Trim(CStr(dtb_Partidos.Rows(iRow).Item("nbLoc")))
             dgvPar.Item(3, (dgvPar.Rows.Count - 1)).Value = Trim(CStr(dtb_Partidos.Rows(iRow).Item("nbVis")))
@@ -386,7 +386,7 @@ Module Modulos_Calendario
             End If
             '
             dgvPar.Item(40, (dgvPar.Rows.Count - 1)).Value = ""
-            If Trim(CStr(dtb_Partidos.Rows(iRow).Item("Fecha"))) <> "" Then
+            If Not IsDBNull(dtb_Partidos.Rows(iRow).Item("Fecha")) AndAlso Trim(CStr(dtb_Partidos.Rows(iRow).Item("Fecha"))) <> "" Then
                 dgvPar.Item(40, dgvPar.Rows.Count - 1).Value += Trim(CStr(dtb_Partidos.Rows(iRow).Item("Fecha")))
             Else
                 dgvPar.Item(40, dgvPar.Rows.Count - 1).Value += "00000000"
