@@ -454,9 +454,10 @@ Module Modulos_Web_Captura
 
                 Case Else
 
-                    ' Only events 1, 101 and 106 fill Dif. For the other rows the gap replaces the
-                    ' mark, so colTpo shows the gap and not the athlete's own time.
-                    If strItemClf.Puesto <> 1 Then
+                    ' Only events 1, 101 and 106 fill Dif. When it is filled, the gap replaces the
+                    ' mark for the other rows, so colTpo shows the gap and not the athlete's own time.
+                    Dim bSinDif As Boolean = (strItemClf.Puesto <> 1 AndAlso strItemClf.Dif = "")
+                    If strItemClf.Puesto <> 1 AndAlso Not bSinDif Then
                         strItemClf.Marca = strItemClf.Dif
                     End If
 
@@ -500,6 +501,13 @@ Module Modulos_Web_Captura
                     End If
 
                     Dim tsPuesto As New TimeSpan(iHor, iMin, iSeg)
+                    If bSinDif Then
+                        ' No gap in the file: the mark is the athlete's own time, so turn it into the gap to the leader.
+                        tsPuesto = tsPuesto.Subtract(tsMarca1)
+                        iHor = tsPuesto.Days * 24 + tsPuesto.Hours
+                        iMin = tsPuesto.Minutes
+                        iSeg = tsPuesto.Seconds
+                    End If
 
                     ' Unlike the CSV import, the leader's gap cell is left empty here instead of
                     ' holding zeros.
@@ -570,7 +578,7 @@ Module Modulos_Web_Captura
 
         iLineaAux = iLinea
 
-        While ((Trim(Lineas(iLineaAux)) = ""))
+        While iLineaAux <= UBound(Lineas) AndAlso Trim(Lineas(iLineaAux)) = ""
             'mas bien, avanzar hasta encontrar la primera linea de dtaos!!
             iLineaAux = iLineaAux + 1
 
@@ -580,6 +588,11 @@ Module Modulos_Web_Captura
                 Exit Function
             End If
         End While
+
+        If iLineaAux > UBound(Lineas) Then
+            GetItemClasificacionGiro = -1
+            Exit Function
+        End If
 
         'primera linea, el puesto
         strItemClf.Puesto = Trim(Lineas(iLineaAux))
