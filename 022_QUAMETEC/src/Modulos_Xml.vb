@@ -139,8 +139,8 @@ Module Modulos_Xml
 
 
                     ' Standings for other iDep values are calculated first, then written out as
-                    ' "CSF". An exception in the calculation is shown and then the XML step still
-                    ' runs.
+                    ' "CSF". An exception in the calculation is shown, and a failed calculation
+                    ' skips the XML step.
                     Case Else
                         ' CALCULO MANUAL DE LA CLASIFICACION
                         OE_DllClasificacion = New QUABEFEN.QUABEFEN
@@ -160,11 +160,13 @@ Module Modulos_Xml
 
                             sError = " ERROR[" & ex.GetHashCode.ToString & "] !!!!. " & ex.Message.ToString & "<BR>"
                             MsgBox(sError, MsgBoxStyle.Critical, "")
+                            iRespuesta = -1
 
                         End Try
                         ' This runs whether or not the calculation threw.
                         OE_DllClasificacion = Nothing
 
+                        If iRespuesta >= 0 Then
                         ' CREAMOS EL XML
                         xTp = "COM=" & Trim(iCom)
                         xTp = xTp & "&FAS=0"
@@ -183,6 +185,7 @@ Module Modulos_Xml
                             MsgBox(sError, MsgBoxStyle.Critical, "")
 
                         End Try
+                        End If
 
                 End Select
         End Select
