@@ -65,6 +65,11 @@ Module Modulos_sql_Documentadores
 		Dim sqltmp As String = "SELECT idDoc"
 		sqltmp += ", nbDoc"
 		sqltmp += " FROM Documentadores"
+		sqltmp += " WHERE idDoc IS NOT NULL"
+
+		If Trim(sWhere) <> "" Then
+			sqltmp += sWhere
+		End If
 
 		sqltmp += " ORDER BY nbDoc"
 

@@ -71,6 +71,10 @@ Module Modulos_sql_Documentadores
         sql = "SELECT idDoc"
         sql = sql & ", nbDoc"
         sql = sql & " FROM Documentadores"
+        sql = sql & " WHERE idDoc IS NOT NULL"
+        If Trim(sWhere) <> "" Then
+            sql = sql & sWhere
+        End If
         sql = sql & " ORDER BY nbDoc"
         '
         rsInfo = New ADODB.Recordset
