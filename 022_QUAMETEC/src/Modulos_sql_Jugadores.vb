@@ -173,7 +173,7 @@ Module Modulos_sql_Jugadores
         DarDeAltaCorredor = -1
         Dim iMax As Integer = Sacar_Maximo_id_Tabla_con_Rangos("Jugadores", "idJugador", "", "JUGADORES", idDeporte)
 
-        DarDeAltaCorredor = iMax
+        DarDeAltaCorredor = -1
 
         Dim sSql As String
         ' Columns and values are matched only by position: 42 names here and 42 values below.
@@ -405,7 +405,7 @@ Module Modulos_sql_Jugadores
                 End Select
             Next
             dt2 = Nothing
-            sSql = "UPDATE Calendario SET ResLoc=" & Trim(iPaisLoc) & ", ResVis=" & Trim(iPaisVis)
+            sSql = "UPDATE CalendarioDavis SET ResLoc=" & Trim(iPaisLoc) & ", ResVis=" & Trim(iPaisVis)
             ' The state is 7 only when every match counted is in state 7 or 100. A tie with no
             ' matches gives 0 = 0 and is also set to 7.
             If iPartidos = iFinales Then
@@ -413,7 +413,7 @@ Module Modulos_sql_Jugadores
             Else
                 sSql = sSql & ",idEstado=0"
             End If
-            sSql = sSql & " WHERE idCompe = " & Trim(idCompe) & " AND idCalDavis = " & Trim(dt.Rows(i)("idCal"))
+            sSql = sSql & " WHERE idCompe = " & Trim(idCompe) & " AND idCal = " & Trim(dt.Rows(i)("idCal"))
             Try
                 Dim odbcCmd As New OdbcCommand(sSql, odbcMysql)
                 odbcCmd.ExecuteNonQuery()
