@@ -149,12 +149,12 @@ Partial Public Class frmResultados_CLF
                     End If
                 End If
 
-                ' The clipboard is emptied only after a multi-part paste has been handled. The
-                ' empty Catch means a failure leaves the boxes half filled and the clipboard as it
-                ' was.
+                ' The clipboard is emptied only after a multi-part paste has been handled. A
+                ' failure is reported to the user, but leaves the boxes half filled and the
+                ' clipboard as it was.
                 Clipboard.Clear()
             Catch ex As Exception
-
+                MsgBox("No se ha podido pegar el tiempo. Err: " & ex.Message, MsgBoxStyle.Critical)
             End Try
         End If
     End Sub
@@ -165,12 +165,16 @@ Partial Public Class frmResultados_CLF
     ''' </summary>
     Public Sub Cambiar_Menu_Boton_Derecho(ByVal controlTXT As TextBox, ByVal iCaja As Short, ByVal e As MouseEventArgs)
         If e.Button = Windows.Forms.MouseButtons.Right Then
+            Dim oldMenu As ContextMenuStrip = controlTXT.ContextMenuStrip
             MenuStripTXT = New ContextMenuStrip
             MenuStripTXT.Items.Add("Pegar", frmMenu.ImageList2.Images(2), AddressOf TXT_Pegar_Texto)
             ' The Tag carries the box number to TXT_Pegar_Texto, which has no other way to know
             ' which box was clicked.
             MenuStripTXT.Items.Item(0).Tag = iCaja
             controlTXT.ContextMenuStrip = MenuStripTXT
+            If oldMenu IsNot Nothing Then
+                oldMenu.Dispose()
+            End If
         End If
     End Sub
 
