@@ -7,8 +7,8 @@ Partial Public Class frmResultados_CLF
     Private Sub dgvCLF_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvCLF.CellClick
 
         ' Clicking the column header gives RowIndex -1, which would fail every Item lookup below.
+        If e.RowIndex < 0 Then Exit Sub
         iRowCLF = e.RowIndex
-        If iRowCLF < 0 Then Exit Sub
 
         ' The column layout of dgvCLF depends on the sport. Tennis keeps the player id in column
         ' 9, while the timed layout uses column 17.
