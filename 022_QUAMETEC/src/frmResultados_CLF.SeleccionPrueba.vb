@@ -155,11 +155,11 @@ Partial Public Class frmResultados_CLF
                                         Sacar_Equipos(dgvJUG)
                                         idJug = "idEquipo"
                                     Case Else
-                                        Sacar_Deportistas(dgvJUG, cbCat.SelectedItem.indice)
+                                        Sacar_Deportistas(dgvJUG, If(cbCat.SelectedItem Is Nothing, "-99", cbCat.SelectedItem.indice))
                                         cbCat.Enabled = True
                                 End Select
                             Case Else
-                                Sacar_Deportistas(dgvJUG, cbCat.SelectedItem.indice)
+                                Sacar_Deportistas(dgvJUG, If(cbCat.SelectedItem Is Nothing, "-99", cbCat.SelectedItem.indice))
                                 cbCat.Enabled = True
                         End Select
                 End Select
