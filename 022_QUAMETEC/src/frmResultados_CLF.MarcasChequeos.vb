@@ -73,7 +73,9 @@ Partial Public Class frmResultados_CLF
         ' handler's rule: enabled only for marca 0, 7, 8 or 9 when the position is not "1". Sports
         ' 10 and 11 add two items, and index 0 takes the first one, the one picked by the ">= 100"
         ' test.
-        cb_idMarca.SelectedIndex = 0
+        If cb_idMarca.Items.Count > 0 Then
+            cb_idMarca.SelectedIndex = 0
+        End If
         cb_idMarca.Enabled = False
 
     End Sub
