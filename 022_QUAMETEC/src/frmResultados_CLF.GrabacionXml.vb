@@ -212,8 +212,9 @@ Partial Public Class frmResultados_CLF
                 bSacarCMP = True
         End Select
 
-        Dim f As New frmXml
-        f.ShowDialog()
+        Using f As New frmXml
+            f.ShowDialog()
+        End Using
 
         ' ShowDialog blocks until the dialog closes, so the flag is reset afterwards and does not
         ' carry over to later exports.
