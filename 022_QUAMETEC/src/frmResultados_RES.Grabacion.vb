@@ -346,8 +346,8 @@ Partial Public Class frmResultados_RES
             Exit Sub
         End If
 
-        varibles_Publices.estr_resultado.idEstado = Tabla_Cal.Rows(0).Item("idEstado")
-        varibles_Publices.estr_resultado.nbEstado = varibles_Publices.Array_Estados(Tabla_Cal.Rows(0).Item("idEstado"))
+        varibles_Publices.estr_resultado.idEstado = Trim(cbEstado.SelectedItem.indice)
+        varibles_Publices.estr_resultado.nbEstado = Trim(cbEstado.SelectedItem.nombre)
         varibles_Publices.estr_resultado.bRES = True
 
         Tabla_Cal = Nothing
