@@ -92,9 +92,9 @@ Module Modulos_Resultados
                             'Comprobar global penaltis
                             Select Case iResParVisTotal
                                 Case Is > iResParLocTotal
-                                    sResultado = "L"
-                                Case Is < iResParLocTotal
                                     sResultado = "V"
+                                Case Is < iResParLocTotal
+                                    sResultado = "L"
                             End Select
 
                     End Select

@@ -809,9 +809,9 @@ Module Modulos_Carrusel_F26_BD
                             Next
                             Select Case iResPar1
                                 Case Is > iResPar2
-                                    Comprobar_Resultado_Jornada_Ida = "L"
-                                Case Is < iResPar2
                                     Comprobar_Resultado_Jornada_Ida = "V"
+                                Case Is < iResPar2
+                                    Comprobar_Resultado_Jornada_Ida = "L"
                             End Select
 
                     End Select

@@ -236,8 +236,8 @@ Partial Public Class frmResultados_RES
 
         Dim Alguno_Informado As Boolean = False
 
-        'Comprobar que no hay MARCADOS fuera de rango
-        For i As Integer = CShort(txt_ResLoc.Text) + CShort(txt_ResVis.Text) + 1 To 5
+        'Comprobar si hay algún MARCADOR informado
+        For i As Integer = 1 To 5
             If CShort(txt_res_L(i).Text) > 0 Then Alguno_Informado = True : Exit For
             If CShort(txt_res_V(i).Text) > 0 Then Alguno_Informado = True : Exit For
         Next
@@ -416,12 +416,12 @@ Partial Public Class frmResultados_RES
                             ' Last tiebreak. It adds the passed partials to the first leg's
                             ' columns ResL1 to ResL5 and ResV1 to ResV5. If these are also level,
                             ' the result stays "?".
-                            Global_Loc = iResParVis
-                            Global_Vis = iResParLoc
+                            Global_Loc = iResParLoc
+                            Global_Vis = iResParVis
 
                             For i As Int16 = 1 To 5
-                                Global_Loc = Global_Loc + Partido_Ida.Rows(0).Item("ResL" & Trim(CStr(i)))
-                                Global_Vis = Global_Vis + Partido_Ida.Rows(0).Item("ResV" & Trim(CStr(i)))
+                                Global_Loc = Global_Loc + Partido_Ida.Rows(0).Item("ResV" & Trim(CStr(i)))
+                                Global_Vis = Global_Vis + Partido_Ida.Rows(0).Item("ResL" & Trim(CStr(i)))
                             Next
 
                             Select Case Global_Loc
