@@ -9,6 +9,7 @@ Partial Public Class frmResultados_RES
     '============================================================
     Private Sub dgvTrans_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvTrans.CellClick
 
+        If e.RowIndex < 0 Then Exit Sub
         dgvTrans.Visible = False
         txtMaquinaTrans.Text = dgvTrans("Maquina", e.RowIndex).Value
 
