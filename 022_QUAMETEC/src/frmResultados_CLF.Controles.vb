@@ -266,6 +266,7 @@ Partial Public Class frmResultados_CLF
     Private Sub btnTodasJOR_Click(sender As Object, e As EventArgs) Handles btnTodasJOR.Click
         Dim c As New frmResultados_CLF_JORNADAS
         c.ShowDialog()
+        c.Dispose()
     End Sub
 
     Private Sub btnRefrescar_Click(sender As Object, e As EventArgs) Handles btnRefrescar.Click
@@ -283,7 +284,7 @@ Partial Public Class frmResultados_CLF
                                 Sacar_Equipos(dgvJUG)
                                 itmp = "idEquipo"
                             Case Else
-                                Sacar_Deportistas(dgvJUG, CShort(cbCat.SelectedItem.indice))
+                                Sacar_Deportistas(dgvJUG, CShort(If(cbCat.SelectedItem Is Nothing, "-99", cbCat.SelectedItem.indice)))
                         End Select
 
                     Case 104
@@ -291,7 +292,7 @@ Partial Public Class frmResultados_CLF
                         itmp = "idEquipo"
 
                     Case Else
-                        Sacar_Deportistas(dgvJUG, CShort(cbCat.SelectedItem.indice))
+                        Sacar_Deportistas(dgvJUG, CShort(If(cbCat.SelectedItem Is Nothing, "-99", cbCat.SelectedItem.indice)))
 
                 End Select
 
@@ -362,7 +363,7 @@ Partial Public Class frmResultados_CLF
             Exit Sub
         End If
 
-        frmWEB_MDI = New frmWEB : frmWEB_MDI.ShowDialog() : frmWEB_MDI = Nothing
+        frmWEB_MDI = New frmWEB : frmWEB_MDI.ShowDialog() : frmWEB_MDI.Dispose() : frmWEB_MDI = Nothing
         Select Case idDeporte
             Case 12, 112
                 Sacar_Clasificacion_Detalle_Tenis(dgvCLF, iCompe_ACTIVA, CShort(txt_Jornada.Text), "0")

@@ -142,11 +142,21 @@ Partial Public Class frmResultados_RES
         ' creating and unloading.
         For iContador = 1 To lbl_res.Length - 1 Step 1
 
-            GroupBox_RES.Controls.Remove(lbl_res(iContador))
-            GroupBox_RES.Controls.Remove(txt_res_L(iContador))
-            GroupBox_RES.Controls.Remove(txt_res_V(iContador))
+            Liberar_Control_Resultado(lbl_res(iContador))
+            Liberar_Control_Resultado(txt_res_L(iContador))
+            Liberar_Control_Resultado(txt_res_V(iContador))
 
         Next
+
+    End Sub
+
+    Private Sub Liberar_Control_Resultado(ByVal ctl As System.Windows.Forms.Control)
+
+        If ctl Is Nothing Then Return
+        Dim fnt As Font = ctl.Font
+        GroupBox_RES.Controls.Remove(ctl)
+        ctl.Dispose()
+        fnt.Dispose()
 
     End Sub
 
@@ -256,6 +266,7 @@ Partial Public Class frmResultados_RES
 
         frmWEB_MDI.ShowDialog()
 
+        frmWEB_MDI.Dispose()
         frmWEB_MDI = Nothing
 
     End Sub

@@ -200,10 +200,10 @@ Partial Public Class frmResultados_RES
         ' return.
         Select Case iTipoCompe
             Case 7
-                frmCLF = New frmResultados_CLF() : frmCLF.ShowDialog() : frmCLF = Nothing
+                frmCLF = New frmResultados_CLF() : frmCLF.ShowDialog() : frmCLF.Dispose() : frmCLF = Nothing
                 Me.Close() : Exit Sub
             Case 8
-                frmWEB_MDI = New frmWEB() : frmWEB_MDI.ShowDialog() : frmWEB_MDI = Nothing
+                frmWEB_MDI = New frmWEB() : frmWEB_MDI.ShowDialog() : frmWEB_MDI.Dispose() : frmWEB_MDI = Nothing
                 Me.Close() : Exit Sub
         End Select
 

@@ -287,6 +287,7 @@ Partial Public Class frmResultados_RES
 
                 frmCLF.ShowDialog()
 
+                frmCLF.Dispose()
                 frmCLF = Nothing
 
             Case "BOTONWEB"
@@ -305,6 +306,7 @@ Partial Public Class frmResultados_RES
 
                         frmWEB_MDI.ShowDialog()
 
+                        frmWEB_MDI.Dispose()
                         frmWEB_MDI = Nothing
 
                         If bSacarRes = True Then
@@ -313,6 +315,7 @@ Partial Public Class frmResultados_RES
 
                             frmCLF.ShowDialog()
 
+                            frmCLF.Dispose()
                             frmCLF = Nothing
                         End If
 
@@ -329,6 +332,7 @@ Partial Public Class frmResultados_RES
 
                                 frmWEB_MDI.ShowDialog()
 
+                                frmWEB_MDI.Dispose()
                                 frmWEB_MDI = Nothing
 
                                 If bSacarRes = True Then
@@ -337,6 +341,7 @@ Partial Public Class frmResultados_RES
 
                                     frmCLF.ShowDialog()
 
+                                    frmCLF.Dispose()
                                     frmCLF = Nothing
                                 End If
                             Case Else
@@ -346,6 +351,7 @@ Partial Public Class frmResultados_RES
                                     Case 1, 2, 3, 4, 5, 101, 102, 103, 104, 105, 107
                                         frmWEB_MDI = New frmWEB
                                         frmWEB_MDI.ShowDialog()
+                                        frmWEB_MDI.Dispose()
                                         frmWEB_MDI = Nothing
 
                                     Case Else
@@ -356,6 +362,7 @@ Partial Public Class frmResultados_RES
 
                                         frmCLF.ShowDialog()
 
+                                        frmCLF.Dispose()
                                         frmCLF = Nothing
                                 End Select
 
@@ -366,6 +373,7 @@ Partial Public Class frmResultados_RES
                             Case 1, 2, 3, 4, 5, 101, 102, 103, 104, 105, 107
                                 frmWEB_MDI = New frmWEB
                                 frmWEB_MDI.ShowDialog()
+                                frmWEB_MDI.Dispose()
                                 frmWEB_MDI = Nothing
 
                             Case Else
@@ -376,6 +384,7 @@ Partial Public Class frmResultados_RES
 
                                 frmCLF.ShowDialog()
 
+                                frmCLF.Dispose()
                                 frmCLF = Nothing
                         End Select
 
@@ -388,10 +397,12 @@ Partial Public Class frmResultados_RES
                                 MsgBox("ESTA PRUEBA NO SE PUEDE DESCARGAR DESDE WEB", MsgBoxStyle.Exclamation)
                                 frmCLF = New frmResultados_CLF
                                 frmCLF.ShowDialog()
+                                frmCLF.Dispose()
                                 frmCLF = Nothing
                             Case Else
                                 frmWEB_MDI = New frmWEB
                                 frmWEB_MDI.ShowDialog()
+                                frmWEB_MDI.Dispose()
                                 frmWEB_MDI = Nothing
                         End Select
 
