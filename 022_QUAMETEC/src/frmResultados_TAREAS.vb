@@ -148,8 +148,8 @@ Public Class frmResultados_TAREAS
         ''' FINALIZADOS HOY (TRANSMITIMOS SOLO COSAS DE HOY SIN PRUEBAS)
         sqlCalCom = sqlCalCom & " UNION ALL "
         ' The two calls split the calendar at the selected date: bHoy False takes the days before
-        ' it and bHoy True takes that day itself. For modes 4 and 5, bHoy does not change the date
-        ' filter.
+        ' it and bHoy True takes that day itself. For modes 4 and 5, only the bHoy True call
+        ' returns rows.
         sqlCalCom = sqlCalCom & Sacar_Query_SIN_Pruebas(sWhereListas, True)
         '''''''''''''''''''''''''''''''''''''''''''''''
         ''' COMPETICIONES CON PRUEBAS
@@ -347,8 +347,10 @@ Public Class frmResultados_TAREAS
         ' CASO 2 - SUSPENDIDO,APLAZADOS
         Select Case cbTipoRes.SelectedItem.indice
             Case 5
+                If Not bHoy Then sqlCal += "   AND 1 = 0"
             Case 4 ' POR FECHA DE HOY
                 sqlCal += "   AND CAL.Fecha  = '" & Fecha_Tareas_Sql() & "'"
+                If Not bHoy Then sqlCal += "   AND 1 = 0"
             Case Else
                 Select Case bHoy
                     Case True
@@ -676,6 +678,7 @@ Public Class frmResultados_TAREAS
         formActivo = Me
         frmPAR = New frmResultados_RES
         frmPAR.ShowDialog()
+        frmPAR.Dispose()
         frmPAR = Nothing
         ''''''''''''''''''''''
     End Sub
@@ -862,6 +865,8 @@ Public Class frmResultados_TAREAS
         Me.Cursor = Cursors.WaitCursor
         ' Reloads dgvCom with the competitions of the chosen sport.
         Call Cargar_Competiciones_DataGrid(dgvCom, dgvDep("idConcepto", iRowDep).Value, 0, "")
+        txt_idCompe.Text = ""
+        txt_nbCompe.Text = ""
         Me.Cursor = Cursors.Default
         dgvDep.Visible = False
     End Sub
@@ -936,10 +941,11 @@ Public Class frmResultados_TAREAS
         ''''''''''''''''''''''''''''''''''''''''''''''''''
         ''''' TRANSMISOR ELEGIDO ''''''''''''''''''''''''
         ''''''''''''''''''''''''''''''''''''''''''''''''''
+        If e.RowIndex < 0 Then Exit Sub
         If UCase(dgvTrans("nbTransmisor", e.RowIndex).Value) = "C:" And Trim(dgvTrans("Maquina", e.RowIndex).Value) <> UCase(Maquina) Then
             ' Reached when the row's transmitter is on drive C: and its Maquina differs from this
             ' machine's name.
-            MsgBox("La máquina " & Maquina_Transmisor & " NO Puede ser elegida como transmisor en esta máquina. Elige otra", MsgBoxStyle.Critical, "Atención")
+            MsgBox("La máquina " & dgvTrans("Maquina", e.RowIndex).Value & " NO Puede ser elegida como transmisor en esta máquina. Elige otra", MsgBoxStyle.Critical, "Atención")
         Else
             dgvTrans.Visible = False
             txtMaquinaTrans.Text = dgvTrans("Maquina", e.RowIndex).Value
