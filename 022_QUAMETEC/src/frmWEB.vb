@@ -181,8 +181,8 @@ Public Class frmWEB
         If iRow >= 0 Then
             ' A transmitter on drive "C:" is a local disk, so it is only accepted for the machine
             ' it belongs to.
-            If UCase(dgvTrans.Item("nbTransmisor", iRow).Value) = "C:" And Trim(dgvTrans.Item("Maquina", iRow).Value) <> UCase(varibles_Publices.Maquina) Then
-                MsgBox("La máquina " & varibles_Publices.Maquina_Transmisor & " NO Puede ser elegida como transmisor en esta máquina. Elige otra", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Atención")
+            If UCase(dgvTrans.Item("nbTransmisor", iRow).Value) = "C:" And UCase(Trim(dgvTrans.Item("Maquina", iRow).Value)) <> UCase(varibles_Publices.Maquina) Then
+                MsgBox("La máquina " & dgvTrans.Item("Maquina", iRow).Value & " NO Puede ser elegida como transmisor en esta máquina. Elige otra", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Atención")
                 Exit Sub
             End If
             dgvTrans.Visible = False
