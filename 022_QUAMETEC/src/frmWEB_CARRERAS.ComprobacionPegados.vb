@@ -124,8 +124,10 @@ Partial Public Class frmWEB_CARRERAS
 
                 Case 9, 211 'Ciclismo
                     ' cbJor must have a selected item exposing indice; it is read late-bound. A
-                    ' False result leaves the remaining rows neither reset nor checked.
+                    ' False result leaves the remaining rows neither reset nor checked, and the
+                    ' check fails.
                     If Not Comprobar_Tiempos_Ciclismo(FilaSeleccionada_idDatagrid, CShort(txt_idPruebaUnico.Text), CShort(cbJor.SelectedItem.indice), 0) Then
+                        Hay_filas_en_Rojo = True
                         Exit For
                     End If
 
@@ -207,10 +209,12 @@ Partial Public Class frmWEB_CARRERAS
                     TextoPuesto = Trim(Replace(TextoPuesto, "puntos", ""))
                     TextoPuesto = Trim(Replace(TextoPuesto, "points", ""))
 
-                    ' Column 9 holds the running total. Unlike a first entry, an empty points text
-                    ' here fails CShort, and so does a total over 32767.
+                    ' Column 9 holds the running total. As for a first entry, an empty points text
+                    ' adds nothing; a total over 32767 fails CShort.
                     PuntosObtenidos = CShort(Trim(dgv_AUX.Item(9, iRow_AUX).Value))
-                    PuntosObtenidos += CShort(TextoPuesto)  '==== AQUI SE SUMAN PUNTOS ESPECIALES A LOS ACTUALES (NO MOTOR)
+                    If Trim(TextoPuesto) <> "" Then
+                        PuntosObtenidos += CShort(TextoPuesto)  '==== AQUI SE SUMAN PUNTOS ESPECIALES A LOS ACTUALES (NO MOTOR)
+                    End If
 
                     dgv_AUX.Item(9, iRow_AUX).Value = Trim(CStr(PuntosObtenidos))
                     ' Zero-padding to 3 digits makes the text sort in column 8 follow numeric
@@ -267,7 +271,7 @@ Partial Public Class frmWEB_CARRERAS
             For IdatagridColum As Short = 0 To dgv.ColumnCount - 1
                 dgv.Item(IdatagridColum, dgv.RowCount - 1).Value = dgv_AUX.Item(IdatagridColum, iRow).Value
             Next
-            dgv.Item(CShort(txtColPto.Text), dgv.RowCount - 1).Value = Trim(CStr(iRow + 1))
+            If txtColPto.Text <> "-1" Then dgv.Item(CShort(txtColPto.Text), dgv.RowCount - 1).Value = Trim(CStr(iRow + 1))
         Next
 
     End Sub
@@ -290,6 +294,8 @@ Partial Public Class frmWEB_CARRERAS
         If Trim(dgv.Item(CShort(txtColRes.Text), iRow).Value) = "" Then
             dgv.Item(CShort(txtColRes.Text), iRow).Style.BackColor = Color.Red
             dgv.Item(CShort(txtColRes.Text), iRow).Style.ForeColor = Color.White
+            Valido = False
+            Return Valido
         Else
 
             Select Case iPru
@@ -334,10 +340,10 @@ Partial Public Class frmWEB_CARRERAS
 
                     Hora = Replace(Hora, ChrW(148), "@")
 
-                    Dim UltimoCarAs As String = Mid(Hora, Len(Hora), 1)
+                    Dim UltimoCarAs As String = Mid(Hora, Math.Max(Len(Hora), 1), 1)
 
                     'Hora:Min:Sec
-                    While Not IsNumeric(Mid(Hora, Len(Hora), 1)) And Len(Hora) > 1
+                    While Not IsNumeric(Mid(Hora, Math.Max(Len(Hora), 1), 1)) And Len(Hora) > 1
                         Hora = Mid(Hora, 1, Len(Hora) - 1)
                     End While
 
