@@ -139,6 +139,7 @@ Partial Public Class frmWEB_CARRERAS
         Dim iRow As Short
         Dim iCol As Short
 
+        If e.RowIndex < 0 Then Exit Sub
         iRow = e.RowIndex
         iCol = e.ColumnIndex
 
@@ -178,6 +179,7 @@ Partial Public Class frmWEB_CARRERAS
         ''AQUI PIDO EL NUMERO IDENTIIFICATIVO
         Dim frmJug As New frmWEB_JUG
         frmJug.ShowDialog()
+        frmJug.Dispose()
 
         ' For events 4 and 104 the row is written only if a team was found (iEquJugador <> -1);
         ' for other events a rider id is enough. If the dialog returns -1, the row stays as it
@@ -231,12 +233,16 @@ Partial Public Class frmWEB_CARRERAS
             If iCol < 0 Then Exit Sub
             ' The context menu is offered only on columns 0 to 5. It is rebuilt on every
             ' mouse-down and replaces the previous one.
-            If iCol > 5 Then Exit Sub
+            If iCol > 5 Then
+                Me.dgv.ContextMenuStrip = Nothing
+                Exit Sub
+            End If
 
             iRowJugador = e.RowIndex
             dgv.CurrentCell = dgv.Rows(e.RowIndex).Cells(e.ColumnIndex)
             dgv.Item(e.ColumnIndex, e.RowIndex).Selected = True
 
+            If MenuStripDGV IsNot Nothing Then MenuStripDGV.Dispose()
             MenuStripDGV = New ContextMenuStrip
             MenuStripDGV.Items.Add("Eliminar fila  ", frmMenu.ImageList2.Images.Item(0), AddressOf DGV_EliminarFila)
             MenuStripDGV.Items.Add("Buscar Corredor", frmMenu.ImageList2.Images.Item(1), AddressOf DGV_BuscarJugador)
@@ -353,6 +359,7 @@ Partial Public Class frmWEB_CARRERAS
 
         frmWEB_PASTE = New frmWEB_PASTE_ESPECIAL
         frmWEB_PASTE.ShowDialog()
+        frmWEB_PASTE.Dispose()
         frmWEB_PASTE = Nothing
     End Sub
 
