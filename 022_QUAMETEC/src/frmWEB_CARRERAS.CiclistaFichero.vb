@@ -6,7 +6,7 @@ Partial Public Class frmWEB_CARRERAS
 
 
 ''' <summary>
-''' Returns True only when no registered rider matches the name; a match fills columns 10 to 13 of
+''' Returns True when no registered rider matches the name or the lookup fails; a match fills columns 10 to 13 of
 ''' the row.
 ''' </summary>
 Public Function Buscar_Ciclista_por_WebNombre(ByVal iRowd As Integer) As Boolean
@@ -31,7 +31,7 @@ Public Function Buscar_Ciclista_por_WebNombre(ByVal iRowd As Integer) As Boolean
 
         End If
 
-        sw_no_encontrado = False
+        sw_no_encontrado = True
 
         '----------------------------------------------------------
         '       elimino caracteres extraños 
@@ -70,7 +70,7 @@ Public Function Buscar_Ciclista_por_WebNombre(ByVal iRowd As Integer) As Boolean
         sql5 = sql5 & "   AND JUG.webJugador LIKE ?"
 
         Dim dtNombres As New DataTable
-        Dim daNombres As OdbcDataAdapter
+        Dim daNombres As OdbcDataAdapter = Nothing
 
         Try
             daNombres = New OdbcDataAdapter(sql5, odbcMysql)
@@ -78,12 +78,16 @@ Public Function Buscar_Ciclista_por_WebNombre(ByVal iRowd As Integer) As Boolean
             ' The name matches anywhere inside webJugador, so several riders can come back.
             daNombres.SelectCommand.Parameters.AddWithValue("webJugador", "%" & Trim(Nombre) & "%")
             daNombres.Fill(dtNombres)
-            daNombres.Dispose()
         Catch ex As Exception
-            ' After the message the function returns False and leaves the row colours as they
+            ' After the message the function returns True and leaves the row colours as they
             ' were.
             MsgBox(", sqltmp = " & sql5 & ". Err: " & ex.ToString)
             GoTo LeerSiguienteRegistroGanadores
+        Finally
+            If daNombres IsNot Nothing Then
+                daNombres.SelectCommand.Dispose()
+                daNombres.Dispose()
+            End If
         End Try
 
         If dtNombres.Rows.Count > 0 Then
@@ -107,7 +111,8 @@ Public Function Buscar_Ciclista_por_WebNombre(ByVal iRowd As Integer) As Boolean
                     Exit For
                 End If
             Next
-        Else
+        End If
+        If sw_no_encontrado Then
             '-----------------------------
             '   marco en ROJO
             '-----------------------------

@@ -7,15 +7,14 @@ Partial Public Class frmWEB_CARRERAS
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Returns True only when no rider has this bib in the selected competition. Returns False when
-    ''' one is found or the query fails. txtColDor and txtColNom must hold numeric grid column
+    ''' Returns True when no rider has this bib in the selected competition or the query fails.
+    ''' Returns False when one is found. txtColDor and txtColNom must hold numeric grid column
     ''' indexes.
     ''' </summary>
     Function Buscar_Ciclista_por_Dorsal(ByVal iRowd As Short) As Boolean
         Dim Dt As DataTable
         Dim sentencia_SQL As String
         Dim fFin As Boolean = False
-        ' Sets the default result, so the early exit on a query error returns False.
         Buscar_Ciclista_por_Dorsal = fFin
 
         sentencia_SQL = "SELECT JUG.* "
@@ -45,6 +44,7 @@ Partial Public Class frmWEB_CARRERAS
             DaTmp.Dispose()
         Catch ex As Exception
             MsgBox(", sqltmp = " & sentencia_SQL & ". Err: " & ex.ToString)
+            Buscar_Ciclista_por_Dorsal = True
             Exit Function
         End Try
 

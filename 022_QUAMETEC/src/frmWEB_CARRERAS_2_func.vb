@@ -260,7 +260,7 @@ Partial Public Class frmWEB_CARRERAS
 
     ''' <summary>
     ''' Returns True for an unusable name. On no match it returns the result of
-    ''' Buscar_Ciclista_por_WebNombre. It returns False on a match or when the query fails.
+    ''' Buscar_Ciclista_por_WebNombre. It returns False on a match and True when the query fails.
     ''' </summary>
     Function Buscar_Ciclista_por_Nombre(iRowd As Short) As Boolean
         'buscamos si el corredor és correcto y posamos el codigo a la taula de resultados
@@ -364,6 +364,7 @@ Partial Public Class frmWEB_CARRERAS
                 da.Dispose()
             Catch ex As Exception
                 MsgBox(", sqltmp = " & sSql & ". Err: " & ex.ToString)
+                Buscar_Ciclista_por_Nombre = True
                 Exit Function
             End Try
 
@@ -474,6 +475,7 @@ Partial Public Class frmWEB_CARRERAS
             da.Dispose()
         Catch ex As Exception
             MsgBox(", sqltmp = " & sSql & ". Err: " & ex.ToString)
+            Buscar_Equipo_por_Nombre = True
             Exit Function
         End Try
 
