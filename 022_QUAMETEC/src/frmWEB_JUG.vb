@@ -148,7 +148,9 @@ Equipos:
                 Dim Comando As OdbcCommand = New OdbcCommand(sSQL, odbcMysql)
                 Comando.Parameters.AddWithValue("@webEquipo", Trim(lbNomJug.Text))
                 Comando.Parameters.AddWithValue("@idEquipo", iEquJugador)
-                Comando.ExecuteNonQuery()
+                If Comando.ExecuteNonQuery() = 0 Then
+                    MsgBox("NO SE HA GRABADO EL NOMBRE WEB DEL EQUIPO", vbExclamation, "")
+                End If
             Catch ex As Exception
                 MsgBox("sql = " & Trim(sSQL) & ", Err: " & ex.ToString)
                 Exit Sub
@@ -193,7 +195,9 @@ Jugadores:
                 Dim Comando As OdbcCommand = New OdbcCommand(sSQL, odbcMysql)
                 Comando.Parameters.AddWithValue("@webJugador", Trim(lbNomJug.Text))
                 Comando.Parameters.AddWithValue("@idJugador", iNidJugador)
-                Comando.ExecuteNonQuery()
+                If Comando.ExecuteNonQuery() = 0 Then
+                    MsgBox("NO SE HA GRABADO EL NOMBRE WEB DEL JUGADOR", vbExclamation, "")
+                End If
             Catch ex As Exception
                 MsgBox("sql = " & Trim(sSQL) & ", Err: " & ex.ToString)
                 Exit Sub
@@ -212,7 +216,9 @@ NombreJugador:
                 Dim Comando As OdbcCommand = New OdbcCommand(sSQL, odbcMysql)
                 Comando.Parameters.AddWithValue("@webJugador", Trim(lbNomJug.Text))
                 Comando.Parameters.AddWithValue("@idJugador", iNidJugador)
-                Comando.ExecuteNonQuery()
+                If Comando.ExecuteNonQuery() = 0 Then
+                    MsgBox("NO SE HA GRABADO EL NOMBRE WEB DEL JUGADOR", vbExclamation, "")
+                End If
             Catch ex As Exception
                 MsgBox("sql = " & Trim(sSQL) & ", Err: " & ex.ToString)
                 Exit Sub
