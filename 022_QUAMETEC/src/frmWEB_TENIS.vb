@@ -175,6 +175,7 @@ Public Class frmWEB_TENIS
 
     End Sub
     Private Sub cbJor_DrawItem(sender As Object, e As DrawItemEventArgs) Handles cbJor.DrawItem
+        If e.Index < 0 Then Exit Sub
         ' Items are compared by their "D-M-A" text, so the highlight depends on sFechaLunes using
         ' the same format.
         If cbJor.Items(e.Index).nombre = UCase(sFechaLunes) Then
@@ -186,7 +187,8 @@ Public Class frmWEB_TENIS
     End Sub
     Private Sub cbJor_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbJor.SelectedIndexChanged
 
-        If cbJor.SelectedIndex < 0 Then Exit Sub
+        ' With no date chosen, paste and save stay off until a date is picked again.
+        If cbJor.SelectedIndex < 0 Then btnPegar.Enabled = False : btnGrabar.Enabled = False : Exit Sub
         ' txt_Jornada follows the chosen round and is used later to match the date and to save the
         ' rows.
         txt_Jornada.Text = Trim(cbJor.SelectedItem.indice)
@@ -233,8 +235,8 @@ Public Class frmWEB_TENIS
         End Try
 
         If dt.Rows.Count > 0 Then
-            ' A date later than today asks first. Answering No clears the choice, but paste is
-            ' still enabled below.
+            ' A date later than today asks first. Answering No clears the choice, which turns
+            ' paste off.
             If sFechaHoy < dt.Rows(0).Item("Fecha") Then
                 SiNo = MsgBox("ESTA FECHA POSIBLEMENTE NO SE HA DISPUTADO" & vbCr &
                               vbCr & "¿ DESEAS METER LOS RESULTADOS ?", vbQuestion + vbYesNo)
@@ -242,6 +244,7 @@ Public Class frmWEB_TENIS
                 If SiNo = 7 Then ' SI HA DICHO QUE NO
                     cbJor.SelectedIndex = -1
                     cbJor.Text = ""
+                    Exit Sub
                 End If
             End If
         End If
@@ -727,6 +730,7 @@ Public Class frmWEB_TENIS
             Dim frmJug As New frmWEB_JUG
             With frmJug
                 .ShowDialog()
+                .Dispose()
             End With
             If iNidJugador <> -1 Then
                 dgv.Item(CShort(txt_ColNom.Text), iRowJugador).Value = Trim(sNomJugador)
@@ -751,11 +755,12 @@ Public Class frmWEB_TENIS
         SiNo = MsgBox("¿ DESEAS FINALIZAR LA JORNADA ?", vbQuestion + vbYesNo + vbDefaultButton2)
 
         iErroresWeb = Grabar_Datos_Pegados_Mysql()
+        If iErroresWeb < 0 Then Exit Sub
 
         If SiNo = 6 Then ' Si pulsamos Si
             ' State 7 is the finished state tested when a date is picked; such a date asks for
             ' confirmation before it is loaded again.
-            Cambiar_Estado_Calendario_Jornada_MySQL(iCompe_ACTIVA, 0, CInt(txt_Jornada.Text), 7)
+            Cambiar_Estado_Calendario_Jornada_MySQL(cbCom.SelectedItem.indice, 0, CInt(txt_Jornada.Text), 7)
         End If
 
         If iErroresWeb > 0 Then
@@ -809,7 +814,7 @@ Public Class frmWEB_TENIS
 
         ' Every row for this competition and date is deleted before the inserts, so saving again
         ' replaces the whole ranking. The delete and each insert run as separate commands. If an
-        ' insert fails, the function stops, the rows already written stay, and it returns 0.
+        ' insert fails, the function stops, the rows already written stay, and it returns -1.
         sSqlTmp = "DELETE FROM ClasificacionTenis"
         sSqlTmp += " WHERE idCompe = " & Trim(cbCom.SelectedItem.indice)
         sSqlTmp += "   AND Fecha   = '" & Formatear_Fechas(cbJor.SelectedItem.nombre, "D-M-A", "AMD") & "'"
@@ -818,6 +823,7 @@ Public Class frmWEB_TENIS
             Call (New OdbcCommand(sSqlTmp, odbcMysql)).ExecuteNonQuery()
         Catch ex As Exception
             MsgBox("sql = " & Trim(sSqlTmp) & ", Err: " & ex.ToString)
+            Grabar_Datos_Pegados_Mysql = -1
             Exit Function
         End Try
 
@@ -886,6 +892,7 @@ Public Class frmWEB_TENIS
                     cmdInsert.ExecuteNonQuery()
                 Catch ex As Exception
                     MsgBox("sql = " & Trim(sSqlTmp) & ", Err: " & ex.ToString)
+                    Grabar_Datos_Pegados_Mysql = -1
                     Exit Function
                 End Try
             End If
