@@ -517,12 +517,12 @@ Public Class FrmCiclismo
                 MsgBox(MensajesCiclismo(142), MsgBoxStyle.Critical, MensajesMotor(14))
                 Exit Sub
             End Try
-            AddSituacion(lIdSituacion, nKM)
-
             If lIdSituacionAnterior <= 0 Then
                 MsgBox(MensajesCiclismo(68), MsgBoxStyle.Critical, MensajesMotor(14))
                 Exit Sub
             End If
+
+            AddSituacion(lIdSituacion, nKM)
 
             CopiarSituacion(lIdSituacion, lIdSituacionAnterior)
             AnadirSituacionAPelicula(lIdSituacion)
@@ -555,8 +555,13 @@ Public Class FrmCiclismo
             MsgBox(MensajesCiclismo(142), MsgBoxStyle.Critical, MensajesMotor(14))
             Exit Sub
         End If
-        nKM = CInt(szout)
-        UpKmA.Value = nKM
+        Try
+            nKM = CInt(szout)
+            UpKmA.Value = nKM
+        Catch ex As Exception
+            MsgBox(MensajesCiclismo(142), MsgBoxStyle.Critical, MensajesMotor(14))
+            Exit Sub
+        End Try
 
         iFormatoProcedencia = 303
 
@@ -764,9 +769,14 @@ Public Class FrmCiclismo
         ' Zero or less remaining means the end, so the km reached jumps to the full stage
         ' distance.
         If KmFaltan.Value <= 0 Then
-            UpKmA.Value = NKMs
+            If iTipoCarrera = 2 Then
+                UpKmA.Value = NumParticipantes
+                KmActual = NumParticipantes
+            Else
+                UpKmA.Value = NKMs
 
-            KmActual = NKMs
+                KmActual = NKMs
+            End If
             KmFaltan.Value = 0
             Exit Sub
         End If
@@ -875,12 +885,12 @@ Public Class FrmCiclismo
 
     Private Sub MnOnline_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnOnline.Click
         If bTransmisionOnLine = False Then
-            MnOnline.Text = MensajesCiclismo(97)
-            LabelDirecto.Text = MensajesMotor(72)
-            bTransmisionOnLine = True
-        Else
             MnOnline.Text = MensajesCiclismo(96)
             LabelDirecto.Text = MensajesMotor(73)
+            bTransmisionOnLine = True
+        Else
+            MnOnline.Text = MensajesCiclismo(97)
+            LabelDirecto.Text = MensajesMotor(72)
             bTransmisionOnLine = False
         End If
     End Sub
@@ -937,8 +947,13 @@ Public Class FrmCiclismo
             MsgBox(MensajesCiclismo(142), MsgBoxStyle.Critical, MensajesMotor(14))
             Exit Sub
         End If
-        nKM = CInt(szout)
-        UpKmA.Value = nKM
+        Try
+            nKM = CInt(szout)
+            UpKmA.Value = nKM
+        Catch ex As Exception
+            MsgBox(MensajesCiclismo(142), MsgBoxStyle.Critical, MensajesMotor(14))
+            Exit Sub
+        End Try
 
         iFormatoProcedencia = 304
 
