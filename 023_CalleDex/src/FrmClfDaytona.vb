@@ -197,8 +197,8 @@ Public Class FrmClfDaytona
         Dim Respuesta As MsgBoxResult
 
         index = DG1.CurrentRow.Index
-        ' Row 0 is never offered for deletion, so the first row of the grid always stays.
-        If index > 0 Then
+        ' Every row of the grid, the first included, is offered for deletion.
+        If index >= 0 Then
             ' Column 0 holds the position, and deletion is keyed by list and position, not by
             ' team.
             id = DG1(0, index).Value
