@@ -62,7 +62,8 @@ Public Class FrmClfGlobal
             DG1.Columns(6).SortMode = DataGridViewColumnSortMode.NotSortable
 
             DG1.Columns(7).HeaderText = ""
-            DG1.Columns(7).Width = 1
+            ' Ancho 1: .NET lo lleva a MinimumWidth y Mono lo rechaza; se pone ese mínimo.
+            DG1.Columns(7).Width = DG1.Columns(7).MinimumWidth
             DG1.Columns(7).Visible = False
             DG1.Columns(7).SortMode = DataGridViewColumnSortMode.NotSortable
 
@@ -135,12 +136,11 @@ Public Class FrmClfGlobal
 
                     Case 3
                         ' Tenths are scaled to ms: 1253 becomes 125300, shown as 2, 5, "300". The
-                        ' seconds cell is prefixed with strGap, which stays empty until a row with
-                        ' an unlisted TipoDif has been read.
+                        ' seconds cell holds only the seconds.
                         cTiempo = CInt(Trim(Found(cont).Item("Diferencia"))) * 100
                         strTiempoMinutos = Trim(cTiempo \ 60000)
                         cTiempo = cTiempo Mod 60000
-                        strTiempoSegundos = strGap + Trim(cTiempo \ 1000)
+                        strTiempoSegundos = Trim(cTiempo \ 1000)
                         cTiempo = cTiempo Mod 1000
                         strTiempoMilis = String.Format("{0:000}", cTiempo Mod 1000)
 
@@ -156,9 +156,14 @@ Public Class FrmClfGlobal
                         strTiempoMilis = String.Format("{0:000}", cTiempo Mod 1000)
 
                         strInfoVueltas = ""
-                    ' Any other TipoDif, including the 5 that SalvarClasificacion writes for lap
-                    ' gaps, leaves the time cells blank. The lap count is not shown, since
-                    ' strInfoVueltas is always empty.
+                    ' TipoDif 5, written by SalvarClasificacion for lap gaps, shows the lap count
+                    ' in the laps cell and leaves the time cells blank.
+                    Case 5
+                        strTiempoMinutos = ""
+                        strTiempoSegundos = ""
+                        strTiempoMilis = ""
+                        strInfoVueltas = Trim(Found(cont).Item("Diferencia"))
+                    ' Any other TipoDif leaves the time and lap cells blank.
                     Case Else
                         strTiempoMinutos = ""
                         strTiempoSegundos = ""
@@ -249,7 +254,7 @@ Public Class FrmClfGlobal
 
     ''' <summary>
     ''' Accepts only when every Puesto is numeric, no greater than the row count and distinct from
-    ''' all others. The lower bound is not checked. Stops at the first problem with a single
+    ''' all others. Puesto must be at least 1. Stops at the first problem with a single
     ''' message. Rows are compared pairwise, O(n²).
     ''' </summary>
     Public Function CheckIfPuestosOK() As Boolean
@@ -268,6 +273,10 @@ Public Class FrmClfGlobal
                 cont1Puesto = Trim(DG1.Rows(cont).Cells(1).Value)
                 If cont1Puesto > DG1.Rows.Count Then
                     MsgBox(Trim(DG1.Rows(cont).Cells(0).Value) & " Tiene un puesto demasiado alto, no hay tantos pilotos corriendo.", MsgBoxStyle.Critical, MensajesMotor(14))
+                    CheckIfPuestosOK = False
+                    Exit For
+                ElseIf cont1Puesto < 1 Then
+                    MsgBox(Trim(DG1.Rows(cont).Cells(0).Value) & " no tiene un puesto correcto. Corrigelo", MsgBoxStyle.Critical, MensajesMotor(14))
                     CheckIfPuestosOK = False
                     Exit For
                 End If
@@ -300,12 +309,13 @@ Public Class FrmClfGlobal
     End Function
     ''' <summary>
     ''' Precondition: CheckIfPuestosOK has passed, otherwise CShort throws on a non-numeric Puesto.
-    ''' Cell values are swapped, not rows, so cell styles such as the green background stay with the
-    ''' slot. Example: Puesto 2,1,3; slot 0 swaps with row 1, giving 1,2,3.
+    ''' Cell values and background colours are swapped, not rows, so the green background moves with
+    ''' the driver. Example: Puesto 2,1,3; slot 0 swaps with row 1, giving 1,2,3.
     ''' </summary>
     Public Sub OrdenarDGPorPuesto()
         Dim cont1, cont2, cont3 As Int16
         Dim strAux As String
+        Dim colAux As Color
 
         For cont1 = 0 To DG1.Rows.Count - 1
 
@@ -317,6 +327,9 @@ Public Class FrmClfGlobal
                             strAux = Trim(DG1.Rows(cont1).Cells(cont3).Value)
                             DG1.Rows(cont1).Cells(cont3).Value = Trim(DG1.Rows(cont2).Cells(cont3).Value)
                             DG1.Rows(cont2).Cells(cont3).Value = strAux
+                            colAux = DG1.Rows(cont1).Cells(cont3).Style.BackColor
+                            DG1.Rows(cont1).Cells(cont3).Style.BackColor = DG1.Rows(cont2).Cells(cont3).Style.BackColor
+                            DG1.Rows(cont2).Cells(cont3).Style.BackColor = colAux
                         Next
                         Exit For
                     End If
@@ -354,8 +367,8 @@ Public Class FrmClfGlobal
     End Sub
 
     ''' <summary>
-    ''' Columns 2 to 6 are checked, pit stops included, so a row with a pit-stop value never counts
-    ''' as empty. Blank cells are set to 0 as a side effect, even when the check then fails.
+    ''' Columns 2 to 6 are checked, pit stops included, but a pit-stop value alone does not make a
+    ''' row count as filled. Blank cells are set to 0 as a side effect, even when the check then fails.
     ''' </summary>
     Public Function CheckIfTiemposRellenos() As Boolean
         Dim bOK As Boolean
@@ -370,7 +383,7 @@ Public Class FrmClfGlobal
             bEmpty = True
             For cont2 = 2 To 6 ' the columns of the time
                 If Trim(DG1.Rows(cont1).Cells(cont2).Value) <> "" Then
-                    bEmpty = False
+                    If cont2 < 6 Then bEmpty = False
                     If IsNumeric(Trim(DG1.Rows(cont1).Cells(cont2).Value)) = False Then
                         MsgBox("El tiempo de " & Trim(DG1.Rows(cont1).Cells(0).Value) & " no es númerico", MsgBoxStyle.Critical, MensajesMotor(14))
                         CheckIfTiemposRellenos = False
@@ -399,7 +412,8 @@ Public Class FrmClfGlobal
                     DG1.Rows(cont1).Cells(cont2).Value = 0
                 End If
             Next
-            If bEmpty = True Then
+            ' The leader has no gap: SalvarClasificacion saves Puesto 1 with none.
+            If bEmpty = True And CInt(Trim(DG1.Rows(cont1).Cells(1).Value)) <> 1 Then
                 MsgBox(Trim(DG1.Rows(cont1).Cells(0).Value) & " no tiene tiempo definido.", MsgBoxStyle.Critical, MensajesMotor(14))
                 CheckIfTiemposRellenos = False
                 Exit For
