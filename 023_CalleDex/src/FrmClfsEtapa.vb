@@ -341,6 +341,9 @@ Public Class FrmClfsEtapa
 
     If (iTipoClfElegida = 6 Or iTipoClfElegida = 5) And CodEstadoCarrera < 7 Then
       MsgBox(MensajesCiclismo(135), MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, MensajesMotor(14)) 'Error
+      GroupBox2.Visible = True
+      GR3.Visible = False
+      GroupBox1.Visible = False
       Exit Sub
     End If
 
@@ -351,9 +354,9 @@ Public Class FrmClfsEtapa
 
     G3_Eliminar.Visible = False
     ' DG1 has no new-row line, so with 3 entries listed the next place offered is 4.
-    iUltimoPuesto = DG1.Rows.Count + 1
+    iUltimoPuesto = DG1.Rows.Count
 
-    G3_Puesto.Text = Trim(CStr(iUltimoPuesto))
+    G3_Puesto.Text = Trim(CStr(iUltimoPuesto + 1))
 
     Select Case iTipoClfElegida
       Case 1, 2, 3
