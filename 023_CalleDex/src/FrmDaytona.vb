@@ -124,6 +124,7 @@ Public Class FrmDaytona
         DG1.Columns(6).HeaderText = "Piloto"
         DG1.Columns(8).HeaderText = "Piloto"
         DG1.Columns(10).HeaderText = "Piloto"
+        DG1.Columns(12).HeaderText = "Piloto"
     End Sub
 
 
@@ -314,9 +315,10 @@ Public Class FrmDaytona
         ' editing.
         If IdEditado > 0 Then
             ObtenerComentario(TxtComentario, IdEditado)
+            iFormatoProcedencia = 1001
+        Else
+            iFormatoProcedencia = 0
         End If
-
-        iFormatoProcedencia = 0
 
     End Sub
 
