@@ -64,9 +64,8 @@ Public Class FrmDifAut
         Dim Desde As Short = Trim(Me.Txt1.Text)
         Dim Hasta As Short = Trim(Me.Txt2.Text)
 
-        ' CShort limits the value to the Short range before it widens to Integer; a decimal entry
-        ' is rounded.
-        Dim Dif As Integer = CShort(Trim(Me.TxtDif.Text))
+        ' The value is limited to the Integer range; a decimal entry is rounded.
+        Dim Dif As Integer = CInt(Math.Max(CDbl(Integer.MinValue), Math.Min(CDbl(Integer.MaxValue), CDbl(Trim(Me.TxtDif.Text)))))
 
 
         Dim Tipo As Short = Me.CbTipoDif.SelectedItem.indice
