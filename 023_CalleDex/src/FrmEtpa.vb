@@ -76,7 +76,7 @@ Public Class FrmEtpa
         indexRow = DG1.CurrentRow.Index
         Select Case iFormatoProcedencia
             Case 204
-                If OldRowSel > 0 Then
+                If OldRowSel >= 0 Then
                     DG1.Rows(OldRowSel).DefaultCellStyle.BackColor = Color.White
                 End If
                 DG1.Rows(indexRow).DefaultCellStyle.BackColor = Color.Yellow
@@ -135,11 +135,11 @@ Public Class FrmEtpa
                                 rows(0)("Borrado") = 1
                             End If
                         End If
-                        ' With OldRowSel at -1, another click does nothing until a new row is
-                        ' chosen.
+                        ' OldRowSel at -1 marks that no row is selected.
                         OldRowSel = -1
                     End If
                     Btn1.Text = MensajesCiclismo(40)
+                    bAnadirClf = True
                 Else
                     ' Each failed check shows message 39 and leaves via Exit Select, so the grid
                     ' is not rebuilt.
@@ -203,7 +203,11 @@ Public Class FrmEtpa
         Dim rows() As DataRow
         rows = tablaItos.Select(sFiltro)
         If rows.Count > 0 Then
-            rows(0)("KM") = Trim(Txt1.Text)
+            If IsNumeric(Txt1.Text) = False Then
+                MsgBox(MensajesCiclismo(39), MsgBoxStyle.Critical, MensajesMotor(14))
+                Exit Sub
+            End If
+            rows(0)("KM") = CShort(Txt1.Text)
             rows(0)("Descripcion") = Trim(Txt2.Text)
         End If
         MsgBox("Ito modificado.", vbInformation, "Atención")
