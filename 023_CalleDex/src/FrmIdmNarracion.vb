@@ -27,8 +27,8 @@ Public Class FrmIdmNarracion
     End Sub
 
     ''' <summary>
-    ''' Writes the chosen language into slot NumeroIdiomas - 1. With nothing selected the code stays
-    ''' "", which falls to Case Else and gives names starting "PC_".
+    ''' Writes the chosen language into slot NumeroIdiomas - 1. With nothing selected nothing is
+    ''' written.
     ''' </summary>
     Private Sub BtnAnadir_Click(sender As Object, e As EventArgs) Handles BtnAnadir.Click
         Dim sIdioma As String
@@ -36,9 +36,11 @@ Public Class FrmIdmNarracion
         sIdioma = ""
         If CbIdiomas.SelectedIndex > -1 Then
             sIdioma = CbIdiomas.SelectedItem.indicealfa
+        Else
+            Exit Sub
         End If
 
-        ReDim strIdiomasNarracion(NumeroIdiomas + 1)
+        ReDim Preserve strIdiomasNarracion(NumeroIdiomas + 1)
         strIdiomasNarracion(NumeroIdiomas - 1).sidIdioma = sIdioma
 
         Select Case DeporteElegido               'Cargamos los xml 
