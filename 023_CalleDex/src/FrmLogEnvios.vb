@@ -24,6 +24,7 @@ Friend Class FrmLogEnvios
         ' Dir with a pattern returns the first match, then Dir() with no arguments returns the
         ' next one until it returns "". Only names come back, so the folder is added again when a
         ' file is opened.
+        ListFiles.Items.Clear()
         fName = Dir(DiscoBase + "\drasara\log\GsMotor*.log")
         Do While fName <> ""
             ListFiles.Items.Add(New ELista(fName, 0, ""))
@@ -53,9 +54,8 @@ Friend Class FrmLogEnvios
 
             bActivate = True
 
-            ' The name is a four-digit year, "_", then two-digit month and day; year 7, month 3,
-            ' day 5 gives "0007_0305".
-            szFichero = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) + "_" + String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) + String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
+            ' Today's file as WriteLog names it: year 7, month 3, day 5 gives "GsMotor_0007_03_05.log".
+            szFichero = DiscoBase + "\drasara\log\GsMotor_" + String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) + "_" + String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) + "_" + String.Format("{0:00}", My.Computer.Clock.LocalTime.Day) + ".log"
 
             ' LoadFile throws on a missing file, so without a log for today the box is left empty.
             If My.Computer.FileSystem.FileExists(szFichero) Then
@@ -65,12 +65,13 @@ Friend Class FrmLogEnvios
     End Sub
 
     Private Sub ListFiles_SelectedIndexChanged(eventSender As System.Object, eventArgs As System.EventArgs) Handles ListFiles.SelectedIndexChanged
+        If ListFiles.SelectedItem Is Nothing Then Exit Sub
 
         ListFiles.Visible = False
 
         RichTextBox1.Visible = True
         RichTextBox1.Enabled = True
-        RichTextBox1.LoadFile(DiscoBase + "\drasara\log\" & ListFiles.SelectedItem.Nombre)
+        RichTextBox1.LoadFile(DiscoBase + "\drasara\log\" & ListFiles.SelectedItem.Nombre, RichTextBoxStreamType.PlainText)
 
         Command2.Visible = True
 
