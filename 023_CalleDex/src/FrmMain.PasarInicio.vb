@@ -27,6 +27,9 @@ Partial Friend Class FrmMain
 		' other case reads the code of the selected CbTipoDif item.
 		If CbTipoDif.SelectedIndex = -1 And CShort(Trim(TxtPuestb(0).Text)) = 1 Then
 			TipoDiff = 0
+		ElseIf CbTipoDif.SelectedIndex = -1 Then
+			MsgBox(MensajesMotor(154), MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, MensajesMotor(14))
+			Exit Sub
 		Else
 			TipoDiff = CbTipoDif.SelectedItem.indice
 		End If
@@ -509,7 +512,11 @@ Partial Friend Class FrmMain
 			End If
 		End If
 
-		LabelDirecto.Text = MensajesMotor(73)
+		If bTransmisionOnLine = True Then
+			LabelDirecto.Text = MensajesMotor(73)
+		Else
+			LabelDirecto.Text = MensajesMotor(72)
+		End If
 
 		' Classifications 6 to 10 get no start, time, grid or empty-classification actions.
 		If strPrueba.IdClf > 5 And strPrueba.IdClf < 11 Then
