@@ -621,6 +621,10 @@ Partial Friend Class FrmMain
                         lstPil(2).Visible = False
 
                     Case 3, 4, 6, 7, 8, 9, 11, 13, 14, 18, 20, 21, 27, 28 '2 pilotos
+                        If lstPil(1).SelectedIndex < 0 Then
+                            MsgBox(MensajesMotor(79), MsgBoxStyle.Critical, MensajesMotor(14))
+                            Exit Sub
+                        End If
                         ResetAccion()
                         sJugada.C1 = lstPil(0).SelectedItem.indice
                         sJugada.Vuelta = strPrueba.IdSubPrb
