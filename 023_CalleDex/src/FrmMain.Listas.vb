@@ -333,8 +333,9 @@ Partial Friend Class FrmMain
                         ' Option 23 is the only play that needs a tyre type. It relies on
                         ' OptionSelected and the CbTN2 items set when list 0 was clicked.
                         If OptionSelected = 23 Then 'Este es el único que requiere tipo de neumático
-                            ' Looks up the stored tyre only if the operator has not picked one, so
-                            ' a manual choice is never overwritten.
+                            ' Clears the tyre left by a previous driver and looks up the one stored
+                            ' for the driver just clicked.
+                            CbTN2.SelectedIndex = -1
                             If CbTN2.SelectedIndex < 0 Then
                                 Texto = "NIDJugador = " & Trim(CStr(LstPil.Item(1).SelectedItem.indice)) & " AND IdPrb= " & Trim(CStr(strPrueba.IdClf)) & " AND IdSubPrb = " & Trim(Trim(CStr(strPrueba.IdSubPrb)))
 
@@ -409,6 +410,7 @@ Partial Friend Class FrmMain
         bGenerarClf = True
         EnviarPartido()
         ' After publishing, the standings grid and driver lists are locked against further edits.
+        MnClf.Enabled = False
         FlexClf1.Enabled = False
         Frame3.Visible = False
         _LstP_0.Enabled = False
@@ -424,6 +426,7 @@ Partial Friend Class FrmMain
 
         Dim fo As New FrmCorregir
         fo.ShowDialog()
+        fo.Dispose()
         fo = Nothing
     End Sub
 
