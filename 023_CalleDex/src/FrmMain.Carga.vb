@@ -593,6 +593,7 @@ Partial Friend Class FrmMain
     Public Sub MnEliminar_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MnEliminar.Click
         Dim Frm As New FrmNJugada
         Frm.ShowDialog()
+        Frm.Dispose()
         Frm = Nothing
     End Sub
 
@@ -610,6 +611,7 @@ Partial Friend Class FrmMain
                 iFormatoProcedencia = 201
                 Frm = New FrmEspectadores
                 Frm.ShowDialog()
+                Frm.Dispose()
                 Frm = Nothing
             End If
 
@@ -620,6 +622,7 @@ Partial Friend Class FrmMain
             Dim Frm2 As FrmSelDir2
             Frm2 = New FrmSelDir2
             Frm2.ShowDialog()
+            Frm2.Dispose()
             Frm2 = Nothing
             MnSalir.Enabled = False
         End If
@@ -631,6 +634,7 @@ Partial Friend Class FrmMain
         Dim Frm As FrmLogEnvios
         Frm = New FrmLogEnvios
         Frm.ShowDialog()
+        Frm.Dispose()
         Frm = Nothing
 
     End Sub

@@ -13,11 +13,13 @@ Partial Friend Class FrmMain
             iFormatoProcedencia = 603
             Dim MenuForm1 As New FrmSelDir2
             MenuForm1.ShowDialog()
+            MenuForm1.Dispose()
             MenuForm1 = Nothing
         Else
             iFormatoProcedencia = 200
             Dim MenuForm1 As New FrmSelDir2
             MenuForm1.ShowDialog()
+            MenuForm1.Dispose()
             MenuForm1 = Nothing
         End If
 
@@ -115,6 +117,7 @@ Partial Friend Class FrmMain
         iFormatoProcedencia = 202
         Dim MenuForm1 As New FrmEspectadores
         MenuForm1.ShowDialog()
+        MenuForm1.Dispose()
         MenuForm1 = Nothing
     End Sub
 
@@ -374,6 +377,7 @@ Partial Friend Class FrmMain
         iFormatoProcedencia = 601
         Dim FF As New FrmTipoPartido
         FF.ShowDialog()
+        FF.Dispose()
         FF = Nothing
     End Sub
 

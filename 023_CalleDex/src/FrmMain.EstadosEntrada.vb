@@ -289,6 +289,7 @@ Partial Friend Class FrmMain
 
         fComents = New FrmTexto2
         fComents.ShowDialog()
+        fComents.Dispose()
         fComents = Nothing
         ' Set even when the dialog is closed without adding a comment.
         bGenerarPelicula = True

@@ -19,6 +19,7 @@ Partial Friend Class FrmMain
 
         Dim Formulario As FrmCorregir = New FrmCorregir
         Formulario.ShowDialog()
+        Formulario.Dispose()
         Formulario = Nothing
 
     End Sub
@@ -28,6 +29,7 @@ Partial Friend Class FrmMain
 
         Dim Formulario As FrmCorregir = New FrmCorregir
         Formulario.ShowDialog()
+        Formulario.Dispose()
         Formulario = Nothing
     End Sub
 
@@ -54,6 +56,7 @@ Partial Friend Class FrmMain
         If TipoNarracion = 2 Then
             Dim Formulario As FrmEspectadores = New FrmEspectadores
             Formulario.ShowDialog()
+            Formulario.Dispose()
             Formulario = Nothing
         End If
 
@@ -134,6 +137,7 @@ Partial Friend Class FrmMain
 
             Dim Formulario As FrmTipoNeumatico = New FrmTipoNeumatico
             Formulario.ShowDialog()
+            Formulario.Dispose()
             Formulario = Nothing
             ListarClasificacion()
         End If
@@ -192,6 +196,7 @@ Partial Friend Class FrmMain
         Else
             Dim Formulario As FrmClfGlobal = New FrmClfGlobal
             Formulario.ShowDialog()
+            Formulario.Dispose()
             Formulario = Nothing
             ' The standings are refreshed before the match and the comments file are sent, so what
             ' is sent matches the corrected list.
@@ -212,6 +217,7 @@ Partial Friend Class FrmMain
         Else
             Dim Formulario As FrmDifAut = New FrmDifAut
             Formulario.ShowDialog()
+            Formulario.Dispose()
             Formulario = Nothing
             ListarClasificacion()
         End If
@@ -467,6 +473,7 @@ Partial Friend Class FrmMain
 
         Dim Formulario As FrmTexto2 = New FrmTexto2
         Formulario.ShowDialog()
+        Formulario.Dispose()
         Formulario = Nothing
         ' bGenerarPelicula is set only after the text dialog has closed.
         bGenerarPelicula = True

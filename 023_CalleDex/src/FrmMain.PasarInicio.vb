@@ -225,6 +225,7 @@ Partial Friend Class FrmMain
 			iFormatoProcedencia = 200
 			Ocx = New FrmSelDir2
 			Ocx.ShowDialog()
+			Ocx.Dispose()
 			Ocx = Nothing
 		Else
 			MnOnline.Enabled = False
@@ -235,6 +236,7 @@ Partial Friend Class FrmMain
 		iFormatoProcedencia = 307
 		FrmTp = New FrmTipoPartido
 		FrmTp.ShowDialog()
+		FrmTp.Dispose()
 		FrmTp = Nothing
 
 		PonerCabeceras()
@@ -367,6 +369,7 @@ Partial Friend Class FrmMain
 		If bEncontrado = False And TipoNarracion = 2 Then
 			Ocxec = New FrmEspectadores
 			Ocxec.ShowDialog()
+			Ocxec.Dispose()
 			Ocxec = Nothing
 		End If
 

@@ -183,9 +183,9 @@ Partial Friend Class FrmMain
 
         LstPilotos.Enabled = True
         Vuelta = UpVuelta.Value
-        ' TxtVueltab(0) must already hold a number here, or CShort throws. Assigning Value
+        ' The clamp applies only when TxtVueltab(0) holds a number. Assigning Value
         ' re-raises ValueChanged, so the nested call runs with the clamped lap.
-        If Vuelta > CShort(Trim(TxtVueltab(0).Text)) Then
+        If IsNumeric(Trim(TxtVueltab(0).Text)) AndAlso Vuelta > CShort(Trim(TxtVueltab(0).Text)) Then
             UpVuelta.Value = CShort(Trim(TxtVueltab(0).Text))
             Vuelta = UpVuelta.Value
         End If
@@ -194,7 +194,7 @@ Partial Friend Class FrmMain
         End If
         ' Remaining laps include the current one. With 50 total laps on lap 48, this gives 50 - 48
         ' + 1 = 3.
-        TxtVueltab(2).Text = Trim(CShort(TxtVueltab(0).Text) - UpVuelta.Value + 1)
+        If IsNumeric(TxtVueltab(0).Text) Then TxtVueltab(2).Text = Trim(CShort(TxtVueltab(0).Text) - UpVuelta.Value + 1)
         If strPrueba.IdClf = 1 Or strPrueba.IdClf = 12 Then
             If TipoNarracion = 2 Then
                 ' The evolution saved is that of the lap just completed, hence Vuelta - 1.
@@ -262,6 +262,7 @@ Partial Friend Class FrmMain
 
         frm = New FrmTexto2
         frm.ShowDialog()
+        frm.Dispose()
         frm = Nothing
         bGenerarPelicula = True
 
@@ -272,6 +273,7 @@ Partial Friend Class FrmMain
 
         frm = New FrmTwitt
         frm.ShowDialog()
+        frm.Dispose()
         frm = Nothing
         bGenerarPelicula = True
 
@@ -282,6 +284,7 @@ Partial Friend Class FrmMain
 
         frm = New FrmPuntos
         frm.ShowDialog()
+        frm.Dispose()
         frm = Nothing
 
     End Sub
@@ -290,6 +293,7 @@ Partial Friend Class FrmMain
 
         frm = New FrmRecuperarCopia
         frm.ShowDialog()
+        frm.Dispose()
         frm = Nothing
 
     End Sub
@@ -316,6 +320,7 @@ Partial Friend Class FrmMain
         ListarClasificacion()
         bGenerarClf = True
         Call Mdl_XML.EnviarPartido()
+        mnClfSprint.Enabled = False
         FlexClf1.Enabled = False
         Frame3.Visible = False
         _LstP_0.Enabled = False
@@ -329,7 +334,7 @@ Partial Friend Class FrmMain
         Dim bCorrecto As Boolean
 
         bCorrecto = False
-        l_Tiempoint = CShort(TxtVueltab(0).Text)
+        If IsNumeric(Trim(TxtVueltab(0).Text)) Then l_Tiempoint = CShort(TxtVueltab(0).Text)
         While Not bCorrecto
             ' InputBox returns "" on Cancel. That fails IsNumeric, so the old value is restored
             ' and the prompt repeats until a number is entered.
