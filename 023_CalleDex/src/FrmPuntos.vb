@@ -6,7 +6,7 @@ Public Class FrmPuntos
 		PonerCabeceras(dgP)
 		PonerCabeceras(dgM)
 
-		SacarPuntos(dgP, "PuntosCarrera")
+		SacarPuntos(dgP, "TablaPuntosCarrera")
 		SacarPuntos(dgM, "PuntosCarreraMarcas")
 
 	End Sub
@@ -47,7 +47,7 @@ Public Class FrmPuntos
 			row.Cells.Add(cellItem)
 
 			cellItem = New DataGridViewTextBoxCell()
-			cellItem.Value = foundRows(int).Item("Puntos")
+			cellItem.Value = foundRows(int).Item("PuntosCarrera")
 			row.Cells.Add(cellItem)
 
 			dg1.Rows.Add(row)
@@ -72,7 +72,7 @@ Public Class FrmPuntos
 				If dgP.Rows(int).IsNewRow Then Continue For
 				rows = dt.NewRow
 				rows.Item("Puesto") = Trim(dgP.Item(0, int).Value)
-				rows.Item("Puntos") = Trim(dgP.Item(1, int).Value)
+				rows.Item("PuntosCarrera") = Trim(dgP.Item(1, int).Value)
 				dt.Rows.Add(rows)
 			Next
 			MsgBox("Tabla de Puesto/Puntos de Pilotos actualizada.", MsgBoxStyle.Information)
@@ -95,7 +95,7 @@ Public Class FrmPuntos
 				If dgM.Rows(int).IsNewRow Then Continue For
 				rows = dt.NewRow
 				rows.Item("Puesto") = Trim(dgM.Item(0, int).Value)
-				rows.Item("Puntos") = Trim(dgM.Item(1, int).Value)
+				rows.Item("PuntosCarrera") = Trim(dgM.Item(1, int).Value)
 				dt.Rows.Add(rows)
 			Next
 			MsgBox("Tabla de Puesto/Puntos de Pilotos actualizada.", MsgBoxStyle.Information)
