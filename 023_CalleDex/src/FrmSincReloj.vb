@@ -35,7 +35,7 @@ Public Class FrmSincReloj
             Exit Sub
         End If
 
-        If CInt(sDia) > 31 Or CInt(sMes) > 12 Or CInt(sHora) > 24 Or CInt(sMinutos) > 60 Or CInt(sSegundos) > 60 Then
+        If CInt(sDia) > 31 Or CInt(sMes) > 12 Or CInt(sHora) > 23 Or CInt(sMinutos) > 59 Or CInt(sSegundos) > 59 Then
             MsgBox("ERROR. El tiempo tecelado no es correcto.", MsgBoxStyle.Critical, "Atención")
             Exit Sub
         End If
