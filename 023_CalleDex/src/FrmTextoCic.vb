@@ -74,6 +74,7 @@ Public Class FrmTextoCic
                     Me.Close()
                 End If
             Catch stError As Exception
+                MsgBox(stError.Message, MsgBoxStyle.Critical, MensajesMotor(14))
             End Try
         End With
     End Sub
