@@ -38,6 +38,9 @@ Public Class FrmTwitt
         ' Whitespace-only text is rejected. Accepted text is stored trimmed.
         If Trim(TxtTwitt.Text) = "" Then
             MsgBox(MensajesMotor(512), MsgBoxStyle.Critical, MensajesMotor(14))
+        ElseIf cbIdm.SelectedItem Is Nothing Then
+            MsgBox(Frame2.Text, MsgBoxStyle.Critical, MensajesMotor(14))
+            cbIdm.Focus()
         Else
             Call ResetAccion()
             sJugada.Hch = 20
