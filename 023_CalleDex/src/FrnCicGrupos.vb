@@ -249,6 +249,7 @@ Public Class FrnCicGrupos
         Try
             Dim nfila As Short
             ' Any failure in this handler, such as no current row, is dropped by the empty Catch.
+            If e.RowIndex < 0 Then Exit Sub
             nfila = DG1.CurrentRow.Index
 
             ' Vuelvo a poner color blanco a la anterior 

@@ -324,6 +324,7 @@ Public Class FrmPartidosSeleccion
         Dim i, j As Short
         Dim RowSel As Short
         Dim lResDel As MsgBoxResult
+        If e.RowIndex < 0 Then Exit Sub
         RowSel = Me.DG1.CurrentRow.Index
         If RowSel < 0 Then Exit Sub
         For j = 0 To Me.DG1.Columns.Count - 1
