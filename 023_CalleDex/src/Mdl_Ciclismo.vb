@@ -404,7 +404,7 @@ Module Mdl_Ciclismo
         Dim bOk As Boolean
 
         wTable = DsBaseDatos.Tables("Grupos")
-        sCondi = "IDSituacion = " & Trim(lIdSituacionAnt)
+        sCondi = "Borrado = 0 AND IDSituacion = " & Trim(lIdSituacionAnt)
         sOrden = "IDGrupo"
 
         Rows = wTable.Select(sCondi, sOrden)
@@ -719,8 +719,7 @@ Module Mdl_Ciclismo
             ' UTC and UTCOffset may be missing from older data. In that case both attributes are
             ' written empty.
             Try
-                sLinea = sLinea & "TUTC=""" & Trim(wrow("UTC")) & """ "
-                sLinea = sLinea & "UTCOFF=""" & Trim(wrow("UTCOffset")) & """ "
+                sLinea = sLinea & "TUTC=""" & Trim(wrow("UTC")) & """ " & "UTCOFF=""" & Trim(wrow("UTCOffset")) & """ "
             Catch ex As Exception
                 sLinea = sLinea & "TUTC=""" & """ "
                 sLinea = sLinea & "UTCOFF=""" & """ "
@@ -744,8 +743,8 @@ Module Mdl_Ciclismo
                 sLinea = sLinea & "A3=""" & Trim(wRowsG(j).Item("PPrincipal")) & """ "
 
                 sLinea = sLinea & "A4=""" & GetDiferenciaSitFormateadaPel(wRowsG(j).Item("Diff")) & """ "
-                sLinea = sLinea & "A5=""" & Trim(wRowsG(j).Item("Componentes")) & """ "
-                sLinea = sLinea & "A6=""" & Trim(wRowsG(j).Item("ComponentesEq")) & """ "
+                sLinea = sLinea & "A5=""" & EscaparAtributoXml(Trim(wRowsG(j).Item("Componentes"))) & """ "
+                sLinea = sLinea & "A6=""" & EscaparAtributoXml(Trim(wRowsG(j).Item("ComponentesEq"))) & """ "
                 sLinea = sLinea & "A7=""" & Trim(wRowsG(j).Item("ComponentesPa")) & """ "
                 sLinea = sLinea & "A8=""" & Trim(wRowsG(j).Item("ComponentesPacoi")) & """ "
                 sLinea = sLinea & "A9=""" & Trim(wRowsG(j).Item("ComponentesNid")) & """ "
@@ -803,8 +802,7 @@ Module Mdl_Ciclismo
             sLinea = sLinea & "C5=""" & Trim(wRow("C5")) & """ "
             sLinea = sLinea & "IDM=""" & Trim(sIdioma) & """ "
             Try
-                sLinea = sLinea & "TUTC=""" & Trim(wRow("UTC")) & """ "
-                sLinea = sLinea & "UTCOFF=""" & Trim(wRow("UTCOffset")) & """ "
+                sLinea = sLinea & "TUTC=""" & Trim(wRow("UTC")) & """ " & "UTCOFF=""" & Trim(wRow("UTCOffset")) & """ "
             Catch ex As Exception
                 sLinea = sLinea & "TUTC=""" & """ "
                 sLinea = sLinea & "UTCOFF=""" & """ "
@@ -1032,7 +1030,7 @@ Module Mdl_Ciclismo
                     If CShort(Mid(sHri, 1, 2)) >= 24 Then
                         sHra = ""
                     Else
-                        If CShort(Mid(sHri, 4, 2)) > 60 Then
+                        If CShort(Mid(sHri, 4, 2)) >= 60 Then
                             sHra = ""
 
                         Else
@@ -1187,7 +1185,7 @@ Module Mdl_Ciclismo
             sPais = ""
             sPaisCoi = ""
             sEq = ""
-            sNb = Exc.ToString
+            sNb = ""
         End Try
 
         Return sNb
@@ -1585,8 +1583,7 @@ Module Mdl_Ciclismo
         sLinea = sLinea & "C5=""" & Trim(wRow("C5")) & """ "
         sLinea = sLinea & "IDM=""" & Trim(Trim(wRow("CodigoIdioma"))) & """ "
         Try
-            sLinea = sLinea & "TUTC=""" & Trim(wRow("UTC")) & """ "
-            sLinea = sLinea & "UTCOFF=""" & Trim(wRow("UTCOffset")) & """ "
+            sLinea = sLinea & "TUTC=""" & Trim(wRow("UTC")) & """ " & "UTCOFF=""" & Trim(wRow("UTCOffset")) & """ "
         Catch ex As Exception
             sLinea = sLinea & "TUTC=""" & """ "
             sLinea = sLinea & "UTCOFF=""" & """ "
@@ -1597,7 +1594,11 @@ Module Mdl_Ciclismo
         streamWriter.WriteLine(sLinea)
 
         ' The post text goes out raw inside CDATA, and CM is left empty.
-        sLinea = "<![CDATA[" & Trim(wRow("Comentario")) & "]]>"
+        If Not IsDBNull(wRow("Comentario")) Then
+            sLinea = "<![CDATA[" & Trim(wRow("Comentario")) & "]]>"
+        Else
+            sLinea = "<![CDATA[]]>"
+        End If
         streamWriter.WriteLine(sLinea)
 
         sLinea = "</Pelicula>"
@@ -1663,7 +1664,15 @@ Module Mdl_Ciclismo
                 streamWriter = Nothing
 
             Catch ex As Exception
-                ' On an error, the exception is shown and the loop moves on to the next language.
+                ' On an error, the stream is closed, the exception is shown and the loop moves on
+                ' to the next language.
+                If streamWriter IsNot Nothing Then
+                    Try
+                        streamWriter.Close()
+                    Catch
+                    End Try
+                    streamWriter = Nothing
+                End If
                 MsgBox(ex.ToString)
             End Try
 
@@ -1776,7 +1785,7 @@ Module Mdl_Ciclismo
         wTable = DsBaseDatos.Tables("Itos")
         wTableC = DsBaseDatos.Tables("Clasificacion")
 
-        szCondicion = "ID > -1"
+        szCondicion = "Borrado = 0 AND ID > -1"
         szOrden = "KM, Tipo"
 
         sLinea = "<LISTACLF> "
@@ -1789,7 +1798,7 @@ Module Mdl_Ciclismo
                 sLinea = "<CLF ID=" & """" & Trim(Rows(i).Item("ID")) & """ "
                 sLinea = sLinea & "TIP=""" & Trim(Rows(i).Item("Tipo")) & """ "
                 sLinea = sLinea & "KM=""" & Trim(Rows(i).Item("KM")) & """ "
-                sLinea = sLinea & "DES=""" & Rows(i).Item("Descripcion") & """" & " "
+                sLinea = sLinea & "DES=""" & EscaparAtributoXml(Rows(i).Item("Descripcion")) & """" & " "
                 sLinea = sLinea & " >"
                 streamWriter.WriteLine(sLinea)
 
@@ -1806,18 +1815,19 @@ Module Mdl_Ciclismo
                     szOrden = "Puesto"
                 End If
 
-                ' An error while listing one classification is swallowed. The closing CLF tag is
+                ' An error on one rider is logged and that rider is skipped. The closing CLF tag is
                 ' still written, so the XML stays well formed.
                 Try
                     Dim RowsC() As DataRow = wTableC.Select(szCondicion, szOrden)
 
 
                     For j = 0 To UBound(RowsC)
+                      Try
                         sLinea = "<CRR PTO=""" & Trim(RowsC(j).Item("Puesto")) & """ "
                         sLinea = sLinea & "NID=""" & Trim(RowsC(j).Item("NIDJugador")) & """ "
-                        sLinea = sLinea & "NB=""" & RowsC(j).Item("Nombre") & """" & " "
+                        sLinea = sLinea & "NB=""" & EscaparAtributoXml(RowsC(j).Item("Nombre")) & """" & " "
                         sLinea = sLinea & "MED=""" & RowsC(j).Item("Diferencia") & """" & " "
-                        sLinea = sLinea & "EQ=""" & RowsC(j).Item("NombreEquipo") & """" & " "
+                        sLinea = sLinea & "EQ=""" & EscaparAtributoXml(RowsC(j).Item("NombreEquipo")) & """" & " "
                         sLinea = sLinea & "PA=""" & RowsC(j).Item("Pais") & """" & " "
                         sLinea = sLinea & "CE=""" & Trim(RowsC(j).Item("CodigoEquipo")) & """ "
                         If RowsC(j).Item("Dorsal") = 0 Then
@@ -1829,6 +1839,9 @@ Module Mdl_Ciclismo
 
                         sLinea = sLinea & " />"
                         streamWriter.WriteLine(sLinea)
+                      Catch ExcCrr As Exception
+                        WriteLog("Error al listar la clasificacion, fila " & Trim(j) & ": " & ExcCrr.Message)
+                      End Try
 
                     Next
 
@@ -1848,6 +1861,11 @@ Module Mdl_Ciclismo
         streamWriter.WriteLine(sLinea)
 
     End Sub
+
+    Private Function EscaparAtributoXml(ByVal oValor As Object) As String
+        If oValor Is Nothing OrElse IsDBNull(oValor) Then Return ""
+        Return System.Security.SecurityElement.Escape(CStr(oValor))
+    End Function
 
     Public Sub Xml_Datos_SituacionCiclismo_s()
 
@@ -1891,8 +1909,8 @@ Module Mdl_Ciclismo
                         ' Situation gaps are padded to hours here. Commentary entries use
                         ' GetDiferenciaSitFormateadaPel, which does not pad.
                         sLinea = sLinea & "DIF=""" & GetDiferenciaSitFormateada(RowsG(j).Item("Diff")) & """ "
-                        sLinea = sLinea & "COMPCO=""" & RowsG(j).Item("Componentes") & """" & " "
-                        sLinea = sLinea & "COMPEQ=""" & RowsG(j).Item("ComponentesEq") & """" & " "
+                        sLinea = sLinea & "COMPCO=""" & EscaparAtributoXml(RowsG(j).Item("Componentes")) & """" & " "
+                        sLinea = sLinea & "COMPEQ=""" & EscaparAtributoXml(RowsG(j).Item("ComponentesEq")) & """" & " "
                         sLinea = sLinea & "COMPPA=""" & RowsG(j).Item("ComponentesPa") & """" & " "
 
                         sLinea = sLinea & "LD2=""" & Trim(RowsG(j).Item("Lider2")) & """ "
@@ -1946,10 +1964,10 @@ Module Mdl_Ciclismo
             For i = 0 To UBound(Rows)
                 sLinea = "<LDR IDCLF=""" & Trim(Rows(i).Item("IDCLF")) & """ "
                 sLinea = sLinea & "NID=""" & Trim(Rows(i).Item("NID")) & """ "
-                sLinea = sLinea & "NB=""" & Trim(Rows(i).Item("NB")) & """ "
+                sLinea = sLinea & "NB=""" & EscaparAtributoXml(Trim(Rows(i).Item("NB"))) & """ "
                 sLinea = sLinea & "DO=""" & Trim(Rows(i).Item("Dorsal")) & """ "
                 sLinea = sLinea & "CE=""" & Trim(Rows(i).Item("CodigoEquipo")) & """ "
-                sLinea = sLinea & "EQ=""" & Trim(Rows(i).Item("NombreEquipo")) & """ "
+                sLinea = sLinea & "EQ=""" & EscaparAtributoXml(Trim(Rows(i).Item("NombreEquipo"))) & """ "
                 sLinea = sLinea & "PA=""" & Trim(Rows(i).Item("Pais")) & """ "
                 sLinea = sLinea & "PACOI=""" & Trim(Rows(i).Item("PaisCoi")) & """ "
 
@@ -1991,6 +2009,7 @@ Module Mdl_Ciclismo
 
 
             For i = 0 To UBound(Rows)
+              Try
 
                 ' Event 13 is a situation, 14 a classification and 20 a post. Each writes its own
                 ' element with child rows.
@@ -2029,8 +2048,7 @@ Module Mdl_Ciclismo
                         sLinea = sLinea & "C5=""" & Trim(Rows(i).Item("C5")) & """ "
                         sLinea = sLinea & "IDM=""" & Trim(Trim(Rows(i).Item("CodigoIdioma"))) & """ "
                         Try
-                            sLinea = sLinea & "TUTC=""" & Trim(Rows(i).Item("UTC")) & """ "
-                            sLinea = sLinea & "UTCOFF=""" & Trim(Rows(i).Item("UTCOffset")) & """ "
+                            sLinea = sLinea & "TUTC=""" & Trim(Rows(i).Item("UTC")) & """ " & "UTCOFF=""" & Trim(Rows(i).Item("UTCOffset")) & """ "
                         Catch ex As Exception
                             sLinea = sLinea & "TUTC=""" & """ "
                             sLinea = sLinea & "UTCOFF=""" & """ "
@@ -2047,6 +2065,9 @@ Module Mdl_Ciclismo
 
                 End Select
 
+              Catch exEntrada As Exception
+                WriteLog("Error al escribir la entrada de pelicula " & Trim(i) & ": " & exEntrada.Message)
+              End Try
 
             Next
         Catch ex As Exception
