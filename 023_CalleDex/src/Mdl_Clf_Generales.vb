@@ -98,12 +98,12 @@ Module Mdl_Clf_Generales
                 dtaRow.Item("idJugador") = Dta.Rows(i).Item("idJugador")
                 dtaRow.Item("nbJugador") = Dta.Rows(i).Item("nbJugador")
                 dtaRow.Item("Puesto") = Dta.Rows(i).Item("Puesto")
-                dtaRow.Item("Puntos") = Trim(Dta.Rows(i).Item("Puntos"))
+                dtaRow.Item("Puntos") = CInt(Dta.Rows(i).Item("Puntos"))
 
                 ' New rows start with zero race points, and PuestoNuevo stays 0 until
                 ' CalcularClasificacionGeneral ranks them.
                 dtaRow.Item("PuntosCarrera") = "0"
-                dtaRow.Item("PuntosTotal") = "0"
+                dtaRow.Item("PuntosTotal") = CInt(Dta.Rows(i).Item("Puntos"))
                 dtaRow.Item("Var") = "0"
                 dtaRow.Item("PuestoNuevo") = 0
 
@@ -120,10 +120,10 @@ Module Mdl_Clf_Generales
                     dtaRow.Item("idEquipo") = Dta.Rows(i).Item("idEquipo")
                     dtaRow.Item("nbEquipo") = Trim(Dta.Rows(i).Item("nbEquipo"))
                     dtaRow.Item("Puesto") = Dta.Rows(i).Item("Puesto")
-                    dtaRow.Item("Puntos") = Trim(Dta.Rows(i).Item("Puntos"))
+                    dtaRow.Item("Puntos") = CInt(Dta.Rows(i).Item("Puntos"))
 
                     dtaRow.Item("PuntosCarrera") = "0"
-                    dtaRow.Item("PuntosTotal") = "0"
+                    dtaRow.Item("PuntosTotal") = CInt(Dta.Rows(i).Item("Puntos"))
                     dtaRow.Item("Var") = "0"
                     dtaRow.Item("PuestoNuevo") = 0
 
@@ -174,9 +174,10 @@ Module Mdl_Clf_Generales
                         Dim resp As String
                         resp = GetDatosClfMarca(CodigoCompeticion, iJor, dtaRowSelectMarcas(iPil).Item("CodigoEquipo"))
 
-                        ' idxClfEqu continues after the teams already added, so a team with no
+                        ' The position follows the highest one already loaded, so a team with no
                         ' stored standing is placed last.
-                        dtaRow.Item("Puesto") = idxClfEqu
+                        Dim maxPuesto As Object = dtaGralMark.Compute("MAX(Puesto)", "")
+                        If IsDBNull(maxPuesto) Then dtaRow.Item("Puesto") = idxClfEqu Else dtaRow.Item("Puesto") = Math.Max(CInt(idxClfEqu), CInt(maxPuesto) + 1)
                         dtaRow.Item("Puntos") = "0"
                         dtaRow.Item("PuntosCarrera") = "0"
                         dtaRow.Item("PuntosTotal") = "0"
@@ -378,7 +379,7 @@ Module Mdl_Clf_Generales
     End Sub
     ''' <summary>
     ''' Runs only for classification 1 with Estado above 0; otherwise the standings keep their
-    ''' loaded values. Any error is swallowed and can leave rows partly updated.
+    ''' loaded values. Any error is logged and can leave rows partly updated.
     ''' </summary>
     Public Sub CalcularClasificacionGeneral()
         If strPrueba.IdClf = 1 And strPrueba.Estado > 0 Then
@@ -472,6 +473,7 @@ Module Mdl_Clf_Generales
                 Next
 
             Catch ex As Exception
+                WriteLog("CalcularClasificacionGeneral: " & ex.ToString)
             End Try
 
         End If
