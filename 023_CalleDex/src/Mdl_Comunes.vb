@@ -46,9 +46,10 @@ Module Mdl_Comunes
 
         ' Fixed-width year, month and day joined by underscores give one log file per local
         ' calendar day, and the file names sort by date.
-        sAno = $"{My.Computer.Clock.LocalTime.Year, 4:0000}" & "_" & $"{My.Computer.Clock.LocalTime.Month, 2:00}" & "_" & $"{My.Computer.Clock.LocalTime.Day, 2:00}"
+        Dim ahora As DateTime = My.Computer.Clock.LocalTime
+        sAno = $"{ahora.Year, 4:0000}" & "_" & $"{ahora.Month, 2:00}" & "_" & $"{ahora.Day, 2:00}"
         ' Two-digit 24-hour time. Every piece is fixed width, so the Trim below never changes it.
-        sHora = $"{My.Computer.Clock.LocalTime.Hour, 2:00}" & ":" & $"{My.Computer.Clock.LocalTime.Minute, 2:00}" & ":" & $"{My.Computer.Clock.LocalTime.Second, 2:00}"
+        sHora = $"{ahora.Hour, 2:00}" & ":" & $"{ahora.Minute, 2:00}" & ":" & $"{ahora.Second, 2:00}"
 
         ' MkDir sits outside the Try, so a failure to create the folder reaches the caller, while
         ' failures during writing are dropped.
@@ -79,8 +80,9 @@ Module Mdl_Comunes
         Dim sAno As String
         Dim sHora As String
 
-        sAno = $"{My.Computer.Clock.LocalTime.Year, 4:0000}" & "_" & $"{My.Computer.Clock.LocalTime.Month, 2:00}" & "_" & $"{My.Computer.Clock.LocalTime.Day, 2:00}"
-        sHora = $"{My.Computer.Clock.LocalTime.Hour, 2:00}" & ":" & $"{My.Computer.Clock.LocalTime.Minute, 2:00}" & ":" & $"{My.Computer.Clock.LocalTime.Second, 2:00}"
+        Dim ahora As DateTime = My.Computer.Clock.LocalTime
+        sAno = $"{ahora.Year, 4:0000}" & "_" & $"{ahora.Month, 2:00}" & "_" & $"{ahora.Day, 2:00}"
+        sHora = $"{ahora.Hour, 2:00}" & ":" & $"{ahora.Minute, 2:00}" & ":" & $"{ahora.Second, 2:00}"
 
         If My.Computer.FileSystem.DirectoryExists(DiscoBase & "\drasara\log") = False Then MkDir(DiscoBase & "\drasara\log")
         Try
@@ -258,7 +260,7 @@ Module Mdl_Comunes
                 Select Case UCase(XmlNIdm.Item(i).Name)
                         '-- IDIOMA
                     Case "IDIOMA"
-                        sTexto = XmlNIdm.Item(i).Value
+                        sTexto = XmlNIdm.Item(i).InnerText
                         '--- COMPROBAMOS SI ES NUMERICO
                         If IsNumeric(sTexto) = True Then
                             Idioma = CShort(sTexto)
@@ -472,8 +474,9 @@ Module Mdl_Comunes
             Dim sAno As String
             Dim sHora As String
 
-            sAno = $"{My.Computer.Clock.LocalTime.Year, 4:0000}" & "_" & $"{My.Computer.Clock.LocalTime.Month, 2:00}" & "_" & $"{My.Computer.Clock.LocalTime.Day, 2:00}"
-            sHora = $"{My.Computer.Clock.LocalTime.Hour, 2:00}" & ":" & $"{My.Computer.Clock.LocalTime.Minute, 2:00}" & ":" & $"{My.Computer.Clock.LocalTime.Second, 2:00}"
+            Dim ahora As DateTime = My.Computer.Clock.LocalTime
+            sAno = $"{ahora.Year, 4:0000}" & "_" & $"{ahora.Month, 2:00}" & "_" & $"{ahora.Day, 2:00}"
+            sHora = $"{ahora.Hour, 2:00}" & ":" & $"{ahora.Minute, 2:00}" & ":" & $"{ahora.Second, 2:00}"
 
             If My.Computer.FileSystem.DirectoryExists(DiscoBase & "\drasara\log") = False Then MkDir(DiscoBase & "\drasara\log")
             Try
@@ -1020,8 +1023,9 @@ Module Mdl_Comunes
         ' The id is the local time to the second, 14 digits as yyyyMMddHHmmss. Two comments added
         ' within the same second share an id, and ModificarUnComentario then changes only the
         ' first.
-        Dim idComentario As String = $"{My.Computer.Clock.LocalTime.Year, 4:0000}" & $"{My.Computer.Clock.LocalTime.Month, 2:00}" & $"{My.Computer.Clock.LocalTime.Day, 2:00}"
-        idComentario = idComentario & $"{My.Computer.Clock.LocalTime.Hour, 2:00}" & $"{My.Computer.Clock.LocalTime.Minute, 2:00}" & $"{My.Computer.Clock.LocalTime.Second, 2:00}"
+        Dim ahora As DateTime = My.Computer.Clock.LocalTime
+        Dim idComentario As String = $"{ahora.Year, 4:0000}" & $"{ahora.Month, 2:00}" & $"{ahora.Day, 2:00}"
+        idComentario = idComentario & $"{ahora.Hour, 2:00}" & $"{ahora.Minute, 2:00}" & $"{ahora.Second, 2:00}"
 
 
         '-- creamos el nodo
@@ -1317,7 +1321,8 @@ Module Mdl_Comunes
                     Rs_Partido.Dispose()   'Liberamos recursos
                 Catch ex As Exception
                     WriteLog(", sqltmp = " & sSql & ". Err: " & ex.ToString)
-                    Exit Sub
+                    streamWriter.WriteLine(" </Prueba>")
+                    Exit For
                 End Try
 
                 Rs_Partido = Nothing
@@ -1370,7 +1375,7 @@ Module Mdl_Comunes
                             sLinea = sLinea & "VU=" & """" & $"{Ds_Partido.Rows(a)("Vuelta"), 2:00}" & """ "
 
                             '-- Escribimos VUR, que hoy por hoy , no la se que utilidad tiene
-                            If foundRows(0)("PrbIdClf") <> 5 And foundRows(0)("PrbIdClf") <> 11 Then '--- Los que no sean ni GiroItalia ni ToursFrance
+                            If foundRows(i)("PrbIdClf") <> 5 And foundRows(i)("PrbIdClf") <> 11 Then '--- Los que no sean ni GiroItalia ni ToursFrance
                                 ' VUR counts the laps still to go: with Vueltas 12 and Vuelta 5 it
                                 ' is written as "07".
                                 sLinea = sLinea & "VUR=" & """" & $"{Vueltas - Ds_Partido.Rows(a)("Vuelta"), 2:00}" & """ "
@@ -1453,7 +1458,7 @@ Module Mdl_Comunes
 
                     'Si no tiene comillas, se coloca vacio, de lo contrario se agregan
                     If Not IsDBNull(Ds_Partido.Rows(a)("nbCom")) Then
-                        sLinea = sLinea & "CM=" & """" & sCom & """ "
+                        sLinea = sLinea & "CM=" & """" & System.Security.SecurityElement.Escape(sCom) & """ "
                     Else
                         sLinea = sLinea & "CM=" & """" & """ "
                     End If
@@ -1683,6 +1688,11 @@ Module Mdl_Comunes
             streamWriter = Nothing
 
         Catch ex As Exception
+            Try
+                If streamWriter IsNot Nothing Then streamWriter.Close()
+            Catch
+            End Try
+            streamWriter = Nothing
             WriteLog("GenerarXmlComentariosMySql, err: " & ex.ToString)
             MsgBox("GenerarXmlComentariosMySql, err: " & ex.ToString, MsgBoxStyle.Critical, "Atención")
         End Try
