@@ -328,8 +328,9 @@ Module Mdl_Dataset
 
         Catch ex As Exception
 
-            ' Errors while building the tables are shown to the operator and go no further.
+            ' Errors while building the tables are shown to the operator and the function returns False.
             MsgBox(ex.ToString)
+            AnadirTablasMotor = False
         End Try
 
     End Function
@@ -568,6 +569,7 @@ Module Mdl_Dataset
         ' File number 10 is fixed, so another file open under number 10 at the same time makes
         ' FileOpen fail.
         FileOpen(10, nbArchivo, OpenMode.Output)
+        Try
 
         vTable = ds1.Tables(szTable)
 
@@ -596,8 +598,10 @@ Module Mdl_Dataset
 
         Next
 
+        Finally
         ' Cerrar archivo
         FileClose(10)
+        End Try
 
     End Sub
 
@@ -650,12 +654,13 @@ Module Mdl_Dataset
 
             ' Builds a 14-digit UTC stamp as year, month, day, hour, minute and second, each
             ' zero-padded. For example, month 3 becomes "03" and second 7 becomes "07".
-            fecha = String.Format("{0:0000}", My.Computer.Clock.GmtTime.Year)
-            fecha = fecha + String.Format("{0:00}", My.Computer.Clock.GmtTime.Month)
-            fecha = fecha + String.Format("{0:00}", My.Computer.Clock.GmtTime.Day)
-            fecha = fecha + String.Format("{0:00}", My.Computer.Clock.GmtTime.Hour)
-            fecha = fecha + String.Format("{0:00}", My.Computer.Clock.GmtTime.Minute)
-            fecha = fecha + String.Format("{0:00}", My.Computer.Clock.GmtTime.Second)
+            Dim ahora As DateTime = My.Computer.Clock.GmtTime
+            fecha = String.Format("{0:0000}", ahora.Year)
+            fecha = fecha + String.Format("{0:00}", ahora.Month)
+            fecha = fecha + String.Format("{0:00}", ahora.Day)
+            fecha = fecha + String.Format("{0:00}", ahora.Hour)
+            fecha = fecha + String.Format("{0:00}", ahora.Minute)
+            fecha = fecha + String.Format("{0:00}", ahora.Second)
 
             Dim table As DataTable = DsBaseDatos.Tables("DatosGenerales")
             ' The filter keeps only rows whose Jornada is 0 or more. A row with a null Jornada

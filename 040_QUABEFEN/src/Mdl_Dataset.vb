@@ -159,6 +159,7 @@ Module Mdl_Dataset
                 Next
                 FileClose(10)
             Catch ex As Exception
+                FileClose(10)
 
             End Try
         End If
