@@ -464,13 +464,13 @@ Module Mdl_Daytona
                     'NID equipo
                     sLinea = sLinea & "NID=" & Chr(34) & Trim(rows(i)("CodigoEquipo")) & Chr(34) & " "
                     'Nombre Piloto
-                    sLinea = sLinea & "Nb=" & Chr(34) & Trim(Trim(GetPilotosEquipo(rows(i)("CodigoEquipo")))) & Chr(34) & " "
+                    sLinea = sLinea & "Nb=" & Chr(34) & SecurityElement.Escape(Trim(Trim(GetPilotosEquipo(rows(i)("CodigoEquipo"))))) & Chr(34) & " "
                     'Nombre equipo
-                    sLinea = sLinea & "NbEq=" & Chr(34) & Trim(Trim(rows(i)("nbEquipo"))) & Chr(34) & " "
+                    sLinea = sLinea & "NbEq=" & Chr(34) & SecurityElement.Escape(Trim(Trim(rows(i)("nbEquipo")))) & Chr(34) & " "
                     'Codigo Equipo
                     sLinea = sLinea & "NidEq=" & Chr(34) & Trim(rows(i)("CodigoEquipo")) & Chr(34) & " "
                     sLinea = sLinea & "Pais=" & Chr(34) & Chr(34) & " "
-                    sLinea = sLinea & "DIF=" & Chr(34) & Trim(Trim(rows(i)("Diferencia"))) & Chr(34) & " "
+                    sLinea = sLinea & "DIF=" & Chr(34) & SecurityElement.Escape(Trim(Trim(rows(i)("Diferencia")))) & Chr(34) & " "
                     sLinea = sLinea & "NEB=" & Chr(34) & "0" & Chr(34) & " "
                     sLinea = sLinea & "EVPT=" & Chr(34) & Chr(34) & " "
                     sLinea = sLinea & "EVDI=" & Chr(34) & Chr(34) & " "
@@ -722,7 +722,12 @@ Module Mdl_Daytona
                 InicializarRowDS(row)
                 row("ID") = lUltimoID
 
-                row("IDEvento") = CInt(Comentario)
+                Try
+                    row("IDEvento") = CInt(Comentario)
+                Catch exEvento As Exception
+                    Escribir_Log("IncluirCometariosDaytonaDeMySqlAPelicula, evento = " & Comentario & ". " + exEvento.Message, 2)
+                    row("IDEvento") = 6
+                End Try
 
                 Vuelta = dt.Rows(iPasada)("Vuelta")
                 Select Case Vuelta
@@ -867,8 +872,9 @@ VUELTA:
                 strEquipo = Split(s(i), "#")
                 str = s(i)
                 sNbEquipo = GetNbEquipo(strEquipo(2))
-                ' TCarrera is taken as four HHMM digits, so "1315" becomes "13:15:00".
-                sVuelta = Mid(TCarrera, 1, 2) & ":" & Mid(TCarrera, 3) & ":00"
+                ' TCarrera is padded to four HHMM digits, so "1315" becomes "13:15:00".
+                sVuelta = String.Format("{0:0000}", CInt(TCarrera))
+                sVuelta = Mid(sVuelta, 1, 2) & ":" & Mid(sVuelta, 3) & ":00"
                 Call IncluirEnClfDaytona(idIDC, sNbEquipo, strEquipo(2), CInt(strEquipo(0)), sVuelta, strEquipo(3))
             Next i
             str = GetClfAsString(idIDC)
@@ -879,6 +885,7 @@ VUELTA:
 
         Catch ex As Exception
             Escribir_Log("IncluirClfDesdeComentario, " + ex.ToString, 2)
+            Call IncluirComentarioEnPelicula(idCom, TCarrera, GetClfAsString(idIDC))
             Exit Sub
         End Try
 
