@@ -962,7 +962,7 @@ Module Mdl_Func_MySql
 
                                 ' Days*24 is added to the hours so gaps of a day or more do not
                                 ' wrap. Example: a gap of 1 min 5.250 s gives "00:01:05.250".
-                                tmpStr = String.Format("{0:00}:{1:00}:{2:00}.{3:0}", Span.Days * 24 + Span.Hours, Span.Minutes, Span.Seconds, Span.Milliseconds)
+                                tmpStr = String.Format("{0:00}:{1:00}:{2:00}.{3:000}", Span.Days * 24 + Span.Hours, Span.Minutes, Span.Seconds, Span.Milliseconds)
                             Case 1
                                 tmpDif = Trim(tmpDtaClf.Rows(i)("Vueltas")) & " vuelta"
                                 tmpStr = tmpDif
@@ -1247,8 +1247,9 @@ Module Mdl_Func_MySql
         Try
             strEr = ""
             '01/06/2017 meto al final del usr, la maquina 
-            strFecha = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
-            strFecha = strFecha & "T" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) & ":" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) & ":" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second)
+            Dim ahora As DateTime = My.Computer.Clock.LocalTime
+            strFecha = String.Format("{0:0000}", ahora.Year) & "-" & String.Format("{0:00}", ahora.Month) & "-" & String.Format("{0:00}", ahora.Day)
+            strFecha = strFecha & "T" & String.Format("{0:00}", ahora.Hour) & ":" & String.Format("{0:00}", ahora.Minute) & ":" & String.Format("{0:00}", ahora.Second)
             AnadirComentarioBdMysql = "0"
 
             iCont = 0
@@ -1322,11 +1323,12 @@ Module Mdl_Func_MySql
 
                 Try
                     ' The id returned is the highest idCom stored for this competition and
-                    ' jornada.
-                    sqltmp = "SELECT idCom FROM Comentarios WHERE idCompe = " & Trim(idCompe) & " AND Jornada = " & Trim(idJor) & " ORDER BY idCom DESC"   '05/10/2023  664
+                    ' jornada with the usrAlta written by this insert.
+                    sqltmp = "SELECT idCom FROM Comentarios WHERE idCompe = " & Trim(idCompe) & " AND Jornada = " & Trim(idJor) & " AND usrAlta = ? ORDER BY idCom DESC"   '05/10/2023  664
                     tmpDta = New DataTable
                     Try
                         objAdapterOdbc = New Odbc.OdbcDataAdapter(sqltmp, odbcMysql)
+                        objAdapterOdbc.SelectCommand.Parameters.AddWithValue("@usrAlta", strFecha & "-" & Nom_Usuario & "-" & szMaquina)
                         objAdapterOdbc.Fill(tmpDta)
                         objAdapterOdbc.Dispose()
                     Catch tmpEx As Exception
