@@ -1360,7 +1360,7 @@ Module Mdl_Pilotos
         'Debe estar previamente ordenado por puesto
         szFiltro = "IdPrb = " & Trim(strPrueba.IdClf) & " AND IdSubPrb = " & Trim(strPrueba.IdSubPrb)
         szOrden = "Puesto"
-        RowClf = TClf.Select(szFiltro)
+        RowClf = TClf.Select(szFiltro, szOrden)
         If RowClf.Count > 0 Then
             '
             ' Se modifica a este nuevo código para que se detecte un valor en 
@@ -1541,9 +1541,9 @@ Module Mdl_Pilotos
         RowPilos = TPilotos.Select(szNomF)
         For i = 0 To UBound(RowPilos)
             If iTipo = 1 Then
-                RowPilos(0).Item(szCol) = Trim(sValue)
+                RowPilos(i).Item(szCol) = Trim(sValue)
             Else
-                RowPilos(0).Item(szCol) = CInt(sValue)
+                RowPilos(i).Item(szCol) = CInt(sValue)
             End If
         Next i
     End Sub
