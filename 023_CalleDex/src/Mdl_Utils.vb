@@ -38,7 +38,7 @@ Module Mdl_Utils
             "FROM Noticias NT, Calendario CAL " &
              "WHERE NT.idSeccion = " & Trim(10000)
 
-        strCadena = strCadena & " AND NT.idCompe = " & Trim(CodigoCompeticion) &
+        strCadena = strCadena & " AND NT.idCompe = " & Trim(idCompe) &
             " AND idRevision = " & Trim(2)
 
         strCadena = strCadena & " AND NT.idCompe = CAL.idCompe"
