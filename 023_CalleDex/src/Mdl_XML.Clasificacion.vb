@@ -96,6 +96,8 @@ Partial Module Mdl_XML
                             Cad = Cad + " HRI=" + Chr(34) + sHInicio + Chr(34) + " HF=" + Chr(34) + sHFinal + Chr(34)
 
                         Case Else  ' Evitmos casos especiales y actuamos normalmente
+                            sHInicio = ""
+                            sHFinal = ""
 
                     End Select
 
@@ -167,13 +169,13 @@ Partial Module Mdl_XML
                         Cad = "<PL Pst=" + Chr(34) & String.Format("{0:00}", Arrayclf(PiFinal).Item("Puesto")) & Chr(34) & " "
                         Cad = Cad + "NID=" + Chr(34) + Trim(Arrayclf(PiFinal).Item("NIDJugador")) + Chr(34) + " "
 
-                        Cad = Cad + "Nb=" + Chr(34) + Trim(Trim(Arrayclf(PiFinal).Item("Jugador"))) + Chr(34) + " "
+                        Cad = Cad + "Nb=" + Chr(34) + System.Security.SecurityElement.Escape(Trim(Trim(Arrayclf(PiFinal).Item("Jugador")))) + Chr(34) + " "
 
-                        Cad = Cad + "NbEq=" + Chr(34) + Trim(Trim(Arrayclf(PiFinal).Item("NombreEquipo"))) + Chr(34) + " "
+                        Cad = Cad + "NbEq=" + Chr(34) + System.Security.SecurityElement.Escape(Trim(Trim(Arrayclf(PiFinal).Item("NombreEquipo")))) + Chr(34) + " "
                         Cad = Cad + "NidEq=" + Chr(34) + Trim(Arrayclf(PiFinal).Item("CodigoEquipo")) + Chr(34) + " "
 
                         If Not IsDBNull(Arrayclf(PiFinal).Item("Pais")) Then
-                            Cad = Cad + "Pais=" + Chr(34) + Trim(Trim(Arrayclf(PiFinal).Item("Pais"))) + Chr(34) + " "
+                            Cad = Cad + "Pais=" + Chr(34) + System.Security.SecurityElement.Escape(Trim(Trim(Arrayclf(PiFinal).Item("Pais")))) + Chr(34) + " "
                         Else
                             Cad = Cad + "Pais=" + Chr(34) + Chr(34) + " "
                         End If
