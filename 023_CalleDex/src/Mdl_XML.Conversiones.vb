@@ -325,6 +325,13 @@ Partial Module Mdl_XML
             Catch ex As Exception
                 WriteLog("ConvertirComentariosXml, err: " & ex.ToString)
                 MsgBox("ConvertirComentariosXml, no se puede crear el archivo: " & strIdiomasNarracion(IdTeletexto).Fichero & ".  Err: " & ex.ToString, MsgBoxStyle.Critical, "Atención")
+                If streamWriter IsNot Nothing Then
+                    Try
+                        streamWriter.Close()
+                    Catch
+                    End Try
+                    streamWriter = Nothing
+                End If
             End Try
         Next
         Return
