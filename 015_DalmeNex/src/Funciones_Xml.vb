@@ -852,8 +852,7 @@ Module Funciones_Xml
 
                 ' Rows without UTC columns get empty TUTC and UTCOFF.
                 Try
-                    szFileOnLine = szFileOnLine + "TUTC=""" + Trim(drPelicula(k).Item("UTC")) + """ "
-                    szFileOnLine = szFileOnLine + "UTCOFF=""" + Trim(drPelicula(k).Item("UTCOffset")) + """ "
+                    szFileOnLine = szFileOnLine + "TUTC=""" + Trim(drPelicula(k).Item("UTC")) + """ " + "UTCOFF=""" + Trim(drPelicula(k).Item("UTCOffset")) + """ "
                 Catch ex As Exception
                     szFileOnLine = szFileOnLine + "TUTC=""" + """ "
                     szFileOnLine = szFileOnLine + "UTCOFF=""" + """ "

@@ -34,7 +34,7 @@ Partial Module Mdl_XML
                 strLine = strLine & "CC=" & Chr(34) & String.Format("{00000}", drarrayCli(0).Item("CodCompeticion")) & Chr(34) & " "
 
                 ' Carries the same value as Desc, as ID does for CC; keep each pair in step.
-                strLine = strLine & "DES=" & Chr(34) & Trim(drarrayCli(0).Item("Descripcion")) & Chr(34) & " "
+                strLine = strLine & "DES=" & Chr(34) & System.Security.SecurityElement.Escape(Trim(drarrayCli(0).Item("Descripcion"))) & Chr(34) & " "
 
                 strLine = strLine & "ID=" & Chr(34) & String.Format("{00000}", drarrayCli(0).Item("CodCompeticion")) & Chr(34) & " "
 
@@ -67,7 +67,7 @@ Partial Module Mdl_XML
 
                 strLine = strLine & "IDUNICO=" & Chr(34) & Trim(drarrayCli(0).Item("idUnico")) & Chr(34) & " "
                 strLine = strLine & "TEMP=" & Chr(34) & Trim(drarrayCli(0).Item("Temporada")) & Chr(34) & " "
-                strLine = strLine & "NBGP=" & Chr(34) & Trim(drarrayCli(0).Item("NombreCarrera")) & Chr(34) & " "
+                strLine = strLine & "NBGP=" & Chr(34) & System.Security.SecurityElement.Escape(Trim(drarrayCli(0).Item("NombreCarrera"))) & Chr(34) & " "
                 ' A missing idGranPremio column or a null value makes this line throw; either way
                 ' IDGP is written as an empty attribute.
                 Try
@@ -106,9 +106,11 @@ Partial Module Mdl_XML
         strDatosEnvio.SiglasServicioEnHeader = strDatosEnvio.SiglasServicio
         ' The CInt and CShort calls below throw if idUnico, Temporada or DeporteElegido are not
         ' numeric.
-        strDatosEnvio.idCompe = CInt(drarrayCli(0).Item("CodCompeticion"))
-        strDatosEnvio.idCompeUnico = CInt(Trim(drarrayCli(0).Item("idUnico")))
-        strDatosEnvio.idTemp = CInt(Trim(drarrayCli(0).Item("Temporada")))
+        If drarrayCli.Count > 0 Then
+            strDatosEnvio.idCompe = CInt(drarrayCli(0).Item("CodCompeticion"))
+            strDatosEnvio.idCompeUnico = CInt(Trim(drarrayCli(0).Item("idUnico")))
+            strDatosEnvio.idTemp = CInt(Trim(drarrayCli(0).Item("Temporada")))
+        End If
         strDatosEnvio.idDep = CShort(Trim(DeporteElegido))
         strDatosEnvio.idLoc = 0
         strDatosEnvio.idVis = 0
@@ -116,8 +118,10 @@ Partial Module Mdl_XML
         strDatosEnvio.FN = strIdiomasNarracion(indiceStrIdiomas).ArchivoXml
         strDatosEnvio.FG = strIdiomasNarracion(indiceStrIdiomas).ArchivoXmlFG
         ' Plain concatenation with no separator: competition 123 and matchday 4 give "1234".
-        strDatosEnvio.ValdeGameId = Trim(drarrayCli(0).Item("CodCompeticion")) & Trim(drarrayCli(0).Item("Jornada"))
-        strDatosEnvio.ValdeMatchDay = Trim(drarrayCli(0).Item("Jornada"))
+        If drarrayCli.Count > 0 Then
+            strDatosEnvio.ValdeGameId = Trim(drarrayCli(0).Item("CodCompeticion")) & Trim(drarrayCli(0).Item("Jornada"))
+            strDatosEnvio.ValdeMatchDay = Trim(drarrayCli(0).Item("Jornada"))
+        End If
 
 
     End Sub
@@ -220,14 +224,14 @@ Partial Module Mdl_XML
                     ' same rule.
                     If Not IsDBNull(drarrayMovieXPrueba.ElementAt(iSubIndice2).Item("Eq")) Then
                         If Trim(drarrayMovieXPrueba.ElementAt(iSubIndice2).Item("Eq")) <> "" Then
-                            strLine = strLine + "Eq=" & Chr(34) & Trim(Trim(drarrayMovieXPrueba.ElementAt(iSubIndice2).Item("Eq"))) & Chr(34) & " "
+                            strLine = strLine + "Eq=" & Chr(34) & System.Security.SecurityElement.Escape(Trim(Trim(drarrayMovieXPrueba.ElementAt(iSubIndice2).Item("Eq")))) & Chr(34) & " "
                         End If
                     Else
                             strLine = strLine + "Eq=" & Chr(34) & "" & Chr(34) & " "
                     End If
                     strLine = strLine + "CE=" & Chr(34) & Trim(drarrayMovieXPrueba.ElementAt(iSubIndice2).Item("CodEq")) & Chr(34) & " "
                     If Not IsDBNull(drarrayMovieXPrueba.ElementAt(iSubIndice2).Item("Jg")) Then
-                        strLine = strLine + "Jg=" & Chr(34) & Trim(Trim(drarrayMovieXPrueba.ElementAt(iSubIndice2).Item("Jg"))) & Chr(34) & " "
+                        strLine = strLine + "Jg=" & Chr(34) & System.Security.SecurityElement.Escape(Trim(Trim(drarrayMovieXPrueba.ElementAt(iSubIndice2).Item("Jg")))) & Chr(34) & " "
                     Else
                             strLine = strLine + "Jg=" & Chr(34) & "" & Chr(34) & " "
                     End If
@@ -240,7 +244,7 @@ Partial Module Mdl_XML
                     strLine = strLine + "C4=" & Chr(34) & Trim(drarrayMovieXPrueba.ElementAt(iSubIndice2).Item("C4")) & Chr(34) & " "
                     strLine = strLine + "C5=" & Chr(34) & Trim(drarrayMovieXPrueba.ElementAt(iSubIndice2).Item("C5")) & Chr(34) & " "
                     If Not IsDBNull(drarrayMovieXPrueba.ElementAt(iSubIndice2).Item("JA1")) Then
-                        strLine = strLine + "JA1=" & Chr(34) & Trim(Trim(drarrayMovieXPrueba.ElementAt(iSubIndice2).Item("JA1"))) & Chr(34) & " "
+                        strLine = strLine + "JA1=" & Chr(34) & System.Security.SecurityElement.Escape(Trim(Trim(drarrayMovieXPrueba.ElementAt(iSubIndice2).Item("JA1")))) & Chr(34) & " "
                     Else
                             strLine = strLine + "JA1=" & Chr(34) & "" & Chr(34) & " "
                     End If
@@ -254,7 +258,7 @@ Partial Module Mdl_XML
                     End If
                     strLine = strLine + "CEqA1=" & Chr(34) & Trim(drarrayMovieXPrueba.ElementAt(iSubIndice2).Item("CodEqA1")) & Chr(34) & " "
                     If Not IsDBNull(drarrayMovieXPrueba.ElementAt(iSubIndice2).Item("JA2")) Then
-                        strLine = strLine + "JA2=" & Chr(34) & Trim(Trim(drarrayMovieXPrueba.ElementAt(iSubIndice2).Item("JA2"))) & Chr(34) & " "
+                        strLine = strLine + "JA2=" & Chr(34) & System.Security.SecurityElement.Escape(Trim(Trim(drarrayMovieXPrueba.ElementAt(iSubIndice2).Item("JA2")))) & Chr(34) & " "
                     Else
                             strLine = strLine + "JA2=" & Chr(34) & "" & Chr(34) & " "
                     End If
@@ -276,7 +280,7 @@ Partial Module Mdl_XML
 
                     strLine = strLine + "CEqA2=" & Chr(34) & Trim(drarrayMovieXPrueba.ElementAt(iSubIndice2).Item("CodEqA2")) & Chr(34) & " "
                     If Not IsDBNull(drarrayMovieXPrueba.ElementAt(iSubIndice2).Item("JA3")) Then
-                        strLine = strLine + "JA3=" & Chr(34) & Trim(Trim(drarrayMovieXPrueba.ElementAt(iSubIndice2).Item("JA3"))) & Chr(34) & " "
+                        strLine = strLine + "JA3=" & Chr(34) & System.Security.SecurityElement.Escape(Trim(Trim(drarrayMovieXPrueba.ElementAt(iSubIndice2).Item("JA3")))) & Chr(34) & " "
                     Else
                             strLine = strLine + "JA3=" & Chr(34) & "" & Chr(34) & " "
                     End If
@@ -300,8 +304,7 @@ Partial Module Mdl_XML
                     strLine = strLine + "IDPRB=" & Chr(34) & Trim(drarrayMovieXPrueba.ElementAt(iSubIndice2).Item("IdPrueba")) & Chr(34) & " "
                     ' If UTC cannot be read, both TUTC and UTCOFF are written empty.
                     Try
-                        strLine = strLine & "TUTC=" & Chr(34) & Trim(drarrayMovieXPrueba.ElementAt(iSubIndice2).Item("UTC")) & Chr(34) & " " 'datetime formato UTC
-                        strLine = strLine & "UTCOFF=" & Chr(34) & Trim(drarrayMovieXPrueba.ElementAt(iSubIndice2).Item("UTCOffset")) & Chr(34) & " " 'numero positivo o negativo (+2)
+                        strLine = strLine & "TUTC=" & Chr(34) & Trim(drarrayMovieXPrueba.ElementAt(iSubIndice2).Item("UTC")) & Chr(34) & " " & "UTCOFF=" & Chr(34) & Trim(drarrayMovieXPrueba.ElementAt(iSubIndice2).Item("UTCOffset")) & Chr(34) & " " 'datetime formato UTC; numero positivo o negativo (+2)
                     Catch eII
                         strLine = strLine + "TUTC=" & Chr(34) & Chr(34) & " "
                         strLine = strLine + "UTCOFF=" & Chr(34) & Chr(34) & " "
@@ -410,8 +413,8 @@ Partial Module Mdl_XML
                     iTiempoVueltas = 0
                     strLine = "<PL Pst=" & Chr(34) & String.Format("{0:00}", Posicion) & Chr(34) & " "
                     strLine = strLine + "NID=" & Chr(34) & Trim(drarrayPilotoClas.ElementAt(iSubIndice2).Item("NIDJugador")) & Chr(34) & " "
-                    strLine = strLine + "Nb=" & Chr(34) & Trim(Trim(drarrayPilotoClas.ElementAt(iSubIndice2).Item("Jugador"))) & Chr(34) & " "
-                    strLine = strLine + "NbEq=" & Chr(34) & Trim(Trim(drarrayPilotoClas.ElementAt(iSubIndice2).Item("NombreEquipo"))) & Chr(34) & " "
+                    strLine = strLine + "Nb=" & Chr(34) & System.Security.SecurityElement.Escape(Trim(Trim(drarrayPilotoClas.ElementAt(iSubIndice2).Item("Jugador")))) & Chr(34) & " "
+                    strLine = strLine + "NbEq=" & Chr(34) & System.Security.SecurityElement.Escape(Trim(Trim(drarrayPilotoClas.ElementAt(iSubIndice2).Item("NombreEquipo")))) & Chr(34) & " "
                     strLine = strLine + "NidEq=" & Chr(34) & Trim(drarrayPilotoClas.ElementAt(iSubIndice2).Item("CodigoEquipo")) & Chr(34) & " "
                     If Not IsDBNull(drarrayPilotoClas.ElementAt(iSubIndice2).Item("Pais")) Then
                         strLine = strLine + "Pais=" & Chr(34) & Trim(Trim(drarrayPilotoClas.ElementAt(iSubIndice2).Item("Pais"))) & Chr(34) & " "

@@ -140,7 +140,7 @@ Partial Module Mdl_XML
             ' The code is padded to five digits, for example 42 becomes 00042. The same padding
             ' gives the FG name POB_00042.Xml.
             sCadena = sCadena & "CC=""" & String.Format("{0:00000}", sRows(0)("CodCompeticion")) & """ "
-            sCadena = sCadena & "DES=""" & Trim(sRows(0)("Descripcion")) & """ "
+            sCadena = sCadena & "DES=""" & System.Security.SecurityElement.Escape(Trim(sRows(0)("Descripcion"))) & """ "
             sCadena = sCadena & "ID=""" & String.Format("{0:00000}", sRows(0)("CodCompeticion")) & """ "
             sCadena = sCadena & "NbC=""" & Trim(sRows(0)("NombreCarrera")) & """ "
             sCadena = sCadena & "Jn=""" & Trim(sRows(0)("Jornada")) & """ "
@@ -192,7 +192,7 @@ Partial Module Mdl_XML
             Catch ex As Exception
                 sCadena = sCadena & "CTVS=""" & """ "
             End Try
-            sCadena = sCadena & "NBGP=""" & Trim(sRows(0)("NombreCarrera")) & """ "
+            sCadena = sCadena & "NBGP=""" & System.Security.SecurityElement.Escape(Trim(sRows(0)("NombreCarrera"))) & """ "
             Try
                 sCadena = sCadena & "IDGP=""" & Trim(sRows(0)("idGranPremio")) & """ "
             Catch ex As Exception
@@ -253,9 +253,9 @@ Partial Module Mdl_XML
             Try
                 ' Montamos la sentencia 
                 sCadena = "<PL NID=""" & Trim(sRows(i)("NIDJugador")) & """ "
-                sCadena = sCadena & "Nb=""" & Trim(Trim(sRows(i)("Jugador"))) & """ "
+                sCadena = sCadena & "Nb=""" & System.Security.SecurityElement.Escape(Trim(Trim(sRows(i)("Jugador")))) & """ "
                 sCadena = sCadena & "Est=""" & Trim(sRows(i)("CodEstado")) & """ "
-                sCadena = sCadena & "NbEq=""" & Trim(Trim(sRows(i)("NombreEquipo"))) & """ "
+                sCadena = sCadena & "NbEq=""" & System.Security.SecurityElement.Escape(Trim(Trim(sRows(i)("NombreEquipo")))) & """ "
                 sCadena = sCadena & "NidEq=""" & Trim(sRows(i)("CodigoEquipo")) & """ "
                 ' Añadidos Abril 2013
                 If Not IsDBNull(sRows(i)("Pais")) Then
@@ -313,9 +313,9 @@ Partial Module Mdl_XML
         For i = 0 To UBound(sRows)
             ' Montamos la sentencia 
             sCadena = "<PL NID=""" & Trim(sRows(i)("NIDJugador")) & """ "
-            sCadena = sCadena & "Nb=""" & Trim(Trim(sRows(i)("Jugador"))) & """ "
+            sCadena = sCadena & "Nb=""" & System.Security.SecurityElement.Escape(Trim(Trim(sRows(i)("Jugador")))) & """ "
             sCadena = sCadena & "Est=""" & Trim(sRows(i)("CodEstado")) & """ "
-            sCadena = sCadena & "NbEq=""" & Trim(Trim(sRows(i)("NombreEquipo"))) & """ "
+            sCadena = sCadena & "NbEq=""" & System.Security.SecurityElement.Escape(Trim(Trim(sRows(i)("NombreEquipo")))) & """ "
             sCadena = sCadena & "NidEq=""" & Trim(sRows(i)("CodigoEquipo")) & """ "
             sCadena = sCadena & "VU=""" & Trim(sRows(i)("Vuelta")) & """ "
 
