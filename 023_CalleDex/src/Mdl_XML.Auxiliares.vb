@@ -116,7 +116,7 @@ Partial Module Mdl_XML
                 sPtos = sPtos & "," & Trim(filas(0)("Puesto"))
             End If
             If IsDBNull(filas(0)("Diferencia")) Then
-                sDiff = sDiff & "," & GetStringDiferencia(filas(0)("TipoDif"), "", filas(0)("Puesto"))
+                sDiff = sDiff & "," & GetStringDiferencia(If(filas(0)("TipoDif") >= 2 AndAlso filas(0)("TipoDif") <= 4, 6, filas(0)("TipoDif")), "", filas(0)("Puesto"))
             Else
 
                 sDiff = sDiff & "," & GetStringDiferencia(filas(0)("TipoDif"), Trim(filas(0)("Diferencia")), filas(0)("Puesto"))
@@ -162,7 +162,7 @@ Partial Module Mdl_XML
                 ' "0:00:05.432".
                 sADiferencia = "0:00:" & String.Format("{0:00}", (CInt(szDiff)) \ 1000) & "." & String.Format("{0:000}", CInt(Trim(szDiff)) Mod 1000)
             Case 3
-                sADiferencia = "0:00" & ":" & String.Format("{0:00}", (CInt(szDiff) * 100) \ 1000) & "." & String.Format("{0:000}", CInt(Trim(CDbl(szDiff) * 100)) Mod 1000)
+                sADiferencia = "0:00" & ":" & String.Format("{0:00}", CInt(CDbl(szDiff) * 100) \ 1000) & "." & String.Format("{0:000}", CInt(Trim(CDbl(szDiff) * 100)) Mod 1000)
             Case 4
                 sADiferencia = "0:" & String.Format("{0:00}", CInt(Trim(szDiff)) \ 60) & ":" & String.Format("{0:00}", CInt(Trim(szDiff)) Mod 60) & ".000"
             Case 5
@@ -377,8 +377,8 @@ Partial Module Mdl_XML
             Id = xmlNodeList.Count
             sFich = "SELECT * FROM FrasesMenu"
             For i = 0 To Id - 1
-                ' A DEP that is not numeric throws, which ends the whole load silently and keeps
-                ' the rows added so far.
+                ' A DEP that is not numeric throws, which ends the whole load, logs the error and
+                ' keeps the rows added so far.
                 Dep = Trim(xmlNodeList.Item(i).SelectSingleNode("@DEP").Value)
                 ' DEP 0 marks phrases shared by all sports.
                 If (DeporteElegido = Dep Or Dep = 0) Then
@@ -398,6 +398,7 @@ Partial Module Mdl_XML
             xmlDoc = Nothing
 
         Catch ex As Exception
+            WriteLog("Cargar frases menu : " & FicheroTextos & " Err:" & ex.ToString)
         End Try
     End Sub
 
