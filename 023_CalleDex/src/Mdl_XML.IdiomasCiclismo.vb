@@ -319,9 +319,13 @@ Partial Module Mdl_XML
                 Dim drNuevo As DataRow = dTableClasficacion.NewRow
 
                 drNuevo.Item("ID") = lLastIDPelicula
-                ' CInt throws if the prefix is not numeric. The outer Catch then logs the error,
-                ' but rows already added in this call are still sent at the end.
-                drNuevo.Item("IDEvento") = CInt(idevent)
+                ' If the prefix is not numeric, the default event 6 is used, as when there is no "###".
+                Try
+                    drNuevo.Item("IDEvento") = CInt(idevent)
+                Catch exEvento As Exception
+                    WriteLog("IncluirComentariosCiclismoDeMySqlAPelicula, idevent = " & idevent & ". Err: " & exEvento.Message)
+                    drNuevo.Item("IDEvento") = 6
+                End Try
                 drNuevo.Item("Vuelta") = dTable.Rows(i).Item("Vuelta")
                 drNuevo.Item("VueltasFaltan") = 0
 
