@@ -125,9 +125,13 @@ Partial Module Mdl_XML
             ' Incluir el comentario en la tabla de la pelicula con lo que se debe actualizar la tabla de la pelicula
             nuevafila = TablaPelicula.NewRow()
             nuevafila("ID") = IdComentario
-            ' CInt throws on a non-numeric prefix. The outer handler then drops the remaining
-            ' rows, keeps those already added, and clears bConexionMySql.
-            nuevafila("IDEvento") = CInt(parCodigoIdioma)
+            ' A non-numeric prefix is logged and the default event 6 is used, as when there is no "###".
+            Try
+               nuevafila("IDEvento") = CInt(parCodigoIdioma)
+            Catch exEvento As Exception
+               WriteLog("IncluirComentariosMotorDeMySqlAPelicula, idevent = " & parCodigoIdioma & ". Err: " & exEvento.Message)
+               nuevafila("IDEvento") = 6
+            End Try
             nuevafila("Vuelta") = Tabla.Rows(reccount).Item("Vuelta")
             ' Laps remaining are only computed when idPruebaUnico is 1. Vuelta -1 or 999 gives 0;
             ' otherwise Vueltas 60 and Vuelta 45 give 15.
@@ -346,15 +350,19 @@ Partial Module Mdl_XML
                   sqltmp = sqltmp & " AND Jornada = ?"
                   sqltmp = sqltmp & " AND idEstado = 0"                                  ' 0=Activo; 1=Traducido/Revision; 2=Aceptado
                   sqltmp = sqltmp & " AND idIdioma = ?"                                  ' idioma que toca cargar en la base de datos
+                  sqltmp = sqltmp & " AND idCom = ?"
 
                   comm = New OdbcCommand(sqltmp, odbcMysql)
                   comm.Parameters.AddWithValue("@Jornada", szJornada)
                   comm.Parameters.AddWithValue("@idIdioma", sIdioma)
-                  ' A failed update is only logged, and the row has already been added locally.
+                  comm.Parameters.AddWithValue("@idCom", Tabla.Rows(reccount).Item("idCom"))
+                  ' A failed update is logged and the local row is withdrawn, so it is fetched again next run.
                   Try
                      result = comm.ExecuteNonQuery
                   Catch ex As Exception
                      WriteLog(" , " & ex.ToString)
+                     TablaPelicula.Rows.Remove(nuevafila)
+                     IdComentario = IdComentario - 1
                   End Try
 
                   comm = Nothing
@@ -450,7 +458,7 @@ Partial Module Mdl_XML
             ' "{0:00}" pads to two digits, so 3 becomes "03".
             linea = "<PLT Pst=" & Chr(34) & String.Format("{0:00}", dblrows(Dblr).Item("PuestoNuevo")) & Chr(34) & " "
             linea = linea & "NID=" & Chr(34) & Trim(dblrows(Dblr).Item("idJugador")) & Chr(34) & " "
-            linea = linea & "Nb=" & Chr(34) & Trim(dblrows(Dblr).Item("nbJugador")) & Chr(34) & " "
+            linea = linea & "Nb=" & Chr(34) & System.Security.SecurityElement.Escape(Trim(dblrows(Dblr).Item("nbJugador"))) & Chr(34) & " "
             linea = linea & "PuestoAnt=" & Chr(34) & Trim(Trim(dblrows(Dblr).Item("Puesto"))) & Chr(34) & " "
             linea = linea & "Var=" & Chr(34) & Trim(Trim(dblrows(Dblr).Item("Var"))) & Chr(34) & " "
 
@@ -496,7 +504,7 @@ Partial Module Mdl_XML
          For Dblr = 0 To UBound(dblrows)
             linea = "<EQU Pst=" & Chr(34) & String.Format("{0:00}", dblrows(Dblr).Item("PuestoNuevo")) & Chr(34) & " "
             linea = linea & "NID=" & Chr(34) & Trim(dblrows(Dblr).Item("idEquipo")) & Chr(34) & " "
-            linea = linea & "Nb=" & Chr(34) & Trim(dblrows(Dblr).Item("nbEquipo")) & Chr(34) & " "
+            linea = linea & "Nb=" & Chr(34) & System.Security.SecurityElement.Escape(Trim(dblrows(Dblr).Item("nbEquipo"))) & Chr(34) & " "
             linea = linea & "PuestoAnt=" & Chr(34) & Trim(Trim(dblrows(Dblr).Item("Puesto"))) & Chr(34) & " "
             linea = linea & "Var=" & Chr(34) & Trim(Trim(dblrows(Dblr).Item("Var"))) & Chr(34) & " "
 
