@@ -92,6 +92,7 @@ Partial Module Mdl_XML
 
                 Next
                 oXMLnlFiles = Nothing
+                If szFilterComentarios = "" Then szFilterComentarios = "NULL"
                 'seleccionamos los indicados en el XML
                 szSQL = "SELECT usrModif as idComentario, idEstado " & _
                     " FROM Comentarios" & _
@@ -223,6 +224,7 @@ Partial Module Mdl_XML
                                     ' from this file.
                                     WriteLog(" , " & exI.ToString)
                                 End Try
+                                cmdXMLcomentarios.Dispose()
                             Case 1
                                 'Si existe, solo actualizamos la información que hubiera cambiado con respecto al XML
                                 szSQL = "UPDATE Comentarios SET idEstado = " & Trim(idEstado) & " " & _
@@ -233,6 +235,7 @@ Partial Module Mdl_XML
                                 Catch exI As Exception
                                     WriteLog(" , " & exI.ToString)
                                 End Try
+                                cmdXMLcomentarios.Dispose()
                             Case 2
                         End Select
                     End If
