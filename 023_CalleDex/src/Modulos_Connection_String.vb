@@ -127,7 +127,6 @@ Module Modulos_Connection_String
         Next i
         data = Nothing
         xmldoc = Nothing
-        End
         Return sConectaxion
     End Function
 
@@ -189,6 +188,7 @@ Module Modulos_Connection_String
         Dim rt As DataTable
         Dim sSQL, sOrden As String
         Dim szCodigoComentario, szPrioridad As String
+        Dim bPruebaAbierta As Boolean
 
         '-- Comprobar si existen Pruebas con cronometros
         rt = DsBaseDatos.Tables("Pruebas")
@@ -208,6 +208,7 @@ Module Modulos_Connection_String
             For i = 0 To UBound(rPruebas)
                 cLinea = "<Prueba IDPRB =" & Chr(34) & Trim(rPruebas(i).Item("PrbIdClf")) & Chr(34) & " >"
                 streamWriter.WriteLine(cLinea)
+                bPruebaAbierta = True
                 sSQL = "SELECT * FROM Comentarios"
                 sSQL = sSQL & " WHERE idCompe = " & Trim(CodigoCompeticion)
                 sSQL = sSQL & " AND idEstado = 0 "
@@ -306,8 +307,20 @@ Module Modulos_Connection_String
                 rs = Nothing
                 cLinea = " </Prueba>"
                 streamWriter.WriteLine(cLinea)
+                bPruebaAbierta = False
             Next i
         Catch Ex2 As Exception
+            WriteLog("Xml_Pelicula_Comentarios_MySql, err: " & Ex2.ToString)
+            If Not rs Is Nothing Then
+                Try
+                    If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
+                Catch
+                End Try
+                rs = Nothing
+            End If
+            If bPruebaAbierta Then
+                streamWriter.WriteLine(" </Prueba>")
+            End If
         End Try
         ' An error stops the remaining Pruebas, but </Peliculas> is still written.
         streamWriter.WriteLine("</Peliculas>")
@@ -434,6 +447,13 @@ Module Modulos_Connection_String
             streamWriter.Close()
             streamWriter = Nothing
         Catch ex As Exception
+            If Not streamWriter Is Nothing Then
+                Try
+                    streamWriter.Close()
+                Catch
+                End Try
+                streamWriter = Nothing
+            End If
             WriteLog("GenerarXmlComentariosMySql, err: " & ex.ToString)
             MsgBox("GenerarXmlComentariosMySql, err: " & ex.ToString,
             MsgBoxStyle.Critical, "Atención")
