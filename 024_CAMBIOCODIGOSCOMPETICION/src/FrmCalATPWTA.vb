@@ -61,6 +61,7 @@ Public Class FrmCalATPWTA
             adapter.Fill(data)
             adapter.Dispose()
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
             ' A failed query also returns True, so the caller stops without creating dates.
             Return myflag
         End Try
@@ -96,6 +97,7 @@ Public Class FrmCalATPWTA
             adapter.Fill(data)
             adapter.Dispose()
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
             Exit Sub
         End Try
         ' Reached only after a successful query, so on failure the previous list stays.
