@@ -100,6 +100,7 @@ Public Class FrmMtnBd
                 Me.Cursor = Cursors.Default
                 MsgBox("Fin de proceso. ", MsgBoxStyle.Information, "Atención")
                 Me.BtnCopia.Enabled = True
+                Me.BtnCopia.Visible = True
                 Me.Btn_Restore.Visible = True
                 Me.Frame1.Visible = False
                 Me.Frame3.Visible = False
@@ -122,27 +123,27 @@ Public Class FrmMtnBd
                     'Copiar todos los calendarios
                     idcompe = Me.Lst2.CheckedItems(i).indice
                     sznombre = Trim(Me.Lst2.CheckedItems(i).indice2)
-                    ' The calendar is copied before the optional delete below, so a deleted
-                    ' calendar always has a copy.
-                    Call CopiarCalendario(Me.CbDep.SelectedItem.indice, idcompe, sznombre)
-
-                    If ChkBrrCal.Checked Then Call BorrarCalendario(idcompe)
+                    ' The calendar is copied before the optional delete below, and it is deleted only
+                    ' when the copy was saved, after the standings purge has read it.
+                    Dim bCalCopiado As Boolean = CopiarCalendario(Me.CbDep.SelectedItem.indice, idcompe, sznombre)
 
                     If Me.ChkClf.Checked Then
 
 
-                        ' The standings are copied before they are deleted. ChkUltClf only matters
-                        ' when ChkClf is checked.
-                        Call CopiarClasificaciones(Me.CbDep.SelectedItem.indice, idcompe, sznombre)
-
-                        If Me.ChkUltClf.Checked Then
-                            ' True keeps the last standings, and False deletes them all.
-                            Call BorrarClasificaciones(idcompe, True)
-                        Else
-                            Call BorrarClasificaciones(idcompe, False) 'se borra la ultima clasificación también
+                        ' The standings are copied before they are deleted, and kept when the copy
+                        ' fails. ChkUltClf only matters when ChkClf is checked.
+                        If CopiarClasificaciones(Me.CbDep.SelectedItem.indice, idcompe, sznombre) Then
+                            If Me.ChkUltClf.Checked Then
+                                ' True keeps the last standings, and False deletes them all.
+                                Call BorrarClasificaciones(idcompe, True)
+                            Else
+                                Call BorrarClasificaciones(idcompe, False) 'se borra la ultima clasificación también
+                            End If
                         End If
 
                     End If
+
+                    If bCalCopiado AndAlso ChkBrrCal.Checked Then Call BorrarCalendario(idcompe)
                 Next
 
                 Me.Cursor = Cursors.Default
@@ -180,9 +181,11 @@ Public Class FrmMtnBd
         Me.OpenFileDialog1.Filter = "Ficheros sql|*.sql"
         Me.OpenFileDialog1.Title = "Selecciona fichero sql"
         Me.OpenFileDialog1.InitialDirectory = "c:\drasara\CopiasBD"
-        ' The dialog result is not checked. szFile is set only in FileOk, so cancelling leaves
+        ' Cancelling the dialog enables the restore button again. szFile is set only in FileOk, so cancelling leaves
         ' szFile unchanged.
-        Me.OpenFileDialog1.ShowDialog()
+        If Me.OpenFileDialog1.ShowDialog() <> DialogResult.OK Then
+            Me.Btn_Restore.Enabled = True
+        End If
 
     End Sub
 
