@@ -87,9 +87,9 @@ Module Mdl_OMO
                 'Miramos los parametros a cargar para realizar las consultas
                 vSubNodeLst = vNodeLst.Item(intCon).ChildNodes
                 For intSub = 0 To vSubNodeLst.Count - 1
-                    ' Every child of an OMO node must carry an ID attribute, or this line throws
-                    ' and the rest of the configuration is not read. Unknown IDs keep the default
-                    ' URI.
+                    ' Children without an ID attribute, such as comments, are skipped. Unknown IDs
+                    ' keep the default URI.
+                    If vSubNodeLst.Item(intSub).SelectSingleNode("@ID") Is Nothing Then Continue For
                     strID = Trim(vSubNodeLst.Item(intSub).SelectSingleNode("@ID").Value)
 
                     If strID = "COM" Then

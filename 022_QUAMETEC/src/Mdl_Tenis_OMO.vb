@@ -60,8 +60,9 @@ Module Mdl_Tenis_OMO
             nodoNieto = nodoHijo.Item(n).ChildNodes
             mT = nodoNieto.Count - 1
             For nT = 0 To mT
-                ' Every child of the OMO node must carry an ID attribute, otherwise Value is read
-                ' on Nothing and throws. Unknown IDs are ignored.
+                ' Children without an ID attribute, such as comments, are skipped. Unknown IDs are
+                ' ignored.
+                If nodoNieto.Item(nT).SelectSingleNode("@ID") Is Nothing Then Continue For
                 strTmp = Trim(nodoNieto.Item(nT).SelectSingleNode("@ID").Value)
                 Select Case strTmp
                     Case "COM" : strOMO.OMO_COMPE = Trim(nodoNieto.Item(nT).SelectSingleNode("@URI").Value)

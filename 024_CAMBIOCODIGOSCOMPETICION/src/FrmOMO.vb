@@ -50,7 +50,7 @@ Public Class FrmOMO
         iYear = My.Computer.Clock.LocalTime.Year - 1
         MsgBox("Se va arrancar una sesion de un navegador que si funciona (password correcta) te mostrara el arhivo F1 de la Liag española (23) de la temporada " & Trim(iYear), MsgBoxStyle.Information)
         Me.Cursor = Cursors.WaitCursor
-        probarArchivoElvitraOMO(23, 2022, "f1")
+        probarArchivoElvitraOMO(23, iYear, "f1")
         Me.Cursor = Cursors.Default
     End Sub
 
@@ -88,8 +88,9 @@ Public Class FrmOMO
                 End If
 
             Catch ex As Exception
-                ' Upload exceptions are only logged, and the wait cursor is still reset below.
+                ' Upload exceptions are logged and shown, and the wait cursor is still reset below.
                 WriteLog(" " & ex.ToString)
+                MsgBox("ERROR actualizando el archivo: " & ex.Message)
             End Try
         Else
             MsgBox("NO se ha podido salvar la password en el archivo " & FichConfigTmp)

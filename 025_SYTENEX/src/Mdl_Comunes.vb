@@ -406,6 +406,7 @@ Module Mdl_Comunes
             ' other IDs are ignored. OMO_TEAM_GAME has no default and is set only by a TGA child.
             xmlNodeList3 = xmlNodeList2.Item(iPos).ChildNodes
             For i As Short = 0 To xmlNodeList3.Count - 1
+                If xmlNodeList3.Item(i).SelectSingleNode("@ID") Is Nothing Then Continue For
                 sValor = Trim(xmlNodeList3.Item(i).SelectSingleNode("@ID").Value)
 
                 If sValor = "COM" Then
