@@ -54,7 +54,7 @@ Module Mdl_Envios
 
             ' The id is the date and time down to milliseconds followed by the machine id. For
             ' example, a time of 09:05:03.042 contributes "090503042" after the eight date digits.
-            idFichero = sFechaEnvio & sTimeStamp & String.Format("{0:000}", idMaquina)
+            idFichero = sFechaEnvio & sTimeStamp & String.Format("{0:000}", CInt(idMaquina))
 
             ' FechaEnvio is the same instant as idFichero, without milliseconds.
             sFechaEnvio = String.Format("{0:0000}", dtAhora.Year)

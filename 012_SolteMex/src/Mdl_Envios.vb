@@ -102,7 +102,7 @@ Module Mdl_Envios
                 ' The key is the local date, then the time to the millisecond, then the machine
                 ' id. Two calls from the same machine in the same millisecond give the same key,
                 ' and the EOF checks below then skip both inserts.
-                sClaveArchivoEnviado = sfechaenvio & sHoraenvio & String.Format("{0:000}", idMaquina)
+                sClaveArchivoEnviado = sfechaenvio & sHoraenvio & String.Format("{0:000}", CInt(idMaquina))
 
 
                 '------------------------------------------------------------------

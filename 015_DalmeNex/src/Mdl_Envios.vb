@@ -52,9 +52,9 @@ Module Mdl_Envios
             shora = shora & String.Format("{0:000}", dtAhora.Millisecond)
             If IsNumeric(idMaquina) = False Then idMaquina = CStr(0)
             ' The send key is the date (8 digits), then the time down to milliseconds (9 digits),
-            ' then idMaquina as text. The same key is stored with the file body and, as TipoEnvio,
+            ' then idMaquina in three digits. The same key is stored with the file body and, as TipoEnvio,
             ' with the header row, which is what links the two rows.
-            Dim idEnvio As String = sCreated & shora & String.Format("{0:000}", idMaquina)
+            Dim idEnvio As String = sCreated & shora & String.Format("{0:000}", CInt(idMaquina))
             sCreated = String.Format("{0:0000}", dtAhora.Year)
             sCreated = sCreated & "-" & String.Format("{0:00}", dtAhora.Month)
             sCreated = sCreated & "-" & String.Format("{0:00}", dtAhora.Day)

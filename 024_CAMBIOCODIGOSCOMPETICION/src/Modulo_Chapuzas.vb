@@ -304,7 +304,7 @@ Module Modulo_Chapuzas
                 sql = sql & "," & Trim(CStr(dt1.Rows(0)("idCompeUnico")))
                 sql = sql & ",50"
                 sql = sql & ",?"
-                sql = sql & "," & Trim(CStr(dt1.Rows(0)("idItemElvitra")))
+                sql = sql & "," & Trim(CStr(dt.Rows(i)("idItemElvitra")))
                 sql = sql & ",''"
                 sql = sql & ",''"
 
@@ -402,7 +402,7 @@ Module Modulo_Chapuzas
                 Exit Function
             End Try
 
-            If dt.Rows.Count > 0 Then
+            If dt.Rows.Count > 0 AndAlso Not IsDBNull(dt.Rows(0)(0)) Then
                 GetIdServicio = dt.Rows(0)(0) + 1
             Else
                 GetIdServicio = 1
@@ -478,6 +478,10 @@ Module Modulo_Chapuzas
             WriteLog(", sqltmp = " & sql & ". Err: " & ex.ToString)
             Exit Function
         End Try
+
+        If dt.Rows.Count = 0 Then
+            Exit Function
+        End If
 
         Fichero = dt.Rows(0)(1)
 
@@ -809,7 +813,7 @@ Module Modulo_Chapuzas
                 idMaquina = 0
             End If
 
-            idMaquina = String.Format("{0:000}", idMaquina)
+            idMaquina = String.Format("{0:000}", CInt(idMaquina))
 
             idFicheroEnviado = idFichero & idMaquina
 
