@@ -199,16 +199,17 @@ Module Modulos_Comunes
 
             ' These are the default templates. CCC, SSSS, TT, GGG, EE, LL, OMO_USER and
             ' OMO_PASSWORD are tokens that get replaced when a URL is built.
-            strOMO.OMO_COMPE = "/competition.php?competition=CCC&amp;season_id=SSSS&amp;feed_type=TT&amp;user=OMO_USER&amp;psw=OMO_PASSWORD"
-            strOMO.OMO_PARTIDO = "/?game_id=GGG&amp;feed_type=TT&amp;user=OMO_USER&amp;psw=OMO_PASSWORD"
-            strOMO.OMO_EQUIPO = "/team_competition.php?season_id=SSSS&amp;team_id=EE&amp;competition=CCC&amp;feed_type=TT&amp;user=OMO_USER&amp;psw=OMO_PASSWORD"
-            strOMO.OMO_IDIOMA = "/?game_id=GGG&amp;feed_type=F13&amp;language=LL&amp;user=OMO_USER&amp;psw=OMO_PASSWORD"
-            strOMO.OMO_TEAM_GAME = "/team_game.php?game_id=GGG&amp;feed_type=TT&amp;team_id=EE&amp;user=OMO_USER&amp;psw=OMO_PASSWORD"
+            strOMO.OMO_COMPE = "/competition.php?competition=CCC&season_id=SSSS&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
+            strOMO.OMO_PARTIDO = "/?game_id=GGG&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
+            strOMO.OMO_EQUIPO = "/team_competition.php?season_id=SSSS&team_id=EE&competition=CCC&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
+            strOMO.OMO_IDIOMA = "/?game_id=GGG&feed_type=F13&language=LL&user=OMO_USER&psw=OMO_PASSWORD"
+            strOMO.OMO_TEAM_GAME = "/team_game.php?game_id=GGG&feed_type=TT&team_id=EE&user=OMO_USER&psw=OMO_PASSWORD"
 
             ' Child nodes are matched by their ID attribute. COM, PAR, EQU, LAN and TGA replace
             ' the matching template, and any other ID is ignored.
             xn2 = xn1.Item(ii).ChildNodes
             For jj = 0 To xn2.Count - 1
+                If xn2.Item(jj).SelectSingleNode("@ID") Is Nothing Then Continue For
                 sHijo = Trim(xn2.Item(jj).SelectSingleNode("@ID").Value)
 
                 Select Case sHijo
