@@ -65,6 +65,7 @@ Module Modulos_CopiasBD
                 odbcCommand.ExecuteNonQuery()
             Catch ex As Exception
                 WriteLog(" , " & ex.ToString)
+                Return False
             End Try
             BorrarCalendario = True
         Catch ex As Exception
@@ -99,7 +100,11 @@ Module Modulos_CopiasBD
 
 
         Try
-            SalvarSelectEnArchivoParaRecuperarDespues("Clasificacion", sSql, szServidor)
+            Dim sRetorno As String = SalvarSelectEnArchivoParaRecuperarDespues("Clasificacion", sSql, szServidor)
+            If sRetorno <> "" Then
+                MsgBox(sRetorno)
+                Exit Function
+            End If
             CopiarClasificaciones = True
         Catch ex As Exception
             MsgBox(ex.ToString)
@@ -165,6 +170,7 @@ Module Modulos_CopiasBD
                 odbcCmd.ExecuteNonQuery()
             Catch ex As Exception
                 WriteLog(ex.ToString & "")
+                Return False
             End Try
             odbcCmd = Nothing
 
@@ -184,6 +190,7 @@ Module Modulos_CopiasBD
                 odbcCmd.ExecuteNonQuery()
             Catch ex As Exception
                 WriteLog(ex.ToString & "")
+                Return False
             End Try
             BorrarClasificaciones = True
         Catch ex As Exception
@@ -233,6 +240,7 @@ FIN_BorrarClasificaciones:
                     Catch ex As Exception
                         WriteLog(" " & ex.ToString)
                         MsgBox(ex.ToString)
+                        Throw
                     End Try
                     odbcCommand = Nothing
                 Catch ex As Exception
@@ -349,8 +357,8 @@ FIN_BorrarClasificaciones:
                 ' returned True, so nothing is removed without a saved script.
                 If CheckIfTieneCalendario(dTablaCompeticionesFiltro.Rows(idComp).Item("idCompe")) Then
                     If CopiarCalendario(idDeporte, dTablaCompeticionesFiltro.Rows(idComp).Item("idCompe"), Trim(dTablaCompeticionesFiltro.Rows(idComp).Item("Temporada"))) Then
-                        BorrarCalendario(dTablaCompeticionesFiltro.Rows(idComp).Item("idCompe"))
                         BorrarClasificaciones(dTablaCompeticionesFiltro.Rows(idComp).Item("idCompe"), True)
+                        BorrarCalendario(dTablaCompeticionesFiltro.Rows(idComp).Item("idCompe"))
                     End If
                 End If
             Next
@@ -381,6 +389,7 @@ FIN_BorrarClasificaciones:
         ' False overwrites, so a new copy of the same competition and season replaces the previous
         ' file.
         streamWriter = New System.IO.StreamWriter(szFileToSave, False, Encoding.UTF8)
+        Try
         ' The first line records the SELECT as a comment, so the script shows which rows it holds;
         ' the restore never runs it.
         szLinea = "/*" & sqlSentence & "*/"
@@ -394,6 +403,7 @@ FIN_BorrarClasificaciones:
             odbcDataAdapter.Dispose()
         Catch ex As Exception
             WriteLog(", sqltmp = " & sqlSentence & ". Err: " & ex.ToString)
+            SalvarSelectEnArchivoParaRecuperarDespues = ex.Message
             GoTo FIN_SalvarSelectEnArchivoParaRecuperarDespues
         End Try
 
@@ -429,10 +439,10 @@ FIN_BorrarClasificaciones:
                 ' Recorriendo el resto de campos
                 ' ------------------------------
                 For sCol = 1 To dtTable.Columns.Count - 1
-                    szValorCampo = Replace(Replace(Trim(dtTable.Rows(iFila).Item(sCol)), "\", "\\"), "'", "\'")
-                    ' Every value is written quoted and trimmed, whatever the column type, so
+                    szValorCampo = ValorCampoParaScript(dtTable.Rows(iFila).Item(sCol))
+                    ' Every value but NULL is written quoted, and text is trimmed, so
                     ' leading and trailing spaces of stored text do not reach the script.
-                    szLineaSegundaParteInsert = szLineaSegundaParteInsert & ", '" & szValorCampo & "'"
+                    szLineaSegundaParteInsert = szLineaSegundaParteInsert & ", " & szValorCampo
                 Next
 
                 szLineaSegundaParteInsert = szLineaSegundaParteInsert & ");"
@@ -449,10 +459,25 @@ FIN_BorrarClasificaciones:
 
         dtTable = Nothing
 
+        Finally
         streamWriter.Flush()
         streamWriter.Close()
         streamWriter = Nothing
+        End Try
 FIN_SalvarSelectEnArchivoParaRecuperarDespues:
+    End Function
+
+    Private Function ValorCampoParaScript(ByVal oValor As Object) As String
+        Dim szValor As String
+        If IsDBNull(oValor) Then Return "NULL"
+        If TypeOf oValor Is DateTime Then
+            szValor = CDate(oValor).ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture)
+        ElseIf TypeOf oValor Is IFormattable Then
+            szValor = CType(oValor, IFormattable).ToString(Nothing, System.Globalization.CultureInfo.InvariantCulture)
+        Else
+            szValor = Trim(CStr(oValor))
+        End If
+        Return "'" & Replace(Replace(szValor, "\", "\\"), "'", "\'") & "'"
     End Function
 
 End Module
