@@ -333,7 +333,7 @@ Salir:
                             Case 2
                                 sGru = String.Format("{0:00}", wrow("GrupoInicio") + i_Grupos + 1)
                             Case Else
-                                sGru = T_LETRAS(wrow("GrupoInicio") + i_Grupos + 1)
+                                sGru = T_LETRAS_NUM(wrow("GrupoInicio") + i_Grupos + 1)
                         End Select
                     End If
 
