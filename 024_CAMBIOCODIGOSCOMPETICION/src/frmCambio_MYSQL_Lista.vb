@@ -1,4 +1,6 @@
 Public Class frmCambio_MYSQL_Lista
+    Private bCompeticionesOk As Boolean
+
     Private Sub frmCambio_MYSQL_Lista_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.Top = 0
         Me.Left = (Screen.PrimaryScreen.WorkingArea.Width - Me.Width) / 2
@@ -136,7 +138,7 @@ Public Class frmCambio_MYSQL_Lista
     End Sub
 
     Private Sub chkTodas_CheckedChanged(sender As Object, e As EventArgs) Handles chkTodas.CheckedChanged
-
+        If cbOpc.SelectedIndex < 0 Then Exit Sub
         Select Case cbOpc.SelectedItem.indice 'indice 1=cambio  2=cambia estado
             Case 1
                 Dim i As Short
@@ -215,6 +217,11 @@ Public Class frmCambio_MYSQL_Lista
 
         Me.Cursor = Cursors.WaitCursor
         Sacar_Competiciones()
+        If Not bCompeticionesOk Then
+            Me.Cursor = Cursors.Default
+            MsgBox("ERROR AL CARGAR LAS COMPETICIONES", vbCritical, "")
+            Exit Sub
+        End If
         ' The total counts only rows that passed the calendar filter, not every row the query
         ' returned.
         txt_Total.Text = Trim(dgvCom.RowCount)
@@ -266,7 +273,9 @@ Public Class frmCambio_MYSQL_Lista
             End If
             adapter4.Fill(tbCompeX)
             adapter4.Dispose()
+            bCompeticionesOk = True
         Catch ex As Exception
+            bCompeticionesOk = False
             WriteLog(", sqltmp = " & sql & ". Err: " & ex.ToString)
             Exit Sub
         End Try
@@ -382,6 +391,7 @@ Public Class frmCambio_MYSQL_Lista
     End Sub
 
     Private Sub dgvCom_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles dgvCom.CellFormatting
+        If e.RowIndex < 0 Then Exit Sub
         ' Cancelled (idEstado 100) shows green and overrides the calendar colours: red for -7000,
         ' blue for -9000.
         If dgvCom.Item("idEstado", e.RowIndex).Value = 100 Then
