@@ -37,6 +37,7 @@ Public Class frmCuadros
                 da.Dispose()
             Catch ex As Exception
                 WriteLog(", sqltmp = " & sql & ". Err: " & ex.ToString)
+                MsgBox("Error al cargar las competiciones: " & ex.Message, MsgBoxStyle.Critical)
                 Exit Sub
             End Try
 
