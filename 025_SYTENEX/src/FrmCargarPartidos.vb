@@ -151,7 +151,7 @@ Public Class FrmCargarPartidos
             XmlEvents = XmlFileEv.SelectNodes("SoccerFeed/SoccerDocument/MatchData/TeamData")
             If XmlEvents.Count = 0 Then
                 MsgBox("ERROR. El archivo F9 descargado de este partido no existe o no es correcto: " & FileEv, MsgBoxStyle.Critical, "Atención")
-                Exit Function
+                Return False
             End If
 
             For i = 0 To XmlEvents.Count - 1
@@ -304,6 +304,13 @@ Public Class FrmCargarPartidos
             Next i
         Catch ex As Exception
             MsgBox("CargarDatosPartidoF9: No se ha podido salvar el archivo: " & FileEv & ". Err:" & ex.ToString, MsgBoxStyle.Critical, "Atención")
+            If Not Rst Is Nothing Then
+                If Rst.State = ObjectStateEnum.adStateOpen Then
+                    If Rst.EditMode <> EditModeEnum.adEditNone Then Rst.CancelUpdate()
+                    Rst.Close()
+                End If
+                Rst = Nothing
+            End If
             CargarDatosPartidoF9Automaticamente = False
         End Try
     End Function
