@@ -50,7 +50,7 @@ Public Class FrmElegirCompe
         rs = New Recordset
         rs.Open(sSql, bdMySQL, CursorTypeEnum.adOpenUnspecified, LockTypeEnum.adLockUnspecified)
         Do Until rs.EOF
-            If CheckIfExistePlantilla(rs("idCompe").Value, idEquipoSel) = True Then
+            If CheckIfExistePlantilla(rs("idCompe").Value, idEquipo) = True Then
                 CbCompe.Items.Add(New ELista(rs("nbCompe").Value, rs("idCompe").Value, ""))
             End If
             rs.MoveNext()
