@@ -284,6 +284,9 @@ Public Class FrmEstEquipos
 
         Next
 
+        rs.Close()
+        rs = Nothing
+
 
     End Sub
 
@@ -319,7 +322,7 @@ Public Class FrmEstEquipos
 
     Private Sub BtnActualizar_Click(sender As System.Object, e As System.EventArgs) Handles BtnActualizar.Click
         Dim i As Short
-        Dim rs As ADODB.Recordset
+        Dim rs As ADODB.Recordset = Nothing
         Dim sql As String
 
         Try
@@ -341,7 +344,7 @@ Public Class FrmEstEquipos
                     rs.Fields("idEquipo").Value = idEquipoSel
                     rs.Fields("idEquipoElvitra").Value = idEquipoElvitraSel
                     rs.Fields("idCompeUnico").Value = Me.idCompUnicoSel
-                    rs.Fields("idCompeElvitra").Value = -1
+                    rs.Fields("idCompeElvitra").Value = Me.idCompeElvitraSel
                     rs.Fields("Year").Value = Me.idTempSel
 
                 End If
@@ -378,6 +381,10 @@ Public Class FrmEstEquipos
             End If
         Catch ex As Exception
             MsgBox("Error actualizando estadisticas de equipo. ERR: " & ex.ToString(), vbCritical, "Atención")
+            If rs IsNot Nothing AndAlso (rs.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then
+                If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
+                rs.Close()
+            End If
         End Try
     End Sub
 End Class
