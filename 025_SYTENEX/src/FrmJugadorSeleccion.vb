@@ -3,11 +3,14 @@ Imports ADODB
 Public Class FrmJugadorSeleccion
     Dim bActivateJ As Boolean
     ''' <summary>
-    ''' Row index last painted yellow in DG2 or DG3, where -1 means none. Both double-click handlers
-    ''' share it, and DetallePartidosJugador resets it to -1 because rebuilt rows no longer match
-    ''' the old index.
+    ''' Row index last painted yellow in DG3, where -1 means none. DetallePartidosJugador resets it
+    ''' to -1 because rebuilt rows no longer match the old index.
     ''' </summary>
     Dim OldSelRow As Short
+    ''' <summary>
+    ''' Row index last painted yellow in DG2, where -1 means none. DatosJugadorPorCompeticion resets it.
+    ''' </summary>
+    Dim OldSelRowCompe As Short = -1
 
     Private Sub FrmJugadorSeleccion_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.Top = 0
@@ -219,6 +222,7 @@ Public Class FrmJugadorSeleccion
         Dim cell As DataGridViewCell
 
         PonerCabecerasResumenCompeticiones()
+        OldSelRowCompe = -1
 
         strSQL = "SELECT Palmares_Jugadores.*, CompeticionesUID.* FROM Palmares_Jugadores, CompeticionesUID "
         strSQL = strSQL & " WHERE idTipoProtagonista = " & 6
@@ -394,40 +398,39 @@ Public Class FrmJugadorSeleccion
         row = New DataGridViewRow
 
         cell = New DataGridViewTextBoxCell()
-        ' Every total reads TxtId.Text, not the idJugador argument, so TxtId must hold the player
-        ' being listed.
-        cell.Value = GetSumEstadisticaJugador(TxtId.Text, "NPJ")
+        ' Every total reads the idJugador argument, the player being listed.
+        cell.Value = GetSumEstadisticaJugador(idJugador, "NPJ")
         row.Cells.Add(cell)
 
         cell = New DataGridViewTextBoxCell()
-        cell.Value = GetSumEstadisticaJugador(TxtId.Text, "NGF")
+        cell.Value = GetSumEstadisticaJugador(idJugador, "NGF")
         row.Cells.Add(cell)
 
         cell = New DataGridViewTextBoxCell()
-        cell.Value = GetSumEstadisticaJugador(TxtId.Text, "NGC")
+        cell.Value = GetSumEstadisticaJugador(idJugador, "NGC")
         row.Cells.Add(cell)
 
         cell = New DataGridViewTextBoxCell()
-        cell.Value = GetSumEstadisticaJugador(TxtId.Text, "NTA")
+        cell.Value = GetSumEstadisticaJugador(idJugador, "NTA")
         row.Cells.Add(cell)
 
         cell = New DataGridViewTextBoxCell()
-        cell.Value = GetSumEstadisticaJugador(TxtId.Text, "NTR")
+        cell.Value = GetSumEstadisticaJugador(idJugador, "NTR")
         row.Cells.Add(cell)
 
         cell = New DataGridViewTextBoxCell()
-        cell.Value = GetSumEstadisticaJugador(TxtId.Text, "NMJ")
+        cell.Value = GetSumEstadisticaJugador(idJugador, "NMJ")
         row.Cells.Add(cell)
 
         cell = New DataGridViewTextBoxCell()
-        cell.Value = GetSumEstadisticaJugador(TxtId.Text, "NMT")
+        cell.Value = GetSumEstadisticaJugador(idJugador, "NMT")
         row.Cells.Add(cell)
 
         cell = New DataGridViewTextBoxCell()
-        cell.Value = GetSumEstadisticaJugador(TxtId.Text, "NAG")
+        cell.Value = GetSumEstadisticaJugador(idJugador, "NAG")
         row.Cells.Add(cell)
 
-        sCamposPartido = GetDatosPartidoSeleccion(TxtId.Text, 0) 'Debut
+        sCamposPartido = GetDatosPartidoSeleccion(idJugador, 0) 'Debut
         ' The result is split on "#" into date, result and rival. Fewer than three parts makes
         ' aSplit(1) or aSplit(2) throw.
         aSplit = Split(sCamposPartido, "#")
@@ -444,7 +447,7 @@ Public Class FrmJugadorSeleccion
         ' Mode 2 fills the "P. Partido" columns 11 to 13 and mode 1 fills "U.Partido" columns 14
         ' to 16. The call order must follow the column order because cells are appended in
         ' sequence.
-        sCamposPartido = GetDatosPartidoSeleccion(TxtId.Text, 2)
+        sCamposPartido = GetDatosPartidoSeleccion(idJugador, 2)
         aSplit = Split(sCamposPartido, "#")
         cell = New DataGridViewTextBoxCell()
         cell.Value = Mid(aSplit(0), 1, 4) & "-" & Mid(aSplit(0), 5, 2) & "-" & Mid(aSplit(0), 7, 2)
@@ -456,7 +459,7 @@ Public Class FrmJugadorSeleccion
         cell.Value = aSplit(2)
         row.Cells.Add(cell)
 
-        sCamposPartido = GetDatosPartidoSeleccion(TxtId.Text, 1)
+        sCamposPartido = GetDatosPartidoSeleccion(idJugador, 1)
         aSplit = Split(sCamposPartido, "#")
         cell = New DataGridViewTextBoxCell()
         cell.Value = Mid(aSplit(0), 1, 4) & "-" & Mid(aSplit(0), 5, 2) & "-" & Mid(aSplit(0), 7, 2)
@@ -519,7 +522,8 @@ Public Class FrmJugadorSeleccion
         Dim MensajeDeConfirmacion As MsgBoxResult
         Dim i As Short
 
-        iRow = DG3.CurrentRow.Index
+        If e.RowIndex < 0 Then Exit Sub
+        iRow = e.RowIndex
 
         ' Clears the highlight left by the previous double-click before marking the new row
         ' yellow.
@@ -569,15 +573,16 @@ Public Class FrmJugadorSeleccion
         Dim i As Short
         Dim idCompeUnico As Integer
 
-        iRow = DG2.CurrentRow.Index
+        If e.RowIndex < 0 Then Exit Sub
+        iRow = e.RowIndex
 
-        If (OldSelRow > -1) Then
+        If (OldSelRowCompe > -1) Then
             clRestore = System.Drawing.Color.White
             For indice = 0 To DG2.Columns.Count - 1
-                DG2.Item(CShort(indice), OldSelRow).Style.BackColor = clRestore
+                DG2.Item(CShort(indice), OldSelRowCompe).Style.BackColor = clRestore
             Next
         End If
-        OldSelRow = iRow
+        OldSelRowCompe = iRow
 
         For indice = 0 To DG2.Columns.Count - 1
             DG2.Item(CShort(indice), iRow).Style.BackColor = System.Drawing.Color.Yellow
@@ -606,7 +611,7 @@ Public Class FrmJugadorSeleccion
             DatosJugadorPorCompeticion(idJugadorSel)
         Else
             For i = 0 To DG2.Columns.Count - 1
-                DG2.Item(CShort(i), OldSelRow).Style.BackColor = System.Drawing.Color.White
+                DG2.Item(CShort(i), OldSelRowCompe).Style.BackColor = System.Drawing.Color.White
             Next
         End If
     End Sub
