@@ -56,7 +56,7 @@ Public Class FrmListas
                 ' left pointing at a list that no longer exists.
                 consulta = "SELECT * FROM Listas_Items WHERE idLista = " & Trim(Lst1.SelectedItem.indice)
                 RS1 = New Recordset
-                RS1.Open(consulta, bdMySQL)
+                RS1.Open(consulta, bdMySQL, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
 
                 While Not RS1.EOF
 
@@ -72,7 +72,7 @@ Public Class FrmListas
 
                 consulta = "SELECT * FROM Listas WHERE idLista = " & Trim(Lst1.SelectedItem.indice)
                 RS1 = New Recordset
-                RS1.Open(consulta, bdMySQL)
+                RS1.Open(consulta, bdMySQL, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
 
                 While Not RS1.EOF
 
@@ -112,10 +112,10 @@ Public Class FrmListas
     Private Sub BtnComp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnComp.Click
 
 
-        If (CbComp.SelectedIndex > -1) Then
+        If (CbComp.SelectedIndex > -1) AndAlso (Lst1.SelectedIndex > -1) Then
 
-            ' Lst1.SelectedItem is set here because Frame3, which holds this button, is only shown
-            ' once a list is selected.
+            ' Lst1.SelectedItem is checked above because Frame3, which holds this button, can stay
+            ' shown after the list box is rebuilt.
             AddListaItem(Lst1.SelectedItem.indice, CbComp.SelectedItem.indice, 1)
 
             ListarCompeticionesLista(Lst2, Lst1.SelectedItem.indice)
