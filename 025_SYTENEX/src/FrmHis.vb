@@ -883,7 +883,8 @@ Public Class FrmHis
         Dim i As Short
 
 
-        iSelect = DG1.CurrentRow.Index
+        If e.RowIndex < 0 Then Exit Sub
+        iSelect = e.RowIndex
 
         ' The bounds check matters after a delete or save shortens DG1, because OldTrayecSel is
         ' not reset by ListarTrayectoriaJugador.
@@ -922,7 +923,8 @@ Public Class FrmHis
         Dim i As Short
 
 
-        iSelect = DG2.CurrentRow.Index
+        If e.RowIndex < 0 Then Exit Sub
+        iSelect = e.RowIndex
 
         ' Only valid because every refill of DG2 resets OldSelRow to -1 before rows are added.
         If OldSelRow > -1 Then

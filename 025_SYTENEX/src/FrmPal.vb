@@ -62,7 +62,8 @@ Public Class FrmPal
     ''' </summary>
     Private Sub DG1_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DG1.CellDoubleClick
         Dim x As Int16
-        x = DG1.CurrentRow.Index
+        If e.RowIndex < 0 Then Exit Sub
+        x = e.RowIndex
 
         Dim Rs As ADODB.Recordset
         Dim sQ As String
@@ -71,12 +72,12 @@ Public Class FrmPal
         R = MsgBox("¿Quieres borrar la fila seleccionada?", MsgBoxStyle.YesNo, "Atención¡")
         If R = MsgBoxResult.Yes Then
             Rs = New ADODB.Recordset
-            ' The filter uses the same four values the grid shows (column 7 type, 5 title, 6
-            ' team), not the year or idPalmares. If a player has the same title with the same team
-            ' in several years, this finds all of them and only the first row returned is deleted,
-            ' while the grid drops the row that was clicked.
+            ' The filter uses the values the grid shows (column 7 type, 5 title, 6 team, 0 year),
+            ' not idPalmares. If a player has the same title with the same team twice in one year,
+            ' only the first row returned is deleted.
             sQ = "SELECT * FROM Palmares_Jugadores WHERE" _
                 & " idTipoProtagonista = " & Trim(Val(DG1.Item(7, x).Value))
+            sQ = sQ & " AND Year = " & Trim(Val(DG1.Item(0, x).Value))
             sQ = sQ & " AND idProtagonista = " & Trim(lNidSel)
             sQ = sQ & " AND idTitulo = " & Trim(Val(DG1.Item(5, x).Value))
             sQ = sQ & " AND idEquipo = " & Trim(Val(DG1.Item(6, x).Value))
@@ -109,9 +110,9 @@ Public Class FrmPal
         DG1.Columns(5).Width = 70
         DG1.Columns(6).HeaderText = "IdEquipo"
         DG1.Columns(6).Width = 70
-        DG1.Columns(6).HeaderText = "IdTipoProta"
+        DG1.Columns(6).HeaderText = "IdEquipo"
         DG1.Columns(6).Width = 70
-        DG1.Columns(7).HeaderText = "IdPalmares"
+        DG1.Columns(7).HeaderText = "IdTipoProta"
         DG1.Columns(7).Width = 70
         DG1.AllowUserToAddRows = False
     End Sub
@@ -182,7 +183,7 @@ Public Class FrmPal
 
             'EXTRA INFO
             dc = New DataGridViewTextBoxCell
-            dc.Value = (Trim(Rs.Fields("ExtraInfo").Value))
+            dc.Value = (Trim(Rs.Fields("ExtraInfo").Value & ""))
             dr.Cells.Add(dc)
 
 
@@ -417,6 +418,7 @@ Public Class FrmPal
         End If
         GroupBox2.Text = ncProtagonista
         PonerCabeceras()
+        Call ListarPalmaresJugador(lNidSel, 6)
         LblFecha.Text = "Datos comprobados a fecha de: " + GetFechaActualizacion(6, idProtagonista, "FechaActualizacionPalmares")
 
     End Sub
@@ -563,7 +565,7 @@ Public Class FrmPal
 
         ' This writes into the DG2 row kept by the last row click. OldSelRow is -1 after a team
         ' reload, before any row is clicked.
-        DG2.Item(5, OldSelRow).Value = sFecha
+        If OldSelRow >= 0 Then DG2.Item(5, OldSelRow).Value = sFecha
         If sFecha <> "" Then
             LblFecha.Text = "Datos comprobados a fecha de: " + GetFechaActualizacion(6, idProtagonista, "FechaActualizacionPalmares")
         Else
