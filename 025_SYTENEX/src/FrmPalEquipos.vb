@@ -393,6 +393,7 @@ Public Class FrmPalEquipos
     Private Sub cbEqu_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cbEqu.SelectedIndexChanged
 
         If bSacarPalmares = True Then
+            iRowPalEQU = -1
             If chkEqu.Checked = True Then Call Sacar_Palmares_Equipos()
         End If
 
@@ -405,6 +406,7 @@ Public Class FrmPalEquipos
         Call CargarAnnos_Lista(lstTemp, 1900, 1, "ASC")
 
         If bSacarPalmares = True Then
+            iRowPalEQU = -1
             If chkTit.Checked = True Then Call Sacar_Palmares_Equipos()
         End If
 
@@ -550,7 +552,10 @@ Public Class FrmPalEquipos
 
     Private Sub cbCom_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cbCom.SelectedIndexChanged
         If bSacarPalmares = True Then
-            If chkCom.Checked = True Then Call Sacar_Palmares_Equipos()
+            If chkCom.Checked = True Then
+                iRowPalEQU = -1
+                Call Sacar_Palmares_Equipos()
+            End If
         End If
     End Sub
 End Class
