@@ -277,7 +277,7 @@ Public Class FrmPalJugadorInd
                 If result = MsgBoxResult.Yes Then
                     Do While rs.EOF = False
                         Dim rsDel As ADODB.Recordset
-                        sSql = "SELECT * FROM Palmares_Protagonistas_Titulos WHERE idProtagonista <> " & Trim(rs.Fields("idProtagonista").Value)
+                        sSql = "SELECT * FROM Palmares_Protagonistas_Titulos WHERE idPalmares = " & Trim(rs.Fields("idPalmares").Value)
                         sSql = sSql & " AND idTitulo = " & Trim(cbTit.SelectedItem.indice)
 
                         rsDel = New ADODB.Recordset
@@ -389,9 +389,9 @@ Public Class FrmPalJugadorInd
 
         Dim iRowSel As Short
 
-        ' The current row is used rather than the clicked cell's row index. A negative index ends
-        ' the handler before anything is coloured or deleted.
-        iRowSel = DG1.CurrentRow.Index
+        ' The clicked cell's row index is used. A negative index (a header) ends the handler
+        ' before anything is coloured or deleted.
+        iRowSel = e.RowIndex
 
         If iRowSel < 0 Then
             Exit Sub
