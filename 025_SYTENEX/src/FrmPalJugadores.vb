@@ -639,6 +639,9 @@ Public Class FrmPalJugadores
         Dim rsTemp As ADODB.Recordset
 
 
+        If cbEqT.SelectedIndex = -1 Then MsgBox("DEBE DE ELEGIR UN EQUIPO", vbExclamation) : Exit Sub
+        If cbTComp.SelectedIndex = -1 Then MsgBox("DEBE DE ELEGIR UNA COMPETICIÓN", vbExclamation) : Exit Sub
+
         SiNo = MsgBox("SE VA A ELIMINAR EL TÍTULO" & Chr(13) & Chr(13) & "¿ ESTÁS SEGURO ?", vbQuestion + vbYesNo)
         If SiNo = vbNo Then Exit Sub
 
@@ -656,11 +659,14 @@ Public Class FrmPalJugadores
 
         If rsTemp.EOF Then
             MsgBox("ERROR NO ENCUENTRA LA COMPETICIÓN / TÍTULO DEL JUGADOR", vbCritical)
+            rsTemp.Close()
+            Exit Sub
         Else
             ' 0 marks "no title"; the entry and its figures stay.
             rsTemp.Fields("idTitulo").Value = 0
             rsTemp.Update()
         End If
+        rsTemp.Close()
 
         dgvPAL.Rows(iRowPalJUG).Cells(2).Value = ""
         dgvPAL.Rows(iRowPalJUG).Cells(14).Value = "-1"
@@ -673,8 +679,9 @@ Public Class FrmPalJugadores
     Private Sub btnEliminar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEliminar.Click
         Dim rsTemp As ADODB.Recordset
 
-        ' Deletion looks up the entry by the filter competition, so one must be selected.
+        ' Deletion is only offered while a filter competition is selected.
         If cbCom.SelectedIndex < 0 Then MsgBox("Hay que elegir un competición", vbCritical) : Exit Sub
+        If cbEqT.SelectedIndex = -1 Then MsgBox("DEBE DE ELEGIR UN EQUIPO", vbExclamation) : Exit Sub
 
         SiNo = MsgBox("SE VA A ELIMINAR LA COMPETICIÓN" & Chr(13) & Chr(13) & "¿ ESTÁS SEGURO ?", vbQuestion + vbYesNo)
         If SiNo = vbNo Then Exit Sub
@@ -684,28 +691,32 @@ Public Class FrmPalJugadores
         sql = sql & "   AND idTipoProtagonista = " & Trim(6)
         sql = sql & "   AND Year = " & Trim(dgvPAL.Rows(iRowPalJUG).Cells(19).Value)
         sql = sql & "   AND idEquipo = " & Trim(cbEqT.SelectedItem.indice)
-        sql = sql & "   AND idCompeUnico = " & Trim(cbCom.SelectedItem.indice)
+        sql = sql & "   AND idCompeUnico = " & Trim(dgvPAL.Rows(iRowPalJUG).Cells(16).Value)
 
         rsTemp = New ADODB.Recordset
         rsTemp.Open(sql, bdMySQL, 2, 3)
 
         If rsTemp.EOF Then
             MsgBox("ERROR NO ENCUENTRA LA COMPETICIÓN / TÍTULO DEL JUGADOR", vbCritical)
+            rsTemp.Close()
+            Exit Sub
         Else
             rsTemp.Fields("idTitulo").Value = 0
             rsTemp.Delete()
         End If
+        rsTemp.Close()
 
         dgvPAL.Rows(iRowPalJUG).Cells(2).Value = ""
         dgvPAL.Rows(iRowPalJUG).Cells(3).Value = ""
         dgvPAL.Rows(iRowPalJUG).Cells(1).Value = ""
 
         Dim i As Short
+        Dim sAnno As String = Trim(dgvPAL.Rows(iRowPalJUG).Cells(19).Value)
         For i = 4 To dgvPAL.ColumnCount - 1
             dgvPAL.Item(i, iRowPalJUG).Value = "-1"
         Next i
 
-        dgvPAL.Item(19, iRowPalJUG).Value = Trim(dgvPAL.Rows(iRowPalJUG).Cells(19).Value)
+        dgvPAL.Item(19, iRowPalJUG).Value = sAnno
 
         Call Limpiar_Campos(True)
 
@@ -828,6 +839,7 @@ Public Class FrmPalJugadores
             End If
 
             rsTemp.Update()
+            rsTemp.Close()
 
             dgvPAL.Rows(iRowPalGrabar).Cells(2).Value = ""
             dgvPAL.Rows(iRowPalGrabar).Cells(14).Value = "-1"
@@ -904,7 +916,7 @@ Public Class FrmPalJugadores
 
 
             Case 3
-                iRowPalGrabar = Me.dgvPAL.CurrentRow.Index
+                iRowPalGrabar = e.RowIndex
                 If iRowPalGrabar < 0 Then Exit Sub
 
                 For iCol = 0 To dgvPAL.Columns.Count - 1
