@@ -109,9 +109,9 @@ Public Class FrmPalTitulos
                 rs.Fields("idEquipo").Value = lstEqu.Items(I).indice
                 rs.Fields("idTitulo").Value = cbTit.SelectedItem.indice
                 rs.Fields("idCompeUnico").Value = CInt(cbCom.SelectedItem.indice)
-                ' Every inserted row takes idEquipoElvitra from the combo's selected team, not from
-                ' the list item being inserted.
-                rs.Fields("idEquipoElvitra").Value = CInt(cbEqu.SelectedItem.indicealfa)
+                ' Every inserted row takes idEquipoElvitra from the combo entry of the list item
+                ' being inserted.
+                rs.Fields("idEquipoElvitra").Value = IdElvitraDeEquipo(CInt(lstEqu.Items(I).indice))
                 rs.Fields("Year").Value = Mid(txtTemp.Text, 1, 4)
                 rs.Fields("ExtraInfo").Value = ""
                 rs.Fields("UsrModif").Value = ""
@@ -121,25 +121,28 @@ Public Class FrmPalTitulos
         rs.Close()
         rs = Nothing
 
-        'Buscamos en qué competicion se juega 
-        idPlantilla = CheckIfPlantillaPuedeSerDefinida(CInt(cbCom.SelectedItem.indice), Mid(txtTemp.Text, 1, 4), CInt(cbEqu.SelectedItem.indice))
-        ' A non-zero result leads to passing the title to that team's squad, but only when the
-        ' squad exists.
-        If idPlantilla <> 0 Then
-            If CheckIfExistePlantilla(idPlantilla, CInt(cbEqu.SelectedItem.indice)) = True Then
-                PonerTituloPlantillaEquipo(CInt(cbCom.SelectedItem.indice), Mid(txtTemp.Text, 1, 4), CInt(cbEqu.SelectedItem.indice), CShort(cbTit.SelectedItem.indice))
+        ' With several winners and no team in the combo there is no single squad to mark.
+        If cbEqu.SelectedIndex >= 0 Then
+            'Buscamos en qué competicion se juega 
+            idPlantilla = CheckIfPlantillaPuedeSerDefinida(CInt(cbCom.SelectedItem.indice), Mid(txtTemp.Text, 1, 4), CInt(cbEqu.SelectedItem.indice))
+            ' A non-zero result leads to passing the title to that team's squad, but only when the
+            ' squad exists.
+            If idPlantilla <> 0 Then
+                If CheckIfExistePlantilla(idPlantilla, CInt(cbEqu.SelectedItem.indice)) = True Then
+                    PonerTituloPlantillaEquipo(CInt(cbCom.SelectedItem.indice), Mid(txtTemp.Text, 1, 4), CInt(cbEqu.SelectedItem.indice), CShort(cbTit.SelectedItem.indice))
+                Else
+                    MsgBox("ATENCIÓN, EL EQUIPO SELECCIONADO NO TIENE PLANTILLA DEFINIDA. SI QUIERES AÑADIR TITULO A LOS JUGADORES, DEFINELA, ELIMINA EL TITULO QUE HAS INTRODUCIDO E INTRODUCELO DE NUEVO.", MsgBoxStyle.Critical, "Atención")
+                End If
             Else
-                MsgBox("ATENCIÓN, EL EQUIPO SELECCIONADO NO TIENE PLANTILLA DEFINIDA. SI QUIERES AÑADIR TITULO A LOS JUGADORES, DEFINELA, ELIMINA EL TITULO QUE HAS INTRODUCIDO E INTRODUCELO DE NUEVO.", MsgBoxStyle.Critical, "Atención")
-            End If
-        Else
-            'Caso de añadir un equipo que no juega en las competiciones del palmares
-            idEquipoSel = cbEqu.SelectedItem.indice
-            idTemporadaSel = Mid(txtTemp.Text, 1, 4)
-            frmEC = New FrmElegirCompe
-            frmEC.ShowDialog()
-            frmEC = Nothing
-            If idCompeSel <> 0 Then
-                PonerTituloPlantillaEquipoDeOtraCompe(idCompeSel, CInt(cbCom.SelectedItem.indice), Mid(txtTemp.Text, 1, 4), CInt(cbEqu.SelectedItem.indice), CShort(cbTit.SelectedItem.indice))
+                'Caso de añadir un equipo que no juega en las competiciones del palmares
+                idEquipoSel = cbEqu.SelectedItem.indice
+                idTemporadaSel = Mid(txtTemp.Text, 1, 4)
+                frmEC = New FrmElegirCompe
+                frmEC.ShowDialog()
+                frmEC = Nothing
+                If idCompeSel <> 0 Then
+                    PonerTituloPlantillaEquipoDeOtraCompe(idCompeSel, CInt(cbCom.SelectedItem.indice), Mid(txtTemp.Text, 1, 4), CInt(cbEqu.SelectedItem.indice), CShort(cbTit.SelectedItem.indice))
+                End If
             End If
         End If
 
@@ -169,6 +172,15 @@ Public Class FrmPalTitulos
         lstEqu.Items.Clear()
 
     End Sub
+    Private Function IdElvitraDeEquipo(ByVal idEquipo As Integer) As Integer
+        Dim J As Integer
+        For J = 0 To cbEqu.Items.Count - 1
+            If CInt(cbEqu.Items(J).indice) = idEquipo Then
+                Return CInt(cbEqu.Items(J).indicealfa)
+            End If
+        Next
+        Return 0
+    End Function
     Private Sub btnXml_Click(ByVal sender As Object, ByVal e As EventArgs)
 
 
