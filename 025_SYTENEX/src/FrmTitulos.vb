@@ -230,6 +230,11 @@ Public Class FrmTitulos
             Exit Sub
         End If
 
+        If cbTem.SelectedIndex < 0 Then
+            MsgBox("DEBE INDICAR LA OPCIÓN DE TEMPORADA", MsgBoxStyle.Exclamation, "")
+            Exit Sub
+        End If
+
         sql = "SELECT * FROM Palmares_Titulos"
         Dim Rs As Recordset
         Rs = New ADODB.Recordset
@@ -304,6 +309,8 @@ Public Class FrmTitulos
         If Not Rs.EOF Then
             MsgBox("YA EXISTE UN TÍTULO CON ESTA DESCRIPCIÓN. ID = " & Trim(Rs.Fields.Item("idTitulo").Value), _
                    MsgBoxStyle.Exclamation, "")
+            Rs.Close()
+            Rs = Nothing
             Exit Function
         End If
 
@@ -316,6 +323,11 @@ Public Class FrmTitulos
 
     Private Sub btnModificar_Click(sender As Object, e As EventArgs) Handles btnModificar.Click
         If Chequear_Datos_Entrada("M") = False Then
+            Exit Sub
+        End If
+
+        If cbTem.SelectedIndex < 0 Then
+            MsgBox("DEBE INDICAR LA OPCIÓN DE TEMPORADA", MsgBoxStyle.Exclamation, "")
             Exit Sub
         End If
 
