@@ -306,6 +306,7 @@ Public Class FrmUtils
         dataGrid.Columns(17).Width = 120
         dataGrid.Columns(6).Visible = False
         dataGrid.Columns(7).Visible = True
+        dataGrid.Columns(7).ReadOnly = True
         dataGrid.Columns(8).Visible = False
         dataGrid.Columns(9).Visible = False
         dataGrid.Columns(10).Visible = False
@@ -420,7 +421,7 @@ Public Class FrmUtils
             dgvpal.Rows.Add()
             dgvpal(0, dgvpal.RowCount - 1).Value = Trim(rsPal.Fields("nbEquipo").Value)
             dgvpal(1, dgvpal.RowCount - 1).Value = Trim(rsPal.Fields("nbJugador").Value)
-            dgvpal(2, dgvpal.RowCount - 1).Value = Trim(rsPal.Fields("JUG.idJugador").Value)
+            dgvpal(2, dgvpal.RowCount - 1).Value = Trim(rsPal.Fields("idJugador").Value)
             rsPal.MoveNext()
         Loop
         rsPal.Close()
