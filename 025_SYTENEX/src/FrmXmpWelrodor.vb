@@ -289,7 +289,7 @@ Public Class FrmXmpWelrodor
                 ChkFchEq.Checked = False
                 ChkFchJg.Checked = False
                 ChkListas.Checked = False
-                CargarCompeticioneWelrodor(Lst1)
+                GetCompeticionesFichas(Lst1)
                 Frame5.Visible = False 'log proceso
                 TxtLog.Clear()
                 btnXml.Enabled = True
@@ -688,6 +688,11 @@ UnidadOnline, DirectorioOnline, sCompeticiones, RegistoLog)    'nueva estructua
         End While
         RsCompe.Close()
         RsCompe = Nothing
+
+        If Listas = "" Then
+            LstC.Items.Clear()
+            Exit Sub
+        End If
 
         sSql = "SELECT DISTINCT(LIT.idItem), COM.nbCompe, COM.idCompe, COM.idCompeUnico, COM.idCompeElvitra  FROM Listas_Items LIT, Competiciones COM"
         sSql = sSql + " WHERE idLista IN (" + Listas + ")"
