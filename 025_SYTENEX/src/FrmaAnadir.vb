@@ -169,7 +169,11 @@ Public Class FrmaAnadir
                 End If
                 ' Minutes off the bench are derived as played minus started. For example, 900
                 ' played and 720 as a starter gives 180.
-                rs("NMS").Value = rs("NMJ").Value - rs("NMT").Value
+                If rs("NMJ").Value = -1 Or rs("NMT").Value = -1 Then
+                    rs("NMS").Value = -1
+                Else
+                    rs("NMS").Value = rs("NMJ").Value - rs("NMT").Value
+                End If
                 rs("NAG").Value = CbNAG.SelectedItem.indice
                 rs("usrModif").Value = sMaquina
                 rs.Update()
