@@ -36,6 +36,7 @@ Module MdlObtenerPalmares
         ' DiscoBase is replaced only after the honours database has been opened. From here on, the
         ' competition files and every BE statistics path are built from Unidad_Servidor.
         DiscoBase = Unidad_Servidor
+        Try
         For CodC As Short = 1000 To 1 Step -1
             'Codigo competicion se pasa en el area de clases
             CodigoCompeticion = CodC
@@ -93,10 +94,10 @@ Module MdlObtenerPalmares
                             Case 0 'Se trata de una competición sin división
                                 WriteLog("Competición sin división: " & Trim(CodigoCompeticion))
                             Case 1 'En este caso sólo analizaremos la liga 1ª división y OK
-                                ' Only first-division leagues with fewer than 99 matchdays are
-                                ' read. The team in position 1 on the last matchday is the
-                                ' champion.
-                                If JornadaMax < 99 Then
+                                ' Only first-division leagues with fewer than 99 matchdays and a
+                                ' row in the competitions table are read. The team in position 1
+                                ' on the last matchday is the champion.
+                                If JornadaMax < 99 AndAlso idUnico <> 0 Then
                                     Dim idEquipo As Integer = GetEquipoFromClasificacionLiga(bdActual, 1, JornadaMax)
                                     ' The title id depends on the competition. Two idUnico values
                                     ' get their own ids, and every other first division records
@@ -176,6 +177,9 @@ Module MdlObtenerPalmares
                 bdActual_2 = Nothing
             End If
         Next
+        Finally
+            bdTodas.Close()
+        End Try
         MsgBox("El proceso ha finalizado", MsgBoxStyle.Information, "Atención")
     End Sub
 
