@@ -69,7 +69,7 @@ Module MdlTrayectoria
         Dim R As Recordset
         Dim sql As String
 
-        sql = "SELECT Division FROM Palmares_Divisiones WHERE idDivision= " & Trim(idDivision)
+        sql = "SELECT nbDivision FROM Palmares_Divisiones WHERE idDivision= " & Trim(idDivision)
         R = New Recordset
         R.Open(sql, bdMySQL)
         If R.EOF = False Then
