@@ -208,13 +208,13 @@ Module Mdl_BasesDatos
     ''' <summary>
     ''' Writes sValue into column sCol of every row of sTabla that meets sCond, or of every row when
     ''' sCond is empty. iType 1 stores the trimmed text. Any other iType stores CInt(sValue), so
-    ''' "12" becomes 12 and text that is not a number throws. Any exception ends the routine with
-    ''' nothing logged, and rows already saved stay changed.
+    ''' "12" becomes 12 and text that is not a number throws. Any exception is written to the log
+    ''' and ends the routine, and rows already saved stay changed.
     ''' </summary>
     Public Sub ActualizarTabla(ByVal sTabla As String, ByVal sCol As String, ByVal sValue As String, ByVal sCond As String, ByVal iType As Short)
+        Dim rs As ADODB.Recordset = Nothing
         Try
             Dim sql As String
-            Dim rs As ADODB.Recordset
             ' sCol, sTabla and sCond go into the SQL text as given. Only the first selected column
             ' is written.
             sql = "SELECT " & sCol & " FROM " & sTabla
@@ -239,7 +239,8 @@ Module Mdl_BasesDatos
 
             rs = Nothing
         Catch ex As Exception
-
+            Mdl_Comunes.WriteLog("Error, ActualizarTabla, err: " & ex.ToString)
+            If rs IsNot Nothing AndAlso rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
         End Try
 
     End Sub
