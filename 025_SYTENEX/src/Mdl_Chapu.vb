@@ -82,7 +82,7 @@ Module Mdl_Chapu
                     End If
                 Else
                     'aumento al acumular
-                    rsJuga.Fields("NPJ").Value = rsJuga.Fields("NPJ").Value + dif
+                    rsJuga.Fields("NPJ").Value = If(rsJuga.Fields("NPJ").Value = -1, 0, rsJuga.Fields("NPJ").Value) + dif
                 End If
                 ' When a row already exists, dif is added even when negative, so NPJ can go down.
                 ' If several rows match, only the first one read is changed.
