@@ -233,14 +233,17 @@ Module Mdl_Comunes
     ''' </summary>
     Public Sub WriteLog(ByVal Texto As String)
         Dim sHora As Object
+        Dim bAbierto As Boolean = False
 
         Try
             sHora = TimeOfDay
             FileOpen(1, FicheroLogGeneral, OpenMode.Append)
+            bAbierto = True
             PrintLine(1, Trim(sHora) & " " & Texto)
             FileClose(1)
 
         Catch GenExcep As Exception
+            If bAbierto Then FileClose(1)
             MsgBox(GenExcep.ToString, MsgBoxStyle.Critical, "Atención")
         End Try
     End Sub
@@ -397,10 +400,10 @@ Module Mdl_Comunes
             strOMO.OMO_User = Trim(xmlNodeList2.Item(iPos).SelectSingleNode("@USER").Value)
             strOMO.OMO_Password = Trim(xmlNodeList2.Item(iPos).SelectSingleNode("@PWD").Value)
 
-            strOMO.OMO_COMPE = "/competition.php?competition=CCC&amp;season_id=SSSS&amp;feed_type=TT&amp;user=OMO_USER&amp;psw=OMO_PASSWORD"
-            strOMO.OMO_PARTIDO = "/?game_id=GGG&amp;feed_type=TT&amp;user=OMO_USER&amp;psw=OMO_PASSWORD"
-            strOMO.OMO_EQUIPO = "/team_competition.php?season_id=SSSS&amp;team_id=EE&amp;competition=CCC&amp;feed_type=TT&amp;user=OMO_USER&amp;psw=OMO_PASSWORD"
-            strOMO.OMO_IDIOMA = "/?game_id=GGG&amp;feed_type=F13&amp;language=LL&amp;user=OMO_USER&amp;psw=OMO_PASSWORD"
+            strOMO.OMO_COMPE = "/competition.php?competition=CCC&season_id=SSSS&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
+            strOMO.OMO_PARTIDO = "/?game_id=GGG&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
+            strOMO.OMO_EQUIPO = "/team_competition.php?season_id=SSSS&team_id=EE&competition=CCC&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
+            strOMO.OMO_IDIOMA = "/?game_id=GGG&feed_type=F13&language=LL&user=OMO_USER&psw=OMO_PASSWORD"
 
             ' Child entries whose ID is COM, PAR, EQU or LAN replace the default URIs above, and
             ' other IDs are ignored. OMO_TEAM_GAME has no default and is set only by a TGA child.
