@@ -85,10 +85,14 @@ Module Mdl_Correo
         smtp.Credentials = New System.Net.NetworkCredential(param_Correo.sUsuario, param_Correo.sPassword)
         smtp.EnableSsl = True
 
-        ' Send errors are swallowed, so the caller gets no sign that the mail failed.
+        ' Send errors are logged but not raised, so the caller gets no sign that the mail failed.
         Try
             smtp.Send(oMensaje)
         Catch ex As Exception
+            WriteLog("Error, Enviar_Correo2, err: " & ex.ToString)
+        Finally
+            smtp.Dispose()
+            oMensaje.Dispose()
         End Try
     End Sub
 End Module
