@@ -466,6 +466,7 @@ Module Mdl_EstadisticasTemporada
 
         FileOpen(13, szFile, OpenMode.Output)
 
+        Try
         sDato = "idJugador" & vbTab & "Nombre" & vbTab & "NombreCompleto" & vbTab & "Fecha Actualización"
         PrintLine(13, sDato)
 
@@ -494,12 +495,14 @@ Module Mdl_EstadisticasTemporada
             rst = Nothing
 
             rstEq.MoveNext()
-            PrintLine(13, sDato)
+            If sDato <> "" Then PrintLine(13, sDato)
         End While
         rstEq.Close()
         rstEq = Nothing
 
+        Finally
         FileClose(13)
+        End Try
 
     End Sub
     ''' <summary>
@@ -594,6 +597,8 @@ Module Mdl_EstadisticasTemporada
             Else
                 GetDemarcacion = 3
             End If
+            rstJug.Close()
+            rstJug = Nothing
 
 
         Catch ex As Exception
