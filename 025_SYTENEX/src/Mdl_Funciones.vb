@@ -87,7 +87,7 @@ Module Mdl_Funciones
         rs = New ADODB.Recordset
         rs.Open(sql, bdMySQL)
         Do While Not rs.EOF
-            cbC.Items.Add(New ELista(Trim(rs.Fields("nbEquipo").Value), rs.Fields("idEquipo").Value, Trim(rs.Fields("idTipoEquipo").Value)))
+            cbC.Items.Add(New ELista(Trim(rs.Fields("nbEquipo").Value.ToString), rs.Fields("idEquipo").Value, Trim(rs.Fields("idTipoEquipo").Value.ToString)))
             rs.MoveNext()
         Loop
         rs.Close()
@@ -1281,6 +1281,11 @@ Module Mdl_Funciones
         rs.Close()
         rs = Nothing
 
+        If sListas = "" Then
+            cb.Items.Clear()
+            Exit Sub
+        End If
+
         ' DISTINCT applies to the whole selected row; the parentheses do not limit it to idItem. A
         ' competition listed in several type 3 lists therefore still yields one row.
         sSql = "SELECT DISTINCT(LIT.idItem), COM.nbCompe, COM.idCompe, COM.idCompeUnico, COM.idCompeElvitra  FROM Listas_Items LIT, Competiciones COM"
@@ -1417,6 +1422,11 @@ Module Mdl_Funciones
         rs1.Close()
         rs1 = Nothing
 
+        If sListas = "" Then
+            GetListaCompeticionesFichas = ""
+            Exit Function
+        End If
+
         'obtengo las competiciones implicadas
         sSql = "SELECT DISTINCT(LIT.idItem), COM.nbCompe, COM.idCompe, COM.idCompeUnico, COM.idCompeElvitra  FROM Listas_Items LIT, Competiciones COM"
         sSql = sSql & " WHERE idLista IN (" & sListas & ")"
@@ -1478,6 +1488,7 @@ Module Mdl_Funciones
 
         'Obtengo las competiciones que hay que mirar
         sListaCompeticionesFichas = GetListaCompeticionesFichas()
+        If sListaCompeticionesFichas = "" Then Exit Sub
 
         'Obtengo una lista de quipos, uno por cada competicion de la lista
         sql = "SELECT DISTINCT(EQT.idEquipo), EQT.idCompe, EQU.nbEquipo FROM EquiposTemporadas EQT, Equipos EQU"
