@@ -35,7 +35,7 @@ Module Mdl_ImportarDatosEquipos_S7
             Exit Sub
         End Try
 
-        ' Any failure in here ends the import silently. Titles saved before the failure stay in
+        ' Any failure in here ends the import with a logged message. Titles saved before the failure stay in
         ' the table.
         Try
 
@@ -55,7 +55,7 @@ Module Mdl_ImportarDatosEquipos_S7
             ' Only the first Team node is loaded.
             szIdEquipo = Trim(XmlEvents.Item(0).SelectSingleNode("@uID").Value)
             ' The first character of the uID is dropped, so "t186" gives 186. A non-numeric rest
-            ' throws, and the outer Catch ends the import without a message.
+            ' throws, and the outer Catch ends the import with a message.
             idEquipo = Mid(szIdEquipo, 2)
 
             'Cargamos los titulos y copas
@@ -87,7 +87,9 @@ Module Mdl_ImportarDatosEquipos_S7
             End Try
 
         Catch ex As Exception
-
+            szError = "Error importando el archivo: " & szFile & ". Err: " & ex.ToString
+            WriteLog("Error, CargarDatosEquipos, Err: " & ex.ToString)
+            MsgBox(szError, MsgBoxStyle.Critical, "Atención")
         End Try
 
         XmlFileEv = Nothing
@@ -135,8 +137,8 @@ Module Mdl_ImportarDatosEquipos_S7
 
             For i = 0 To NumTitulos - 1
 
-                ' If @season, @id or @name is missing, this Catch is silent. The lookup and insert
-                ' below still run with the -1 or blank defaults set above.
+                ' If @season, @id or @name is missing, this Catch logs the error. Without season or
+                ' id the title is skipped.
                 Try
 
                     'Comprobamos si existe el Titulo en la tabla. Si no existe insertamos nuevo registro.
@@ -183,7 +185,10 @@ Module Mdl_ImportarDatosEquipos_S7
                     Extrainfo = Trim(XmlEvtsHNr.Item(i).SelectSingleNode("@name").Value)
 
                 Catch ex As Exception
-
+                    WriteLog("Error, CargarPalmaresEquipo, Titulo: " & Trim(i) & ", Err: " & ex.ToString)
+                    ' Without a season or a competition id there is no title to store; a missing
+                    ' name only leaves ExtraInfo blank, as manual titles have it.
+                    If YearTitulo = -1 Or idCompeElvitra = -1 Then Continue For
                 End Try
 
                 'Obtener datos del equipo y del Titulo
@@ -217,6 +222,9 @@ Module Mdl_ImportarDatosEquipos_S7
                     rs.Update()
 
                 End If
+
+                rs.Close()
+                rs = Nothing
 
             Next 'Titulos
 
