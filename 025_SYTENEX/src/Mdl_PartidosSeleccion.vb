@@ -382,8 +382,6 @@ Salir:
         regCal.Fields("FechaUTC").Value = ""
         regCal.Fields("GsDirecto").Value = 0
         regCal.Fields("idDeporte").Value = 1
-        regCal.Fields("PaisLoc").Value = " "
-        regCal.Fields("PaisViS").Value = " "
         regCal.Fields("Orden").Value = 0
         ' Zeroes ResL1..ResL9 and ResV1..ResV9; xpos is reused as the counter here.
         For xpos = 1 To 9
@@ -402,6 +400,8 @@ Salir:
         regCal = Nothing
         regPar.Close()
         regPar = Nothing
+        bdPar.Close()
+        bdPar = Nothing
     End Sub
     Function GetIdPAR(ByVal bdComp As ADODB.Connection) As Integer
         Dim regMax As ADODB.Recordset
@@ -666,6 +666,8 @@ Salir:
 
                 regJug.MoveNext()
             Loop
+            regJug.Close()
+            regJug = Nothing
             reg.MoveNext()
         Loop
         reg.Close()
@@ -810,9 +812,12 @@ Salir:
                         regJug = Nothing
                         regTemp.MoveNext()
                     Loop
-
+                    regTemp.Close()
+                    regTemp = Nothing
                 End If
             End If
+            regSum.Close()
+            regSum = Nothing
             reg.MoveNext()
         Loop
         reg.Close()
@@ -877,6 +882,8 @@ Salir:
 
                 regJug.MoveNext()
             Loop
+            regJug.Close()
+            regJug = Nothing
             reg.MoveNext()
         Loop
         reg.Close()
