@@ -206,9 +206,9 @@ Module Mdl_Plantillas
             oRs.Close()
             oRs = Nothing
 
-            ' Backslashes are doubled and single quotes dropped, so the name can sit inside the
+            ' Backslashes and single quotes are doubled, so the name can sit inside the
             ' quoted SQL literal.
-            Dim sca = Replace(Replace(sname, "\", "\\"), "'", "")
+            Dim sca = Replace(Replace(sname, "\", "\\"), "'", "''")
             '1- Comprobar si existe (Por Nombre) 
             sConsulta = "SELECT * FROM Entrenadores WHERE uCase(ncEntrenador) LIKE '" & UCase(sca) & "'"
             sConsulta = sConsulta & " OR uCase(nbEntrenador) LIKE '" & UCase(sca) & "'"
@@ -501,6 +501,7 @@ Module Mdl_Plantillas
                 ' Reset for each player, so a player with no caps stat is skipped below rather
                 ' than inheriting the previous player's value.
                 NPJ_F40 = "0"
+                NGF_F40 = "0"
 
                 For j = 0 To XmlMan.Count - 1
                     stipo = Trim(XmlMan.Item(j).SelectSingleNode("@Type").Value)
@@ -525,9 +526,9 @@ Module Mdl_Plantillas
                     End Select
                 Next j
 
-                ' A caps value of "0", or none at all, skips the player with no database access.
-                ' The check is a string comparison.
-                If NPJ_F40 = "0" Then GoTo sigo
+                ' A caps value of "0", a non-numeric one, or none at all, skips the player with no
+                ' database access.
+                If NPJ_F40 = "0" OrElse Not IsNumeric(NPJ_F40) Then GoTo sigo
                 'comparar  NPJ y NGF de la base de datos y los F40
 
                 'obtener el idequipo y jugador_global:
@@ -544,7 +545,7 @@ Module Mdl_Plantillas
                 npj_Compe = GetDatosCompeGenerica(idJugadorGs, idEquipoSeleccion, "NPJ") ' los especificos de  cada competicion Elvitra
                 ngf_Compe = GetDatosCompeGenerica(idJugadorGs, idEquipoSeleccion, "NGF")
 
-                If npj_gs <> CInt(NPJ_F40) Then
+                If npj_gs < CInt(NPJ_F40) Then
 
                     ' The written value is the feed caps minus the caps held outside npj_Compe.
                     ' Example: feed 50, total 45, npj_Compe 10 gives 50 - (45 - 10) = 15. Nothing
@@ -625,7 +626,7 @@ sigo:
 
             XmlEvents = Nothing
         Catch ex As Exception
-
+            WriteLog("Error, ActualizarInternacionalidadesDesdeF40, Jugador: " & sidJugadorElvitra & ", Err: " & ex.ToString)
         End Try
     End Sub
 
