@@ -69,6 +69,7 @@ Module Mdl_Xml
         ' OpenWrite does not truncate an existing file, so the delete above is what keeps a
         ' shorter new file from ending with leftover bytes of the old one.
         myStream = System.IO.File.OpenWrite(sFile)
+        Try
 
         sw = New StreamWriter(myStream, System.Text.Encoding.UTF8)
 
@@ -194,8 +195,6 @@ Module Mdl_Xml
                 rsAux.MoveNext()
 
             Loop
-            rsAux.Close()
-            rsAux = Nothing
 
             ' These closing tags are written only when at least one row was read, so an empty
             ' result leaves an empty EQUIPOS element.
@@ -206,6 +205,8 @@ Module Mdl_Xml
             sw.WriteLine(sLinea)
 
         End If
+        rsAux.Close()
+        rsAux = Nothing
 
         sLinea = vbTab & "</EQUIPOS>"
         sw.WriteLine(sLinea)
@@ -240,6 +241,8 @@ Module Mdl_Xml
             rsAux.MoveNext()
 
         Loop
+        rsAux.Close()
+        rsAux = Nothing
 
         sLinea = vbTab & "</TITULOS>"
         sw.WriteLine(sLinea)
@@ -253,6 +256,10 @@ Module Mdl_Xml
         sw = Nothing
 
         myStream.Close()
+        Finally
+            If sw IsNot Nothing Then sw.Close()
+            myStream.Close()
+        End Try
 
         FileCopy(sFile, "c:\Drasara\OnLine\" & sFicheroEsquema)
 
