@@ -181,7 +181,7 @@ Public Class frmMenu
     End Sub
 
     Private Sub Button8_Click(sender As Object, e As EventArgs) Handles Button8.Click
-        CalcularPuntosJornadaAPartirClfGeneral(73350, 2)
+        '' CalcularPuntosJornadaAPartirClfGeneral(73350, 2)
 
         iProcedencia = 102
         frmPAR = New frmResultados_RES
