@@ -571,7 +571,7 @@ buscaErrores:
                         If intentos > 10 Then
                             ExitSalvado = True
                         End If
-
+                        Continue Do
                     End Try
                     If ExitSalvado = False Then
 
@@ -621,8 +621,8 @@ buscaErrores:
                         Catch ex As Exception
                             MyCommand2 = Nothing
                             WriteLog("sql = " & Trim(strSql) & ", Err: " & ex.ToString)
-                            ' A failed UPDATE or INSERT is only logged. It is not retried and no
-                            ' message is shown.
+                            ' A failed UPDATE or INSERT is logged and shown. It is not retried.
+                            MsgBox("Error salvando el partido en la base central. Toda la info. esta se ha guardado en local pero no en la base de datos Central. Error: " & ex.ToString, MsgBoxStyle.Critical, "Atención")
                             Exit Function
                         End Try
                         ExitSalvado = True
