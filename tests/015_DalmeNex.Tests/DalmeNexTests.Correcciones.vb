@@ -19,4 +19,19 @@ Partial Public Class DalmeNexTests
         DeshacerCambio(jugada, 32001)
         Assert.Equal(antes, cambios.Select(abiertos).Length)
     End Sub
+
+    <Fact>
+    Public Sub Configuracion_aplica_el_idioma_del_fichero()
+        Dim antes = {CInt(Idioma), TipoEnvio, TipoNarracion, GarbetoFormat, ElvitraFormat}, narracion = IdiomaNarracion
+        Dim cnf = IO.Path.Combine(IO.Path.GetTempPath(), "GSP_CNF_idioma.Xml")
+        IO.File.WriteAllText(cnf, IO.File.ReadAllText(IO.Path.Combine(Config, "GSP_CNF_00001.Xml")).Replace("<IDIOMA>0</IDIOMA>", "<IDIOMA>1</IDIOMA>"))
+        Try
+            CogerParametrosConfiguracion(cnf)
+            Assert.Equal(1S, Idioma)
+        Finally
+            Idioma = antes(0) : TipoEnvio = antes(1) : TipoNarracion = antes(2) : GarbetoFormat = antes(3) : ElvitraFormat = antes(4)
+            IdiomaNarracion = narracion
+            IO.File.Delete(cnf)
+        End Try
+    End Sub
 End Class

@@ -141,6 +141,42 @@ Public Class MantenimientoTests
             End Sub)
     End Sub
 
+    ''' <summary>A composite gets the services of its channels; the last channel of the grid is deleted and the fields cleared.</summary>
+    <Fact>
+    Public Sub Televisiones_compuesta_con_servicios_y_baja_de_la_ultima()
+        Dim menu = Recargar()
+        Try
+            EnDialogo(Of frmTelevisiones)(menu.btnTelevisiones,
+                Sub(mdi)
+                    Dim tv = CType(mdi.MdiChildren(0), frmTelevisiones_MNTO)
+                    tv.txtDes.Text = "Zona 018" : tv.txtCor.Text = "Z18" : Elegir(tv.cbCat, 1) : Elegir(tv.cbTipo, 2)
+                    Clic(tv.dgvTVcom, Fila(tv.dgvTVcom, 1, 18001)) : tv.btnMas.PerformClick()
+                    Clic(tv.dgvTVcom, Fila(tv.dgvTVcom, 1, 18002)) : tv.btnMas.PerformClick()
+                    Assert.Contains("AÑADIDA", Responder(Sub() tv.btnAceptar.PerformClick()))
+                    Assert.Equal(",M06,", Valor("SELECT Servicios FROM Televisiones WHERE nbTV = 'Zona 018'"))
+                    Dim ultima = Fila(tv.dgvTV, 0, "Zona 018")
+                    Assert.Equal(tv.dgvTV.RowCount - 1, ultima)
+                    Clic(tv.dgvTV, ultima)
+                    Assert.Contains("ELIMINADA", Responder(Sub() tv.btnEliminar.PerformClick()))
+                    Assert.Equal("", tv.txtDes.Text)
+                End Sub)
+        Finally
+            Sql("DELETE FROM Televisiones WHERE nbTV = 'Zona 018'")
+        End Try
+    End Sub
+
+    ''' <summary>Copying services to the same client with the destination competition cleared asks for it.</summary>
+    <Fact>
+    Public Sub Servicios_copiar_al_mismo_cliente_sin_competicion_avisa()
+        Dim menu = Recargar()
+        EnDialogo(Of frmServicios)(menu.btnServicios,
+            Sub(ser) EnDialogo(Of frmServicios_UTIL)(ser.btnCopiarServicios,
+                Sub(u)
+                    Elegir(u.cbCli, 18001) : Elegir(u.cbCliNew, 18001) : u.cbComNew.SelectedIndex = -1
+                    Assert.Contains("COMPETICIÓN DESTINO", Responder(Sub() u.btnCopiarServicios.PerformClick()))
+                End Sub))
+    End Sub
+
     ''' <summary>Client services (frmServicios_UTIL from frmServicios): copy to another client (32), delete them
     ''' all (31), give a product to every competition of the client (33).</summary>
     <Fact>

@@ -125,4 +125,47 @@ Public Class RankingsTests
         Assert.Contains(Mensajes, Function(m) m.Contains("FICHEROS GENERADOS EN  c:\Drasara\Online\"))
     End Sub
 
+    ''' <summary>The columns shown follow what is picked: none left from football on a sport without catalogue, and a saved column with no catalogue row reads back.</summary>
+    <Fact>
+    Public Sub Columnas_de_lo_que_se_elige()
+        Dim frm = Recargar()
+        Nueva(frm, "TEST 20 ORDEN", "DCFX", 2)
+        Assert.Equal(6, frm.cb_OrderBy.Items.Count)
+        Elegir(frm.cb_idDeporte, 3)
+        Nueva(frm, "TEST 20 ORDEN", "DCFX", 2)
+        Assert.Equal(0, frm.dgvCampos.RowCount)
+        Assert.Equal(0, frm.cb_OrderBy.Items.Count)
+
+        Sql("INSERT INTO ClasificacionesXml (idTabla, nbTabla, siglasProducto, NumeroItems, idProtagonista, idTipoOrden, OrderBy, idDeporte) VALUES (20901, 'TEST 20 SIN CATALOGO', 'DCF', 0, 2, 0, '', 1)")
+        Sql("INSERT INTO ClasificacionesXmlDetalle (idTabla, idDetalle, Columna, SeccionXml, chkFlow) VALUES (20901, 1, 'C099', 'OTR', 0)")
+        Elegir(frm.cb_idDeporte, 1)
+        Clic(frm.dgvTablas, 0, Fila(frm.dgvTablas, "nbTabla", "TEST 20 SIN CATALOGO"))
+        Assert.Equal(1, frm.dgvCamposSEL.RowCount)
+        Assert.Equal("C099", frm.dgvCamposSEL(3, 0).Value)
+        Assert.Equal(3, frm.dgvCampos.RowCount)
+        Recargar()
+    End Sub
+
+    ''' <summary>Lists reloaded in the dialogs: teams already chosen stay out after a change of division, and a competition clicked again comes with its tables ticked.</summary>
+    <Fact>
+    Public Sub Listas_recargadas_en_los_dialogos()
+        Dim frm = Recargar()
+        Nueva(frm, "TEST 20 DIVISION", "DCF", 9, "C001")
+        EnDialogo(Of frmItems)(Sub() frm.btnEquipos.PerformClick(),
+                               Sub(f)
+                                   Elegir(f.cb_Division, 20001)
+                                   Marcar(f.lstItems, 20002)
+                                   Elegir(f.cb_Division, 18001)
+                                   Elegir(f.cb_Division, 20001)
+                                   Assert.Equal(1, f.lstItemsSEL.Items.Count)
+                                   Assert.DoesNotContain(f.lstItems.Items.Cast(Of Object), Function(i) i.indice2 = 20002)
+                               End Sub)
+        EnDialogo(Of frmXml)(Sub() frm.btnXml.PerformClick(),
+                             Sub(f)
+                                 Clic(f.dgvCom, 0, Fila(f.dgvCom, "idCompe", 20001))
+                                 Clic(f.dgvCom, 0, Fila(f.dgvCom, "idCompe", 20001))
+                                 Assert.Equal(True, f.dgvTablas.Item("chkCom", Fila(f.dgvTablas, "idTabla", 20001)).Value)
+                             End Sub)
+    End Sub
+
 End Class

@@ -226,6 +226,67 @@ Public Class AlineacionesTests
                 Sub(cal) Assert.Contains("RESULTADO DE LOS CUARTOS", Responder_A(Sub() Clic(cal.dgvPartidos, 4, 1, True))))
     End Sub
 
+    ''' <summary>A match whose two teams are saved: picking the competition again keeps its two teams, and the message lists the match files and the ranking.</summary>
+    <Fact>
+    Public Sub Partido_con_los_dos_equipos_grabados()
+        Recargar()
+        Sql("INSERT INTO Estadisticas_OD_Jugadores_Partidos (idCompe, idCal, idEquipo, idJugador, C019) VALUES (2101, 1, 2102, 210201, 75)")
+        Partido(Sub(est)
+                    est.cbCom.SelectedIndex = If(est.cbCom.SelectedIndex = 0, 1, 0)
+                    Elegir(est.cbCom, 2101)
+                    Assert.Equal(2, est.cbEqu.Items.Count)
+                    Elegir(est.cbTrans, 21)
+                    Elegir(est.cbEqu, 2101)
+                    Pegar(est, MADRID)
+                    est.btnComprobar.PerformClick()
+                    Dim msg = Responder_A(Sub() est.btnGrabarGenerar.PerformClick())
+                    Assert.Contains("PB3 generado", msg)
+                    Assert.Contains("DCF y OCF generados", msg)
+                End Sub)
+    End Sub
+
+    ''' <summary>Handball: a goalkeeper clicked before a team is chosen asks for the team, and a failed recheck takes saving away again.</summary>
+    <Fact>
+    Public Sub Balonmano_sin_equipo_y_comprobacion_que_falla()
+        Recargar()
+        EnDialogo(Of frmEstadisticas_BM)(Sub() Menu().btnAcumuladasBM.PerformClick(),
+            Sub(est)
+                Assert.Contains("DEBES DE ELEGIR UN EQUIPO", Responder_A(Sub() Clic(est.dgvEST_POR, 2, 0)))
+                Elegir(est.cbCom, 2102)
+                Elegir(est.cbEqu, 2103)
+                Elegir(est.cbTrans, 21)
+                est.btnCargar.PerformClick()
+                For Each c In {(est.dgvEST, 1), (est.dgvEST_EQU, 0)}
+                    c.Item1.Item(3, c.Item2).Value = "10" : c.Item1.Item(4, c.Item2).Value = "6" : c.Item1.Item(5, c.Item2).Value = "4" : c.Item1.Item(7, c.Item2).Value = "2"
+                Next
+                est.btnComprobar.PerformClick()
+                Assert.True(est.btnGrabar.Enabled, String.Join(" | ", Mensajes))
+                est.dgvEST.Item(4, 1).Value = "7"
+                Assert.Contains("LOS GOLES DE LOS JUGADORES EN ROJO", Responder_A(Sub() est.btnComprobar.PerformClick()))
+                Assert.False(est.btnGrabar.Enabled)
+            End Sub)
+    End Sub
+
+    ''' <summary>Web columns: basketball leaves the goalkeeper groups off, and a column number that is not a number is pointed out and nothing saved.</summary>
+    <Fact>
+    Public Sub Configuracion_con_datos_que_no_valen()
+        Recargar()
+        EnDialogo(Of frmConfig)(Sub() Menu().btnConfig.PerformClick(),
+            Sub(cfg)
+                Elegir(cfg.cb_idDeporte, 4)
+                Elegir(cfg.cb_idDeporte, 3)
+                Assert.False(cfg.GroupBox_21.Enabled)
+                Elegir(cfg.cb_idCompeWeb, 2101)
+                EnDialogo(Of frmConfig_Columnas)(Sub() cfg.btnColumnas.PerformClick(),
+                    Sub(col)
+                        Elegir(col.cb_idTipoEstadisticas, 2)
+                        col.dgvCFG.Item(0, 0).Value = "x"
+                        Assert.Contains("LA COLUMNA NRO DEBE SER UN NÚMERO", Responder_A(Sub() col.btnActualizar.PerformClick()))
+                    End Sub)
+            End Sub)
+        Assert.Equal(8L, Valor("SELECT COUNT(*) FROM Fichas_OD_Estadisticas_W WHERE idColumnasWeb = 2101 AND idTipoEstadisticas = 2 AND idEstado = 0"))
+    End Sub
+
     ''' <summary>Runs accion and gives back the texts of the message boxes it opened.</summary>
     Private Shared Function Responder_A(accion As Action) As String
         Dim n = Mensajes.Count
