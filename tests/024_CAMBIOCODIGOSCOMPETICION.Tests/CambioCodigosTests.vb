@@ -125,6 +125,22 @@ Public Class CambioCodigosTests
     End Sub
 
     <Fact>
+    Public Sub LaCopiaPorGruposGuardaLaUltimaClasificacionYVuelveAMostrarLaCopiaSuelta()
+        Principal()
+        Dim frm As New FrmMtnBd
+        frm.Show()
+        frm.BtnCopiaGrupos.PerformClick()
+        frm.CbDep.SelectedItem = frm.CbDep.Items.Cast(Of addLista)().First(Function(d) d.Indice = 94)
+        frm.TxtTemporada.Text = "2023"
+        Responder(Sub() frm.BtnEjecutar.PerformClick())
+        Assert.Equal(0L, Valor("SELECT COUNT(*) FROM Calendario WHERE idCompe = 94007"))
+        'la fase y la jornada que se guardan se leen del calendario antes de borrarlo
+        Assert.Equal(2L, Valor("SELECT COUNT(*) FROM Clasificacion WHERE idCompe = 94007 AND CodFase = 3"))
+        Assert.True(frm.BtnCopia.Visible)
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub CreaElCuadroDeEliminatoriasDeUnaCompeticion()
         Principal()
         Dim frm As New frmCuadros
