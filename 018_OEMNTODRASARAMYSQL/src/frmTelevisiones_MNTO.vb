@@ -1,6 +1,5 @@
 Public Class frmTelevisiones_MNTO
 
-    Private bGrabado As Boolean
     Private bErrorServicios As Boolean
 
     Private Sub frmTelevisiones_MNTO_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -80,8 +79,7 @@ Public Class frmTelevisiones_MNTO
         If Chequear_Campos() = False Then Exit Sub
 
         'guardamos la clase
-        Call Grabar_Television("M")
-        If Not bGrabado Then Exit Sub
+        If Not Grabar_Television("M") Then Exit Sub
 
         MsgBox("TELEVISIÓN MODIFICADA", MsgBoxStyle.Information, "")
 
@@ -89,7 +87,7 @@ Public Class frmTelevisiones_MNTO
 
     End Sub
 
-    Public Sub Grabar_Television(sMovimiento As String)
+    Public Function Grabar_Television(sMovimiento As String) As Boolean
         Dim intID As Integer
         Dim sSql As String
         Dim tbTVtmp As DataTable
@@ -97,7 +95,6 @@ Public Class frmTelevisiones_MNTO
         Dim lstParam As New List(Of String)
 
         sServicios = ""
-        bGrabado = False
         bErrorServicios = False
 
         Select Case sMovimiento
@@ -122,7 +119,7 @@ Public Class frmTelevisiones_MNTO
             da = Nothing
         Catch ex As Exception
             MsgBox(", sqltmp = " & sSql & ". Err: " & ex.ToString)
-            Exit Sub
+            Exit Function
         End Try
 
         ' Update or insert is decided by whether the row exists, not by sMovimiento. In "A" mode
@@ -202,7 +199,7 @@ Public Class frmTelevisiones_MNTO
             sSql = sSql & ")"
         End If
 
-        If bErrorServicios Then Exit Sub
+        If bErrorServicios Then Exit Function
 
         Dim odbCmd As Odbc.OdbcCommand = Nothing
         Try
@@ -213,18 +210,18 @@ Public Class frmTelevisiones_MNTO
                 odbCmd.Parameters.AddWithValue("?", sParam)
             Next
             odbCmd.ExecuteNonQuery()
-            bGrabado = True
             odbCmd = Nothing
         Catch ex As Exception
             MsgBox("sql = " & Trim(sSql) & ", Err: " & ex.ToString)
-            Exit Sub
+            Exit Function
         End Try
         tbTVtmp = Nothing
 
         ' dgvTV is reloaded so an added or renamed channel appears.
         Modulos_TV.Sacar_Televisiones_DataGrid(dgvTV, 0, 1, 0)
 
-    End Sub
+        Return True
+    End Function
 
     Private Sub btnCancelar_Click(sender As Object, e As EventArgs) Handles btnCancelar.Click
         Call Limpiar_Campos()
@@ -235,8 +232,7 @@ Public Class frmTelevisiones_MNTO
         If Chequear_Campos() = False Then Exit Sub
 
         'guardamos la clase
-        Call Grabar_Television("A")
-        If Not bGrabado Then Exit Sub
+        If Not Grabar_Television("A") Then Exit Sub
 
         MsgBox("TELEVISIÓN AÑADIDA", MsgBoxStyle.Information, "")
 

@@ -375,21 +375,18 @@ Public Class frmConfig_Columnas
     ''' </summary>
     Private Sub btnActualizar_Click(sender As Object, e As EventArgs) Handles btnActualizar.Click
         If Chequear_Datos_Datagrid(dgvCFG) Then
-            Call Grabar_Configuracion_Columnas(dgvCFG)
-            If grabacionCompleta Then
+            If Grabar_Configuracion_Columnas(dgvCFG) Then
                 Sacar_Configuracion_Estadisticas_W(dgvCFG, cb_idTipoEstadisticas.SelectedItem.indice, cb_idTipoJugador.SelectedItem.indice)
             End If
         End If
     End Sub
-    Private grabacionCompleta As Boolean = False
-    Public Sub Grabar_Configuracion_Columnas(ByVal dgv As DataGridView)
+    Public Function Grabar_Configuracion_Columnas(ByVal dgv As DataGridView) As Boolean
         Dim sql As String
         Dim campo_bbdd As String
         Dim id As Int16
         Dim tablaTmp As DataTable
         Dim rw As Int16
         Dim valores As New List(Of Object)
-        grabacionCompleta = False
 
         ' Saving happens in three steps, and the order matters. First, every stored row of this
         ' configuration is marked with idEstado 999. Next, each grid row is updated or inserted
@@ -410,7 +407,7 @@ Public Class frmConfig_Columnas
             End Using
         Catch ex As Exception
             MsgBox("sql = " & Trim(sql) & ", Err: " & ex.ToString)
-            Exit Sub
+            Exit Function
         End Try
         For rw = 0 To dgv.RowCount - 1
             ' An ID of 0 marks a row added with the add-line button. Rows loaded from the database
@@ -433,7 +430,7 @@ Public Class frmConfig_Columnas
                 adaptadorTmp.Dispose()
             Catch ex As Exception
                 MsgBox(", sqltmp = " & sql & ". Err: " & ex.ToString)
-                Exit Sub
+                Exit Function
             End Try
             valores.Clear()
             If tablaTmp.Rows.Count > 0 Then
@@ -522,7 +519,7 @@ Public Class frmConfig_Columnas
                 End Using
             Catch ex As Exception
                 MsgBox("sql = " & Trim(sql) & ", Err: " & ex.ToString)
-                Exit Sub
+                Exit Function
             End Try
         Next
 
@@ -540,11 +537,11 @@ Public Class frmConfig_Columnas
             End Using
         Catch ex As Exception
             MsgBox("sql = " & Trim(sql) & ", Err: " & ex.ToString)
-            Exit Sub
+            Exit Function
         End Try
-        grabacionCompleta = True
         MsgBox("CONFIGURACIÓN ACTUALIZADA", MsgBoxStyle.Information, "")
-    End Sub
+        Return True
+    End Function
 
     Public Function Chequear_Datos_Datagrid(ByVal dgv As DataGridView) As Boolean
         Dim rtn As Boolean = False

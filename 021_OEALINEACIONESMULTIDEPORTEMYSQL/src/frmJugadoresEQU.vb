@@ -2,8 +2,6 @@ Imports System.Data.Odbc
 
 Public Class frmJugadoresEQU
 
-    Private bGrabado As Boolean = False
-
     Private Sub frmJugadoresEQU_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.Text = "JUGADORES    " & UCase(sEquJugador)
         lbNomJug.Text = sNomJugador
@@ -42,26 +40,25 @@ Public Class frmJugadoresEQU
                 MsgBox("DEBE DE ELEGIR SÓLAMENTE UN JUGADOR", MsgBoxStyle.Exclamation, "")
                 Exit Sub
         End Select
-        Grabar_Nombre_Jugador_Web()
-        If bGrabado Then Me.Close()
+        If Grabar_Nombre_Jugador_Web() Then Me.Close()
 
     End Sub
 
-    Public Sub Grabar_Nombre_Jugador_Web()
+    Public Function Grabar_Nombre_Jugador_Web() As Boolean
         Dim sql As String
         sql = "UPDATE Jugadores SET webJugador = ?"
         sql = sql & " WHERE idJugador = ?"
-        bGrabado = False
         Try
             Dim comm As New OdbcCommand(sql, odbcMysql)
             comm.Parameters.AddWithValue("@webJugador", Trim(lbNomJug.Text))
             comm.Parameters.AddWithValue("@idJugador", iNidJugador)
             comm.ExecuteNonQuery()
-            bGrabado = True
+            Return True
         Catch ex As Exception
             MsgBox("sql = " & Trim(sql) & ", Err: " & ex.ToString)
         End Try
-    End Sub
+        Return False
+    End Function
 
 
     Private Sub dgvJUG_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvJUG.CellClick
