@@ -46,6 +46,7 @@ Friend Module Entorno
     Friend Function Dialogo(Of T As Form)(abrir As Action, accion As Action(Of T)) As String
         Dim textos As New List(Of String)
         Dim hecho As Boolean = False
+        Dim cerrar As Form = Nothing
         Dim fallo As Exception = Nothing
         Dim menu = Entorno.Menu()
         Dim paso As Action = Sub()
@@ -58,24 +59,37 @@ Friend Module Entorno
                                      End If
                                  Next
                                  ' A box may come from the window's Load: the window is ready on a later step.
-                                 If hecho Or bCaja Then Exit Sub
+                                 If bCaja Then Exit Sub
+                                 ' Mono ignores a Close while another dialog is the active form: tried again on later steps.
+                                 If hecho Then
+                                     If cerrar IsNot Nothing AndAlso cerrar.Visible Then Cerrar_Enfocada(cerrar)
+                                     Exit Sub
+                                 End If
                                  Dim frm = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible)
                                  If frm Is Nothing Then Exit Sub
+                                 If Not Enfocada(frm) Then frm.Activate() : Exit Sub
                                  hecho = True
                                  Try
                                      accion(frm)
                                  Catch ex As Exception
                                      fallo = ex
                                  End Try
-                                 frm.Close()
+                                 cerrar = frm
+                                 Cerrar_Enfocada(frm)
                              End Sub
         ' Posted from another thread, so the step also runs inside the modal loops that accion opens.
         Using tmr As New Threading.Timer(Sub() menu.BeginInvoke(paso), Nothing, 200, 200)
             abrir()
+            cerrar = Nothing
         End Using
         If fallo IsNot Nothing Then Throw New Exception(String.Join(" | ", textos), fallo)
         Return String.Join(" | ", textos)
     End Function
+
+    ''' <summary>Closes f unless another dialog is the active form (Mono would ignore the Close then); else brings f up.</summary>
+    Private Sub Cerrar_Enfocada(f As Form)
+        If Enfocada(f) Then f.Close() Else f.Activate()
+    End Sub
 
     ''' <summary>A click on a cell of the grid (its CellClick handler runs).</summary>
     Friend Sub Clic(dgv As DataGridView, fila As Integer, Optional columna As Integer = 0)
