@@ -81,7 +81,11 @@ Module MdlCalendarios
 
         While rsCompe.EOF = False
 
-            CargarArchivoF1(rsCompe("idCompe").Value, rsCompe("idCompeUnico").Value, rsCompe("Temporada").Value, rsCompe("idCompeElvitra").Value, rsCompe("idSeasonElvitra").Value)
+            Try
+                CargarArchivoF1(rsCompe("idCompe").Value, rsCompe("idCompeUnico").Value, rsCompe("Temporada").Value, rsCompe("idCompeElvitra").Value, rsCompe("idSeasonElvitra").Value)
+            Catch ex As Exception
+                WriteLog("CargarPartidosSeleccionesAutomaticamente, error: " & ex.ToString)
+            End Try
 
             rsCompe.MoveNext()
 
@@ -123,6 +127,8 @@ Module MdlCalendarios
             xmlDoc.Load(URLF1)
 
         Catch Ex As Exception
+            WriteLog("CargarArchivoF1, no se ha podido cargar el archivo: " & sXmlFileName & ". Err: " & Ex.ToString)
+            Exit Sub
 
 
         End Try
@@ -273,7 +279,9 @@ Module MdlCalendarios
 
                     ActualizarDatosPartidoEnCalendario()
                     ' descarga el f9
-                    CargarDatosPartidoF9Automaticamente_B(lidCompe, lidCompeUnico, idTemp, lidCompeElvitra, lidSeasonElvitra)
+                    If strF1.idPartidoGs > 0 Then
+                        CargarDatosPartidoF9Automaticamente_B(lidCompe, lidCompeUnico, idTemp, lidCompeElvitra, lidSeasonElvitra)
+                    End If
 
                 End If
 
@@ -316,6 +324,7 @@ Module MdlCalendarios
         strF1.Loc = ""
         strF1.Vis = ""
         strF1.iEstadoPrevio = 0
+        strF1.idPartidoGs = 0
 
     End Sub
 
@@ -474,6 +483,8 @@ Module MdlCalendarios
                         strF1.szFecaUtc = GetFechaUTC(szFechaGs & "T" & szHoraGs & "+00:00")
 
                     Case Else
+                        ' Otra zona: la hora del feed se toma como hora local
+                        strF1.szFecaUtc = GetFechaUTC(szFechaGs & "T" & szHoraGs)
 
                 End Select
 
@@ -615,6 +626,19 @@ Module MdlCalendarios
                         rs.Fields("idCalElvitra").Value = strF1.game_id
                         strF1.iEstadoPrevio = rs.Fields("idEstado").Value
 
+                        strPartidoF9.idCal = rs.Fields("idCal").Value
+                        strPartidoF9.idLoc = rs.Fields("idLoc").Value
+                        strPartidoF9.idVis = rs.Fields("idVis").Value
+                        strPartidoF9.ResLoc = rs.Fields("ResLoc").Value
+                        strPartidoF9.ResVis = rs.Fields("ResVis").Value
+                        strPartidoF9.PenLoc = rs.Fields("PenLoc").Value
+                        strPartidoF9.PenVis = rs.Fields("PenVis").Value
+                        strPartidoF9.idCalElvitra = rs.Fields("idCalElvitra").Value
+                        strPartidoF9.Fecha = rs.Fields("Fecha").Value
+
+                        strPartidoF9.nbLoc = Trim(rs.Fields("nbLoc").Value)
+                        strPartidoF9.nbVis = Trim(rs.Fields("nbVis").Value)
+
                     Else
                         rs.AddNew()
                         rs.Fields("idCompe").Value = strF1.idCompe
@@ -633,7 +657,8 @@ Module MdlCalendarios
                         rs.Fields("PaisVis").Value = GetPaisEquipo(strF1.idVis)
 
                         rs.Fields("idEstado").Value = strF1.estado
-                        rs.Fields("idEstadio").Value = CInt(GetAttrEquipoGs(strF1.idLoc, "idEstadio"))
+                        sz = GetAttrEquipoGs(strF1.idLoc, "idEstadio")
+                        If sz <> "" Then rs.Fields("idEstadio").Value = CInt(sz)
 
                         rs.Fields("FechaNBA").Value = ""
 
@@ -685,6 +710,7 @@ Module MdlCalendarios
                     sz = sz & " - Equipo Local =  " & Trim(strF1.Loc) & " (idEqElvitra = " & Trim(strF1.home_team_id) & ", idEqGs = " & Trim(strF1.idLoc) & ")"
                     sz = sz & " - Equipo Visitante = " & Trim(strF1.Vis) & "(idEqElvitra = " & Trim(strF1.away_team_id) & ", idEqGs = " & Trim(strF1.idVis) & ")"
                     sz = sz & " - Codigo de Fase Gs = " & Trim(strF1.CodFase) & ", Jornada = " & Trim(strF1.Jornada)
+                    WriteLog("AdivinarIdPartidoGsMysql, error: " & sz & " - " & ex.ToString)
                     AdivinarIdPartidoGsMySql = -1
 
                 End Try
@@ -813,10 +839,9 @@ Module MdlCalendarios
 
                         iJornada = iMatchDay - lNumJornadasAcum
 
-                        rs.Close()
-                        rs = Nothing
-
                     End If
+                    rs.Close()
+                    rs = Nothing
 
                 Case 6 '6 = 3er- cuarto puesto
 
