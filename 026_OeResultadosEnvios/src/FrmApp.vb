@@ -35,7 +35,7 @@ Public Class FrmApp
 	End Sub
 
 	Public Sub ListarTransmisores(ByVal bTodos As Boolean)
-		Dim nAlarm As ADODB.Recordset
+		Dim nAlarm As ADODB.Recordset = Nothing
 		Dim sConsulta As String
 		Dim dHora As Date
 		Dim FilaT As System.Windows.Forms.DataGridViewRow
@@ -43,10 +43,10 @@ Public Class FrmApp
 		Dim sFechaMinima As String
 
 		' The cutoff is UTC now minus 15 minutes. Example: 10:20:05 UTC gives 10:05:05 on that
-		' date, written as yyyy-MM-ddTHH-mm-ss and compared with InicioCopia as text.
+		' date, written as yyyy-MM-ddTHH:mm:ss and compared with InicioCopia as text.
 		dHora = DateAdd(DateInterval.Minute, -15, My.Computer.Clock.GmtTime)
 		sFechaMinima = String.Format("{0:0000}", dHora.Year) & "-" & String.Format("{0:00}", dHora.Month) & "-" & String.Format("{0:00}", dHora.Day)
-		sFechaMinima = sFechaMinima & "T" & String.Format("{0:00}", dHora.Hour) & "-" & String.Format("{0:00}", dHora.Minute) & "-" & String.Format("{0:00}", dHora.Second)
+		sFechaMinima = sFechaMinima & "T" & String.Format("{0:00}", dHora.Hour) & ":" & String.Format("{0:00}", dHora.Minute) & ":" & String.Format("{0:00}", dHora.Second)
 		If bTodos = False Then
 			sConsulta = "SELECT * FROM Seguridad WHERE InicioCopia >'" & sFechaMinima & "'"
 			' 1002 selects transmitters, whose FinCopia starts with TRS-; any other value selects
@@ -94,6 +94,11 @@ Public Class FrmApp
 			nAlarm.Close()
 			nAlarm = Nothing
 		Catch ex As Exception
+			MsgBox(ex.Message)
+		Finally
+			If nAlarm IsNot Nothing AndAlso nAlarm.State <> ADODB.ObjectStateEnum.adStateClosed Then
+				nAlarm.Close()
+			End If
 		End Try
 
 	End Sub
