@@ -231,6 +231,8 @@ Public Class FrmRes
 
         Catch ex As Exception
             ' Rows added before the failure stay in the grid.
+            If rsAux IsNot Nothing AndAlso rsAux.State = CInt(ObjectStateEnum.adStateOpen) Then rsAux.Close()
+            If rsAux2 IsNot Nothing AndAlso rsAux2.State = CInt(ObjectStateEnum.adStateOpen) Then rsAux2.Close()
             MsgBox(ex.ToString, vbCritical, "Atención")
         End Try
 
@@ -286,7 +288,7 @@ Public Class FrmRes
             strResumenResultado.NErr = rsAux.Fields("C1").Value
             strResumenResultado.HoraUltErr = Trim(rsAux.Fields("HFIN").Value)
             ' The non-empty check stops a blank error start from replacing a real start time.
-            If (strResumenResultado.HoraIni > Trim(rsAux.Fields("HINI").Value)) And (Trim(rsAux.Fields("HINI").Value) <> "") Then strResumenResultado.HoraIni = Trim(rsAux.Fields("HINI").Value)
+            If ((strResumenResultado.HoraIni > Trim(rsAux.Fields("HINI").Value)) Or (strResumenResultado.HoraIni = "")) And (Trim(rsAux.Fields("HINI").Value) <> "") Then strResumenResultado.HoraIni = Trim(rsAux.Fields("HINI").Value)
             ' String comparison, so a blank error end ("") never replaces HoraFin.
             If strResumenResultado.HoraFin < Trim(rsAux.Fields("HFIN").Value) Then strResumenResultado.HoraFin = Trim(rsAux.Fields("HFIN").Value)
 
@@ -512,7 +514,7 @@ Public Class FrmRes
                     If Col <> 11 Then
                         Sel = DG1.CurrentRow.Index
                         ' The previous row is repainted white, not given back its earlier colour.
-                        If OldSelRow > -1 Then
+                        If OldSelRow > -1 AndAlso OldSelRow < DG1.Rows.Count Then
                             BkColor = Color.White
                             For i = 0 To DG1.Columns.Count - 1
                                 DG1.Item(i, OldSelRow).Style.BackColor = BkColor
