@@ -1,3 +1,5 @@
+Imports System.Linq
+
 Module MdlComunes
     ''' <summary>
     ''' Returns 99 only when the file exists and 0 otherwise. The file's content is not read.
@@ -402,7 +404,7 @@ Module MdlComunes
 
         Try
             sDiscoTrabajoDatos = ""
-            sSql = "SELECT DiscoBaseLocal FROM Maquinas"
+            sSql = "SELECT DiscoDat FROM Maquinas"
             sSql = sSql & " WHERE nbMaquina = " & sMaquina
             rs = New ADODB.Recordset
             rs.Open(sSql, bdMySqlTmp)
@@ -414,6 +416,7 @@ Module MdlComunes
             rs.Close()
             rs = Nothing
         Catch ex As Exception
+            If rs IsNot Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
             sDiscoTrabajoDatos = "c:"
         End Try
 
@@ -433,7 +436,7 @@ Module MdlComunes
 
         Try
             For Each sDir As String In My.Computer.FileSystem.GetDirectories(sDirectorioABorrar,
-                                                                         FileIO.SearchOption.SearchAllSubDirectories)
+                                                                         FileIO.SearchOption.SearchAllSubDirectories).Reverse()
                 For Each sFich As String In My.Computer.FileSystem.GetFiles(sDir, FileIO.SearchOption.SearchAllSubDirectories, "*.*")
                     Try
                         My.Computer.FileSystem.DeleteFile(sFich)
