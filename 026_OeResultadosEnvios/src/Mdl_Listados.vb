@@ -6,12 +6,12 @@ Module Mdl_Listados
     Dim streamWriter As StreamWriter
     
     ''' <summary>
-    ''' Writes a header of every column, then one line per grid row, skipping the "btn" column.
+    ''' Writes a header line, then one line per grid row, both skipping the "btn" column.
     ''' Every line ends with a tab.
     ''' </summary>
     Public Sub SacarListadoExcel(ByVal DGv As DataGridView, ByVal szFile As String)
 
-        Dim iRej As Short
+        Dim iRej As Integer
         Dim iCol As Short
         Dim sFila As String
         Dim Strdatos As String = ""
@@ -30,9 +30,12 @@ Module Mdl_Listados
         ' the local code page.
         streamWriter = New StreamWriter(stream, System.Text.Encoding.Default)
 
+        Try
         sFila = ""
         For iCol = 0 To DGv.ColumnCount - 1
-            sFila = sFila + DGv.Columns(iCol).HeaderText + vbTab
+            If DGv.Columns(iCol).Name <> "btn" Then
+                sFila = sFila + DGv.Columns(iCol).HeaderText + vbTab
+            End If
         Next
         streamWriter.WriteLine(sFila)
 
@@ -44,11 +47,11 @@ Module Mdl_Listados
 
                 If DGv.Columns(iCol).Name <> "btn" Then
                     If DGv.Columns(iCol).Name <> "idFicheroEnviado" Then
-                        sFila = sFila + DGv(iCol, iRej).Value + vbTab
+                        sFila = sFila & DGv(iCol, iRej).Value & vbTab
 
                     Else
                         ' The id column is prefixed, so a value of 42 is written as id=42.
-                        sFila = sFila + "id=" + DGv(iCol, iRej).Value + vbTab
+                        sFila = sFila & "id=" & DGv(iCol, iRej).Value & vbTab
 
                     End If
 
@@ -57,9 +60,11 @@ Module Mdl_Listados
             streamWriter.WriteLine(sFila)
         Next iRej
 
+        Finally
         streamWriter.Close()
         streamWriter = Nothing
         stream.Close()
+        End Try
 
     End Sub
 
@@ -106,10 +111,15 @@ Module Mdl_Listados
             Catch ex As Exception
                 ' On any write failure the error is shown and False is returned.
                 MsgBox(ex.ToString, MsgBoxStyle.Critical, "atención")
+                If streamWriter IsNot Nothing Then streamWriter.Close()
+                streamWriter = Nothing
+                If stream IsNot Nothing Then stream.Close()
             End Try
 
+            rs.Close()
             Return bRet
         End If
+        rs.Close()
 
     End Function
 
