@@ -134,7 +134,7 @@ Public Class ClassThread
                 FicheroResultados = DiscoBase & "\Drasara\log\" & sFechaHoy & "\RES_CLI_" & Me.myName & ".txt"
                 FicheroResultados = Replace(Me.FicheroResultados, " ", "_")
                 If Not My.Computer.FileSystem.FileExists(FicheroLog) Then
-                    CrearDirectoriosNecesarios("c:", "\Drasara\log\" & sFechaHoy)
+                    CrearDirectoriosNecesarios(DiscoBase, "\Drasara\log\" & sFechaHoy)
                 End If
                 WriteLogThread(FicheroLog, "Comienza  vuelta", 1, NivelTrace)
                 FechaHoy = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) & "_" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) & "_" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
@@ -241,14 +241,15 @@ Public Class ClassThread
             Else : bCopiado = True
             End If
 
-            sFechaHora = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month)
-            sFechaHora = sFechaHora & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
+            Dim dAhora As Date = My.Computer.Clock.LocalTime
+            sFechaHora = String.Format("{0:0000}", dAhora.Year) & "-" & String.Format("{0:00}", dAhora.Month)
+            sFechaHora = sFechaHora & "-" & String.Format("{0:00}", dAhora.Day)
             Dim sResultado As String
             Dim HoraInicio As String
 
-            HoraInicio = String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour)
-            HoraInicio = HoraInicio & ":" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute)
-            HoraInicio = HoraInicio & ":" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second)
+            HoraInicio = String.Format("{0:00}", dAhora.Hour)
+            HoraInicio = HoraInicio & ":" & String.Format("{0:00}", dAhora.Minute)
+            HoraInicio = HoraInicio & ":" & String.Format("{0:00}", dAhora.Second)
             HoraInicio = sFechaHora & "T" & HoraInicio
             Dim sFecha As String
             Dim iResultado As Integer
@@ -274,12 +275,13 @@ Public Class ClassThread
                         mi_header = mi_header & "}"
                         Dim buf() As Byte = GetFileInBytes(DirectorioTransmision & arrServicios(indiceElemento).nbServicio)
                         iResultado = HttpMethodPost(arrClientes(indiceCliente).HttpData.Url, buf, postUrl, arrClientes(indiceCliente).HttpData.User, arrClientes(indiceCliente).HttpData.Pwd, mi_header, sResultado)
-                        sFecha = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year)
-                        sFecha = sFecha & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month)
-                        sFecha = sFecha & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
-                        sFecha = sFecha & "T" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour)
-                        sFecha = sFecha & ":" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute)
-                        sFecha = sFecha & ":" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second)
+                        dAhora = My.Computer.Clock.LocalTime
+                        sFecha = String.Format("{0:0000}", dAhora.Year)
+                        sFecha = sFecha & "-" & String.Format("{0:00}", dAhora.Month)
+                        sFecha = sFecha & "-" & String.Format("{0:00}", dAhora.Day)
+                        sFecha = sFecha & "T" & String.Format("{0:00}", dAhora.Hour)
+                        sFecha = sFecha & ":" & String.Format("{0:00}", dAhora.Minute)
+                        sFecha = sFecha & ":" & String.Format("{0:00}", dAhora.Second)
 
                         If iResultado = 0 Then
                             arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = 0
@@ -307,9 +309,9 @@ Public Class ClassThread
                         WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
 
                         If arrTransmisiones(indiceCliente, indiceElemento).idServicio = -1 Then
-                            WriteLogThread(FicheroLog, "Error en idServicio = -1: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceTransmitir).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
+                            WriteLogThread(FicheroLog, "Error en idServicio = -1: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
                         End If
-                        WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceTransmitir).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
+                        WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
                         ActualizarResultado(arrClientes(indiceCliente).idCliente, arrTransmisiones(indiceCliente, indiceElemento).idServicio, arrServicios(indiceElemento).nbServicio, arrServicios(indiceElemento).idCompe, arrServicios(indiceElemento).SiglasServicio, sFecha, HoraInicio, 0, tipoHTTP_post_rare, iResultado, sResultado, Maquina, arrServicios(indiceElemento).ArchivoCopia, arrServicios(indiceElemento).ClaveArchivo, 0)
                     Case tipoFTP_Only
                         Dim cmdFtp As String
@@ -321,13 +323,14 @@ Public Class ClassThread
                         iResultado = subirFichero(DirectorioTransmision & arrServicios(indiceElemento).nbServicio, arrClientes(indiceCliente).FtpData.FtpAdd,
                                                    Trim(arrClientes(indiceCliente).FtpData.Port), arrClientes(indiceCliente).FtpData.Directorio, cmdFtp, sResultado)
 
-                        sFecha = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year)
-                        sFecha = sFecha & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month)
-                        sFecha = sFecha & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
-                        sFecha = sFecha & "T" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour)
-                        sFecha = sFecha & ":" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute)
-                        sFecha = sFecha & ":" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second)
-                        WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceTransmitir).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
+                        dAhora = My.Computer.Clock.LocalTime
+                        sFecha = String.Format("{0:0000}", dAhora.Year)
+                        sFecha = sFecha & "-" & String.Format("{0:00}", dAhora.Month)
+                        sFecha = sFecha & "-" & String.Format("{0:00}", dAhora.Day)
+                        sFecha = sFecha & "T" & String.Format("{0:00}", dAhora.Hour)
+                        sFecha = sFecha & ":" & String.Format("{0:00}", dAhora.Minute)
+                        sFecha = sFecha & ":" & String.Format("{0:00}", dAhora.Second)
+                        WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
                         If iResultado = 0 Then
                             arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = 0
                         Else
@@ -354,9 +357,9 @@ Public Class ClassThread
                         End If
 
                         If arrTransmisiones(indiceCliente, indiceElemento).idServicio = -1 Then
-                            WriteLogThread(FicheroLog, "Error en idServicio = -1: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceTransmitir).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 0, NivelTrace)
+                            WriteLogThread(FicheroLog, "Error en idServicio = -1: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 0, NivelTrace)
                         End If
-                        WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceTransmitir).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
+                        WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
                         ActualizarResultado(arrClientes(indiceCliente).idCliente, arrTransmisiones(indiceCliente, indiceElemento).idServicio, arrServicios(indiceElemento).nbServicio, arrServicios(indiceElemento).idCompe, arrServicios(indiceElemento).SiglasServicio, sFecha, HoraInicio, 0, tipoFTP_Only, iResultado, sResultado, Maquina, arrServicios(indiceElemento).ArchivoCopia, arrServicios(indiceElemento).ClaveArchivo, 0)
                     Case tipoFTP_sFTP
                         Dim cmdFtp As String
@@ -368,13 +371,14 @@ Public Class ClassThread
                         iResultado = subirFicheroViaSFTP(DirectorioTransmision & arrServicios(indiceElemento).nbServicio, arrClientes(indiceCliente).FtpData.FtpAdd,
                                                    arrClientes(indiceCliente).FtpData.Port, arrClientes(indiceCliente).FtpData.Directorio, cmdFtp, sResultado)
 
-                        sFecha = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year)
-                        sFecha = sFecha & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month)
-                        sFecha = sFecha & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
-                        sFecha = sFecha & "T" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour)
-                        sFecha = sFecha & ":" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute)
-                        sFecha = sFecha & ":" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second)
-                        WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceTransmitir).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
+                        dAhora = My.Computer.Clock.LocalTime
+                        sFecha = String.Format("{0:0000}", dAhora.Year)
+                        sFecha = sFecha & "-" & String.Format("{0:00}", dAhora.Month)
+                        sFecha = sFecha & "-" & String.Format("{0:00}", dAhora.Day)
+                        sFecha = sFecha & "T" & String.Format("{0:00}", dAhora.Hour)
+                        sFecha = sFecha & ":" & String.Format("{0:00}", dAhora.Minute)
+                        sFecha = sFecha & ":" & String.Format("{0:00}", dAhora.Second)
+                        WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
                         If iResultado = 0 Then
                             arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = 0
                         Else
@@ -401,9 +405,9 @@ Public Class ClassThread
                         End If
 
                         If arrTransmisiones(indiceCliente, indiceElemento).idServicio = -1 Then
-                            WriteLogThread(FicheroLog, "Error en idServicio = -1: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceTransmitir).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 0, NivelTrace)
+                            WriteLogThread(FicheroLog, "Error en idServicio = -1: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 0, NivelTrace)
                         End If
-                        WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceTransmitir).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
+                        WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
                         ActualizarResultado(arrClientes(indiceCliente).idCliente, arrTransmisiones(indiceCliente, indiceElemento).idServicio, arrServicios(indiceElemento).nbServicio, arrServicios(indiceElemento).idCompe, arrServicios(indiceElemento).SiglasServicio, sFecha, HoraInicio, 0, tipoFTP_sFTP, iResultado, sResultado, Maquina, arrServicios(indiceElemento).ArchivoCopia, arrServicios(indiceElemento).ClaveArchivo, 0)
                     Case tipoHTTP_Evtetia
                         mi_header = ""
@@ -413,12 +417,13 @@ Public Class ClassThread
                         Dim buf() As Byte = System.Text.Encoding.Default.GetBytes(szFileString)
                         WriteLogThread(FicheroLog, "Datos a enviar: " & szFileString, 1, NivelTrace)
                         iResultado = HttpMethodPost(arrClientes(indiceCliente).HttpData.Url, buf, postUrl, arrClientes(indiceCliente).HttpData.User, arrClientes(indiceCliente).HttpData.Pwd, mi_header, sResultado)
-                        sFecha = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year)
-                        sFecha = sFecha & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month)
-                        sFecha = sFecha & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
-                        sFecha = sFecha & "T" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour)
-                        sFecha = sFecha & ":" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute)
-                        sFecha = sFecha & ":" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second)
+                        dAhora = My.Computer.Clock.LocalTime
+                        sFecha = String.Format("{0:0000}", dAhora.Year)
+                        sFecha = sFecha & "-" & String.Format("{0:00}", dAhora.Month)
+                        sFecha = sFecha & "-" & String.Format("{0:00}", dAhora.Day)
+                        sFecha = sFecha & "T" & String.Format("{0:00}", dAhora.Hour)
+                        sFecha = sFecha & ":" & String.Format("{0:00}", dAhora.Minute)
+                        sFecha = sFecha & ":" & String.Format("{0:00}", dAhora.Second)
                         If iResultado = 0 Then
                             arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = 0
                         Else
@@ -444,9 +449,9 @@ Public Class ClassThread
                         End If
                         WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
                         If arrTransmisiones(indiceCliente, indiceElemento).idServicio = -1 Then
-                            WriteLogThread(FicheroLog, "Error en idServicio = -1: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceTransmitir).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
+                            WriteLogThread(FicheroLog, "Error en idServicio = -1: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
                         End If
-                        WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceTransmitir).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
+                        WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
                         ActualizarResultado(arrClientes(indiceCliente).idCliente, arrTransmisiones(indiceCliente, indiceElemento).idServicio, arrServicios(indiceElemento).nbServicio, arrServicios(indiceElemento).idCompe, arrServicios(indiceElemento).SiglasServicio, sFecha, HoraInicio, 0, tipoHTTP_Evtetia, iResultado, sResultado, Maquina, arrServicios(indiceElemento).ArchivoCopia, arrServicios(indiceElemento).ClaveArchivo, 0)
                     Case tipoHTTP_Welrodor
                         mi_header = ""
@@ -456,12 +461,13 @@ Public Class ClassThread
                         Dim buf() As Byte = System.Text.Encoding.UTF8.GetBytes(szFileString)
                         WriteLogThread(FicheroLog, "Datos a enviar: " & szFileString, 1, NivelTrace)
                         iResultado = HttpMethodPost(arrClientes(indiceCliente).HttpData.Url, buf, postUrl, arrClientes(indiceCliente).HttpData.User, arrClientes(indiceCliente).HttpData.Pwd, mi_header, sResultado)
-                        sFecha = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year)
-                        sFecha = sFecha & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month)
-                        sFecha = sFecha & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
-                        sFecha = sFecha & "T" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour)
-                        sFecha = sFecha & ":" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute)
-                        sFecha = sFecha & ":" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second)
+                        dAhora = My.Computer.Clock.LocalTime
+                        sFecha = String.Format("{0:0000}", dAhora.Year)
+                        sFecha = sFecha & "-" & String.Format("{0:00}", dAhora.Month)
+                        sFecha = sFecha & "-" & String.Format("{0:00}", dAhora.Day)
+                        sFecha = sFecha & "T" & String.Format("{0:00}", dAhora.Hour)
+                        sFecha = sFecha & ":" & String.Format("{0:00}", dAhora.Minute)
+                        sFecha = sFecha & ":" & String.Format("{0:00}", dAhora.Second)
                         If iResultado = 0 Then
                             arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = 0
                         Else
@@ -487,9 +493,9 @@ Public Class ClassThread
                         End If
                         WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
                         If arrTransmisiones(indiceCliente, indiceElemento).idServicio = -1 Then
-                            WriteLogThread(FicheroLog, "Error en idServicio = -1: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceTransmitir).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
+                            WriteLogThread(FicheroLog, "Error en idServicio = -1: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
                         End If
-                        WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceTransmitir).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
+                        WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
                         ActualizarResultado(arrClientes(indiceCliente).idCliente, arrTransmisiones(indiceCliente, indiceElemento).idServicio, arrServicios(indiceElemento).nbServicio, arrServicios(indiceElemento).idCompe, arrServicios(indiceElemento).SiglasServicio, sFecha, HoraInicio, 0, tipoHTTP_Welrodor, iResultado, sResultado, Maquina, arrServicios(indiceElemento).ArchivoCopia, arrServicios(indiceElemento).ClaveArchivo, 0)
                     Case tipoHTTP_Marca
                         mi_header = ""
@@ -499,12 +505,13 @@ Public Class ClassThread
                         Dim buf() As Byte = GetFileInBytes(DirectorioTransmision & arrServicios(indiceElemento).nbServicio)
                         WriteLogThread(FicheroLog, "Datos a enviar: header = " & mi_header & "####" & szFileString, 1, NivelTrace)
                         iResultado = HttpMethodPost(arrClientes(indiceCliente).HttpData.Url, buf, postUrl, arrClientes(indiceCliente).HttpData.User, arrClientes(indiceCliente).HttpData.Pwd, mi_header, sResultado)
-                        sFecha = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year)
-                        sFecha = sFecha & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month)
-                        sFecha = sFecha & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
-                        sFecha = sFecha & "T" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour)
-                        sFecha = sFecha & ":" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute)
-                        sFecha = sFecha & ":" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second)
+                        dAhora = My.Computer.Clock.LocalTime
+                        sFecha = String.Format("{0:0000}", dAhora.Year)
+                        sFecha = sFecha & "-" & String.Format("{0:00}", dAhora.Month)
+                        sFecha = sFecha & "-" & String.Format("{0:00}", dAhora.Day)
+                        sFecha = sFecha & "T" & String.Format("{0:00}", dAhora.Hour)
+                        sFecha = sFecha & ":" & String.Format("{0:00}", dAhora.Minute)
+                        sFecha = sFecha & ":" & String.Format("{0:00}", dAhora.Second)
                         If iResultado = 0 Then
                             arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = 0
                         Else
@@ -530,9 +537,9 @@ Public Class ClassThread
                         End If
                         WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
                         If arrTransmisiones(indiceCliente, indiceElemento).idServicio = -1 Then
-                            WriteLogThread(FicheroLog, "Error en idServicio = -1: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceTransmitir).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
+                            WriteLogThread(FicheroLog, "Error en idServicio = -1: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
                         End If
-                        WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceTransmitir).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
+                        WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
                         ActualizarResultado(arrClientes(indiceCliente).idCliente, arrTransmisiones(indiceCliente, indiceElemento).idServicio, arrServicios(indiceElemento).nbServicio, arrServicios(indiceElemento).idCompe, arrServicios(indiceElemento).SiglasServicio, sFecha, HoraInicio, 0, tipoHTTP_Marca, iResultado, sResultado, Maquina, arrServicios(indiceElemento).ArchivoCopia, arrServicios(indiceElemento).ClaveArchivo, 0)
                 End Select
                 arrTransmisiones(indiceCliente, indiceElemento).SegundosDesdeUltimoIntento = 0
@@ -736,7 +743,7 @@ Public Class ClassThread
             Respuesta14 = Replace(Respuesta14, vbTab, " ")
             SqlSentence = SqlSentence & ",'" & Respuesta14 & "'"
             SqlSentence = SqlSentence & ",'" & EscaparSql(Trim(Maquina)) & "'"
-            SqlSentence = SqlSentence & ",'" & "a" & "'"
+            SqlSentence = SqlSentence & ",'" & EscaparSql(Trim(FicheroEnviado)) & "'"
             SqlSentence = SqlSentence & ",'" & EscaparSql(Trim(idFicheroEnviado)) & "'"
             SqlSentence = SqlSentence & "," & Trim(idCompe)
             SqlSentence = SqlSentence & ",'" & EscaparSql(Trim(siglasProducto)) & "'"
@@ -805,11 +812,12 @@ Public Class ClassThread
             reqFTP = DirectCast(System.Net.FtpWebRequest.Create(New Uri(dirDestino)), System.Net.FtpWebRequest)
 
         Catch ex As Exception
-            reqFTP.Credentials = Nothing
+            If reqFTP IsNot Nothing Then reqFTP.Credentials = Nothing
             WriteLogThread(FicheroLog, ex.Message, 0, NivelTrace)
 
             sMensaje = ex.Message & ". " & ex.ToString
             subirFichero = 1
+            Exit Function
         End Try
         Try
             reqFTP.Credentials =
@@ -841,9 +849,10 @@ Public Class ClassThread
         Dim buff(buffLength) As Byte
         Dim contentLen As Integer
         Dim fs As IO.FileStream = fi.OpenRead()
+        Dim strm As IO.Stream = Nothing
         Try
 
-            Dim strm As IO.Stream = reqFTP.GetRequestStream()
+            strm = reqFTP.GetRequestStream()
 
             contentLen = fs.Read(buff, 0, buffLength)
 
@@ -886,10 +895,12 @@ Public Class ClassThread
                     If Me.bEnviadoMensajeTamano0 = False Then
                         Dim MensajeError As String = "Maquina: " & Maquina & ". Error enviando el archivo " & fichero & ". Hora: " & Me.HoraFin
                         MensajeError = MensajeError & ". Datos de envio: Ftp Add = " & arrClientes(indiceCliente).FtpData.FtpAdd & ". Descripción del error: El tamaño del archivo en el directorio destino es 0 bytes. Resvisar si el modo (Active o Passive) del FTP"
+                        GuardarComoCorreo(odbcMySqlTH, "SelvaNix_64 ElvitraEs, Error enviando archivo de datos.", MensajeError)
                         Me.bEnviadoMensajeTamano0 = True
                     End If
 
                 End If
+                response1.Close()
             Catch ex As Exception
                 WriteLogThread(FicheroLog, ex.Message & ". " & ex.ToString, 0, NivelTrace)
                 Exit Function
@@ -898,6 +909,11 @@ Public Class ClassThread
             WriteLogThread(FicheroLog, "Error: " & ex.Message & "FicheroDestino: " & dirDestino & ". ", 0, NivelTrace)
             sMensaje = ex.Message & ". " & ex.ToString
             subirFichero = 1
+            fs.Close()
+            Try
+                If strm IsNot Nothing Then strm.Close()
+            Catch
+            End Try
         End Try
     End Function
 
@@ -946,6 +962,7 @@ Public Class ClassThread
         reader = IO.File.OpenRead("c:\drasara\srml-23-2016-results.xml")
         sftp.UploadFile(reader, "srml-23-2016-results.xml", True, Nothing)
         reader.Close()
+        writer.Close()
         sftp.Disconnect()
         sftp.Dispose()
     End Sub
@@ -1018,16 +1035,19 @@ Public Class ClassThread
                 WriteLogThread(FicheroLog, ex.Message, 0, NivelTrace)
                 sMensaje = "subirFicheroViaSFTP, sftp.Connect. " & ex.Message & ". " & ex.ToString
                 subirFicheroViaSFTP = 1
+                sftp.Dispose()
                 Exit Function
             End Try
-            Dim reader As IO.Stream
-            reader = IO.File.OpenRead(fichero)
+            Dim reader As IO.Stream = Nothing
             Try
+                reader = IO.File.OpenRead(fichero)
                 sftp.UploadFile(reader, dirDestino, True, Nothing)
             Catch ex As Exception
                 WriteLogThread(FicheroLog, ex.Message, 0, NivelTrace)
                 sMensaje = "subirFicheroViaSFTP, sftp.UploadFile. " & ex.Message & ". " & ex.ToString
                 subirFicheroViaSFTP = 1
+                If reader IsNot Nothing Then reader.Close()
+                sftp.Dispose()
                 Exit Function
             End Try
             reader.Close()
@@ -1071,6 +1091,9 @@ Public Class ClassThread
                         Catch ex As Exception
                             WriteLogThread(sLogfile, "No se puede actualizar el resultado guardado en el archivo " & sFicheroResultados & Err.ToString & " SentenciaSQL = " & arrLineas(iPos), 0, NivelTrace)
                             bError = True
+                            Dim arrPendientes(UBound(arrLineas) - iPos) As String
+                            Array.Copy(arrLineas, iPos, arrPendientes, 0, arrPendientes.Length)
+                            System.IO.File.WriteAllLines(sFicheroResultados, arrPendientes)
                             Exit Sub
                         End Try
 
@@ -1086,7 +1109,7 @@ Public Class ClassThread
             End If
 
         Catch ex As Exception
-
+            WriteLogThread(sLogfile, "No se pueden actualizar los resultados guardados en el archivo " & sFicheroResultados & ". Err: " & ex.ToString, 0, NivelTrace)
         End Try
     End Sub
 
