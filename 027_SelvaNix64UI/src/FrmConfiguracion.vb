@@ -12,8 +12,8 @@ Public Class FrmConfiguracion
         Cb2.Items.Clear()
         Cb2.Items.Add(New ELista("Nivel trace básico", 0, ""))
         Cb2.Items.Add(New ELista("Nivel trace extendido", 1, ""))
-        ' The form always starts on basic, so accepting without a change sets TraceLevel to 0.
-        Cb2.SelectedIndex = 0
+        ' The combo starts on the current trace level, so accepting without a change keeps it.
+        Cb2.SelectedIndex = If(TraceLevel = 1, 1, 0)
 
     End Sub
 
