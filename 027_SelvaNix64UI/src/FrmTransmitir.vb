@@ -144,8 +144,8 @@ Public Class FrmTransmitir
 
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
 
-        ' The timer is switched off while a tick runs and switched back on only at the end of the
-        ' Try, so a slow pass never overlaps the next tick.
+        ' The timer is switched off while a tick runs and switched back on at the end of the
+        ' Try or in the Catch, so a slow pass never overlaps the next tick.
         Timer1.Enabled = False
         Dim _bCerrarBaseDatos As Boolean = 0
 
@@ -257,7 +257,8 @@ Public Class FrmTransmitir
             Timer1.Enabled = True
 
         Catch ex As Exception
-
+            WriteLog("Error en Timer1_Tick: " + ex.Message, 0)
+            Timer1.Enabled = True
         End Try
 
 
