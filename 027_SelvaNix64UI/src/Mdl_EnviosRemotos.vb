@@ -44,12 +44,13 @@ Module Mdl_EnviosRemotos
         Dim fechaActual As String
         ' This builds a yyyyMMddTHHmmss stamp, 15 characters. It is taken once per call, so every
         ' row finished in this pass gets the same stamp.
-        fechaActual = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year)
-        fechaActual = fechaActual + String.Format("{0:00}", My.Computer.Clock.LocalTime.Month)
-        fechaActual = fechaActual + String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
-        fechaActual = fechaActual + "T" + String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour)
-        fechaActual = fechaActual + String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute)
-        fechaActual = fechaActual + String.Format("{0:00}", My.Computer.Clock.LocalTime.Second)
+        Dim dtAhora As Date = My.Computer.Clock.LocalTime
+        fechaActual = String.Format("{0:0000}", dtAhora.Year)
+        fechaActual = fechaActual + String.Format("{0:00}", dtAhora.Month)
+        fechaActual = fechaActual + String.Format("{0:00}", dtAhora.Day)
+        fechaActual = fechaActual + "T" + String.Format("{0:00}", dtAhora.Hour)
+        fechaActual = fechaActual + String.Format("{0:00}", dtAhora.Minute)
+        fechaActual = fechaActual + String.Format("{0:00}", dtAhora.Second)
 
         Dim dtb As DataTable
         sqlTmp = "SELECT * FROM Envios_Resultados"
@@ -186,9 +187,10 @@ Module Mdl_EnviosRemotos
         Try
             ' Append is False, so an existing file of the same name is overwritten. Encoding.UTF8
             ' writes a byte order mark first.
-            Dim archivoWriter As New IO.StreamWriter(pathArchivo, False, System.Text.Encoding.UTF8)
-            archivoWriter.Write(Trim(strFicheroEnviado))
-            archivoWriter.Close()
+            Using archivoWriter As New IO.StreamWriter(pathArchivo, False, System.Text.Encoding.UTF8)
+                archivoWriter.Write(Trim(strFicheroEnviado))
+                archivoWriter.Close()
+            End Using
             GetArchivoAEnviar = True
         Catch ex As Exception
             WriteLog(" GetArchivoAEnviar, grabando archivo cogido de la base (en utf8). Err: " + ex.ToString(), 0)
@@ -203,8 +205,8 @@ Module Mdl_EnviosRemotos
         arrServicios(indiceServicio).ClaveArchivo = strArchivoEncontrado.ClaveArchivo
 
         For j As Int16 = 0 To NumeroMaximoClientes - 1
-            ' A client slot with idServicio 0 is empty and is skipped.
-            If (arrTransmisiones(j, indiceServicio).idServicio <> 0) Then
+            ' A client slot with idServicio 0, or -1 as reset, is empty and is skipped.
+            If (arrTransmisiones(j, indiceServicio).idServicio > 0) Then
                 arrTransmisiones(j, indiceServicio).bActualizado = True
                 ' Only an idle slot (state 0) moves to 1. Slots in any other state keep their
                 ' state and are only flagged as updated.
