@@ -279,10 +279,14 @@ Module Mdl_FuncionesBaseDatos
         Dim bytes() As Byte
 
         str = System.IO.File.OpenRead(szfile)
-        ' A zero-length file gives an empty array.
-        ReDim bytes(str.Length - 1)
-        str.Read(bytes, 0, str.Length)
-        GetFileInBytes = bytes
+        Try
+            ' A zero-length file gives an empty array.
+            ReDim bytes(str.Length - 1)
+            str.Read(bytes, 0, str.Length)
+            GetFileInBytes = bytes
+        Finally
+            str.Close()
+        End Try
 
     End Function
 
@@ -485,7 +489,7 @@ Module Mdl_FuncionesBaseDatos
                         arrClientes(indiceCliente).FtpData.iKey = TableCli.Rows(0).Item("Envio_Ftp_ftps")
 
                         If arrClientes(indiceCliente).FtpData.iKey <> 0 Then
-                            CrearDirectoriosNecesarios("c:", "\drasara\keys\")
+                            CrearDirectoriosNecesarios(DiscoBase, "\drasara\keys\")
                             ObtenerFicheroKeySFTP(odbcMysql, arrClientes(indiceCliente).idCliente)
                         End If
 
@@ -538,9 +542,8 @@ Module Mdl_FuncionesBaseDatos
 
     ''' <summary>
     ''' Returns 0 when at least one allowed service matches the file, -1 when none match or the
-    ''' query fails, and 1 when reading the count throws. This count ignores idCuarentena and puts
-    ''' idTabla in the same OR group as the teams. So 0 here does not mean the client searches will
-    ''' return rows.
+    ''' query fails, and 1 when reading the count throws. This count ignores idCuarentena; idTabla
+    ''' and the teams are matched as in the client searches.
     ''' </summary>
     Public Function CheckIfExistenServicios() As Integer
 
@@ -553,11 +556,14 @@ Module Mdl_FuncionesBaseDatos
         sql = sql & " WHERE Prohibido = 0"
         sql = sql & " AND SiglasProducto = ?"
         sql = sql & " AND idCompe = " & Trim(strArchivoEncontrado.idCompe)
-        sql = sql & " AND (idEquipo =  0"
-        sql = sql & " OR idEquipo =  " & Trim(strArchivoEncontrado.idLoc)
-        sql = sql & " OR idEquipo =  " & Trim(strArchivoEncontrado.idVis)
-        sql = sql & " OR idTabla =  " & Trim(strArchivoEncontrado.idTabla)
-        sql = sql & ")"
+        If strArchivoEncontrado.idTabla <> 0 Then
+            sql = sql & " AND idTabla =  " & Trim(strArchivoEncontrado.idTabla)
+        Else
+            sql = sql & " AND (idEquipo =  0"
+            sql = sql & " OR idEquipo =  " & Trim(strArchivoEncontrado.idLoc)
+            sql = sql & " OR idEquipo =  " & Trim(strArchivoEncontrado.idVis)
+            sql = sql & ")"
+        End If
 
         TblSer = New DataTable
 
@@ -739,10 +745,10 @@ Module Mdl_FuncionesBaseDatos
                 cmmd = Nothing
 
                 FinCopia = "TRS-" & UCase(My.Computer.Name)
-                ' FinCopia already starts with TRS- at this point, so the key deleted is
-                ' 'TRS-TRS-' plus the machine name in upper case. The stop keys above use the name
+                ' FinCopia starts with TRS- at this point, so the key deleted is
+                ' 'TRS-' plus the machine name in upper case. The stop keys above use the name
                 ' as returned, without changing case.
-                sql = "DELETE FROM Seguridad WHERE FinCopia = 'TRS-" & FinCopia & "'"
+                sql = "DELETE FROM Seguridad WHERE FinCopia = '" & FinCopia & "'"
 
                 cmmd = New Odbc.OdbcCommand(sql, odbcMysql)
 
@@ -828,9 +834,12 @@ Module Mdl_FuncionesBaseDatos
                             bMySqlConnection = False
                             WriteLog("No se puede actualizar el resultado guardado en el archivo " & sFicheroResultados & ex.ToString & " SentenciaSQL = " & aSentenciasSql(i), 0)
                             bErrorEndSentencia = True
-                            ' Leaving at the first failure keeps the file. The next pass replays
-                            ' it from its first line, so statements that already succeeded run
-                            ' again.
+                            ' Leaving at the first failure keeps in the file only the failed
+                            ' statement and those after it, so the next pass does not run again
+                            ' the ones that already succeeded.
+                            Dim arrPendientes(UBound(aSentenciasSql) - i) As String
+                            Array.Copy(aSentenciasSql, i, arrPendientes, 0, arrPendientes.Length)
+                            File.WriteAllLines(sFicheroResultados, arrPendientes)
                             Exit Sub
                         End Try
 
@@ -911,6 +920,9 @@ Module Mdl_FuncionesBaseDatos
                             ' bMySqlConnection.
                             WriteLog("No se puede actualizar el resultado guardado en el archivo " & sFicheroCorroeos & ex.ToString & " SentenciaSQL = " & aSentenciasSql(i), 0)
                             bErrorEndSentencia = True
+                            Dim arrPendientes(UBound(aSentenciasSql) - i) As String
+                            Array.Copy(aSentenciasSql, i, arrPendientes, 0, arrPendientes.Length)
+                            File.WriteAllLines(sFicheroCorroeos, arrPendientes)
                             Exit Sub
                         End Try
 
