@@ -47,10 +47,12 @@ Module Mdl_Funciones_Comunes
             ' "Z", "U" and "G" give UTC with a trailing "Z". Any other value gives local time with
             ' no zone suffix.
             Case Is = "Z", "U", "G"
-                GetFechaHoy_yyyy_mm_dd_hh_mm_ss = String.Format("{0:0000}", My.Computer.Clock.GmtTime.Year) + "-" + String.Format("{0:00}", My.Computer.Clock.GmtTime.Month) + "-" + String.Format("{0:00}", My.Computer.Clock.GmtTime.Day) + "T" + String.Format("{0:00}", My.Computer.Clock.GmtTime.Hour) + ":" + String.Format("{0:00}", My.Computer.Clock.GmtTime.Minute) + ":" + String.Format("{0:00}", My.Computer.Clock.GmtTime.Second) + "Z"
+                Dim dGmt As Date = My.Computer.Clock.GmtTime
+                GetFechaHoy_yyyy_mm_dd_hh_mm_ss = String.Format("{0:0000}", dGmt.Year) + "-" + String.Format("{0:00}", dGmt.Month) + "-" + String.Format("{0:00}", dGmt.Day) + "T" + String.Format("{0:00}", dGmt.Hour) + ":" + String.Format("{0:00}", dGmt.Minute) + ":" + String.Format("{0:00}", dGmt.Second) + "Z"
 
             Case Else
-                GetFechaHoy_yyyy_mm_dd_hh_mm_ss = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) + "-" + String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) + "-" + String.Format("{0:00}", My.Computer.Clock.LocalTime.Day) + "T" + String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) + ":" + String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) + ":" + String.Format("{0:00}", My.Computer.Clock.LocalTime.Second)
+                Dim dLocal As Date = My.Computer.Clock.LocalTime
+                GetFechaHoy_yyyy_mm_dd_hh_mm_ss = String.Format("{0:0000}", dLocal.Year) + "-" + String.Format("{0:00}", dLocal.Month) + "-" + String.Format("{0:00}", dLocal.Day) + "T" + String.Format("{0:00}", dLocal.Hour) + ":" + String.Format("{0:00}", dLocal.Minute) + ":" + String.Format("{0:00}", dLocal.Second)
 
         End Select
 
@@ -102,6 +104,7 @@ Module Mdl_Funciones_Comunes
             sNombreFichero = GetnbFicheroLog()
 
             If Not My.Computer.FileSystem.FileExists(sNombreFichero) Then
+                FicheroLog = sNombreFichero
 
 
                 ComprobarSiCambioDeLog = True
@@ -132,9 +135,10 @@ Module Mdl_Funciones_Comunes
                 ' between writes.
                 FileOpen(10, FicheroLog, OpenMode.Append)
                 PrintLine(10, Trim(sFecha) + ": " + Texto)
-                FileClose(10)
 
             Catch ex As Exception
+            Finally
+                FileClose(10)
             End Try
 
         End If
