@@ -14,11 +14,12 @@ Module Mdl_Http_Raros
 
         'Obtener la fecha en el formato que queremos
         ' productionServerTimeStamp=20080228T201010,000Z  YYY MM DD T HH MM SS,sssZ
-        Dim currentDate As String = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
+        Dim ahora As DateTime = My.Computer.Clock.LocalTime
+        Dim currentDate As String = String.Format("{0:0000}", ahora.Year) & String.Format("{0:00}", ahora.Month) & String.Format("{0:00}", ahora.Day)
         'sumarle la T
         currentDate = currentDate & "T"
         'Sumarle la Hora
-        currentDate = currentDate & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second)
+        currentDate = currentDate & String.Format("{0:00}", ahora.Hour) & String.Format("{0:00}", ahora.Minute) & String.Format("{0:00}", ahora.Second)
         'Sumarle el offset y hay que se positivas o negativas
         currentDate = currentDate & "," & Trim(GetOffsetTime()) & "Z"
 
@@ -302,11 +303,12 @@ Module Mdl_Http_Raros
 
         'Obtener la fecha en el formato que queremos
         ' productionServerTimeStamp=20080228T201010,000Z  YYY MM DD T HH MM SS,sssZ
-        Dim currentDate As String = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
+        Dim ahora As DateTime = My.Computer.Clock.LocalTime
+        Dim currentDate As String = String.Format("{0:0000}", ahora.Year) & String.Format("{0:00}", ahora.Month) & String.Format("{0:00}", ahora.Day)
         'sumarle la T
         currentDate = currentDate & "T"
         'Sumarle la Hora
-        currentDate = currentDate & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second)
+        currentDate = currentDate & String.Format("{0:00}", ahora.Hour) & String.Format("{0:00}", ahora.Minute) & String.Format("{0:00}", ahora.Second)
         'Sumarle el offset y hay que se positivas o negativas
         currentDate = currentDate & "," & Trim(GetOffsetTime()) & "Z"
 
