@@ -52,11 +52,11 @@ Module Mdl_SFTP
             End Try
             If rsTemp.Rows.Count Then
                 'Exportar un archivo de texto
+                strOut = rsTemp.Rows(0).Item("Noticia")
                 simage = IO.File.OpenWrite(strFileName)
                 ' Encoding.Default is the system ANSI code page.
                 OutputStream = New IO.StreamWriter(simage, System.Text.Encoding.Default)
 
-                strOut = rsTemp.Rows(0).Item("Noticia")
                 OutputStream.Write(strOut)
                 OutputStream.Close()
                 simage.Close()
