@@ -60,6 +60,7 @@ Module Mdl_Trs1
             .idDep = 0
             .idLoc = 0
             .idTabla = 0
+            .idTemp = 0
             .idVis = 0
             .nbServicio = ""
             .SiglasServicio = ""
@@ -231,7 +232,7 @@ Module Mdl_Trs1
 
                         Call InicializarArrayServicios(NumeroMaximoServicios, NumeroMaximoServicios + 10 - 1)
                         Call CopiarDatosServicioArrayServicios(NumeroMaximoServicios)
-                        ReDim Preserve arrTransmisiones(NumeroMaximoClientes + 10, NumeroMaximoServicios)
+                        ReDim Preserve arrTransmisiones(arrTransmisiones.GetUpperBound(0), NumeroMaximoServicios + 10)
                         Call InicializarArrayTransmisiones(0, NumeroMaximoClientes - 1, NumeroMaximoServicios, NumeroMaximoServicios + 10 - 1)
                         iNewIndice = NumeroMaximoServicios
                         iIndice = NumeroMaximoServicios
@@ -393,7 +394,7 @@ Module Mdl_Trs1
 
             For iDx = 0 To NumeroMaximoClientes - 1
 
-                If arrTransmisiones(iDx, indiceServicio).idServicio Then
+                If arrTransmisiones(iDx, indiceServicio).idServicio > 0 Then
 
                     'Poner el valor a True para que el proceso coja el servicio
                     arrTransmisiones(iDx, indiceServicio).bActualizado = True
@@ -490,14 +491,15 @@ Module Mdl_Trs1
             ' The key is UTC yyyyMMdd, then HHmmss, then milliseconds, then idMaquina in three
             ' digits. For 14:05:09.042 on machine 7 the time part is "140509042007". Two files
             ' from one machine within the same millisecond get the same key.
-            Dim src As String = String.Format("{0:0000}", My.Computer.Clock.GmtTime.Year) + String.Format("{0:00}", My.Computer.Clock.GmtTime.Month)
+            Dim ahoraGmt As Date = My.Computer.Clock.GmtTime
+            Dim src As String = String.Format("{0:0000}", ahoraGmt.Year) + String.Format("{0:00}", ahoraGmt.Month)
             ' Now the day.
-            src += String.Format("{0:00}", My.Computer.Clock.GmtTime.Day)
+            src += String.Format("{0:00}", ahoraGmt.Day)
 
-            Dim clau As String = String.Format("{0:00}", My.Computer.Clock.GmtTime.Hour)
-            clau += String.Format("{0:00}", My.Computer.Clock.GmtTime.Minute)
-            clau += String.Format("{0:00}", My.Computer.Clock.GmtTime.Second)
-            clau += String.Format("{0:000}", My.Computer.Clock.GmtTime.Millisecond)
+            Dim clau As String = String.Format("{0:00}", ahoraGmt.Hour)
+            clau += String.Format("{0:00}", ahoraGmt.Minute)
+            clau += String.Format("{0:00}", ahoraGmt.Second)
+            clau += String.Format("{0:000}", ahoraGmt.Millisecond)
 
             Dim ClaveArchivoGenerada As String = src & clau & String.Format("{0:000}", idMaquina)
 
@@ -508,6 +510,7 @@ Module Mdl_Trs1
 
         Catch ex As Exception
             Call WriteLog("CopiarArchivoADirTrasmision, ERROR: No se puede guardar el archivo: " & FicheroATransmitir & " en la base de datos. ERROR: " & ex.ToString, 0)
+            bCopiadoOK = False
         End Try
 
         Return bCopiadoOK
