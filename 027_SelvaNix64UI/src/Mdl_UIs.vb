@@ -133,6 +133,7 @@ Module Mdl_UIs
 
                 MsgBox("Error accediendo Base de datos, no se puee sacar lista de Clientes Master. " & ex.ToString, MsgBoxStyle.Critical, "Atención")
                 Call WriteLog("Error en ListaClientesMaster: " & ex.ToString, 0)
+                Lst.Items.Clear()
                 Exit Sub
 
             End Try
