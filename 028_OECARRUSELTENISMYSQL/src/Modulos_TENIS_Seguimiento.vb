@@ -110,6 +110,7 @@ Module Modulos_TENIS_Seguimiento
         rs = New Recordset
         rs.Open(sql, bdMySQL)
 
+        Try
         'relleno el datagrid...
         '----------------------
         dataGrid.Rows.Clear()
@@ -186,8 +187,10 @@ Module Modulos_TENIS_Seguimiento
 
         If dataGrid.Rows.Count > 0 Then dataGrid.Item(0, 0).Selected = False
 
-        rs.Close()
-        rs = Nothing
+        Finally
+            rs.Close()
+            rs = Nothing
+        End Try
     End Sub
     ''' <summary>
     ''' Same layout as Sacar_Cabeceras_Datagrid_CRR for match grids. "dgvCom" gets the competition
