@@ -247,7 +247,7 @@ Public Class frmCarrusel_TENIS
     End Sub
 
     Private Sub MonthCalendar1_DateSelected(ByVal sender As Object, ByVal e As System.Windows.Forms.DateRangeEventArgs) Handles MonthCalendar1.DateSelected
-        Me.txtFecha.Text = Mid(CType(Me.MonthCalendar1.SelectionStart, String), 1, 2) & "-" & Mid(CType(Me.MonthCalendar1.SelectionStart, String), 4, 2) & "-" & Mid(CType(Me.MonthCalendar1.SelectionStart, String), 7, 4)
+        Me.txtFecha.Text = Me.MonthCalendar1.SelectionStart.ToString("dd-MM-yyyy", System.Globalization.CultureInfo.InvariantCulture)
         sFechaCarrusel = Mid(txtFecha.Text, 7, 4) & Mid(txtFecha.Text, 4, 2) & Mid(txtFecha.Text, 1, 2)
         MonthCalendar1.Visible = False
 
