@@ -67,6 +67,7 @@ Public Class frmCarrusel_TENIS_CRR
         Dim rsCal As Recordset
         Dim rsBis As Recordset
         Dim iCont As Int16
+        Dim iFilasAntes As Integer
 
         sql = "SELECT CAL.*"
         sql = sql + " FROM Calendario CAL"
@@ -116,6 +117,7 @@ Public Class frmCarrusel_TENIS_CRR
 
                     rsBis = New Recordset
                     rsBis.Open(sql, bdMySQL)
+                    iFilasAntes = dgvCal.RowCount
 
 
                     Do While Not rsBis.EOF
@@ -155,12 +157,14 @@ Public Class frmCarrusel_TENIS_CRR
 
                     ' The last header line added is left unmarked with an empty status and painted
                     ' silver, so it reads as a separator rather than as a match.
-                    dgvCal.Item(0, dgvCal.RowCount - 1).Value = False
-                    dgvCal.Item(1, dgvCal.RowCount - 1).Value = ""
+                    If dgvCal.RowCount > iFilasAntes Then
+                        dgvCal.Item(0, dgvCal.RowCount - 1).Value = False
+                        dgvCal.Item(1, dgvCal.RowCount - 1).Value = ""
 
-                    For iCont = 0 To dgvCal.ColumnCount - 1
-                        dgvCal.Item(iCont, dgvCal.Rows.Count - 1).Style.BackColor = Color.Silver
-                    Next
+                        For iCont = 0 To dgvCal.ColumnCount - 1
+                            dgvCal.Item(iCont, dgvCal.Rows.Count - 1).Style.BackColor = Color.Silver
+                        Next
+                    End If
 
                 End If
 
