@@ -339,6 +339,9 @@ Public Class frmCarrusel_TENIS_DTO
         Dim iRowPar, iRowImpar, iRowSeleccionada, iColSeleccionada As Short
 
         iRowSeleccionada = e.RowIndex
+        If iRowSeleccionada = -1 Then
+            Exit Sub
+        End If
         iColSeleccionada = e.ColumnIndex
 
 
@@ -573,12 +576,20 @@ Public Class frmCarrusel_TENIS_DTO
         'inicializamos los colores de las celdas
         Inicializar_Colores_Datagrid()
 
-        ' Checks the total and five set columns on both rows. The tie-break columns are not
-        ' checked here.
+        ' Checks the total, five set and five tie-break columns on both rows.
         For iRow = 0 To dgvDto.RowCount - 1 Step 3
             For ii = iRow To iRow + 1
 
                 For iCol = 3 To 8
+                    If (Trim(dgvDto.Item(iCol, ii).Value) <> "") Then
+                        If (Not (IsNumeric(dgvDto.Item(iCol, ii).Value))) Then
+                            bSigue = False
+                            Marcar_Celda_Con_Error(iCol, ii)
+                        End If
+                    End If
+                Next
+
+                For iCol = 10 To 14
                     If (Trim(dgvDto.Item(iCol, ii).Value) <> "") Then
                         If (Not (IsNumeric(dgvDto.Item(iCol, ii).Value))) Then
                             bSigue = False
@@ -1400,6 +1411,7 @@ salir:
 
         If rs.EOF Then
             MsgBox("ERROR. NO ENCUENTRA EN CALENDARIO EL PARTIDO CON ID " & Trim(idCal), MsgBoxStyle.Critical, "")
+            rs.Close()
             Exit Sub
         End If
 
@@ -1419,6 +1431,7 @@ salir:
 
         If rs.EOF Then
             MsgBox("ERROR. NO ENCUENTRA EN CALENDARIO EL PARTIDO CON ID " & Trim(idCal), MsgBoxStyle.Critical, "")
+            rs.Close()
             Exit Sub
         End If
 
@@ -1449,11 +1462,10 @@ salir:
 
                 Case 7 'partido Finalizado
                     iNum_partidos_Finalizados += 1
-                    ' The orientation is fixed once, from this match's local country compared with
-                    ' the tie's local country, and then applied to every match of the tie. When
-                    ' they differ, an "L" result counts for the tie visitor and a "V" for the tie
-                    ' local.
-                    Select Case sPais_ganador_local
+                    ' The orientation is taken for each match, from its own local country compared
+                    ' with the tie's local country. When they differ, an "L" result counts for the
+                    ' tie visitor and a "V" for the tie local.
+                    Select Case rs.Fields("PaisLoc").Value
 
                         Case iCompe_pais_local
                             Select Case rs.Fields("Clf").Value
@@ -1498,6 +1510,7 @@ salir:
 
         If rs.EOF Then
             MsgBox("ERROR. NO ENCUENTRA EN 'CalendarioDAVIS' EL PARTIDO CON ID " & Trim(idCalDavis), MsgBoxStyle.Critical, "")
+            rs.Close()
             Exit Sub
         End If
 
