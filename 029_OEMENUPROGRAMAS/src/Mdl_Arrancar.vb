@@ -30,12 +30,12 @@ Module Mdl_Arrancar
                 iReg = MyOdbcCmd.ExecuteNonQuery
             Catch ex As Exception
                 WriteLog(ex.ToString)
-                iReg = 0
+                iReg = -1
             End Try
             MyOdbcCmd = Nothing
 
-            ' Zero rows, including a failed update, means this machine has no row yet, so one is
-            ' inserted.
+            ' Zero rows means this machine has no row yet, so one is inserted. A failed update
+            ' inserts nothing.
             If iReg = 0 Then
                 MySql = "INSERT INTO Seguridad (InicioCopia, FinCopia) VALUES (?, ?)"
                 MyOdbcCmd = New OdbcCommand(MySql, odbcMySqlTmp)
