@@ -79,7 +79,7 @@ Module Mdl_Correos
                 End If
             End If
         Catch ex As Exception
-
+            WriteLog("EnviarCorreosOficina, " & ex.ToString)
         End Try
     End Sub
 
@@ -126,6 +126,7 @@ Module Mdl_Correos
                         SmtpClient.Host = variables_globales.param_Correo.sHost
                         SmtpClient.Credentials = New System.Net.NetworkCredential(variables_globales.param_Correo.sUsuario, variables_globales.param_Correo.sPassword)
                     Catch ex As Exception
+                        SmtpClient.Dispose()
                         Exit Sub
                     End Try
 
@@ -139,13 +140,16 @@ Module Mdl_Correos
 
                         WriteLog("Error sending mail about an error. " & sTema & " " & ex.ToString)
                     End Try
+                    SmtpClient.Dispose()
                 Catch ex As Exception
                     WriteLog("Error sending mail about an error. " & sTema & " --- " & sTexto & "ERROR: " & ex.ToString)
+                Finally
+                    objMessage.Dispose()
                 End Try
 
             Else
                 Dim sCorreo As String
-                sCorreo = "avisos@empresa.example"
+                sCorreo = sEmailAdds
                 sCorreo = sCorreo & "####" & sTema & "####" & sTexto
                 ' Local send time goes after two blank lines at the end of the body.
                 sCorreo = sCorreo & vbCrLf & vbCrLf & My.Computer.Clock.LocalTime.ToString
