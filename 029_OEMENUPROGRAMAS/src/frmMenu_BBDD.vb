@@ -21,9 +21,10 @@ Public Class frmMenu_BBDD
     End Sub
 
     Private Sub btn_03_Click(sender As Object, e As EventArgs) Handles btn_03.Click
-        Dim Formulario As New frmFTP
-        ' ShowDialog blocks this menu until the dialog closes.
-        Formulario.ShowDialog()
+        Using Formulario As New frmFTP
+            ' ShowDialog blocks this menu until the dialog closes.
+            Formulario.ShowDialog()
+        End Using
 
     End Sub
 
