@@ -40,8 +40,6 @@ Public Class frmMenu_TOOLS
             MsgBox("No se ha podido descargar los correos. Hubo un error.", MsgBoxStyle.Critical)
         End If
 
-        MsgBox(Mensaje, MsgBoxStyle.Information, "")
-
     End Sub
 
 
