@@ -548,11 +548,11 @@ Public Class ClassThread
                         'Actualizar el resultado del envio:
                         If arrTransmisiones(Me.indiceCliente, indiceElemento).idServicio = -1 Then
 
-                            Call WriteLogThread(FicheroLog, "Error en idServicio = -1: " & szmensaje & ". Datos transmision: " & Me.DirectorioTransmision & arrServicios(Me.indiceTransmitir).nbServicio & " a " & arrClientes(Me.indiceCliente).HttpData.Url, 1, Me.NivelTrace)
+                            Call WriteLogThread(FicheroLog, "Error en idServicio = -1: " & szmensaje & ". Datos transmision: " & Me.DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(Me.indiceCliente).HttpData.Url, 1, Me.NivelTrace)
 
                         End If
 
-                        Call WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & szmensaje & ". Datos transmision: " & Me.DirectorioTransmision & arrServicios(Me.indiceTransmitir).nbServicio & " a " & arrClientes(Me.indiceCliente).HttpData.Url, 1, Me.NivelTrace)
+                        Call WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & szmensaje & ". Datos transmision: " & Me.DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(Me.indiceCliente).HttpData.Url, 1, Me.NivelTrace)
 
                         ' sFecha comes before sHora, matching HoraFinEnvio before HoraInicioEnvio
                         ' in ActualizarResultado. TipoEnvio is 2 for the HTTP branches and 1 for
@@ -575,7 +575,7 @@ Public Class ClassThread
 
                         sFecha = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day) & "T" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) & ":" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) & ":" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second)
 
-                        Call WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & szmensaje & ". Datos transmision: " & Me.DirectorioTransmision & arrServicios(Me.indiceTransmitir).nbServicio & " a " & arrClientes(Me.indiceCliente).HttpData.Url, 1, Me.NivelTrace)
+                        Call WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & szmensaje & ". Datos transmision: " & Me.DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(Me.indiceCliente).HttpData.Url, 1, Me.NivelTrace)
 
                         'Control del nº de reintentos
                         'Si ok = 0 es que se ha transmitido
@@ -637,11 +637,11 @@ Public Class ClassThread
                         'Actualizar el resultado del envio:
                         If arrTransmisiones(Me.indiceCliente, indiceElemento).idServicio = -1 Then
 
-                            Call WriteLogThread(FicheroLog, "Error en idServicio = -1: " & szmensaje & ". Datos transmision: " & Me.DirectorioTransmision & arrServicios(Me.indiceTransmitir).nbServicio & " a " & arrClientes(Me.indiceCliente).HttpData.Url, 0, Me.NivelTrace)
+                            Call WriteLogThread(FicheroLog, "Error en idServicio = -1: " & szmensaje & ". Datos transmision: " & Me.DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(Me.indiceCliente).HttpData.Url, 0, Me.NivelTrace)
 
                         End If
 
-                        Call WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & szmensaje & ". Datos transmision: " & Me.DirectorioTransmision & arrServicios(Me.indiceTransmitir).nbServicio & " a " & arrClientes(Me.indiceCliente).HttpData.Url, 1, Me.NivelTrace)
+                        Call WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & szmensaje & ". Datos transmision: " & Me.DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(Me.indiceCliente).HttpData.Url, 1, Me.NivelTrace)
 
                         ActualizarResultado(arrClientes(Me.indiceCliente).idCliente, arrTransmisiones(Me.indiceCliente, indiceElemento).idServicio, arrServicios(indiceElemento).nbServicio, arrServicios(indiceElemento).idCompe, arrServicios(indiceElemento).SiglasServicio, sFecha, sHora, 0, 1, ok, szmensaje, Maquina, arrServicios(indiceElemento).ArchivoCopia, arrServicios(indiceElemento).ClaveArchivo, 0)
 
@@ -661,7 +661,7 @@ Public Class ClassThread
 
                         sFecha = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day) & "T" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) & ":" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) & ":" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second)
 
-                        Call WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & szmensaje & ". Datos transmision: " & Me.DirectorioTransmision & arrServicios(Me.indiceTransmitir).nbServicio & " a " & arrClientes(Me.indiceCliente).HttpData.Url, 1, Me.NivelTrace)
+                        Call WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & szmensaje & ". Datos transmision: " & Me.DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(Me.indiceCliente).HttpData.Url, 1, Me.NivelTrace)
 
                         'Control del nº de reintentos
                         'Si ok = 0 es que se ha transmitido
@@ -723,11 +723,11 @@ Public Class ClassThread
                         'Actualizar el resultado del envio:
                         If arrTransmisiones(Me.indiceCliente, indiceElemento).idServicio = -1 Then
 
-                            Call WriteLogThread(FicheroLog, "Error en idServicio = -1: " & szmensaje & ". Datos transmision: " & Me.DirectorioTransmision & arrServicios(Me.indiceTransmitir).nbServicio & " a " & arrClientes(Me.indiceCliente).HttpData.Url, 0, Me.NivelTrace)
+                            Call WriteLogThread(FicheroLog, "Error en idServicio = -1: " & szmensaje & ". Datos transmision: " & Me.DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(Me.indiceCliente).HttpData.Url, 0, Me.NivelTrace)
 
                         End If
 
-                        Call WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & szmensaje & ". Datos transmision: " & Me.DirectorioTransmision & arrServicios(Me.indiceTransmitir).nbServicio & " a " & arrClientes(Me.indiceCliente).HttpData.Url, 1, Me.NivelTrace)
+                        Call WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & szmensaje & ". Datos transmision: " & Me.DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(Me.indiceCliente).HttpData.Url, 1, Me.NivelTrace)
 
                         ActualizarResultado(arrClientes(Me.indiceCliente).idCliente, arrTransmisiones(Me.indiceCliente, indiceElemento).idServicio, arrServicios(indiceElemento).nbServicio, arrServicios(indiceElemento).idCompe, arrServicios(indiceElemento).SiglasServicio, sFecha, sHora, 0, 1, ok, szmensaje, Maquina, arrServicios(indiceElemento).ArchivoCopia, arrServicios(indiceElemento).ClaveArchivo, 0)
 
@@ -806,11 +806,11 @@ Public Class ClassThread
                         'Actualizar el resultado del envio:
                         If arrTransmisiones(Me.indiceCliente, indiceElemento).idServicio = -1 Then
 
-                            Call WriteLogThread(FicheroLog, "Error en idServicio = -1: " & szmensaje & ". Datos transmision: " & Me.DirectorioTransmision & arrServicios(Me.indiceTransmitir).nbServicio & " a " & arrClientes(Me.indiceCliente).HttpData.Url, 1, Me.NivelTrace)
+                            Call WriteLogThread(FicheroLog, "Error en idServicio = -1: " & szmensaje & ". Datos transmision: " & Me.DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(Me.indiceCliente).HttpData.Url, 1, Me.NivelTrace)
 
                         End If
 
-                        Call WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & szmensaje & ". Datos transmision: " & Me.DirectorioTransmision & arrServicios(Me.indiceTransmitir).nbServicio & " a " & arrClientes(Me.indiceCliente).HttpData.Url, 1, Me.NivelTrace)
+                        Call WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & szmensaje & ". Datos transmision: " & Me.DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(Me.indiceCliente).HttpData.Url, 1, Me.NivelTrace)
 
                         ActualizarResultado(arrClientes(Me.indiceCliente).idCliente, arrTransmisiones(Me.indiceCliente, indiceElemento).idServicio, arrServicios(indiceElemento).nbServicio, arrServicios(indiceElemento).idCompe, arrServicios(indiceElemento).SiglasServicio, sFecha, sHora, 0, 2, ok, szmensaje, Maquina, arrServicios(indiceElemento).ArchivoCopia, arrServicios(indiceElemento).ClaveArchivo, 0)
 
@@ -886,11 +886,11 @@ Public Class ClassThread
                         'Actualizar el resultado del envio:
                         If arrTransmisiones(Me.indiceCliente, indiceElemento).idServicio = -1 Then
 
-                            Call WriteLogThread(FicheroLog, "Error en idServicio = -1: " & szmensaje & ". Datos transmision: " & Me.DirectorioTransmision & arrServicios(Me.indiceTransmitir).nbServicio & " a " & arrClientes(Me.indiceCliente).HttpData.Url, 1, Me.NivelTrace)
+                            Call WriteLogThread(FicheroLog, "Error en idServicio = -1: " & szmensaje & ". Datos transmision: " & Me.DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(Me.indiceCliente).HttpData.Url, 1, Me.NivelTrace)
 
                         End If
 
-                        Call WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & szmensaje & ". Datos transmision: " & Me.DirectorioTransmision & arrServicios(Me.indiceTransmitir).nbServicio & " a " & arrClientes(Me.indiceCliente).HttpData.Url, 1, Me.NivelTrace)
+                        Call WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & szmensaje & ". Datos transmision: " & Me.DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(Me.indiceCliente).HttpData.Url, 1, Me.NivelTrace)
 
                         ActualizarResultado(arrClientes(Me.indiceCliente).idCliente, arrTransmisiones(Me.indiceCliente, indiceElemento).idServicio, arrServicios(indiceElemento).nbServicio, arrServicios(indiceElemento).idCompe, arrServicios(indiceElemento).SiglasServicio, sFecha, sHora, 0, 2, ok, szmensaje, Maquina, arrServicios(indiceElemento).ArchivoCopia, arrServicios(indiceElemento).ClaveArchivo, 0)
 
@@ -1204,7 +1204,7 @@ Public Class ClassThread
                 cmd.Parameters.Append(cmd.CreateParameter("EnvioCorreo", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, 0, CInt(EnvioCorreo)))
                 cmd.Parameters.Append(cmd.CreateParameter("Respuesta", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, Len(Respuesta & "") + 1, Respuesta & ""))
                 cmd.Parameters.Append(cmd.CreateParameter("Maquina", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, Len(Trim(Maquina)) + 1, Trim(Maquina)))
-                cmd.Parameters.Append(cmd.CreateParameter("FicheroEnviado", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, 2, "a"))
+                cmd.Parameters.Append(cmd.CreateParameter("FicheroEnviado", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, Len(Trim(FicheroEnviado)) + 1, Trim(FicheroEnviado)))
                 cmd.Parameters.Append(cmd.CreateParameter("idFicheroEnviado", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, Len(Trim(idFicheroEnviado)) + 1, Trim(idFicheroEnviado)))
                 cmd.Parameters.Append(cmd.CreateParameter("idCompe", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, 0, idCompe))
                 cmd.Parameters.Append(cmd.CreateParameter("siglasProducto", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, Len(Trim(siglasProducto)) + 1, Trim(siglasProducto)))
@@ -1457,6 +1457,8 @@ Public Class ClassThread
 
                 End If
 
+                response.Close()
+
             Catch ex
                 WriteLogThread(Me.FicheroLog, ex.Message & ". " & ex.ToString, 0, Me.NivelTrace)
 
@@ -1465,6 +1467,14 @@ Public Class ClassThread
         Catch ex
 
             WriteLogThread(Me.FicheroLog, "Error: " & ex.Message & "FicheroDestino: " & ftpURL & ". ", 0, Me.NivelTrace)
+
+            inFichero.Close()
+            If stream IsNot Nothing Then
+                Try
+                    stream.Close()
+                Catch
+                End Try
+            End If
 
             sMensaje = ex.Message & ". " & ex.ToString
             subirFichero = 1
@@ -1535,19 +1545,26 @@ Public Class ClassThread
         Dim connectionInfo As New PrivateKeyConnectionInfo("203.0.113.10", "<SFTP_USER>", ProxyTypes.Socks5, "", 0, "", "", keyFile)
 
         Dim sftp As New Renci.SshNet.SftpClient(connectionInfo)
-        sftp.Connect()
+        Try
+            sftp.Connect()
 
-        Dim fico As New FileStream("c:archivo.txt", FileMode.Create)
+            Dim fico As New FileStream("c:archivo.txt", FileMode.Create)
+            fico.Close()
 
-        'new stream from file(localpath, open) 
-        ServicePointManager.ServerCertificateValidationCallback = New System.Net.Security.RemoteCertificateValidationCallback(AddressOf AcceptAllCertifications)
-        requestFileStream = System.IO.File.OpenRead("c:\drasara\srml-23-2016-results.xml")
+            'new stream from file(localpath, open) 
+            ServicePointManager.ServerCertificateValidationCallback = New System.Net.Security.RemoteCertificateValidationCallback(AddressOf AcceptAllCertifications)
+            requestFileStream = System.IO.File.OpenRead("c:\drasara\srml-23-2016-results.xml")
 
-        sftp.UploadFile(requestFileStream, "srml-23-2016-results.xml", True)
-        requestFileStream.Close()
+            sftp.UploadFile(requestFileStream, "srml-23-2016-results.xml", True)
+            requestFileStream.Close()
 
-        sftp.Disconnect()
-        sftp.Dispose()
+            sftp.Disconnect()
+        Finally
+            If requestFileStream IsNot Nothing Then
+                requestFileStream.Close()
+            End If
+            sftp.Dispose()
+        End Try
 
     End Sub
 
@@ -1620,6 +1637,7 @@ Public Class ClassThread
                 WriteLogThread(Me.FicheroLog, ex.Message, 0, Me.NivelTrace)
                 sMensaje = "subirFicheroViaSFTP, sftp.Connect. " & ex.Message & ". " & ex.ToString
                 subirFicheroViaSFTP = 1
+                sftp.Dispose()
                 Exit Function
 
             End Try
@@ -1633,6 +1651,8 @@ Public Class ClassThread
                 WriteLogThread(Me.FicheroLog, ex.Message, 0, Me.NivelTrace)
                 sMensaje = "subirFicheroViaSFTP, sftp.UploadFile. " & ex.Message & ". " & ex.ToString
                 subirFicheroViaSFTP = 1
+                inFichero.Close()
+                sftp.Dispose()
                 Exit Function
 
             End Try
