@@ -31,8 +31,12 @@ Public Class FrmConfiguracion
         Me.Cb2.Items.Clear()
         Me.Cb2.Items.Add(New ELista("Nivel trace básico", 0, ""))
         Me.Cb2.Items.Add(New ELista("Nivel trace extendido", 1, ""))
-        ' Always opens at basic trace, whatever TraceLevel currently holds.
-        Me.Cb2.SelectedIndex = 0
+        ' Opens at the trace level currently held in TraceLevel.
+        If TraceLevel = 1 Then
+            Me.Cb2.SelectedIndex = 1
+        Else
+            Me.Cb2.SelectedIndex = 0
+        End If
 
     End Sub
 
@@ -46,8 +50,8 @@ Public Class FrmConfiguracion
         '----------------------------------------------------------------
         ' Guardar la máquina desde dónde se van a tomar los archivos
         ' a transmitir
-        If Me.Cb1.SelectedIndex > 0 Then
-            ' Index 0 is refused as well as no selection; the retry count above is already saved
+        If Me.Cb1.SelectedIndex >= 0 Then
+            ' Only no selection is refused; the retry count above is already saved
             ' before this check fails, and the form stays open.
             MaquinaDondeCogerArchivos = Me.Cb1.SelectedItem.indicealfa
             ' With indicealfa "\\SRV1" this gives "\\SRV1\Drasara\Elvitra\Online\".
