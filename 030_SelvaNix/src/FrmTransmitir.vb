@@ -122,8 +122,8 @@ Public Class FrmTransmitir
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
 
-        ' The timer is stopped while a tick runs so ticks cannot overlap; it is re-enabled only at
-        ' the end of the Try, so an exception anywhere leaves it stopped.
+        ' The timer is stopped while a tick runs so ticks cannot overlap; it is re-enabled at
+        ' the end of the Try, or in the Catch if an exception occurs.
         Me.Timer1.Enabled = False
 
         Try
@@ -199,7 +199,7 @@ Public Class FrmTransmitir
             End If
             ' Reads NumeroClientesActivos as last set, which is refreshed only on scan ticks. End
             ' ends the process at once, so nothing after Close runs.
-            If iModoEjecucion > 0 Then 'ejecucion desatendida
+            If iModoEjecucion > 0 And ContadorBusquedas = 0 Then 'ejecucion desatendida
                 If NumeroClientesActivos = 0 Then
                     Mdl_Comunes.WriteLog(FicheroLog, "Fin de programa, modo ejecución desatendido, no hay clientes activos", 0)
                     Me.Close()
@@ -219,6 +219,8 @@ Public Class FrmTransmitir
             Me.Timer1.Enabled = True
 
         Catch ex As Exception
+            Me.Timer1.Enabled = True
+            Mdl_Comunes.WriteLog(FicheroLog, "Error en Timer1_Tick: " & ex.Message, 0)
 
         End Try
     End Sub
