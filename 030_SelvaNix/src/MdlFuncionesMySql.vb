@@ -53,11 +53,14 @@ Module MdlFuncionesMySql
         sSql = sSql & " WHERE Prohibido = 0"
         sSql = sSql & " AND SiglasProducto = '" & EscaparSql(Trim(strArchivoEncontrado.SiglasServicio)) & "'"
         sSql = sSql & " AND idCompe = " & Trim(strArchivoEncontrado.idCompe)
-        sSql = sSql & " AND (idEquipo =  0"
-        sSql = sSql & " OR idEquipo =  " & Trim(strArchivoEncontrado.idLoc)
-        sSql = sSql & " OR idEquipo =  " & Trim(strArchivoEncontrado.idVis)
-        sSql = sSql & " OR idTabla =  " & Trim(strArchivoEncontrado.idTabla)
-        sSql = sSql & ")"
+        If strArchivoEncontrado.idTabla <> 0 Then
+            sSql = sSql & " AND idTabla =  " & Trim(strArchivoEncontrado.idTabla)
+        Else
+            sSql = sSql & " AND (idEquipo =  0"
+            sSql = sSql & " OR idEquipo =  " & Trim(strArchivoEncontrado.idLoc)
+            sSql = sSql & " OR idEquipo =  " & Trim(strArchivoEncontrado.idVis)
+            sSql = sSql & ")"
+        End If
         Try
             AdoServicios = New ADODB.Recordset
             AdoServicios.Open(sSql, bdMySQL)
