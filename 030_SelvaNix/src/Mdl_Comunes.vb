@@ -380,9 +380,10 @@ Module Mdl_Comunes
     End Sub
     Public Function GetHora() As String
         ' Example: 9:05:07 gives "09_05_07", a form usable inside file names.
-        GetHora = String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) & "_" & _
-                  String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) & "_" & _
-                  String.Format("{0:00}", My.Computer.Clock.LocalTime.Second)
+        Dim dtAhora As DateTime = My.Computer.Clock.LocalTime
+        GetHora = String.Format("{0:00}", dtAhora.Hour) & "_" & _
+                  String.Format("{0:00}", dtAhora.Minute) & "_" & _
+                  String.Format("{0:00}", dtAhora.Second)
 
     End Function
 
@@ -458,7 +459,7 @@ Module Mdl_Comunes
             Dim tablaDatosGeneral As XmlNodeList
             tablaDatosGeneral = xml.SelectNodes("*/DG")
             sFN = Trim(tablaDatosGeneral.Item(0).SelectSingleNode("@FN").Value)
-            sFG = Trim(tablaDatosGeneral.Item(0).SelectSingleNode("@FN").Value)
+            sFG = Trim(tablaDatosGeneral.Item(0).SelectSingleNode("@FG").Value)
             tablaDatosGeneral = Nothing
             xml = Nothing
         Catch ex As Exception
@@ -528,6 +529,8 @@ Module Mdl_Comunes
 
         Catch ex As Exception
             WriteLog(FicheroLog, "Error sending mail about an error. " & sTema & " " & ex.ToString, 0)
+        Finally
+            myMessage.Dispose()
         End Try
 
     End Sub
