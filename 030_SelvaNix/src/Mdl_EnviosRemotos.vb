@@ -56,7 +56,8 @@ Module Mdl_EnviosRemotos
 
         ' MARCAJE DE ID DE MAQUINA
 
-        sTimeNow = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day) & "T" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second)
+        Dim dtAhora As Date = My.Computer.Clock.LocalTime
+        sTimeNow = String.Format("{0:0000}", dtAhora.Year) & String.Format("{0:00}", dtAhora.Month) & String.Format("{0:00}", dtAhora.Day) & "T" & String.Format("{0:00}", dtAhora.Hour) & String.Format("{0:00}", dtAhora.Minute) & String.Format("{0:00}", dtAhora.Second)
 
         sSql = "SELECT * FROM Envios_Resultados"
         sSql = sSql & " WHERE idCliente = " & Trim(CStr(ID_CLIENTE_TRANSMISOR))
@@ -235,6 +236,11 @@ Module Mdl_EnviosRemotos
                 Catch ex As Exception
                     WriteLog(FicheroLog, "GetArchivoAEnviar, error recuperando un archivo. Err: " & ex.ToString, TIPO_TRACE_ERROR)
                     bConexionMySql = False
+                Finally
+                    If streamWriter IsNot Nothing Then streamWriter.Close()
+                    streamWriter = Nothing
+                    If stream IsNot Nothing Then stream.Close()
+                    stream = Nothing
                 End Try
 
             End If
@@ -242,6 +248,8 @@ Module Mdl_EnviosRemotos
         Catch ex As Exception
             WriteLog(FicheroLog, "GetArchivoAEnviar, error recuperando un archivo. Err: " & ex.ToString, TIPO_TRACE_ERROR)
             bConexionMySql = False
+        Finally
+            If (bdDatos.State And ObjectStateEnum.adStateOpen) <> 0 Then bdDatos.Close()
         End Try
 
         Return bEncontrado
@@ -257,7 +265,7 @@ Module Mdl_EnviosRemotos
         arrServicios(indiceServicio).ClaveArchivo = strArchivoEncontrado.ClaveArchivo
 
         For i = 0 To NumeroMaximoClientes - 1
-            If arrTransmisiones(i, indiceServicio).idServicio <> 0 Then
+            If arrTransmisiones(i, indiceServicio).idServicio > 0 Then
                 arrTransmisiones(i, indiceServicio).bActualizado = True
                 ' Only state 0 becomes pending (1). A service in state 2 or 3 keeps its state but
                 ' is still marked updated.
