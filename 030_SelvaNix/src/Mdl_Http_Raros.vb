@@ -13,18 +13,19 @@ Module Mdl_Http_Raros
 
 		strFecha = "{0:0000}"
 		' Builds yyyyMMddTHHmmss from local time, with each field zero-padded to a fixed width.
-		sProductionServerTimeStamp = String.Format(strFecha, My.Computer.Clock.LocalTime.Year)
+		Dim dAhora As Date = My.Computer.Clock.LocalTime
+		sProductionServerTimeStamp = String.Format(strFecha, dAhora.Year)
 		strFecha = "{0:00}"
-		sProductionServerTimeStamp += String.Format(strFecha, My.Computer.Clock.LocalTime.Month)
+		sProductionServerTimeStamp += String.Format(strFecha, dAhora.Month)
 		strFecha = "{0:00}"
-		sProductionServerTimeStamp += String.Format(strFecha, My.Computer.Clock.LocalTime.Day)
-		sProductionServerTimeStamp = sProductionServerTimeStamp + "T" + String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) + String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) + String.Format("{0:00}", My.Computer.Clock.LocalTime.Second)
+		sProductionServerTimeStamp += String.Format(strFecha, dAhora.Day)
+		sProductionServerTimeStamp = sProductionServerTimeStamp + "T" + String.Format("{0:00}", dAhora.Hour) + String.Format("{0:00}", dAhora.Minute) + String.Format("{0:00}", dAhora.Second)
 		' The offset is in seconds, not hh:mm, so a +01:00 zone appends ",3600Z" after the
 		' yyyyMMddTHHmmss part.
 		sProductionServerTimeStamp = sProductionServerTimeStamp + "," + Trim(CStr(GetOffsetTime())) + "Z"
 
 		sFechaHora = "defaultFilename="
-		sFechaHora = sFechaHora + arrServicios(indiceElemento).nbServicio
+		sFechaHora = sFechaHora + HttpUtility.UrlEncode(arrServicios(indiceElemento).nbServicio)
 		' The digest is taken over the service name, not the file content, so it stays the same
 		' when the file changes.
 		sFechaHora = sFechaHora + "&messageDigest=" + MD5EncryptPass(arrServicios(indiceElemento).nbServicio)
@@ -34,17 +35,17 @@ Module Mdl_Http_Raros
 		' in "ElvitraSpain.Transmitter.".
 		sFechaHora = sFechaHora + "&productionServerModule=ElvitraSpain.Transmitter." + sIdentificadorProveedor
 		sFechaHora = sFechaHora + "&feedParameters="
-		' feedParameters carries a hand-built JSON object, and the values are inserted into it as
-		' they are.
+		' feedParameters carries a hand-built JSON object, and the text values are escaped and
+		' URL-encoded before they are inserted into it.
 		sFechaHora = sFechaHora + "{"
 		sFechaHora = sFechaHora + """callback_module"":""ElvitraSpain.Transmitter." & sIdentificadorProveedor & """"
-		sFechaHora = sFechaHora + ",""v_feed_type"":""" & Trim(arrServicios(indiceElemento).SiglasServicio) & """"
+		sFechaHora = sFechaHora + ",""v_feed_type"":""" & HttpUtility.UrlEncode(EscaparJson(Trim(arrServicios(indiceElemento).SiglasServicio))) & """"
 		sFechaHora = sFechaHora + ",""v_year_comp_id"":""" & Trim(CStr(arrServicios(indiceElemento).idCompe)) & """"
 		sFechaHora = sFechaHora + ",""v_sport_id"":""" & Trim(CStr(arrServicios(indiceElemento).idDep)) & """"
 		sFechaHora = sFechaHora + ",""v_comp_id"":""" & Trim(CStr(arrServicios(indiceElemento).idCompeUnico)) & """"
 		sFechaHora = sFechaHora + ",""v_season_id"":""" & Trim(CStr(arrServicios(indiceElemento).idTemp)) & """"
-		sFechaHora = sFechaHora + ",""v_fg"":""" + arrServicios(indiceElemento).FG + """"
-		sFechaHora = sFechaHora + ",""v_fn"":""" + arrServicios(indiceElemento).FN + """"
+		sFechaHora = sFechaHora + ",""v_fg"":""" + HttpUtility.UrlEncode(EscaparJson(arrServicios(indiceElemento).FG)) + """"
+		sFechaHora = sFechaHora + ",""v_fn"":""" + HttpUtility.UrlEncode(EscaparJson(arrServicios(indiceElemento).FN)) + """"
 		sFechaHora = sFechaHora + "}"
 
 		sFechaHora = sFechaHora + "&deliveryType=latest"
@@ -114,7 +115,7 @@ Module Mdl_Http_Raros
 		sFechaHora = sFechaHora + "--AaB03x" & vbCrLf
 
 		'si es copa mundial fifa, lo hay que tratar distinto
-		sContentType = "text/html; charset=\""UTF-8\"""
+		sContentType = "text/html; charset=""UTF-8"""
 		sNombreCampoFichero = "fn"
 		' The CGF service names its file part after FG, and every other service uses FN.
 		If arrServicios(indiceElemento).SiglasServicio = "CGF" Then
@@ -130,12 +131,17 @@ Module Mdl_Http_Raros
 		sContenidoFichero = GetFileInString(arrServicios(indiceElemento).Archivo)
 
 		sFechaHora = sFechaHora + "" & sContenidoFichero & vbCrLf
-		' The closing delimiter with a trailing "--" ends the body, and the preceding vbCrLf adds
-		' a blank line after the content.
-		sFechaHora = sFechaHora & vbCrLf & "--AaB03x--" & vbCrLf
+		' The closing delimiter with a trailing "--" ends the body, and the vbCrLf after the
+		' content belongs to that delimiter.
+		sFechaHora = sFechaHora & "--AaB03x--" & vbCrLf
 
 
 		EnviarAWelrodor = sFechaHora
+	End Function
+
+
+	Private Function EscaparJson(ByVal sValor As String) As String
+		EscaparJson = (sValor & "").Replace("\", "\\").Replace("""", "\""")
 	End Function
 
 
@@ -268,7 +274,7 @@ Module Mdl_Http_Raros
 		iPos = InStr(sCadena, ":")
 		' The first ":" is cut before any "/", so a URL with user:password before the host returns
 		' the user name.
-		If iPos <> 0 Then
+		If iPos <> 0 AndAlso (InStr(sCadena, "/") = 0 OrElse iPos < InStr(sCadena, "/")) Then
 			'ok, tenemos esa ocurrencia
 			sCadena = Mid(sCadena, 1, iPos - 1)
 		Else
