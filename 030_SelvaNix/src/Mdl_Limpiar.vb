@@ -91,7 +91,8 @@ Module Mdl_Limpiar
 					End If
 				Next
 
-				If iSubDir = 0 Then
+				FechaFichero = My.Computer.FileSystem.GetDirectoryInfo(subDir).CreationTime
+				If iSubDir = 0 AndAlso String.Format("{0:0000}{1:00}{2:00}", FechaFichero.Year, FechaFichero.Month, FechaFichero.Day) < sFechaBorrar Then
 					Try
 
 						' Deletion fails on a directory that still holds subdirectories or files
