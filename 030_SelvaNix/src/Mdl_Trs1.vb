@@ -341,7 +341,7 @@ Module Mdl_Trs1
         'Activamos la variable que indica que se debe transmitir en la tabla de transmisiones
         If CopiarArchivoADirTrasmision(FicheroATransmitir, indiceServicio) Then
             For i = 0 To NumeroMaximoClientes - 1
-                If arrTransmisiones(i, indiceServicio).idServicio Then
+                If arrTransmisiones(i, indiceServicio).idServicio > 0 Then
                     arrTransmisiones(i, indiceServicio).bActualizado = True
                     'Añadimos el servicio a la cola de trasmisión
                     If arrTransmisiones(i, indiceServicio).idEstadoTrs = 0 Then
@@ -376,13 +376,14 @@ Module Mdl_Trs1
         Try
 
 
-            FechaSinMiliS = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year)
-            FechaSinMiliS = FechaSinMiliS & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month)
-            FechaSinMiliS = FechaSinMiliS & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
-            FechaHora = String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour)
-            FechaHora = FechaHora & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute)
-            FechaHora = FechaHora & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second)
-            FechaHora = FechaHora & String.Format("{0:000}", My.Computer.Clock.LocalTime.Millisecond)
+            Dim Ahora As Date = My.Computer.Clock.LocalTime
+            FechaSinMiliS = String.Format("{0:0000}", Ahora.Year)
+            FechaSinMiliS = FechaSinMiliS & String.Format("{0:00}", Ahora.Month)
+            FechaSinMiliS = FechaSinMiliS & String.Format("{0:00}", Ahora.Day)
+            FechaHora = String.Format("{0:00}", Ahora.Hour)
+            FechaHora = FechaHora & String.Format("{0:00}", Ahora.Minute)
+            FechaHora = FechaHora & String.Format("{0:00}", Ahora.Second)
+            FechaHora = FechaHora & String.Format("{0:000}", Ahora.Millisecond)
 
             ' The key is 8 date digits, 9 time digits and a 3-digit idMaquina, 20 characters in
             ' all. It is unique only to the millisecond per machine.
@@ -394,6 +395,7 @@ Module Mdl_Trs1
             arrServicios(indiceServicio).ClaveArchivo = ClaveArchivo
 
         Catch ex As Exception
+            resultado = False
             Call WriteLog(FicheroLog, "ERROR: No se puede guardar el archivo: " & FicheroATransmitir & " en la base de datos. ERROR: " & ex.ToString, eTipoMensajeLog.Informativo)
         End Try
 
@@ -530,6 +532,7 @@ Module Mdl_Trs1
         strArchivoEncontrado.idDep = 0
         strArchivoEncontrado.idLoc = 0
         strArchivoEncontrado.idTabla = 0
+        strArchivoEncontrado.idTemp = 0
         strArchivoEncontrado.idVis = 0
         strArchivoEncontrado.nbServicio = ""
         strArchivoEncontrado.SiglasServicio = ""
