@@ -142,7 +142,7 @@ Public Class FrmApp
         ' order.
         dFechaMax = DateAdd(DateInterval.Minute, -15, My.Computer.Clock.GmtTime)
         FechaTransm = String.Format("{0:0000}", dFechaMax.Year) & "-" & String.Format("{0:00}", dFechaMax.Month) & "-" & String.Format("{0:00}", dFechaMax.Day)
-        FechaTransm &= "T" & String.Format("{0:00}", dFechaMax.Hour) & "-" & String.Format("{0:00}", dFechaMax.Minute) & "-" & String.Format("{0:00}", dFechaMax.Second)
+        FechaTransm &= "T" & String.Format("{0:00}", dFechaMax.Hour) & ":" & String.Format("{0:00}", dFechaMax.Minute) & ":" & String.Format("{0:00}", dFechaMax.Second)
 
         If bTodos = False Then
 
@@ -237,7 +237,7 @@ Public Class FrmApp
 
         Try
             ' The grid is cleared before the query runs. If the fill fails, the inner catch
-            ' returns quietly and leaves the grid empty with no message.
+            ' shows the error and returns, leaving the grid empty.
             DG1.Rows.Clear()
 
             MyTable = New DataTable
@@ -247,6 +247,7 @@ Public Class FrmApp
                 da.Fill(MyTable)
                 da.Dispose()
             Catch ex As Exception
+                MsgBox("Error accediendo a la base datos, Err: " & ex.ToString)
                 Exit Sub
             End Try
 
@@ -271,10 +272,10 @@ Public Class FrmApp
                         End If
                     Case 1013
                         dCell.Value = Replace(Trim(MyTable.Rows(i).Item("FinCopia")), "GEX-", "")
-                        dCell.Value = Replace(Trim(MyTable.Rows(i).Item("FinCopia")), "INAC-", "")
+                        dCell.Value = Replace(CStr(dCell.Value), "INAC-", "")
                     Case 1003
                         dCell.Value = Replace(Trim(MyTable.Rows(i).Item("FinCopia")), "IMP-", "")
-                        dCell.Value = Replace(Trim(MyTable.Rows(i).Item("FinCopia")), "INAC-", "")
+                        dCell.Value = Replace(CStr(dCell.Value), "INAC-", "")
                     Case 1015
                         dCell.Value = Replace(Trim(MyTable.Rows(i).Item("FinCopia")), "PRS-", "")
                 End Select
@@ -383,7 +384,7 @@ Public Class FrmApp
 
                 iRowSel = i
 
-                sTransmisor = Trim(DG1.Item(0, iRowSel).Value)
+                sTransmisor = Trim(Replace(Replace(Trim(DG1.Item(0, iRowSel).Value), " (PARADO)", ""), " (PARAR)", ""))
 
                 sComandoSql = "PARAR-TRS-" & sTransmisor
 
@@ -872,7 +873,7 @@ Public Class FrmApp
         ' Menu clients use a 30-minute window, against 15 minutes for transmitters and importers.
         dFechaMax = DateAdd(DateInterval.Minute, -30, My.Computer.Clock.GmtTime)
         FechaTransm = String.Format("{0:0000}", dFechaMax.Year) & "-" & String.Format("{0:00}", dFechaMax.Month) & "-" & String.Format("{0:00}", dFechaMax.Day)
-        FechaTransm &= "T" & String.Format("{0:00}", dFechaMax.Hour) & "-" & String.Format("{0:00}", dFechaMax.Minute) & "-" & String.Format("{0:00}", dFechaMax.Second)
+        FechaTransm &= "T" & String.Format("{0:00}", dFechaMax.Hour) & ":" & String.Format("{0:00}", dFechaMax.Minute) & ":" & String.Format("{0:00}", dFechaMax.Second)
 
         If bTodos = False Then
             ' Menu entries match '%MENU-%' anywhere in FinCopia. Only the first "MENU-" is
@@ -897,6 +898,7 @@ Public Class FrmApp
                 da.Fill(MyTable)
                 da.Dispose()
             Catch ex As Exception
+                MsgBox("Error accediendo a la base datos, Err: " & ex.ToString)
                 Exit Sub
             End Try
 
