@@ -118,7 +118,7 @@ Public Class FrmRes
         Else
             szSql = szSql & " AND Resultado <> 0"
         End If
-        szSql = szSql & " ORDER BY HoraEnvio"
+        szSql = szSql & " GROUP BY idServicio, Servicio, Maquina, idCompe, idCliente, SiglasProducto, TipoEnvio ORDER BY MIN(HoraEnvio)"
 
         Dim Tabla As New DataTable
         Dim Tabla2 As DataTable
@@ -287,6 +287,12 @@ Public Class FrmRes
             DAdapter3.Dispose()
         Catch EX As Exception
             MsgBox("CargarCompeticiones, Error accediendo Base de datos, no se puede sacar lista de Competiciones. " & EX.ToString, MsgBoxStyle.Critical, "Atención")
+            strResumenResultado.NOk = 0
+            strResumenResultado.NErr = 0
+            strResumenResultado.HoraUltOK = ""
+            strResumenResultado.HoraUltErr = ""
+            strResumenResultado.HoraIni = ""
+            strResumenResultado.HoraFin = ""
             Exit Sub
         End Try
         If Tabla3.Rows.Count > 0 Then
@@ -296,7 +302,7 @@ Public Class FrmRes
             strResumenResultado.HoraFin = Trim(Tabla3.Rows(0)("HFIN"))
             strResumenResultado.NErr = Tabla3.Rows(1)("C1")
             strResumenResultado.HoraUltErr = Trim(Tabla3.Rows(1)("HFIN"))
-            If strResumenResultado.HoraIni > Trim(Tabla3.Rows(1)("HINI")) And Trim(Tabla3.Rows(1)("HINI")) <> "" Then
+            If (strResumenResultado.HoraIni > Trim(Tabla3.Rows(1)("HINI")) Or strResumenResultado.HoraIni = "") And Trim(Tabla3.Rows(1)("HINI")) <> "" Then
                 strResumenResultado.HoraIni = Trim(Tabla3.Rows(1)("HINI"))
             End If
             If strResumenResultado.HoraFin < Trim(Tabla3.Rows(1)("HFIN")) Then
@@ -481,7 +487,7 @@ Public Class FrmRes
     End Sub
 
     Private Sub DG1_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DG1.CellDoubleClick
-        Dim iCurrentRow As Int16
+        Dim iCurrentRow As Integer
         Dim szFileOut As String
         Dim szFileTmp As String
 
@@ -505,6 +511,7 @@ Public Class FrmRes
                     End If
 
                 Catch ex As Exception
+                    MsgBox("Error al abrir el archivo enviado. " & ex.Message, MsgBoxStyle.Critical, "Atención")
 
                 End Try
         End Select
@@ -516,7 +523,7 @@ Public Class FrmRes
                 ' "Resumen/ Exito"
             Case 1001
                 Try
-                    Dim iCurrentRow As Int16
+                    Dim iCurrentRow As Integer
                     Dim j As Int16
                     Dim newColor As Color
 
@@ -524,7 +531,7 @@ Public Class FrmRes
 
                         iCurrentRow = DG1.CurrentRow.Index
 
-                        If OldSelRow > -1 Then
+                        If OldSelRow > -1 AndAlso OldSelRow < DG1.Rows.Count Then
                             newColor = Color.White
                             For j = 0 To DG1.Columns.Count - 1
                                 DG1(j, OldSelRow).Style.BackColor = newColor
@@ -556,11 +563,12 @@ Public Class FrmRes
 
 
                         Catch ex As Exception
-
+                            MsgBox("Error al abrir el archivo enviado. " & ex.Message, MsgBoxStyle.Critical, "Atención")
                         End Try
 
                     End If
                 Catch ex As Exception
+                    MsgBox("Error al seleccionar la fila. " & ex.Message, MsgBoxStyle.Critical, "Atención")
 
                 End Try
 
@@ -570,7 +578,7 @@ Public Class FrmRes
     End Sub
 
     Private Sub Btn2_Click(sender As Object, e As EventArgs) Handles Btn2.Click
-        Dim i As Int16
+        Dim i As Integer
         Dim idArchivo As String
         Dim szFileOut As String
 
