@@ -375,6 +375,7 @@ Public Class Frm_Arr
                             miCommand.Parameters.AddWithValue("@FinCopia", sFinCopia)
                             miCommand.ExecuteNonQuery()
                             Me.BtnAceptar.Enabled = False
+                            MsgBox(sMensaje, vbInformation + vbOKOnly, "Atención")
                         Catch ex As Exception
                             MsgBox("Error accediendo a la base datos, Err: " & ex.ToString)
                         End Try
