@@ -280,7 +280,7 @@ Public Class Frm_GestionProcesos
 
         ' Every cell click offers to delete the clicked row. No separate delete button exists.
         respuesta = (MsgBox("¿Quieres eliminar el item seleccionado de la configuracion?", MsgBoxStyle.YesNo, "Atención"))
-        If respuesta = MsgBoxResult.Yes Then
+        If respuesta = MsgBoxResult.Yes AndAlso Not DGV1.Rows(OldSelRow).IsNewRow Then
             'idServidor, `host`, `password`, `user`, `option`, `Database`,  `port`
             SSql = "DELETE FROM  ServidorMySql WHERE idServidor = ?"
             Rs = New Odbc.OdbcCommand(SSql, odbcMysql)
@@ -292,7 +292,7 @@ Public Class Frm_GestionProcesos
                 MsgBox(EX.ToString)
             End Try
             Rs = Nothing
-            CargarConfiguracionExistente(DGV1, Cb10.SelectedItem.indicealfa)
+            CargarConfiguracionExistente(DGV1, If(Cb10.SelectedIndex > -1, Cb10.SelectedItem, Cb1.SelectedItem).indicealfa)
         End If
     End Sub
     ''' <summary>
