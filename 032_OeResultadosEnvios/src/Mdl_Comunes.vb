@@ -200,8 +200,10 @@ Module Mdl_Comunes
         Dim fsbFCarpeta As New FolderBrowserDialog
 
         Try
-            'Recorrer de arriba a abajo
-            For Each sDirInicio In My.Computer.FileSystem.GetDirectories(sDirectorioABorrar, FileIO.SearchOption.SearchAllSubDirectories)
+            'Recorrer de abajo a arriba
+            Dim colDirs = My.Computer.FileSystem.GetDirectories(sDirectorioABorrar, FileIO.SearchOption.SearchAllSubDirectories)
+            For iDir As Integer = colDirs.Count - 1 To 0 Step -1
+                sDirInicio = colDirs(iDir)
                 Dim sSubDir As String
 
 
@@ -467,14 +469,13 @@ Module Mdl_Comunes
         dtFechaHoy = New DateTime(iAno, iMes, iDia, 0, 0, 0)
 
         dtFechaHoy = dtFechaHoy.AddDays(iDias)
-        ' ToLocalTime treats this Unspecified-kind value as UTC. The hour then shows the local UTC
-        ' offset, e.g. 02:00:00 at UTC+2, and west of UTC the date falls one day earlier.
-        iAno = dtFechaHoy.ToLocalTime.Year
-        iMes = dtFechaHoy.ToLocalTime.Month
-        iDia = dtFechaHoy.ToLocalTime.Day
-        iHora = dtFechaHoy.ToLocalTime.Hour
-        iMinuto = dtFechaHoy.ToLocalTime.Minute
-        iSegundo = dtFechaHoy.ToLocalTime.Second
+        ' The value is already local time, so the hour stays 00:00:00.
+        iAno = dtFechaHoy.Year
+        iMes = dtFechaHoy.Month
+        iDia = dtFechaHoy.Day
+        iHora = dtFechaHoy.Hour
+        iMinuto = dtFechaHoy.Minute
+        iSegundo = dtFechaHoy.Second
 
 
         sCadenaFecha = String.Format("{0:0000}", iAno) & "-" & String.Format("{0:00}", iMes) & "-" & String.Format("{0:00}", iDia)
@@ -493,9 +494,11 @@ Module Mdl_Comunes
     Public Function GetFechaHoy_yyyy_mm_dd_hh_mm_ss(ByVal TimeType As String) As Object
         Select Case TimeType
             Case "Z", "U", "G" 'Si es hora Zulu o GMT: "Z", "U" o "G" la pasamos en GMT
-                GetFechaHoy_yyyy_mm_dd_hh_mm_ss = String.Format("{0:0000}", My.Computer.Clock.GmtTime.Year) & "-" & String.Format("{0:00}", My.Computer.Clock.GmtTime.Month) & "-" & String.Format("{0:00}", My.Computer.Clock.GmtTime.Day) & "T" & String.Format("{0:00}", My.Computer.Clock.GmtTime.Hour) & ":" & String.Format("{0:00}", My.Computer.Clock.GmtTime.Minute) & ":" & String.Format("{0:00}", My.Computer.Clock.GmtTime.Second) & "Z"
+                Dim dtGmt As Date = My.Computer.Clock.GmtTime
+                GetFechaHoy_yyyy_mm_dd_hh_mm_ss = String.Format("{0:0000}", dtGmt.Year) & "-" & String.Format("{0:00}", dtGmt.Month) & "-" & String.Format("{0:00}", dtGmt.Day) & "T" & String.Format("{0:00}", dtGmt.Hour) & ":" & String.Format("{0:00}", dtGmt.Minute) & ":" & String.Format("{0:00}", dtGmt.Second) & "Z"
             Case Else 'Si es hora Local la pasamos sin caracteres de la zona
-                GetFechaHoy_yyyy_mm_dd_hh_mm_ss = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day) & "T" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) & ":" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) & ":" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second)
+                Dim dtLocal As Date = My.Computer.Clock.LocalTime
+                GetFechaHoy_yyyy_mm_dd_hh_mm_ss = String.Format("{0:0000}", dtLocal.Year) & "-" & String.Format("{0:00}", dtLocal.Month) & "-" & String.Format("{0:00}", dtLocal.Day) & "T" & String.Format("{0:00}", dtLocal.Hour) & ":" & String.Format("{0:00}", dtLocal.Minute) & ":" & String.Format("{0:00}", dtLocal.Second)
         End Select
     End Function
 
