@@ -7,25 +7,29 @@ Module Mdl_Listados
 
     Public Sub SacarListadoExcel(ByVal DGv As DataGridView, ByVal szFile As String)
 
-        Dim nCol, nRow As Short
+        Dim nCol As Short, nRow As Integer
         Dim linea As String
         Try
 
-            stream = File.OpenWrite(szFile)
+            stream = File.Create(szFile)
 
         Catch e As Exception
 
+            MsgBox(e.ToString)
             Exit Sub
 
         End Try
 
         streamWriter = New StreamWriter(stream, System.Text.Encoding.Default)
+        Try
 
         linea = ""
 
         For nCol = 0 To DGv.ColumnCount - 1
 
-            linea = linea + DGv.Columns.Item(nCol).HeaderText + Chr(9)
+            If DGv.Columns.Item(nCol).Name <> "btn" Then
+                linea = linea + DGv.Columns.Item(nCol).HeaderText + Chr(9)
+            End If
 
         Next
 
@@ -39,9 +43,9 @@ Module Mdl_Listados
 
                 If DGv.Columns.Item(nCol).Name <> "btn" Then
                     If DGv.Columns.Item(nCol).Name <> "idFicheroEnviado" Then
-                        linea = linea + DGv.Item(nCol, nRow).Value + Chr(9)
+                        linea = linea + Convert.ToString(DGv.Item(nCol, nRow).Value) + Chr(9)
                     Else
-                        linea = linea + "id=" + DGv.Item(nCol, nRow).Value + Chr(9)
+                        linea = linea + "id=" + Convert.ToString(DGv.Item(nCol, nRow).Value) + Chr(9)
                     End If
                 End If
             Next
@@ -50,10 +54,12 @@ Module Mdl_Listados
 
         Next
 
+        Finally
         streamWriter.Close()
         streamWriter = Nothing
 
         stream.Close()
+        End Try
 
     End Sub
 
@@ -76,6 +82,9 @@ Module Mdl_Listados
             Return GetArchivoEnviado
         End Try
 
+        If dts.Rows.Count = 0 OrElse IsDBNull(dts.Rows(0).Item("FicheroEnviado")) Then
+            Return GetArchivoEnviado
+        End If
         xmlEnviado = dts.Rows(0).Item("FicheroEnviado")
         dts = Nothing
 
@@ -112,6 +121,7 @@ Module Mdl_Listados
 
         Dim szQuery As String
         Dim dts As DataTable
+        Dim lIds As New List(Of Integer)
 
         Try
             DescargarCorreosAFichero = ""
@@ -142,6 +152,8 @@ Module Mdl_Listados
             Catch ex As Exception
 
                 MsgBox("GetArchivoEnviado. ERR: " + ex.ToString, MsgBoxStyle.Critical, "Atención")
+                streamWriter.Close()
+                streamWriter = Nothing
                 Exit Function
 
             End Try
@@ -176,6 +188,7 @@ Module Mdl_Listados
 
                         szLinea = "---------------  Fin Correo -----------------------"
                         streamWriter.WriteLine(szLinea)
+                        lIds.Add(CInt(dts.Rows(i).Item("idNoticia")))
 
 
                     End If
@@ -199,11 +212,15 @@ Module Mdl_Listados
             ' -------------------------------------------------------------------------------------------------
             ' Borrar de la tabla noticias registros
             ' -------------------------------------------------------------------------------------------------
-            szQuery = "DELETE FROM Noticias WHERE idSeccion = 50000"
+            szQuery = "DELETE FROM Noticias WHERE idSeccion = 50000 AND idNoticia = ?"
 
             Dim cmd As New OdbcCommand(szQuery, Modulos_Connection_String_odbc.odbcMysql)
+            cmd.Parameters.Add("@idNoticia", OdbcType.Int)
             Try
-                cmd.ExecuteNonQuery()
+                For Each idNoticia As Integer In lIds
+                    cmd.Parameters(0).Value = idNoticia
+                    cmd.ExecuteNonQuery()
+                Next
 
             Catch ex As Exception
 
