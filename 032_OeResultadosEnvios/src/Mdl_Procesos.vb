@@ -139,6 +139,7 @@ Module Mdl_Procesos
 
             Catch ex As Exception
                 Dim sAux As String = "ActualizarArchivoAplicacionGarbetoFromWebServer. No se ha podido copiar el archivo " + pathArchivoTmp + " a " + pathDestino + nbArchivo
+                MsgBox(sAux + ". ERR: " + ex.ToString, MsgBoxStyle.Critical, "")
 
             End Try
 
