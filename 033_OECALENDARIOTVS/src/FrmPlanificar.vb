@@ -238,8 +238,8 @@ Public Class FrmPlanificar
         Dim i As Integer
         Dim ifila As Int16
 
-        ifila = dgvPla.CurrentRow.Index
-        If ifila < 0 Then Exit Sub
+        ifila = e.RowIndex
+        If ifila < 0 Or e.ColumnIndex <> 0 Then Exit Sub
 
         If dgvPla.Item(0, ifila).FormattedValue = False Then
 
