@@ -265,7 +265,9 @@ Module Modulos_sql_Quiniela
         dtb = Nothing
 
         'Primero cambiamos el CODIGO de la competición.
-        Cambiar_Codigo_Competicion(old_idCompeQuiniela, idCompeQuiniela, 7, True)
+        If Not Cambiar_Codigo_Competicion(old_idCompeQuiniela, idCompeQuiniela, 7, True) Then
+            Exit Sub
+        End If
 
         'Después los Servicios.
         Cambiar_Servicios_Competicion(old_idCompeQuiniela, idCompeQuiniela, 0)
