@@ -251,6 +251,7 @@ Public Class frmQuiniela_CAL
             Case 4, 5
 
                 ' A date competition loads the grid as soon as a date is picked, with matchday 0.
+                If cbFas.SelectedIndex < 0 Then Exit Sub
                 Call Modulos_sql_Calendario.Sacar_Calendario_Datagrid(Me.dgvCAL, Datos_Compe.idCompe, Me.cbFas.SelectedItem.indice, 0, Me.cbFas.SelectedItem.Indice2)
 
 
@@ -413,6 +414,7 @@ Public Class frmQuiniela_CAL
             My_Adapter.Fill(My_Table2)
             My_Adapter.Dispose()
         Catch ex As Exception
+            If My_Adapter IsNot Nothing Then My_Adapter.Dispose()
             MsgBox(", sqltmp = " & sql & ". Err: " & ex.ToString)
             Exit Sub
         End Try
@@ -431,6 +433,7 @@ Public Class frmQuiniela_CAL
                 My_Adapter.Fill(My_Table3)
                 My_Adapter.Dispose()
             Catch ex As Exception
+                If My_Adapter IsNot Nothing Then My_Adapter.Dispose()
                 MsgBox(", sqltmp = " & sql & ". Err: " & ex.ToString)
                 Exit Sub
             End Try
@@ -446,10 +449,12 @@ Public Class frmQuiniela_CAL
                     My_Command.Parameters.AddWithValue("@idEquipo", Trim(CStr(My_Table2.Rows(jj).Item("idEquipo"))))
                     iRet = My_Command.ExecuteNonQuery()
 
+                    My_Command.Dispose()
                     My_Command = Nothing
 
                 Catch ex As Exception
 
+                    If My_Command IsNot Nothing Then My_Command.Dispose()
                     My_Command = Nothing
 
                     MsgBox("sql = " & Trim(sql) & ", Err: " & ex.ToString)
