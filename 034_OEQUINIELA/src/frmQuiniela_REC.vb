@@ -276,8 +276,10 @@ Public Class frmQuiniela_REC
                     ' Each category is written on its own. If one fails, categories already
                     ' written stay written and Quiniela_Jornadas is not touched.
                     iResult = oCmd.ExecuteNonQuery()
+                    oCmd.Dispose()
                     oCmd = Nothing
                 Catch myerror As Exception
+                    If oCmd IsNot Nothing Then oCmd.Dispose()
                     oCmd = Nothing
                     MsgBox("sql = " & Trim(sSqlJor) & ", Err: " & myerror.ToString)
                     Exit Sub
@@ -371,8 +373,10 @@ Public Class frmQuiniela_REC
         Try
             oCmd = New Odbc.OdbcCommand(sSqlJor, odbcMysql)
             iResult = oCmd.ExecuteNonQuery()
+            oCmd.Dispose()
             oCmd = Nothing
         Catch myerror As Exception
+            If oCmd IsNot Nothing Then oCmd.Dispose()
             oCmd = Nothing
             MsgBox("sql = " & Trim(sSqlJor) & ", Err: " & myerror.ToString)
             Exit Sub
