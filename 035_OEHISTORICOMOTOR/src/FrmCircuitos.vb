@@ -83,6 +83,7 @@ Public Class FrmCircuitos
                             Me.cbCat.Enabled = True
 
                             cbCat.Items.Clear()
+                            Me.cbCircuito.Items.Clear()
                             ' The category indice is stored as Prioridad and must stay 3, 2, 1 to
                             ' match the Division values used in ListarCompes.
                             cbCat.Items.Add(New addLista("Moto GP", 3, 0))
@@ -297,15 +298,15 @@ Public Class FrmCircuitos
 
             ' Columns 0, 3, 4 and 5 are read below as season, time, pilot id and team id. The
             ' column order set in PonerCabecerasDG must stay as it is.
-            iRowSel = DG1.CurrentRow.Index
-            If iRowSel < 0 Then
-                Exit Sub
-            End If
-
-            If iRowSel > -1 Then
+            If iRowSel > -1 AndAlso iRowSel < DG1.Rows.Count Then
                 For i = 0 To DG1.Columns.Count - 1
                     DG1.Item(i, iRowSel).Style.BackColor = Color.White
                 Next
+            End If
+
+            iRowSel = DG1.CurrentRow.Index
+            If iRowSel < 0 Then
+                Exit Sub
             End If
 
             For i = 0 To DG1.Columns.Count - 1
@@ -349,6 +350,11 @@ Public Class FrmCircuitos
 
         If Me.CbTipoRecord.SelectedIndex < 0 Then
             MsgBox("Hay que elegir un tipo de record.", MsgBoxStyle.Critical)
+            Exit Sub
+        End If
+
+        If Me.cbTem2.SelectedIndex < 0 Then
+            MsgBox("Hay que elegir una temporada.", MsgBoxStyle.Critical)
             Exit Sub
         End If
 
@@ -590,6 +596,8 @@ Public Class FrmCircuitos
                             division = "Moto 2"
                         Case 3
                             division = "Moto GP"
+                        Case Else
+                            division = ""
                     End Select
             End Select
 
