@@ -244,7 +244,7 @@ Public Class FrmPilotos
             ' Cells are added in the same order as the seven columns set by PonerCabecerasDG. A
             ' missing or extra cell shifts every later column.
             objCell = New System.Windows.Forms.DataGridViewTextBoxCell
-            objCell.Value = Trim(rs.Fields("Temporada").Value)
+            objCell.Value = Trim(Convert.ToString(rs.Fields("Temporada").Value))
             objRow.Cells.Add(objCell)
 
             'Ponemos jornada
@@ -254,7 +254,7 @@ Public Class FrmPilotos
 
             'Ponemos circuito 
             objCell = New System.Windows.Forms.DataGridViewTextBoxCell
-            objCell.Value = Trim(rs.Fields("nbLoc").Value)
+            objCell.Value = Trim(Convert.ToString(rs.Fields("nbLoc").Value))
             objRow.Cells.Add(objCell)
 
             'Ponemos puesto...
@@ -274,13 +274,15 @@ Public Class FrmPilotos
                 Case DEPORTE_MOTOCICLISMO
 
                     DG1.Columns(5).Visible = True
-                    Select Case rs.Fields("Division").Value
+                    Select Case Val(Convert.ToString(rs.Fields("Division").Value))
                         Case 1
                             sIdCompe = "Moto 3"
                         Case 2
                             sIdCompe = "Moto 2"
                         Case 3
                             sIdCompe = "Moto GP"
+                        Case Else
+                            sIdCompe = ""
                     End Select
             End Select
             objCell = New System.Windows.Forms.DataGridViewTextBoxCell
@@ -289,7 +291,7 @@ Public Class FrmPilotos
 
             'Puesto el equipo
             objCell = New System.Windows.Forms.DataGridViewTextBoxCell
-            objCell.Value = Trim(rs.Fields("nbEquipo").Value)
+            objCell.Value = Trim(Convert.ToString(rs.Fields("nbEquipo").Value))
             objRow.Cells.Add(objCell)
 
             'añadimos fila al DG
@@ -586,7 +588,7 @@ Public Class FrmPilotos
             'ponemos temporada
             objRow = New DataGridViewRow
             objCell = New System.Windows.Forms.DataGridViewTextBoxCell
-            objCell.Value = Trim(rs.Fields("Temporada").Value)
+            objCell.Value = Trim(Convert.ToString(rs.Fields("Temporada").Value))
             objRow.Cells.Add(objCell)
 
             'Ponemos jornada
@@ -596,7 +598,7 @@ Public Class FrmPilotos
 
             'Ponemos circuito 
             objCell = New System.Windows.Forms.DataGridViewTextBoxCell
-            objCell.Value = Trim(rs.Fields("nbLoc").Value)
+            objCell.Value = Trim(Convert.ToString(rs.Fields("nbLoc").Value))
             objRow.Cells.Add(objCell)
 
             'Ponemos puesto...
@@ -616,13 +618,15 @@ Public Class FrmPilotos
                 Case DEPORTE_MOTOCICLISMO
 
                     DG1.Columns(5).Visible = True
-                    Select Case rs.Fields("Division").Value
+                    Select Case Val(Convert.ToString(rs.Fields("Division").Value))
                         Case 1
                             sIdCompe = "Moto 3"
                         Case 2
                             sIdCompe = "Moto 2"
                         Case 3
                             sIdCompe = "Moto GP"
+                        Case Else
+                            sIdCompe = ""
                     End Select
             End Select
             objCell = New System.Windows.Forms.DataGridViewTextBoxCell
@@ -631,7 +635,7 @@ Public Class FrmPilotos
 
             'Puesto el equipo
             objCell = New System.Windows.Forms.DataGridViewTextBoxCell
-            objCell.Value = Trim(rs.Fields("nbEquipo").Value)
+            objCell.Value = Trim(Convert.ToString(rs.Fields("nbEquipo").Value))
             objRow.Cells.Add(objCell)
 
             'añadimos fila al DG
