@@ -42,6 +42,7 @@ Module MdlCircuitos
         If Not Objrs.EOF Then
             sRetorno = Trim(Objrs.Fields("Noticia").Value)
         End If
+        Objrs.Close()
         Return sRetorno
     End Function
     Public Sub CargarTemporadas(ByVal cb1 As ComboBox, ByVal bTodas As Boolean)
