@@ -73,7 +73,7 @@ Module Modulos_DataGridView
 
     Public Sub Buscar_en_Datagrid(ByVal dgv As DataGridView, ByVal sBuscar As String, ByVal nbColumn As String)
         Dim iLen As Integer, i As Integer
-        iLen = Len(sBuscar)
+        iLen = Len(Trim(sBuscar))
         For i = 0 To dgv.Rows.Count - 1
             ' Case-insensitive prefix match; an empty sBuscar matches the first row.
             If UCase(Mid(dgv.Rows(i).Cells(nbColumn).Value.ToString, 1, iLen)) = UCase(Trim(sBuscar)) Then
