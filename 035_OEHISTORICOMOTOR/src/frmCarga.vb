@@ -154,6 +154,7 @@ Public Class frmCarga
             rsHis.Fields("idEstadio").Value = Trim(rsCom.Fields("idEstadio").Value)
             rsHis.Fields("PaisLoc").Value = Trim(rsCom.Fields("PaisLoc").Value)
             rsHis.Update()
+            rs.Close()
             rsCom.MoveNext()
 
         Loop
@@ -269,7 +270,11 @@ Public Class frmCarga
             rsHis.Fields("Pais").Value = Trim(rsCom.Fields("Pais").Value)
 
             rsHis.Fields("NidEquipo").Value = Trim(rsCom.Fields("idEquipo").Value)
-            rsHis.Fields("Equipo").Value = Trim(rsCom.Fields("nbEquipo").Value)
+            If Not IsDBNull(rsCom.Fields("nbEquipo").Value) Then
+                rsHis.Fields("Equipo").Value = Trim(rsCom.Fields("nbEquipo").Value)
+            Else
+                rsHis.Fields("Equipo").Value = " "
+            End If
 
             If rsCom.Fields("Vueltas").Value > 0 Then
                 ' A finisher with a lap count gets "ZZZZZZZ" plus the laps in three digits, so 2
@@ -295,6 +300,7 @@ Public Class frmCarga
             rsHis.Fields("Descalificado").Value = Trim(rsCom.Fields("Descalificado").Value)
 
             rsHis.Update()
+            rs.Close()
             rsCom.MoveNext()
 
         Loop
@@ -607,7 +613,11 @@ Public Class frmCarga
             rsHis.Fields("Puesto").Value = Trim(rsCom.Fields("Puesto").Value)
 
             rsHis.Fields("NidEquipo").Value = Trim(rsCom.Fields("idEquipo").Value)
-            rsHis.Fields("Equipo").Value = Trim(rsCom.Fields("nbEquipo").Value)
+            If Not IsDBNull(rsCom.Fields("nbEquipo").Value) Then
+                rsHis.Fields("Equipo").Value = Trim(rsCom.Fields("nbEquipo").Value)
+            Else
+                rsHis.Fields("Equipo").Value = " "
+            End If
 
             rsHis.Fields("Puntos").Value = Trim(rsCom.Fields("Puntos").Value)
 
