@@ -220,15 +220,15 @@ Public Class frmRecords
         Do While Not rsCAL.EOF
             sql = "SELECT * FROM " & PREFIX_TABLA_HIS & "VueltaRapida"
             sql = sql & " WHERE Temporada = " & Trim(cbTem.SelectedItem.indice)
-            sql = sql & "   AND NidCircuito = " & Trim(txt_idCircuito.Text)
+            sql = sql & "   AND NidCircuito = " & Trim(rsCAL.Fields("NidCircuito").Value)
             rsHis = New ADODB.Recordset
             rsHis.Open(sql, bdMySQL, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
             If rsHis.EOF Then
                 rsHis.AddNew()
                 rsHis.Fields("Temporada").Value = cbTem.SelectedItem.indice
                 rsHis.Fields("Modalidad").Value = Trim(txt_Division.Text)
-                rsHis.Fields("Circuito").Value = GroupBox_ITEM.Text
-                rsHis.Fields("NidCircuito").Value = Trim(txt_idCircuito.Text)
+                rsHis.Fields("Circuito").Value = rsCAL.Fields("Circuito").Value
+                rsHis.Fields("NidCircuito").Value = Trim(rsCAL.Fields("NidCircuito").Value)
                 rsHis.Update()
             End If
 
@@ -381,7 +381,7 @@ Public Class frmRecords
 
         ' The circuit name is kept in the group caption and is saved from there as the Circuito
         ' field.
-        GroupBox_ITEM.Text = dgv.Item("Circuito", iRowItem).Value
+        GroupBox_ITEM.Text = If(IsDBNull(dgv.Item("Circuito", iRowItem).Value), "", dgv.Item("Circuito", iRowItem).Value)
         txt_idCircuito.Text = dgv.Item("NidCircuito", iRowItem).Value
 
         'PONER JUGADOR
@@ -698,6 +698,7 @@ Public Class frmRecords
                 If Not IsDBNull(rsHis.Fields("Tiempo").Value) Then dgv.Item("Tiempo", i).Value = Trim(rsHis.Fields("Tiempo").Value)
             End If
 
+            rsHis.Close()
             rsHis = Nothing
         Next i
 
