@@ -82,6 +82,8 @@ Public Class FormWelrodorLio2015_FB_Partido
         idEquL = lista_Equipos_F9_Gra(0).idEquipo
         idEquV = lista_Equipos_F9_Gra(1).idEquipo
 
+        LstJugadores1.Items.Clear()
+        LstJugadores2.Items.Clear()
         For Each juga In lista_jugadores_F9_Gra
             If juga.idEquipo = idEquL Then
                 LstJugadores1.Items.Add(New addListaIntChar(juga.nbJugador, juga.idJugador, ""))
@@ -461,7 +463,7 @@ Public Class FormWelrodorLio2015_FB_Partido
 
     Private Sub btn_Generar_Grafico_Click(sender As Object, e As EventArgs) Handles btn_Generar_Grafico.Click
 
-        If DgvEq.Rows.Count = 0 And LstJugadoresSel.Items.Count = 0 Then
+        If DgvEq.Rows.Count = 0 OrElse DgvJug.ColumnCount <> LstJugadoresSel.Items.Count + 1 Then
             MsgBox("Hay que seleccionar jugador y cargar sus datos antes de generar el gráfico.", MsgBoxStyle.Critical, "")
             Exit Sub
         End If
