@@ -84,15 +84,19 @@ Public Class FrmAS_Clasificaciones
         If AS_Preparar_Ficheros(sFicPlantilla, sFicFinal, "Futbol", False) = False Then Exit Sub
         Me.Cursor = Cursors.WaitCursor
 
-        Call Rellenar_Grafico_AS_Tercera(0)
-        Call WelrodorLio_Grabar_Grafico("AI", Variables_Globales.sFicheroDes)
-        Call WelrodorLio_Grabar_Grafico("AI", Variables_Globales.sFicheroFin & ".ai")
+        Try
+            Call Rellenar_Grafico_AS_Tercera(0)
+            Call WelrodorLio_Grabar_Grafico("AI", Variables_Globales.sFicheroDes)
+            Call WelrodorLio_Grabar_Grafico("AI", Variables_Globales.sFicheroFin & ".ai")
+        Finally
+            If appRef IsNot Nothing AndAlso documentRef IsNot Nothing Then
+                appRef.ActiveDocument.Close()
+            End If
+            documentRef = Nothing
+            appRef = Nothing
 
-        appRef.ActiveDocument.Close()
-        documentRef = Nothing
-        appRef = Nothing
-
-        Me.Cursor = Cursors.Default
+            Me.Cursor = Cursors.Default
+        End Try
     End Sub
 
 
