@@ -80,6 +80,10 @@ Public Class FrmAs2022_futbol
         ' Descargo detalle de la quiniela de esa jornada y competicion  
         ' -----------------------------------------------------
         AS_Descargar_Datos_Quiniela(dgvQUI, txt_ComQui, txt_JorQui)
+        If Trim(txt_JorQui.Text) = "" Then
+            Me.Cursor = Cursors.Default
+            Exit Sub
+        End If
         WelrodorLio_Sacar_Cabeceras_Datagrid_QUI_AS(dgvQUI)
 
         Dim iJor As Integer
@@ -467,12 +471,12 @@ Public Class FrmAs2022_futbol
         Next
 
         For i = 0 To dgvQUI.RowCount - 1
-            If Len(Trim(dgvQUI("nbEqL", i).Value)) > Max_Len_Name Then
+            If Not IsDBNull(dgvQUI("nbEqL", i).Value) AndAlso Len(Trim(dgvQUI("nbEqL", i).Value)) > Max_Len_Name Then
                 bMirar = True
                 dgvQUI("nbEqL", i).Style.BackColor = Color.Red
                 ok = True
             End If
-            If Len(Trim(dgvQUI("nbEqV", i).Value)) > Max_Len_Name Then
+            If Not IsDBNull(dgvQUI("nbEqV", i).Value) AndAlso Len(Trim(dgvQUI("nbEqV", i).Value)) > Max_Len_Name Then
                 bMirar = True
                 dgvQUI("nbEqV", i).Style.BackColor = Color.Red
                 ok = True
@@ -480,12 +484,12 @@ Public Class FrmAs2022_futbol
         Next
 
         For i = 0 To DGVQUI_PRO.RowCount - 1
-            If Len(Trim(DGVQUI_PRO("nbEqL", i).Value)) > Max_Len_Name Then
+            If Not IsDBNull(DGVQUI_PRO("nbEqL", i).Value) AndAlso Len(Trim(DGVQUI_PRO("nbEqL", i).Value)) > Max_Len_Name Then
                 bMirar = True
                 DGVQUI_PRO("nbEqL", i).Style.BackColor = Color.Red
                 ok = True
             End If
-            If Len(Trim(DGVQUI_PRO("nbEqV", i).Value)) > Max_Len_Name Then
+            If Not IsDBNull(DGVQUI_PRO("nbEqV", i).Value) AndAlso Len(Trim(DGVQUI_PRO("nbEqV", i).Value)) > Max_Len_Name Then
                 bMirar = True
                 DGVQUI_PRO("nbEqV", i).Style.BackColor = Color.Red
                 ok = True
@@ -504,8 +508,8 @@ Public Class FrmAs2022_futbol
     End Sub
 
     Private Sub DGVQUI_PRO_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles DGVQUI_PRO.CellEndEdit
-        ' Trim on the cell value also covers an empty cell, which measures 0 and stays white.
-        If Len(Trim(DGVQUI_PRO.CurrentCell.Value)) > Max_Len_Name Then
+        ' An empty cell, null or blank, stays white.
+        If Not IsDBNull(DGVQUI_PRO.CurrentCell.Value) AndAlso Len(Trim(DGVQUI_PRO.CurrentCell.Value)) > Max_Len_Name Then
             DGVQUI_PRO.CurrentCell.Style.BackColor = Color.Red
         End If
     End Sub
@@ -515,7 +519,7 @@ Public Class FrmAs2022_futbol
     End Sub
 
     Private Sub dgvQUI_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles dgvQUI.CellEndEdit
-        If Len(Trim(dgvQUI.CurrentCell.Value)) > Max_Len_Name Then
+        If Not IsDBNull(dgvQUI.CurrentCell.Value) AndAlso Len(Trim(dgvQUI.CurrentCell.Value)) > Max_Len_Name Then
             dgvQUI.CurrentCell.Style.BackColor = Color.Red
         End If
 
