@@ -35,6 +35,7 @@ Public Class FrmWelrodorLio2015_BC_ClfMundial
     End Sub
 
     Private Sub cbDep_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbDep.SelectedIndexChanged
+        btn_Generar_Grafico.Enabled = False
         WelrodorLio_DeportesEquipo_Sacar_Competiciones_Combo()
     End Sub
 
