@@ -80,6 +80,7 @@ Public Class FrmWelrodorLio2024_LigasEXT
 
     Private Sub btn_Cargar_Click(sender As Object, e As EventArgs) Handles btn_Cargar.Click
 
+        If cbCompes.SelectedItem Is Nothing Then Exit Sub
         Me.Cursor = Cursors.WaitCursor
         idDeporteGarbeto = 1
         Dim idLigaGarbeto As Integer = cbCompes.SelectedItem.indice
