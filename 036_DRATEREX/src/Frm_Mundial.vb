@@ -1,5 +1,7 @@
 Public Class Frm_Mundial
 
+    Private bDatosCargados As Boolean
+
     ''' <summary>
     ''' The form opens at the menu's position.
     ''' </summary>
@@ -9,7 +11,15 @@ Public Class Frm_Mundial
     End Sub
 
     Sub Cargar_Datos_Grupos(ByVal bGrupos As Boolean)
-        ' CInt throws on a non-numeric id before any download is tried.
+        bDatosCargados = False
+        ' A non-numeric id is rejected before any download is tried.
+        Dim iIdCompe As Integer, iIdSeason As Integer
+        If Not Integer.TryParse(txt_idCompeElvitra.Text, iIdCompe) OrElse Not Integer.TryParse(txt_idSeasonElvitra.Text, iIdSeason) Then
+            MsgBox("NO SE HA PODIDO CARGAR LA CLASIFICACIÓN" + vbCr + vbCr + "COMPROBAR el id de Competición y el id Season de ELVITRA", vbExclamation, "")
+            Exit Sub
+        End If
+        ' The teams' names come from Garbeto under the competition's sport, as in the other groups forms.
+        idDeporteGarbeto = GetDeporteGarbetoDeCompeticion(iIdCompe)
         If WelrodorLio_Descargar_Datos_Clasificacion(CInt(txt_idCompeElvitra.Text), CInt(txt_idSeasonElvitra.Text), 1, lstLog) = False Then
             MsgBox("NO SE HA PODIDO CARGAR LA CLASIFICACIÓN" + vbCr + vbCr + "COMPROBAR el id de Competición y el id Season de ELVITRA", vbExclamation, "")
             Exit Sub
@@ -59,6 +69,7 @@ Public Class Frm_Mundial
                 lstGrupos.SetItemChecked(i, True)
             Next
         End If
+        bDatosCargados = True
     End Sub
 
     Sub PintarPonerNegritaAEquiposPais(ByVal sGrupo As String, ByVal sPais As String)
@@ -234,15 +245,15 @@ Public Class Frm_Mundial
 
     Private Sub btn_Cargar_Click_1(sender As Object, e As EventArgs) Handles btn_Cargar.Click
         Me.Cursor = Cursors.WaitCursor
-        ' The teams' names come from Garbeto under the competition's sport, as in the other groups forms.
-        idDeporteGarbeto = GetDeporteGarbetoDeCompeticion(CInt(txt_idCompeElvitra.Text))
 
         Cargar_Datos_Grupos(False)
         ' Generating reads the grids and the group list, so it is enabled only after a load.
-        btn_Generar_Grafico.Enabled = True
+        btn_Generar_Grafico.Enabled = bDatosCargados
 
         Me.Cursor = Cursors.Default
-        MsgBox("DATOS CARGADOS", MsgBoxStyle.Information, "")
+        If bDatosCargados Then
+            MsgBox("DATOS CARGADOS", MsgBoxStyle.Information, "")
+        End If
 
     End Sub
 
