@@ -25,12 +25,15 @@ Module Modulos_AS_2022
         ' A value of -1 is treated as no matchday, and the text boxes are left empty.
         jornada = Calendario_Comprobar_Jornada_Lista(indF1)
         ' Only fills the boxes when the user has not typed a matchday. A typed value is kept, and
-        ' the next matchday is then whatever txtProx holds.
+        ' the next matchday is then whatever txtProx holds, or the one after it when txtProx is empty.
         If txtJor.Text = "" And jornada <> -1 Then
             'en AS_Default no es lo mismo la jornadaPro- 1 que la ultima publicada 
             txtJor.Text = Trim(jornada)
             ' The next matchday is taken as the last one plus 1. For example, 20 gives 21.
             txtProx.Text = Trim(jornada + 1)
+        End If
+        If txtProx.Text = "" Then
+            txtProx.Text = Trim(CShort(txtJor.Text) + 1)
         End If
         '---------------------------------------------------
         ' CARGAR LA ULTIMA JORNADA EN EL DATAGRID DE RESULTADOS
@@ -246,11 +249,15 @@ Module Modulos_AS_2022
         dt = Nothing
     End Function
     ''' <summary>
-    ''' If the dataset already holds a table named Tarjetas, Add throws and the empty catch keeps
-    ''' that table. Counts from an earlier call are not cleared.
+    ''' If the dataset already holds a table named Tarjetas, that table is kept and its rows are
+    ''' cleared, so counts from an earlier call do not carry over.
     ''' </summary>
     Public Sub CrearBaseTarjetas()
         Try
+            If DsBaseTarjetas.Tables.Contains("Tarjetas") Then
+                DsBaseTarjetas.Tables("Tarjetas").Clear()
+                Exit Sub
+            End If
             Dim dt As New DataTable("Tarjetas")
             dt.Columns.Add("idEquipo", Type.GetType("System.Int32"))
             dt.Columns.Add("nbEquipo", Type.GetType("System.String"))
@@ -595,13 +602,13 @@ Module Modulos_AS_2022
         ' next matchday has no sign column.
         Try
             For i = 0 To nPartidos
-                sTexto = Trim(dgv_Qui_Act.Item("nbEqL", i).Value)
+                sTexto = Trim(dgv_Qui_Act.Item("nbEqL", i).Value & "")
                 sObjeto = "QUI_ACT_EQU_L_" & Trim(i)
                 appRef.ActiveDocument.TextFrames(sObjeto).contents = Trim(sTexto)
-                sTexto = Trim(dgv_Qui_Act.Item("nbEqV", i).Value)
+                sTexto = Trim(dgv_Qui_Act.Item("nbEqV", i).Value & "")
                 sObjeto = "QUI_ACT_EQU_V_" & Trim(i)
                 appRef.ActiveDocument.TextFrames(sObjeto).contents = Trim(sTexto)
-                sTexto = Trim(dgv_Qui_Act.Item("Signo", i).Value)
+                sTexto = Trim(dgv_Qui_Act.Item("Signo", i).Value & "")
                 sObjeto = "QUI_ACT_SIG_" & Trim(i)
                 appRef.ActiveDocument.TextFrames(sObjeto).contents = Trim(sTexto)
             Next
@@ -613,10 +620,10 @@ Module Modulos_AS_2022
         nPartidos = dgv_Qui_Pro.RowCount - 1
         Try
             For i = 0 To nPartidos
-                sTexto = Trim(dgv_Qui_Pro.Item("nbEqL", i).Value)
+                sTexto = Trim(dgv_Qui_Pro.Item("nbEqL", i).Value & "")
                 sObjeto = "QUI_PRO_EQU_L_" & Trim(i)
                 appRef.ActiveDocument.TextFrames(sObjeto).contents = Trim(sTexto)
-                sTexto = Trim(dgv_Qui_Pro.Item("nbEqV", i).Value)
+                sTexto = Trim(dgv_Qui_Pro.Item("nbEqV", i).Value & "")
                 sObjeto = "QUI_PRO_EQU_V_" & Trim(i)
                 appRef.ActiveDocument.TextFrames(sObjeto).contents = Trim(sTexto)
             Next
