@@ -7,8 +7,8 @@ Module Modulos_AS_Cronicas
     Public streamWriterLog As System.IO.StreamWriter
    
     ''' <summary>
-    ''' Filled only by RellenarCronica and only for nodes present in the report, so a value survives
-    ''' from one match to the next until overwritten.
+    ''' Cleared and then filled by RellenarCronica, only for nodes present in the report, so no
+    ''' value survives from one match to the next.
     ''' </summary>
     Dim sALiLoc As String
     Dim sAliVis As String
@@ -207,14 +207,14 @@ Module Modulos_AS_Cronicas
         appRef = CreateObject("Illustrator.Application")
 
         documentRef = appRef.Open(sFicheroDes)
+        Try
         ' Illustrator collections are indexed from 1, so this is the first layer.
         newLayer = appRef.ActiveDocument.Layers(1)
 
         newLayer.Name = "Partido"
 
         ' Must run before the ALI_ and TXT_ frames are filled, since it loads the module fields
-        ' they read; if the match has no stored report, those fields keep what the previous match
-        ' left in them.
+        ' they read; if the match has no stored report, those fields are left empty.
         RellenarCronica(idCompe, idCal)
 
         ' Falls back to the calendar name when the team has no alias of this type.
@@ -255,6 +255,19 @@ Module Modulos_AS_Cronicas
 
         appRef.ActiveDocument.SaveAs(sFicheroFin, new_EPS_Save)
         appRef.ActiveDocument.Close()
+        Catch
+            Try
+                documentRef.Close(AiSaveOptions.aiDoNotSaveChanges)
+            Catch ex As Exception
+            End Try
+            documentRef = Nothing
+            appRef = Nothing
+            Try
+                My.Computer.FileSystem.DeleteFile(sFicheroDes)
+            Catch ex As Exception
+            End Try
+            Throw
+        End Try
 
         documentRef = Nothing
         appRef = Nothing
@@ -318,6 +331,13 @@ Module Modulos_AS_Cronicas
         Dim sFicCronica As String
         Dim xAlineacion As String
 
+        sALiLoc = Nothing
+        sAliVis = Nothing
+        sGoles = Nothing
+        sArbitro = Nothing
+        sEstadio = Nothing
+        sCronica = Nothing
+
 
         sql = "SELECT * FROM Noticias"
         sql = sql & " WHERE idCompe = " & Trim(idCompe)
@@ -332,7 +352,7 @@ Module Modulos_AS_Cronicas
             ' created here.
             sFicCronica = "c:\drasara\tmp\CRO_" & String.Format("{0:00000}", idCompe) & "_" & String.Format("{0:00000}", idCal) & ".Xml"
 
-            stream = System.IO.File.OpenWrite(sFicCronica)
+            stream = System.IO.File.Create(sFicCronica)
             ' Written in the system ANSI code page; Load takes the encoding from the XML
             ' declaration, so the stored text's declaration has to agree with that code page.
             streamWriter = New System.IO.StreamWriter(stream, System.Text.Encoding.Default)
