@@ -92,12 +92,12 @@ Module Modulos_Alias
         End Try
         '--
         If dtAlias.Rows.Count > 0 Then
-            strEquTmp.abrEqu = dtAlias.Rows(0)("abrEquipo")
-            strEquTmp.nbAli = dtAlias.Rows(0)("nbAlias")
-            strEquTmp.Pais = dtAlias.Rows(0)("Pais")
+            strEquTmp.abrEqu = dtAlias.Rows(0)("abrEquipo").ToString()
+            strEquTmp.nbAli = dtAlias.Rows(0)("nbAlias").ToString()
+            strEquTmp.Pais = dtAlias.Rows(0)("Pais").ToString()
             ' Trim and UCase make case and padding in Provincia irrelevant. Only these four
             ' provinces set bGalicia.
-            Select Case Trim(UCase(dtAlias.Rows(0)("Provincia")))
+            Select Case Trim(UCase(dtAlias.Rows(0)("Provincia").ToString()))
                 Case "A CORUÑA", "LUGO", "OURENSE", "PONTEVEDRA"
                     strEquTmp.bGalicia = True
             End Select
@@ -218,7 +218,7 @@ FIN:
             GoTo FIN
         End Try
         '++
-        If dtCompe.Rows.Count > 0 Then
+        If dtCompe.Rows.Count > 0 AndAlso Not IsDBNull(dtCompe.Rows(0)("nbAlias")) Then
             nbCompe = Trim(dtCompe.Rows(0)("nbAlias"))
             dtCompe = Nothing
             GoTo FIN
@@ -285,9 +285,10 @@ FIN:
             sqlTmp = sqlTmp & "," & Trim(idDeporte)
             sqlTmp = sqlTmp & ")"
             Try
-                Dim mCommand As Odbc.OdbcCommand = New Odbc.OdbcCommand(sqlTmp, odbcMysql)
-                mCommand.Parameters.AddWithValue("@nbEquipoElvitra", If(nbEquipoElvitra, ""))
-                mCommand.ExecuteNonQuery()
+                Using mCommand As Odbc.OdbcCommand = New Odbc.OdbcCommand(sqlTmp, odbcMysql)
+                    mCommand.Parameters.AddWithValue("@nbEquipoElvitra", If(nbEquipoElvitra, ""))
+                    mCommand.ExecuteNonQuery()
+                End Using
             Catch ex As Exception
                 MsgBox("sql = " & sqlTmp & "Err= " & ex.ToString)
             End Try
@@ -363,7 +364,7 @@ FIN:
             GoTo FIN
         End Try
         '--
-        If dtAlias.Rows.Count > 0 Then
+        If dtAlias.Rows.Count > 0 AndAlso Not IsDBNull(dtAlias.Rows(0)("nbAlias")) Then
             nbEquipoTmp = Trim(dtAlias.Rows(0)("nbAlias"))
         End If
         dtAlias = Nothing
