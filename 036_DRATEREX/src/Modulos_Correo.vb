@@ -84,13 +84,17 @@ Module Modulos_Correo
             ' id 3 gives ParametrosMail3/CORREOS.
             ObjNodeList2 = xmlDoc.SelectNodes("Configuracion/ParametrosMail" & Trim(idServidor) & "/CORREOS/*")
             ' With no entries, ReDim to -1 gives an empty array. A missing TIPO or ADD
-            ' attribute throws, the error is ignored, and the array keeps the size already
-            ' set, with the remaining entries empty.
+            ' attribute leaves that entry empty, and the following entries are still read.
             ReDim strCorreosTo(ObjNodeList2.Count - 1)
             For i = 0 To ObjNodeList2.Count - 1
-                ' Only "TO" gives type 1. Any other value becomes 2.
-                If Trim(ObjNodeList2.Item(i).SelectSingleNode("@TIPO").Value) = "TO" Then strCorreosTo(i).Tipo = 1 Else strCorreosTo(i).Tipo = 2
-                strCorreosTo(i).Add = Trim(ObjNodeList2.Item(i).SelectSingleNode("@ADD").Value)
+                Try
+                    ' Only "TO" gives type 1. Any other value becomes 2.
+                    If Trim(ObjNodeList2.Item(i).SelectSingleNode("@TIPO").Value) = "TO" Then strCorreosTo(i).Tipo = 1 Else strCorreosTo(i).Tipo = 2
+                    strCorreosTo(i).Add = Trim(ObjNodeList2.Item(i).SelectSingleNode("@ADD").Value)
+                Catch ex As Exception
+                    strCorreosTo(i).Tipo = 0
+                    strCorreosTo(i).Add = Nothing
+                End Try
             Next
             ObjNodeList2 = Nothing
         Catch ex As Exception
@@ -152,6 +156,7 @@ Module Modulos_Correo
                 smtp.Credentials = New Net.NetworkCredential(param_Correo.sUsuario, param_Correo.sPassword)
             Catch ex As Exception
                 ' Leaves without any message to the user.
+                smtp.Dispose()
                 Exit Sub
             End Try
 
@@ -164,9 +169,13 @@ Module Modulos_Correo
 
             Catch ex As Exception
                 MsgBox(" Error enviando correo a " & sListCorreos & ". ERROR: " & ex.ToString)
+            Finally
+                smtp.Dispose()
             End Try
         Catch ex As Exception
             MsgBox(" Error enviando correo a " & sListCorreos & ". ERROR: " & ex.ToString)
+        Finally
+            mail.Dispose()
         End Try
     End Sub
 End Module
