@@ -81,7 +81,7 @@ Module Modulos_DataGridView
         Dim i As Integer
         Dim iLen As Integer
 
-        iLen = Len(sBuscar)
+        iLen = Len(Trim(sBuscar))
         For i = 0 To dgv.Rows.Count - 1
             ' This is a case-insensitive prefix match. With an empty sBuscar every row matches, so
             ' the first row is shown.
