@@ -18,7 +18,7 @@ Module Modulos_EPS
         Dim textFrameRange As Illustrator.TextRange = textArt.TextRange
 
         ' Illustrator collections are indexed from 1, not 0.
-        For i As Short = 1 To textArt.TextRange.Paragraphs.Count - 1 'Modificar texto justificado
+        For i As Short = 1 To textArt.TextRange.Paragraphs.Count 'Modificar texto justificado
             textArt.Paragraphs.Item(i).ParagraphAttributes.Justification = iAlign
         Next
 
@@ -54,7 +54,7 @@ Module Modulos_EPS
             newColorRGB.Red = fColorR
             newColorRGB.Green = fColorG
             newColorRGB.Blue = fColorB
-            fondo.StrokeColor = newColorRGB
+            fondo.FillColor = newColorRGB
 
         Catch ex As Exception
 
