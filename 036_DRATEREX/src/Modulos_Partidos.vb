@@ -48,6 +48,7 @@ Module Modulos_Partidos
         If iEstado <> -1 Then
             sqltmp = sqltmp & "   AND COM.idEstado = " & Trim(iEstado)
         End If
+        If Trim(sWhere) <> "" Then sqltmp = sqltmp & " " & sWhere
         ' sOrder must sort by sport first. The loop below adds a header each time idDeporte
         ' changes, so unsorted input repeats sport headers.
         sqltmp = sqltmp & " ORDER BY " & sOrder
