@@ -224,7 +224,7 @@ Module Modulos_WelrodorLio
         T_GRA(8).sBuscar = "CLF1_PP"
         T_GRA(9).sBuscar = "CLF1_PJC"
         T_GRA(10).sBuscar = "CLF1_PGC"
-        T_GRA(11).sBuscar = "CL1F_PEC"
+        T_GRA(11).sBuscar = "CLF1_PEC"
         T_GRA(12).sBuscar = "CLF1_PPC"
         T_GRA(13).sBuscar = "CLF1_PJF"
         T_GRA(14).sBuscar = "CLF1_PGF"
