@@ -189,7 +189,7 @@ Module Modulos_WelrodorLio2024_Motor
 
         ' Only the SUM(Puntos) column is read. SUM always returns exactly one row, so row 0
         ' exists.
-        Puntos = CInt(dt.Rows(0)(0))
+        Puntos = If(IsDBNull(dt.Rows(0)(0)), 0, CInt(dt.Rows(0)(0)))
         ' Points are stored in tenths and printed with a decimal comma: 125 gives "12,5", and 120
         ' gives "12" with no decimal part.
         Dim sFinal As String = Trim(CStr(Puntos \ 10))
