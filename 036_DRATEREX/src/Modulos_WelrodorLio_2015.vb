@@ -289,9 +289,11 @@ Module Modulos_WelrodorLio_2015
 
             End If
 
-            ' Counts one line per grid row, even a past row with no home team that adds no text,
-            ' on top of the header lines counted above; the total picks the leading.
-            iNroDias = iNroDias + 1
+            ' Counts one line per grid row that adds text, on top of the header lines counted
+            ' above; the total picks the leading.
+            If Not (sFechaComp < sFechaGrafico AndAlso Trim(dgv("EQUL", iPosI).Value) = "") Then
+                iNroDias = iNroDias + 1
+            End If
 
             Select Case sFechaComp
                 ' Matches before the graphic date show their scores and a "|" separator; a row
@@ -357,16 +359,24 @@ Module Modulos_WelrodorLio_2015
         Try
             dLeading = WelrodorLio_Asignar_Leading_Textos(iDep, sLiga, iNroLineas, sTopeSup, sTopeInf)
 
-            appRef.ActiveDocument.TextFrames("RES" & Trim(sLiga) & "_EQUL").TextRange.CharacterAttributes.Leading = CDbl(dLeading)
-            appRef.ActiveDocument.TextFrames("RES" & Trim(sLiga) & "_EQUV").TextRange.CharacterAttributes.Leading = CDbl(dLeading)
-            appRef.ActiveDocument.TextFrames("RES" & Trim(sLiga) & "_RESL").TextRange.CharacterAttributes.Leading = CDbl(dLeading)
-            appRef.ActiveDocument.TextFrames("RES" & Trim(sLiga) & "_RESV").TextRange.CharacterAttributes.Leading = CDbl(dLeading)
-            appRef.ActiveDocument.TextFrames("RES" & Trim(sLiga) & "_FEC").TextRange.CharacterAttributes.Leading = CDbl(dLeading)
-            appRef.ActiveDocument.TextFrames("RES" & Trim(sLiga) & "_HOR").TextRange.CharacterAttributes.Leading = CDbl(dLeading)
-            appRef.ActiveDocument.TextFrames("RES" & Trim(sLiga) & "_SEP").TextRange.CharacterAttributes.Leading = CDbl(dLeading)
+            WelrodorLio_Poner_Leading("RES" & Trim(sLiga) & "_EQUL", dLeading)
+            WelrodorLio_Poner_Leading("RES" & Trim(sLiga) & "_EQUV", dLeading)
+            WelrodorLio_Poner_Leading("RES" & Trim(sLiga) & "_RESL", dLeading)
+            WelrodorLio_Poner_Leading("RES" & Trim(sLiga) & "_RESV", dLeading)
+            WelrodorLio_Poner_Leading("RES" & Trim(sLiga) & "_FEC", dLeading)
+            WelrodorLio_Poner_Leading("RES" & Trim(sLiga) & "_HOR", dLeading)
+            WelrodorLio_Poner_Leading("RES" & Trim(sLiga) & "_SEP", dLeading)
 
         Catch ex As Exception
 
+        End Try
+
+    End Sub
+    Private Sub WelrodorLio_Poner_Leading(ByVal sFrame As String, ByVal dLeading As Decimal)
+
+        Try
+            appRef.ActiveDocument.TextFrames(sFrame).TextRange.CharacterAttributes.Leading = CDbl(dLeading)
+        Catch ex As Exception
         End Try
 
     End Sub
@@ -679,9 +689,9 @@ Module Modulos_WelrodorLio_2015
 
             If IsNumeric(tRanges.Contents) Then
 
-                ' Every word that IsNumeric accepts, such as a score, gets the bold font named
-                ' here.
-                tRanges.CharacterAttributes.TextFont = appRef.TextFonts.Item("BentonSansCond-Bold")
+                ' Every word that IsNumeric accepts, such as a score, gets the font passed in
+                ' sFont.
+                tRanges.CharacterAttributes.TextFont = appRef.TextFonts.Item(sFont)
 
             End If
 
