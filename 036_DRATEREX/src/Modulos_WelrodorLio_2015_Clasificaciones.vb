@@ -39,9 +39,14 @@ Module Modulos_WelrodorLio_2015_Clasificaciones
         End If
         lista_Xml_F3 = Leer_Xml_F3(iCom, iTem, sFic, indF1, 1)
 
-        ' An empty standings list throws here, since element 0 is read without a check.
-        txtJorCLF.Text = lista_Xml_F3(0).iJor
-        txtFasCLF.Text = lista_Xml_F3(0).iFas
+        ' An empty standings list takes the first round and phase 0, as the reduced routine does.
+        If lista_Xml_F3.Count > 0 Then
+            txtJorCLF.Text = lista_Xml_F3(0).iJor
+            txtFasCLF.Text = lista_Xml_F3(0).iFas
+        Else
+            txtJorCLF.Text = "1"
+            txtFasCLF.Text = "0"
+        End If
         dgvCLF.DataSource = lista_Xml_F3
         WelrodorLio_Sacar_Cabeceras_Datagrid_F3(dgvCLF, dgvCAB, iCom, txtJorCLF.Text, 17, False)
 
@@ -58,6 +63,12 @@ Module Modulos_WelrodorLio_2015_Clasificaciones
                 txtProx.Text = Trim(CShort(txtJorCLF.Text) + 1)
             End If
         End If
+        If txtProx.Text = "" Then
+            txtProx.Text = Trim(CShort(txtJor.Text) + 1)
+        End If
+        ' Resets the colours left by an earlier run, since the same boxes are reused.
+        txtJor.BackColor = Color.White
+        txtProx.BackColor = Color.White
 
         If txtJorCLF.Text <> txtJor.Text Then
             txtJor.BackColor = Color.GreenYellow
@@ -110,10 +121,14 @@ Module Modulos_WelrodorLio_2015_Clasificaciones
 
         If iCom > 0 Then
 
+            Dim oCalAnt As Object = lista_Xml_F1(indF1)
             Call WelrodorLio_Descargar_Datos_Calendario(iCom, iTem, indF1, lstLog)
+            ' The slot is only replaced by a successful load.
+            If lista_Xml_F1(indF1) Is oCalAnt Then Exit Sub
 
-            Call WelrodorLio_Descargar_Datos_Clasificacion(iCom, iTem, indF1, lstLog)
-            Call WelrodorLio_Rellenar_Datos_Clasificacion(dgvCLF, txtJorCLF, txtFasCLF, False)
+            If WelrodorLio_Descargar_Datos_Clasificacion(iCom, iTem, indF1, lstLog) Then
+                Call WelrodorLio_Rellenar_Datos_Clasificacion(dgvCLF, txtJorCLF, txtFasCLF, False)
+            End If
 
 
             iJorProx = Calendario_Comprobar_Jornada_Lista(indF1)
