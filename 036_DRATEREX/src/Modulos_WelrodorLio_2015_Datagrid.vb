@@ -1036,7 +1036,9 @@ Module Modulos_WelrodorLio_2015_Datagrid
             ' remaining J cells as they were.
             sPuntosJornada = Split(dgv("puntos_jornada", i).Value, ",")
             For j As Int16 = 0 To sPuntosJornada.Length - 1
-                dgv("J" & Trim(j + 1), i).Value = sPuntosJornada(j)
+                If dgv.Columns.Contains("J" & Trim(j + 1)) Then
+                    dgv("J" & Trim(j + 1), i).Value = sPuntosJornada(j)
+                End If
             Next j
         Next i
 
