@@ -33,7 +33,7 @@ Module Modulos_WelrodorLio_2015_GARBETO
       Exit Sub
     End Try
 
-    If tbGroup.Rows.Count > 0 Then
+    If tbGroup.Rows.Count > 0 AndAlso Not IsDBNull(tbGroup.Rows(0)("idCompe")) Then
       iFas = tbGroup.Rows(0)("codFase")
       idCompeTmp = tbGroup.Rows(0)("idCompe")
     End If
@@ -161,6 +161,8 @@ Module Modulos_WelrodorLio_2015_GARBETO
     If iJor = -1 Then
       txtJor.Text = Trim(iJorCLF)
       txtJor.BackColor = Color.GreenYellow
+    Else
+      txtJor.ResetBackColor()
     End If
 
     Dim sqltmp As String = "SELECT Grupo as GRUPO "
@@ -659,7 +661,7 @@ Salir:
       Exit Sub
     End Try
 
-    If tbGroup.Rows.Count > 0 Then
+    If tbGroup.Rows.Count > 0 AndAlso Not IsDBNull(tbGroup.Rows(0)("idCompe")) Then
       iFas = tbGroup.Rows(0)("codFase")
       idCompeTmp = tbGroup.Rows(0)("idCompe")
     End If
