@@ -149,20 +149,21 @@ Module Modulos_WelrodorLio_2015_MySQL
             Next
 
             If encontrado = False Then
-                ' This WHERE filters by grid only, not by column, so it applies to every row of
-                ' this grid.
+                ' This WHERE filters by grid and column, so it applies only to the current row.
                 sqltmp = "UPDATE Graficos_Equivalencias  SET idEstado= 0,  nbColumnGrafico='' "
                 sqltmp = sqltmp & " WHERE idGrafico = " & Trim(CStr(idGrafico))
                 sqltmp = sqltmp & "   AND idPlantilla = " & Trim(CStr(iPantilla))
                 sqltmp = sqltmp & "   AND nbDataGrid = ?"
-            ElseIf encontrado = False Then
+                sqltmp = sqltmp & "   AND nbColumnDataGrid = ?"
+            Else
                 sqltmp = "UPDATE Graficos_Equivalencias  SET idEstado= 1 "
                 sqltmp = sqltmp & " WHERE idGrafico = " & Trim(CStr(idGrafico))
                 sqltmp = sqltmp & "   AND idPlantilla = " & Trim(CStr(iPantilla))
                 sqltmp = sqltmp & "   AND nbDataGrid = ?"
+                sqltmp = sqltmp & "   AND nbColumnDataGrid = ?"
             End If
             Dim icmd_tmp As New OdbcCommand(sqltmp, odbcMysql)
-            Agregar_Parametros(icmd_tmp, Trim(dgv.Name))
+            Agregar_Parametros(icmd_tmp, Trim(dgv.Name), CStr(res_data.Rows(x).Item("nbColumnDataGrid")))
             Try
                 icmd_tmp.ExecuteNonQuery()
             Catch ex As Exception
