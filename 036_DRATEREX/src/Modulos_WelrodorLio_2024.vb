@@ -32,8 +32,8 @@ Module Modulos_WelrodorLio_2024
                 RemoveItem("GRF_COM_" + Trim(idCompeElvitra) + "/RESULTADOS/RES_RESL/RES_RESL_" + Trim(i))
                 RemoveItem("GRF_COM_" + Trim(idCompeElvitra) + "/RESULTADOS/RES_RESV/RES_RESV_" + Trim(i))
             Else
-                RellenarTextItem("GRF_COM_" + Trim(idCompeElvitra) + "/RESULTADOS/RES_RESL/RES_RES_" + Trim(i), Trim(dgv.Item("RESL", i - 1).Value))
-                RellenarTextItem("GRF_COM_" + Trim(idCompeElvitra) + "/RESULTADOS/RES_RESV/RES_RES_" + Trim(i), Trim(dgv.Item("RESV", i - 1).Value))
+                RellenarTextItem("GRF_COM_" + Trim(idCompeElvitra) + "/RESULTADOS/RES_RESL/RES_RESL_" + Trim(i), Trim(dgv.Item("RESL", i - 1).Value))
+                RellenarTextItem("GRF_COM_" + Trim(idCompeElvitra) + "/RESULTADOS/RES_RESV/RES_RESV_" + Trim(i), Trim(dgv.Item("RESV", i - 1).Value))
                 RemoveItem("GRF_COM_" + Trim(idCompeElvitra) + "/RESULTADOS/RES_FEC/RES_FEC_" + Trim(i))
             End If
         Next
