@@ -114,10 +114,10 @@ Module Modulos_WelrodorLio_2024_Futbol
 
         ' Bold styling runs after the contents are set, because it works on lines already in
         ' the frame. It runs even when the Catch path has filled fewer lines.
-        WelrodorLio_Lineas_en_Negrita(sCon & "_JUG", 1, 3, "MarcinAntiqueBNarrow-Bold")
-        WelrodorLio_Palabras_en_Negrita_VariasLineasNumericas(sCon & "_PTO", 1, 3, "MarcinAntiqueBNarrow-Bold")
-        WelrodorLio_Palabras_en_Negrita_VariasLineasNumericas(sCon & "_NUM", 1, 3, "MarcinAntiqueBNarrow-Bold")
-        If iModelo <> 5 Then WelrodorLio_Palabras_en_Negrita_VariasLineasNumericas(sCon & "_PRO", 1, 3, "MarcinAntiqueBNarrow-Bold")
+        WelrodorLio_Lineas_en_Negrita(sCon & "_JUG", 1, iNroPtosEnNegrita, "MarcinAntiqueBNarrow-Bold")
+        WelrodorLio_Palabras_en_Negrita_VariasLineasNumericas(sCon & "_PTO", 1, iNroPtosEnNegrita, "MarcinAntiqueBNarrow-Bold")
+        WelrodorLio_Palabras_en_Negrita_VariasLineasNumericas(sCon & "_NUM", 1, iNroPtosEnNegrita, "MarcinAntiqueBNarrow-Bold")
+        If iModelo <> 5 Then WelrodorLio_Palabras_en_Negrita_VariasLineasNumericas(sCon & "_PRO", 1, iNroPtosEnNegrita, "MarcinAntiqueBNarrow-Bold")
 
     End Sub
 
