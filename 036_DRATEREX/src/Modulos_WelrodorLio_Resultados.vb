@@ -798,6 +798,8 @@ Module Modulos_WelrodorLio_Resultados
             ' the matrix partly filled.
             If iPosL = -1 Or iPosV = -1 Then
                 MsgBox("ERROR. NO ENCUENTRA UN EQUIPO")
+                rsCal.Close()
+                rsCal = Nothing
                 Resultados_Cuadro = -1
                 Exit Function
             End If
