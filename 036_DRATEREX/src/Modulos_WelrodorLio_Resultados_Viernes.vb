@@ -430,11 +430,11 @@ Module Modulos_WelrodorLio_Resultados_Viernes
                                     ' The background takes the height of one header row placed
                                     ' under the previous day's rows. With iY 556, increY 13 and
                                     ' four rows: 556 - 52 + 4 = 508.
-                                    PATH.TOP = iY - (array_fechas(iFecha - 1).iNroPar * increY) + 1
+                                    PATH.TOP = iY - (array_fechas(0).iNroPar * increY) + 1
                                 Case 13
-                                    PATH.TOP = iY - (array_fechas(iFecha - 1).iNroPar * increY) + 4
+                                    PATH.TOP = iY - (array_fechas(0).iNroPar * increY) + 4
                                 Case Else
-                                    PATH.TOP = iY - (array_fechas(iFecha - 1).iNroPar * increY) + 3
+                                    PATH.TOP = iY - (array_fechas(0).iNroPar * increY) + 3
                             End Select
                             PATH.HEIGHT = increY
 
