@@ -1009,6 +1009,25 @@ Module Modulos_Xml_Futbol
 
                             End Select
                         Next
+                        nMinutos = 0
+                        nI_Remates = 0
+                        nI_Faltas = 0
+                        nI_Paradas = 0
+                        nP_Remates = 0
+                        nI_Centros = 0
+                        nGoles = 0
+                        nI_Pases = 0
+                        nP_Pases = 0
+                        nI_TC = 0
+                        nI_TG = 0
+                        nI_PosPer = 0
+                        nI_FJ = 0
+                        nI_BP = 0
+                        nI_BR = 0
+                        nI_RemBlo = 0
+                        nI_RemPos = 0
+                        nI_RemOff = 0
+                        nPosesion = ""
                     Case "Stat"
                         Select Case itemList3.Item(ii).SelectSingleNode("@Type").Value
                             Case "total_scoring_att"
@@ -1202,6 +1221,7 @@ Module Modulos_Xml_Futbol
                             ' elements inside Team. Otherwise they get the empty name set at the
                             ' start of the team.
                             lJ15jug.nbEquipo = lJ15.nbEquipo
+                            lJ15jug.idEquipo = lJ15.idEquipo
                             lJ15jug.iNroGoles = 0
                             lJ15jug.iPtoGoles = 0
                             lJ15jug.iNroRemates = 0
@@ -1322,6 +1342,7 @@ Module Modulos_Xml_Futbol
                 If (nns <> par.iNroParadas) Then
                     iPos += 1
                 End If
+                nns = par.iNroParadas
                 par.iPtoParadas = iPos
             Next
 
@@ -1463,7 +1484,7 @@ Module Modulos_Xml_Futbol
                                                               .order = ("4" & Trim(CType(reslist.iPtoParadas, String))), _
                                                               .idJugador = reslist.idJugador}
 
-                Dim lista_Faltas_Jug = From reslist In list_Jug Where reslist.iPtoParadas > 0 And reslist.iPtoParadas <= iNro _
+                Dim lista_Faltas_Jug = From reslist In list_Jug Where reslist.iPtoFaltas > 0 And reslist.iPtoFaltas <= iNro _
                   Select New With {.idAccion = 5, _
                                   .nbAccion = "Faltas", _
                                   .nbEquipo = reslist.nbEquipo, _
@@ -1659,8 +1680,8 @@ Module Modulos_Xml_Futbol
                                 .nbAccion = "Faltas", _
                                 .EQU = lista_Equipos_F15(i).nbEquipo, _
                                 .JUG = "", _
-                                .puesto = lista_Equipos_F15(i).iPtoAsistencias, _
-                                .TOT = lista_Equipos_F15(i).iNroAsistencias})
+                                .puesto = lista_Equipos_F15(i).iPtoFaltas, _
+                                .TOT = lista_Equipos_F15(i).iNroFaltas})
             lista_datos_ranking_F15_AS.Add(New lista_datos_ranking_F15_AS With {
                                            .idTipo = 1, _
                                            .nbTipo = "Equipo", _
@@ -1701,8 +1722,8 @@ Module Modulos_Xml_Futbol
                                             .nbAccion = "Faltas", _
                                             .EQU = lista_Jugadores_F15(i).nbEquipo, _
                                             .JUG = lista_Jugadores_F15(i).nbJugador, _
-                                            .puesto = lista_Jugadores_F15(i).iPtoAsistencias, _
-                                            .TOT = lista_Jugadores_F15(i).iNroAsistencias})
+                                            .puesto = lista_Jugadores_F15(i).iPtoFaltas, _
+                                            .TOT = lista_Jugadores_F15(i).iNroFaltas})
             lista_datos_ranking_F15_AS.Add(New lista_datos_ranking_F15_AS With {
                                            .idTipo = 2, _
                                            .nbTipo = "Jugador", _
