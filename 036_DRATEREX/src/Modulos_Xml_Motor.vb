@@ -738,7 +738,7 @@ Module Modulos_Xml_Motor
                 'Descargamos El Fichero de resultados
                 sFichero = OMO_Descargar_Fichero(lstLog, "MR1-L-NT", iCom, iTem, m.id, 0, True)
                 Lista_Res = Leer_Xml_MR1(iCom, iTem, sFichero)
-                Lista_CLF.AddRange(Lista_Res)
+                If Lista_Res IsNot Nothing Then Lista_CLF.AddRange(Lista_Res)
             End If
         Next
 
@@ -1186,11 +1186,10 @@ Module Modulos_Xml_Motor
             Fecha = m.fecha
             If Fecha <= sFechaGrafico Then
                 indice_carrera_fin += 1
-                ' The n-th race dated on or before the graphic date is read as round n. This
-                ' relies on rounds being numbered consecutively by date. The competition is passed
-                ' in as iCom.
-                Lista_Res = Leer_Xml_MR1_Garbeto(iCom, indice_carrera_fin)
-                Lista_CLF.AddRange(Lista_Res)
+                ' Each race dated on or before the graphic date is read by its own round number.
+                ' The competition is passed in as iCom.
+                Lista_Res = Leer_Xml_MR1_Garbeto(iCom, CInt(m.gpno))
+                If Lista_Res IsNot Nothing Then Lista_CLF.AddRange(Lista_Res)
             End If
         Next
 
@@ -1204,7 +1203,7 @@ Module Modulos_Xml_Motor
             Dim sidxLjornadas As String = ""
             For idGP As Short = 1 To carrera
                 Dim datoTmp = "didx = " + did + ", idGP =  " + Trim(idGP)
-                Dim id_gpno As Short = idGP
+                Dim id_gpno As Short = CShort(Lista_datos_MR6.Where(Function(c) c.prueba = "RACE").ElementAt(idGP - 1).gpno)
 
                 Result = (From listRES In Lista_CLF _
                         Where listRES.gpno = id_gpno And listRES.didx = did _
