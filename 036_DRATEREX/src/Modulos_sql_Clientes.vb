@@ -41,6 +41,7 @@ Module Modulos_sql_Clientes
         For iReg = 0 To objDataTable.Rows.Count - 1
 
 
+            idTipoEnvio = 0
             If Not IsDBNull(objDataTable.Rows(iReg).Item(2)) Then _
                 idTipoEnvio = objDataTable.Rows(iReg).Item(2)
 
