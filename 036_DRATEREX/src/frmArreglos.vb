@@ -13,6 +13,7 @@ Public Class frmArreglos
         Dim rdoTmp As ADODB.Recordset = New ADODB.Recordset
 
         rdoTmp.Open(sql, bdMySQL)
+        Try
         Do While rdoTmp.EOF = False
             ' Rows without a positive idCalElvitra are skipped.
             If rdoTmp.Fields("idCalElvitra").Value > 0 Then
@@ -32,7 +33,9 @@ Public Class frmArreglos
             rdoTmp.MoveNext()
         Loop
 
-        rdoTmp.Close()
+        Finally
+            rdoTmp.Close()
+        End Try
         MsgBox("FIN")
     End Sub
 
