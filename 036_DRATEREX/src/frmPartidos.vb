@@ -248,9 +248,11 @@ Public Class frmPartidos
 
         'PintarAviso
         If lstLog.Items(e.Index).indice2 = 99 Then
-            e.Graphics.DrawString(lstLog.Items(e.Index).ToString(), New Font(e.Font, FontStyle.Bold), New SolidBrush(Color.Red), e.Bounds)
+            Using fBold As New Font(e.Font, FontStyle.Bold)
+                e.Graphics.DrawString(lstLog.Items(e.Index).ToString(), fBold, Brushes.Red, e.Bounds)
+            End Using
         Else
-            e.Graphics.DrawString(lstLog.Items(e.Index).ToString(), e.Font, New SolidBrush(Color.Black), e.Bounds)
+            e.Graphics.DrawString(lstLog.Items(e.Index).ToString(), e.Font, Brushes.Black, e.Bounds)
         End If
 
     End Sub
