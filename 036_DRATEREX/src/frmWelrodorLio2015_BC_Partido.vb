@@ -3,6 +3,7 @@ Imports System.Data.Odbc
 Imports Illustrator
 
 Public Class frmWelrodorLio2015_BC_Partido
+    Private Shared ReadOnly fntFilaEquipo As New Font("Microsoft Sans Serif", 8, FontStyle.Bold)
     Private Sub frmWelrodorLio2015_BC_Partido_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
 
@@ -91,6 +92,10 @@ Public Class frmWelrodorLio2015_BC_Partido
                 End If
 
             End If
+        Else
+            btn_Generar_Grafico.Enabled = False
+            Cursor = Cursors.Default
+            Exit Sub
         End If
 
         btn_Generar_Grafico.Enabled = True
@@ -132,7 +137,7 @@ Public Class frmWelrodorLio2015_BC_Partido
             QyGral.Dispose()
         Catch ex As Exception
             MsgBox("sqltmp = " & sSQL & ". Err: " & ex.ToString)
-            Return bEstado
+            Return False
         End Try
 
         If DtGral.Rows.Count > 0 Then
@@ -363,7 +368,7 @@ Public Class frmWelrodorLio2015_BC_Partido
 
         If iPosi = 0 Then
 
-            Me.dgvLOC.Item(e.ColumnIndex, 0).Style.Font = New Font("Microsoft Sans Serif", 8, FontStyle.Bold)
+            e.CellStyle.Font = fntFilaEquipo
 
         End If
 
@@ -378,7 +383,7 @@ Public Class frmWelrodorLio2015_BC_Partido
 
         If iPosi = 0 Then
 
-            Me.dgvVIS.Item(e.ColumnIndex, 0).Style.Font = New Font("Microsoft Sans Serif", 8, FontStyle.Bold)
+            e.CellStyle.Font = fntFilaEquipo
         End If
 
     End Sub
