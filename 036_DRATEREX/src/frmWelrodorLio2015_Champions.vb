@@ -3,6 +3,7 @@ Imports Illustrator
 Public Class frmWelrodorLio2015_Champions
     '
     Dim bActivate As Boolean
+    Dim bCargaCorrecta As Boolean
     ''' <summary>
     ''' Number of group slots in the chosen template (1, 6 or 8). It is set before each chart is
     ''' prepared and read in Rellenar_Grafico_Champions to delete the unused slots.
@@ -43,6 +44,11 @@ Public Class frmWelrodorLio2015_Champions
             idDeporteGarbeto = 1
         End If
         Call Cargar_Datos_Grupos(False)
+        If bCargaCorrecta = False Then
+            btn_Generar_Grafico.Enabled = False
+            Cursor = Cursors.Default
+            Exit Sub
+        End If
         btn_Generar_Grafico.Enabled = True
         Cursor = Cursors.Default
         MsgBox("DATOS CARGADOS", 64, "")
@@ -54,9 +60,11 @@ Public Class frmWelrodorLio2015_Champions
         Dim txt_Compe As String
         '
         If WelrodorLio_Descargar_Datos_Clasificacion(txt_idCompeElvitra.Text, txt_idSeasonElvitra.Text, 1, lstLog) = False Then
+            bCargaCorrecta = False
             MsgBox("NO SE HA PODIDO CARGAR LA CLASIFICACIÓN" & Chr(13) & Chr(13) & "COMPROBAR el id de Competición y el id Season de ELVITRA", MsgBoxStyle.Exclamation, "")
             Exit Sub
         End If
+        bCargaCorrecta = True
         '
         WelrodorLio_Rellenar_Datos_Clasificacion(dgvCLF, txt_JorCLF, txt_FasCLF, True)
         '
