@@ -262,8 +262,8 @@ Public Class frmWelrodorLio2015_ESP
 
         Call Rellenar_Resultados(dgvRES, txt_JorCAL.Text, txt_FasCLF.Text, indF1)
 
-        ' This uses the same header setting of 20 as btn_Res1, whichever competition is loaded.
-        Call WelrodorLio_Sacar_Cabeceras_Datagrid_F1_Reducido(dgvRES, False, 20)
+        ' This uses the same header settings as the btn_Res buttons: 20 for competition 1 and 18 for the others.
+        Call WelrodorLio_Sacar_Cabeceras_Datagrid_F1_Reducido(dgvRES, False, If(indF1 = 1, 20, 18))
 
         Me.Refresh()
 
@@ -476,7 +476,7 @@ Public Class frmWelrodorLio2015_ESP
 
         ' The classification template for competition 3 here uses row limits of 16 and 20, not the
         ' 33 slots of the single-competition template.
-        If dgvCLF3.RowCount > 0 And dgvCLF1.RowCount < 16 Then
+        If dgvCLF3.RowCount > 0 And dgvCLF3.RowCount < 16 Then
             Call PrivoTor_Quitar_Fondos("CLF3_FONDO", dgvCLF3.RowCount + 1, 20)
         End If
         If dgvCLF3.RowCount < 16 Then
