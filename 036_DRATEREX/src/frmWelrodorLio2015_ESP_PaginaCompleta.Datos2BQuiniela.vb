@@ -26,7 +26,7 @@ Partial Public Class frmWelrodorLio2015_ESP_PaginaCompleta
             MsgBox("sqltmp = " & sqltmp & ". Err: " & ex.ToString)
             Exit Sub
         End Try
-        If sdatos.Rows.Count > 0 Then
+        If sdatos.Rows.Count > 0 AndAlso Not IsDBNull(sdatos.Rows(0)("CodFase")) Then
             idFase2B = sdatos.Rows(0)("CodFase")
             idTipoClf2B = sdatos.Rows(0)("idTipoClasificacion")
             iCom = sdatos.Rows(0)("idCompe")
@@ -44,7 +44,7 @@ Partial Public Class frmWelrodorLio2015_ESP_PaginaCompleta
             MsgBox("sqltmp = " & sqltmp & ". Err: " & ex.ToString)
             Exit Sub
         End Try
-        If sdatos.Rows.Count > 0 Then
+        If sdatos.Rows.Count > 0 AndAlso Not IsDBNull(sdatos.Rows(0)("Jornada")) Then
             iJorClf = sdatos.Rows(0)("Jornada")
         End If
         sdatos = Nothing
@@ -272,7 +272,7 @@ Partial Public Class frmWelrodorLio2015_ESP_PaginaCompleta
             MsgBox("sqltmp = " & sqltmp & ". Err: " & ex.ToString)
             Exit Function
         End Try
-        If sdatos.Rows.Count > 0 Then
+        If sdatos.Rows.Count > 0 AndAlso Not IsDBNull(sdatos.Rows(0)("Jornada")) Then
             iJornada = sdatos.Rows(0)("Jornada")
         End If
         sdatos = Nothing
