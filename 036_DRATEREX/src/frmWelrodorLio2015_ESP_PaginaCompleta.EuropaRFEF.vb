@@ -67,7 +67,7 @@ Partial Public Class frmWelrodorLio2015_ESP_PaginaCompleta
         ' MAX without GROUP BY returns one row even when nothing matches, and Jornada is NULL in
         ' that case. If several active competitions share the id, idCompe may come from any of
         ' them.
-        If MyTable.Rows.Count > 0 Then
+        If MyTable.Rows.Count > 0 AndAlso Not IsDBNull(MyTable.Rows(0).Item("Jornada")) Then
             txtJor.Text = Trim(MyTable.Rows(0).Item("Jornada"))
             txtCom.Text = Trim(MyTable.Rows(0).Item("idCompe"))
             txtJorCLF.Text = Trim(MyTable.Rows(0).Item("Jornada"))
