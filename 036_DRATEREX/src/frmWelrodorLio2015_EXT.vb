@@ -129,7 +129,7 @@ Public Class frmWelrodorLio2015_EXT
     Sub WelrodorLio_Extranjeras_Descargar_Datos()
 
         ' A slot is downloaded only when its combo has a selection and its id box holds an id
-        ' above zero; slot 2 accepts any non-zero id. The id is read from txt_ComN, not from the
+        ' above zero. The id is read from txt_ComN, not from the
         ' combo, so a hand-typed id for "Otras competicines" is used. CInt throws if the box is
         ' empty or not numeric.
         If cb_Com1.SelectedIndex >= 0 Then
@@ -141,7 +141,7 @@ Public Class frmWelrodorLio2015_EXT
         End If
 
         If cb_Com2.SelectedIndex >= 0 Then
-            If CInt(txt_Com2.Text) <> 0 Then
+            If CInt(txt_Com2.Text) > 0 Then
                 WelrodorLio_Descargar_Datos_Clasificacion_Calendario_Reducida(CInt(txt_Com2.Text), CInt(txt_idSeasonElvitra.Text), cb_Com2.SelectedIndex, dgvRES2, dgvCLF2, txt_JorCLF2, txt_FasCLF2, txt_Jor2, lstLog)
                 Refresh()
                 Refresh()
@@ -861,7 +861,7 @@ Public Class frmWelrodorLio2015_EXT
             End If
         End If
         If cb_Com2.SelectedIndex >= 0 Then
-            If CInt(txt_Com2.Text) <> 0 Then
+            If CInt(txt_Com2.Text) > 0 Then
                 lista_Xml_F3 = Leer_ClfGarbeto(GetIdCompeGarbeto(txt_Com2.Text, txt_idSeasonElvitra.Text), cb_Com2.SelectedIndex, 1)
                 WelrodorLio_Rellenar_Datos_Clasificacion(dgvCLF2, txt_JorCLF2, txt_FasCLF2, False)
                 Refresh()
