@@ -17,10 +17,10 @@ Public Class frmWelrodorLio2015_Eurocopa
             ' Falls back to 1 so loading can go on with the feed's own team names.
             idDeporteGarbeto = 1
         End If
-        Cargar_Datos_Grupos(False)
         btn_Generar_Grafico.Enabled = True
+        Cargar_Datos_Grupos(False)
         Cursor = Cursors.Default
-        MsgBox("DATOS CARGADOS", vbInformation, "")
+        If btn_Generar_Grafico.Enabled Then MsgBox("DATOS CARGADOS", vbInformation, "")
     End Sub
 
     ''' <summary>
@@ -30,6 +30,7 @@ Public Class frmWelrodorLio2015_Eurocopa
     Sub Cargar_Datos_Grupos(ByVal bGrupos As Boolean)
         If WelrodorLio_Descargar_Datos_Clasificacion(txt_idCompeElvitra.Text, txt_idSeasonElvitra.Text, 1, lstLog) = False Then
             MsgBox("NO SE HA PODIDO CARGAR LA CLASIFICACIÓN" & vbCr & vbCr & "COMPROBAR el id de Competición y el id Season de ELVITRA", vbExclamation, "")
+            btn_Generar_Grafico.Enabled = False
             Exit Sub
         End If
         WelrodorLio_Rellenar_Datos_Clasificacion(dgvCLF, txt_JorCLF, txt_FasCLF, True)
@@ -112,13 +113,13 @@ Public Class frmWelrodorLio2015_Eurocopa
                     ' assumes equal group sizes.
                     iNumEqu = ContarEquiposGrupo(T_LETRAS(1))
                     sFplan = "WelrodorLio_Plantilla_Futbol_Grupos_2_Equipos_" & Trim(iNumEqu) & "_Azul"
-                    ' Every space in the name becomes "_2Grupos", e.g. "Clf Eurocopa" gives
-                    ' "WelrodorLio_Futbol_Clf_2GruposEurocopa_Azul".
-                    sFfin = "WelrodorLio_Futbol_" & Replace(txt_nbCompe.Text, " ", "_2Grupos") & "_Azul"
+                    ' Spaces in the name become "_" and "_2Grupos" is appended, e.g. "Clf Eurocopa"
+                    ' gives "WelrodorLio_Futbol_Clf_Eurocopa_2Grupos_Azul".
+                    sFfin = "WelrodorLio_Futbol_" & Replace(txt_nbCompe.Text, " ", "_") & "_2Grupos_Azul"
                     WelrodorLio_Grupos_Preparar_Grafico_Eurocopa(sFplan, sFfin, ChkActPlantilla.Checked)
 
                     sFplan = "WelrodorLio_Plantilla_Futbol_Grupos_2_Equipos_" & Trim(iNumEqu) & "_Verde"
-                    sFfin = "WelrodorLio_Futbol_" & Replace(txt_nbCompe.Text, " ", "_2Grupos") & "_Verde"
+                    sFfin = "WelrodorLio_Futbol_" & Replace(txt_nbCompe.Text, " ", "_") & "_2Grupos_Verde"
                     WelrodorLio_Grupos_Preparar_Grafico_Eurocopa(sFplan, sFfin, ChkActPlantilla.Checked)
                 Case Else
                     sFplan = "WelrodorLio_Plantilla_Futbol_Eurocopa_Grupos_Azul"
