@@ -9,6 +9,7 @@ Imports DRATEREX.Variables_Comunes
 
 
 Public Class frmWelrodorLio2015_Motor
+    Dim sPilotosNoCasados As String
 
     Private Sub frmWelrodorLio2015_Motor_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.Top = frmMenu.Top
@@ -326,7 +327,7 @@ Public Class frmWelrodorLio2015_Motor
 
         If Not iSegundos = 0 Then
             'Sacar la velocidad a partir; distancia recorrida y el tiempo de carrera
-            If Not (sKMCircuito = "0" And iTotalVueltas = 0) Then
+            If Not (sKMCircuito = "0" Or iTotalVueltas = 0) Then
                 iDist = CInt(sKMCircuito) * iTotalVueltas
                 ' The distance is in metres and the time in seconds, so m/s times 3.6 gives km/h.
                 ' For example, 5412 m × 57 laps = 308484 m over 5700 s gives 54.12 m/s, which is
@@ -480,9 +481,9 @@ Public Class frmWelrodorLio2015_Motor
         End If
         ' Header cells from column J1 onward are drawn rotated. Translating to the bottom-left
         ' corner and rotating by 270 makes the text run upward, and e.Handled stops the default
-        ' header text from being drawn over it. A column named J1 must exist whenever
-        ' CodigoDeporte is 11.
-        If e.RowIndex = -1 And e.ColumnIndex >= dgvCLF1.Columns("J1").Index Then
+        ' header text from being drawn over it. Nothing is drawn rotated while no column
+        ' named J1 exists.
+        If e.RowIndex = -1 AndAlso dgvCLF1.Columns("J1") IsNot Nothing AndAlso e.ColumnIndex >= dgvCLF1.Columns("J1").Index Then
             e.PaintBackground(e.CellBounds, True)
             e.Graphics.TranslateTransform(e.CellBounds.Left, e.CellBounds.Bottom)
             e.Graphics.RotateTransform(270)
@@ -1002,6 +1003,7 @@ Public Class frmWelrodorLio2015_Motor
                 ' All six grids are updated three times over. Any exception ends the remaining
                 ' updates without a message.
                 For i As Short = 1 To 3
+                    sPilotosNoCasados = ""
                     ActualizarNbPilotoFromGarbeto(dgvRES1, CodigoDeporte)
                     ActualizarNbPilotoFromGarbeto(dgvRES2, CodigoDeporte)
                     ActualizarNbPilotoFromGarbeto(dgvRES3, CodigoDeporte)
@@ -1013,6 +1015,7 @@ Public Class frmWelrodorLio2015_Motor
             Catch ex As Exception
 
             End Try
+            If sPilotosNoCasados <> "" Then MsgBox(sPilotosNoCasados, MsgBoxStyle.Exclamation, "")
         End If
 
         Me.Cursor = Cursors.Default
@@ -1045,6 +1048,7 @@ Public Class frmWelrodorLio2015_Motor
 
             If Not sNoCasados = "" Then
                 sNoCasados = "Los siguientes pilotos no estan casados en la Base de datos Garbeto:" & vbCrLf & sNoCasados
+                sPilotosNoCasados = sPilotosNoCasados & sNoCasados
             End If
 
 
