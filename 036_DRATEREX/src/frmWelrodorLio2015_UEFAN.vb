@@ -4,6 +4,7 @@
 ''' </summary>
 Public Class frmWelrodorLio2015_UEFAN
     Dim LigaSel As String
+    Dim bClasificacionCargada As Boolean
 
     Private Sub frmWelrodorLio2015_UEFAN_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
@@ -27,9 +28,16 @@ Public Class frmWelrodorLio2015_UEFAN
             Exit Sub
         End If
 
+        ' A non-numeric id is rejected before any lookup or download is tried.
+        Dim iIdCompe As Integer, iIdSeason As Integer
+        If Not Integer.TryParse(txt_idCompeElvitra.Text, iIdCompe) OrElse Not Integer.TryParse(txt_idSeasonElvitra.Text, iIdSeason) Then
+            MsgBox("NO SE HA PODIDO CARGAR LA CLASIFICACIÓN" & vbCr & vbCr & "COMPROBAR el id de Competición y el id Season de ELVITRA", MsgBoxStyle.Exclamation, "")
+            btn_Generar_Grafico.Enabled = False
+            Exit Sub
+        End If
         ' -1 means the competition is missing from the Garbeto database; falling back to 1 lets
         ' generation go on with feed team names.
-        idDeporteGarbeto = GetDeporteGarbetoDeCompeticion(CInt(txt_idCompeElvitra.Text))
+        idDeporteGarbeto = GetDeporteGarbetoDeCompeticion(iIdCompe)
         If idDeporteGarbeto = -1 Then
             MsgBox("ERROR!!!. La competicion elegida, codigo Elvitra = " & Trim(txt_idCompeElvitra.Text) & ", no esta definida en la base de datos Garbeto. Se continua con el gráfico pero los nombres de los equipos seran los de los ficheros Elvitra, puedes cambairlos en el Flex.", MsgBoxStyle.Critical, "Atención")
             idDeporteGarbeto = 1
@@ -42,6 +50,12 @@ Public Class frmWelrodorLio2015_UEFAN
         Me.Cursor = Cursors.WaitCursor
         ' False rebuilds the group list from the standings and checks every group.
         Cargar_Datos_Grupos(False)
+
+        If Not bClasificacionCargada Then
+            btn_Generar_Grafico.Enabled = False
+            Me.Cursor = Cursors.Default
+            Exit Sub
+        End If
 
         btn_Generar_Grafico.Enabled = True
 
@@ -103,8 +117,10 @@ Public Class frmWelrodorLio2015_UEFAN
         ' content.
         If WelrodorLio_Descargar_Datos_Clasificacion(CInt(txt_idCompeElvitra.Text), CInt(txt_idSeasonElvitra.Text), 1, lstLog) = False Then
             MsgBox("NO SE HA PODIDO CARGAR LA CLASIFICACIÓN" & Chr(13) & Chr(13) & "COMPROBAR el id de Competición y el id Season de ELVITRA", MsgBoxStyle.Exclamation, "")
+            bClasificacionCargada = False
             Exit Sub
         End If
+        bClasificacionCargada = True
 
         'ASIGNAMOS LAS CLASIFICACIONES DEL GRUPO 1 al CLASIFICACION GRAL
         WelrodorLio_Rellenar_Datos_Clasificacion(dgvCLF, txt_JorCLF, txt_FasCLF, True)
