@@ -32,6 +32,7 @@ Public Class frmWelrodorLio2015_Varios
         ' Cleared before the sport check, so an empty sport selection leaves no stale
         ' competitions; a failed query below also leaves the list empty.
         cbCom.Items.Clear()
+        btn_Generar_Grafico.Enabled = False
         If cbDep.SelectedIndex < 0 Then Exit Sub
         '
         Dim sSQLtmp As String = "SELECT COM.idCompe as idCompe, COM.nbCompe as nbCompe, "
@@ -314,7 +315,11 @@ Public Class frmWelrodorLio2015_Varios
         '
         Me.Cursor = Cursors.WaitCursor
         ''' Inicio 2017
-        Call Rellenar_Grafico_Champions()
+        If lstGrupos.Items.Count = 0 Then
+            Call Rellenar_Grafico_Varios()
+        Else
+            Call Rellenar_Grafico_Champions()
+        End If
         ' The graphic is saved twice, to sFicheroDes and to sFicheroFin with ".ai".
         Call WelrodorLio_Grabar_Grafico("AI", sFicheroDes)
         Call WelrodorLio_Grabar_Grafico("AI", sFicheroFin & ".ai")
