@@ -66,6 +66,10 @@ Public Class frmWelrodorLio2024_Baloncesto
             MsgBox("DEBE DE INTRODUCIR EL ID DE COMPETICIÓN", MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation, "")
             Exit Sub
         End If
+        If Me.cbCompes.SelectedIndex < 0 Then
+            MsgBox("DEBE SELECCIONAR LA COMPETICIÓN", MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation, "")
+            Exit Sub
+        End If
 
         Me.Cursor = Cursors.WaitCursor
 
@@ -107,7 +111,7 @@ Public Class frmWelrodorLio2024_Baloncesto
 
         sFicFinalyPlanti = PLANTILLA_BALONCESTO_1_COMPE & Trim(idCompeUnico)
         Dim sFicFinal As String = DEST_BALONCESTO_1_COMPE & Replace(txt_nbCompe.Text, " ", "_")
-        sFicFinal = DEST_BALONCESTO_1_COMPE & Replace(sFicFinal, ".", "_")
+        sFicFinal = Replace(sFicFinal, ".", "_")
 
         ' Only these three ids produce a chart. The number passed per competition is the upper
         ' bold limit for the standings.
