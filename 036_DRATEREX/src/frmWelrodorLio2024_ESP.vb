@@ -11,6 +11,7 @@ Public Class frmWelrodorLio2024_ESP
     ''' </summary>
     Public PLANTILLA_FUTBOL_1_COMPE As String = "Plantilla_Futbol_Compe_"
     Public DEST_FUTBOL_1_COMPE As String = "Futbol_Compe_"
+    Private bCompuestoPreparado As Boolean
 
 
     Private Sub frmWelrodorLio2024_ESP_Load(sender As Object, e As EventArgs) Handles Me.Load
@@ -106,7 +107,7 @@ Public Class frmWelrodorLio2024_ESP
                     ' "Plantilla_Futbol_Compe_23".
                     sNomPlantilla = PLANTILLA_FUTBOL_1_COMPE & Trim(txt_Com1.Text)
                     sNomFichFinal = DEST_FUTBOL_1_COMPE & Replace(txt_ComDescri1.Text, " ", "_")
-                    sNomFichFinal = DEST_FUTBOL_1_COMPE & Replace(sNomFichFinal, ".", "_")
+                    sNomFichFinal = Replace(sNomFichFinal, ".", "_")
                     ' The last two numbers are this competition's iLimiteSup/iLimiteInf pair
                     ' (7/18, 6/19, 3/15). The composite cases reuse the same pairs, so a change
                     ' here belongs there as well.
@@ -114,38 +115,42 @@ Public Class frmWelrodorLio2024_ESP
                 Case "2"
                     sNomPlantilla = PLANTILLA_FUTBOL_1_COMPE & Trim(txt_Com2.Text)
                     sNomFichFinal = DEST_FUTBOL_1_COMPE & Replace(txt_ComDescri2.Text, " ", "_")
-                    sNomFichFinal = DEST_FUTBOL_1_COMPE & Replace(sNomFichFinal, ".", "_")
+                    sNomFichFinal = Replace(sNomFichFinal, ".", "_")
                     WelrodorLio_Futbol_Preparar_Grafico_Sencillo_2024(dgvRES2, dgvCLF2, Trim(txt_Jor2.Text), Trim(txt_Com2.Text), sNomPlantilla, sNomFichFinal, 6, 19, ChkActPlantilla.Checked)
                 Case "3"
                     sNomPlantilla = PLANTILLA_FUTBOL_1_COMPE & Trim(txt_Com3.Text)
                     sNomFichFinal = DEST_FUTBOL_1_COMPE & Replace(txt_ComDescri3.Text, " ", "_")
-                    sNomFichFinal = DEST_FUTBOL_1_COMPE & Replace(sNomFichFinal, ".", "_")
+                    sNomFichFinal = Replace(sNomFichFinal, ".", "_")
                     WelrodorLio_Futbol_Preparar_Grafico_Sencillo_2024(dgvRES3, dgvCLF3, Trim(txt_Jor3.Text), Trim(txt_Com3.Text), sNomPlantilla, sNomFichFinal, 3, 15, ChkActPlantilla.Checked)
                 Case "10"
                     ' The template name joins the ids; for example, 23 and 102 give
                     ' "Plantilla_Futbol_Compe_23_102".
                     sNomPlantilla = PLANTILLA_FUTBOL_1_COMPE & Trim(txt_Com1.Text) & "_" & Trim(txt_Com2.Text)
                     sNomFichFinal = DEST_FUTBOL_1_COMPE & Replace(txt_ComDescri1.Text, " ", "_") & "_" & Replace(txt_ComDescri2.Text, " ", "_")
-                    sNomFichFinal = DEST_FUTBOL_1_COMPE & Replace(sNomFichFinal, ".", "_")
+                    sNomFichFinal = Replace(sNomFichFinal, ".", "_")
 
                     ' Composite charts share one document. The files are prepared once, each
                     ' Rellenar call reopens sFicheroDes and fills its own GRF_COM_<id> group, and
                     ' only the closing call saves and quits Illustrator.
                     WelrodorLio_Futbol_Preparar_Grafico_Compuesto_2024(dgvRES1, dgvCLF1, Trim(txt_Jor1.Text), Trim(txt_Com1.Text), sNomPlantilla, sNomFichFinal, ChkActPlantilla.Checked)
-                    WelrodorLio_Futbol_Rellenar_Grafico_Sencillo_2024(dgvRES1, dgvCLF1, Trim(txt_Jor1.Text), Trim(txt_Com1.Text), 7, 18)
-                    WelrodorLio_Futbol_Rellenar_Grafico_Sencillo_2024(dgvRES2, dgvCLF2, Trim(txt_Jor2.Text), Trim(txt_Com2.Text), 6, 19)
-                    WelrodorLio_Futbol_Cerrar_Grafico_Compuesto_2024(dgvRES1, dgvCLF1, Trim(txt_Jor1.Text), Trim(txt_Com1.Text), sNomPlantilla, sNomFichFinal, ChkActPlantilla.Checked)
+                    If bCompuestoPreparado Then
+                        WelrodorLio_Futbol_Rellenar_Grafico_Sencillo_2024(dgvRES1, dgvCLF1, Trim(txt_Jor1.Text), Trim(txt_Com1.Text), 7, 18)
+                        WelrodorLio_Futbol_Rellenar_Grafico_Sencillo_2024(dgvRES2, dgvCLF2, Trim(txt_Jor2.Text), Trim(txt_Com2.Text), 6, 19)
+                        WelrodorLio_Futbol_Cerrar_Grafico_Compuesto_2024(dgvRES1, dgvCLF1, Trim(txt_Jor1.Text), Trim(txt_Com1.Text), sNomPlantilla, sNomFichFinal, ChkActPlantilla.Checked)
+                    End If
 
                 Case "100"
                     sNomPlantilla = PLANTILLA_FUTBOL_1_COMPE & Trim(txt_Com1.Text) & "_" & Trim(txt_Com2.Text) & "_" & Trim(txt_Com3.Text)
                     sNomFichFinal = DEST_FUTBOL_1_COMPE & Replace(txt_ComDescri1.Text, " ", "_") & "_" & Replace(txt_ComDescri2.Text, " ", "_") & "_" & Replace(txt_ComDescri3.Text, " ", "_")
-                    sNomFichFinal = DEST_FUTBOL_1_COMPE & Replace(sNomFichFinal, ".", "_")
+                    sNomFichFinal = Replace(sNomFichFinal, ".", "_")
 
                     WelrodorLio_Futbol_Preparar_Grafico_Compuesto_2024(dgvRES1, dgvCLF1, Trim(txt_Jor1.Text), Trim(txt_Com1.Text), sNomPlantilla, sNomFichFinal, ChkActPlantilla.Checked)
-                    WelrodorLio_Futbol_Rellenar_Grafico_Sencillo_2024(dgvRES1, dgvCLF1, Trim(txt_Jor1.Text), Trim(txt_Com1.Text), 7, 18)
-                    WelrodorLio_Futbol_Rellenar_Grafico_Sencillo_2024(dgvRES2, dgvCLF2, Trim(txt_Jor2.Text), Trim(txt_Com2.Text), 6, 19)
-                    WelrodorLio_Futbol_Rellenar_Grafico_Sencillo_2024(dgvRES3, dgvCLF3, Trim(txt_Jor3.Text), Trim(txt_Com3.Text), 3, 15)
-                    WelrodorLio_Futbol_Cerrar_Grafico_Compuesto_2024(dgvRES1, dgvCLF1, Trim(txt_Jor1.Text), Trim(txt_Com1.Text), sNomPlantilla, sNomFichFinal, ChkActPlantilla.Checked)
+                    If bCompuestoPreparado Then
+                        WelrodorLio_Futbol_Rellenar_Grafico_Sencillo_2024(dgvRES1, dgvCLF1, Trim(txt_Jor1.Text), Trim(txt_Com1.Text), 7, 18)
+                        WelrodorLio_Futbol_Rellenar_Grafico_Sencillo_2024(dgvRES2, dgvCLF2, Trim(txt_Jor2.Text), Trim(txt_Com2.Text), 6, 19)
+                        WelrodorLio_Futbol_Rellenar_Grafico_Sencillo_2024(dgvRES3, dgvCLF3, Trim(txt_Jor3.Text), Trim(txt_Com3.Text), 3, 15)
+                        WelrodorLio_Futbol_Cerrar_Grafico_Compuesto_2024(dgvRES1, dgvCLF1, Trim(txt_Jor1.Text), Trim(txt_Com1.Text), sNomPlantilla, sNomFichFinal, ChkActPlantilla.Checked)
+                    End If
 
             End Select
 
@@ -505,8 +510,8 @@ Public Class frmWelrodorLio2024_ESP
         If n <> 0 Then
         End If
 
-        If dgvCLF3.RowCount > 0 And dgvCLF1.RowCount < 16 Then
-            PrivoTor_Quitar_Fondos("CLF3_FONDO", dgvCLF3.RowCount + 1, 20)
+        If dgvCLF3.RowCount > 0 And dgvCLF3.RowCount < 16 Then
+            PrivoTor_Quitar_Fondos("CLF3_FONDO", dgvCLF3.RowCount + 1, 16)
         End If
         If dgvCLF3.RowCount < 16 Then
             WelrodorLio_Cambia_Alto_Fondos_Lineas("CLF3_EQU", "CLF3_VERTICAL", dgvCLF3.RowCount, 1, 6)
@@ -544,7 +549,7 @@ Public Class frmWelrodorLio2024_ESP
     ''' </summary>
     Public Sub WelrodorLio_Futbol_Preparar_Grafico_Compuesto_2024(dgvRes As DataGridView, dgvClf As DataGridView, sJornada As String, idCompeElvitra As Integer, sFicPlantilla As String, sFicFinal As String, bActPlantilla As Boolean)
 
-        WelrodorLio_Preparar_Ficheros_2024(sFicPlantilla, sFicFinal, "Futbol", bActPlantilla)
+        bCompuestoPreparado = WelrodorLio_Preparar_Ficheros_2024(sFicPlantilla, sFicFinal, "Futbol", bActPlantilla)
     End Sub
     ''' <summary>
     ''' Saves the same four files as the single-chart flow and quits Illustrator. It must follow the
