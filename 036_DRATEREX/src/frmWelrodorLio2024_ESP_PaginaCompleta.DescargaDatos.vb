@@ -331,7 +331,7 @@ Partial Public Class frmWelrodorLio2024_ESP_PaginaCompleta
 
         End Try
 
-        If DtAUX.Rows.Count > 0 Then
+        If DtAUX.Rows.Count > 0 AndAlso Not IsDBNull(DtAUX.Rows(0).Item("CodFase")) Then
             ' The lowest phase code of the active competition is the phase whose standings are
             ' shown.
             idFase2B = DtAUX.Rows(0).Item("CodFase")
@@ -355,7 +355,7 @@ Partial Public Class frmWelrodorLio2024_ESP_PaginaCompleta
 
         End Try
 
-        If DtAUX.Rows.Count > 0 Then
+        If DtAUX.Rows.Count > 0 AndAlso Not IsDBNull(DtAUX.Rows(0).Item("Jornada")) Then
             iJ = DtAUX.Rows(0).Item("Jornada")
         End If
         DtAUX = Nothing
