@@ -196,7 +196,7 @@ Partial Public Class frmWelrodorLio2024_ESP_PaginaCompleta
             MsgBox("sqltmp = " & sSQL & ". Err: " & ex.ToString)
             Exit Function
         End Try
-        If dt_tmp.Rows.Count > 0 Then
+        If dt_tmp.Rows.Count > 0 AndAlso Not IsDBNull(dt_tmp.Rows(0)!Jornada) Then
             Codigo_jornada = dt_tmp.Rows(0)!Jornada
         End If
 
