@@ -391,7 +391,7 @@ Partial Public Class frmWelrodorLio2024_ESP_PaginaCompleta
             End Try
 
             ' MAX with no GROUP BY always yields one row, with NULL values when nothing matched.
-            If dt1.Rows.Count > 0 Then
+            If dt1.Rows.Count > 0 AndAlso Not IsDBNull(dt1.Rows(0)("Jornada")) AndAlso Not IsDBNull(dt1.Rows(0)("idCompe")) Then
                 txtJor.Text = Trim(dt1.Rows(0)("Jornada"))
                 txtCom.Text = Trim(dt1.Rows(0)("idCompe"))
                 txtJorCLF.Text = Trim(dt1.Rows(0)("Jornada"))
