@@ -1,5 +1,6 @@
 Imports System.Reflection
 Public Class frmWelrodorLio2024_Motor
+    Dim sPilotosNoCasados As String
 
     Private Sub frmWelrodorLio2024_Motor_Load(sender As Object, e As EventArgs) Handles Me.Load
         ' Opens at the menu's position.
@@ -284,9 +285,9 @@ Public Class frmWelrodorLio2024_Motor
 
 
         If iTiempo <> 0 Then
-            ' Track length times laps is preferred. The race distance is used only when the track
-            ' length is "0" and laps are 0.
-            If Not (sTrackLength = "0" And iLaps = 0) Then
+            ' Track length times laps is preferred. The race distance is used when the track
+            ' length is "0" or laps are 0.
+            If sTrackLength <> "0" AndAlso iLaps <> 0 Then
                 ' Metres times laps, divided by seconds, times 3.6 gives km/h. For example, 5412 m
                 ' × 57 laps = 308484 m; over 5400 s that is 205.66, shown as "205.7".
                 iKMCircuito = CInt(sTrackLength) * iLaps
@@ -392,6 +393,7 @@ Public Class frmWelrodorLio2024_Motor
                 ' motorcycling view.
                 GroupBoxOTROS.Top = GroupBoxRES2.Top
                 GroupBoxOTROS.Height = GroupBoxRES2.Height
+                GroupBoxOTROS.Visible = True
 
                 GroupBoxCLF1.Visible = True
                 GroupBoxCLF2.Visible = False
@@ -413,10 +415,9 @@ Public Class frmWelrodorLio2024_Motor
     End Sub
 
     Private Sub dgvCLF1_CellPainting(sender As Object, e As DataGridViewCellPaintingEventArgs) Handles dgvCLF1.CellPainting
-        ' Rotated painting applies only to F1 header cells from column J1 rightwards. The plain
-        ' And evaluates Columns("J1").Index for every painted F1 cell, so the grid must have a J1
-        ' column whenever CodigoDeporte is 11.
-        If CodigoDeporte = 11 AndAlso (e.RowIndex = -1 And e.ColumnIndex >= dgvCLF1.Columns("J1").Index) Then
+        ' Rotated painting applies only to F1 header cells from column J1 rightwards. A grid
+        ' with no J1 column is painted normally.
+        If CodigoDeporte = 11 AndAlso e.RowIndex = -1 AndAlso dgvCLF1.Columns.Contains("J1") AndAlso e.ColumnIndex >= dgvCLF1.Columns("J1").Index Then
             e.PaintBackground(e.CellBounds, True)
             ' Moving the origin to the cell's bottom-left and turning 270 degrees makes the race
             ' name read upwards inside the 100-pixel header set by the calendar fill.
@@ -900,6 +901,7 @@ Salir:
         If CodigoDeporte = 10 Then
             Try
                 For iModelo As Short = 1 To 3
+                    sPilotosNoCasados = ""
                     ' Any error skips the remaining grids.
                     ActualizarNbPilotoFromGarbeto(dgvRES1, CodigoDeporte)
                     ActualizarNbPilotoFromGarbeto(dgvRES2, CodigoDeporte)
@@ -911,6 +913,7 @@ Salir:
             Catch ex As Exception
 
             End Try
+            If sPilotosNoCasados <> "" Then MsgBox(sPilotosNoCasados, MsgBoxStyle.Exclamation, "")
         End If
 
         Me.Cursor = Cursors.Default
@@ -945,6 +948,7 @@ Salir:
 
             If sMenError <> "" Then
                 sMenError = "Los siguientes pilotos no estan casados en la Base de datos Garbeto:" & vbCrLf & sMenError
+                sPilotosNoCasados = sPilotosNoCasados & sMenError
             End If
         Catch ex As Exception
 
