@@ -3,6 +3,7 @@ Public Class frmWelrodorLio_2024_Grupos
     Dim nEquiposAMarcar As Integer 'Este es el máximo de equipos que se puede marcar en el gráfico. Es lo que indique TxtClfMarcar
     Dim bActivate As Boolean
     Dim NumeroDeGruposDelaPlantilla As Short
+    Dim bDatosGruposCargados As Boolean
 
     Public PLANTILLA_FUTBOL_GRUPOS_4EQU_X As String = "Plantilla_Futbol_Grupos_X_Equipos_4"
     Public DEST_FUTBOL_2_COMPE As String = "Futbol_Compe_X"
@@ -40,7 +41,15 @@ Public Class frmWelrodorLio_2024_Grupos
     End Sub
     Private Sub btn_Cargar_Click(sender As Object, e As EventArgs) Handles btn_Cargar.Click
         Me.Cursor = Cursors.WaitCursor
-        idDeporteGarbeto = GetDeporteGarbetoDeCompeticion(CInt(txt_idCompeElvitra.Text))
+        ' A non-numeric id is rejected before any lookup or download is tried.
+        Dim iIdCompe As Integer, iIdSeason As Integer
+        If Not Integer.TryParse(txt_idCompeElvitra.Text, iIdCompe) OrElse Not Integer.TryParse(txt_idSeasonElvitra.Text, iIdSeason) Then
+            MsgBox("NO SE HA PODIDO CARGAR LA CLASIFICACIÓN" & vbCr & vbCr & "COMPROBAR el id de Competición y el id Season de ELVITRA", MsgBoxStyle.Exclamation, "")
+            btn_Generar_Grafico.Enabled = False
+            Me.Cursor = Cursors.Default
+            Exit Sub
+        End If
+        idDeporteGarbeto = GetDeporteGarbetoDeCompeticion(iIdCompe)
         ' -1 means the competition is missing from the Garbeto database. Loading goes on with
         ' sport 1 and the feed's team names.
         If idDeporteGarbeto = -1 Then
@@ -50,6 +59,11 @@ Public Class frmWelrodorLio_2024_Grupos
             idDeporteGarbeto = 1
         End If
         Cargar_Datos_Grupos(False)
+        If Not bDatosGruposCargados Then
+            btn_Generar_Grafico.Enabled = False
+            Me.Cursor = Cursors.Default
+            Exit Sub
+        End If
         btn_Generar_Grafico.Enabled = True
         Me.Cursor = Cursors.Default
         MsgBox("DATOS CARGADOS", MsgBoxStyle.Information, "")
@@ -57,6 +71,8 @@ Public Class frmWelrodorLio_2024_Grupos
     Public Sub Cargar_Datos_Grupos(bGrupos As Boolean)
         Dim sGru As String
         Dim nnGrupos As Short
+
+        bDatosGruposCargados = False
 
 
         ' Only the standings download stops the load. The calendar download's outcome is not
@@ -121,6 +137,7 @@ Public Class frmWelrodorLio_2024_Grupos
                 lstGrupos.SetItemChecked(nnGrupos, True)
             Next
         End If
+        bDatosGruposCargados = True
     End Sub
     Private Sub btn_Generar_Grafico_Click(sender As Object, e As EventArgs) Handles btn_Generar_Grafico.Click
         Dim sPlantilla As String
