@@ -271,8 +271,7 @@ Public Class frmWelrodorLio_ESP
         '// Grabación del Documento de Corte
         Call WelrodorLio_Grabar_Grafico("AI", sFicheroDes)
         ' Colons are stripped from sHoraFin for the file name, so 14:05:09 becomes 140509, because
-        ' Windows file names cannot contain colons. The log line and message below show the time
-        ' with its colons.
+        ' Windows file names cannot contain colons.
         Call WelrodorLio_Grabar_Grafico(UCase(tipo_jugadores_prov), sFicheroFin & "_" & Replace(sHoraFin, ":", "") & "." & tipo_jugadores_prov)
         ' The document is closed before the COM references are dropped, because the references are
         ' needed to reach it.
@@ -282,13 +281,13 @@ Public Class frmWelrodorLio_ESP
 
         '//Insertar Hora
         lstLog.Items.Add(New addLista("", 0, 0)) '// Línea vacía
-        lstLog.Items.Add(New addLista("GENERADO en  ... " & sFicheroFin & "_" & sHoraFin & "." & tipo_jugadores_prov, 0, 99))
+        lstLog.Items.Add(New addLista("GENERADO en  ... " & sFicheroFin & "_" & Replace(sHoraFin, ":", "") & "." & tipo_jugadores_prov, 0, 99))
         lstLog.Items.Add(New addLista("", 0, 0)) '// Línea vacía
         lstLog.TopIndex = lstLog.Items.Count - 1
 
         Me.Refresh()
         Me.Cursor = Cursors.Default
-        Call MsgBox("GRÁFICO GENERADO" & vbCr & vbCr & sFicheroFin & "_" & sHoraFin & "." & tipo_jugadores_prov, MsgBoxStyle.Information, "")
+        Call MsgBox("GRÁFICO GENERADO" & vbCr & vbCr & sFicheroFin & "_" & Replace(sHoraFin, ":", "") & "." & tipo_jugadores_prov, MsgBoxStyle.Information, "")
 
 
     End Sub
@@ -534,23 +533,30 @@ Public Class frmWelrodorLio_ESP
 
         ' indice2 sets the log line style: 99 is bold blue, 88 is bold red, and anything else,
         ' including blank separator lines with 0, is plain black.
+        If e.Index < 0 Then Exit Sub
         Select Case Me.lstLog.Items(e.Index).indice2
             Case 99
-                e.Graphics.DrawString(Me.lstLog.Items(e.Index).ToString(), _
-                                  New System.Drawing.Font(e.Font, FontStyle.Bold), _
-                                   New SolidBrush(Color.Blue), _
-                                   e.Bounds)
+                Using fnt As New System.Drawing.Font(e.Font, FontStyle.Bold), brs As New SolidBrush(Color.Blue)
+                    e.Graphics.DrawString(Me.lstLog.Items(e.Index).ToString(), _
+                                      fnt, _
+                                       brs, _
+                                       e.Bounds)
+                End Using
 
             Case 88
-                e.Graphics.DrawString(Me.lstLog.Items(e.Index).ToString(), _
-                                  New System.Drawing.Font(e.Font, FontStyle.Bold), _
-                                   New SolidBrush(Color.Red), _
-                                   e.Bounds)
+                Using fnt As New System.Drawing.Font(e.Font, FontStyle.Bold), brs As New SolidBrush(Color.Red)
+                    e.Graphics.DrawString(Me.lstLog.Items(e.Index).ToString(), _
+                                      fnt, _
+                                       brs, _
+                                       e.Bounds)
+                End Using
             Case Else
-                e.Graphics.DrawString(Me.lstLog.Items(e.Index).ToString(), _
-                                  e.Font, _
-                                   New SolidBrush(Color.Black), _
-                                   e.Bounds)
+                Using brs As New SolidBrush(Color.Black)
+                    e.Graphics.DrawString(Me.lstLog.Items(e.Index).ToString(), _
+                                      e.Font, _
+                                       brs, _
+                                       e.Bounds)
+                End Using
         End Select
 
     End Sub
