@@ -545,16 +545,21 @@ Public Class frmWelrodorLio_EXT
 
     End Sub
     Private Sub lstLog_DrawItem(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles lstLog.DrawItem
+        If e.Index < 0 Then Exit Sub
         With lstLog.Items(e.Index)
             ' indice2 chooses the log style: 99 is bold blue, 77 is bold red, and anything else is
             ' plain black.
             Select Case .indice2
                 Case 99
-                    e.Graphics.DrawString(lstLog.Items(e.Index).ToString(), New Font(e.Font, FontStyle.Bold), New SolidBrush(Color.Blue), e.Bounds)
+                    Using fBold As New Font(e.Font, FontStyle.Bold)
+                        e.Graphics.DrawString(lstLog.Items(e.Index).ToString(), fBold, Brushes.Blue, e.Bounds)
+                    End Using
                 Case 77
-                    e.Graphics.DrawString(lstLog.Items(e.Index).ToString(), New Font(e.Font, FontStyle.Bold), New SolidBrush(Color.Red), e.Bounds)
+                    Using fBold As New Font(e.Font, FontStyle.Bold)
+                        e.Graphics.DrawString(lstLog.Items(e.Index).ToString(), fBold, Brushes.Red, e.Bounds)
+                    End Using
                 Case Else
-                    e.Graphics.DrawString(lstLog.Items(e.Index).ToString(), e.Font, New SolidBrush(Color.Black), e.Bounds)
+                    e.Graphics.DrawString(lstLog.Items(e.Index).ToString(), e.Font, Brushes.Black, e.Bounds)
             End Select
         End With
     End Sub
