@@ -179,6 +179,7 @@ Public Class frmXml
                 txt_idSeasonElvitra.Text = "2015"
         End Select
         btn_GrabarEquipos.Visible = False
+        btn_GrabarAlias.Visible = False
         ' The save buttons read the grid's "tid" column, so they are offered with the MR1 race
         ' feed.
         Select Case cb_Xml.SelectedItem.indice2
