@@ -302,6 +302,7 @@ Public Class FrmConfiguracion
         iFormatoProcedencia = 3001
         Dim Frm As New FrmServidor
         Frm.ShowDialog()
+        Frm.Dispose()
         Frm = Nothing
 
         'Se cargan los servidores de Base de Datos
@@ -336,6 +337,7 @@ Public Class FrmConfiguracion
         iFormatoProcedencia = 3002
         Dim Frm As New FrmServidor
         Frm.ShowDialog()
+        Frm.Dispose()
         Frm = Nothing
 
     End Sub
