@@ -35,6 +35,7 @@ Public Class FrmEquipaciones
                 RbEqL.Checked = True
                 RbEqV.Checked = False
             End If
+            rs.Close()
         End If
     End Sub
 
