@@ -415,6 +415,9 @@ Module Modulos_Funciones_MIRARIX
     Public Function QuitarBlancosSobrantes(sTexto As String) As String
         Dim sDestino As String
         sDestino = Replace(Replace(sTexto, "-", " "), "  ", " ")
+        Do While InStr(sDestino, "  ") > 0
+            sDestino = Replace(sDestino, "  ", " ")
+        Loop
         QuitarBlancosSobrantes = sDestino
     End Function
 
@@ -493,9 +496,11 @@ Module Modulos_Funciones_MIRARIX
 
         If Len(sFecha) <> iLong Then
             If bMensaje Then MsgBox("DEBE INTRODUCIR LA " & Trim(sTitulo) & " CON " & Trim(iLong) & " CARACTERES", MsgBoxStyle.Critical, "")
-        ElseIf iPosSep1 > 0 AndAlso Mid(sFecha, iPosSep1, 1) <> "-" Then
+        ElseIf iPosSep1 > 0 AndAlso Mid(sFecha, iPosSep1, 1) <> "-" AndAlso Mid(sFecha, iPosSep1, 1) <> sSeparador Then
             If bMensaje Then MsgBox(sTitulo & " INCORRECTA", MsgBoxStyle.Critical, "")
-        ElseIf iPosSep2 > 0 AndAlso Mid(sFecha, iPosSep2, 1) <> "-" Then
+        ElseIf iPosSep2 > 0 AndAlso Mid(sFecha, iPosSep2, 1) <> "-" AndAlso Mid(sFecha, iPosSep2, 1) <> sSeparador Then
+            If bMensaje Then MsgBox(sTitulo & " INCORRECTA", MsgBoxStyle.Critical, "")
+        ElseIf iPosMes = 0 Then
             If bMensaje Then MsgBox(sTitulo & " INCORRECTA", MsgBoxStyle.Critical, "")
         Else
             bCorrecto = False
@@ -546,6 +551,8 @@ Module Modulos_Funciones_MIRARIX
         Hora_Correcta = False
         If Len(sHora) <> 4 Then
             Hora_Correcta = False
+            sMensaje = "LA HORA DEBE DE TENER 4 DÍGITOS. FORMATO HHMM"
+        ElseIf Not IsNumeric(Mid(sHora, 1, 2)) OrElse Not IsNumeric(Mid(sHora, 3, 2)) Then
             sMensaje = "LA HORA DEBE DE TENER 4 DÍGITOS. FORMATO HHMM"
         ElseIf CInt(Mid(sHora, 1, 2)) > 23 Then
             sMensaje = "LA HORA NO PUEDE SER MAYOR DE 23"
@@ -717,8 +724,7 @@ Module Modulos_Funciones_MIRARIX
             odbcAdp.Dispose()
         Catch ex As Exception
             Mdl_Correos.WriteLog("Sacar_Maximo_id_Tabla, Sql = " & sql & ". Err: " & ex.ToString)
-            Sacar_Maximo_id_Tabla = 1
-            Exit Function
+            Throw
         End Try
         If dtRs.Rows.Count > 0 Then
             If Not IsDBNull(dtRs.Rows(0).Item(0)) Then
@@ -970,25 +976,28 @@ Module Modulos_Funciones_MIRARIX
     Public Function GetFechaHoy_yyyy_mm_dd_hh_mm_ss(TimeType As String)
         Select Case TimeType
             Case "Z", "U", "G"
-                Return (String.Format("{0:0000}", My.Computer.Clock.GmtTime.Year) & "-" &
-                       String.Format("{0:00}", My.Computer.Clock.GmtTime.Month) & "-" &
-                       String.Format("{0:00}", My.Computer.Clock.GmtTime.Day) & "T" &
-                       String.Format("{0:00}", My.Computer.Clock.GmtTime.Hour) & ":" &
-                       String.Format("{0:00}", My.Computer.Clock.GmtTime.Minute) & ":" &
-                       String.Format("{0:00}", My.Computer.Clock.GmtTime.Second) & "Z")
+                Dim dtGmt As DateTime = My.Computer.Clock.GmtTime
+                Return (String.Format("{0:0000}", dtGmt.Year) & "-" &
+                       String.Format("{0:00}", dtGmt.Month) & "-" &
+                       String.Format("{0:00}", dtGmt.Day) & "T" &
+                       String.Format("{0:00}", dtGmt.Hour) & ":" &
+                       String.Format("{0:00}", dtGmt.Minute) & ":" &
+                       String.Format("{0:00}", dtGmt.Second) & "Z")
             Case Else
-                Return (String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) & "-" &
-                       String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) & "-" &
-                       String.Format("{0:00}", My.Computer.Clock.LocalTime.Day) & "T" &
-                       String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) & ":" &
-                       String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) & ":" &
-                       String.Format("{0:00}", My.Computer.Clock.LocalTime.Second))
+                Dim dtLocal As DateTime = My.Computer.Clock.LocalTime
+                Return (String.Format("{0:0000}", dtLocal.Year) & "-" &
+                       String.Format("{0:00}", dtLocal.Month) & "-" &
+                       String.Format("{0:00}", dtLocal.Day) & "T" &
+                       String.Format("{0:00}", dtLocal.Hour) & ":" &
+                       String.Format("{0:00}", dtLocal.Minute) & ":" &
+                       String.Format("{0:00}", dtLocal.Second))
         End Select
     End Function
 
     Public Function DescargarCorreosAFichero(usrLevel As Integer, sTipos As String) As String
         Dim fnCorreos As String, dtNoticias As DataTable, i As Integer, sql As String, odbcCmd As Odbc.OdbcCommand
         Dim aFinal() As String
+        Dim lNoticias As New List(Of String)
 
         Dim sTitulo As String
 
@@ -1022,6 +1031,9 @@ Module Modulos_Funciones_MIRARIX
                 odbcAdp.Dispose()
             Catch ex As Exception
                 MsgBox("GetArchivoEnviado. ERR: " & ex.ToString, MsgBoxStyle.Critical, "Atención")
+                streamWriter.Close()
+                streamWriter = Nothing
+                stream.Close()
                 Exit Function
             End Try
 
@@ -1043,6 +1055,7 @@ Module Modulos_Funciones_MIRARIX
                             streamWriter.WriteLine("---------------  Fin Correo -----------------------")
                             sTitulo = "--------------------------------------------------------------"
                             streamWriter.WriteLine(sTitulo)
+                            lNoticias.Add(CStr(dtNoticias.Rows(i).Item("Noticia")))
                         End If
                     End If
 
@@ -1059,6 +1072,8 @@ Module Modulos_Funciones_MIRARIX
 
             stream.Close()
 
+            If DescargarCorreosAFichero = "" Then Exit Function
+
             'Eliminamos todos los correos descargados:
 
             'Abrimos un canal temporal para cerrar el principal y volverlo a instanciar tras eliminar los correos
@@ -1067,10 +1082,13 @@ Module Modulos_Funciones_MIRARIX
 
             If Abrir_BBDD_MySQL_ODBC("W", bX64, User_MySQL) Then
                 sql = "DELETE FROM Noticias " &
-                    "WHERE idSeccion IN (" & sTipos & ")"
-                odbcCmd = New Odbc.OdbcCommand(sql, odbcMysql)
+                    "WHERE idSeccion IN (" & sTipos & ") AND Noticia = ?"
                 Try
-                    odbcCmd.ExecuteNonQuery()
+                    For Each sNoticia As String In lNoticias
+                        odbcCmd = New Odbc.OdbcCommand(sql, odbcMysql)
+                        odbcCmd.Parameters.AddWithValue("@Noticia", sNoticia)
+                        odbcCmd.ExecuteNonQuery()
+                    Next
                 Catch ex As Exception
                     MsgBox("No se han podido eliminar los correos descargados de la base de datos. Error: " & ex.ToString)
                     Exit Function
