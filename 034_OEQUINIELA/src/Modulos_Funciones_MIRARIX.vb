@@ -457,8 +457,7 @@ Module Modulos_Funciones_MIRARIX
     End Function
 
     ''' <summary>
-    ''' Only one Replace pass is made. Runs of three or more spaces are shortened but not reduced to
-    ''' one: "A - B" becomes "A   B" and then "A  B".
+    ''' Dashes become spaces and every run of spaces is reduced to one: "A - B" becomes "A B".
     ''' </summary>
     Function QuitarBlancosSobrantes(ByVal sTexto As String) As String
 
@@ -466,6 +465,9 @@ Module Modulos_Funciones_MIRARIX
 
         sFinal = Replace(sTexto, "-", " ")
         sFinal = Replace(sFinal, "  ", " ")
+        Do While InStr(sFinal, "  ") > 0
+            sFinal = Replace(sFinal, "  ", " ")
+        Loop
 
         Return sFinal
     End Function
@@ -476,7 +478,8 @@ Module Modulos_Funciones_MIRARIX
 
     ''' <summary>
     ''' Positions used for each layout: DMA 8 = DDMMAAAA, DMA 10 = DD-MM-AAAA, AMD 8 = AAAAMMDD, AMD
-    ''' 10 = AAAA-MM-DD, MA 6 = MMAAAA, MA 7 = MM-AAAA. Only "-" is checked at separator positions.
+    ''' 10 = AAAA-MM-DD, MA 6 = MMAAAA, MA 7 = MM-AAAA. At separator positions "-" or sSeparador is
+    ''' accepted.
     ''' </summary>
     Function Fecha_Correcta(ByVal bAdmiteSoloAño As Boolean, ByVal sTitulo As String, ByVal sFecha As String, ByVal sFormato As String, ByVal iLong As Integer, ByVal sSeparador As String, ByVal bMensaje As Boolean) As Boolean
         'sSeparador                 "", "-", "/"
@@ -585,9 +588,13 @@ Module Modulos_Funciones_MIRARIX
                 If bMensaje Then
                     MsgBox("DEBE INTRODUCIR LA " & Trim(sTitulo) & " CON " & Trim(iLong) & " CARACTERES", MsgBoxStyle.Critical, "")
                 End If
+            ElseIf iPosMes = 0 Then
+                If bMensaje Then
+                    MsgBox(sTitulo & " INCORRECTA", MsgBoxStyle.Critical, "")
+                End If
             Else
                 If iGuion1 > 0 Then
-                    If Not Mid(sFecha, iGuion1, 1) = "-" Then
+                    If Not Mid(sFecha, iGuion1, 1) = "-" AndAlso Not Mid(sFecha, iGuion1, 1) = sSeparador Then
                         If bMensaje Then
                             MsgBox(sTitulo & " INCORRECTA", MsgBoxStyle.Critical, "")
                         End If
@@ -597,7 +604,7 @@ Module Modulos_Funciones_MIRARIX
                     End If
                 End If
                 If iGuion2 > 0 Then
-                    If Not Mid(sFecha, iGuion2, 1) = "-" Then
+                    If Not Mid(sFecha, iGuion2, 1) = "-" AndAlso Not Mid(sFecha, iGuion2, 1) = sSeparador Then
                         If bMensaje Then
                             MsgBox(sTitulo & " INCORRECTA", MsgBoxStyle.Critical, "")
                         End If
@@ -628,7 +635,7 @@ Module Modulos_Funciones_MIRARIX
                     Case "02"
                         If iPosDia > 0 Then
                             ' In February, day "29" is accepted only when the year is divisible by
-                            ' 4. Every other day below "30" is accepted without a year check.
+                            ' 4. Every other day from "01" to "28" is accepted without a year check.
                             If Mid(sFecha, iPosDia, 2) >= "01" And Mid(sFecha, iPosDia, 2) < "30" Then
                                 If Mid(sFecha, iPosDia, 2) = "29" Then
                                     iResto = 1
@@ -660,8 +667,8 @@ SALIR:
     End Function
 
     ''' <summary>
-    ''' Expects HHMM, for example "0930". Callers must pass digits only, because CInt raises an
-    ''' exception on other text. Unlike Fecha_Correcta, the message is always shown on failure.
+    ''' Expects HHMM, for example "0930". Text that is not digits is refused with the format
+    ''' message. Unlike Fecha_Correcta, the message is always shown on failure.
     ''' </summary>
     Public Function Hora_Correcta(ByVal sHora As String) As Boolean
 
@@ -670,6 +677,8 @@ SALIR:
 
         If (Len(sHora) <> 4) Then
             bEsHoraCorrecta = False
+            sMensaje = "LA HORA DEBE DE TENER 4 DÍGITOS. FORMATO HHMM"
+        ElseIf Not IsNumeric(Mid(sHora, 1, 2)) OrElse Not IsNumeric(Mid(sHora, 3, 2)) Then
             sMensaje = "LA HORA DEBE DE TENER 4 DÍGITOS. FORMATO HHMM"
         Else
             If (CInt(Mid(sHora, 1, 2)) > 23) Then
