@@ -282,7 +282,7 @@ Public Class frmQuiniela
 
     Private Sub MonthCalendar1_DateSelected(sender As Object, e As DateRangeEventArgs) Handles MonthCalendar1.DateSelected
 
-        txt_Fecha.Text = Mid(MonthCalendar1.SelectionStart, 1, 2) & "-" & Mid(MonthCalendar1.SelectionStart, 4, 2) & "-" & Mid(MonthCalendar1.SelectionStart, 7, 4)
+        txt_Fecha.Text = MonthCalendar1.SelectionStart.ToString("dd-MM-yyyy", System.Globalization.CultureInfo.InvariantCulture)
         MonthCalendar1.Visible = False
 
     End Sub
