@@ -31,9 +31,9 @@ Module Modulos_Omo
             strOMO.OMO_User = "your-omo-user"
             strOMO.OMO_Password = "your-omo-password"
 
-            strOMO.OMO_URL = Trim(Node_Configuracion.Item(i).SelectSingleNode("@URL").Value)
-            strOMO.OMO_User = Trim(Node_Configuracion.Item(i).SelectSingleNode("@USER").Value)
-            strOMO.OMO_Password = Trim(Node_Configuracion.Item(i).SelectSingleNode("@PWD").Value)
+            If Node_Configuracion.Item(i).SelectSingleNode("@URL") IsNot Nothing Then strOMO.OMO_URL = Trim(Node_Configuracion.Item(i).SelectSingleNode("@URL").Value)
+            If Node_Configuracion.Item(i).SelectSingleNode("@USER") IsNot Nothing Then strOMO.OMO_User = Trim(Node_Configuracion.Item(i).SelectSingleNode("@USER").Value)
+            If Node_Configuracion.Item(i).SelectSingleNode("@PWD") IsNot Nothing Then strOMO.OMO_Password = Trim(Node_Configuracion.Item(i).SelectSingleNode("@PWD").Value)
 
             strOMO.OMO_COMPE = "/competition.php?competition=CCC&season_id=SSSS&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
             strOMO.OMO_PARTIDO = "/?game_id=GGG&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
@@ -76,13 +76,13 @@ Module Modulos_Omo
     Public Function OMO_Reemplazar_Parametros_Url(ByVal sUrl As String, ByVal sSiglas As String, ByVal iCom As Integer, ByVal iTem As Integer, ByVal iPar As Integer, ByVal iEqu As Integer) As String
         Dim sURL_OMO As String
 
-        sURL_OMO = Replace(sUrl, "OMO_USER", strOMO.OMO_User)
-        sURL_OMO = Replace(sURL_OMO, "OMO_PASSWORD", strOMO.OMO_Password)
-        sURL_OMO = Replace(sURL_OMO, "TT", Trim(sSiglas))
+        sURL_OMO = Replace(sUrl, "TT", Trim(sSiglas))
         sURL_OMO = Replace(sURL_OMO, "CCC", Trim(iCom))
         sURL_OMO = Replace(sURL_OMO, "SSSS", Trim(iTem))
         sURL_OMO = Replace(sURL_OMO, "GGG", Trim(iPar))
         sURL_OMO = Replace(sURL_OMO, "EE", Trim(iEqu))
+        sURL_OMO = Replace(sURL_OMO, "OMO_USER", strOMO.OMO_User)
+        sURL_OMO = Replace(sURL_OMO, "OMO_PASSWORD", strOMO.OMO_Password)
         Return sURL_OMO
     End Function
     Public Function OMO_Descargar_Fichero(ByVal lstLog As ListBox, ByVal sSiglas As String, ByVal iCom As Integer, ByVal iTem As Integer, ByVal iPar As Integer, ByVal iEqu As Integer, ByVal bLog As Boolean) As String
@@ -94,7 +94,7 @@ Module Modulos_Omo
                 sFic = "c:" & DIR_GRAFICOS_TEMPORALES_XML & sSiglas & "_" & String.Format("{0:0000}", iCom) & "_" & Trim(iTem) & ".Xml"
 
             Case "F9"
-                sFic = "c:" & DIR_GRAFICOS_TEMPORALES_XML & sSiglas & "_" & String.Format("{0:0000}", iCom) & "_" & Trim(iTem) & "_" & String.Format("{0:0000}", iPar) & ".Xml"
+                sFic = "c:" & DIR_GRAFICOS_TEMPORALES_XML & sSiglas & "_" & String.Format("{0:0000}", iCom) & "_" & Trim(iTem) & "_" & Trim(iPar) & ".Xml"
 
             Case "F30"
                 sFic = "c:" & DIR_GRAFICOS_TEMPORALES_XML & sSiglas & "_" & String.Format("{0:0000}", iCom) & "_" & Trim(iTem) & "_" & String.Format("{0:0000}", iEqu) & ".Xml"
@@ -104,7 +104,7 @@ Module Modulos_Omo
                         sFic = "c:" & DIR_GRAFICOS_TEMPORALES_XML & sSiglas & "_" & String.Format("{0:0000}", iCom) & "_" & Trim(iTem) & ".Xml"
 
                     Case Else
-                        sFic = "c:" & DIR_GRAFICOS_TEMPORALES_XML & sSiglas & "_" & String.Format("{0:0000}", iCom) & "_" & Trim(iTem) & "_" & String.Format("{0:0000}", iPar) & ".Xml"
+                        sFic = "c:" & DIR_GRAFICOS_TEMPORALES_XML & sSiglas & "_" & String.Format("{0:0000}", iCom) & "_" & Trim(iTem) & "_" & Trim(iPar) & ".Xml"
                 End Select
         End Select
         SiNo = vbYes
