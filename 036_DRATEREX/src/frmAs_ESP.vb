@@ -3,6 +3,8 @@ Imports QUABEFEN
 Imports System.Drawing.Image
 Public Class frmAs_ESP
 
+    Private bTxtFallido As Boolean
+
     Private Sub frmAs_ESP_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' The form opens at the same position as frmMenu.
         Me.Top = frmMenu.Top
@@ -219,7 +221,12 @@ Public Class frmAs_ESP
                 sFicheroTXT = "C:" + DIR_AS_GRAFICOS + String.Format("{0:00}", dgvCLF("iJor", 0).Value) + "_CLASIFICACION_EQUIPOS_SEGUNDA.txt"
         End Select
 
+        bTxtFallido = False
         AS_Generar_txt(sFicheroTXT)
+        If bTxtFallido Then
+            Me.Cursor = Cursors.Default
+            Exit Sub
+        End If
 
         sFtpS = "FICHERO TXT GENERADO" + vbCr + vbCr + sFicheroTXT
 
@@ -253,7 +260,7 @@ Public Class frmAs_ESP
                 appRef = Nothing
 
                 lstLog.Items.Add(New addLista("", 0, 0))
-                lstLog.Items.Add(New addLista("GENERADO en  ... " + sFicheroAI + "_" + sHoraFin + ".ai", 0, 99))
+                lstLog.Items.Add(New addLista("GENERADO en  ... " + sFicheroAI + "_" + Replace(sHoraFin, ":", "") + ".ai", 0, 99))
                 lstLog.Items.Add(New addLista("GENERADO en  ... " + sFicheroFin + ".pdf", 0, 99))
                 lstLog.Items.Add(New addLista("GENERADO en  ... " + sFicheroFin + ".txt", 0, 99))
                 lstLog.Items.Add(New addLista("", 0, 0))
@@ -368,6 +375,7 @@ Public Class frmAs_ESP
             sqlOdbc.Dispose()
         Catch ex As Exception
             MsgBox("sqltmp = " + sSql + ". Err: " + ex.ToString)
+            bTxtFallido = True
             Exit Sub
         End Try
 
@@ -425,19 +433,25 @@ Public Class frmAs_ESP
         ' generated file paths.
         Select Case lstLog.Items.Item(e.Index).indice2
             Case 99
-                e.Graphics.DrawString(lstLog.Items.Item(e.Index).ToString,
-                                      New Font(e.Font, FontStyle.Bold), New SolidBrush(Color.Blue),
-                                      e.Bounds)
+                Using f As New Font(e.Font, FontStyle.Bold), b As New SolidBrush(Color.Blue)
+                    e.Graphics.DrawString(lstLog.Items.Item(e.Index).ToString,
+                                          f, b,
+                                          e.Bounds)
+                End Using
 
             Case 88
-                e.Graphics.DrawString(lstLog.Items.Item(e.Index).ToString,
-                                      New Font(e.Font, FontStyle.Bold), New SolidBrush(Color.Red),
-                                      e.Bounds)
+                Using f As New Font(e.Font, FontStyle.Bold), b As New SolidBrush(Color.Red)
+                    e.Graphics.DrawString(lstLog.Items.Item(e.Index).ToString,
+                                          f, b,
+                                          e.Bounds)
+                End Using
             Case Else
 
-                e.Graphics.DrawString(lstLog.Items.Item(e.Index).ToString,
-                                      e.Font, New SolidBrush(Color.Black),
-                                      e.Bounds)
+                Using b As New SolidBrush(Color.Black)
+                    e.Graphics.DrawString(lstLog.Items.Item(e.Index).ToString,
+                                          e.Font, b,
+                                          e.Bounds)
+                End Using
 
         End Select
 
@@ -492,6 +506,7 @@ Public Class frmAs_ESP
                 sqlOdbc.Dispose()
             Catch ex As Exception
                 MsgBox("sqltmp = " + sql + ". Err: " + ex.ToString)
+                Me.Cursor = Cursors.Default
                 Exit Sub
             End Try
 
