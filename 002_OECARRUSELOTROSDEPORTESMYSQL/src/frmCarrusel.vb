@@ -201,7 +201,7 @@ Public Class frmCarrusel
     '********************************************************************************************************
     Private Sub MonthCalendar1_DateSelected(sender As Object, e As DateRangeEventArgs) Handles MonthCalendar1.DateSelected
         '----------------------------------------------------------------------------------------------------------------
-        txtFecha.Text = Mid(CType(MonthCalendar1.SelectionStart, String), 1, 2) & "-" & Mid(CType(MonthCalendar1.SelectionStart, String), 4, 2) & "-" & Mid(CType(MonthCalendar1.SelectionStart, String), 7, 4)
+        txtFecha.Text = MonthCalendar1.SelectionStart.ToString("dd-MM-yyyy", System.Globalization.CultureInfo.InvariantCulture)
         varibles_Publices.sFechaCarrusel = Mid(txtFecha.Text, 7, 4) & Mid(txtFecha.Text, 4, 2) & Mid(txtFecha.Text, 1, 2)
         MonthCalendar1.Visible = False
         '------------------------------------------------------------------------------------------------------ SACAR EPART
