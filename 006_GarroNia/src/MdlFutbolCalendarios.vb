@@ -501,13 +501,14 @@ Module MdlFutbolCalendarios
 
         If FechaValida(sFecha) Then
             If sHora <> "" Then
-                ' Only BST (+01:00) and GMT (+00:00) are converted. For any other zone, szFecaUtc
-                ' keeps the empty value set by ResetDatosPartido.
+                ' BST is +01:00 and GMT +00:00; for any other zone the feed time is taken as local time.
                 Select Case (strF1.tz)
                     Case "BST"
                         strF1.szFecaUtc = Mdl_Xml.GetFechaUTC(sFecha & "T" & sHora & "+01:00")
                     Case "GMT"
                         strF1.szFecaUtc = Mdl_Xml.GetFechaUTC(sFecha & "T" & sHora & "+00:00")
+                    Case Else
+                        strF1.szFecaUtc = Mdl_Xml.GetFechaUTC(sFecha & "T" & sHora)
                 End Select
                 FechaEspanola(strF1.szFecaUtc, strF1.szFecha, strF1.szHora)
             Else
