@@ -64,18 +64,18 @@ Module Mdl_OMO
             OMO_USER = "YOUR_USER"
             OMO_PASSWORD = "YOUR_PASSWORD"
 
-            ' USER and PWD attributes are required: a missing one throws here, outside the Try.
-            OMO_USER = Trim(vNodeLst.Item(intCon).SelectSingleNode("@USER").Value)
-            OMO_PASSWORD = Trim(vNodeLst.Item(intCon).SelectSingleNode("@PWD").Value)
+            ' A missing USER or PWD attribute keeps the default above.
+            If vNodeLst.Item(intCon).SelectSingleNode("@USER") IsNot Nothing Then OMO_USER = Trim(vNodeLst.Item(intCon).SelectSingleNode("@USER").Value)
+            If vNodeLst.Item(intCon).SelectSingleNode("@PWD") IsNot Nothing Then OMO_PASSWORD = Trim(vNodeLst.Item(intCon).SelectSingleNode("@PWD").Value)
 
             '23/05/2016
             With strOMO
                 .OMO_URL = "http://omo.akamai.elvitra.net"
                 .OMO_User = "YOUR_USER"
                 .OMO_Password = "YOUR_PASSWORD"
-                .OMO_URL = Trim(vNodeLst.Item(intCon).SelectSingleNode("@URL").Value)
-                .OMO_User = Trim(vNodeLst.Item(intCon).SelectSingleNode("@USER").Value)
-                .OMO_Password = Trim(vNodeLst.Item(intCon).SelectSingleNode("@PWD").Value)
+                If vNodeLst.Item(intCon).SelectSingleNode("@URL") IsNot Nothing Then .OMO_URL = Trim(vNodeLst.Item(intCon).SelectSingleNode("@URL").Value)
+                If vNodeLst.Item(intCon).SelectSingleNode("@USER") IsNot Nothing Then .OMO_User = Trim(vNodeLst.Item(intCon).SelectSingleNode("@USER").Value)
+                If vNodeLst.Item(intCon).SelectSingleNode("@PWD") IsNot Nothing Then .OMO_Password = Trim(vNodeLst.Item(intCon).SelectSingleNode("@PWD").Value)
 
                 'Montamos las URI con los parametros de configuación
                 .OMO_COMPE = "/competition.php?competition=CCC&season_id=SSSS&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
