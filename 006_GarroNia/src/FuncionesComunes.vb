@@ -1028,10 +1028,11 @@ Module FuncionesComunes
             XmlParams = XMLCNF.SelectNodes("Configuracion/" & NombreNodo & "/CORREOS/*")
 
             ' With no address nodes the bound is -1, which gives an empty array. Every TIPO other
-            ' than "TO" is stored as 2, which the trace prints as CC. A missing attribute stops
-            ' filling the array, and the entries not yet reached keep their defaults.
+            ' than "TO" is stored as 2, which the trace prints as CC. An entry missing an attribute
+            ' keeps its defaults (Tipo 0, not sent), and the following entries are still read.
             ReDim strCorreosTo(XmlParams.Count - 1)
             For item = 0 To XmlParams.Count - 1
+                If XmlParams.Item(item).SelectSingleNode("@TIPO") Is Nothing OrElse XmlParams.Item(item).SelectSingleNode("@ADD") Is Nothing Then Continue For
                 If Trim(XmlParams.Item(item).SelectSingleNode("@TIPO").Value) = "TO" Then
                     strCorreosTo(item).Tipo = 1
                 Else
