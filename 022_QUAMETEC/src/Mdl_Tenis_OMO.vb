@@ -40,9 +40,9 @@ Module Mdl_Tenis_OMO
             strOMO.OMO_URL = "http://omo.akamai.elvitra.net"
             strOMO.OMO_User = "omo-user-placeholder"
             strOMO.OMO_Password = "omo-password-placeholder"
-            strOMO.OMO_URL = Trim(nodoHijo.Item(n).SelectSingleNode("@URL").Value)
-            strOMO.OMO_User = Trim(nodoHijo.Item(n).SelectSingleNode("@USER").Value)
-            strOMO.OMO_Password = Trim(nodoHijo.Item(n).SelectSingleNode("@PWD").Value)
+            If nodoHijo.Item(n).SelectSingleNode("@URL") IsNot Nothing Then strOMO.OMO_URL = Trim(nodoHijo.Item(n).SelectSingleNode("@URL").Value)
+            If nodoHijo.Item(n).SelectSingleNode("@USER") IsNot Nothing Then strOMO.OMO_User = Trim(nodoHijo.Item(n).SelectSingleNode("@USER").Value)
+            If nodoHijo.Item(n).SelectSingleNode("@PWD") IsNot Nothing Then strOMO.OMO_Password = Trim(nodoHijo.Item(n).SelectSingleNode("@PWD").Value)
 
             ' These templates hold the tokens CCC, SSSS, TT, OMO_USER and OMO_PASSWORD that
             ' BajarRankingTemporada replaces. A URI read from the file must keep the same "=CCC"
