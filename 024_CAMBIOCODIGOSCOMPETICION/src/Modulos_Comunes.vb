@@ -186,16 +186,16 @@ Module Modulos_Comunes
 
             OMO_USER = "<omo-user>"
             OMO_PASSWORD = "<omo-password>"
-            OMO_USER = Trim(xn1.Item(ii).SelectSingleNode("@USER").Value)
-            OMO_PASSWORD = Trim(xn1.Item(ii).SelectSingleNode("@PWD").Value)
+            If xn1.Item(ii).SelectSingleNode("@USER") IsNot Nothing Then OMO_USER = Trim(xn1.Item(ii).SelectSingleNode("@USER").Value)
+            If xn1.Item(ii).SelectSingleNode("@PWD") IsNot Nothing Then OMO_PASSWORD = Trim(xn1.Item(ii).SelectSingleNode("@PWD").Value)
 
             strOMO.OMO_URL = "http://omo.akamai.elvitra.net"
             strOMO.OMO_User = "<omo-user>"
             strOMO.OMO_Password = "<omo-password>"
 
-            strOMO.OMO_URL = Trim(xn1.Item(ii).SelectSingleNode("@URL").Value)
-            strOMO.OMO_User = Trim(xn1.Item(ii).SelectSingleNode("@USER").Value)
-            strOMO.OMO_Password = Trim(xn1.Item(ii).SelectSingleNode("@PWD").Value)
+            If xn1.Item(ii).SelectSingleNode("@URL") IsNot Nothing Then strOMO.OMO_URL = Trim(xn1.Item(ii).SelectSingleNode("@URL").Value)
+            If xn1.Item(ii).SelectSingleNode("@USER") IsNot Nothing Then strOMO.OMO_User = Trim(xn1.Item(ii).SelectSingleNode("@USER").Value)
+            If xn1.Item(ii).SelectSingleNode("@PWD") IsNot Nothing Then strOMO.OMO_Password = Trim(xn1.Item(ii).SelectSingleNode("@PWD").Value)
 
             ' These are the default templates. CCC, SSSS, TT, GGG, EE, LL, OMO_USER and
             ' OMO_PASSWORD are tokens that get replaced when a URL is built.
