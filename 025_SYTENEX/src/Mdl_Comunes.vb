@@ -367,8 +367,8 @@ Module Mdl_Comunes
         rsAux = Nothing
     End Function
     ''' <summary>
-    ''' Only a failure to load the file is caught. A missing USER, PWD, URL, ID or URI attribute
-    ''' makes .Value throw on Nothing.
+    ''' Only a failure to load the file is caught. A missing USER, PWD or URL attribute keeps the
+    ''' default; a missing URI attribute makes .Value throw on Nothing.
     ''' </summary>
     Public Sub OMO_Sacar_Configuracion()
         Dim iPos As Short
@@ -390,15 +390,15 @@ Module Mdl_Comunes
         For iPos = 0 To xmlNodeList2.Count - 1
             OMO_USER = "<OMO_USER>"
             OMO_PASSWORD = "<OMO_PASSWORD>"
-            OMO_USER = Trim(xmlNodeList2.Item(iPos).SelectSingleNode("@USER").Value)
-            OMO_PASSWORD = Trim(xmlNodeList2.Item(iPos).SelectSingleNode("@PWD").Value)
+            If xmlNodeList2.Item(iPos).SelectSingleNode("@USER") IsNot Nothing Then OMO_USER = Trim(xmlNodeList2.Item(iPos).SelectSingleNode("@USER").Value)
+            If xmlNodeList2.Item(iPos).SelectSingleNode("@PWD") IsNot Nothing Then OMO_PASSWORD = Trim(xmlNodeList2.Item(iPos).SelectSingleNode("@PWD").Value)
 
             strOMO.OMO_URL = "http://omo.feeds.example"
             strOMO.OMO_User = "<OMO_USER>"
             strOMO.OMO_Password = "<OMO_PASSWORD>"
-            strOMO.OMO_URL = Trim(xmlNodeList2.Item(iPos).SelectSingleNode("@URL").Value)
-            strOMO.OMO_User = Trim(xmlNodeList2.Item(iPos).SelectSingleNode("@USER").Value)
-            strOMO.OMO_Password = Trim(xmlNodeList2.Item(iPos).SelectSingleNode("@PWD").Value)
+            If xmlNodeList2.Item(iPos).SelectSingleNode("@URL") IsNot Nothing Then strOMO.OMO_URL = Trim(xmlNodeList2.Item(iPos).SelectSingleNode("@URL").Value)
+            If xmlNodeList2.Item(iPos).SelectSingleNode("@USER") IsNot Nothing Then strOMO.OMO_User = Trim(xmlNodeList2.Item(iPos).SelectSingleNode("@USER").Value)
+            If xmlNodeList2.Item(iPos).SelectSingleNode("@PWD") IsNot Nothing Then strOMO.OMO_Password = Trim(xmlNodeList2.Item(iPos).SelectSingleNode("@PWD").Value)
 
             strOMO.OMO_COMPE = "/competition.php?competition=CCC&season_id=SSSS&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
             strOMO.OMO_PARTIDO = "/?game_id=GGG&feed_type=TT&user=OMO_USER&psw=OMO_PASSWORD"
