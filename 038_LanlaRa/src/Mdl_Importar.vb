@@ -597,6 +597,9 @@ CloseAndEnd:
             enviarmensaje.Send(mensaje)
         Catch ex As Exception
             WriteLog("Error sending mail about an error. " & sTema & " " & ex.ToString, 2)
+        Finally
+            ' Releases the attached file.
+            mensaje.Dispose()
         End Try
     End Sub
 
