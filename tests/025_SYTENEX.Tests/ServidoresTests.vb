@@ -128,6 +128,32 @@ Public Class ServidoresTests
         Assert.Equal("25001 25001 25003 1 2 1 20260610 25005", String.Join(" ", Enumerable.Range(0, 8).Select(Function(i) rs.Fields(i).Value)))
     End Sub
 
+    ' "Estadísticas de competiciones de selecciones nacionales": the OMO F1 of a national-team competition gives a finished
+    ' match with its time in CET (neither BST nor GMT); its score still goes into the calendar.
+    <Fact>
+    Public Sub Resultado_Del_F1_De_Un_Partido_De_Seleccion_En_Hora_CET()
+        Dim f = XmlTests.Principal()
+        Dim b = SYTENEX.bdMySQL
+        b.Execute("INSERT IGNORE INTO Competiciones (idCompe, nbCompe, idDeporte, idTipoEquipo, Division, idEstado, opcAgencia, Temporada, idCompeUnico, idCompeElvitra, idSeasonElvitra) VALUES (91901, 'Selecciones 91901', 1, 2, 1, 0, 0, 2026, 91901, 91901, 2026)")
+        b.Execute("INSERT IGNORE INTO Equipos (idEquipo, nbEquipo, idEquipoElvitra) VALUES (91901, 'Local 91901', 91901), (91902, 'Visitante 91902', 91902)")
+        b.Execute("INSERT IGNORE INTO Calendario (idCompe, idCal, idCalElvitra, idLoc, idVis, nbLoc, nbVis) VALUES (91901, 1, 91901, 91901, 91902, 'Local 91901', 'Visitante 91902')")
+        Dim d = Path.Combine(Path.GetTempPath(), "f1_91901")
+        Directory.CreateDirectory(d)
+        File.WriteAllText(Path.Combine(d, "competition.php"), "<SoccerFeed><SoccerDocument><MatchData uID=""g91901"" detail_id=""1""><MatchInfo MatchDay=""1"" Period=""FullTime"">" &
+            "<Date>2026-06-10 20:00:00</Date><TZ>CET</TZ></MatchInfo><TeamData Side=""Home"" TeamRef=""t91901"" Score=""2""/><TeamData Side=""Away"" TeamRef=""t91902"" Score=""1""/></MatchData></SoccerDocument></SoccerFeed>")
+        Dim w = Arrancar(d, "/usr/bin/python3", "-m http.server 8726 --bind 127.0.0.1", 8726)
+        Try
+            f.EstadisticasDeCopeticionesDeSeleccionesNacionalesToolStripMenuItem.PerformClick()
+            Dim rs = b.Execute("SELECT ResLoc, ResVis, idEstado FROM Calendario WHERE idCompe = 91901 AND idCal = 1")
+            Assert.Equal("2 1 7", String.Join(" ", rs.Fields(0).Value, rs.Fields(1).Value, rs.Fields(2).Value))
+        Finally
+            w.Kill()
+            b.Execute("DELETE FROM Calendario WHERE idCompe = 91901")
+            b.Execute("DELETE FROM Equipos WHERE idEquipo IN (91901, 91902)")
+            b.Execute("DELETE FROM Competiciones WHERE idCompe = 91901")
+        End Try
+    End Sub
+
     ' "Actualizar Internacionalidades desde F40" (FrmUtils 2206, the competition chosen): the OMO F40 of 25005 (URL_COMPETICION,
     ' config/025_SYTENEX/f40 on 8726) gives player 25003, who has no palmarés row, his caps and goals in his cumulative row;
     ' run again, it finds them there and leaves them.

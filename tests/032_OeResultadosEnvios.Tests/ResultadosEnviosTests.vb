@@ -23,6 +23,19 @@ Public Class ResultadosEnviosTests
     End Sub
 
     <Fact>
+    Public Sub Resumen_de_un_servicio_con_solo_errores_da_la_hora_de_inicio_del_primer_error()
+        Sql("INSERT IGNORE INTO Envios_Envios (idEnvio, idCliente, idServicio, Servicio, HoraEnvio, Resultado, TipoEnvio, Respuesta, Maquina, idFicheroEnviado, idCompe, siglasProducto)" &
+            " VALUES (91001, 32001, 91001, 'Errores032.Xml', '2026-03-02T09:00:05', 1, 1, '550', 'PC-ENVIOS-032', '91001', 32001, 'R32')")
+        Try
+            Responder(Sub() Principal().ResumenDeEnviosToolStripMenuItem.PerformClick())
+            Dim res = Ventana(Of FrmRes)()
+            Assert.Equal("2026-03-02T09:00:05", res.DG1(3, Fila(res.DG1, 2, "Errores032.Xml")).Value)
+        Finally
+            Sql("DELETE FROM Envios_Envios WHERE idEnvio = 91001")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Detalle_extrae_el_fichero_enviado_y_salva_todos_sin_salir_de_la_carpeta()
         Sql("INSERT IGNORE INTO Envios_Envios (idEnvio, idCliente, idServicio, Servicio, HoraEnvio, Resultado, TipoEnvio, Respuesta, Maquina, idFicheroEnviado, idCompe, siglasProducto)" &
             " VALUES (32009, 32001, 32009, '..\\Fuera032.Xml', '2026-03-02T12:00:00', 0, 1, '', 'PC-ENVIOS-032', '32009', 32001, 'R32')")
@@ -31,7 +44,7 @@ Public Class ResultadosEnviosTests
             Responder(Sub() Principal().DetalleDeResultadosToolStripMenuItem.PerformClick())
             Dim res = Ventana(Of FrmRes)()
             IO.File.Delete("c:\drasara\Tmp\Liga032.Xml")
-            Pulsar(res.DG1, "OnCellDoubleClick", Fila(res.DG1, 10, "32001"), 2)
+            Responder(Sub() Pulsar(res.DG1, "OnCellDoubleClick", Fila(res.DG1, 10, "32001"), 2))
             Assert.Equal("<Liga id=""32001""><Partido>Local 1 - 0 Visitante</Partido></Liga>", IO.File.ReadAllText("c:\drasara\Tmp\Liga032.Xml"))
 
             Dim dia = "c:\drasara\doc\" & Now.ToString("yyyyMMdd") & "\"
@@ -43,6 +56,33 @@ Public Class ResultadosEnviosTests
         Finally
             Sql("DELETE FROM Envios_Envios WHERE idEnvio = 32009")
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub Salvar_todos_sigue_aunque_un_envio_no_tenga_su_fichero_guardado()
+        Sql("INSERT IGNORE INTO Envios_Envios (idEnvio, idCliente, idServicio, Servicio, HoraEnvio, Resultado, TipoEnvio, Respuesta, Maquina, idFicheroEnviado, idCompe, siglasProducto)" &
+            " VALUES (91002, 32001, 91002, 'SinFichero032.Xml', '2026-03-02T09:30:00', 0, 1, '', 'PC-ENVIOS-032', '91002', 32001, 'R32')")
+        Try
+            Responder(Sub() Principal().DetalleDeResultadosToolStripMenuItem.PerformClick())
+            Assert.Contains("Archivos salvados en: c:\drasara\doc\", Responder(Sub() Ventana(Of FrmRes)().Btn2.PerformClick()))
+        Finally
+            Sql("DELETE FROM Envios_Envios WHERE idEnvio = 91002")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Borrada_la_ultima_fila_marcada_el_clic_marca_la_fila_pulsada()
+        Responder(Sub() Principal().DetalleDeResultadosToolStripMenuItem.PerformClick())
+        Dim res = Ventana(Of FrmRes)()
+        Dim clic = Sub(f As Integer)
+                       res.DG1.CurrentCell = res.DG1(0, f)
+                       GetType(DataGridView).GetMethod("OnCellMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+                           Invoke(res.DG1, {New DataGridViewCellMouseEventArgs(0, f, 0, 0, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))})
+                   End Sub
+        clic(res.DG1.RowCount - 1)
+        res.DG1.Rows.RemoveAt(res.DG1.RowCount - 1)
+        Assert.Equal("", Responder(Sub() clic(0)))
+        Assert.Equal(Color.Yellow, res.DG1(0, 0).Style.BackColor)
     End Sub
 
     <Fact>
@@ -67,6 +107,17 @@ Public Class ResultadosEnviosTests
             Assert.NotEqual(-1, Fila(app.DG1, 0, "PC-ENVIOS-032"))
         Finally
             Sql("DELETE FROM Seguridad WHERE FinCopia = 'TRS-PC032-VIVO'")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Transmisor_callado_desde_la_hora_en_punto_de_hace_15_minutos_no_sale_activo()
+        Sql("INSERT INTO Seguridad (FinCopia, InicioCopia) VALUES ('TRS-PC032-VIEJO', '" & DateTime.UtcNow.AddMinutes(-15).ToString("yyyy-MM-ddTHH:00:00") & "')")
+        Try
+            Principal().TransmisoresActivosToolStripMenuItem.PerformClick()
+            Assert.Equal(-1, Fila(Ventana(Of FrmApp)().DG1, 0, "PC032-VIEJO"))
+        Finally
+            Sql("DELETE FROM Seguridad WHERE FinCopia = 'TRS-PC032-VIEJO'")
         End Try
     End Sub
 
@@ -135,6 +186,22 @@ Public Class ResultadosEnviosTests
         Finally
             ges.Close()
             Sql("DELETE FROM ServidorMySql WHERE `host` = 'PC032-GES'")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Gestion_de_procesos_borra_un_parametro_del_proceso_elegido_solo_arriba()
+        Sql("INSERT IGNORE INTO ServidorMySql (idServidor, `host`, `password`, `user`, `option`) VALUES (91003, 'PC032-GES2', 'SELVANIX_64', 'NIVEL_TRACE', '1')")
+        Principal().GestiónDeProcesosRemotosToolStripMenuItem.PerformClick()
+        Dim ges = Ventana(Of Frm_GestionProcesos)()
+        Try
+            ges.Cb1.SelectedIndex = 2          ' Transmisor (SELVANIX_64)
+            Responder(Sub() Pulsar(ges.DGV1, "OnCellClick", Fila(ges.DGV1, 0, "91003")))
+            Assert.Equal(0L, CLng(Valor("SELECT COUNT(*) FROM ServidorMySql WHERE idServidor = 91003")))
+            Assert.Equal(-1, Fila(ges.DGV1, 0, "91003"))
+        Finally
+            ges.Close()
+            Sql("DELETE FROM ServidorMySql WHERE idServidor = 91003")
         End Try
     End Sub
 
