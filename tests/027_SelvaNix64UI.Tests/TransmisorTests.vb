@@ -149,4 +149,42 @@ Public Class TransmisorTests
         End Try
         Assert.Equal("PARADO-TRS-" & m, CStr(Valor("SELECT GROUP_CONCAT(FinCopia) FROM Seguridad WHERE FinCopia IN (?, ?)", "PARAR-TRS-" & m, "PARADO-TRS-" & m)))
     End Sub
+
+    ' Configuración opens on the trace level in force, so accepting it unchanged keeps that level.
+    <Fact>
+    Public Sub Configuracion_aceptada_conserva_el_nivel_de_trace()
+        Arrancar()
+        Mdl_Globales.TraceLevel = 1
+        Dim frm As New FrmConfiguracion
+        Try
+            frm.Show()
+            frm.BtnAceptar.PerformClick()
+            Assert.Equal(1S, Mdl_Globales.TraceLevel)
+        Finally
+            Mdl_Globales.TraceLevel = 0
+        End Try
+    End Sub
+
+    ' A saved results or mails file whose second statement fails (its key is taken) keeps only that statement and the later
+    ' ones, so the next replay does not run the first one again.
+    <Fact>
+    Public Sub La_reposicion_desde_fichero_deja_solo_las_sentencias_pendientes()
+        Dim sFichero = IO.Path.Combine(IO.Path.GetTempPath(), "RES_CLI_92000.txt")
+        Dim aLineas = {"INSERT INTO Envios_Ficheros (idFicheroEnviado, FicheroEnviado) VALUES ('92001', 'a')",
+            "INSERT INTO Envios_Ficheros (idFicheroEnviado, FicheroEnviado) VALUES ('92001', 'b')", "INSERT INTO Envios_Ficheros (idFicheroEnviado, FicheroEnviado) VALUES ('92002', 'c')"}
+        Arrancar()
+        Try
+            For Each Reponer As Action In {Sub() ActualizarResultadosDesdeFichero(sFichero, ""), Sub() ActualizarCorreosDesdeFichero(sFichero)}
+                Valor("DELETE FROM Envios_Ficheros WHERE idFicheroEnviado IN ('92001', '92002')")
+                IO.File.WriteAllLines(sFichero, aLineas)
+                bMySqlConnection = Abrir_BBDD_MySQL_ODBC("W", Environment.Is64BitProcess, User_MySQL)
+                Reponer()
+                Cerrar_BBDD_MySQL_ODBC()
+                Assert.Equal({aLineas(1), aLineas(2)}, IO.File.ReadAllLines(sFichero))
+            Next
+        Finally
+            Valor("DELETE FROM Envios_Ficheros WHERE idFicheroEnviado IN ('92001', '92002')")
+            IO.File.Delete(sFichero)
+        End Try
+    End Sub
 End Class
