@@ -72,6 +72,15 @@ Public Class CarruselTenisTests
         Assert.Equal("01-01-2024", frm.txtFecha.Text)
         Assert.DoesNotContain("28001", Columna(Crr().dgvCom, 0))
         Assert.Equal(-1, Fila(Seg().dgvSC, 1, "Nadal"))
+
+        ' The same on a machine whose short date is month first.
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+        frm.MonthCalendar1.SetDate(New Date(2024, 1, 2))
+        GetType(MonthCalendar).GetMethod("OnDateSelected", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+            Invoke(frm.MonthCalendar1, {New DateRangeEventArgs(New Date(2024, 1, 2), New Date(2024, 1, 2))})
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-ES")
+        Assert.Equal("20240102", sFechaCarrusel)
+        Assert.Equal("02-01-2024", frm.txtFecha.Text)
     End Sub
 
     ''' <summary>A Davis tie lists its header line (not to be ticked) before its matches; matches go to the list to follow and back.</summary>
@@ -100,6 +109,24 @@ Public Class CarruselTenisTests
         crr.chkPartidos.Checked = True
         Assert.Equal({"FINALIZADO", "11:00", "EN JUEGO", "EN JUEGO"}, Columna(crr.dgvCal, 1).Select(Function(t) UCase(t)))
         crr.chkPartidos.Checked = False
+    End Sub
+
+    ''' <summary>A tie whose players are not set yet has no header line: its match is listed, the match before it stays as it was.</summary>
+    <Fact>
+    Public Sub Eliminatoria_aun_sin_jugadores()
+        Recargar()
+        Sql("INSERT INTO CalendarioDavis (idCompe, idCal, Hora, Orden, idCalDavis, idLoc, idVis, nbLoc, nbVis, PaisLoc) VALUES (28002, 93001, '1600', 2, 0, 0, 0, '', '', '')")
+        Sql("INSERT INTO Calendario (idCompe, idCal, Fecha, Hora, Orden, idCalDavis, idLoc, idVis, nbLoc, nbVis, PaisLoc, PaisVis) VALUES " &
+            "(28002, 93002, DATE_FORMAT(CURDATE(), '%Y%m%d'), '1600', 3, 93001, 115, 116, 'Carreño', 'Humbert', 'ESP', 'FRA')")
+        Try
+            Clic(Crr().dgvCom, Fila(Crr().dgvCom, 0, "28002"))
+            Assert.Equal({"España", "Alcaraz", "Bautista", "Carreño"}, Columna(Crr().dgvCal, 2))
+            Assert.Equal("12:00", Crr().dgvCal.Item(1, 2).Value)
+            Assert.NotEqual(Drawing.Color.Silver, Crr().dgvCal.Item(2, 2).Style.BackColor)
+        Finally
+            Sql("DELETE FROM CalendarioDavis WHERE idCompe = 28002 AND idCal = 93001")
+            Sql("DELETE FROM Calendario WHERE idCompe = 28002 AND idCal = 93002")
+        End Try
     End Sub
 
     <Fact>
@@ -168,6 +195,13 @@ Public Class CarruselTenisTests
             dto.GroupTieBreak.Visible = False
             Assert.Contains(c.Item2, Responder(Sub() dto.btnActualizar.PerformClick()))
         Next
+        ' A tie-break typed with a letter.
+        dto.TENIS_Sacar_Partidos_Directo()
+        Estado(dgv, 0, 7)
+        Poner(dgv, 0, "1", "7", Nothing, Nothing, Nothing, Nothing, Nothing, "7a")
+        Poner(dgv, 1, "0", "6", Nothing, Nothing, Nothing, Nothing, Nothing, "5")
+        dto.GroupTieBreak.Visible = False
+        Assert.Contains("valor NUMÉRICO", Responder(Sub() dto.btnActualizar.PerformClick()))
         Assert.Equal("0||", Valor("SELECT CONCAT_WS('|', idEstado, usrModifResul, FechaFinUTC) FROM Calendario WHERE idCompe = 28001 AND idCal = 1"))
     End Sub
 
@@ -186,6 +220,27 @@ Public Class CarruselTenisTests
         Poner(dgv, 4, "0", "2", "1")
         Responder(Sub() Dto().btnActualizar.PerformClick())
         Assert.Equal("2|0|7|L", Valor("SELECT CONCAT_WS('|', ResLoc, ResVis, idEstado, Clf) FROM CalendarioDavis WHERE idCompe = 28002 AND idCal = 1"))
+    End Sub
+
+    ''' <summary>A match of the tie listed the other way round (the tie's visitor at home) counts for its winner's country.</summary>
+    <Fact>
+    Public Sub Partido_de_la_eliminatoria_al_reves()
+        Recargar()
+        Sql("INSERT INTO Calendario (idCompe, idCal, Fecha, Hora, Orden, idCalDavis, idLoc, idVis, nbLoc, nbVis, PaisLoc, PaisVis) VALUES " &
+            "(28002, 93003, DATE_FORMAT(CURDATE(), '%Y%m%d'), '1400', 3, 1, 117, 118, 'Mannarino', 'Carreño', 'FRA', 'ESP')")
+        Try
+            Dim dgv = Directo(28002, "Alcaraz", "Mannarino").dgvDto
+            Estado(dgv, 0, 7)
+            Poner(dgv, 0, "2", "6", "6")
+            Poner(dgv, 1, "0", "4", "3")
+            Estado(dgv, 3, 7)
+            Poner(dgv, 3, "2", "6", "6")
+            Poner(dgv, 4, "0", "2", "1")
+            Responder(Sub() Dto().btnActualizar.PerformClick())
+            Assert.Equal("1|1|1|", Valor("SELECT CONCAT_WS('|', ResLoc, ResVis, idEstado, Clf) FROM CalendarioDavis WHERE idCompe = 28002 AND idCal = 1"))
+        Finally
+            Sql("DELETE FROM Calendario WHERE idCompe = 28002 AND idCal = 93003")
+        End Try
     End Sub
 
     ''' <summary>The abandonment panel (type and winner) and the tie-break panel's rules.</summary>

@@ -94,6 +94,7 @@ Public Class MenuTests
         Sql("INSERT INTO Noticias (idSeccion, Noticia) VALUES (50005, ?)", "b@localhost####Aviso de sistemas####Solo para el nivel 99")
         Boton(frm, "btn_TOOLS").PerformClick()
         Dim textos = ConMensajes(Sub() Boton(frmMEN_TOOLS, "btn_01").PerformClick())
+        Assert.Single(textos)
         Dim fichero = textos(0).Substring(textos(0).IndexOf("c:\drasara\log\Correos\")).Split(" "c)(0)
         Dim texto = IO.File.ReadAllText(fichero)
         IO.File.Delete(fichero)
@@ -102,6 +103,19 @@ Public Class MenuTests
         Assert.DoesNotContain("Aviso de sistemas", texto)
         Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM Noticias WHERE idSeccion = 50001")))
         Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM Noticias WHERE idSeccion = 50005")))
+    End Sub
+
+    ''' <summary>A queued row that is not recipients####subject####body is not written to the file, and stays queued.</summary>
+    <Fact>
+    Public Sub LaDescargaDejaEnColaLoQueNoEscribe()
+        Dim frm = Menu()
+        Sql("DELETE FROM Noticias WHERE idSeccion IN (50000, 50001, 50005)")
+        Sql("INSERT INTO Noticias (idSeccion, Noticia) VALUES (50001, ?)", "sin formato")
+        Boton(frm, "btn_TOOLS").PerformClick()
+        Dim textos = ConMensajes(Sub() Boton(frmMEN_TOOLS, "btn_01").PerformClick())
+        IO.File.Delete(textos(0).Substring(textos(0).IndexOf("c:\drasara\log\Correos\")).Split(" "c)(0))
+        Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM Noticias WHERE idSeccion = 50001 AND Noticia = ?", "sin formato")))
+        Sql("DELETE FROM Noticias WHERE idSeccion = 50001")
     End Sub
 
     <Fact>

@@ -41,6 +41,9 @@ Public Class PlanificarTests
     Public Sub Un_Grupo_Elegido_Se_Apunta_En_Los_Partidos_Marcados()
         Buscar()
         Marcar(0)
+        ' A click on a fixture's name marks or unmarks no fixture.
+        frm.dgvPla.CurrentCell = frm.dgvPla.Item(3, Filas()(1))
+        Pulsar(3, Filas()(1))
         Dialogo(Sub() frm.Button1.PerformClick(),
                 Sub(d)
                     Dim cb = DirectCast(d, FrmTvs).cbGTvs
@@ -92,8 +95,13 @@ Public Class PlanificarTests
     Private Sub Marcar(n As Integer)
         Dim fila = Filas()(n)
         frm.dgvPla.CurrentCell = frm.dgvPla.Item(1, fila)
+        Pulsar(0, fila)
+    End Sub
+
+    ''' <summary>A click on the content of a cell; its CellContentClick handler runs.</summary>
+    Private Sub Pulsar(columna As Integer, fila As Integer)
         GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
-            Invoke(frm.dgvPla, {New DataGridViewCellEventArgs(0, fila)})
+            Invoke(frm.dgvPla, {New DataGridViewCellEventArgs(columna, fila)})
     End Sub
 
     Private Sub Individuales(ParamArray ids() As String)

@@ -51,6 +51,28 @@ Public Class QuinielaTests
         Assert.Equal(0, Valor("SELECT opcQuiniela FROM Calendario WHERE idCompe = 3401 AND idCal = 2"))
     End Sub
 
+    ''' <summary>A competition by dates (type 4): a date loads its matches; choosing all rounds then clears the calendar's fields.</summary>
+    <Fact>
+    Public Sub Competicion_por_fechas()
+        Dim frm = Recargar()
+        Dim cal = frmQUI_CAL
+        ' (An id below 32768: the calendar grid takes the competition as a Short.)
+        Sql("INSERT INTO Competiciones (idCompe, nbCompe, idDeporte, Temporada, idTipoCompe, idTipoEquipo, idEstado) VALUES (9301, 'Copa 9301', 1, 2024, 4, 1, 0)")
+        Sql("INSERT INTO Calendario (idCompe, idCal, Fecha, idLoc, idVis, idEstado) VALUES (9301, 1, '20240901', 34101, 34102, 0)")
+        Try
+            GetType(ComboBox).GetMethod("OnSelectedIndexChanged", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+                Invoke(cal.CbDep, {EventArgs.Empty})
+            Elegir(cal.cbCom, 9301)
+            cal.cbFas.SelectedIndex = 0
+            Assert.Equal(1, cal.dgvCAL.RowCount)
+            Elegir(frm.cb_JornadaQuiniela, 9999)
+            Assert.Equal(-1, cal.cbFas.SelectedIndex)
+        Finally
+            Sql("DELETE FROM Calendario WHERE idCompe = 9301")
+            Sql("DELETE FROM Competiciones WHERE idCompe = 9301")
+        End Try
+    End Sub
+
     <Fact>
     Public Sub Signo_manual_y_cambio_de_estado_de_la_jornada()
         Dim frm = Recargar()
