@@ -66,6 +66,21 @@ Public Class HistoricoTests
     End Sub
 
     <Fact>
+    Sub Resultados_y_clasificacion_de_equipos_con_un_equipo_que_no_esta_en_Equipos()
+        Dim f = Carga()
+        Sql("INSERT INTO ClasificacionPruebas (idCompe, idClf, idPruebaUnico, Jornada, Puesto, idJugador, idEquipo, Puntos) VALUES (35001, 1, 1, 1, 4, 35003, 35099, 0), (35001, 99, 104, 2, 3, 0, 35099, 0)")
+        Try
+            Responder(Sub() f.btnCarga_RES.PerformClick())
+            Responder(Sub() f.btnCarga_CLF_EQU.PerformClick())
+            Assert.Equal("7", CStr(Valor("SELECT COUNT(*) FROM His_F1_Resultados WHERE Temporada = " & T)))
+            Assert.Equal("3", CStr(Valor("SELECT COUNT(*) FROM His_F1_ClasificacionEquipos WHERE Temporada = " & T)))
+        Finally
+            Sql("DELETE FROM ClasificacionPruebas WHERE idCompe = 35001 AND idEquipo = 35099")
+            f.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Sub Todas_las_competiciones_del_combo()
         Dim f = CType(Arrancar(""), frmCarga)
         Elegir(f.cbDep, 10)
@@ -111,6 +126,21 @@ Public Class HistoricoTests
     End Sub
 
     <Fact>
+    Sub Vuelta_rapida_en_un_GP_sin_estadio()
+        Dim f = CType(Arrancar("&OPCION=1"), frmRecords)
+        Sql("INSERT INTO Calendario (idCompe, idCal, Jornada, nbLoc, idEstadio) VALUES (35001, 3, 3, 'GP de Mónaco', 35099)")
+        Try
+            Elegir(f.cbDep, 11)
+            Responder(Sub() Elegir(f.cbTem, T))
+            Clic(f.dgv, 2, 0)
+            Assert.Equal("35099", f.txt_idCircuito.Text)
+        Finally
+            Sql("DELETE FROM Calendario WHERE idCompe = 35001 AND idCal = 3")
+            f.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Sub Record_de_circuito()
         Dim f = Records(2)
         Assert.Equal("RECORDS DE CIRCUITOS", f.Text)
@@ -150,6 +180,28 @@ Public Class HistoricoTests
     End Sub
 
     <Fact>
+    Sub Circuitos_al_cambiar_de_deporte_y_records_de_dos_temporadas()
+        Dim f = CType(Arrancar("&FORMATO=0"), FrmCircuitos)
+        Elegir(f.cbDep, 11)
+        Elegir(f.cbDep, 10)
+        Assert.Equal(0, f.cbCircuito.Items.Count)   ' los de F1 no se ofrecen antes de elegir la clase
+        Elegir(f.cbDep, 11)
+        Elegir(f.cbCircuito, 35001)
+        Elegir(f.CbTipoRecord, 1)
+        Elegir(f.cbTem2, T - 1)
+        f.TxtRecord2.Text = "1:19.000"
+        Responder(Sub() f.Btn2.PerformClick())
+        ' Otro guardado con las entradas vacías pide la temporada; pulsar una fila y luego otra deja en blanco la primera.
+        Assert.Contains("Hay que elegir una temporada", Responder(Sub() f.Btn2.PerformClick()))
+        Assert.Equal(2, f.DG1.RowCount)
+        Clic(f.DG1, 0, 0)
+        Clic(f.DG1, 1, 0)
+        Assert.Equal(Drawing.Color.White, f.DG1.Item(0, 0).Style.BackColor)
+        Sql("DELETE FROM Noticias WHERE idSeccion = 20001 AND idAccion = 35001 AND idRevision = " & T - 1)
+        f.Close()
+    End Sub
+
+    <Fact>
     Sub Estadisticas_de_piloto_y_de_equipo()
         Dim f = CType(Arrancar("&FORMATO=200"), FrmPilotos)
         Elegir(f.cbDep, 11)
@@ -171,6 +223,22 @@ Public Class HistoricoTests
         Elegir(f.cbTipoInf, 3)
         Assert.Equal("2", f.TxtTotal.Text)
         f.Close()
+    End Sub
+
+    <Fact>
+    Sub Victoria_sin_equipo_ni_calendario_en_la_lista_del_piloto()
+        Dim f = CType(Arrancar("&FORMATO=200"), FrmPilotos)
+        Sql("INSERT INTO ClasificacionPruebas (idCompe, idClf, idPruebaUnico, Jornada, Puesto, idJugador, idEquipo, Puntos) VALUES (35001, 1, 1, 3, 1, 35001, 35099, 250)")
+        Try
+            Elegir(f.cbDep, 11)
+            Elegir(f.cbPiloto, 35001)
+            Elegir(f.cbTem, T)
+            Elegir(f.cbTipoInf, 1)
+            Assert.Equal("2", f.TxtTotal.Text)
+        Finally
+            Sql("DELETE FROM ClasificacionPruebas WHERE idCompe = 35001 AND idEquipo = 35099")
+            f.Close()
+        End Try
     End Sub
 
 End Class
