@@ -1,6 +1,7 @@
 Imports DRATEREX
 
-''' <summary>The 2024 motor graphic loaded from Garbeto instead of the OMO feeds, and frmFTP's notice mail.</summary>
+''' <summary>The 2024 motor graphic loaded from Garbeto instead of the OMO feeds, frmFTP's notice mail, and loads
+''' that follow the user's round or run again.</summary>
 Public Class CargasTests
 
     ''' <summary>2024 menu, motor, "Cargar Garbeto": Formula 1 of 2021 (db 36950) read from Calendario, ClasificacionPruebas,
@@ -93,6 +94,57 @@ Public Class CargasTests
         Assert.False(marcado)
         Assert.Equal({"menu@localhost", "as@localhost avisos@localhost", "Fichero para gráfico Liga BBVA", "Hola,", "", "Acabamos de subir al servidor FTP el fichero:",
                       "", "32_CLASIFICACION_EQUIPOS_PRIMERA.txt", "", "Un saludo"}, IO.File.ReadAllLines(buzon))
+    End Sub
+
+    ''' <summary>AS menu, paper 2022-23 loaded twice, each round typed by the user: round 1 (a straight red in its first
+    ''' match; the next round left empty takes 2), then round 2, whose one finished match has no bookings: the second cards
+    ''' text lists none of round 1's.</summary>
+    <Fact>
+    Public Sub As_2022_cargado_de_nuevo_solo_lista_las_tarjetas_de_su_jornada()
+        Dim menu = Entorno.Menu()
+        Dim tarjetas As New List(Of String)
+        Guion(Sub() menu.btn_As.PerformClick(),
+            Fecha(#2/26/2023#),
+            Paso(Of frmMenuAs)(Sub(f)
+                                   f.Button3.PerformClick()
+                                   f.Close()
+                               End Sub),
+            Paso(Of FrmAs2022_futbol)(Sub(f)
+                                          f.txt_idSeasonElvitra.Text = "2022"
+                                          f.txt_Jor1.Text = "1"
+                                          f.btn_Cargar.PerformClick()
+                                          tarjetas.AddRange({f.txt_ProxJor1.Text, f.TxtAmarillas.Text})
+                                          f.txt_Jor1.Text = "2"
+                                          f.txt_ProxJor1.Text = "3"
+                                          f.btn_Cargar.PerformClick()
+                                          tarjetas.Add(f.TxtAmarillas.Text)
+                                          f.Close()
+                                      End Sub))
+        Assert.Equal("2", tarjetas(0))
+        Assert.StartsWith("Roja: Mario Lanza (", tarjetas(1))
+        Assert.Equal("Roja. Amarilla", tarjetas(2))
+    End Sub
+
+    ''' <summary>2024 menu, full page, 1st division's round typed by the user and its next round left empty: the load
+    ''' takes the round after it as the next one.</summary>
+    <Fact>
+    Public Sub Pagina_completa_2024_con_la_jornada_escrita_por_el_usuario()
+        Dim menu = Entorno.Menu()
+        Dim jornadas As String() = Nothing
+        Dim textos = Guion(Sub() menu.Button1.PerformClick(),
+            Fecha(#3/5/2023#),
+            Paso(Of frmMenuWelrodorLio2024)(Sub(f)
+                                                f.btn_WelrodorLio_ESP_Pagina1.PerformClick()
+                                                f.Close()
+                                            End Sub),
+            Paso(Of frmWelrodorLio2024_ESP_PaginaCompleta)(Sub(f)
+                                                               f.txt_Jor1.Text = "1"
+                                                               f.btn_Cargar.PerformClick()
+                                                               jornadas = {f.txt_Jor1.Text, f.txt_ProxJor1.Text, CStr(f.dgvPRO1.RowCount)}
+                                                               f.Close()
+                                                           End Sub))
+        Assert.Contains("DATOS CARGADOS", textos)
+        Assert.Equal({"1", "2", "2"}, jornadas)
     End Sub
 
     ''' <summary>SMTP server on localhost:25 (python3-aiosmtpd) with STARTTLS and the user of ParametrosMail3, as the code's

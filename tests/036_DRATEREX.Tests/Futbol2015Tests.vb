@@ -80,7 +80,7 @@ Public Class Futbol2015Tests
     ''' <summary>Euro/World groups: two groups checked, the 2-group template.</summary>
     <Fact>
     Public Sub Futbol_2015_grupos_eurocopa()
-        Dim fin = Borrar(FUTBOL_2015 & "WelrodorLio_Futbol_Europa_2GruposLeague_Azul.ai")(0)
+        Dim fin = Borrar(FUTBOL_2015 & "WelrodorLio_Futbol_Europa_League_2Grupos_Azul.ai")(0)
         Dim textos = Menu2015(#9/7/2022#, Function(f) f.btn_WelrodorLio_Eurocopa,
             Paso(Of frmWelrodorLio2015_Eurocopa)(Sub(f)
                                                      f.txt_idCompeElvitra.Text = "6"
@@ -112,6 +112,44 @@ Public Class Futbol2015Tests
         Assert.Equal("Cam Town" & vbCr & "Deporte Duratón" & vbCr & "Dee Athletic" & vbCr & "Cea Club de Fútbol", Texto(fin, "CLF_B_EQU"))
         Assert.Equal("1", Texto(fin, "CLF_JOR"))
         Assert.Equal({"Club Atlético Arlanza" & vbCr & "Aire United", "Real Bernesga" & vbCr & "Bure Rovers"}, {Texto(fin, "PAR_ID_360601"), Texto(fin, "PAR_ID_360602")})
+    End Sub
+
+    ''' <summary>World Cup 2018: a blank competition id, then one whose standings can't be downloaded (no feed): each load
+    ''' says it could not load the standings, and "Generar" stays off.</summary>
+    <Fact>
+    Public Sub Futbol_2015_mundial_2018_sin_clasificacion()
+        Dim generar As New List(Of Boolean)
+        Dim textos = Menu2015(#9/7/2022#, Function(f) f.Button1,
+            Paso(Of Frm_Mundial)(Sub(f)
+                                     f.txt_idSeasonElvitra.Text = "2022"
+                                     For Each id In {"", "7"}
+                                         f.txt_idCompeElvitra.Text = id
+                                         f.btn_Cargar.PerformClick()
+                                         generar.Add(f.btn_Generar_Grafico.Enabled)
+                                     Next
+                                     f.Close()
+                                 End Sub))
+        Assert.Equal(2, textos.Split({"NO SE HA PODIDO CARGAR LA CLASIFICACIÓN"}, StringSplitOptions.None).Length - 1)
+        Assert.DoesNotContain("DATOS CARGADOS", textos)
+        Assert.Equal({False, False}, generar)
+    End Sub
+
+    ''' <summary>Match graphics: loading the chosen match's players again lists each player once, in his team's list.</summary>
+    <Fact>
+    Public Sub Futbol_2015_partido_jugadores_cargados_dos_veces()
+        Dim listas As New List(Of Integer)
+        Menu2015(#3/4/2023#, Function(f) f.Button2,
+            Paso(Of FormWelrodorLio2015_FB_Partido)(Sub(f)
+                                                        f.TxtIdCompe.Text = "23"
+                                                        f.TxtIdSeason.Text = "2022"
+                                                        f.btn_Cargar.PerformClick()
+                                                        f.cbPartidos.SelectedIndex = 0
+                                                        f.BtnJug.PerformClick()
+                                                        f.BtnJug.PerformClick()
+                                                        listas.AddRange({f.LstJugadores1.Items.Count, f.LstJugadores2.Items.Count})
+                                                        f.Close()
+                                                    End Sub))
+        Assert.Equal({3, 2}, listas)
     End Sub
 
     ''' <summary>Match graphics: the graphic day's matches from OMO F1, the chosen one's F9 team figures into the teams' template.</summary>

@@ -10,7 +10,7 @@ Public Class GraficosTests
     <Fact>
     Public Sub Futbol_2024_genera_el_grafico_de_la_liga()
         Dim menu = Entorno.Menu()
-        Dim fin = FUTBOL_2024 & "Futbol_Compe_Futbol_Compe_LaLiga"
+        Dim fin = FUTBOL_2024 & "Futbol_Compe_LaLiga"
         For Each ext In {".ai", ".eps", ".pdf"}
             IO.File.Delete(fin & ext)
         Next
@@ -145,7 +145,7 @@ Public Class GraficosTests
     <Fact>
     Public Sub Baloncesto_2024_genera_el_grafico_de_la_acb()
         Dim menu = Entorno.Menu()
-        Dim fin = "/Drasara/Graficos/WelrodorLio_2024/Baloncesto/Baloncesto_Compe_Baloncesto_Compe_Liga_ACB.ai"
+        Dim fin = "/Drasara/Graficos/WelrodorLio_2024/Baloncesto/Baloncesto_Compe_Liga_ACB.ai"
         IO.File.Delete(fin)
         Dim textos = Guion(Sub() menu.Button1.PerformClick(),
             Fecha(#3/5/2023#),
@@ -235,6 +235,25 @@ Public Class GraficosTests
         Assert.StartsWith("Marco Vela" & vbCr & "Fermín Alonso" & vbCr, capa("CLF_GENERAL"))
     End Sub
 
+    ''' <summary>2024 menu, motor: Formula 1 shows the other-data panel (average speed, fastest lap, next GP).</summary>
+    <Fact>
+    Public Sub Motor_2024_formula_1_muestra_los_otros_datos()
+        Dim menu = Entorno.Menu()
+        Dim otros As Boolean = False
+        Guion(Sub() menu.Button1.PerformClick(),
+            Fecha(#3/20/2023#),
+            Paso(Of frmMenuWelrodorLio2024)(Sub(f)
+                                                f.btn_WelrodorLio_ESP_Motor.PerformClick()
+                                                f.Close()
+                                            End Sub),
+            Paso(Of frmWelrodorLio2024_Motor)(Sub(f)
+                                                  f.cbDep.SelectedIndex = 0
+                                                  otros = f.GroupBoxOTROS.Visible
+                                                  f.Close()
+                                              End Sub))
+        Assert.True(otros)
+    End Sub
+
     ''' <summary>AS menu, paper 2022-23: LaLiga's standings (F3), round (F1), cards (F9), scorers (F15, F30) and the
     ''' pools, filled into the AS template.</summary>
     <Fact>
@@ -263,6 +282,33 @@ Public Class GraficosTests
         ' Sent off in round 1 (F9) and the fifth yellow card of the season (F30): out of the next match.
         Assert.Equal("Roja: Mario Lanza (Real Bernesga). Amarilla: Arlanza Uno (Club Atlético Arlanza),  Duratón Cuatro (Deporte Duratón)", Texto(fin, "TEXTO_SE_PIERDEN"))
         Assert.Equal(4, XElement.Load("/Drasara/tarjetas.xml").Elements("Tarjetas").Count())
+    End Sub
+
+    ''' <summary>AS 2022-23: a pools team name the editor cleared goes to the graphic blank; the rest of the pools is
+    ''' still filled.</summary>
+    <Fact>
+    Public Sub As_2022_genera_la_quiniela_con_un_nombre_borrado()
+        Dim menu = Entorno.Menu()
+        Dim fin = "/Drasara/Graficos/AsCS4/Futbol/AS_Futbol_Grafico_1.ai"
+        IO.File.Delete(fin)
+        Dim visitante As String = Nothing
+        Dim textos = Guion(Sub() menu.btn_As.PerformClick(),
+            Fecha(#2/26/2023#),
+            Paso(Of frmMenuAs)(Sub(f)
+                                   f.Button3.PerformClick()
+                                   f.Close()
+                               End Sub),
+            Paso(Of FrmAs2022_futbol)(Sub(f)
+                                          f.txt_idSeasonElvitra.Text = "2022"
+                                          f.btn_Cargar.PerformClick()
+                                          visitante = CStr(f.dgvQUI("nbEqV", 0).Value)
+                                          f.dgvQUI("nbEqL", 0).Value = DBNull.Value
+                                          f.btn_Generar_Modelo1.PerformClick()
+                                          f.Close()
+                                      End Sub))
+        Assert.DoesNotContain("InvalidCast", textos)
+        Assert.Equal("", Texto(fin, "QUI_ACT_EQU_L_0"))
+        Assert.Equal(visitante, Texto(fin, "QUI_ACT_EQU_V_0"))
     End Sub
 
 End Class

@@ -65,6 +65,24 @@ Public Class Otros2015Tests
         Assert.Equal("Real Tormes: P. Ruiz Soto  (20) -equipo inicial-; I. Gil  8", Texto(fin & "2_Verde.ai", "PAR_ALIL"))
     End Sub
 
+    ''' <summary>Match sheet: a match id the calendar doesn't hold loads nothing, so it is not reported loaded and
+    ''' "Generar" stays off.</summary>
+    <Fact>
+    Public Sub Ficha_de_partido_2015_de_un_partido_que_no_existe()
+        Dim generar As Boolean = True
+        Dim textos = Menu2015(#3/3/2023#, Function(m) m.btn_WelrodorLio_BC_Partido,
+            Paso(Of frmWelrodorLio2015_BC_Partido)(Sub(f)
+                                                       Elegir(f.cbCompe, 36801)
+                                                       f.txt_idCal.Text = "999"
+                                                       f.btn_Cargar.PerformClick()
+                                                       generar = f.btn_Generar_Grafico.Enabled
+                                                       f.Close()
+                                                   End Sub))
+        Assert.Contains("NO EXISTE ESTE PARTIDO", textos)
+        Assert.DoesNotContain("DATOS CARGADOS", textos)
+        Assert.False(generar)
+    End Sub
+
     ''' <summary>Euroleague: the last round played and the next from Garbeto, the standings recalculated (QUABEFEN);
     ''' with no groups, the blue and green models of the whole league.</summary>
     <Fact>

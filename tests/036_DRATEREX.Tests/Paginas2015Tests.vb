@@ -38,6 +38,24 @@ Public Class Paginas2015Tests
         Assert.Equal("Club Atlético Arlanza" & vbCr & "Aire United", Texto(fin1, "CLF_A_EQU"))
     End Sub
 
+    ''' <summary>UEFA Nations League for a season the feeds don't hold: the standings can't be loaded, so the load is
+    ''' not reported done and "Generar" stays off.</summary>
+    <Fact>
+    Public Sub Futbol_2015_uefa_nations_sin_clasificacion()
+        Dim generar As Boolean = True
+        Dim textos = Menu2015(#6/6/2022#, Function(f) f.WelrodorLioFutbolUEFAN,
+            Paso(Of frmWelrodorLio2015_UEFAN)(Sub(f)
+                                                  f.cbLiga.SelectedIndex = 0
+                                                  f.txt_idSeasonElvitra.Text = "1999"
+                                                  f.btn_Cargar.PerformClick()
+                                                  generar = f.btn_Generar_Grafico.Enabled
+                                                  f.Close()
+                                              End Sub))
+        Assert.Contains("NO SE HA PODIDO CARGAR LA CLASIFICACIÓN", textos)
+        Assert.DoesNotContain("DATOS CARGADOS", textos)
+        Assert.False(generar)
+    End Sub
+
     ''' <summary>Full page (OMO F9): the leagues' standings and results, 1ª RFEF, pools, round figures and rankings
     ''' loaded; "Generar" fills the three models (women's league, European cups, Portugal).</summary>
     <Fact>
