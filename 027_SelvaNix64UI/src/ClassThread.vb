@@ -235,22 +235,15 @@ Public Class ClassThread
             Dim postUrl As System.Net.IWebProxy
             Dim bCopiado As Boolean
 
-            Dim sFechaHora As String
             If arrTransmisiones(indiceCliente, indiceElemento).bActualizado Then
                 bCopiado = CopiarFiheroADirTransmision()
             Else : bCopiado = True
             End If
 
-            Dim dAhora As Date = My.Computer.Clock.LocalTime
-            sFechaHora = String.Format("{0:0000}", dAhora.Year) & "-" & String.Format("{0:00}", dAhora.Month)
-            sFechaHora = sFechaHora & "-" & String.Format("{0:00}", dAhora.Day)
             Dim sResultado As String
             Dim HoraInicio As String
 
-            HoraInicio = String.Format("{0:00}", dAhora.Hour)
-            HoraInicio = HoraInicio & ":" & String.Format("{0:00}", dAhora.Minute)
-            HoraInicio = HoraInicio & ":" & String.Format("{0:00}", dAhora.Second)
-            HoraInicio = sFechaHora & "T" & HoraInicio
+            HoraInicio = GetFechaHoy_yyyy_mm_dd_hh_mm_ss("L")
             Dim sFecha As String
             Dim iResultado As Integer
 
@@ -275,13 +268,7 @@ Public Class ClassThread
                         mi_header = mi_header & "}"
                         Dim buf() As Byte = GetFileInBytes(DirectorioTransmision & arrServicios(indiceElemento).nbServicio)
                         iResultado = HttpMethodPost(arrClientes(indiceCliente).HttpData.Url, buf, postUrl, arrClientes(indiceCliente).HttpData.User, arrClientes(indiceCliente).HttpData.Pwd, mi_header, sResultado)
-                        dAhora = My.Computer.Clock.LocalTime
-                        sFecha = String.Format("{0:0000}", dAhora.Year)
-                        sFecha = sFecha & "-" & String.Format("{0:00}", dAhora.Month)
-                        sFecha = sFecha & "-" & String.Format("{0:00}", dAhora.Day)
-                        sFecha = sFecha & "T" & String.Format("{0:00}", dAhora.Hour)
-                        sFecha = sFecha & ":" & String.Format("{0:00}", dAhora.Minute)
-                        sFecha = sFecha & ":" & String.Format("{0:00}", dAhora.Second)
+                        sFecha = GetFechaHoy_yyyy_mm_dd_hh_mm_ss("L")
 
                         If iResultado = 0 Then
                             arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = 0
@@ -323,13 +310,7 @@ Public Class ClassThread
                         iResultado = subirFichero(DirectorioTransmision & arrServicios(indiceElemento).nbServicio, arrClientes(indiceCliente).FtpData.FtpAdd,
                                                    Trim(arrClientes(indiceCliente).FtpData.Port), arrClientes(indiceCliente).FtpData.Directorio, cmdFtp, sResultado)
 
-                        dAhora = My.Computer.Clock.LocalTime
-                        sFecha = String.Format("{0:0000}", dAhora.Year)
-                        sFecha = sFecha & "-" & String.Format("{0:00}", dAhora.Month)
-                        sFecha = sFecha & "-" & String.Format("{0:00}", dAhora.Day)
-                        sFecha = sFecha & "T" & String.Format("{0:00}", dAhora.Hour)
-                        sFecha = sFecha & ":" & String.Format("{0:00}", dAhora.Minute)
-                        sFecha = sFecha & ":" & String.Format("{0:00}", dAhora.Second)
+                        sFecha = GetFechaHoy_yyyy_mm_dd_hh_mm_ss("L")
                         WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
                         If iResultado = 0 Then
                             arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = 0
@@ -371,13 +352,7 @@ Public Class ClassThread
                         iResultado = subirFicheroViaSFTP(DirectorioTransmision & arrServicios(indiceElemento).nbServicio, arrClientes(indiceCliente).FtpData.FtpAdd,
                                                    arrClientes(indiceCliente).FtpData.Port, arrClientes(indiceCliente).FtpData.Directorio, cmdFtp, sResultado)
 
-                        dAhora = My.Computer.Clock.LocalTime
-                        sFecha = String.Format("{0:0000}", dAhora.Year)
-                        sFecha = sFecha & "-" & String.Format("{0:00}", dAhora.Month)
-                        sFecha = sFecha & "-" & String.Format("{0:00}", dAhora.Day)
-                        sFecha = sFecha & "T" & String.Format("{0:00}", dAhora.Hour)
-                        sFecha = sFecha & ":" & String.Format("{0:00}", dAhora.Minute)
-                        sFecha = sFecha & ":" & String.Format("{0:00}", dAhora.Second)
+                        sFecha = GetFechaHoy_yyyy_mm_dd_hh_mm_ss("L")
                         WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
                         If iResultado = 0 Then
                             arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = 0
@@ -417,13 +392,7 @@ Public Class ClassThread
                         Dim buf() As Byte = System.Text.Encoding.Default.GetBytes(szFileString)
                         WriteLogThread(FicheroLog, "Datos a enviar: " & szFileString, 1, NivelTrace)
                         iResultado = HttpMethodPost(arrClientes(indiceCliente).HttpData.Url, buf, postUrl, arrClientes(indiceCliente).HttpData.User, arrClientes(indiceCliente).HttpData.Pwd, mi_header, sResultado)
-                        dAhora = My.Computer.Clock.LocalTime
-                        sFecha = String.Format("{0:0000}", dAhora.Year)
-                        sFecha = sFecha & "-" & String.Format("{0:00}", dAhora.Month)
-                        sFecha = sFecha & "-" & String.Format("{0:00}", dAhora.Day)
-                        sFecha = sFecha & "T" & String.Format("{0:00}", dAhora.Hour)
-                        sFecha = sFecha & ":" & String.Format("{0:00}", dAhora.Minute)
-                        sFecha = sFecha & ":" & String.Format("{0:00}", dAhora.Second)
+                        sFecha = GetFechaHoy_yyyy_mm_dd_hh_mm_ss("L")
                         If iResultado = 0 Then
                             arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = 0
                         Else
@@ -461,13 +430,7 @@ Public Class ClassThread
                         Dim buf() As Byte = System.Text.Encoding.UTF8.GetBytes(szFileString)
                         WriteLogThread(FicheroLog, "Datos a enviar: " & szFileString, 1, NivelTrace)
                         iResultado = HttpMethodPost(arrClientes(indiceCliente).HttpData.Url, buf, postUrl, arrClientes(indiceCliente).HttpData.User, arrClientes(indiceCliente).HttpData.Pwd, mi_header, sResultado)
-                        dAhora = My.Computer.Clock.LocalTime
-                        sFecha = String.Format("{0:0000}", dAhora.Year)
-                        sFecha = sFecha & "-" & String.Format("{0:00}", dAhora.Month)
-                        sFecha = sFecha & "-" & String.Format("{0:00}", dAhora.Day)
-                        sFecha = sFecha & "T" & String.Format("{0:00}", dAhora.Hour)
-                        sFecha = sFecha & ":" & String.Format("{0:00}", dAhora.Minute)
-                        sFecha = sFecha & ":" & String.Format("{0:00}", dAhora.Second)
+                        sFecha = GetFechaHoy_yyyy_mm_dd_hh_mm_ss("L")
                         If iResultado = 0 Then
                             arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = 0
                         Else
@@ -505,13 +468,7 @@ Public Class ClassThread
                         Dim buf() As Byte = GetFileInBytes(DirectorioTransmision & arrServicios(indiceElemento).nbServicio)
                         WriteLogThread(FicheroLog, "Datos a enviar: header = " & mi_header & "####" & szFileString, 1, NivelTrace)
                         iResultado = HttpMethodPost(arrClientes(indiceCliente).HttpData.Url, buf, postUrl, arrClientes(indiceCliente).HttpData.User, arrClientes(indiceCliente).HttpData.Pwd, mi_header, sResultado)
-                        dAhora = My.Computer.Clock.LocalTime
-                        sFecha = String.Format("{0:0000}", dAhora.Year)
-                        sFecha = sFecha & "-" & String.Format("{0:00}", dAhora.Month)
-                        sFecha = sFecha & "-" & String.Format("{0:00}", dAhora.Day)
-                        sFecha = sFecha & "T" & String.Format("{0:00}", dAhora.Hour)
-                        sFecha = sFecha & ":" & String.Format("{0:00}", dAhora.Minute)
-                        sFecha = sFecha & ":" & String.Format("{0:00}", dAhora.Second)
+                        sFecha = GetFechaHoy_yyyy_mm_dd_hh_mm_ss("L")
                         If iResultado = 0 Then
                             arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = 0
                         Else
@@ -1091,9 +1048,7 @@ Public Class ClassThread
                         Catch ex As Exception
                             WriteLogThread(sLogfile, "No se puede actualizar el resultado guardado en el archivo " & sFicheroResultados & Err.ToString & " SentenciaSQL = " & arrLineas(iPos), 0, NivelTrace)
                             bError = True
-                            Dim arrPendientes(UBound(arrLineas) - iPos) As String
-                            Array.Copy(arrLineas, iPos, arrPendientes, 0, arrPendientes.Length)
-                            System.IO.File.WriteAllLines(sFicheroResultados, arrPendientes)
+                            System.IO.File.WriteAllLines(sFicheroResultados, arrLineas.Skip(iPos))
                             Exit Sub
                         End Try
 

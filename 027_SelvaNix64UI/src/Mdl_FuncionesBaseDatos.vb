@@ -837,9 +837,7 @@ Module Mdl_FuncionesBaseDatos
                             ' Leaving at the first failure keeps in the file only the failed
                             ' statement and those after it, so the next pass does not run again
                             ' the ones that already succeeded.
-                            Dim arrPendientes(UBound(aSentenciasSql) - i) As String
-                            Array.Copy(aSentenciasSql, i, arrPendientes, 0, arrPendientes.Length)
-                            File.WriteAllLines(sFicheroResultados, arrPendientes)
+                            File.WriteAllLines(sFicheroResultados, aSentenciasSql.Skip(i))
                             Exit Sub
                         End Try
 
@@ -920,9 +918,7 @@ Module Mdl_FuncionesBaseDatos
                             ' bMySqlConnection.
                             WriteLog("No se puede actualizar el resultado guardado en el archivo " & sFicheroCorroeos & ex.ToString & " SentenciaSQL = " & aSentenciasSql(i), 0)
                             bErrorEndSentencia = True
-                            Dim arrPendientes(UBound(aSentenciasSql) - i) As String
-                            Array.Copy(aSentenciasSql, i, arrPendientes, 0, arrPendientes.Length)
-                            File.WriteAllLines(sFicheroCorroeos, arrPendientes)
+                            File.WriteAllLines(sFicheroCorroeos, aSentenciasSql.Skip(i))
                             Exit Sub
                         End Try
 
