@@ -580,17 +580,9 @@ Public Class frmCarrusel_TENIS_DTO
         For iRow = 0 To dgvDto.RowCount - 1 Step 3
             For ii = iRow To iRow + 1
 
-                For iCol = 3 To 8
-                    If (Trim(dgvDto.Item(iCol, ii).Value) <> "") Then
-                        If (Not (IsNumeric(dgvDto.Item(iCol, ii).Value))) Then
-                            bSigue = False
-                            Marcar_Celda_Con_Error(iCol, ii)
-                        End If
-                    End If
-                Next
-
-                For iCol = 10 To 14
-                    If (Trim(dgvDto.Item(iCol, ii).Value) <> "") Then
+                ' Column 9 is the country.
+                For iCol = 3 To 14
+                    If iCol <> 9 AndAlso (Trim(dgvDto.Item(iCol, ii).Value) <> "") Then
                         If (Not (IsNumeric(dgvDto.Item(iCol, ii).Value))) Then
                             bSigue = False
                             Marcar_Celda_Con_Error(iCol, ii)
