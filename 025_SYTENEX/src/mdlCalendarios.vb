@@ -588,18 +588,7 @@ Module MdlCalendarios
                 AdivinarIdPartidoGsMySql = rs.Fields("IdCal").Value
                 strF1.iEstadoPrevio = rs.Fields("idEstado").Value
 
-                strPartidoF9.idCal = rs.Fields("idCal").Value
-                strPartidoF9.idLoc = rs.Fields("idLoc").Value
-                strPartidoF9.idVis = rs.Fields("idVis").Value
-                strPartidoF9.ResLoc = rs.Fields("ResLoc").Value
-                strPartidoF9.ResVis = rs.Fields("ResVis").Value
-                strPartidoF9.PenLoc = rs.Fields("PenLoc").Value
-                strPartidoF9.PenVis = rs.Fields("PenVis").Value
-                strPartidoF9.idCalElvitra = rs.Fields("idCalElvitra").Value
-                strPartidoF9.Fecha = rs.Fields("Fecha").Value
-
-                strPartidoF9.nbLoc = Trim(rs.Fields("nbLoc").Value)
-                strPartidoF9.nbVis = Trim(rs.Fields("nbVis").Value)
+                LlenarPartidoF9(rs)
 
                 rs.Close()
                 rs = Nothing
@@ -626,18 +615,7 @@ Module MdlCalendarios
                         rs.Fields("idCalElvitra").Value = strF1.game_id
                         strF1.iEstadoPrevio = rs.Fields("idEstado").Value
 
-                        strPartidoF9.idCal = rs.Fields("idCal").Value
-                        strPartidoF9.idLoc = rs.Fields("idLoc").Value
-                        strPartidoF9.idVis = rs.Fields("idVis").Value
-                        strPartidoF9.ResLoc = rs.Fields("ResLoc").Value
-                        strPartidoF9.ResVis = rs.Fields("ResVis").Value
-                        strPartidoF9.PenLoc = rs.Fields("PenLoc").Value
-                        strPartidoF9.PenVis = rs.Fields("PenVis").Value
-                        strPartidoF9.idCalElvitra = rs.Fields("idCalElvitra").Value
-                        strPartidoF9.Fecha = rs.Fields("Fecha").Value
-
-                        strPartidoF9.nbLoc = Trim(rs.Fields("nbLoc").Value)
-                        strPartidoF9.nbVis = Trim(rs.Fields("nbVis").Value)
+                        LlenarPartidoF9(rs)
 
                     Else
                         rs.AddNew()
@@ -682,18 +660,7 @@ Module MdlCalendarios
 
                         ' Actualizamos los datos de este partido en la variable global "strPartidoF9"
 
-                        strPartidoF9.idCal = rs.Fields("idCal").Value
-                        strPartidoF9.idLoc = rs.Fields("idLoc").Value
-                        strPartidoF9.idVis = rs.Fields("idVis").Value
-                        strPartidoF9.ResLoc = rs.Fields("ResLoc").Value
-                        strPartidoF9.ResVis = rs.Fields("ResVis").Value
-                        strPartidoF9.PenLoc = rs.Fields("PenLoc").Value
-                        strPartidoF9.PenVis = rs.Fields("PenVis").Value
-                        strPartidoF9.idCalElvitra = rs.Fields("idCalElvitra").Value
-                        strPartidoF9.Fecha = rs.Fields("Fecha").Value
-
-                        strPartidoF9.nbLoc = Trim(rs.Fields("nbLoc").Value)
-                        strPartidoF9.nbVis = Trim(rs.Fields("nbVis").Value)
+                        LlenarPartidoF9(rs)
 
 
                         AdivinarIdPartidoGsMySql = rs.Fields("idCal").Value
@@ -723,6 +690,24 @@ Module MdlCalendarios
         End Try
 
     End Function
+
+    ''' <summary>
+    ''' Fills strPartidoF9 from the current row of a Calendario recordset.
+    ''' </summary>
+    Private Sub LlenarPartidoF9(ByVal rs As ADODB.Recordset)
+        strPartidoF9.idCal = rs.Fields("idCal").Value
+        strPartidoF9.idLoc = rs.Fields("idLoc").Value
+        strPartidoF9.idVis = rs.Fields("idVis").Value
+        strPartidoF9.ResLoc = rs.Fields("ResLoc").Value
+        strPartidoF9.ResVis = rs.Fields("ResVis").Value
+        strPartidoF9.PenLoc = rs.Fields("PenLoc").Value
+        strPartidoF9.PenVis = rs.Fields("PenVis").Value
+        strPartidoF9.idCalElvitra = rs.Fields("idCalElvitra").Value
+        strPartidoF9.Fecha = rs.Fields("Fecha").Value
+
+        strPartidoF9.nbLoc = Trim(rs.Fields("nbLoc").Value)
+        strPartidoF9.nbVis = Trim(rs.Fields("nbVis").Value)
+    End Sub
 
     Sub ActualizarDatosPartidoEnMySql()
 
