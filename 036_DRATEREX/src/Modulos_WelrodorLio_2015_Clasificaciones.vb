@@ -121,10 +121,7 @@ Module Modulos_WelrodorLio_2015_Clasificaciones
 
         If iCom > 0 Then
 
-            Dim oCalAnt As Object = lista_Xml_F1(indF1)
-            Call WelrodorLio_Descargar_Datos_Calendario(iCom, iTem, indF1, lstLog)
-            ' The slot is only replaced by a successful load.
-            If lista_Xml_F1(indF1) Is oCalAnt Then Exit Sub
+            If Not WelrodorLio_Descargar_Datos_Calendario(iCom, iTem, indF1, lstLog) Then Exit Sub
 
             If WelrodorLio_Descargar_Datos_Clasificacion(iCom, iTem, indF1, lstLog) Then
                 Call WelrodorLio_Rellenar_Datos_Clasificacion(dgvCLF, txtJorCLF, txtFasCLF, False)
@@ -173,17 +170,21 @@ Module Modulos_WelrodorLio_2015_Clasificaciones
         End If
 
     End Sub
-    Public Sub WelrodorLio_Descargar_Datos_Calendario(ByVal iCom As Integer, ByVal iTem As Integer, ByVal indF1 As Int16, ByVal lstLog As ListBox)
+    ''' <summary>
+    ''' Returns whether the slot holds a calendar read from the downloaded F1.
+    ''' </summary>
+    Public Function WelrodorLio_Descargar_Datos_Calendario(ByVal iCom As Integer, ByVal iTem As Integer, ByVal indF1 As Int16, ByVal lstLog As ListBox) As Boolean
         Dim sFic$
 
         sFic = OMO_Descargar_Fichero(lstLog, "F1", iCom, iTem, 0, 0, True)
         If Trim(sFic) = "" Then
             MsgBox("NO SE HA PODIDO DESCARGAR EL CALENDARIO (F1) DE LA COMPETICIÓN " & Trim(iCom), MsgBoxStyle.Critical, "")
-            Exit Sub
+            Exit Function
         End If
         lista_Xml_F1(indF1) = Leer_Xml_F1(iCom, iTem, sFic, 1)
+        Return lista_Xml_F1(indF1) IsNot Nothing
 
-    End Sub
+    End Function
     ''' <summary>
     ''' Returns the value Leer_Xml_F3 leaves in bXmlElvitraCargado, or False when the download fails.
     ''' </summary>
