@@ -400,6 +400,7 @@ Module Funciones_MIRARIX
             rs.Open(sSQL, bdPartidoADO, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
             If Not rs.EOF Then
                 iCod_Competicion = rs("CodCompeticion").Value
+                rs.Close()
             Else
                 rs.Close()
                 rs = Nothing
