@@ -63,6 +63,7 @@ Module Mdl_Actualizaciones
 
             If szPolPartido <> "" Then
                 If My.Computer.FileSystem.FileExists(szPolPartido) Then
+                    i = InStrRev(szPolPartido, "\")
                     If i <> 0 Then
                         szNomFichero = Mid(szPolPartido, i + 1)
                     Else
@@ -118,6 +119,7 @@ Module Mdl_Actualizaciones
             End If
             If szPolPartido <> "" Then
                 If My.Computer.FileSystem.FileExists(szPolPartido) Then
+                    i = InStrRev(szPolPartido, "\")
                     If i <> 0 Then
                         szNomFichero = Mid(szPolPartido, i + 1)
                     Else
@@ -939,7 +941,6 @@ Module Mdl_Actualizaciones
                     End If
 
                     rsJugElvitra.Fields("idConcepto3").Value = 0
-                    rsJugElvitra.Fields("idDemarcacion").Value = 0
                     rsJugElvitra.Fields("idConcepto5").Value = 0
                     rsJugElvitra.Fields("idConcepto6").Value = 0
 
