@@ -378,6 +378,7 @@ Module Mdl_BasesDatos
         tabla.Fields.Append(campo)
 
         bdBase.TableDefs.Append(tabla)
+        bdBase.Close()
 
     End Sub
 
@@ -546,6 +547,7 @@ Module Mdl_BasesDatos
             reader.Close()
         Catch Ex As Exception
             tmp = -1
+            If reader IsNot Nothing Then reader.Close()
         End Try
         Return tmp
     End Function
@@ -1107,6 +1109,7 @@ Module Mdl_BasesDatos
             rs.Close()
         Catch Ex
             WriteLog("Error ActualizarTabla. Err: " & Ex.ToString, 1)
+            If rs IsNot Nothing Then rs.Close()
         End Try
     End Sub
 
