@@ -274,6 +274,8 @@ Module Mdl_Funciones
         'Guardar el partido localizado
         Rs.Update()
         Rs.Close()
+        DaoComp.CloseDatabase(bdComp)
+        DaoComp = Nothing
 
     End Sub
     Sub InicializarTablaEquipos(ByVal bdTmp As DAO.Database, ByVal idLocalElvitra As Integer, ByVal idVisitanteElvitra As Integer)
@@ -345,6 +347,7 @@ Module Mdl_Funciones
             If Not Rs.EOF Then
                 GetNombreCorto = Trim(Rs.Fields("NombreCorto").Value)
             End If
+            Rs.Close()
 
         Catch ex As Exception
             WriteLog("Error, GetNombreCorto: " & PartidoActivo & ": " & ex.ToString, 1)
@@ -578,7 +581,7 @@ Module Mdl_Funciones
         '************************************************************************
 
         sql = "SELECT Dor, IDJugada, ID FROM Acciones WHERE Dor < 1"
-        Rs = bdTmp.OpenRecordset(sql)
+        Rs = bdTmp.OpenRecordset(sql, DAO.RecordsetTypeEnum.dbOpenSnapshot)
 
 
         While Not Rs.EOF
@@ -783,7 +786,7 @@ Module Mdl_Funciones
                     sJugada(iCadena).iDor = Rs1.Fields("Dor").Value
                     sJugada(iCadena).iFl = Rs1.Fields("Fl").Value
                     sJugada(iCadena).iPx = Rs1.Fields("Px").Value
-                    sJugada(iCadena).iPx = Rs1.Fields("Py").Value
+                    sJugada(iCadena).iPy = Rs1.Fields("Py").Value
                     sJugada(iCadena).iRd = Rs1.Fields("RDir").Value
                     sJugada(iCadena).iRes = Rs1.Fields("Res").Value
                     sJugada(iCadena).iRx = Rs1.Fields("Rx").Value
@@ -1260,6 +1263,7 @@ Module Mdl_Funciones
             ' A player who is not found gets a single space, not an empty string.
             GetAliasFromDrasara = " "
         End If
+        Rs.Close()
 
     End Function
 
@@ -1345,6 +1349,11 @@ Module Mdl_Funciones
                 DaoInfPel2 = Nothing
 
             Catch ex As Exception
+                Try
+                    bdPel2.Close()
+                    bdPel.Close()
+                Catch
+                End Try
                 WriteLogPartido(FicheroLog, "No existe la base :" & DiscoBases & "\drasara\basesdatos\TextosMarcador.Mdb. No se pueden comprobar los textos.", 2)
             End Try
         Else
@@ -2684,6 +2693,7 @@ Module Mdl_Funciones
             szServiciosFIN = GetServiciosPorTipo2MySql(bdMySQL_OPTAES, 1, sServicios, lCodTV, iGsDirecto)
 
         Catch ex As Exception
+            WriteLog("Error, GetServiciosPartido2MySql: " & PartidoActivo & ": " & ex.ToString, 1)
 
 
         End Try
@@ -2845,6 +2855,8 @@ Module Mdl_Funciones
             If Not Rs.EOF Then
                 GetNombreCortoMysql = Trim(Rs.Fields("abrEquipo").Value)
             End If
+            Rs.Close()
+            Rs = Nothing
 
         Catch ex As Exception
             WriteLog("Error, GetNombreCorto: " & PartidoActivo & ": " & ex.ToString, 1)
@@ -3180,16 +3192,18 @@ Module Mdl_Funciones
 
                         'Guardar el partido localizado
                         Rs.Update()
-                        Rs.Close()
                     End If
+                    Rs.Close()
+                    bdComp.Close()
+                    DaoBase2 = Nothing
 
                 End If
 
 
-                Rs1.Close()
-                bdBasePartido.Close()
-                DaoBase1 = Nothing
             End If
+            Rs1.Close()
+            bdBasePartido.Close()
+            DaoBase1 = Nothing
 
 
         Catch ex As Exception
