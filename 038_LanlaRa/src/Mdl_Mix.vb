@@ -104,7 +104,13 @@ Module Mdl_Mix
 
             ' Statistics are written into bdTmp before the feed step, while the exchange database
             ' is still open.
-            Call CogerDatosDePartidoElvitra(szFicheroProcesar, bdTmp, FicheroLog, szPath)
+            Try
+                Call CogerDatosDePartidoElvitra(szFicheroProcesar, bdTmp, FicheroLog, szPath)
+            Catch ex As Exception
+                rsMIX.Close()
+                DaoBase.CloseDatabase(bdTmp)
+                Throw
+            End Try
 
 
             Call WriteLogPartido(FicheroLog, "Info: Procesing GSMIX file: " & sFicheroProcesar, 2)
@@ -150,6 +156,7 @@ Module Mdl_Mix
             rsMIX.Close()
         Else
             Call WriteLog("El partido " & Equipos & " NO se esta importa porque su TipoImportacion no es GsMix o no esta en la lista de partidos a importar.", 1)
+            rsMIX.Close()
         End If
 
         Try
@@ -348,9 +355,11 @@ Module Mdl_Mix
                 Call WriteLogPartido(FicheroLog, "No se puede abrir la base de partido de Elvitra, " & sBasePartidoElvitra & ", Err: " & ex.ToString, 1)
             End Try
 
-            Call EstadisticasZonas(bdPolElvitra, bdTmp)
+            If bdPolElvitra IsNot Nothing Then
+                Call EstadisticasZonas(bdPolElvitra, bdTmp)
 
-            DaoBase.CloseDatabase(bdPolElvitra)
+                DaoBase.CloseDatabase(bdPolElvitra)
+            End If
             DaoBase = Nothing
             ' Base POL de Welrolor Latam
             DaoBase = New DaoBase
@@ -361,8 +370,10 @@ Module Mdl_Mix
                 Call WriteLogPartido(FicheroLog, "No se puede abrir la base POL de partido de Elvitra, " & szBasePolElvitra & ", Err: " & ex.ToString, 1)
             End Try
 
-            Call EstadisticasWelrolorLatam(bdPolElvitra, bdTmp)
-            DaoBase.CloseDatabase(bdPolElvitra)
+            If bdPolElvitra IsNot Nothing Then
+                Call EstadisticasWelrolorLatam(bdPolElvitra, bdTmp)
+                DaoBase.CloseDatabase(bdPolElvitra)
+            End If
             DaoBase = Nothing
 
         Else
@@ -703,6 +714,7 @@ Module Mdl_Mix
         Try
             bdComp = DaoBase.OpenDatabase(szComp)
         Catch eD As Exception
+            bdPar.Close()
             Exit Sub
         End Try
 
@@ -722,6 +734,8 @@ Module Mdl_Mix
                 Exit Sub
             End If
         Catch ex As Exception
+            bdPar.Close()
+            bdComp.Close()
             Exit Sub
         End Try
 
