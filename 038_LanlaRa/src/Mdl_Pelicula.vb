@@ -131,6 +131,7 @@ Module Mdl_Pelicula
                                 Catch ex As Exception
 
                                 End Try
+                                rsTmpa.Close()
                                 Return
                             Else
 
@@ -142,6 +143,7 @@ Module Mdl_Pelicula
                         Catch ex As Exception
                             WriteLogPartido(FicheroLogPartido, "No se puede abrir: " & strF24.nbBasePar & ". Error: " & ex.ToString(), 1)
                             EnviarcorreoElvitraEs("", "Error importando partido " & strF24.PartidoActivo, "ImportarF24 " & sFicheroProcesar & " Creando y rellenando los datos generales. Err: " & ex.ToString())
+                            rsTmpa.Close()
                             Return
                         End Try
                     End If
@@ -478,11 +480,13 @@ Module Mdl_Pelicula
                 rsTmp2.Update()
                 rsTmp2.Close()
                 rsTmp2 = Nothing
+                rsTmp1.Close()
             Else
                 WriteLogPartido(FicheroLogPartido, "Error: RellenarDatosGeneralesMySqlAdo: No existe en calendario en la base OPtaes. Sql: " & strSql1, 1)
                 EnviarcorreoElvitraEs("", "Error Importando partido", "Error: RellenarDatosGeneralesMySqlAdo: No existe en calendario en la base Optaes. Sql: " & strSql1)
 
                 RellenarDatosGeneralesMySqlAdo = False
+                rsTmp1.Close()
                 Exit Function
             End If
         Catch ex As Exception
@@ -1163,6 +1167,7 @@ Module Mdl_Pelicula
             EnviarcorreoElvitraEs("", "Error importando partido " & strF24.PartidoActivo, "AndirAPelicula: " & ex.ToString())
 
             AnadirAPelicula = 0
+            Exit Function
         End Try
         ' Returns the ID of the row that was created or updated.
         AnadirAPelicula = IdJugada
@@ -1623,9 +1628,9 @@ Module Mdl_Pelicula
                     End Select
 
                     rsAli.Update()
-                    rsAli.Close()
-                    rsAli = Nothing
                 End If
+                rsAli.Close()
+                rsAli = Nothing
             End If
         Catch ex As Exception
             WriteLogPartido(FicheroLogPartido, "Error: ActualizarEnAlineacion: " & ex.ToString(), 1)
