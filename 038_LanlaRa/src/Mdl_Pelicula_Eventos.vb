@@ -1651,7 +1651,7 @@ Module Mdl_Pelicula_Eventos
             strJugada.min = Trim(XmlEv.Item(indexEv).SelectSingleNode("@min").Value)
             strJugada.sec = Trim(XmlEv.Item(indexEv).SelectSingleNode("@sec").Value)
             strJugada.idJg = GetDatosJugadorMySql(idJugadorElvitra, strJugada.JG, idJg1c)
-            strJugada.dJG = GetDorsalJugador(strJugada.idJA1)
+            strJugada.dJG = GetDorsalJugador(strJugada.idJg)
             strJugada.Eq = StrEquipos(codLV - 1).sNom
             strJugada.idEq = StrEquipos(codLV - 1).nidGs
             strJugada.c1 = 8
@@ -1694,7 +1694,7 @@ Module Mdl_Pelicula_Eventos
             strJugada.min = Trim(XmlEv.Item(indexEv).SelectSingleNode("@min").Value)
             strJugada.sec = Trim(XmlEv.Item(indexEv).SelectSingleNode("@sec").Value)
             strJugada.idJg = GetDatosJugadorMySql(idJugadorElvitra, strJugada.JG, idJg)
-            strJugada.dJG = GetDorsalJugador(strJugada.idJA1)
+            strJugada.dJG = GetDorsalJugador(strJugada.idJg)
             strJugada.Eq = StrEquipos(codLV - 1).sNom
             strJugada.idEq = StrEquipos(codLV - 1).nidGs
             strJugada.c1 = 25
@@ -1956,19 +1956,19 @@ Module Mdl_Pelicula_Eventos
                         Else
                             If GetQualifier(XmlEv.Item(indexEv), 226) Then 'Tiempo añadido (descuento)
                                 strTiempoF24.idEstado = 8
-                                strTiempoF24.bFin2 = False
+                                strTiempoF24.bFin4 = False
                                 strJugada.c1 = 12
                                 strJugada.imp = 3
                             ElseIf GetQualifier(XmlEv.Item(indexEv), 209) Then  'Tiempo extra se para el cronometro 
                                 strJugada.c1 = 5
                                 strJugada.imp = 3
                                 strTiempoF24.idEstado = 7
-                                strTiempoF24.bFin2 = True
+                                strTiempoF24.bFin4 = True
                             Else
                                 strJugada.c1 = 9
                                 strJugada.imp = 2
                                 strTiempoF24.idEstado = 2
-                                strTiempoF24.bFin2 = True
+                                strTiempoF24.bFin4 = True
                             End If
                             iIndexC = BuscarEvento(XmlEv, indexEv, idEquipoElvitraC, "30", -1, 0)
                             If Not iIndexC = -1 Then
@@ -1986,19 +1986,19 @@ Module Mdl_Pelicula_Eventos
                         Else
                             If GetQualifier(XmlEv.Item(indexEv), 226) Then 'Tiempo añadido (descuento)
                                 strTiempoF24.idEstado = 8
-                                strTiempoF24.bFin2 = False
+                                strTiempoF24.bFinP = False
                                 strJugada.c1 = 12
                                 strJugada.imp = 3
                             ElseIf GetQualifier(XmlEv.Item(indexEv), 209) Then  'Tiempo extra se para el cronometro 
                                 strJugada.c1 = 5
                                 strJugada.imp = 3
                                 strTiempoF24.idEstado = 7
-                                strTiempoF24.bFin2 = True
+                                strTiempoF24.bFinP = True
                             Else
                                 strJugada.c1 = 11
                                 strJugada.imp = 2
                                 strTiempoF24.idEstado = 2
-                                strTiempoF24.bFin2 = True
+                                strTiempoF24.bFinP = True
                             End If
                             iIndexC = BuscarEvento(XmlEv, indexEv, idEquipoElvitraC, "30", -1, 0)
                             If Not iIndexC = -1 Then
@@ -2461,8 +2461,8 @@ Module Mdl_Pelicula_Eventos
                     End If
                     ' And binds tighter than Or, so this reads as: (the cap was reached without a
                     ' match) or (i is at or beyond either end). The boundary test runs after
-                    ' matching, so a match at index 0 also ends as -1.
-                    If (n = nEvRecorrer And Not bFound) And Not nEvRecorrer = 0 Or (i <= 0 Or i >= xmlEv.Count) Then
+                    ' matching and applies only when nothing matched, so a match at index 0 is kept.
+                    If (n = nEvRecorrer And Not bFound) And Not nEvRecorrer = 0 Or (Not bFound And (i <= 0 Or i >= xmlEv.Count)) Then
                         BuscarEvento = -1
                         Exit Do
                     End If
@@ -2636,10 +2636,9 @@ Module Mdl_Pelicula_Eventos
                         bFound = True
                         BuscarEventoPorEvent_ID = i
                     End If
-                    ' Index 0 ends the backward pass. This test runs after the comparison, so a
-                    ' match at index 0 is replaced by -1 and the forward pass runs instead; index
-                    ' 0 is never returned.
-                    If i = 0 Then
+                    ' Index 0 ends the backward pass. This test runs after the comparison and only
+                    ' when nothing matched, so a match at index 0 is returned.
+                    If i = 0 And Not bFound Then
                         BuscarEventoPorEvent_ID = -1
                         Exit Do
                     End If
@@ -2666,8 +2665,8 @@ Module Mdl_Pelicula_Eventos
                             BuscarEventoPorEvent_ID = i
                         End If
                         ' The end works the same way as the start: a match on the last index,
-                        ' Count - 1, is replaced by -1.
-                        If i >= xmlEv.Count - 1 Then
+                        ' Count - 1, is returned.
+                        If i >= xmlEv.Count - 1 And Not bFound Then
                             BuscarEventoPorEvent_ID = -1
                             Exit Do
                         End If
