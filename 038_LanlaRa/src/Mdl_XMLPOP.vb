@@ -84,10 +84,8 @@ Module Mdl_XMLPOP
 
         szFicheroPOP = szFicheroPOP & "\" & NbPOP
 
-        ' Delete first because File.OpenWrite does not truncate an existing file. If this file was
-        ' longer than the new one, its trailing bytes would stay after the new closing tag. If the
-        ' delete fails, the write below still goes ahead over the old content, which is why the
-        ' log warns that the XML may be wrong.
+        ' The old file is deleted first. If the delete fails, the write below still goes ahead;
+        ' File.Create truncates the old content, so none of it stays after the new closing tag.
         If My.Computer.FileSystem.FileExists(szFicheroPOP) = True Then
             Try
                 My.Computer.FileSystem.DeleteFile(szFicheroPOP)
@@ -99,7 +97,7 @@ Module Mdl_XMLPOP
 
 
         Try
-            stream = File.OpenWrite(szFicheroPOP)
+            stream = File.Create(szFicheroPOP)
         Catch ex As Exception
             WriteLogPartido(FicheroLogPartido, "Error  CrearXMLDirecto. Err: " & ex.ToString, 1)
             EnviarcorreoElvitraEs("", "Error importando partido " & strF24.PartidoActivo, "Error  CrearXMLDirecto. No se puede borrar el archivo " & szFicheroPOP & ". Es posible que el Xml del partido no este bien, comprueba, Err: " & ex.ToString)
@@ -190,7 +188,7 @@ Module Mdl_XMLPOP
         ' Igualmente pasamos el XML a PO3
         If InStr(strF24.Servicios, "PO3") <> 0 Then
             ' Igualmente pasamos el XML a PO3
-            szFicheroPOP_adicional = Replace(szFicheroPOP, "POP", "PO3")
+            szFicheroPOP_adicional = Path.GetDirectoryName(szFicheroPOP) & "\" & Replace(NbPOP, "POP", "PO3")
             Try
                 My.Computer.FileSystem.CopyFile(szFicheroPOP, szFicheroPOP_adicional, True)
             Catch ex As Exception
@@ -215,7 +213,7 @@ Module Mdl_XMLPOP
 
         If InStr(strF24.Servicios, "POP") <> 0 Then
             ' Generar el archivo especial de importacion del XML
-            szFicheroPO2 = Replace(szFicheroPOP, "POP_", "PO2_")
+            szFicheroPO2 = Path.GetDirectoryName(szFicheroPOP) & "\" & Replace(NbPOP, "POP_", "PO2_")
 
             ' Runs only after the POP writer has been closed above, because CrearFicheroWelrodor
             ' reuses the shared stream and streamWriter.
@@ -289,9 +287,9 @@ Module Mdl_XMLPOP
             End If
 
             szLinea = szLinea & "Fch=""" & Trim(rsTemp.Fields("Fecha").Value) & """ "
-            ' The null test is on Fecha. Hora is read as text whose first four characters are
+            ' The null test is on Fecha and Hora. Hora is read as text whose first four characters are
             ' HHMM, so "2045" gives "20:45".
-            If IsDBNull(rsTemp.Fields("Fecha").Value) = False Then
+            If IsDBNull(rsTemp.Fields("Fecha").Value) = False And IsDBNull(rsTemp.Fields("Hora").Value) = False Then
                 szLinea = szLinea & "HO=""" & Mid(rsTemp.Fields("Hora").Value, 1, 2) & ":" & Mid(rsTemp.Fields("Hora").Value, 3, 2) & """ "
             Else
                 ' Missing values are written in two ways in this element: some as an empty string
@@ -421,9 +419,10 @@ Module Mdl_XMLPOP
             szLinea = szLinea & "NSQ="""" "
             szLinea = szLinea & "TCOM=""" & Trim(rsTemp.Fields("TipoCompeticion").Value) & """ "
             szLinea = szLinea & "DEP=""" & Trim(rsTemp.Fields("idDeporte").Value) & """ "
-            ' Fourteen digits in local time, year first down to seconds. Each part reads the clock
-            ' on its own.
-            szLinea = szLinea & "TS=""" & String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second) & """ "
+            ' Fourteen digits in local time, year first down to seconds, all from a single reading
+            ' of the clock.
+            Dim dtAhora As Date = My.Computer.Clock.LocalTime
+            szLinea = szLinea & "TS=""" & String.Format("{0:0000}", dtAhora.Year) & String.Format("{0:00}", dtAhora.Month) & String.Format("{0:00}", dtAhora.Day) & String.Format("{0:00}", dtAhora.Hour) & String.Format("{0:00}", dtAhora.Minute) & String.Format("{0:00}", dtAhora.Second) & """ "
             szLinea = szLinea & "IDUNICO=""" & Trim(rsTemp.Fields("idUnico").Value) & """ "
 
             ' Atributos para la generacion automatica de esta pieza (NO USADOS)
@@ -970,7 +969,7 @@ Module Mdl_XMLPOP
             End Try
 
             ' The competition folder is not created here. If CrearXMLDirecto has not made it,
-            ' OpenWrite fails and the error is logged and mailed.
+            ' File.Create fails and the error is logged and mailed.
             szFicheroPF5 = DirectorioXML & String.Format("{0:00000}", iCodCompeticion)
             szFicheroPF5 = szFicheroPF5 & "\" & NbPF5
 
@@ -988,8 +987,8 @@ Module Mdl_XMLPOP
     Sub XMLFormatoPF5(ByVal szFicheroDestino As String)
         Dim LineaPF5 As String
 
-        ' A failed delete is ignored. The write then goes over the old file, and a shorter new
-        ' file leaves the old file's tail in place.
+        ' A failed delete is ignored. The file is then opened with File.Create, which truncates
+        ' any old content.
         If My.Computer.FileSystem.FileExists(szFicheroDestino) = True Then
             Try
                 My.Computer.FileSystem.DeleteFile(szFicheroDestino)
@@ -998,7 +997,7 @@ Module Mdl_XMLPOP
         End If
 
         Try
-            stream = File.OpenWrite(szFicheroDestino)
+            stream = File.Create(szFicheroDestino)
         Catch ex As Exception
             WriteLogPartido(FicheroLogPartido, "Error  XMLFormatoPF5. Err: " & ex.ToString, 1)
             EnviarcorreoElvitraEs("", "Error importando partido " & strF24.PartidoActivo, "Error  XMLFormatoPF5. No se puede borrar el archivo " & szFicheroDestino & ". Es posible que el Xml del partido no este bien, compreuba, Err: " & ex.ToString)
@@ -1113,7 +1112,7 @@ Module Mdl_XMLPOP
             End If
 
             szLinea = szLinea & "Fch=""" & Trim(rsTemp.Fields("Fecha").Value) & """ "
-            If IsDBNull(rsTemp.Fields("Fecha").Value) = False Then
+            If IsDBNull(rsTemp.Fields("Fecha").Value) = False And IsDBNull(rsTemp.Fields("Hora").Value) = False Then
                 szLinea = szLinea & "HO=""" & Mid(rsTemp.Fields("Hora").Value, 1, 2) & ":" & Mid(rsTemp.Fields("Hora").Value, 3, 2) & """ "
             Else
                 szLinea = szLinea & "HO="" "" "
@@ -1573,7 +1572,7 @@ Module Mdl_XMLPOP
             szLinea = szLinea & "GV=""" & GetColFromTablaADODB(bdPartidoADO, "EquiposPel", "NumGolesAFavor", "CodLV=2") & """ "
 
             szLinea = szLinea & "FP=""" & Trim(rsTemp.Fields("Fecha").Value) & """ "
-            If IsDBNull(rsTemp.Fields("Fecha").Value) = False Then
+            If IsDBNull(rsTemp.Fields("Fecha").Value) = False And IsDBNull(rsTemp.Fields("Hora").Value) = False Then
                 szLinea = szLinea & "HI=""" & Mid(rsTemp.Fields("Hora").Value, 1, 2) & ":" & Mid(rsTemp.Fields("Hora").Value, 3, 2) & """ "
             Else
                 szLinea = szLinea & "HI="" "" "
@@ -1641,19 +1640,19 @@ Module Mdl_XMLPOP
             ' Añadir los 15 minutos del descanso
             Select Case rsTemp.Fields("Parte").Value
                 Case 1
-                    If rsTemp.Fields("Minuto").Value > 45 Then
+                    If rsTemp.Fields("Minuto").Value >= 45 Then
                         iMinutoReal = "45"
                     Else
                         iMinutoReal = rsTemp.Fields("Minuto").Value + 1
                     End If
                 Case 2
-                    If rsTemp.Fields("Minuto").Value > 45 Then
+                    If rsTemp.Fields("Minuto").Value >= 45 Then
                         iMinutoReal = "90"
                     Else
                         iMinutoReal = rsTemp.Fields("Minuto").Value + 46
                     End If
                 Case 3
-                    If rsTemp.Fields("Minuto").Value > 15 Then
+                    If rsTemp.Fields("Minuto").Value >= 15 Then
                         iMinutoReal = "105"
                     Else
                         iMinutoReal = Trim(rsTemp.Fields("Minuto").Value + 91)
@@ -1874,7 +1873,7 @@ Module Mdl_XMLPOP
         End If
 
         Try
-            stream = File.OpenWrite(szFicheroPO2)
+            stream = File.Create(szFicheroPO2)
         Catch ex As Exception
             WriteLogPartido(FicheroLogPartido, "Error   CrearFicheroWelrodor. Err: " & ex.ToString, 1)
             EnviarcorreoElvitraEs("", "Error importando partido " & strF24.PartidoActivo, "Error   CrearFicheroWelrodor. No se puede borrar el archivo " & szFicheroPOP & ". Es posible que el Xml del partido no este bien, compreuba, Err: " & ex.ToString)
@@ -1921,6 +1920,7 @@ Module Mdl_XMLPOP
             streamWriter.Close()
             streamWriter = Nothing
             stream.Close()
+            Return
         End Try
 
         If DirectorioOnline <> "" Then
@@ -1946,8 +1946,8 @@ Module Mdl_XMLPOP
 
         strSQL = "SELECT * FROM Posesion5 ORDER BY Parte, Minuto"
         rsTemp = New Recordset
-        ' Errors here are mailed but not logged and do not reach CrearXMLDirecto's handler, so the
-        ' remaining sections are still written.
+        ' Errors here are mailed, the recordset is closed and the error is passed on to
+        ' CrearXMLDirecto's handler, which stops the file.
         Try
             rsTemp.Open(strSQL, bdPartidoADO)
 
@@ -1994,6 +1994,8 @@ Module Mdl_XMLPOP
             rsTemp = Nothing
         Catch ex As Exception
             EnviarcorreoElvitraEs("", "Error importando partido " & strF24.PartidoActivo, "Error  XML_Posesion5: " & ex.ToString)
+            If rsTemp.State <> ObjectStateEnum.adStateClosed Then rsTemp.Close()
+            Throw
         End Try
     End Sub
 
