@@ -334,7 +334,7 @@ Module Modulos_Calendario
                 ' missing date becomes "00000000" and a missing time "0000", so those rows sort
                 ' first.
                 dgvPar.Item(40, dgvPar.Rows.Count - 1).Value = ""
-                If Trim(rsn.Fields("Fecha").Value) <> "" Then
+                If Not IsDBNull(rsn.Fields("Fecha").Value) AndAlso Trim(rsn.Fields("Fecha").Value) <> "" Then
                     dgvPar.Item(40, dgvPar.Rows.Count - 1).Value += Trim(rsn.Fields("Fecha").Value)
                 Else
                     dgvPar.Item(40, dgvPar.Rows.Count - 1).Value += "00000000"
@@ -413,8 +413,8 @@ Module Modulos_Calendario
                 dgvPar.Item(16, 0).Selected = True
             End If
 
-            rsn.Close()
         End If
+        rsn.Close()
 
     End Sub
     Sub Sacar_Partidos_Calendario_Cabeceras(ByVal dataGrid As DataGridView)
