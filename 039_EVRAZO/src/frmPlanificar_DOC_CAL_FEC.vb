@@ -49,7 +49,7 @@ Public Class frmPlanificar_DOC_CAL_FEC
                 cb_TipoPar.SelectedIndex = 1
                 lb_TipoPar.Visible = True
                 cb_TipoPar.Visible = True
-                bBuscar = True
+                bBuscar = dgvCal.ColumnCount > 0
                 btnGrabar.Visible = False
         End Select
     End Sub
