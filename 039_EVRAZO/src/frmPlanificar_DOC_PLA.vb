@@ -115,6 +115,7 @@ Public Class frmPlanificar_DOC_PLA
 
             rs.MoveNext()
         Loop
+        rs.Close() : rs = Nothing
 
     End Sub
 
@@ -218,6 +219,7 @@ Public Class frmPlanificar_DOC_PLA
 
             rs.MoveNext()
         Loop
+        rs.Close() : rs = Nothing
 
     End Sub
 
