@@ -884,10 +884,11 @@ Module Mdl_Calculos2
     
     ' Finds the last round stored for the team in this phase, together with its group. The two
     ' queries below read that round only.
-    szSql = "SELECT MAX(Jornada), Grupo FROM Clasificacion" _
+    szSql = "SELECT Jornada, Grupo FROM Clasificacion" _
       & " WHERE idCompe = " & Trim(idCompe) _
       & " AND CodFase = " & Trim(idCodFase) _
-      & " AND idEquipo = " & Trim(idEquipo)
+      & " AND idEquipo = " & Trim(idEquipo) _
+      & " ORDER BY Jornada DESC LIMIT 1"
 
     oDataAdapter = New OdbcDataAdapter(szSql, odbcMySQL)
 
