@@ -27,10 +27,11 @@ Module Mdl_FuncionesNBA
                 ' The leader is the first row by Puntos, which CLasificarPorDivision set to C1, so
                 ' this must run after the division pass. Equal Puntos fall back to more wins.
                 StrOrden = "Puntos DESC, PG DESC"
-                ' Any exception, including a group with no row for the current competition
-                ' (Rows1(0) then fails), ends the calculation silently and leaves the remaining
-                ' groups with their previous GB.
+                ' A group with no row for the current competition is skipped. Any other exception
+                ' is logged, ends the calculation and leaves the remaining groups with their
+                ' previous GB.
                 Rows1 = dtClafOri.Select(StrSQL, StrOrden)
+                If Rows1.Length = 0 Then Continue For
                 StrSQL = "idCompe = " & Trim(strCompe.idCompe)
                 StrSQL = StrSQL & " AND Grupo = '" & Trim(Grupos(i)) & "'"
                 ' The leader is excluded by id, so its GB is set only once, to 0, below.
@@ -48,7 +49,7 @@ Module Mdl_FuncionesNBA
                 Rows1(0).Item("GB") = 0
             Next
         Catch ex As Exception
-
+            WriteLog(ex.ToString)
         End Try
     End Sub
 
