@@ -444,7 +444,7 @@ Module Mdl_Stats_NBA
             Exit Sub
         End Try
 
-        ds.Tables(0).Rows(i)("NPuntos") = 8
+        If ds.Tables(0).Rows.Count > i Then ds.Tables(0).Rows(i)("NPuntos") = 8
 
         ' 3. Create a new DataRow object by using the NewRow method. This method creates and returns a DataRow object that 
         ' has the same column schema as the DataTable into which its inserted. Add the new DataRow object to the DataTable's 
