@@ -584,8 +584,6 @@ Module Mdl_Tipos_Clf
         Dim iGolAverage As Integer = ClasificacionGolAverageSelecciones(szTabla, 0)
         If ClasificacionTipo9 = 0 Then ClasificacionTipo9 = iGolAverage
 
-        ' The value comes from the gol-average step and replaces any 10000 set by a failing group
-        ' in the loop above.
         Return (ClasificacionTipo9)
 
         '=========================================
@@ -813,8 +811,7 @@ Module Mdl_Tipos_Clf
             Catch ex As Exception
                 MensajeError = "ClasificacionTipo9, " & ex.ToString
                 WriteLog(ex.ToString)
-                ' The group's failure is recorded and the loop goes on. The value returned at the
-                ' end comes from ClasificacionGolAverageSelecciones.
+                ' The group's failure is recorded and the loop goes on; it is returned at the end.
                 ClasificacionTipo12 = 10000
             End Try
 
@@ -824,7 +821,9 @@ Module Mdl_Tipos_Clf
         '===================
         '  2º ORDENACION
         '===================
-        Return (ClasificacionGolAverageSelecciones(szTabla, 0))
+        Dim iGolAverage As Integer = ClasificacionGolAverageSelecciones(szTabla, 0)
+        If ClasificacionTipo12 = 0 Then ClasificacionTipo12 = iGolAverage
+        Return (ClasificacionTipo12)
 
     End Function
 
@@ -1464,7 +1463,9 @@ Module Mdl_Tipos_Clf
         '  2º ORDENACION
         '===================
 
-        Return (ClasificacionGolAverage(szTabla, 0))
+        Dim iGolAverage As Integer = ClasificacionGolAverage(szTabla, 0)
+        If ClasificacionTipo20 = 0 Then ClasificacionTipo20 = iGolAverage
+        Return (ClasificacionTipo20)
 
     End Function
 
@@ -1641,7 +1642,9 @@ continuar:
         '===================
         '  2º ORDENACION
         '===================
-        Return (ClasificacionGolAverage(szTabla, 0))
+        Dim iGolAverage As Integer = ClasificacionGolAverage(szTabla, 0)
+        If ClasificacionTipo22 = 0 Then ClasificacionTipo22 = iGolAverage
+        Return (ClasificacionTipo22)
 
     End Function
 
@@ -1793,7 +1796,7 @@ continuar:
         '  2º ORDENACION
         '===================
 
-        Return (iResult)
+        Return (ClasificacionTipo24)
 
         '=========================================
 
@@ -2643,7 +2646,9 @@ continuar:
         '  2º ORDENACION
         '===================
 
-        Return (ClasificacionGolAverageSelecciones(szTabla, 0))
+        Dim iGolAverage As Integer = ClasificacionGolAverageSelecciones(szTabla, 0)
+        If ClasificacionTipo34 = 0 Then ClasificacionTipo34 = iGolAverage
+        Return (ClasificacionTipo34)
 
     End Function
 
@@ -2717,7 +2722,9 @@ continuar:
         '===================
         '  2º ORDENACION
         '===================
-        Return (ClasificacionGolAverage(szTabla, 0))
+        Dim iGolAverage As Integer = ClasificacionGolAverage(szTabla, 0)
+        If ClasificacionTipo35 = 0 Then ClasificacionTipo35 = iGolAverage
+        Return (ClasificacionTipo35)
 
     End Function
 
@@ -2804,7 +2811,9 @@ continuar:
         '  2º ORDENACION
         '===================
 
-        Return (ClasificacionGolAverage(szTabla, 0))
+        Dim iGolAverage As Integer = ClasificacionGolAverage(szTabla, 0)
+        If ClasificacionTipo36 = 0 Then ClasificacionTipo36 = iGolAverage
+        Return (ClasificacionTipo36)
 
     End Function
     '********************
@@ -2912,7 +2921,7 @@ continuar:
 
         Next
 
-        Return (iRes)
+        Return (ClasificacionTipo37)
 
     End Function
 
@@ -3248,7 +3257,9 @@ continuar:
         '  2º ORDENACION
         '===================
 
-        Return (ClasificacionGolAverage(szTabla, 0))
+        Dim iGolAverage As Integer = ClasificacionGolAverage(szTabla, 0)
+        If ClasificacionTipo40 = 0 Then ClasificacionTipo40 = iGolAverage
+        Return (ClasificacionTipo40)
     End Function
 
     '********************
@@ -3361,7 +3372,6 @@ continuar:
         Dim iGolAverage As Integer = ClasificacionGolAverageSelecciones(szTabla, 0)
         If ClasificacionTipo41 = 0 Then ClasificacionTipo41 = iGolAverage
 
-        ' The gol-average result replaces any 10000 set in the loop above.
         Return (ClasificacionTipo41)
 
     End Function
@@ -3504,7 +3514,7 @@ continuar:
         '  2º ORDENACION
         '===================
 
-        Return (0)
+        Return (ClasificacionTipo42)
 
     End Function
 
@@ -3673,7 +3683,9 @@ continuar:
         '  2º ORDENACION
         '===================
 
-        Return (ClasificacionGolAverage(szTabla, 0))
+        Dim iGolAverage As Integer = ClasificacionGolAverage(szTabla, 0)
+        If ClasificacionTipo43 = 0 Then ClasificacionTipo43 = iGolAverage
+        Return (ClasificacionTipo43)
 
     End Function
 
@@ -3908,8 +3920,6 @@ continuar:
 
         Next
 
-        ' This assignment replaces any 10000 recorded by a failing group above, so the gol-average
-        ' result is what the caller receives.
         Dim iGolAverage As Integer = ClasificacionGolAverageSelecciones(szTabla, 0)
         If ClasificacionTipo45 = 0 Then ClasificacionTipo45 = iGolAverage
 
@@ -4032,8 +4042,9 @@ continuar:
         If HayIdaYVuelta Then
             iRes = ClasificacionGolAverage(szTabla, 0)
         End If
+        If ClasificacionTipo46 = 0 Then ClasificacionTipo46 = iRes
 
-        Return (iRes)
+        Return (ClasificacionTipo46)
 
     End Function
 
