@@ -37,8 +37,9 @@ Module Modulos_Generales
                 odAdaptador.Fill(daDatos)
             Catch ex As Exception
                 WriteLog(ex.ToString)
-                ' A failed query is only logged. The function then returns 0 from the earlier
-                ' assignment and leaves szMensaje unchanged.
+                ' A failed query is logged, and the function returns 2001 with the error in szMensaje.
+                szMensaje = "ERROR: " & ex.ToString
+                ObtenerDatosGeneralesCompeticion = 2001
                 Exit Function
             End Try
 
