@@ -1061,6 +1061,7 @@ Module Mdl_Estadisticas
     ''' </summary>
     Public Sub AnadirFaltaPenalty(ByVal bdTmp As DAO.Database, ByVal sTabla As String, ByVal iParte As Short, ByVal iMin As Short, ByVal iSeg As Short, ByVal idJugElvitra As Integer, ByVal iCX As Short, ByVal iCy As Short, ByVal idElvitraReceptor As Integer, ByVal iCausa As Short, ByVal iTarjeta As Short)
         Dim sEquipo As String
+        Dim sEquipoReceptor As String
         Dim iCodigoEquipo As Integer
         Dim szCLV As Short
         Dim Rec As DAO.Recordset
@@ -1097,8 +1098,8 @@ Module Mdl_Estadisticas
             End If
 
             'Obtener los datos del receptor con el id de elvitra.
-            Rec.Fields("NumJugReceptor").Value = GetDatosJugador(bdTmp, idElvitraReceptor, iCodigoEquipo, sEquipo, szCLV)
-            ' The receptor lookup overwrites sEquipo, szCLV and iCodigoEquipo, so code after it
+            Rec.Fields("NumJugReceptor").Value = GetDatosJugador(bdTmp, idElvitraReceptor, iCodigoEquipo, sEquipoReceptor, szCLV)
+            ' The receptor lookup overwrites szCLV and iCodigoEquipo, so code after it
             ' sees the receptor's values. An unknown receptor (-1) is stored as dorsal 0.
             If Rec.Fields("NumJugReceptor").Value = -1 Then
                 Rec.Fields("NumJugReceptor").Value = 0
@@ -1612,7 +1613,9 @@ Module Mdl_Estadisticas
             ' The shot's origin uses the same tenths scaling as corners. Here the mirror is
             ' triggered by Direccion 0, the shooter's own direction.
             ix = Int(Replace(Trim(xmlNodo.Attributes("x").Value), ".", ""))
+            If InStr(Trim(xmlNodo.Attributes("x").Value), ".") = 0 Then ix = ix * 10
             iy = Int(Replace(Trim(xmlNodo.Attributes("y").Value), ".", ""))
+            If InStr(Trim(xmlNodo.Attributes("y").Value), ".") = 0 Then iy = iy * 10
 
             Rec.Fields("CoordenadaX").Value = (9900 * ix) \ 1000
             Rec.Fields("CoordenadaY").Value = (6480 * iy) \ 1000
@@ -1689,6 +1692,7 @@ Module Mdl_Estadisticas
 
         Catch ex As Exception
             Call WriteLogPartido("Error trying to get attributes from a shot, err: " & ex.ToString, 1)
+            If Rec IsNot Nothing Then Rec.Close()
         End Try
 
     End Sub

@@ -635,7 +635,7 @@ EOT:
 
     ''' <summary>
     ''' Adds a row to the foul or penalty table named by sTabla. The infractor fields must be
-    ''' written before the receptor lookup, because that lookup overwrites iNumEq, szNomEq and iCLV.
+    ''' written before the receptor lookup, because that lookup overwrites iNumEq and iCLV.
     ''' </summary>
     Public Sub AnadirFaltaPenalty(ByVal szLogFile As String, ByVal bdTmp As DAO.Database, _
                                   ByVal sTabla As String, ByVal iParte As Short, ByVal iMin As Short, ByVal iSeg As Short, _
@@ -644,7 +644,7 @@ EOT:
 
 
         Dim iNumEq As Integer, iCLV As Short
-        Dim strSQL As String, szNomEq As String, rsFaltaPenalty As DAO.Recordset
+        Dim strSQL As String, szNomEq As String, rsFaltaPenalty As DAO.Recordset, szNomReceptor As String
 
         Try
             szNomEq = ""
@@ -679,7 +679,7 @@ EOT:
 
             ' A receptor that is not found returns -1, which is stored as 0. This also covers an
             ' idElvitraReceptor of -1.
-            rsFaltaPenalty.Fields("NumJugReceptor").Value = GetDatosJugador(bdTmp, idElvitraReceptor, iNumEq, szNomEq, iCLV)
+            rsFaltaPenalty.Fields("NumJugReceptor").Value = GetDatosJugador(bdTmp, idElvitraReceptor, iNumEq, szNomReceptor, iCLV)
             If rsFaltaPenalty.Fields("NumJugReceptor").Value = -1 Then
                 rsFaltaPenalty.Fields("NumJugReceptor").Value = 0
             End If
@@ -1247,7 +1247,9 @@ EOT:
             ' scales to 9900 * 503 \ 1000 = 4979. The products are Integer, and integer division
             ' truncates.
             iCX = Int(Replace(Trim(xmlNodo.Attributes("x").Value), ".", ""))
+            If InStr(Trim(xmlNodo.Attributes("x").Value), ".") = 0 Then iCX = iCX * 10
             iCY = Int(Replace(Trim(xmlNodo.Attributes("y").Value), ".", ""))
+            If InStr(Trim(xmlNodo.Attributes("y").Value), ".") = 0 Then iCY = iCY * 10
             rsRemates.Fields("CoordenadaX").Value = 9900 * iCX \ 1000
             rsRemates.Fields("CoordenadaY").Value = 6480 * iCY \ 1000
             ' The point is flipped to the other end when the shooter's side has direction 0.
@@ -1346,6 +1348,7 @@ EOT:
 
         Catch ex As Exception
             WriteLogPartido(szLogFile, "Error trying to get attributes from a shot, err: " + ex.ToString, 1)
+            If rsRemates IsNot Nothing Then rsRemates.Close()
         End Try
 
     End Sub
