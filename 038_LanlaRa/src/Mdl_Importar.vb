@@ -117,13 +117,14 @@ Module Mdl_Importar
         ' Flow: an unreadable XML file is logged and left in place. A file whose Elvitra id is not in
         ' Partidos is moved to the no-processed folder. Otherwise the match base is cleared, the
         ' parser runs, and the Partidos row records the outcome. Any exception after the load ends
-        ' in the empty outer Catch, so the row is not updated and the file is not moved.
+        ' in the outer Catch, which logs it; the row is not updated and the file is not moved.
         Dim iReturnState As Short, lCodC As Integer, lIdParElvitra As Integer
         Dim lCodTD As Integer, lResult As Integer, sResultadoPartido As String
         Dim lCodLocal3 As Integer, lCodVis3 As Integer, szNbCompeticion As String, szSql As String
         Dim sNbEquipoLocalELVITRA As String, sNbEquipoVisitanteElvitra As String
         Dim bOKGenerarFicheros As Boolean
         Dim iSegsParAct As Short, iSegMo As Short, iPosMo As Short
+        Dim rsPart As DAO.Recordset = Nothing
 
         ' Levantamos el flag de aviso de fichero erróneo
 
@@ -165,7 +166,6 @@ Module Mdl_Importar
             lCodLocal3 = Trim(XmlEvents(0).SelectSingleNode("@home_team_id").Value)
             lCodVis3 = Trim(XmlEvents(0).SelectSingleNode("@away_team_id").Value)
 
-            Dim rsPart As DAO.Recordset
             Dim iTipoImportacion As Short
 
             'Abro la base de datos destino
@@ -434,6 +434,9 @@ CloseAndEnd:
 
         Catch ex As Exception
 
+            WriteLog("ImportarArchivo: Error procesando el archivo: " & sFicheroProcesar & " Err:" & ex.ToString, 1)
+            If rsPart IsNot Nothing Then rsPart.Close()
+
         End Try
 
     End Sub
@@ -589,7 +592,7 @@ CloseAndEnd:
 
         ' Esperaremos 2 minutos a que "envíe" el mensaje.
         enviarmensaje.Timeout = 120000
-        mimessage.Credentials = New NetworkCredential("SMTP_USER_PLACEHOLDER", "SMTP_PASSWORD_PLACEHOLDER")
+        enviarmensaje.Credentials = New NetworkCredential("SMTP_USER_PLACEHOLDER", "SMTP_PASSWORD_PLACEHOLDER")
         ' Envío del mensaje:
         Try
             ' Send uses this client with its two-minute timeout. A timeout or server error is only
@@ -651,7 +654,7 @@ CloseAndEnd:
 
         ' Esperaremos 2 minutos a que "envíe" el mensaje.
         enviarmensaje.Timeout = 120000
-        mimessage.Credentials = New NetworkCredential("SMTP_USER_PLACEHOLDER", "SMTP_PASSWORD_PLACEHOLDER")
+        enviarmensaje.Credentials = New NetworkCredential("SMTP_USER_PLACEHOLDER", "SMTP_PASSWORD_PLACEHOLDER")
         ' Envío del mensaje:
         Try
             enviarmensaje.Send(mensaje)
@@ -827,6 +830,7 @@ CloseAndEnd:
         Else
             GetNumeroJugadas = 0
         End If
+        rsJugadas.Close()
 
     End Function
 
@@ -1059,7 +1063,7 @@ CloseAndEnd:
     End Function
 
     ''' <summary>
-    ''' Rewrites StringTecleado for every play. Any exception ends the pass silently, and rows
+    ''' Rewrites StringTecleado for every play. Any exception ends the pass and is logged, and rows
     ''' already updated keep their new string. Each ID is passed as a Short, so an ID above 32767
     ''' throws.
     ''' </summary>
@@ -1090,6 +1094,8 @@ CloseAndEnd:
             bdTemp = Nothing
 
         Catch ex As Exception
+            WriteLog("ObtenerStringJugadas: Error actualizando las jugadas de " & szBasePar & " Err:" & ex.ToString, 1)
+            If bdFinal IsNot Nothing Then bdFinal.Close()
         End Try
 
     End Sub
@@ -1551,6 +1557,7 @@ CloseAndEnd:
         Else
             WriteLog("Error: RellenardatosGeneralesMysql: No existe en calendario ", 1)
         End If
+        rsCalendario.Close()
 
     End Sub
 
@@ -1570,6 +1577,8 @@ CloseAndEnd:
 
         bdTemp = New DaoBase
         bdPar = bdTemp.OpenDatabase(sNbBasePartido)
+
+        Try
 
         lReturnValue = 0
 
@@ -1926,14 +1935,16 @@ CloseAndEnd:
 
         Else
 
-            lReturnValue = 0
+            ' The CheckAcciones code is returned so the caller can act on it.
 
         End If
 
-        ' Reached on both paths, populated or not, so the base is closed before the result is
-        ' returned.
-        bdTemp.CloseDatabase(bdPar)
-        bdTemp = Nothing
+        Finally
+            ' Runs on every path, populated or not and on an exception, so the base is always
+            ' closed.
+            bdTemp.CloseDatabase(bdPar)
+            bdTemp = Nothing
+        End Try
 
         WriteLogPartido(FicheroLog, "Info: End process to populate database" & sNbBasePartido, 2)
         CompletarAlinecionDatosGeneralesMySql = lReturnValue
