@@ -28,6 +28,7 @@ Partial Module MdlEventos
         Dim oBase As New DaoBase
 
         dbAux = oBase.OpenDatabase(sNbBasePartido)
+        Try
         CompletarAlinecionDatosGeneralesMySql = 0
         ' CheckAcciones must return True (-1) for any processing to happen; the function then
         ' returns -1, or 0 if a lineup player is unknown or the check fails.
@@ -308,9 +309,11 @@ Partial Module MdlEventos
             bReturnValue = 0
 
         End If
-        ' Closed on both branches of the CheckAcciones test.
+        Finally
+        ' Closed on both branches of the CheckAcciones test, and on an exception.
         oBase.CloseDatabase(dbAux)
         oBase = Nothing
+        End Try
         WriteLogPartido("Info: End process to populate database" & sNbBasePartido, 2)
         CompletarAlinecionDatosGeneralesMySql = bReturnValue
 
