@@ -108,67 +108,72 @@ Module MdlUtils
         bdTextos = objDaoTex.OpenDatabase(DiscoBase & "\drasara\basesdatos\TextosMarcador.Mdb")
 
         Dim objDaoPel As DaoBase = New DaoBase
-        Dim objDatabase As DAO.Database = objDaoPel.OpenDatabase(szBasePel)
+        Dim objDatabase As DAO.Database = Nothing
         Dim objRstTex As DAO.Recordset
         Dim objRstPel As DAO.Recordset
         Dim szSql As String
         Dim szIdTexto As String
 
-        ' Only these event types are checked, so commentary gaps for other events are never
-        ' logged.
-        szSql = "SELECT * FROM Pelicula WHERE (IDEvento < 8) OR"
-        szSql = szSql & "(IDEvento = 12) OR (IDEvento = 17) OR (IDEvento >= 30 AND IDEvento < 33)"
+        ' On an error both databases are closed before it reaches the caller.
+        Try
+            objDatabase = objDaoPel.OpenDatabase(szBasePel)
+            ' Only these event types are checked, so commentary gaps for other events are never
+            ' logged.
+            szSql = "SELECT * FROM Pelicula WHERE (IDEvento < 8) OR"
+            szSql = szSql & "(IDEvento = 12) OR (IDEvento = 17) OR (IDEvento >= 30 AND IDEvento < 33)"
 
-        objRstPel = objDatabase.OpenRecordset(szSql, DAO.RecordsetTypeEnum.dbOpenDynaset)
-        Do While Not objRstPel.EOF
-            ' IDEvento (00) + Codigo1 (XX) + Codigo2 (XX) + Codigo3+Inicial (XX+XX)
-            szIdTexto = String.Format("{0:00}", objRstPel.Fields("IDEvento").Value)
-            szIdTexto = szIdTexto & String.Format("{0:00}", objRstPel.Fields("Codigo1").Value)
-            szIdTexto = szIdTexto & String.Format("{0:00}", objRstPel.Fields("Codigo2").Value)
-            szIdTexto = szIdTexto & String.Format("{0:00}", objRstPel.Fields("Codigo3").Value)
-            ' Zones are grouped into the last two digits. Zones outside these lists, and a zone
-            ' with no value, all map to "00".
-            Select Case If(IsDBNull(objRstPel.Fields("Zona").Value), 0, objRstPel.Fields("Zona").Value)
-                Case 7, 8, 12, 13
-                    szIdTexto = szIdTexto & "01"
-                Case 9, 10, 11
-                    szIdTexto = szIdTexto & "02"
-                Case 14, 16
-                    szIdTexto = szIdTexto & "03"
-                Case 15
-                    szIdTexto = szIdTexto & "04"
-                Case Else
-                    szIdTexto = szIdTexto & "00"
-            End Select
-            szSql = "SELECT * FROM TextosNarracion WHERE IDTexto = '" & Trim$(szIdTexto) & "'"
-            ' Both databases stay open for the whole loop, with one lookup recordset opened and
-            ' closed for each event.
-            objRstTex = bdTextos.OpenRecordset(szSql, DAO.RecordsetTypeEnum.dbOpenDynaset)
-            ' From here szIdTexto holds the log message instead of the key, which is not needed
-            ' again for this row.
-            If objRstTex.EOF Then
-                szIdTexto = "Error: it doesn't exist description for: " & vbCrLf
-                szIdTexto = szIdTexto & "           ID =       " & Trim$(objRstPel.Fields("ID").Value) & vbCrLf
-                szIdTexto = szIdTexto & "           IDJugada = " & Trim$(objRstPel.Fields("IDJugada").Value) & vbCrLf
-                szIdTexto = szIdTexto & "           Parte =    " & Trim$(objRstPel.Fields("Parte").Value) & vbCrLf
-                szIdTexto = szIdTexto & "           Minuto =   " & Trim$(objRstPel.Fields("Minuto").Value) & vbCrLf
-                szIdTexto = szIdTexto & "           Segundo =  " & Trim$(objRstPel.Fields("Segundo").Value) & vbCrLf
-                szIdTexto = szIdTexto & "           IDEvento = " & Trim$(objRstPel.Fields("IDEvento").Value) & vbCrLf
-                szIdTexto = szIdTexto & "           Codigo1 =  " & Trim$(objRstPel.Fields("Codigo1").Value) & vbCrLf
-                szIdTexto = szIdTexto & "           Codigo2 =  " & Trim$(objRstPel.Fields("Codigo2").Value) & vbCrLf
-                szIdTexto = szIdTexto & "           Codigo3 =  " & Trim$(objRstPel.Fields("Codigo3").Value) & vbCrLf
-                szIdTexto = szIdTexto & "           Zona =     " & Trim$(objRstPel.Fields("Zona").Value) & vbCrLf
-                WriteLogPartido(szIdTexto, 2)
-            End If
-            objRstTex.Close()
+            objRstPel = objDatabase.OpenRecordset(szSql, DAO.RecordsetTypeEnum.dbOpenDynaset)
+            Do While Not objRstPel.EOF
+                ' IDEvento (00) + Codigo1 (XX) + Codigo2 (XX) + Codigo3+Inicial (XX+XX)
+                szIdTexto = String.Format("{0:00}", objRstPel.Fields("IDEvento").Value)
+                szIdTexto = szIdTexto & String.Format("{0:00}", objRstPel.Fields("Codigo1").Value)
+                szIdTexto = szIdTexto & String.Format("{0:00}", objRstPel.Fields("Codigo2").Value)
+                szIdTexto = szIdTexto & String.Format("{0:00}", objRstPel.Fields("Codigo3").Value)
+                ' Zones are grouped into the last two digits. Zones outside these lists, and a zone
+                ' with no value, all map to "00".
+                Select Case If(IsDBNull(objRstPel.Fields("Zona").Value), 0, objRstPel.Fields("Zona").Value)
+                    Case 7, 8, 12, 13
+                        szIdTexto = szIdTexto & "01"
+                    Case 9, 10, 11
+                        szIdTexto = szIdTexto & "02"
+                    Case 14, 16
+                        szIdTexto = szIdTexto & "03"
+                    Case 15
+                        szIdTexto = szIdTexto & "04"
+                    Case Else
+                        szIdTexto = szIdTexto & "00"
+                End Select
+                szSql = "SELECT * FROM TextosNarracion WHERE IDTexto = '" & Trim$(szIdTexto) & "'"
+                ' Both databases stay open for the whole loop, with one lookup recordset opened and
+                ' closed for each event.
+                objRstTex = bdTextos.OpenRecordset(szSql, DAO.RecordsetTypeEnum.dbOpenDynaset)
+                ' From here szIdTexto holds the log message instead of the key, which is not needed
+                ' again for this row.
+                If objRstTex.EOF Then
+                    szIdTexto = "Error: it doesn't exist description for: " & vbCrLf
+                    szIdTexto = szIdTexto & "           ID =       " & Trim$(objRstPel.Fields("ID").Value) & vbCrLf
+                    szIdTexto = szIdTexto & "           IDJugada = " & Trim$(objRstPel.Fields("IDJugada").Value) & vbCrLf
+                    szIdTexto = szIdTexto & "           Parte =    " & Trim$(objRstPel.Fields("Parte").Value) & vbCrLf
+                    szIdTexto = szIdTexto & "           Minuto =   " & Trim$(objRstPel.Fields("Minuto").Value) & vbCrLf
+                    szIdTexto = szIdTexto & "           Segundo =  " & Trim$(objRstPel.Fields("Segundo").Value) & vbCrLf
+                    szIdTexto = szIdTexto & "           IDEvento = " & Trim$(objRstPel.Fields("IDEvento").Value) & vbCrLf
+                    szIdTexto = szIdTexto & "           Codigo1 =  " & Trim$(objRstPel.Fields("Codigo1").Value) & vbCrLf
+                    szIdTexto = szIdTexto & "           Codigo2 =  " & Trim$(objRstPel.Fields("Codigo2").Value) & vbCrLf
+                    szIdTexto = szIdTexto & "           Codigo3 =  " & Trim$(objRstPel.Fields("Codigo3").Value) & vbCrLf
+                    szIdTexto = szIdTexto & "           Zona =     " & Trim$(objRstPel.Fields("Zona").Value) & vbCrLf
+                    WriteLogPartido(szIdTexto, 2)
+                End If
+                objRstTex.Close()
 
-            objRstPel.MoveNext()
-        Loop
-        objRstPel.Close()
+                objRstPel.MoveNext()
+            Loop
+            objRstPel.Close()
 
-        objDaoPel.CloseDatabase(objDatabase)
+        Finally
+            If objDatabase IsNot Nothing Then objDaoPel.CloseDatabase(objDatabase)
+            objDaoTex.CloseDatabase(bdTextos)
+        End Try
         objDaoPel = Nothing
-        objDaoTex.CloseDatabase(bdTextos)
         objDaoTex = Nothing
 
     End Sub
