@@ -134,6 +134,7 @@ Public Class frmPlanificar
                     e.Cancel = True
                     Exit Sub
                 End If
+                Exit For
             End If
         Next
         ' No hay partidos a planificar o se quieren salir sin grabar en planificación
