@@ -2836,10 +2836,11 @@ Module Mdl_Calculos
 
         ' Consultamos Cual ha sido el grupo de la fase inicial (Dada una fase, siempre recupera el grupo inicial, ya que sus rivales están con él)
 
-        wSql = "SELECT DISTINCT Grupo, MAX(Jornada) as Jornada FROM Clasificacion "
+        wSql = "SELECT Grupo, Jornada FROM Clasificacion "
         wSql = wSql & " WHERE idCompe =" & Trim(idCompe)
         wSql = wSql & " AND idEquipo =  " & Trim(idEquipo)
         wSql = wSql & " AND CodFase = " & Trim(idFase)
+        wSql = wSql & " ORDER BY Jornada DESC LIMIT 1"
 
         wTable = New DataTable
         Dim wRival As String
