@@ -108,8 +108,10 @@ Public Class QUABEFEN
             Return iError
         End Try
 
-        ' strClf and strCompe are read after this call. Its return value is not checked.
-        ObtenerDatosGeneralesCompeticion(sMensaje)
+        ' strClf and strCompe are read after this call. A failure returns its code (sMensaje holds
+        ' its text), so no stale competition is calculated or exported.
+        iError = ObtenerDatosGeneralesCompeticion(sMensaje)
+        If iError <> 0 Then Return iError
 
 
         ' When this flag is set, no standings are calculated here. The method only runs the XML
