@@ -120,10 +120,11 @@ Public Class GARRITOR
         End Try
 
         'Obtener el idCompeUnico.
-        Call ObtenerDatosGeneralesCompeticion(szMensaje)
+        ' A failure returns its code (sMensaje holds its text), so no stale strClf or strCompe
+        ' is calculated or exported.
+        Generar_Clasificacion = ObtenerDatosGeneralesCompeticion(sMensaje)
+        If Generar_Clasificacion <> 0 Then Exit Function
 
-        ' The result of ObtenerDatosGeneralesCompeticion is not checked, so this branch relies
-        ' on what it left in strClf and strCompe.
         If strClf.bCargarElvitra = True Then
             Generar_Clasificacion = 0
 
