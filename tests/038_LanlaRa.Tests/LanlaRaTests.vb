@@ -94,7 +94,7 @@ Public Class LanlaRaTests
         Assert.Equal("01_01-Local 038 - Visitante 038", Valor("SELECT Partido FROM baseimportacionesf24.Partidos WHERE IdCompeticion = 38001 AND IdPartido = 1"))
         Assert.Equal("POP, |PF5, |1|2", Valor("SELECT CONCAT(Servicios, '|', ServiciosFin, '|', EstadoImportacion, '|', idEquipacionVis) FROM baseimportacionesf24.Partidos"))
         Assert.True(filas >= 1)
-        Assert.Equal("Nuevo|38001|8|E38", Valor("SELECT CONCAT(nbJugador, '|', idEquipo, '|', Dorsal, '|', PaisNac) FROM optaesp_allsports.Jugadores WHERE idJugador = 38002"))
+        Assert.Equal("Nuevo|38001|8|E38|2", Valor("SELECT CONCAT(nbJugador, '|', idEquipo, '|', Dorsal, '|', PaisNac, '|', idDemarcacion) FROM optaesp_allsports.Jugadores WHERE idJugador = 38002"))
     End Sub
 
     ''' <summary>Actualizar jugadores (menu): a feed player above the highest known id is added again.</summary>
@@ -154,10 +154,13 @@ Public Class LanlaRaTests
         Next
     End Sub
 
-    ''' <summary>Puts the F24 of match 1 in the F24 folder, presses Comenzar until its pass is done, then Detener.</summary>
-    Private Shared Sub Importar_F24(f As FrmPartidos)
+    ''' <summary>Puts the F24 of match 1 in the F24 folder (its goal at minute sMinGol, with the event sAnadir before the
+    ''' end of the match), presses Comenzar until its pass is done, then Detener.</summary>
+    Private Shared Sub Importar_F24(f As FrmPartidos, Optional sMinGol As String = "10", Optional sAnadir As String = "")
         IO.Directory.CreateDirectory("/Drasara/F24")
         IO.File.Copy(IO.Path.Combine(Raiz, "config", "038_LanlaRa", "F24_38501.Xml"), "/Drasara/F24/F24_38501.Xml", True)
+        IO.File.WriteAllText("/Drasara/F24/F24_38501.Xml", IO.File.ReadAllText("/Drasara/F24/F24_38501.Xml").Replace("min=""10""", "min=""" & sMinGol & """"))
+        If sAnadir <> "" Then IO.File.WriteAllText("/Drasara/F24/F24_38501.Xml", IO.File.ReadAllText("/Drasara/F24/F24_38501.Xml").Replace("  <Event id=""12""", sAnadir & "  <Event id=""12"""))
         f.BtnComenzar.PerformClick()
         For i = 1 To 1200
             If Not IO.File.Exists("/Drasara/F24/F24_38501.Xml") AndAlso f.Timer1.Enabled Then Exit For
@@ -180,6 +183,44 @@ Public Class LanlaRaTests
             Dim sRuta = IO.Path.Combine("/Drasara/Online", sXml & "_38001_01_01_38001_38002.Xml")
             Assert.Contains("EP=""7"" GL=""1"" GV=""0""", IO.File.ReadAllText(sRuta))
         Next
+    End Sub
+
+    ''' <summary>Comenzar with the goal at minute 45 of the first part (its added time): the PF5 puts it at 45, as any later
+    ''' minute of that part.</summary>
+    <Fact>
+    Public Sub Gol_del_minuto_45_de_la_primera_parte_va_al_45()
+        Borrar_Partido()
+        Importador(Sub(f) Importar_F24(f, "45"))
+        Assert.Contains("PA=""1"" MI=""45""", IO.File.ReadAllText("/Drasara/Online/PF5_38001_01_01_38001_38002.Xml"))
+    End Sub
+
+    ''' <summary>Population of a finished match's (7) base whose away side lines up ten: CheckAcciones' 2 is returned, not 0,
+    ''' so the importer does not take the base as good.</summary>
+    <Fact>
+    Public Sub Alineacion_incompleta_de_partido_acabado_no_se_da_por_buena()
+        Dim iRes As Short = -1
+        Borrar_Partido()
+        Importador(Sub(f)
+                       Importar_F24(f)
+                       Valor("DELETE FROM `38001_01_01_38001_38002`.Alineacion WHERE CodLV = 2 AND Dorsal = 11")
+                       iRes = CompletarAlinecionDatosGeneralesMySql(DiscoBases & "\Drasara\Partidos\38001\38001_01_01_38001_38002.Mdb", "", 7, FicheroLogPartido, "", "")
+                   End Sub)
+        Assert.Equal(2, iRes)
+    End Sub
+
+    ''' <summary>Comenzar: a player who retires hurt (type 20) goes into the film with his own shirt number.</summary>
+    <Fact>
+    Public Sub Comenzar_filma_al_jugador_retirado_con_su_dorsal()
+        Borrar_Partido()
+        Try
+            Importador(Sub(f)
+                           Valor("INSERT INTO optaesp_allsports.Jugadores (idJugador, nbJugador, idDeporte, idJugadorElvitra) VALUES (38206, 'Jugador 6', 1, 38206)")
+                           Importar_F24(f, sAnadir:="<Event id=""14"" event_id=""14"" type_id=""20"" period_id=""2"" min=""70"" sec=""0"" team_id=""3811"" outcome=""1"" player_id=""38206"" timestamp=""2024-05-01T20:25:00"" last_modified=""2024-05-01T20:25:00""/>")
+                       End Sub)
+        Finally
+            Valor("DELETE FROM optaesp_allsports.Jugadores WHERE idJugador = 38206")
+        End Try
+        Assert.Equal(6, CInt(Valor("SELECT dorJG FROM `38001_01_01_38001_38002`.Pelicula WHERE idEvElvitra = '14'")))
     End Sub
 
     ''' <summary>Modif. Servicios partido (5003): of two matches with the same services, each takes the ones given to it.</summary>
