@@ -279,6 +279,14 @@ Public Class ElvitraTests
                                              "`08001_00_01_8001_8002`.EquipoLocal L WHERE E.CodLV = 1 AND L.idElvitra = 9010")))
     End Sub
 
+    ''' <summary>Partidos completos F24: the home shot, given in whole numbers (x="88" y="50"), is placed in RematePuerta as 88.0
+    ''' and 50.0 would be: 8712 of the pitch's 9900 and 3240 of its 6480, mirrored for its side's direction.</summary>
+    <Fact>
+    Public Sub Partidos_completos_F24_situan_el_remate_de_coordenadas_enteras()
+        Importar_F24(Recargar())
+        Assert.Equal("1188-3240", CStr(Valor("SELECT CONCAT(CoordenadaX, '-', CoordenadaY) FROM `08001_00_01_8001_8002`.RematePuerta WHERE MinutoGrabacion = 10014")))
+    End Sub
+
     ''' <summary>Partidos completos F24: each shot is counted for its team by area, from its qualifiers (AnadirRemate): the home
     ''' shot (none) outside the box, the away shots in the box (63) and in the small box (61).</summary>
     <Fact>
