@@ -91,6 +91,11 @@ Public Class PlanificarTests
     <Fact>
     Public Sub Ver_partidos_en_directo_con_su_codigo()
         Dim frm = Recargar()
+        If frm.btnPlanificarPartidos.Enabled Then frm.btnPlanificarPartidos.PerformClick()
+        ' Before its first search a change of match type loads nothing.
+        frmPla_CAL_PAR.cb_TipoPar.SelectedIndex = 2
+        Assert.Equal(0, frmPla_CAL_PAR.dgvCal.RowCount)
+        frmPla_CAL_PAR.cb_TipoPar.SelectedIndex = 1
         Dim f = Buscar(frm.btnPlanificarPartidos, frmPla_CAL_PAR)
         Assert.False(f.btnGrabar.Visible)
         Assert.Equal(2, f.dgvCal.RowCount)
