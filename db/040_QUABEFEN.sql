@@ -31,3 +31,9 @@ INSERT IGNORE INTO Sanciones (idSancion, idCompe, idTipoItem, idItem, CodFase, J
 DELETE FROM Clasificacion WHERE idCompe = 40003;
 INSERT INTO Clasificacion (idCompe, idDeporte, Temporada, idEquipo, CodFase, Jornada, Grupo, Puesto, NPuntos, NPartidosJugados) VALUES
   (40003, 1, 2024, 40011, 1, 5, '', 1, 13, 5), (40003, 1, 2024, 40012, 1, 5, '', 2, 10, 5);
+-- 40045: type 45; phase 2, the one it reads as the earlier phase, has a match but no stored standings.
+INSERT IGNORE INTO Competiciones (idCompe, nbCompe, idCompeUnico, Temporada, idDeporte, idTipoCompe, idTipoEquipo, Division,
+  PuntosGanar, PuntosEmpatar, PuntosPerder, NJornadas, idTipoClasificacion) VALUES (40045, 'Hockey QUABEFEN', 0, 2024, 1, 1, 1, 1, 3, 1, 0, 1, 45);
+INSERT IGNORE INTO CompeticionesFases (idCompe, CodFase, TFases, NJornadas) VALUES (40045, 1, 3, 1), (40045, 2, 3, 1);
+INSERT IGNORE INTO Calendario (idCompe, idCal, CodFase, Jornada, Grupo, idLoc, idVis, ResLoc, ResVis, idEstado) VALUES
+  (40045, 1, 1, 1, 'A', 40011, 40012, 2, 0, 7), (40045, 2, 2, 1, 'A', 40012, 40011, 1, 1, 7);

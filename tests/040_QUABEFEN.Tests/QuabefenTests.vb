@@ -99,4 +99,23 @@ Public Class QuabefenTests
         Assert.Equal(0S, Generar("COM=40001&FAS=2&JORINI=0&JORFIN=0&XML=1&CLFFIN=0", s))
         Assert.Empty(Filas("SELECT * FROM Clasificacion WHERE idCompe = 40001"))
     End Sub
+
+    <Fact>
+    Public Sub Tipo45_Sin_Clasificacion_Guardada_De_La_Fase_Anterior()
+        ' 40045 (type 45): no standings stored for the earlier phase, so no group to take the rivals from.
+        Filas("DELETE FROM Clasificacion WHERE idCompe = 40045")
+        Dim s As String = ""
+        Assert.Equal(0S, Generar("COM=40045&FAS=0&JORINI=0&JORFIN=0&XML=0&CLFFIN=0", s))
+        Assert.Equal({"40011:1:3", "40012:2:0"}, Filas("SELECT idEquipo, Puesto, NPuntos FROM Clasificacion WHERE idCompe = 40045 ORDER BY Puesto"))
+    End Sub
+
+    <Fact>
+    Public Sub Competicion_Inexistente_Devuelve_2001_Sin_Publicar_La_Anterior()
+        Dim sXml As String = "/Drasara/Flash/40003/CSF_40003.Xml"
+        Dim s As String = ""
+        Assert.Equal(0S, Generar("COM=40003&FAS=0&JORINI=0&JORFIN=0&XML=0&CLFFIN=0", s))
+        File.Delete(sXml)
+        Assert.Equal(2001S, Generar("COM=40099&FAS=0&JORINI=0&JORFIN=0&XML=1&CLFFIN=0", s))
+        Assert.False(File.Exists(sXml))
+    End Sub
 End Class
