@@ -1556,7 +1556,6 @@ Public Class ClassThread
             requestFileStream = System.IO.File.OpenRead("c:\drasara\srml-23-2016-results.xml")
 
             sftp.UploadFile(requestFileStream, "srml-23-2016-results.xml", True)
-            requestFileStream.Close()
 
             sftp.Disconnect()
         Finally
