@@ -263,7 +263,7 @@ UPDATE Calendario SET idTV = 36001 WHERE idCompe = 36023 AND idCal = 3;
 INSERT IGNORE INTO Equipos (idEquipo, nbEquipo, Grupo, Pais, idEquipoElvitra, idDeporte, abrEquipo) VALUES
   (36911, 'Arlanza Femenino', '', 'ESP', 3601, 101, 'ARL'), (36912, 'Bernesga Femenino', '', 'ESP', 3602, 101, 'BER'),
   (36913, 'Cea Femenino', '', 'ESP', 3603, 101, 'CEA'), (36914, 'Duratón Femenino', '', 'ESP', 3604, 101, 'DUR');
--- 036 (issue 35, next European round of the 2015 full page, frmWelrodorLio2015_ESP_PaginaCompleta): season 2022's Champions
+-- 036 (next European round of the 2015 full page, frmWelrodorLio2015_ESP_PaginaCompleta): season 2022's Champions
 -- (Elvitra 5, 36970, groups) and Conference (Elvitra 1125, 36971) beside the Europa League (36006): round 1 played (idEstado 7),
 -- round 2 next; Europa and Conference each with one Spanish match (Pais ESP) and one without, laid before it in the grid's order.
 INSERT IGNORE INTO Competiciones (idCompe, nbCompe, idCompeUnico, Temporada, idDeporte, idTipoCompe, idTipoEquipo, Division,
