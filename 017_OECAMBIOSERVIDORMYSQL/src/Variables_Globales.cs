@@ -1,5 +1,4 @@
 using Microsoft.VisualBasic;
-using Microsoft.VisualBasic.CompilerServices;
 using System;
 using System.Windows.Forms;
 
@@ -40,7 +39,7 @@ namespace OE_CAMBIO_SERVIDOR_MYSQL
 			sNombreUsuarioRed = My.MyProject.User.Name;
 			// An empty or blank User.Name falls back to the Windows logon name; a null is compared
 			// as an empty string.
-			if (Operators.CompareString(Strings.Trim(sNombreUsuarioRed), "", false) == 0)
+			if (Strings.Trim(sNombreUsuarioRed) == "")
 			{
 				sNombreUsuarioRed = Environment.UserName;
 			}
@@ -60,25 +59,18 @@ namespace OE_CAMBIO_SERVIDOR_MYSQL
 
 		public static string Leer_Nombre_Maquina()
 		{
-			string sRetnombremaquina = null;
-			sRetnombremaquina = "";
+			string sRetnombremaquina = "";
 			try
 			{
 				sRetnombremaquina = My.MyProject.Computer.Name;
 			}
-			catch (Exception SendError)
+			catch (Exception)
 			{
 				// Any failure reading the machine name is discarded, so callers get "" instead of
 				// an exception.
-				ProjectData.SetProjectError(SendError);
-				ProjectData.ClearProjectError();
 			}
 
 			return sRetnombremaquina;
-		}
-
-		static Variables_Globales()
-		{
 		}
 	}
 
