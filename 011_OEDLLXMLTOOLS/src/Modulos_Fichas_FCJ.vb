@@ -539,8 +539,8 @@ Module Modulos_Fichas_FCJ
     ''' file.
     ''' </summary>
     Public Sub EstadisticasTemporada(ByVal bdTmp As ADODB.Connection, ByVal idJugador As Integer, ByVal iYear As Integer, ByVal idDemarcacion As Short, ByVal idEquipo As Integer)
-        Dim b As Boolean
-        Dim b2 As Boolean = False
+        Dim bEquipoAbierto As Boolean
+        Dim bTemporadaAbierta As Boolean = False
 
         Dim oRs As ADODB.Recordset
         Dim sSQL As String = ""
@@ -578,14 +578,14 @@ Module Modulos_Fichas_FCJ
             sLinea = sLinea & ">"
             streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & sLinea)
 
-            ' b2 records that temporada is open. The second block then reuses it instead of
+            ' bTemporadaAbierta records that temporada is open. The second block then reuses it instead of
             ' opening another, and the single close at the end depends on it.
-            b2 = True
+            bTemporadaAbierta = True
 
-            ' b is reset per block. It tells the end-of-rows check whether an equipo element was
+            ' bEquipoAbierto is reset per block. It tells the end-of-rows check whether an equipo element was
             ' opened in this block. If every row is skipped, the temporada stays open with no
             ' equipo inside.
-            b = False
+            bEquipoAbierto = False
             Do While Not oRs.EOF
                 ' The team's match count for this competition and year is the gate. When it comes
                 ' back empty (no row, negative value or query error) or "0", the whole row is
@@ -605,7 +605,7 @@ Module Modulos_Fichas_FCJ
                         streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
 
                         iAct = oRs.Fields("idEquipo").Value
-                        b = True
+                        bEquipoAbierto = True
                     End If
 
                     sLinea = "<competicion descripcion=" & Chr(34) & ANSI_To_UTF8(oRs.Fields("nbCompe").Value) & Chr(34)
@@ -714,7 +714,7 @@ Module Modulos_Fichas_FCJ
                 ' team change mid-stream is closed at the top of the loop instead.
                 oRs.MoveNext()
                 If oRs.EOF Then
-                    If b Then
+                    If bEquipoAbierto Then
                         sLinea = "</equipo>"
                         streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
                     End If
@@ -745,7 +745,7 @@ Module Modulos_Fichas_FCJ
         ' first query, it does not exclude idCompeUnico of zero or less.
         If Not oRs.EOF Then
             ' The temporada element is opened here only when the first block found no rows.
-            If Not b2 Then
+            If Not bTemporadaAbierta Then
                 Dim sTemporada As String = GetTemporada(iYear)
 
                 sLinea = "<temporada id=" & Chr(34) & sTemporada & Chr(34)
@@ -753,10 +753,10 @@ Module Modulos_Fichas_FCJ
                 sLinea = sLinea & ">"
                 streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & sLinea)
 
-                b2 = True
+                bTemporadaAbierta = True
             End If
 
-            b = False
+            bEquipoAbierto = False
             Do While Not oRs.EOF
                 sValue = GetEstadisticaEquipo(bdTmp, "NPJ", oRs.Fields("idEquipo").Value, oRs.Fields("idCompeUnico").Value, iYear)
 
@@ -773,7 +773,7 @@ Module Modulos_Fichas_FCJ
                         streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
 
                         iAct = oRs.Fields("idEquipo").Value
-                        b = True
+                        bEquipoAbierto = True
                     End If
 
                     sLinea = "<competicion descripcion=" & Chr(34) & ANSI_To_UTF8(oRs.Fields("nbCompe").Value) & Chr(34)
@@ -875,7 +875,7 @@ Module Modulos_Fichas_FCJ
 
                 oRs.MoveNext()
                 If oRs.EOF Then
-                    If b Then
+                    If bEquipoAbierto Then
                         sLinea = "</equipo>"
                         streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
                     End If
@@ -886,7 +886,7 @@ Module Modulos_Fichas_FCJ
         oRs = Nothing
 
         ' One close for whichever block opened the temporada element.
-        If b2 Then
+        If bTemporadaAbierta Then
             sLinea = "</temporada>"
             streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & sLinea)
         End If
@@ -1358,9 +1358,9 @@ Module Modulos_Fichas_FCJ
 
 
     Public Sub EstadisticasTemporadaSeleccion(ByVal bdTmp As ADODB.Connection, ByVal idJugador As Integer, ByVal iYear As Integer, ByVal idDemarcacion As Short, ByVal idEquipo As Integer)
-        Dim b As Boolean
+        Dim bEquipoAbierto As Boolean
 
-        Dim b2 As Boolean = False
+        Dim bTemporadaAbierta As Boolean = False
         Dim oRs As ADODB.Recordset
         Dim sSQL As String = ""
         Dim iAct As Integer = -100
@@ -1388,7 +1388,7 @@ Module Modulos_Fichas_FCJ
 
         iAct = -100
         If Not oRs.EOF Then
-            If b2 = False Then
+            If bTemporadaAbierta = False Then
                 ' Here both the id and descripcion are the raw year, while the club block uses
                 ' GetTemporada text for both. A year with national team and club rows therefore
                 ' gets two separate temporada elements, with differently formatted ids.
@@ -1400,10 +1400,10 @@ Module Modulos_Fichas_FCJ
                 sLinea = sLinea & ">"
                 streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & sLinea)
 
-                b2 = True
+                bTemporadaAbierta = True
             End If
 
-            b = False
+            bEquipoAbierto = False
             ' The same skip rule as the club block applies. A row whose team match count is empty
             ' or "0" is left out.
             Do While Not oRs.EOF
@@ -1421,7 +1421,7 @@ Module Modulos_Fichas_FCJ
                         streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
 
                         iAct = oRs.Fields("idEquipo").Value
-                        b = True
+                        bEquipoAbierto = True
                     End If
 
                     sLinea = "<competicion descripcion=" & Chr(34) & ANSI_To_UTF8(oRs.Fields("nbCompe").Value) & Chr(34)
@@ -1518,7 +1518,7 @@ Module Modulos_Fichas_FCJ
 
                 oRs.MoveNext()
                 If oRs.EOF Then
-                    If b Then
+                    If bEquipoAbierto Then
                         sLinea = "</equipo>"
                         streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & sLinea)
                     End If
@@ -1529,7 +1529,7 @@ Module Modulos_Fichas_FCJ
         oRs = Nothing
 
         ' Closed only when the opening tag was written above.
-        If b2 Then
+        If bTemporadaAbierta Then
             sLinea = "</temporada>"
             streamWriter.WriteLine(vbTab & vbTab & vbTab & vbTab & sLinea)
         End If
