@@ -271,7 +271,7 @@ Public Class ClassThread
                         sFecha = GetFechaHoy_yyyy_mm_dd_hh_mm_ss("L")
 
                         If iResultado = 0 Then
-                            arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = 0
+                            arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = SERVICIO_TRANSMITIDO
                         Else
                             arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = ESTADO_TRS_ENVIADO
                             arrTransmisiones(indiceCliente, indiceElemento).nReintentos = arrTransmisiones(indiceCliente, indiceElemento).nReintentos + 1
@@ -313,7 +313,7 @@ Public Class ClassThread
                         sFecha = GetFechaHoy_yyyy_mm_dd_hh_mm_ss("L")
                         WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
                         If iResultado = 0 Then
-                            arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = 0
+                            arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = SERVICIO_TRANSMITIDO
                         Else
                             arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = ESTADO_TRS_ENVIADO
                             arrTransmisiones(indiceCliente, indiceElemento).nReintentos = arrTransmisiones(indiceCliente, indiceElemento).nReintentos + 1
@@ -355,7 +355,7 @@ Public Class ClassThread
                         sFecha = GetFechaHoy_yyyy_mm_dd_hh_mm_ss("L")
                         WriteLogThread(FicheroLog, "Archivo transmitido, Resultado: " & sResultado & ". Datos transmision: " & DirectorioTransmision & arrServicios(indiceElemento).nbServicio & " a " & arrClientes(indiceCliente).HttpData.Url, 1, NivelTrace)
                         If iResultado = 0 Then
-                            arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = 0
+                            arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = SERVICIO_TRANSMITIDO
                         Else
                             arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = ESTADO_TRS_ENVIADO
                             arrTransmisiones(indiceCliente, indiceElemento).nReintentos = arrTransmisiones(indiceCliente, indiceElemento).nReintentos + 1
@@ -394,7 +394,7 @@ Public Class ClassThread
                         iResultado = HttpMethodPost(arrClientes(indiceCliente).HttpData.Url, buf, postUrl, arrClientes(indiceCliente).HttpData.User, arrClientes(indiceCliente).HttpData.Pwd, mi_header, sResultado)
                         sFecha = GetFechaHoy_yyyy_mm_dd_hh_mm_ss("L")
                         If iResultado = 0 Then
-                            arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = 0
+                            arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = SERVICIO_TRANSMITIDO
                         Else
                             arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = ESTADO_TRS_ENVIADO
                             arrTransmisiones(indiceCliente, indiceElemento).nReintentos = arrTransmisiones(indiceCliente, indiceElemento).nReintentos + 1
@@ -432,7 +432,7 @@ Public Class ClassThread
                         iResultado = HttpMethodPost(arrClientes(indiceCliente).HttpData.Url, buf, postUrl, arrClientes(indiceCliente).HttpData.User, arrClientes(indiceCliente).HttpData.Pwd, mi_header, sResultado)
                         sFecha = GetFechaHoy_yyyy_mm_dd_hh_mm_ss("L")
                         If iResultado = 0 Then
-                            arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = 0
+                            arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = SERVICIO_TRANSMITIDO
                         Else
                             arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = ESTADO_TRS_ENVIADO
                             arrTransmisiones(indiceCliente, indiceElemento).nReintentos = arrTransmisiones(indiceCliente, indiceElemento).nReintentos + 1
@@ -470,7 +470,7 @@ Public Class ClassThread
                         iResultado = HttpMethodPost(arrClientes(indiceCliente).HttpData.Url, buf, postUrl, arrClientes(indiceCliente).HttpData.User, arrClientes(indiceCliente).HttpData.Pwd, mi_header, sResultado)
                         sFecha = GetFechaHoy_yyyy_mm_dd_hh_mm_ss("L")
                         If iResultado = 0 Then
-                            arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = 0
+                            arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = SERVICIO_TRANSMITIDO
                         Else
                             arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = ESTADO_TRS_ENVIADO
                             arrTransmisiones(indiceCliente, indiceElemento).nReintentos = arrTransmisiones(indiceCliente, indiceElemento).nReintentos + 1

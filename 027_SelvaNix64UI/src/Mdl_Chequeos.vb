@@ -30,7 +30,7 @@ Module Mdl_Chequeos
                     ' A status of 0 or less is a free slot. 1 is pending, and any other positive
                     ' value counts as transmitting.
                     If arrTransmisiones(j, i).idEstadoTrs > 0 Then
-                        If arrTransmisiones(j, i).idEstadoTrs = 1 Then
+                        If arrTransmisiones(j, i).idEstadoTrs = ESTADO_TRS_A_ENVIAR Then
                             iNumeroTrsPendientes = iNumeroTrsPendientes + 1
                         Else
                             iNumeroTrsTransmitiendo = iNumeroTrsTransmitiendo + 1
@@ -93,7 +93,7 @@ Module Mdl_Chequeos
 
                 For j = 0 To NumeroMaximoClientes - 1
                     If arrTransmisiones(j, i).idEstadoTrs > 0 Then
-                        If arrTransmisiones(j, i).idEstadoTrs = 1 Then
+                        If arrTransmisiones(j, i).idEstadoTrs = ESTADO_TRS_A_ENVIAR Then
                             iNumeroTrsPendientes = iNumeroTrsPendientes + 1
                         Else
                             iNumeroTrsTransmitiendo = iNumeroTrsTransmitiendo + 1
@@ -140,7 +140,7 @@ Module Mdl_Chequeos
                 iNumeroTrsTransmitiendo = 0
                 For j = 0 To NumeroMaximoServicios - 1
                     If arrTransmisiones(i, j).idEstadoTrs > 0 Then
-                        If arrTransmisiones(i, j).idEstadoTrs = 1 Then
+                        If arrTransmisiones(i, j).idEstadoTrs = ESTADO_TRS_A_ENVIAR Then
                             iNumeroTrsPendientes = iNumeroTrsPendientes + 1
                         Else
                             iNumeroTrsTransmitiendo = iNumeroTrsTransmitiendo + 1
@@ -204,7 +204,7 @@ Module Mdl_Chequeos
                 iNumeroTrsTransmitiendo = 0
                 For j = 0 To NumeroMaximoServicios - 1
                     If arrTransmisiones(i, j).idEstadoTrs > 0 Then
-                        If arrTransmisiones(i, j).idEstadoTrs = 1 Then
+                        If arrTransmisiones(i, j).idEstadoTrs = ESTADO_TRS_A_ENVIAR Then
                             iNumeroTrsPendientes = iNumeroTrsPendientes + 1
                         Else
                             iNumeroTrsTransmitiendo = iNumeroTrsTransmitiendo + 1

@@ -210,7 +210,7 @@ Module Mdl_EnviosRemotos
                 arrTransmisiones(j, indiceServicio).bActualizado = True
                 ' Only an idle slot (state 0) moves to 1. Slots in any other state keep their
                 ' state and are only flagged as updated.
-                If (arrTransmisiones(j, indiceServicio).idEstadoTrs = 0) Then arrTransmisiones(j, indiceServicio).idEstadoTrs = 1 'On hold...
+                If (arrTransmisiones(j, indiceServicio).idEstadoTrs = 0) Then arrTransmisiones(j, indiceServicio).idEstadoTrs = ESTADO_TRS_A_ENVIAR 'On hold...
             End If
         Next j
 

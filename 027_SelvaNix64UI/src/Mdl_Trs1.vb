@@ -401,7 +401,7 @@ Module Mdl_Trs1
 
                     'Poner el estado Pendiente de servicio
                     If arrTransmisiones(iDx, indiceServicio).idEstadoTrs = 0 Then
-                        arrTransmisiones(iDx, indiceServicio).idEstadoTrs = 1
+                        arrTransmisiones(iDx, indiceServicio).idEstadoTrs = ESTADO_TRS_A_ENVIAR
                     End If
 
                 End If
