@@ -911,10 +911,7 @@ Module Modulos_Fichas_FCE
     ''' </summary>
     Public Function GetTemporada(iYear As Integer) As String
 
-        Dim sTemporada As String
-
-        sTemporada = Trim(CStr(iYear)) & "-" & Trim(CStr(iYear + 1))
-        GetTemporada = sTemporada
+        GetTemporada = Trim(CStr(iYear)) & "-" & Trim(CStr(iYear + 1))
 
     End Function
 

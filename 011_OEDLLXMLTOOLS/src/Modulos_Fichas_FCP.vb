@@ -581,13 +581,11 @@ Module Modulos_Fichas_FCP
     Public Function FormatearPuntos(ByVal nPuntos As Integer) As String
 
         Dim nParteEntera As Integer
-        Dim sCadena As String
 
         ' Points arrive in tenths. The integer division gives the whole part and Mod 10 the single
         ' decimal digit, so 125 becomes "12.5" and 100 becomes "10.0".
         nParteEntera = nPuntos \ 10
-        sCadena = Trim(nParteEntera) & "." & Trim((nPuntos Mod 10))
-        FormatearPuntos = sCadena
+        FormatearPuntos = Trim(nParteEntera) & "." & Trim((nPuntos Mod 10))
 
     End Function
 

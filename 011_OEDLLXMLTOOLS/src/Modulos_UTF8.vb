@@ -9,15 +9,13 @@ Module Modulos_UTF8
     ''' becomes "A&amp;amp;B &amp;lt;C&amp;gt;".
     ''' </summary>
     Public Function ANSI_To_UTF8(ByVal sAnsi As String) As String
-        Dim szRes As String
         Dim sAux As String
 
         sAux = Replace(sAnsi, "&", "&amp;")
         sAux = Replace(sAux, "<", "&lt;")
         sAux = Replace(sAux, ">", "&gt;")
         sAux = Replace(sAux, """", "'")
-        szRes = sAux
-        ANSI_To_UTF8 = szRes
+        ANSI_To_UTF8 = sAux
     End Function
 
 End Module
