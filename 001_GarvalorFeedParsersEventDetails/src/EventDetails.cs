@@ -109,27 +109,27 @@ namespace Garvalor.Feed.Parsers.EventDetails
                 // LeftToRight.
                 var soccerevent = ProcessEventNode(eventNode);
                 // Deleted event indicates that event is deleted
-                if (soccerevent.TypeId != 43)
+                if (soccerevent.TypeId != (int)SoccerEvent.EEventTypes.Deleted)
                 {
                     _soccerEvents.AddLast(soccerevent);
 
-                    if (soccerevent.TypeId == 32) //< START EVENT
+                    if (soccerevent.TypeId == (int)SoccerEvent.EEventTypes.Start) //< START EVENT
                     {
                         ProcessStartEvent(soccerevent);
                     }
 
                     // End events fix the period end; every other kept event pushes the end forward
                     // until the period has ended.
-                    if (soccerevent.TypeId == 30) //< END EVENT
+                    if (soccerevent.TypeId == (int)SoccerEvent.EEventTypes.End) //< END EVENT
                     {
                         ProcessEndEvent(soccerevent);
                     }
-                    else if (soccerevent.TypeId != 43) //< not a delete event
+                    else if (soccerevent.TypeId != (int)SoccerEvent.EEventTypes.Deleted) //< not a delete event
                     {
                         ProcessEventTime(soccerevent);
                     }
 
-                    if (soccerevent.TypeId == 34) //< TEAM SETUP EVENT
+                    if (soccerevent.TypeId == (int)SoccerEvent.EEventTypes.TeamSetup) //< TEAM SETUP EVENT
                     {
                         // Any setup event whose team is not the home team is stored as the away
                         // one. A later setup event replaces an earlier one.

@@ -212,8 +212,7 @@ namespace Garvalor.Feed.Parsers.EventDetails
         #endregion
         #region EEventTypes
         /// <summary>
-        /// Feed event type ids. EventDetails compares against the raw numbers 43, 32, 30 and 34, so
-        /// these values must stay in step with it.
+        /// Feed event type ids.
         /// </summary>
         public enum EEventTypes
         {
