@@ -72,8 +72,7 @@ namespace Garvalor.Feed.Parsers.EventDetails
         /// </summary>
         public int GetPeriodDuration(int periodId)
         {
-            int duration = _periodsEndsInSeconds[periodId] - _periodsStartInSeconds[periodId];
-            return duration;
+            return _periodsEndsInSeconds[periodId] - _periodsStartInSeconds[periodId];
         }
         #endregion
 
