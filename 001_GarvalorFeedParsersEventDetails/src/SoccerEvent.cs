@@ -86,30 +86,30 @@ namespace Garvalor.Feed.Parsers.EventDetails
         /// </summary>
         private void ProcessXML(XmlNode eventXML)
         {
-            _id = int.Parse(eventXML.Attributes.GetNamedItem("id").Value.ToString());
-            _event_id = int.Parse(eventXML.Attributes.GetNamedItem("event_id").Value.ToString());
-            _type_id = int.Parse(eventXML.Attributes.GetNamedItem("type_id").Value.ToString());
-            _period_id = int.Parse(eventXML.Attributes.GetNamedItem("period_id").Value.ToString());
-            _min = int.Parse(eventXML.Attributes.GetNamedItem("min").Value.ToString());
-            _sec = int.Parse(eventXML.Attributes.GetNamedItem("sec").Value.ToString());
-            _team_id = int.Parse(eventXML.Attributes.GetNamedItem("team_id").Value.ToString());
+            _id = int.Parse(eventXML.Attributes.GetNamedItem("id").Value);
+            _event_id = int.Parse(eventXML.Attributes.GetNamedItem("event_id").Value);
+            _type_id = int.Parse(eventXML.Attributes.GetNamedItem("type_id").Value);
+            _period_id = int.Parse(eventXML.Attributes.GetNamedItem("period_id").Value);
+            _min = int.Parse(eventXML.Attributes.GetNamedItem("min").Value);
+            _sec = int.Parse(eventXML.Attributes.GetNamedItem("sec").Value);
+            _team_id = int.Parse(eventXML.Attributes.GetNamedItem("team_id").Value);
             // Only the exact text "1" counts as true; any other value is false.
-            _outcome = eventXML.Attributes.GetNamedItem("outcome").Value.ToString() == "1" ? true : false;
-            _x = float.Parse(eventXML.Attributes.GetNamedItem("x").Value.ToString(), _sourceCulture);
-            _y = float.Parse(eventXML.Attributes.GetNamedItem("y").Value.ToString(), _sourceCulture);
+            _outcome = eventXML.Attributes.GetNamedItem("outcome").Value == "1" ? true : false;
+            _x = float.Parse(eventXML.Attributes.GetNamedItem("x").Value, _sourceCulture);
+            _y = float.Parse(eventXML.Attributes.GetNamedItem("y").Value, _sourceCulture);
 
             if (eventXML.Attributes.GetNamedItem("player_id") != null)
-                _player_id = int.Parse(eventXML.Attributes.GetNamedItem("player_id").Value.ToString());
+                _player_id = int.Parse(eventXML.Attributes.GetNamedItem("player_id").Value);
 
             if (eventXML.Attributes.GetNamedItem("keypass") != null)
-                _isKeypass = eventXML.Attributes.GetNamedItem("keypass").Value.ToString() == "1" ? true : false;
+                _isKeypass = eventXML.Attributes.GetNamedItem("keypass").Value == "1" ? true : false;
 
             if (eventXML.Attributes.GetNamedItem("assist") != null)
-                _isAssist = eventXML.Attributes.GetNamedItem("assist").Value.ToString() == "1" ? true : false;
+                _isAssist = eventXML.Attributes.GetNamedItem("assist").Value == "1" ? true : false;
 
             // Timestamps are parsed with the current culture, unlike the coordinates.
-            _timestamp = DateTime.Parse(eventXML.Attributes.GetNamedItem("timestamp").Value.ToString());
-            _lastmodified = DateTime.Parse(eventXML.Attributes.GetNamedItem("last_modified").Value.ToString());
+            _timestamp = DateTime.Parse(eventXML.Attributes.GetNamedItem("timestamp").Value);
+            _lastmodified = DateTime.Parse(eventXML.Attributes.GetNamedItem("last_modified").Value);
 
             // Each child node is taken as a qualifier. One that fails to parse, or repeats a
             // qualifier id already added, is logged and skipped, so the event keeps the first copy

@@ -26,11 +26,11 @@ namespace Garvalor.Feed.Parsers.EventDetails
             Initialize();
             try
             {
-                _id = int.Parse(qualifierXML.Attributes.GetNamedItem("id").Value.ToString());
-                _qualifier_id = int.Parse(qualifierXML.Attributes.GetNamedItem("qualifier_id").Value.ToString());
+                _id = int.Parse(qualifierXML.Attributes.GetNamedItem("id").Value);
+                _qualifier_id = int.Parse(qualifierXML.Attributes.GetNamedItem("qualifier_id").Value);
                 if (qualifierXML.Attributes.GetNamedItem("value") != null)
                 {
-                    _value = qualifierXML.Attributes.GetNamedItem("value").Value.ToString();
+                    _value = qualifierXML.Attributes.GetNamedItem("value").Value;
                 }
             }
             catch (Exception ex)
