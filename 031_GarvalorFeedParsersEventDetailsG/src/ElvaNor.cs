@@ -381,7 +381,7 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto {
             // This runs after the end coordinates, so for non-goal attempts the goal-mouth Y
             // replaces the ResultY taken from EndY.
             if (HasGoalMouthCoordinates) {
-                if (TypeId == 16) { // Goal
+                if (TypeId == EEventType.Goal) { // Goal
                     _action.GoalX = Pitch.Attempt.GetGoalX(GoalMouthY);
                     _action.GoalY = Pitch.Attempt.GetGoalY(GoalMouthZ);
                 } else {

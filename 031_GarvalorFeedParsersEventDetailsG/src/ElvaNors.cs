@@ -1663,7 +1663,7 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto
             // Type 34 is the team-setup event. It fills the players, and every other event
             // computes its extra info against them, so setup must come before the events that use
             // it.
-            if (currentEvent.TypeId == 34) // if it is a team setup event so we have to create/init players
+            if (currentEvent.TypeId == (int)ElvaNor.EEventTypes.TeamSetup) // if it is a team setup event so we have to create/init players
             {
                 this.InitPlayers(currentEvent);
             }
