@@ -250,9 +250,7 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto.Data
             MemberInfo tableInfo = tableType;
             if (Attribute.IsDefined(tableInfo, typeof(DatabaseTableAttribute)))
             {
-                DatabaseTableAttribute tableAttribute = (DatabaseTableAttribute)(Attribute.GetCustomAttribute(tableInfo, typeof(DatabaseTableAttribute)));
-
-                return tableAttribute;
+                return (DatabaseTableAttribute)(Attribute.GetCustomAttribute(tableInfo, typeof(DatabaseTableAttribute)));
             }
             else
             {

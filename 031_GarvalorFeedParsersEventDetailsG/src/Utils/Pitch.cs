@@ -198,9 +198,7 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto.Utils {
                 elvitraY = 100 - elvitraY;
             }
 
-            var b = InAttackingPenaltyArea(elvitraX, elvitraY);
-
-            return b;
+            return InAttackingPenaltyArea(elvitraX, elvitraY);
         }
 
 
@@ -279,9 +277,7 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto.Utils {
             var dx = Math.Abs(garbetoX - garbetoEndX) * _width / GARBETO_PITCH_WIDTH;
             var dy = Math.Abs(garbetoY - garbetoEndY) * _height / GARBETO_PITCH_HEIGHT;
 
-            var resultFloat = (float) Math.Sqrt(dx * dx + dy * dy);
-
-            return resultFloat;
+            return (float) Math.Sqrt(dx * dx + dy * dy);
         }
 
         /// <summary>
@@ -298,9 +294,7 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto.Utils {
             var dx = Math.Abs(elvitraX - elvitraEndX) * _width / 100;
             var dy = Math.Abs(elvitraY - elvitraEndY) * _height / 100;
 
-            var resultFloat = (float)Math.Sqrt(dx * dx + dy * dy);
-
-            return resultFloat;
+            return (float)Math.Sqrt(dx * dx + dy * dy);
         }
 
 
