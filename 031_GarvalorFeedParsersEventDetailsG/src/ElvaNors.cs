@@ -1476,7 +1476,7 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto
             {
                 // A start event of the same type as an open move is taken as part of that move, so
                 // no duplicate move is created.
-                if (((currentMove.MoveInitCode) == (int)elvanor.GarbetoStartMoveType && !(currentMove.IsEnded)))
+                if (((currentMove.MoveInitCode) == elvanor.GarbetoStartMoveType && !(currentMove.IsEnded)))
                 {
                     //The action is assigned to the current move
                     return resultMove;

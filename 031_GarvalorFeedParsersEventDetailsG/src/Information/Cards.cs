@@ -251,9 +251,9 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto.Information
             foreach (ISoccerQualifier qualifier in cardEvent.Qualifiers.Values)
             {
                 soccerQualifier = (SoccerQualifier)qualifier;
-                if (_reasonMapping.Keys.Contains((int)soccerQualifier.QualifierId))
+                if (_reasonMapping.Keys.Contains(soccerQualifier.QualifierId))
                 {
-                    cardReason = _reasonMapping[(int)soccerQualifier.QualifierId];
+                    cardReason = _reasonMapping[soccerQualifier.QualifierId];
                     break;
                 }
             }
