@@ -12,7 +12,7 @@ Public Class FrmAJg1
         ' iFormatoProcedencia picks the mode: 335 edits one set of the scoreboard, 344 renames a
         ' team or a player. Any other value leaves the form with only its designer captions.
         Select Case iFormatoProcedencia
-            Case 335
+            Case FORMATO_CORREGIR_MARCADOR
                 Frame5.Visible = False
                 Frame1.Visible = True
                 Me.Text = Mensajes(66)
@@ -51,7 +51,7 @@ Public Class FrmAJg1
                     CbSet.SelectedIndex = CurrentSet - 1
                 End If
 
-            Case 344
+            Case FORMATO_CNOMBRE
                 Frame5.Visible = True
                 Me.Text = Mensajes(299)
                 Frame5.Text = Mensajes(299)
@@ -109,7 +109,7 @@ Public Class FrmAJg1
         Dim FilaV As DataRow(), fila As DataRow, cn As Short, Where As String, Tabla As DataTable
 
         Select Case iFormatoProcedencia
-            Case 335
+            Case FORMATO_CORREGIR_MARCADOR
                 If CbSet.SelectedIndex < 0 Then
                     MsgBox(Mensajes(198), MsgBoxStyle.Critical, Mensajes(14))
                     Exit Sub
@@ -190,7 +190,7 @@ Public Class FrmAJg1
                 Me.Close()
 
 
-            Case 344
+            Case FORMATO_CNOMBRE
                 If Trim(TxtNombre.Text) = "" Then
                     MsgBox(Mensajes(303), MsgBoxStyle.Critical, Mensajes(14))
                     Exit Sub

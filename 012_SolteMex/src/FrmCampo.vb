@@ -39,7 +39,7 @@ Public Class FrmCampo
         ' of a winning shot and 341 its end. A click outside the zone shows a message and leaves
         ' the form open for another try.
         Select Case iFormatoProcedencia
-            Case 339
+            Case FORMATO_SAQUE_Y_TANTO
                 If (ComprobarSiEnZonaValida(e.X, e.Y, iZona)) Then
                     iCy = e.Y
                     iCx = e.X
@@ -78,7 +78,7 @@ Public Class FrmCampo
                     Exit Sub
                 End If
 
-            Case 338
+            Case FORMATO_SAQUE
                 If (ComprobarSiEnZonaValida(e.X, e.Y, iZona)) Then
                     iCy = e.Y
                     iCx = e.X
@@ -104,7 +104,7 @@ Public Class FrmCampo
                     Exit Sub
                 End If
 
-            Case 340
+            Case FORMATO_TANTO_GOLPEO
                 If (ComprobarSiEnZonaValida(e.X, e.Y, iZona)) Then
                     iCy = e.Y
                     iCx = e.X
@@ -142,7 +142,7 @@ Public Class FrmCampo
 
                     ' The form stays open and moves to 341, so the next click records where the
                     ' shot ended; only that click or a serve click reaches Close.
-                    iFormatoProcedencia = 341
+                    iFormatoProcedencia = FORMATO_TANTO_BOTE
 
                     ' The end of the shot must fall in the half opposite its start; TipoPartido 1
                     ' also limits it to the inner sidelines (zones 2 and 6).
@@ -167,7 +167,7 @@ Public Class FrmCampo
                 End If
 
 
-            Case 341
+            Case FORMATO_TANTO_BOTE
                 If (ComprobarSiEnZonaValida(e.X, e.Y, iZona)) Then
                     iCy = e.Y
                     iCx = e.X
@@ -240,18 +240,18 @@ Public Class FrmCampo
         Superficie.DrawLine(Lapiz, 117, 501, 117, 507)
 
         Select Case iFormatoProcedencia
-            Case 339
+            Case FORMATO_SAQUE_Y_TANTO
                 Call PintarSitioSaque()
                 Call RallarZonaServicio(iZona)
 
-            Case 338
+            Case FORMATO_SAQUE
                 Call PintarSitioSaque()
                 Call RallarZonaServicio(iZona)
 
             ' The first paint of a winning-shot entry picks the half the shot must start from, the
             ' winner's half, upper (9) or lower (10) depending on Direccion of the serving team.
             ' It then moves to 340, so later paints only redraw the court.
-            Case 337
+            Case FORMATO_TANTO
                 If strEquipos(strServicio.iCodLV - 1).Direccion = 1 Then
                     Label1_0.Text = strEquipos(strServicio.iCodLV - 1).Nombre                             ' Superior.
                     Label1_1.Text = strEquipos(EquipoContrario(strServicio.iCodLV) - 1).Nombre           ' Inferior.
@@ -269,11 +269,11 @@ Public Class FrmCampo
                         iZona = 9
                     End If
                 End If
-                iFormatoProcedencia = 340
+                iFormatoProcedencia = FORMATO_TANTO_GOLPEO
 
-            Case 340
+            Case FORMATO_TANTO_GOLPEO
 
-            Case 341
+            Case FORMATO_TANTO_BOTE
 
         End Select
 

@@ -175,7 +175,7 @@ Public Class FrmDatos
                     If TipoPartido = 1 Then
                         strEvento.NidJugPierde = strEquipos(EquipoContrario(strServicio.iCodLV) - 1).sJugadores(0).NidJug
                         strEvento.NbJugPierde = strEquipos(EquipoContrario(strServicio.iCodLV) - 1).sJugadores(0).Nombre
-                        iFormatoProcedencia = 339
+                        iFormatoProcedencia = FORMATO_SAQUE_Y_TANTO
                         frmCam = New FrmCampo()
                         frmCam.ShowDialog()
                         frmCam = Nothing
@@ -235,7 +235,7 @@ Public Class FrmDatos
                     If TipoPartido = 1 Then
                         strEvento.NidJugPierde = strEquipos(EquipoContrario(strServicio.iCodLV) - 1).sJugadores(0).NidJug
                         strEvento.NbJugPierde = strEquipos(EquipoContrario(strServicio.iCodLV) - 1).sJugadores(0).Nombre
-                        iFormatoProcedencia = 339
+                        iFormatoProcedencia = FORMATO_SAQUE_Y_TANTO
                         frmCam = New FrmCampo()
                         frmCam.ShowDialog()
                         frmCam = Nothing
@@ -253,7 +253,7 @@ Public Class FrmDatos
                 ' A net serve (result 7) leaves the winning team open. The operator sets it in
                 ' FrameEquipos, and sets NidEqSube in FrameSRed.
                 Case 7
-                    iFormatoProcedencia = 338
+                    iFormatoProcedencia = FORMATO_SAQUE
                     frmCam = New FrmCampo()
                     frmCam.ShowDialog()
                     frmCam = Nothing
@@ -268,7 +268,7 @@ Public Class FrmDatos
                     OptionEquipo(1).Text = strEquipos(1).Nombre
 
                 Case 8
-                    iFormatoProcedencia = 338
+                    iFormatoProcedencia = FORMATO_SAQUE
                     frmCam = New FrmCampo()
                     frmCam.ShowDialog()
                     frmCam = Nothing
@@ -346,13 +346,13 @@ Public Class FrmDatos
         If Not CType(sender, RadioButton).Checked Then Exit Sub
         strEvento.TGolpe = Golpe
 
-        iFormatoProcedencia = 337
+        iFormatoProcedencia = FORMATO_TANTO
         ' The court dialog for the shot origin opens only for RTanto 3 and 4 (Option6 choices 2
         ' and 3) and 7 (receiver wins on serve). Zona is then derived from the origin coordinates
         ' it fills in.
         Select Case strEvento.RTanto
             Case 3, 4, 7
-                iFormatoProcedencia = 337
+                iFormatoProcedencia = FORMATO_TANTO
                 frmCam = New FrmCampo()
                 frmCam.ShowDialog()
                 frmCam = Nothing
@@ -410,7 +410,7 @@ Public Class FrmDatos
         Next
         If Not CType(sender, RadioButton).Checked Then Exit Sub
         strEvento.RTanto = AResultado
-        iFormatoProcedencia = 337
+        iFormatoProcedencia = FORMATO_TANTO
         Frame4.Visible = False
         Frame5.Visible = False
         ' Choices 1 and 5 ask a sub-question in Frame5. Choices 2 and 3 are stored shifted by one
@@ -488,20 +488,20 @@ Public Class FrmDatos
             strEvento.NidJugPierde = LstJugadores_0.SelectedItem.indice
             strEvento.NbJugPierde = LstJugadores_0.SelectedItem.nombre
 
-            iFormatoProcedencia = 338
+            iFormatoProcedencia = FORMATO_SAQUE
 
             ' Only results 1 and 6 use the 339 dialog and enable Accept from here. Other results
             ' continue to further choices.
             If strEvento.ResServicio(strEvento.NServicio - 1) = 1 Or strEvento.ResServicio(strEvento.NServicio - 1) = 6 Then
-                iFormatoProcedencia = 339
+                iFormatoProcedencia = FORMATO_SAQUE_Y_TANTO
             Else
-                iFormatoProcedencia = 338
+                iFormatoProcedencia = FORMATO_SAQUE
             End If
             frmCam = New FrmCampo()
             frmCam.ShowDialog()
             frmCam = Nothing
 
-            If iFormatoProcedencia = 339 Then
+            If iFormatoProcedencia = FORMATO_SAQUE_Y_TANTO Then
                 CmdAceptar.Enabled = True
             End If
 

@@ -124,7 +124,7 @@ Public Class FrmMenu
 
     End Sub
     Private Sub Btn2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn2.Click
-        iFormatoProcedencia = 99
+        iFormatoProcedencia = FORMATO_CAMBIAR_DISCO
         'seleccionar el directorio del cuál se va a recoger el archivo de partidos a gestionar
         Dim FrmSelDir As FrmSelDir
         FrmSelDir = New FrmSelDir
@@ -144,7 +144,7 @@ Public Class FrmMenu
     End Sub
     Private Sub Btn3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn3.Click
         'seleccionar el directorio del cuál se va a recoger el archivo de INFOS a gestionar
-        iFormatoProcedencia = 100
+        iFormatoProcedencia = FORMATO_SEL_URLDESCARGA
         Dim FrmSelDir As FrmSelDir
         FrmSelDir = New FrmSelDir
         FrmSelDir.ShowDialog()
@@ -152,7 +152,7 @@ Public Class FrmMenu
 
     End Sub
     Private Sub Btn4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn4.Click
-        iFormatoProcedencia = 101
+        iFormatoProcedencia = FORMATO_SEL_URLCONFIG
         Dim FrmSelDir As FrmSelDir
         FrmSelDir = New FrmSelDir
         FrmSelDir.ShowDialog()
@@ -170,13 +170,13 @@ Public Class FrmMenu
         If Not bActivate Then
             bActivate = True
             If IdiomaDoc = "" Then
-                iFormatoProcedencia = 1001
+                iFormatoProcedencia = FORMATO_IDIOMA_DOC
                 Dim frmPartido As FrmTipoPartido = New FrmTipoPartido
                 frmPartido.ShowDialog()
                 frmPartido = Nothing
             End If
             If TipoEnvio = -1 Then
-                iFormatoProcedencia = 1002
+                iFormatoProcedencia = FORMATO_SITIO
                 Dim frmPartido As FrmTipoPartido = New FrmTipoPartido
                 frmPartido.ShowDialog()
                 frmPartido = Nothing

@@ -49,7 +49,7 @@ Public Class FrmPartido
 
 
             If TipoEnvio = 1 Then
-                iFormatoProcedencia = 102
+                iFormatoProcedencia = FORMATO_SEL_URL_ENVIO
                 FDSel = New FrmSelDir
                 FDSel.ShowDialog()
                 FDSel = Nothing
@@ -82,7 +82,7 @@ Public Class FrmPartido
                 End If
 
             Else
-                iFormatoProcedencia = 1004
+                iFormatoProcedencia = FORMATO_DIR_ONLINE
                 FDSel = New FrmSelDir
                 FDSel.ShowDialog()
                 FDSel = Nothing
@@ -94,33 +94,33 @@ Public Class FrmPartido
             ' 1007 match type, 330 court type, 332 atmospheric weather, 331 wind, 333 court
             ' conditions, 1005 the MnClf selection.
             If bYaExistia = False Then
-                iFormatoProcedencia = 1007
+                iFormatoProcedencia = FORMATO_TIPO_PARTIDO
                 FrmT = New FrmTipoPartido
                 FrmT.ShowDialog()
                 FrmT = Nothing
-                iFormatoProcedencia = 330
-                FrmT = New FrmTipoPartido
-                FrmT.ShowDialog()
-                FrmT = Nothing
-
-                iFormatoProcedencia = 332
+                iFormatoProcedencia = FORMATO_PISTA
                 FrmT = New FrmTipoPartido
                 FrmT.ShowDialog()
                 FrmT = Nothing
 
-
-                iFormatoProcedencia = 331
+                iFormatoProcedencia = FORMATO_TIEMPO
                 FrmT = New FrmTipoPartido
                 FrmT.ShowDialog()
                 FrmT = Nothing
 
 
-                iFormatoProcedencia = 333
+                iFormatoProcedencia = FORMATO_VIENTO
                 FrmT = New FrmTipoPartido
                 FrmT.ShowDialog()
                 FrmT = Nothing
 
-                iFormatoProcedencia = 1005
+
+                iFormatoProcedencia = FORMATO_TEMPERATURA
+                FrmT = New FrmTipoPartido
+                FrmT.ShowDialog()
+                FrmT = Nothing
+
+                iFormatoProcedencia = FORMATO_CLASIFICACION
                 FDSel = New FrmSelDir
                 FDSel.ShowDialog()
                 FDSel = Nothing
@@ -333,7 +333,7 @@ Public Class FrmPartido
         ' Zero sets configured forces the number-of-sets dialog, code 346, the same one MnSets
         ' opens.
         If NumeroSets = 0 Then
-            iFormatoProcedencia = 346
+            iFormatoProcedencia = FORMATO_NSETS
             FrmT = New FrmTipoPartido
             FrmT.ShowDialog()
             FrmT = Nothing
@@ -345,7 +345,7 @@ Public Class FrmPartido
         ' OrdenServicio 0 means the serve order was never chosen, so the serve-order dialog (336)
         ' is shown. Serving then starts from position 1.
         If OrdenServicio = 0 Then
-            iFormatoProcedencia = 336
+            iFormatoProcedencia = FORMATO_SERVICIO
             FrmT = New FrmTipoPartido
             FrmT.ShowDialog()
             FrmT = Nothing
@@ -403,7 +403,7 @@ Public Class FrmPartido
 
     Private Sub MnFinSet_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MnFinSet.Click
 
-        iFormatoProcedencia = 342
+        iFormatoProcedencia = FORMATO_GANADOR
         Dim FrmT As FrmTipoPartido
         FrmT = New FrmTipoPartido
         FrmT.ShowDialog()
@@ -478,7 +478,7 @@ Public Class FrmPartido
             EstadoPartido = 8
             bSuspendido = True
 
-            iFormatoProcedencia = 334
+            iFormatoProcedencia = FORMATO_SUSPENSION
             FrmT = New FrmTipoPartido
             FrmT.ShowDialog()
             FrmT = Nothing
@@ -572,7 +572,7 @@ Public Class FrmPartido
 
     Private Sub MnOnline_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MnOnline.Click
         Dim FDSel As FrmSelDir
-        iFormatoProcedencia = 1004
+        iFormatoProcedencia = FORMATO_DIR_ONLINE
         FDSel = New FrmSelDir
         FDSel.ShowDialog()
         FDSel = Nothing
@@ -940,7 +940,7 @@ Public Class FrmPartido
 
     Private Sub MnCambiarEstado_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MnCambiarEstado.Click
         Dim FrmT As FrmTipoPartido
-        iFormatoProcedencia = 343
+        iFormatoProcedencia = FORMATO_CAMBIO_ESTADO
         FrmT = New FrmTipoPartido
         FrmT.ShowDialog()
         FrmT = Nothing
@@ -950,7 +950,7 @@ Public Class FrmPartido
         Dim Sets As Integer
         Dim FAJg As FrmAJg1
 
-        iFormatoProcedencia = 335
+        iFormatoProcedencia = FORMATO_CORREGIR_MARCADOR
         FAJg = New FrmAJg1
         FAJg.ShowDialog()
         FAJg = Nothing
@@ -995,7 +995,7 @@ Public Class FrmPartido
 
     Private Sub MnTipoPista_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MnTipoPista.Click
         Dim FrmT As FrmTipoPartido
-        iFormatoProcedencia = 330
+        iFormatoProcedencia = FORMATO_PISTA
         FrmT = New FrmTipoPartido
         FrmT.ShowDialog()
         FrmT = Nothing
@@ -1004,7 +1004,7 @@ Public Class FrmPartido
     Private Sub MnViento_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MnViento.Click
         Dim FrmT As FrmTipoPartido
 
-        iFormatoProcedencia = 331
+        iFormatoProcedencia = FORMATO_VIENTO
         FrmT = New FrmTipoPartido
         FrmT.ShowDialog()
         FrmT = Nothing
@@ -1013,7 +1013,7 @@ Public Class FrmPartido
     Private Sub MnTemPista_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MnTemPista.Click
         Dim FrmT As FrmTipoPartido
 
-        iFormatoProcedencia = 333
+        iFormatoProcedencia = FORMATO_TEMPERATURA
         FrmT = New FrmTipoPartido
         FrmT.ShowDialog()
         FrmT = Nothing
@@ -1022,7 +1022,7 @@ Public Class FrmPartido
     Private Sub MnTAtm_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MnTAtm.Click
         Dim FrmT As FrmTipoPartido
 
-        iFormatoProcedencia = 332
+        iFormatoProcedencia = FORMATO_TIEMPO
         FrmT = New FrmTipoPartido
         FrmT.ShowDialog()
         FrmT = Nothing
@@ -1031,7 +1031,7 @@ Public Class FrmPartido
     Private Sub MnOrSaque_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MnOrSaque.Click
         Dim FrmT As FrmTipoPartido
 
-        iFormatoProcedencia = 336
+        iFormatoProcedencia = FORMATO_SERVICIO
         FrmT = New FrmTipoPartido
         FrmT.ShowDialog()
 
@@ -1046,7 +1046,7 @@ Public Class FrmPartido
     Private Sub MnCambiarNb_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MnCambiarNb.Click
         Dim FAJg As FrmAJg1
 
-        iFormatoProcedencia = 344
+        iFormatoProcedencia = FORMATO_CNOMBRE
         FAJg = New FrmAJg1
         FAJg.ShowDialog()
         FAJg = Nothing
@@ -1093,7 +1093,7 @@ Public Class FrmPartido
     Private Sub MnXML_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MnXML.Click
         Dim FrmT As FrmTipoPartido
         Dim iCont As Integer
-        iFormatoProcedencia = 345
+        iFormatoProcedencia = FORMATO_XML_GENERADOS
         FrmT = New FrmTipoPartido
         FrmT.ShowDialog()
         FrmT = Nothing
@@ -1128,7 +1128,7 @@ Public Class FrmPartido
 
     Private Sub MnClf_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MnClf.Click
         Dim FDSel As FrmSelDir
-        iFormatoProcedencia = 1005
+        iFormatoProcedencia = FORMATO_CLASIFICACION
         FDSel = New FrmSelDir
         FDSel.ShowDialog()
         FDSel = Nothing
@@ -1136,7 +1136,7 @@ Public Class FrmPartido
 
     Private Sub MnSetsToolStripMenuItem_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MnSets.Click
         Dim FrmT As FrmTipoPartido
-        iFormatoProcedencia = 346
+        iFormatoProcedencia = FORMATO_NSETS
         FrmT = New FrmTipoPartido
         FrmT.ShowDialog()
         FrmT = Nothing
@@ -1212,7 +1212,7 @@ Public Class FrmPartido
 
     Private Sub MnTiebreak_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnTiebreak.Click
         Dim FrmT As FrmTipoPartido
-        iFormatoProcedencia = 347
+        iFormatoProcedencia = FORMATO_TANTOS_TIEBREAK
         FrmT = New FrmTipoPartido
         FrmT.ShowDialog()
         FrmT = Nothing
@@ -1221,7 +1221,7 @@ Public Class FrmPartido
 
     Private Sub MnTipoPartido_Click(sender As Object, e As EventArgs) Handles MnTipoPartido.Click
         Dim FrmT As FrmTipoPartido
-        iFormatoProcedencia = 1007
+        iFormatoProcedencia = FORMATO_TIPO_PARTIDO
         FrmT = New FrmTipoPartido
         FrmT.ShowDialog()
         FrmT = Nothing

@@ -304,7 +304,7 @@ SalirSub:
         End If
         Me.Cursor = Cursors.WaitCursor
         ' Set before FrmSelDir is shown; keep it ahead of ShowDialog.
-        iFormatoProcedencia = 1004
+        iFormatoProcedencia = FORMATO_DIR_ONLINE
         Dim miguard = New FrmSelDir
         miguard.ShowDialog()
         miguard = Nothing

@@ -14,7 +14,7 @@ Public Class FrmSelDir
         End If
         bActivatePar = True
         Select Case Globales.iFormatoProcedencia
-            Case 1005
+            Case FORMATO_CLASIFICACION
                 ' Selecting the first team raises CbMaquinas0_SelectedIndexChanged, which fills
                 ' both points lists for that team. The team list is then disabled, so Aceptar is
                 ' the only way to move between the two teams.
@@ -45,7 +45,7 @@ Public Class FrmSelDir
         CmdSalir.Text = Globales.Mensajes(8)
 
         Select Case Globales.iFormatoProcedencia
-            Case 99
+            Case FORMATO_CAMBIAR_DISCO
                 Text = Globales.Mensajes(5)
                 Frame1.Text = Globales.Mensajes(24)
 
@@ -79,7 +79,7 @@ Public Class FrmSelDir
                         CmdSalir.Visible = True
                         CmdSalir.Text = Globales.Mensajes(8)
                 End Select
-            Case 100
+            Case FORMATO_SEL_URLDESCARGA
                 Frame1.Visible = False
 
                 Frame2.Visible = True
@@ -105,7 +105,7 @@ Public Class FrmSelDir
                 CmdSalir.Visible = True
                 CmdSalir.Text = Globales.Mensajes(8)
 
-            Case 102
+            Case FORMATO_SEL_URL_ENVIO
                 Frame1.Visible = False
 
                 Frame2.Visible = True
@@ -127,7 +127,7 @@ Public Class FrmSelDir
                 CmdSalir.Visible = True
                 CmdSalir.Text = Globales.Mensajes(8)
 
-            Case 101
+            Case FORMATO_SEL_URLCONFIG
                 Frame1.Visible = False
 
                 Frame2.Visible = True
@@ -149,7 +149,7 @@ Public Class FrmSelDir
                 CmdSalir.Visible = True
                 CmdSalir.Text = Globales.Mensajes(8)
 
-            Case 1004 ' Seleccion de maquina/directorio
+            Case FORMATO_DIR_ONLINE ' Seleccion de maquina/directorio
                 Text = Globales.Mensajes(28)
 
                 Frame1.Text = Globales.Mensajes(43)
@@ -163,7 +163,7 @@ Public Class FrmSelDir
                 CmdSalir.Visible = True
                 CmdSalir.Text = Globales.Mensajes(8)
 
-            Case 1005
+            Case FORMATO_CLASIFICACION
                 Me.Text = Globales.Mensajes(310)
                 Frame3.Visible = False
                 Frame1.Visible = True
@@ -192,7 +192,7 @@ Public Class FrmSelDir
     Private Sub CmdAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdAceptar.Click
 
         Select Case Globales.iFormatoProcedencia
-            Case 99
+            Case FORMATO_CAMBIAR_DISCO
                 Select Case Globales.TipoEnvio
                     Case 1
                         If CbMaquinas0.SelectedIndex < 0 Then
@@ -214,7 +214,7 @@ Public Class FrmSelDir
                 End Select
 
                 Me.Close()
-            Case 100
+            Case FORMATO_SEL_URLDESCARGA
 
                 ' With no selection the active address stays as it was, and the dialog still
                 ' closes.
@@ -224,21 +224,21 @@ Public Class FrmSelDir
                 Me.Close()
 
 
-            Case 102
+            Case FORMATO_SEL_URL_ENVIO
 
                 If CbMaquinas.SelectedIndex >= 0 Then
                     Globales.UrlActivaEnvio = CbMaquinas.SelectedItem.indice
                 End If
                 Me.Close()
 
-            Case 101
+            Case FORMATO_SEL_URLCONFIG
 
                 If CbMaquinas.SelectedIndex >= 0 Then
                     Globales.UrlActivaConfig = CbMaquinas.SelectedItem.indice
                 End If
                 Me.Close()
 
-            Case 1004 ' Seleccion de maquina/directorio
+            Case FORMATO_DIR_ONLINE ' Seleccion de maquina/directorio
                 If CbMaquinas0.SelectedIndex < 0 Then
                     MsgBox(Globales.Mensajes(47), vbCritical, Globales.Mensajes(14))
                     CbMaquinas0.Focus()
@@ -336,7 +336,7 @@ Public Class FrmSelDir
 
                 End If
                 Me.Close()
-            Case 1005
+            Case FORMATO_CLASIFICACION
                 ' The first press moves to the second team, which reloads both points lists with
                 ' that team's stored values. The second press closes the dialog. Points are never
                 ' saved here: they were already passed to ActualizarPtos on each list change.
@@ -352,23 +352,23 @@ Public Class FrmSelDir
     Private Sub CbMaquinas_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CbMaquinas.SelectedIndexChanged
         Dim idMaquina As Integer
         Select Case Globales.iFormatoProcedencia
-            Case 100
+            Case FORMATO_SEL_URLDESCARGA
                 If CbMaquinas.SelectedIndex > -1 Then
                     idMaquina = CbMaquinas.SelectedItem.indice
                     Label1.Text = Globales.strURLsDescarga(idMaquina - 1).Nombre & ": " & Globales.strURLsDescarga(idMaquina - 1).url
                 End If
-            Case 102
+            Case FORMATO_SEL_URL_ENVIO
                 If CbMaquinas.SelectedIndex > -1 Then
                     idMaquina = CbMaquinas.SelectedItem.indice
                     Label1.Text = Globales.strURLsEnvio(idMaquina - 1).Nombre & ": " & Globales.strURLsEnvio(idMaquina - 1).url
                 End If
 
-            Case 101
+            Case FORMATO_SEL_URLCONFIG
                 If CbMaquinas.SelectedIndex > -1 Then
                     idMaquina = CbMaquinas.SelectedItem.indice
                     Label1.Text = Globales.strURLsConfig(idMaquina - 1).Nombre & ": " & Globales.strURLsConfig(idMaquina - 1).url
                 End If
-            Case 1005
+            Case FORMATO_CLASIFICACION
                 ' Both lists must have a selection. This handler also runs while the lists are
                 ' cleared and refilled, when the index is -1.
                 If CbMaquinas0.SelectedIndex > -1 Then
@@ -395,7 +395,7 @@ Public Class FrmSelDir
         Select Case Globales.iFormatoProcedencia
 
 
-            Case 1005
+            Case FORMATO_CLASIFICACION
                 Frame2.Visible = True
 
                 Frame3.Visible = True
@@ -436,7 +436,7 @@ Public Class FrmSelDir
     Private Sub CbMaquinas2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CbMaquinas2.SelectedIndexChanged
         Select Case Globales.iFormatoProcedencia
 
-            Case 1005
+            Case FORMATO_CLASIFICACION
                 If CbMaquinas0.SelectedIndex > -1 Then
                     If CbMaquinas2.SelectedIndex > -1 Then
                         ' Same rule as the PAP list: each change is sent at once, so closing with

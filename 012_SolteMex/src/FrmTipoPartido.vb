@@ -27,7 +27,7 @@ Public Class FrmTipoPartido
             Select Case iFormatoProcedencia
                 ' Only here is the Cancel button shown for mode 345; it closes without copying the
                 ' checkboxes into the flags.
-                Case 345
+                Case FORMATO_XML_GENERADOS
                     CmdCancelar.Text = Mensajes(8)
                     CmdCancelar.Visible = True
                     MsgBox(Mensajes(306), vbInformation, Mensajes(14))
@@ -45,7 +45,7 @@ Public Class FrmTipoPartido
         CmdCancelar.Visible = False
         CmdAceptar.Text = Mensajes(9)
         Select Case iFormatoProcedencia
-            Case 1001
+            Case FORMATO_IDIOMA_DOC
                 Me.Text = Mensajes(34)
                 Frame1.Text = Mensajes(34)
                 Frame1.Visible = True
@@ -69,7 +69,7 @@ Public Class FrmTipoPartido
                 ' handler sets the value to 0, which Aceptar rejects until the operator picks one.
                 OptionSitio_0.Checked = True
                 OptionSitio_0.Visible = False
-            Case 1007
+            Case FORMATO_TIPO_PARTIDO
                 FormatoPartido = 1
                 Me.Text = Mensajes(333)
                 CmdCancelar.Visible = False
@@ -82,7 +82,7 @@ Public Class FrmTipoPartido
                 ' Checking OptionSitio_0 runs its handler, which sets FormatoPartido to 0.
                 OptionSitio_0.Checked = True
                 OptionSitio_0.Visible = False
-            Case 1002
+            Case FORMATO_SITIO
                 TipoEnvio = 99
                 Me.Text = Mensajes(37)
                 CmdCancelar.Visible = False
@@ -94,7 +94,7 @@ Public Class FrmTipoPartido
                 OptionSitio_2.Text = Mensajes(38)
                 OptionSitio_0.Checked = True
                 OptionSitio_0.Visible = False
-            Case 336
+            Case FORMATO_SERVICIO
                 Frame5.Visible = False
                 Frame6.Visible = False
                 Frame1.Visible = True
@@ -108,7 +108,7 @@ Public Class FrmTipoPartido
                 CmdCancelar.Text = Mensajes(8)
                 CmdAceptar.Visible = False
                 NOrden = 1
-            Case 342
+            Case FORMATO_GANADOR
                 Frame5.Visible = True
                 Frame6.Visible = False
                 Frame1.Visible = False
@@ -130,7 +130,7 @@ Public Class FrmTipoPartido
                         ' the value from CalcularGanador until the operator picks a team.
                         OptionSitio_0.Checked = True
                 End Select
-            Case 334
+            Case FORMATO_SUSPENSION
                 Frame5.Visible = False
                 Frame6.Visible = False
                 Frame1.Visible = True
@@ -140,7 +140,7 @@ Public Class FrmTipoPartido
                     ' The stored code is the position plus 1, so codes start at 1.
                     CbMaquinas.Items.Add(New ELista(Mensajes(150 + i), i + 1, ""))
                 Next i
-            Case 330
+            Case FORMATO_PISTA
                 Frame5.Visible = False
                 Frame1.Visible = True
                 Frame6.Visible = False
@@ -149,7 +149,7 @@ Public Class FrmTipoPartido
                 For i = 0 To 2
                     CbMaquinas.Items.Add(New ELista(Mensajes(165 + i), i + 1, ""))
                 Next i
-            Case 331
+            Case FORMATO_VIENTO
                 Frame5.Visible = False
                 Frame6.Visible = False
                 Frame1.Visible = True
@@ -159,7 +159,7 @@ Public Class FrmTipoPartido
                     CbMaquinas.Items.Add(New ELista(Mensajes(157 + i), i + 1, ""))
                 Next i
 
-            Case 332
+            Case FORMATO_TIEMPO
                 Frame5.Visible = False
                 Frame6.Visible = False
                 Frame1.Visible = True
@@ -169,7 +169,7 @@ Public Class FrmTipoPartido
                     CbMaquinas.Items.Add(New ELista(Mensajes(172 + i), i + 1, ""))
                 Next i
 
-            Case 333
+            Case FORMATO_TEMPERATURA
                 Frame5.Visible = False
                 Frame6.Visible = False
                 Frame1.Visible = True
@@ -179,7 +179,7 @@ Public Class FrmTipoPartido
                 For i = 0 To 50
                     CbMaquinas.Items.Add(New ELista(Trim(CStr(i)) + "º", i, ""))
                 Next i
-            Case 343
+            Case FORMATO_CAMBIO_ESTADO
                 Frame5.Visible = False
                 Frame6.Visible = False
                 Frame1.Visible = True
@@ -196,7 +196,7 @@ Public Class FrmTipoPartido
                 CmdAceptar.Text = Mensajes(9)
                 CmdAceptar.Visible = True
 
-            Case 345
+            Case FORMATO_XML_GENERADOS
                 Frame5.Visible = False
                 Frame1.Visible = False
                 Frame6.Visible = True
@@ -221,7 +221,7 @@ Public Class FrmTipoPartido
                     ChkPrFrases.Checked = False
                 End If
 
-            Case 346
+            Case FORMATO_NSETS
                 Frame5.Visible = False
                 Frame6.Visible = False
                 Frame1.Visible = True
@@ -236,7 +236,7 @@ Public Class FrmTipoPartido
                 CmdCancelar.Text = Mensajes(8)
                 CmdAceptar.Text = Mensajes(9)
                 CmdAceptar.Visible = True
-            Case 347
+            Case FORMATO_TANTOS_TIEBREAK
                 Frame5.Visible = False
                 Frame6.Visible = False
                 Frame1.Visible = True
@@ -261,7 +261,7 @@ Public Class FrmTipoPartido
 
     Private Sub CmdAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdAceptar.Click
         Select Case iFormatoProcedencia
-            Case 1001
+            Case FORMATO_IDIOMA_DOC
                 If Me.CbMaquinas.SelectedIndex > -1 Then
                     ' SelectedItem is an Object, so indicealfa and nombre are resolved at run
                     ' time.
@@ -279,7 +279,7 @@ Public Class FrmTipoPartido
                         MsgBox(Mensajes(41), MsgBoxStyle.Critical, Mensajes(14))
                         Exit Sub
                 End Select
-            Case 1007
+            Case FORMATO_TIPO_PARTIDO
                 Select Case FormatoPartido
                     Case 1
                     Case 2
@@ -294,15 +294,15 @@ Public Class FrmTipoPartido
                 End Select
                 ' This is reached only for format 1 or 2, because every other value exits above.
                 ActualizarTabla("DatosGenerales", "FormatoPartido", Trim(CStr(FormatoPartido)), "idDeporte > 0")
-            Case 1002
+            Case FORMATO_SITIO
                 Select Case TipoEnvio
                     Case 1, 2
                     Case Else
                         MsgBox(Mensajes(41), MsgBoxStyle.Critical, Mensajes(14))
                         Exit Sub
                 End Select
-            Case 336
-            Case 342
+            Case FORMATO_SERVICIO
+            Case FORMATO_GANADOR
                 If iGanador = 0 Then
                     'El partido no puede continuar sin un equipo vencedor
                     'Selecciona un equipo ganador
@@ -313,8 +313,8 @@ Public Class FrmTipoPartido
                     ' picks the team whose option was chosen.
                     ActualizarTabla("Equipos", "Clf", "1", "NIDEquipo=" + Trim(strEquipos(iGanador - 1).lCodEq))
                 End If
-            Case 334
-            Case 330
+            Case FORMATO_SUSPENSION
+            Case FORMATO_PISTA
                 If CbMaquinas.SelectedIndex < 0 Then
                     MsgBox(Mensajes(41), MsgBoxStyle.Critical, Mensajes(14))
                     Exit Sub
@@ -322,28 +322,28 @@ Public Class FrmTipoPartido
                     ' Trim turns the numeric code into the string that ActualizarTabla writes.
                     ActualizarTabla("DatosGenerales", "TPista", Trim(CbMaquinas.SelectedItem.indice), "idDeporte > 0")
                 End If
-            Case 331
+            Case FORMATO_VIENTO
                 If CbMaquinas.SelectedIndex < 0 Then
                     MsgBox(Mensajes(41), MsgBoxStyle.Critical, Mensajes(14))
                     Exit Sub
                 Else
                     ActualizarTabla("DatosGenerales", "TViento", Trim(CbMaquinas.SelectedItem.indice), "idDeporte > 0")
                 End If
-            Case 332
+            Case FORMATO_TIEMPO
                 If CbMaquinas.SelectedIndex < 0 Then
                     MsgBox(Mensajes(41), MsgBoxStyle.Critical, Mensajes(14))
                     Exit Sub
                 Else
                     ActualizarTabla("DatosGenerales", "TAtmosferico", Trim(CbMaquinas.SelectedItem.indice), "idDeporte > 0")
                 End If
-            Case 333
+            Case FORMATO_TEMPERATURA
                 If CbMaquinas.SelectedIndex < 0 Then
                     MsgBox(Mensajes(41), MsgBoxStyle.Critical, Mensajes(14))
                     Exit Sub
                 Else
                     ActualizarTabla("DatosGenerales", "Temperatura", Trim(CbMaquinas.SelectedItem.indice), "idDeporte > 0")
                 End If
-            Case 343
+            Case FORMATO_CAMBIO_ESTADO
                 If CbMaquinas.SelectedIndex > -1 Then
                     ActualizarTabla("DatosGenerales", "EstadoPartido", Trim(CbMaquinas.SelectedItem.indice), "idDeporte > 0")
                     EstadoPartido = CbMaquinas.SelectedItem.indice
@@ -352,7 +352,7 @@ Public Class FrmTipoPartido
                     MsgBox(Mensajes(41), MsgBoxStyle.Critical, Mensajes(14))
                     Exit Sub
                 End If
-            Case 345
+            Case FORMATO_XML_GENERADOS
                 ' The three flags are kept as 1 or 0 in memory; nothing is written to a table
                 ' here.
                 If ChkGarbetoFormat.Checked Then
@@ -370,7 +370,7 @@ Public Class FrmTipoPartido
                 Else
                     PredefinedPhrases = 0
                 End If
-            Case 346
+            Case FORMATO_NSETS
                 If CbMaquinas.SelectedIndex > -1 Then
                     ActualizarTabla("DatosGenerales", "NumSets", Trim(CbMaquinas.SelectedItem.indice), "idDeporte > 0")
                     NumeroSets = CbMaquinas.SelectedItem.indice
@@ -378,7 +378,7 @@ Public Class FrmTipoPartido
                     MsgBox(Mensajes(41), MsgBoxStyle.Critical, Mensajes(14))
                     Exit Sub
                 End If
-            Case 347
+            Case FORMATO_TANTOS_TIEBREAK
                 If CbMaquinas.SelectedIndex > -1 Then
                     ' The tiebreak point count is kept in memory only and is not written to
                     ' DatosGenerales.
@@ -401,11 +401,11 @@ Public Class FrmTipoPartido
         Select Case iFormatoProcedencia
             Case 1003
                 TipoNarracion = 2
-            Case 1007
+            Case FORMATO_TIPO_PARTIDO
                 FormatoPartido = 1
-            Case 1002
+            Case FORMATO_SITIO
                 TipoEnvio = 1
-            Case 342
+            Case FORMATO_GANADOR
                 iGanador = 1
         End Select
     End Sub
@@ -414,11 +414,11 @@ Public Class FrmTipoPartido
         Select Case iFormatoProcedencia
             Case 1003
                 TipoNarracion = 1
-            Case 1007
+            Case FORMATO_TIPO_PARTIDO
                 FormatoPartido = 2
-            Case 1002
+            Case FORMATO_SITIO
                 TipoEnvio = 2
-            Case 342
+            Case FORMATO_GANADOR
                 iGanador = 2
         End Select
 
@@ -428,9 +428,9 @@ Public Class FrmTipoPartido
         Select Case iFormatoProcedencia
             Case 1003
                 TipoNarracion = 0
-            Case 1007
+            Case FORMATO_TIPO_PARTIDO
                 FormatoPartido = 0
-            Case 1002
+            Case FORMATO_SITIO
                 TipoEnvio = 0
         End Select
     End Sub
@@ -456,7 +456,7 @@ Public Class FrmTipoPartido
     End Sub
 
     Private Sub CbMaquinas_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CbMaquinas.SelectedIndexChanged
-        If iFormatoProcedencia = 336 Then
+        If iFormatoProcedencia = FORMATO_SERVICIO Then
             If Me.CbMaquinas.SelectedIndex > -1 Then
                 ActualizarJugador("OrdenServicio", CbMaquinas.SelectedItem.indice, NOrden)
                 If TipoPartido = 1 Then
@@ -494,7 +494,7 @@ Public Class FrmTipoPartido
 
     Private Sub CmdCancelar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdCancelar.Click
         Select Case iFormatoProcedencia
-            Case 336
+            Case FORMATO_SERVICIO
                 ' With Aceptar hidden and no control box, this check is the only way to close the
                 ' dialog in serving-order mode.
                 If CheckIfServiciosBienDefinidos() = False Then

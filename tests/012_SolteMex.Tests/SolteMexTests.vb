@@ -22,7 +22,7 @@ Public Class SolteMexTests
 
     ''' <summary>Contesta cada FrmTipoPartido del partido: individual, la primera opción de cada lista, Aceptar.</summary>
     Private Shared Sub Contestar(f As FrmTipoPartido)
-        If Globales.iFormatoProcedencia = 1007 Then f.OptionSitio_1.Checked = True
+        If Globales.iFormatoProcedencia = Globales.FORMATO_TIPO_PARTIDO Then f.OptionSitio_1.Checked = True
         If f.CbMaquinas.Items.Count > 0 Then f.CbMaquinas.SelectedIndex = 0
         If f.CmdAceptar.Visible Then f.CmdAceptar.PerformClick() Else f.Close()
     End Sub
@@ -202,7 +202,7 @@ Public Class SolteMexTests
         ' en Envios_* y el carrusel actualiza Calendario.
         Dim envios = CLng(Valor("SELECT COUNT(*) FROM Envios_Resultados WHERE idCliente = 1000 AND Servicio LIKE '%""idC""=""12801""%'"))
         Sql("UPDATE Calendario SET idEstado = 0, ResL1 = 0, ResV1 = 0 WHERE idCompe = 12801 AND idCal = 1")
-        Globales.iFormatoProcedencia = 1004
+        Globales.iFormatoProcedencia = Globales.FORMATO_DIR_ONLINE
         msgs = Guion(Sub() Call New FrmSelDir().ShowDialog(),
                      Paso(Of FrmSelDir)(Sub(f)
                                             Marcar(f.CbMaquinas0, "REMOTO012")
@@ -284,7 +284,7 @@ Public Class SolteMexTests
             Globales.strEquipos(0).Nombre = "Nadal#López" : Globales.strEquipos(0).lCodEq = 1
             Globales.strEquipos(1).Nombre = "Federer#Wawrinka" : Globales.strEquipos(1).lCodEq = 2
             FuncionesBasesDatos.IncluirDatos()
-            Globales.iFormatoProcedencia = 336
+            Globales.iFormatoProcedencia = Globales.FORMATO_SERVICIO
             Dim msgs = Guion(Sub() Call New FrmTipoPartido().ShowDialog(),
                              Paso(Of FrmTipoPartido)(Sub(f)
                                                          For Each n In {"Nadal", "Nadal", "López", "Federer", "Wawrinka"}
