@@ -297,7 +297,7 @@ Partial Module Mdl_Funciones
             Rs.Fields("Dor").Value = codDem
 
             'Propieades propias del gol
-            Rs.Fields("CodLV").Value = CInt(iCodLV)
+            Rs.Fields("CodLV").Value = iCodLV
             Rs.Fields("CodEq").Value = strEquipos(iCodLV - 1).nidGs
 
             nidElvitra = Trim(XmlJug(iOrd).SelectSingleNode("@Type").Value)
@@ -519,7 +519,7 @@ Partial Module Mdl_Funciones
             codName = ""
             Rs.Fields("GsSubOn").Value = GetNIDGs(bdTmp, iCont, codDem, codName)
 
-            Rs.Fields("CodLV").Value = CInt(iCodLV)
+            Rs.Fields("CodLV").Value = iCodLV
             '20120613
             Rs.Fields("CodEq").Value = strEquipos(iCodLV - 1).nidGs
         Else

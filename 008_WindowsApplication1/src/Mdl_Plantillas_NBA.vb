@@ -714,7 +714,7 @@ Module Mdl_Plantillas_NBA
         Dim CurrentDateTime As DateTime = New DateTime(1970, 1, 1, 0, 0, 0)
 
         ' Integer division drops the fraction, e.g. 1700000000999 ms → "1700000000".
-        SecondsFrom1970 = Trim((CDate(DateTime.UtcNow) - CDate(CurrentDateTime)).TotalMilliseconds \ 1000)
+        SecondsFrom1970 = Trim((DateTime.UtcNow - CurrentDateTime).TotalMilliseconds \ 1000)
 
     End Function
 
