@@ -412,7 +412,7 @@ Friend Class FrmCampoBaloncesto
 							' stored and the dialog just closes.
 							Select Case sJugada.C1
 								Case 2
-									If CheckSiDentro675(sJugada.Dir_Renamed, bX, bY) = 1 Then
+									If CheckSiDentro675(sJugada.Direccion, bX, bY) = 1 Then
 										sJugada.CX = CoorX
 										sJugada.CY = CoorY
 									Else
@@ -422,7 +422,7 @@ Friend Class FrmCampoBaloncesto
 								Case 3
 									Select Case sJugada.C2
 										Case 3
-											If sJugada.Dir_Renamed = 1 Then
+											If sJugada.Direccion = 1 Then
 												' With Dir = 1, only the left half is accepted. x =
 												' 336 itself passes on both sides.
 												If bX > 336 Then
@@ -442,12 +442,12 @@ Friend Class FrmCampoBaloncesto
 												End If
 											End If
 										Case Else
-											If sJugada.Dir_Renamed = 1 Then
+											If sJugada.Direccion = 1 Then
 												If bX < 336 Then
 													MsgBox(Mensajes(184), MsgBoxStyle.Critical, Mensajes(17))
                                                     Exit Sub
                                                 Else
-													If CheckSiDentro675(sJugada.Dir_Renamed, bX, bY) = 0 Then
+													If CheckSiDentro675(sJugada.Direccion, bX, bY) = 0 Then
 														sJugada.CX = CoorX
 														sJugada.CY = CoorY
 													Else
@@ -460,7 +460,7 @@ Friend Class FrmCampoBaloncesto
                                                     MsgBox(Mensajes(184), MsgBoxStyle.Critical, Mensajes(17))
                                                     Exit Sub
                                                 Else
-                                                    If CheckSiDentro675(sJugada.Dir_Renamed, bX, bY) = 0 Then
+                                                    If CheckSiDentro675(sJugada.Direccion, bX, bY) = 0 Then
                                                         sJugada.CX = CoorX
                                                         sJugada.CY = CoorY
                                                     Else
@@ -533,12 +533,12 @@ Friend Class FrmCampoBaloncesto
 								Case Else
 									' Returns -1 for a click inside the goal area. That click is
 									' rejected, and the dialog stays open for another try.
-									sJugada.Zona = ZonaBalonmano(sJugada.Dir_Renamed, eventArgs.X, eventArgs.Y)
+									sJugada.Zona = ZonaBalonmano(sJugada.Direccion, eventArgs.X, eventArgs.Y)
 									If sJugada.Zona = -1 Then
 										MsgBox(Mensajes(183), MsgBoxStyle.Critical, Mensajes(14))
 									Else
 										sJugada.C3 = sJugada.Zona
-										Call RellenarCoordenadasBalonmano(sJugada.Dir_Renamed, eventArgs.X, eventArgs.Y)
+										Call RellenarCoordenadasBalonmano(sJugada.Direccion, eventArgs.X, eventArgs.Y)
 										Me.Close()
 									End If
 							End Select

@@ -198,7 +198,7 @@ Public Class FrmDatos2
                         Frame1(0).Visible = True
                         Frame1(0).Text = Mensajes(205) '"Seleccione Jugador que provoca la falta"
                         VisualizarJugadores(LstJugadores(0), Index, 10)
-                        sJugada.Dir_Renamed = sEquipos(sJugada.iEqSel - 1).Direccion
+                        sJugada.Direccion = sEquipos(sJugada.iEqSel - 1).Direccion
                         ' A nonzero lNidJugadorPendiente preselects that player; zero means none.
                         ' It is set by the list 1 handler for format 203 and cleared by
                         ' ResetFrames levels 2, 4 and 6. Setting SelectedIndex raises
@@ -219,7 +219,7 @@ Public Class FrmDatos2
                         Frame1(0).Visible = True
                         Frame1(0).Text = Mensajes(205)
                         VisualizarJugadores(LstJugadores(0), Index, 10)
-                        sJugada.Dir_Renamed = sEquipos(sJugada.iEqSel - 1).Direccion
+                        sJugada.Direccion = sEquipos(sJugada.iEqSel - 1).Direccion
                         ' Same pending-player preselection as for format 207.
                         If lNidJugadorPendiente Then
                             For I = 0 To LstJugadores(0).Items.Count - 1
@@ -236,7 +236,7 @@ Public Class FrmDatos2
                         Frame1(0).Visible = True
                         Frame1(0).Text = Mensajes(205)
                         VisualizarJugadores(LstJugadores(0), Index, 10)
-                        sJugada.Dir_Renamed = sEquipos(sJugada.iEqSel - 1).Direccion
+                        sJugada.Direccion = sEquipos(sJugada.iEqSel - 1).Direccion
                         If lNidJugadorPendiente Then
                             For I = 0 To LstJugadores(0).Items.Count - 1
                                 If lNidJugadorPendiente = LstJugadores(0).Items.Item(I).indice Then
@@ -254,7 +254,7 @@ Public Class FrmDatos2
                         Frame1(0).Visible = True
                         Frame1(0).Text = Mensajes(205)
                         VisualizarJugadores(LstJugadores(0), Index, 10)
-                        sJugada.Dir_Renamed = sEquipos(sJugada.iEqSel - 1).Direccion
+                        sJugada.Direccion = sEquipos(sJugada.iEqSel - 1).Direccion
                         If lNidJugadorPendiente Then
                             For I = 0 To LstJugadores(0).Items.Count - 1
                                 If lNidJugadorPendiente = LstJugadores(0).Items.Item(I).indice Then
@@ -270,7 +270,7 @@ Public Class FrmDatos2
                         Frame1(0).Visible = True
                         Frame1(0).Text = Mensajes(205)
                         VisualizarJugadores(LstJugadores(0), Index, 10)
-                        sJugada.Dir_Renamed = sEquipos(sJugada.iEqSel - 1).Direccion
+                        sJugada.Direccion = sEquipos(sJugada.iEqSel - 1).Direccion
                         If lNidJugadorPendiente Then
                             For I = 0 To LstJugadores(0).Items.Count - 1
                                 If lNidJugadorPendiente = LstJugadores(0).Items.Item(I).indice Then
@@ -286,7 +286,7 @@ Public Class FrmDatos2
                         Frame1(0).Visible = True
                         Frame1(0).Text = Mensajes(205) 'Selecione jugador que tira la falta
                         VisualizarJugadores(LstJugadores(0), Index, 10)
-                        sJugada.Dir_Renamed = sEquipos(sJugada.iEqSel - 1).Direccion
+                        sJugada.Direccion = sEquipos(sJugada.iEqSel - 1).Direccion
                         If lNidJugadorPendiente Then
                             For I = 0 To LstJugadores(0).Items.Count - 1
                                 If lNidJugadorPendiente = LstJugadores(0).Items.Item(I).indice Then
@@ -302,7 +302,7 @@ Public Class FrmDatos2
                         Frame1(0).Visible = True
                         Frame1(0).Text = Mensajes(205)
                         VisualizarJugadores(LstJugadores(0), Index, 10)
-                        sJugada.Dir_Renamed = sEquipos(sJugada.iEqSel - 1).Direccion
+                        sJugada.Direccion = sEquipos(sJugada.iEqSel - 1).Direccion
                         If lNidJugadorPendiente Then
                             For I = 0 To LstJugadores(0).Items.Count - 1
                                 If lNidJugadorPendiente = LstJugadores(0).Items.Item(I).indice Then
@@ -1095,7 +1095,7 @@ Public Class FrmDatos2
         ' Index 0 comes only from the third team button in format 3008 (Tag "0"). The guard avoids
         ' reading sEquipos(-1).
         If Index Then
-            sJugada.Dir_Renamed = sEquipos(Index - 1).Direccion
+            sJugada.Direccion = sEquipos(Index - 1).Direccion
         Else
             'N/A
         End If
@@ -1299,7 +1299,7 @@ Public Class FrmDatos2
                             sJugada.CodEqA2 = sJugada2.CodEqA2
                             sJugada.CX = sJugada2.CX
                             sJugada.CY = sJugada2.CY
-                            sJugada.Dir_Renamed = sJugada2.Dir_Renamed
+                            sJugada.Direccion = sJugada2.Direccion
                             sJugada.Eq = sJugada2.Eq
                             sJugada.EqA1 = sJugada2.EqA1
                             sJugada.EqA2 = sJugada2.EqA2
@@ -1359,7 +1359,7 @@ Public Class FrmDatos2
                                     sJugada2.CodEqA2 = sJugada.CodEqA2
                                     sJugada2.CX = sJugada.CX
                                     sJugada2.CY = sJugada.CY
-                                    sJugada2.Dir_Renamed = sJugada.Dir_Renamed
+                                    sJugada2.Direccion = sJugada.Direccion
                                     sJugada2.Eq = sJugada.Eq
                                     sJugada2.EqA1 = sJugada.EqA1
                                     sJugada2.EqA2 = sJugada.EqA2

@@ -92,7 +92,7 @@ Partial Friend Class FrmMainFlow
         sJugada.Hch = 1
         FDatos = New FrmDatos2
         ' iEquipoActivo is 1-based and sEquipos is 0-based, so team 2 reads sEquipos(1).
-        sJugada.Dir_Renamed = sEquipos(iEquipoActivo - 1).Direccion
+        sJugada.Direccion = sEquipos(iEquipoActivo - 1).Direccion
 
         FDatos.ShowDialog()
         FDatos = Nothing
@@ -113,7 +113,7 @@ Partial Friend Class FrmMainFlow
         iFormatoProcedencia = 3002
 
         sJugada.Hch = 2
-        sJugada.Dir_Renamed = sEquipos(iEquipoActivo - 1).Direccion
+        sJugada.Direccion = sEquipos(iEquipoActivo - 1).Direccion
         FDatos = New FrmDatos2
 
         FDatos.ShowDialog()
@@ -171,11 +171,11 @@ Partial Friend Class FrmMainFlow
         ResetAccion()
         iFormatoProcedencia = 3005
         ' Balonmano5, Balonmano10 and Balonmano12 set the same format 3005, Hch 11, C1, C2 and
-        ' Dir_Renamed values, so all three open the dialog in the same state.
+        ' Direccion values, so all three open the dialog in the same state.
         sJugada.Hch = 11 'Cambio 08/02/2013
         sJugada.C1 = 0
         sJugada.C2 = 0
-        sJugada.Dir_Renamed = -1
+        sJugada.Direccion = -1
 
         FDatos = New FrmDatos2
         FDatos.ShowDialog()
@@ -274,7 +274,7 @@ Partial Friend Class FrmMainFlow
         sJugada.Hch = 11
         sJugada.C1 = 0
         sJugada.C2 = 0
-        sJugada.Dir_Renamed = -1
+        sJugada.Direccion = -1
 
         FDatos = New FrmDatos2
         FDatos.ShowDialog()
@@ -294,7 +294,7 @@ Partial Friend Class FrmMainFlow
         sJugada.Hch = 14
         sJugada.C1 = 0
         sJugada.C2 = 0
-        sJugada.Dir_Renamed = -1
+        sJugada.Direccion = -1
 
         FDatos = New FrmDatos2
         FDatos.ShowDialog()
@@ -312,7 +312,7 @@ Partial Friend Class FrmMainFlow
         sJugada.Hch = 11
         sJugada.C1 = 0
         sJugada.C2 = 0
-        sJugada.Dir_Renamed = -1
+        sJugada.Direccion = -1
 
         FDatos = New FrmDatos2
         FDatos.ShowDialog()

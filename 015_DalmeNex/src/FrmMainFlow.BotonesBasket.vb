@@ -367,7 +367,7 @@ Partial Friend Class FrmMainFlow
                 iFormatoProcedencia = 205
                 ' iEquipoActivo is 1-based (1 or 2). A value of 0 would index sEquipos(-1) and
                 ' throw.
-                sJugada.Dir_Renamed = sEquipos(iEquipoActivo - 1).Direccion
+                sJugada.Direccion = sEquipos(iEquipoActivo - 1).Direccion
                 sJugada.Hch = 2
                 sJugada.C1 = 2
                 FrmDatosTmp = New FrmDatos2
@@ -461,7 +461,7 @@ Partial Friend Class FrmMainFlow
             Case 9 ' TL
                 iFormatoProcedencia = 201
                 If JuegoParado = False Then ManejarReloj(1)
-                sJugada.Dir_Renamed = sEquipos(iEquipoActivo - 1).Direccion
+                sJugada.Direccion = sEquipos(iEquipoActivo - 1).Direccion
                 sJugada.Hch = 1
                 sJugada.C1 = 2
                 Dim DatosForm As FrmDatos2
@@ -480,7 +480,7 @@ Partial Friend Class FrmMainFlow
                 iFormatoProcedencia = 205
                 sJugada.Hch = 2
                 sJugada.C1 = 3
-                sJugada.Dir_Renamed = sEquipos(iEquipoActivo - 1).Direccion
+                sJugada.Direccion = sEquipos(iEquipoActivo - 1).Direccion
                 Dim DatosForm As FrmDatos2
                 DatosForm = New FrmDatos2
                 DatosForm.ShowDialog()
@@ -489,7 +489,7 @@ Partial Friend Class FrmMainFlow
                 iFormatoProcedencia = 201
                 sJugada.Hch = 1
                 sJugada.C1 = 3
-                sJugada.Dir_Renamed = sEquipos(iEquipoActivo - 1).Direccion
+                sJugada.Direccion = sEquipos(iEquipoActivo - 1).Direccion
                 Dim DatosForm As FrmDatos2
                 DatosForm = New FrmDatos2
                 DatosForm.ShowDialog()
@@ -499,7 +499,7 @@ Partial Friend Class FrmMainFlow
                 ManejarReloj(1)
                 sJugada.Hch = 2
                 sJugada.C1 = 1
-                sJugada.Dir_Renamed = sEquipos(iEquipoActivo - 1).Direccion
+                sJugada.Direccion = sEquipos(iEquipoActivo - 1).Direccion
                 Dim DatosForm As FrmDatos2
                 DatosForm = New FrmDatos2
                 DatosForm.ShowDialog()
@@ -509,7 +509,7 @@ Partial Friend Class FrmMainFlow
                 ManejarReloj(1)
                 sJugada.Hch = 1
                 sJugada.C1 = 1
-                sJugada.Dir_Renamed = sEquipos(iEquipoActivo - 1).Direccion
+                sJugada.Direccion = sEquipos(iEquipoActivo - 1).Direccion
                 Dim DatosForm As FrmDatos2
                 DatosForm = New FrmDatos2
                 DatosForm.ShowDialog()
@@ -520,7 +520,7 @@ Partial Friend Class FrmMainFlow
                 sJugada.C1 = 0
                 sJugada.C2 = 0
                 ' Fouls carry no team direction, so -1 is stored instead of an sEquipos direction.
-                sJugada.Dir_Renamed = -1
+                sJugada.Direccion = -1
                 Dim DatosForm As FrmDatos2
                 DatosForm = New FrmDatos2
                 DatosForm.ShowDialog()

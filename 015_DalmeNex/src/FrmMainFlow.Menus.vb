@@ -412,53 +412,53 @@ Partial Friend Class FrmMainFlow
         Select Case iFunc
             Case 1 : iFormatoProcedencia = 205 : sJugada.Hch = PASE : sJugada.C1 = PRECISO : sJugada.C2 = PASADOR : sJugada.C3 = CORTO : sJugada.C4 = PRECISO
                 ' iEquipoActivo is taken as 1-based here, so team 1 reads sEquipos(0).
-                sJugada.Dir_Renamed = sEquipos(iEquipoActivo - 1).Direccion
+                sJugada.Direccion = sEquipos(iEquipoActivo - 1).Direccion
             Case 2 : iFormatoProcedencia = 205 : sJugada.Hch = PASE : sJugada.C1 = PRECISO : sJugada.C2 = PASADOR : sJugada.C3 = CORTO : sJugada.C4 = NOPRECISO
-                sJugada.Dir_Renamed = sEquipos(iEquipoActivo - 1).Direccion
+                sJugada.Direccion = sEquipos(iEquipoActivo - 1).Direccion
             Case 3 : iFormatoProcedencia = 205 : sJugada.Hch = PASE : sJugada.C1 = PRECISO : sJugada.C2 = PRECISO : sJugada.C3 = CORTO : sJugada.C4 = PRECISO
-                sJugada.Dir_Renamed = sEquipos(iEquipoActivo - 1).Direccion
+                sJugada.Direccion = sEquipos(iEquipoActivo - 1).Direccion
             Case 4 : iFormatoProcedencia = 205 : sJugada.Hch = PASE : sJugada.C1 = PRECISO : sJugada.C2 = PRECISO : sJugada.C3 = CORTO : sJugada.C4 = NOPRECISO
-                sJugada.Dir_Renamed = sEquipos(iEquipoActivo - 1).Direccion
+                sJugada.Direccion = sEquipos(iEquipoActivo - 1).Direccion
             Case 5 : iFormatoProcedencia = 205 : sJugada.Hch = PASE : sJugada.C1 = IMPRECISO : sJugada.C2 = PASADOR : sJugada.C3 = CORTO : sJugada.C4 = PRECISO
-                sJugada.Dir_Renamed = sEquipos(iEquipoActivo - 1).Direccion
+                sJugada.Direccion = sEquipos(iEquipoActivo - 1).Direccion
             Case 6 : iFormatoProcedencia = 205 : sJugada.Hch = PASE : sJugada.C1 = IMPRECISO : sJugada.C2 = PASADOR : sJugada.C3 = CORTO : sJugada.C4 = NOPRECISO
-                sJugada.Dir_Renamed = sEquipos(iEquipoActivo - 1).Direccion
+                sJugada.Direccion = sEquipos(iEquipoActivo - 1).Direccion
             Case 7 : iFormatoProcedencia = 201 : sJugada.Hch = INTENTO : sJugada.C1 = PRECISO : sJugada.C2 = FUERA : sJugada.C3 = PARADO : sJugada.C4 = PRECISO
-                sJugada.Dir_Renamed = sEquipos(iEquipoActivo - 1).Direccion
+                sJugada.Direccion = sEquipos(iEquipoActivo - 1).Direccion
             Case 8 : iFormatoProcedencia = 201 : sJugada.Hch = INTENTO : sJugada.C1 = PRECISO : sJugada.C2 = FUERA : sJugada.C3 = PARADO : sJugada.C4 = IMPRECISO
-                sJugada.Dir_Renamed = sEquipos(iEquipoActivo - 1).Direccion
+                sJugada.Direccion = sEquipos(iEquipoActivo - 1).Direccion
             Case 9 : iFormatoProcedencia = 201 : sJugada.Hch = INTENTO : sJugada.C1 = PRECISO : sJugada.C2 = PRECISO : sJugada.C3 = PRECISO : sJugada.C4 = PRECISO
-                sJugada.Dir_Renamed = sEquipos(iEquipoActivo - 1).Direccion
+                sJugada.Direccion = sEquipos(iEquipoActivo - 1).Direccion
             Case 10 : iFormatoProcedencia = 201 : sJugada.Hch = INTENTO : sJugada.C1 = PRECISO : sJugada.C2 = POSTE : sJugada.C3 = PARADO : sJugada.C4 = PARADO
-                sJugada.Dir_Renamed = sEquipos(iEquipoActivo - 1).Direccion
+                sJugada.Direccion = sEquipos(iEquipoActivo - 1).Direccion
             Case 11 : iFormatoProcedencia = 201 : sJugada.Hch = INTENTO : sJugada.C1 = IMPRECISO : sJugada.C2 = PARADO : sJugada.C3 = PARADO : sJugada.C4 = IMPRECISO
-                sJugada.Dir_Renamed = sEquipos(iEquipoActivo - 1).Direccion
+                sJugada.Direccion = sEquipos(iEquipoActivo - 1).Direccion
             Case 12 : iFormatoProcedencia = 201 : sJugada.Hch = INTENTO : sJugada.C1 = IMPRECISO : sJugada.C2 = PARADO : sJugada.C3 = PRECISO : sJugada.C4 = IMPRECISO
-                sJugada.Dir_Renamed = sEquipos(iEquipoActivo - 1).Direccion
+                sJugada.Direccion = sEquipos(iEquipoActivo - 1).Direccion
             Case 21 : iFormatoProcedencia = 205 : sJugada.Hch = PASE : sJugada.C1 = PRECISO : sJugada.C2 = PASADOR : sJugada.C3 = FALLO : sJugada.C4 = NADA
-                sJugada.Dir_Renamed = sEquipos(iEquipoActivo - 1).Direccion
+                sJugada.Direccion = sEquipos(iEquipoActivo - 1).Direccion
             Case 22 : iFormatoProcedencia = 205 : sJugada.Hch = PASE : sJugada.C1 = IMPRECISO : sJugada.C2 = PASADOR : sJugada.C3 = FALLO : sJugada.C4 = NADA
-                sJugada.Dir_Renamed = sEquipos(iEquipoActivo - 1).Direccion
+                sJugada.Direccion = sEquipos(iEquipoActivo - 1).Direccion
             Case 23 : iFormatoProcedencia = 203 : sJugada.Hch = FALTA : sJugada.C1 = INI : sJugada.C2 = NADA : sJugada.C3 = NADA : sJugada.C4 = NADA
-                sJugada.Dir_Renamed = sEquipos(iEquipoActivo - 1).Direccion
+                sJugada.Direccion = sEquipos(iEquipoActivo - 1).Direccion
             Case 24 : iFormatoProcedencia = 205 : sJugada.Hch = PASE : sJugada.C1 = NOPASADOR : sJugada.C2 = PRECISO : sJugada.C3 = PRECISO : sJugada.C4 = PRECISO
-                sJugada.Dir_Renamed = sEquipos(iEquipoActivo - 1).Direccion
+                sJugada.Direccion = sEquipos(iEquipoActivo - 1).Direccion
             Case 25 : iFormatoProcedencia = 208 : sJugada.Hch = BALON : sJugada.C1 = FALTASACADALINEA : sJugada.C2 = NADA : sJugada.C3 = NADA : sJugada.C4 = NADA
-                sJugada.Dir_Renamed = sEquipos(iEquipoActivo - 1).Direccion
+                sJugada.Direccion = sEquipos(iEquipoActivo - 1).Direccion
             Case 26 : iFormatoProcedencia = 208 : sJugada.Hch = BALON : sJugada.C1 = OTROSALIDA : sJugada.C2 = NADA : sJugada.C3 = NADA : sJugada.C4 = NADA
-                sJugada.Dir_Renamed = sEquipos(iEquipoActivo - 1).Direccion
+                sJugada.Direccion = sEquipos(iEquipoActivo - 1).Direccion
             Case 27 : iFormatoProcedencia = 203 : sJugada.Hch = FALTA : sJugada.C1 = ATRAPADO : sJugada.C2 = NADA : sJugada.C3 = NADA : sJugada.C4 = NADA
-                sJugada.Dir_Renamed = sEquipos(iEquipoActivo - 1).Direccion
+                sJugada.Direccion = sEquipos(iEquipoActivo - 1).Direccion
             Case 28 : iFormatoProcedencia = 202 : sJugada.Hch = GOLCONTRA : sJugada.C1 = NADA : sJugada.C2 = NADA : sJugada.C3 = NADA : sJugada.C4 = NADA
-                sJugada.Dir_Renamed = sEquipos(iEquipoActivo - 1).Direccion
+                sJugada.Direccion = sEquipos(iEquipoActivo - 1).Direccion
             Case 29 : iFormatoProcedencia = 7 : sJugada.Hch = SUSTITUCION : sJugada.C1 = NADA : sJugada.C2 = NADA : sJugada.C3 = NADA : sJugada.C4 = NADA
-                sJugada.Dir_Renamed = sEquipos(iEquipoActivo - 1).Direccion
+                sJugada.Direccion = sEquipos(iEquipoActivo - 1).Direccion
             Case 30 : iFormatoProcedencia = F_MNCAMBIOARBITRO : sJugada.Hch = ARBITRO : sJugada.C1 = NADA : sJugada.C2 = NADA : sJugada.C3 = NADA : sJugada.C4 = NADA
-                sJugada.Dir_Renamed = sEquipos(iEquipoActivo - 1).Direccion
+                sJugada.Direccion = sEquipos(iEquipoActivo - 1).Direccion
             Case 31 : iFormatoProcedencia = 201 : sJugada.Hch = INTENTO : sJugada.C1 = 1 : sJugada.C2 = PRECISO : sJugada.C3 = NADA : sJugada.C4 = NADA
-                sJugada.Dir_Renamed = sEquipos(iEquipoActivo - 1).Direccion
+                sJugada.Direccion = sEquipos(iEquipoActivo - 1).Direccion
             Case 32 : iFormatoProcedencia = 205 : sJugada.Hch = PASE : sJugada.C1 = NOPASADOR : sJugada.C2 = PRECISO : sJugada.C3 = CORTO : sJugada.C4 = NOPRECISO
-                sJugada.Dir_Renamed = sEquipos(iEquipoActivo - 1).Direccion
+                sJugada.Direccion = sEquipos(iEquipoActivo - 1).Direccion
         End Select
     End Sub
 End Class

@@ -957,8 +957,8 @@ Module Mdl_Baloncesto
             wRow.Item("Hch") = 1
 
         Else
-            wRow.Item("CX") = CXY(sJugada.CX, sJugada.Dir_Renamed, 0)
-            wRow.Item("CY") = CXY(sJugada.CY, sJugada.Dir_Renamed, 1)
+            wRow.Item("CX") = CXY(sJugada.CX, sJugada.Direccion, 0)
+            wRow.Item("CY") = CXY(sJugada.CY, sJugada.Direccion, 1)
             wRow.Item("Hch") = sJugada.Hch
 
         End If
@@ -1116,9 +1116,9 @@ Module Mdl_Baloncesto
 
         ' A direction of -1 means no position, so both coordinates are stored as -1 and CXY is not
         ' called.
-        If sJugada.Dir_Renamed <> -1 Then
-            wRow.Item("CX") = CXY(sJugada.CX, sJugada.Dir_Renamed, 0)
-            wRow.Item("CY") = CXY(sJugada.CY, sJugada.Dir_Renamed, 1)
+        If sJugada.Direccion <> -1 Then
+            wRow.Item("CX") = CXY(sJugada.CX, sJugada.Direccion, 0)
+            wRow.Item("CY") = CXY(sJugada.CY, sJugada.Direccion, 1)
         Else
             wRow.Item("CX") = -1
             wRow.Item("CY") = -1
@@ -1259,7 +1259,7 @@ Module Mdl_Baloncesto
         sJugada.Eq = ""
         sJugada.EqA1 = ""
         sJugada.EqA2 = ""
-        sJugada.Dir_Renamed = -1
+        sJugada.Direccion = -1
         sJugada.bNoPelicula = False
         sJugada.Comentario = ""
         sJugada.Zona = 0
@@ -2163,7 +2163,7 @@ Module Mdl_Baloncesto
         wRow.Item("C4") = sJugada.C4
         wRow.Item("C5") = sJugada.C5
 
-        If sJugada.Dir_Renamed <> -1 Then
+        If sJugada.Direccion <> -1 Then
             wRow.Item("CX") = sJugada.CX
             wRow.Item("CY") = sJugada.CY
             wRow.Item("NCX") = sJugada.CX
