@@ -544,8 +544,8 @@ Module Mdl_Comunes
 
     End Sub
     Public Sub CopiarFicherosTextos()
-        Dim nballa As String
-        Dim nba06 As String
+        Dim sFicOrigen As String
+        Dim sFicDestino As String
 
         Dim ssb As String
         Dim ssa As String
@@ -556,24 +556,24 @@ Module Mdl_Comunes
         UnidadServidor = Sacar_Unidad_Servidor_MySql()
 
         ' COPIA DE LAS FRASES INGLES
-        nballa = UnidadServidor & "\drasara\Config\GS_IDM_00024_00000.Xml"
+        sFicOrigen = UnidadServidor & "\drasara\Config\GS_IDM_00024_00000.Xml"
         ' Dates are built as zero-padded yyyyMMdd strings, so comparing the strings orders them by
         ' day. A newer server file from the same day is not copied.
-        dt = String.Format("{0:0000}", My.Computer.FileSystem.GetFileInfo(nballa).LastWriteTime.Year) + _
-             String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(nballa).LastWriteTime.Month) + _
-             String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(nballa).LastWriteTime.Day)
+        dt = String.Format("{0:0000}", My.Computer.FileSystem.GetFileInfo(sFicOrigen).LastWriteTime.Year) + _
+             String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(sFicOrigen).LastWriteTime.Month) + _
+             String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(sFicOrigen).LastWriteTime.Day)
 
-        nba06 = DiscoBase + "\drasara\Config\GS_IDM_00024_00000.Xml"
-        dt1 = String.Format("{0:0000}", My.Computer.FileSystem.GetFileInfo(nba06).LastWriteTime.Year) + _
-             String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(nba06).LastWriteTime.Month) + _
-             String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(nba06).LastWriteTime.Day)
+        sFicDestino = DiscoBase + "\drasara\Config\GS_IDM_00024_00000.Xml"
+        dt1 = String.Format("{0:0000}", My.Computer.FileSystem.GetFileInfo(sFicDestino).LastWriteTime.Year) + _
+             String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(sFicDestino).LastWriteTime.Month) + _
+             String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(sFicDestino).LastWriteTime.Day)
 
         ' The copy happens only when a local file already exists, the two paths differ as text,
         ' and the server file's day is later. A missing local file is never created here.
-        If My.Computer.FileSystem.FileExists(nba06) And UCase(nba06) <> UCase(nballa) And dt > dt1 Then
+        If My.Computer.FileSystem.FileExists(sFicDestino) And UCase(sFicDestino) <> UCase(sFicOrigen) And dt > dt1 Then
 
             Try
-                My.Computer.FileSystem.CopyFile(nballa, nba06, True)
+                My.Computer.FileSystem.CopyFile(sFicOrigen, sFicDestino, True)
             Catch ex As Exception
                 ' digo que o me da la gana
             End Try
@@ -581,20 +581,20 @@ Module Mdl_Comunes
         End If
 
         ' COPIA DE LAS FRASES INGLES
-        nballa = UnidadServidor & "\drasara\Config\GS_IDM_00024_00009.Xml"
-        dt = String.Format("{0:0000}", My.Computer.FileSystem.GetFileInfo(nballa).LastWriteTime.Year) + _
-             String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(nballa).LastWriteTime.Month) + _
-             String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(nballa).LastWriteTime.Day)
+        sFicOrigen = UnidadServidor & "\drasara\Config\GS_IDM_00024_00009.Xml"
+        dt = String.Format("{0:0000}", My.Computer.FileSystem.GetFileInfo(sFicOrigen).LastWriteTime.Year) + _
+             String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(sFicOrigen).LastWriteTime.Month) + _
+             String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(sFicOrigen).LastWriteTime.Day)
 
-        nba06 = DiscoBase + "\drasara\Config\GS_IDM_00024_00009.Xml"
-        dt1 = String.Format("{0:0000}", My.Computer.FileSystem.GetFileInfo(nba06).LastWriteTime.Year) + _
-             String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(nba06).LastWriteTime.Month) + _
-             String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(nba06).LastWriteTime.Day)
+        sFicDestino = DiscoBase + "\drasara\Config\GS_IDM_00024_00009.Xml"
+        dt1 = String.Format("{0:0000}", My.Computer.FileSystem.GetFileInfo(sFicDestino).LastWriteTime.Year) + _
+             String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(sFicDestino).LastWriteTime.Month) + _
+             String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(sFicDestino).LastWriteTime.Day)
 
-        If My.Computer.FileSystem.FileExists(nba06) And UCase(nba06) <> UCase(nballa) And dt > dt1 Then
+        If My.Computer.FileSystem.FileExists(sFicDestino) And UCase(sFicDestino) <> UCase(sFicOrigen) And dt > dt1 Then
 
             Try
-                My.Computer.FileSystem.CopyFile(nballa, nba06, True)
+                My.Computer.FileSystem.CopyFile(sFicOrigen, sFicDestino, True)
             Catch ex As Exception
                 ' digo que o me da la gana
             End Try
@@ -604,8 +604,8 @@ Module Mdl_Comunes
 
     End Sub
     Public Sub CopiarFicherosConfiguracion()
-        Dim nballa As String
-        Dim nba06 As String
+        Dim sFicOrigen As String
+        Dim sFicDestino As String
 
         Dim ssb As String
         Dim ssa As String
@@ -617,20 +617,20 @@ Module Mdl_Comunes
 
         ' Sync runs only when the server drive is not C:.
         If UCase(UnidadServidor) <> "C:" Then
-            nballa = UnidadServidor & "\drasara\Config\GSP_CNF_00001.Xml"
-            dt = String.Format("{0:0000}", My.Computer.FileSystem.GetFileInfo(nballa).LastWriteTime.Year) + _
-                 String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(nballa).LastWriteTime.Month) + _
-                 String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(nballa).LastWriteTime.Day)
+            sFicOrigen = UnidadServidor & "\drasara\Config\GSP_CNF_00001.Xml"
+            dt = String.Format("{0:0000}", My.Computer.FileSystem.GetFileInfo(sFicOrigen).LastWriteTime.Year) + _
+                 String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(sFicOrigen).LastWriteTime.Month) + _
+                 String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(sFicOrigen).LastWriteTime.Day)
 
-            nba06 = DiscoBase + "\drasara\Config\GSP_CNF_00001.Xml"
-            dt1 = String.Format("{0:0000}", My.Computer.FileSystem.GetFileInfo(nba06).LastWriteTime.Year) + _
-                 String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(nba06).LastWriteTime.Month) + _
-                 String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(nba06).LastWriteTime.Day)
+            sFicDestino = DiscoBase + "\drasara\Config\GSP_CNF_00001.Xml"
+            dt1 = String.Format("{0:0000}", My.Computer.FileSystem.GetFileInfo(sFicDestino).LastWriteTime.Year) + _
+                 String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(sFicDestino).LastWriteTime.Month) + _
+                 String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(sFicDestino).LastWriteTime.Day)
 
-            If My.Computer.FileSystem.FileExists(nba06) And UCase(nba06) <> UCase(nballa) And dt > dt1 Then
+            If My.Computer.FileSystem.FileExists(sFicDestino) And UCase(sFicDestino) <> UCase(sFicOrigen) And dt > dt1 Then
 
                 Try
-                    My.Computer.FileSystem.CopyFile(nballa, nba06, True)
+                    My.Computer.FileSystem.CopyFile(sFicOrigen, sFicDestino, True)
                 Catch ex As Exception
                     ' digo que o me da la gana
                 End Try
@@ -641,8 +641,8 @@ Module Mdl_Comunes
     End Sub
 
     Public Sub CopiarBaseModelo()
-        Dim nballa As String
-        Dim nba06 As String
+        Dim sFicOrigen As String
+        Dim sFicDestino As String
 
         Dim ssb As String
         Dim ssa As String
@@ -653,26 +653,26 @@ Module Mdl_Comunes
         UnidadServidor = Sacar_Unidad_Servidor_MySql()
 
         ' COPIA DE LA base de datos modelo
-        nballa = UnidadServidor & "\drasara\Config\BaseModeloOtrosDeportes.Mdb"
+        sFicOrigen = UnidadServidor & "\drasara\Config\BaseModeloOtrosDeportes.Mdb"
 
         ' Unlike the other copy routines, a missing local model database is copied as well, not
         ' only an older one.
-        If My.Computer.FileSystem.FileExists(nballa) Then
-            dt = String.Format("{0:0000}", My.Computer.FileSystem.GetFileInfo(nballa).LastWriteTime.Year) + _
-                 String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(nballa).LastWriteTime.Month) + _
-                 String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(nballa).LastWriteTime.Day)
+        If My.Computer.FileSystem.FileExists(sFicOrigen) Then
+            dt = String.Format("{0:0000}", My.Computer.FileSystem.GetFileInfo(sFicOrigen).LastWriteTime.Year) + _
+                 String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(sFicOrigen).LastWriteTime.Month) + _
+                 String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(sFicOrigen).LastWriteTime.Day)
 
-            nba06 = DiscoBase + "\drasara\Config\BaseModeloOtrosDeportes.Mdb"
+            sFicDestino = DiscoBase + "\drasara\Config\BaseModeloOtrosDeportes.Mdb"
 
-            If My.Computer.FileSystem.FileExists(nba06) Then
-                dt1 = String.Format("{0:0000}", My.Computer.FileSystem.GetFileInfo(nba06).LastWriteTime.Year) + _
-                     String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(nba06).LastWriteTime.Month) + _
-                     String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(nba06).LastWriteTime.Day)
+            If My.Computer.FileSystem.FileExists(sFicDestino) Then
+                dt1 = String.Format("{0:0000}", My.Computer.FileSystem.GetFileInfo(sFicDestino).LastWriteTime.Year) + _
+                     String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(sFicDestino).LastWriteTime.Month) + _
+                     String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(sFicDestino).LastWriteTime.Day)
 
-                If UCase(nba06) <> UCase(nballa) And dt > dt1 Then
+                If UCase(sFicDestino) <> UCase(sFicOrigen) And dt > dt1 Then
 
                     Try
-                        My.Computer.FileSystem.CopyFile(nballa, nba06, True)
+                        My.Computer.FileSystem.CopyFile(sFicOrigen, sFicDestino, True)
                     Catch ex As Exception
                         ' digo que o me da la gana
                     End Try
@@ -680,7 +680,7 @@ Module Mdl_Comunes
                 End If
             Else
                 Try
-                    My.Computer.FileSystem.CopyFile(nballa, nba06, True)
+                    My.Computer.FileSystem.CopyFile(sFicOrigen, sFicDestino, True)
                 Catch ex As Exception
                     ' digo que o me da la gana
                 End Try
@@ -707,8 +707,8 @@ Module Mdl_Comunes
     End Sub
 
     Public Sub CopiarFicherosFrasesFPL()
-        Dim nballa As String
-        Dim nba06 As String
+        Dim sFicOrigen As String
+        Dim sFicDestino As String
 
         Dim ssb As String
         Dim ssa As String
@@ -719,19 +719,19 @@ Module Mdl_Comunes
         UnidadServidor = Sacar_Unidad_Servidor_MySql()
 
         ' COPIA DE LAS FRASES INGLES
-        nballa = UnidadServidor & "\drasara\Config\GS_TEXTOS_FPL.Xml"
-        dt = String.Format("{0:0000}", My.Computer.FileSystem.GetFileInfo(nballa).LastWriteTime.Year) + _
-             String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(nballa).LastWriteTime.Month) + _
-             String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(nballa).LastWriteTime.Day)
+        sFicOrigen = UnidadServidor & "\drasara\Config\GS_TEXTOS_FPL.Xml"
+        dt = String.Format("{0:0000}", My.Computer.FileSystem.GetFileInfo(sFicOrigen).LastWriteTime.Year) + _
+             String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(sFicOrigen).LastWriteTime.Month) + _
+             String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(sFicOrigen).LastWriteTime.Day)
 
-        nba06 = DiscoBase + "\drasara\Config\GS_TEXTOS_FPL.Xml"
-        dt1 = String.Format("{0:0000}", My.Computer.FileSystem.GetFileInfo(nba06).LastWriteTime.Year) + _
-             String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(nba06).LastWriteTime.Month) + _
-             String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(nba06).LastWriteTime.Day)
+        sFicDestino = DiscoBase + "\drasara\Config\GS_TEXTOS_FPL.Xml"
+        dt1 = String.Format("{0:0000}", My.Computer.FileSystem.GetFileInfo(sFicDestino).LastWriteTime.Year) + _
+             String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(sFicDestino).LastWriteTime.Month) + _
+             String.Format("{0:00}", My.Computer.FileSystem.GetFileInfo(sFicDestino).LastWriteTime.Day)
 
-        If My.Computer.FileSystem.FileExists(nba06) And UCase(nba06) <> UCase(nballa) And dt > dt1 Then
+        If My.Computer.FileSystem.FileExists(sFicDestino) And UCase(sFicDestino) <> UCase(sFicOrigen) And dt > dt1 Then
             Try
-                My.Computer.FileSystem.CopyFile(nballa, nba06, True)
+                My.Computer.FileSystem.CopyFile(sFicOrigen, sFicDestino, True)
             Catch ex As Exception
                 ' digo que o me da la gana
             End Try
