@@ -143,20 +143,20 @@ Partial Friend Class FrmCInicial
             Case 20
                 Me.Text = Mensajes(75) 'CUADRO DE JUGADORES
                 Frame1.Text = Mensajes(75)
-                Call GetJugadores(ListaJugadores(0), 1, 27)
-                Call GetJugadores(ListaJugadores(1), 2, 27)
+                Call GetJugadores(ListaJugadores(0), 1, LISTA_TODOS)
+                Call GetJugadores(ListaJugadores(1), 2, LISTA_TODOS)
 
             Case 21
                 Me.Text = Mensajes(157)
                 Frame1.Text = Mensajes(157)
-                Call GetJugadores(ListaJugadores(0), 1, 27)
-                Call GetJugadores(ListaJugadores(1), 2, 27)
+                Call GetJugadores(ListaJugadores(0), 1, LISTA_TODOS)
+                Call GetJugadores(ListaJugadores(1), 2, LISTA_TODOS)
 
             Case 404
                 Me.Text = Mensajes(157)
                 Frame1.Text = Mensajes(157)
-                Call GetJugadores(ListaJugadores(0), 1, 27)
-                Call GetJugadores(ListaJugadores(1), 2, 27)
+                Call GetJugadores(ListaJugadores(0), 1, LISTA_TODOS)
+                Call GetJugadores(ListaJugadores(1), 2, LISTA_TODOS)
 
 
             Case 22
@@ -168,8 +168,8 @@ Partial Friend Class FrmCInicial
                         Me.Text = MensajesDeportes(64)
                         Frame1.Text = MensajesDeportes(64)
                 End Select
-                Call GetJugadores(ListaJugadores(0), 1, 27)
-                Call GetJugadores(ListaJugadores(1), 2, 27)
+                Call GetJugadores(ListaJugadores(0), 1, LISTA_TODOS)
+                Call GetJugadores(ListaJugadores(1), 2, LISTA_TODOS)
 
         End Select
 		

@@ -28,7 +28,7 @@ Public Class FrmCambiarDorsal2
                 CheckPortero.Visible = False
                 TxtDorsalActual.Visible = True
                 TxtDorsalNuevo.Visible = True
-                GetJugadores(LstJugadores, EquipoAModificar, 27)
+                GetJugadores(LstJugadores, EquipoAModificar, LISTA_TODOS)
             Case 102, 120
                 Text = Mensajes(110)
                 Label1.Visible = False
@@ -38,28 +38,28 @@ Public Class FrmCambiarDorsal2
                 CheckPortero.Visible = False
                 Label3.Visible = True
                 Label3.Text = Mensajes(106)
-                GetJugadores(LstJugadores, EquipoAModificar, 27)
+                GetJugadores(LstJugadores, EquipoAModificar, LISTA_TODOS)
             Case 600 'Baloncesto, cambiar mote del jugador
                 Text = Mensajes(95)
                 Label1.Visible = False
                 Label2.Visible = False
                 TxtDorsalActual.Visible = False
                 TxtDorsalNuevo.Visible = False
-                GetJugadores(LstJugadores, EquipoAModificar, 27)
+                GetJugadores(LstJugadores, EquipoAModificar, LISTA_TODOS)
             Case 3017 'Balonmano, cambiar dorsal
                 Text = Mensajes(295)
                 Label1.Visible = False
                 Label2.Visible = False
                 TxtDorsalActual.Visible = False
                 TxtDorsalNuevo.Visible = False
-                GetJugadores(LstJugadores, EquipoAModificar, 27)
+                GetJugadores(LstJugadores, EquipoAModificar, LISTA_TODOS)
             Case 3019 'Hockey hierba, cambiar dorsal
                 Text = MensajesDeportes(81)
                 Label1.Visible = False
                 Label2.Visible = False
                 TxtDorsalActual.Visible = False
                 TxtDorsalNuevo.Visible = False
-                GetJugadores(LstJugadores, EquipoAModificar, 27)
+                GetJugadores(LstJugadores, EquipoAModificar, LISTA_TODOS)
         End Select
     End Sub
 
@@ -139,7 +139,7 @@ Public Class FrmCambiarDorsal2
                     Exit Sub
                 End If
                 ModificarJugador(LstJugadores.SelectedItem.indice, "Dorsal", DorsalNuevo)
-                GetJugadores(LstJugadores, EquipoAModificar, 27)
+                GetJugadores(LstJugadores, EquipoAModificar, LISTA_TODOS)
 
                 TxtDorsalActual.Text = ""
                 TxtDorsalNuevo.Text = ""
@@ -150,22 +150,22 @@ Public Class FrmCambiarDorsal2
                 End If
                 JgdIndice = LstJugadores.SelectedItem.indice
                 EliminarJugador(JgdIndice)
-                GetJugadores(LstJugadores, EquipoAModificar, 27)
+                GetJugadores(LstJugadores, EquipoAModificar, LISTA_TODOS)
             Case 600 'Baloncesto, cambiar mote del jugador
                 ' Non-numeric input is ignored without a message.
                 If IsNumeric(Trim(TxtDorsalActual.Text)) And LstJugadores.SelectedIndex >= 0 Then
                     Dim result As Short = SetColInTabla("Alineacion", "NFC", "NIDJugador", LstJugadores.SelectedItem.indice, Trim(TxtDorsalActual.Text), 2)
-                    GetJugadores(LstJugadores, EquipoAModificar, 27)
+                    GetJugadores(LstJugadores, EquipoAModificar, LISTA_TODOS)
                 End If
             Case 3017 'Balonmano, cambiar dorsal
                 If IsNumeric(Trim(TxtDorsalActual.Text)) And LstJugadores.SelectedIndex >= 0 Then
                     Dim result As Short = SetColInTabla("Alineacion", "C20", "NIDJugador", LstJugadores.SelectedItem.indice, Trim(TxtDorsalActual.Text), 2)
-                    GetJugadores(LstJugadores, EquipoAModificar, 27)
+                    GetJugadores(LstJugadores, EquipoAModificar, LISTA_TODOS)
                 End If
             Case 3019 'Hockey hierba, cambiar dorsal
                 If IsNumeric(Trim(TxtDorsalActual.Text)) And LstJugadores.SelectedIndex >= 0 Then
                     Dim result As Short = SetColInTabla("Alineacion", "NP", "NIDJugador", LstJugadores.SelectedItem.indice, Trim(TxtDorsalActual.Text), 2)
-                    GetJugadores(LstJugadores, EquipoAModificar, 27)
+                    GetJugadores(LstJugadores, EquipoAModificar, LISTA_TODOS)
                 End If
         End Select
 

@@ -56,8 +56,8 @@ Public Class FrmTexto
       Case Else
         Me.Text = MensajesDeportes(69)
     End Select
-    FuncJugadores.GetJugadores(LstLocal, 1, 27)
-    FuncJugadores.GetJugadores(LstVisitante, 2, 27)
+    FuncJugadores.GetJugadores(LstLocal, 1, LISTA_TODOS)
+    FuncJugadores.GetJugadores(LstVisitante, 2, LISTA_TODOS)
 
     If iFormatoProcedencia <> 1001 Then GB1.Text = MensajesDeportes(69)
   End Sub

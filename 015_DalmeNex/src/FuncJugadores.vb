@@ -152,23 +152,23 @@ Module FuncJugadores
             ' Codes select CodPuesto ranges: 20 is below 2, 28 below 10, 21 equals 2, 22 is 3 to
             ' 4, 23 is 6 to 8, 24 equals 9, 25 equals 10, 26 above 9, and 27 is all. Any other
             ' code matches CodPuesto exactly.
-            Case 20
+            Case LISTA_JUGANDO
                 strSql = strSql & " AND CodPuesto < 2"
-            Case 28
+            Case LISTA_JUGANDO_Y_JUGADO
                 strSql = strSql & " AND CodPuesto < 10"
-            Case 21
+            Case LISTA_SUSTITUYENTES
                 strSql = strSql & " AND CodPuesto = 2"
-            Case 22
+            Case LISTA_SUSTITUIDOS
                 strSql = strSql & " AND CodPuesto > 2 AND CodPuesto < 5"
-            Case 23
+            Case LISTA_EXPULSADOS
                 strSql = strSql & " AND CodPuesto > 5 AND CodPuesto < 9"
-            Case 24
+            Case LISTA_LESIONADOS
                 strSql = strSql & " AND CodPuesto = 9"
-            Case 25
+            Case LISTA_RESERVAS
                 strSql = strSql & " AND CodPuesto = 10"
-            Case 26
+            Case LISTA_TODOS_NO_JUGADO
                 strSql = strSql & " AND CodPuesto > 9"
-            Case 27
+            Case LISTA_TODOS
                 strSql = strSql
             Case Else
                 strSql = strSql & " AND CodPuesto = " & Trim(CStr(iTipo))
