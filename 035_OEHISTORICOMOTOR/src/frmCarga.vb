@@ -740,7 +740,7 @@ Public Class frmCarga
     Public Function CSF_Sacar_Puntos_Carreras_SUM(ByVal iCom As Integer, ByVal iJor As Short, ByVal idJug As Integer, ByVal idEqu As Integer, chkPun As Boolean, chkPto As Boolean, chkSum As Boolean) As String
         Dim fila As Short, jor As Short
         Dim puntos As String = ""
-        Dim paria As Short
+        Dim iSumaPuntos As Short
 
         'POSICION DE JORNADAS
         fila = dgvCLF.RowCount - 1
@@ -796,21 +796,21 @@ Public Class frmCarga
                     dgvCLF.Item(3, dgvCLF.RowCount - 1).Value = "Suma"
                     ' This is a running total across rounds: points of 25, "-" and 18 show as 25,
                     ' 25 and 43. For sport 111 each round's extra points are added as well.
-                    paria = 0
+                    iSumaPuntos = 0
                     For jor = 1 To iJor
                         If IsNumeric(ARRAY_PUNTOS_JORNADA(jor, 0).sPun) = True Then
-                            paria = paria + CShort(ARRAY_PUNTOS_JORNADA(jor, 0).sPun)
+                            iSumaPuntos = iSumaPuntos + CShort(ARRAY_PUNTOS_JORNADA(jor, 0).sPun)
                         End If
 
                         'PUNTOS ADICIONALES DEL GP SIGUIENTE
                         Select Case cbDep.SelectedItem.indice
                             Case 111
                                 If IsNumeric(ARRAY_PUNTOS_JORNADA(jor, 1).sPun) = True Then
-                                    paria = paria + CShort(ARRAY_PUNTOS_JORNADA(jor, 1).sPun)
+                                    iSumaPuntos = iSumaPuntos + CShort(ARRAY_PUNTOS_JORNADA(jor, 1).sPun)
                                 End If
                         End Select
 
-                        dgvCLF.Item(3 + jor, dgvCLF.RowCount - 1).Value = Trim(paria)
+                        dgvCLF.Item(3 + jor, dgvCLF.RowCount - 1).Value = Trim(iSumaPuntos)
                     Next
                 End If
 
