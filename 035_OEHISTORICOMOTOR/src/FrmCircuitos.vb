@@ -14,13 +14,13 @@ Public Class FrmCircuitos
 
         ' Only sports 11 and 10 are offered, and they are the only cases handled in the selection
         ' handlers.
-        Cargar_Deportes_Combo(Me.cbDep, " AND idConcepto IN(" & Trim(CStr(11)) & "," & Trim(CStr(10)) & ")", False)
+        Cargar_Deportes_Combo(Me.cbDep, " AND idConcepto IN(" & Trim(DEP_AUT) & "," & Trim(DEP_MOT) & ")", False)
 
 
         ' FormatoProcedencia 100 is the competition-list mode. Category and circuit are not used
         ' there, and the grid shows once a sport is chosen.
         Select Case FormatoProcedencia
-            Case 100
+            Case FORMATO_PROCEDENCIA_COMPETICIONES
                 Me.Frame2.Visible = False
                 Me.cbCat.Visible = False
                 Me.cbCircuito.Visible = False
@@ -47,7 +47,7 @@ Public Class FrmCircuitos
         If cbDep.SelectedIndex > -1 Then
 
             Select Case FormatoProcedencia
-                Case 100
+                Case FORMATO_PROCEDENCIA_COMPETICIONES
 
 
                     Me.Frame2.Visible = True
@@ -64,7 +64,7 @@ Public Class FrmCircuitos
                 Case Else
 
                     Select Case cbDep.SelectedItem.indice
-                        Case 11
+                        Case DEP_AUT
                             cbCat.Enabled = False
                             cbCat.Text = "Formula 1"
                             Me.cbCircuito.Enabled = True
@@ -78,7 +78,7 @@ Public Class FrmCircuitos
                             cbCat.Items.Add(New addLista("Formuala 1", 100, 0))
                             cbCat.SelectedIndex = 0
 
-                        Case 10
+                        Case DEP_MOT
 
                             Me.cbCat.Enabled = True
 
@@ -286,7 +286,7 @@ Public Class FrmCircuitos
 
     Private Sub DG1_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG1.CellClick
 
-        If FormatoProcedencia <> 100 Then
+        If FormatoProcedencia <> FORMATO_PROCEDENCIA_COMPETICIONES Then
 
             Dim iRow As Integer
             Dim i As Integer
@@ -550,9 +550,9 @@ Public Class FrmCircuitos
         DG1.Rows.Clear()
 
         Select Case Me.cbDep.SelectedItem.indice
-            Case 11
+            Case DEP_AUT
                 lista = "7303"
-            Case 10
+            Case DEP_MOT
                 ' The three ids for sport 10 list one competition per class. Their Division values
                 ' 1 to 3 match the cbCat indices set in cbDep_SelectedIndexChanged.
                 lista = "7300, 7301,7302"
@@ -581,10 +581,10 @@ Public Class FrmCircuitos
             oRow.Cells.Add(oCell)
 
             Select Case Me.cbDep.SelectedItem.indice
-                Case 11
+                Case DEP_AUT
                     ' Sport 11 has a single category, so the category column is hidden.
                     Me.DG1.Columns.Item(2).Visible = False
-                Case 10
+                Case DEP_MOT
                     Me.DG1.Columns.Item(2).Visible = True
 
                     ' Division names mirror the cbCat items: 3 is Moto GP, 2 is Moto 2 and 1 is

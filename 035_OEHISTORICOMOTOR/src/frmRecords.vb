@@ -92,10 +92,10 @@ Public Class frmRecords
 
         ' FIJAR EL ROL
         Select Case cbDep.SelectedItem.indice
-            Case 11
+            Case DEP_AUT
                 sBBDD_HIS = "HistoricoF1"
                 PREFIX_TABLA_HIS = "His_F1_"
-            Case 10
+            Case DEP_MOT
                 sBBDD_HIS = "HistoricoMotos"
                 PREFIX_TABLA_HIS = "His_Mt_"
         End Select
@@ -141,11 +141,11 @@ Public Class frmRecords
         Select Case cbCom.Items.Count
             Case 0          ' NO HAY COMPETICION DE ESTE AÑO
                 Select Case cbDep.SelectedItem.indice
-                    Case 11
+                    Case DEP_AUT
                         cbCom.Items.Add(New addLista("F1", -1, 1))
                         cbCom.SelectedIndex = 0
 
-                    Case 10
+                    Case DEP_MOT
                         cbCom.Items.Add(New addLista("Moto3", -1, 1))
                         cbCom.Items.Add(New addLista("Moto2", -2, 2))
                         cbCom.Items.Add(New addLista("MotoGP", -3, 3))
@@ -292,7 +292,7 @@ Public Class frmRecords
         Dim TablaRecord As String = ""
 
         Select Case cbDep.SelectedItem.indice
-            Case 10
+            Case DEP_MOT
                 ' Motorcycle records keep one column set per division, so division 2 reads
                 ' RecordAño_2, RecordPiloto_2 and so on. F1 uses the unsuffixed columns. Val turns
                 ' a blank division into "_0".
@@ -639,7 +639,7 @@ Public Class frmRecords
     Sub Grabar_Records_Historico()
         Dim TablaRecord As String = ""
         Select Case cbDep.SelectedItem.indice
-            Case 10
+            Case DEP_MOT
                 ' This suffix must name the same columns Cargar_Records_Historico reads, so
                 ' division 2 writes RecordTiempo_2.
                 TablaRecord = "_" & txt_Division.Text
