@@ -530,13 +530,13 @@ Public Class FrmJugadorSeleccion
         If (OldSelRow > -1) Then
             clRestore = System.Drawing.Color.White
             For indice = 0 To DG3.Columns.Count - 1
-                DG3.Item(CShort(indice), OldSelRow).Style.BackColor = clRestore
+                DG3.Item(indice, OldSelRow).Style.BackColor = clRestore
             Next
         End If
         OldSelRow = iRow
 
         For indice = 0 To DG3.Columns.Count - 1
-            DG3.Item(CShort(indice), iRow).Style.BackColor = System.Drawing.Color.Yellow
+            DG3.Item(indice, iRow).Style.BackColor = System.Drawing.Color.Yellow
         Next indice
 
         MensajeDeConfirmacion = MsgBox("¿Quieres eliminar el partido seleccionado de la lista?", MsgBoxStyle.YesNo, "Atención")
@@ -557,7 +557,7 @@ Public Class FrmJugadorSeleccion
             ' When the delete is declined, the row returns to white. OldSelRow still holds its
             ' index, so the next double-click whitens it again.
             For i = 0 To DG3.Columns.Count - 1
-                DG3.Item(CShort(i), OldSelRow).Style.BackColor = System.Drawing.Color.White
+                DG3.Item(i, OldSelRow).Style.BackColor = System.Drawing.Color.White
             Next
         End If
     End Sub
@@ -579,13 +579,13 @@ Public Class FrmJugadorSeleccion
         If (OldSelRowCompe > -1) Then
             clRestore = System.Drawing.Color.White
             For indice = 0 To DG2.Columns.Count - 1
-                DG2.Item(CShort(indice), OldSelRowCompe).Style.BackColor = clRestore
+                DG2.Item(indice, OldSelRowCompe).Style.BackColor = clRestore
             Next
         End If
         OldSelRowCompe = iRow
 
         For indice = 0 To DG2.Columns.Count - 1
-            DG2.Item(CShort(indice), iRow).Style.BackColor = System.Drawing.Color.Yellow
+            DG2.Item(indice, iRow).Style.BackColor = System.Drawing.Color.Yellow
         Next indice
         MensajeDeConfirmacion = MsgBox("¿Quieres eliminar el registro seleccionado de la lista?", MsgBoxStyle.YesNo, "Atención")
         If MensajeDeConfirmacion = MsgBoxResult.Yes Then
@@ -611,7 +611,7 @@ Public Class FrmJugadorSeleccion
             DatosJugadorPorCompeticion(idJugadorSel)
         Else
             For i = 0 To DG2.Columns.Count - 1
-                DG2.Item(CShort(i), OldSelRowCompe).Style.BackColor = System.Drawing.Color.White
+                DG2.Item(i, OldSelRowCompe).Style.BackColor = System.Drawing.Color.White
             Next
         End If
     End Sub
