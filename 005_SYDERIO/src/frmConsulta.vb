@@ -12,7 +12,7 @@ Public Class frmConsulta
         'CABECERAS DEL GRID
         Select Case iProcedencia
 
-            Case 5001 ' onmobile
+            Case FORMATO_CONSULTA_ONMOBILE ' onmobile
                 Me.Text = "Consulta envios de los mensajes Onmobile"
                 Call Sacar_Cabeceras_Datagrid_MensajesOnmobile(dgvNOT)
 
@@ -67,7 +67,7 @@ Public Class frmConsulta
 
         Dim s As String
         Select Case iProcedencia
-            Case 5001 ' onmobile
+            Case FORMATO_CONSULTA_ONMOBILE ' onmobile
                 ' Takes the first ten characters of the date in the current culture's format. It
                 ' only matches if hora_envio starts with the same text, because it is used as a
                 ' LIKE prefix.
@@ -246,7 +246,7 @@ Public Class frmConsulta
         ' In message mode, changing the send state loads nothing until the search button is
         ' pressed.
         Select Case iProcedencia
-            Case 5001
+            Case FORMATO_CONSULTA_ONMOBILE
 
             Case Else
                 If cbIdm.SelectedIndex < 0 Then Exit Sub
@@ -397,7 +397,7 @@ Public Class frmConsulta
 
         Select Case iProcedencia
 
-            Case 5001 ' onmobile
+            Case FORMATO_CONSULTA_ONMOBILE ' onmobile
 
 
             Case Else
@@ -452,7 +452,7 @@ Public Class frmConsulta
                 ' iProcedencia is shared and is left at 2 after the dialog closes; 2 falls under
                 ' Case Else everywhere in this form, so the form stays in news mode and the
                 ' refresh below lists news.
-                iProcedencia = 2
+                iProcedencia = PROCEDENCIA_MODIF
                 fMantenimiento.ShowDialog()
                 fMantenimiento = Nothing
 

@@ -19,8 +19,8 @@ Public Class frmNoticias
         Cargar_Tablas(Nothing, cbSecciones, "C", "Noticias_Secciones", "nbSeccion", "idSeccion", "", "idSeccion")
 
         Select Case iProcedencia
-            Case 1
-            Case 2
+            Case PROCEDENCIA_ALTA
+            Case PROCEDENCIA_MODIF
                 ' iProcedencia 2 is editing. The form is filled from strNoticia and the saved id
                 ' is kept in idNoticia.
                 idNoticia = strNoticia.idNot
@@ -134,10 +134,10 @@ Public Class frmNoticias
         ' Mode 1 creates an item and mode 2 edits one. Only editing offers Eliminar and pre-checks
         ' the saved clients.
         Select Case iProcedencia
-            Case 1
+            Case PROCEDENCIA_ALTA
                 btnAceptar.Text = "Aceptar"
                 btnEliminar.Visible = False
-            Case 2
+            Case PROCEDENCIA_MODIF
                 btnAceptar.Text = "Modificar"
                 btnEliminar.Visible = True
                 ' ListarClientes must run first, because this only checks entries that already
@@ -577,14 +577,14 @@ Public Class frmNoticias
         Me.Cursor = Cursors.WaitCursor
         Try
         Select Case iProcedencia
-            Case 1
+            Case PROCEDENCIA_ALTA
                 Actualizar_Noticia_Alta()
 
                 Call Xml_Noticias_Stream(idNoticia)
                 MsgBox("NOTICIA DADA DE ALTA", MsgBoxStyle.Information, "")
                 Mdl_Generales.Grabar_Log_Tiempo("Noticia Grabada")
 
-            Case 2
+            Case PROCEDENCIA_MODIF
                 Actualizar_Noticia_Modificar()
                 If bNoticiaNoEncontrada Then Exit Sub
 
@@ -639,10 +639,10 @@ Public Class frmNoticias
         End Try
 
         Select Case iProcedencia
-            Case 1
+            Case PROCEDENCIA_ALTA
             ' Editing closes the form. A new item keeps its section, sport, competition and
             ' clients so the next item can reuse them, and only the text fields are cleared below.
-            Case 2
+            Case PROCEDENCIA_MODIF
                 Me.Close()
         End Select
 
