@@ -222,8 +222,7 @@ Module Modulos_Omo
         Return False
     End Function
     Public Function OMO_Descargar_Fichero_Motor(ByVal lstLog As ListBox, ByVal sSiglas As String, ByVal iCom As Integer, ByVal iTem As Integer, ByVal iPar As Integer, ByVal sDir As String, ByVal bLog As Boolean) As Boolean
-        Dim Bolerror As Boolean = False
-        Return Bolerror
+        Return False
     End Function
 
 End Module

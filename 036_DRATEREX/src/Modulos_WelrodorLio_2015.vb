@@ -169,11 +169,7 @@ Module Modulos_WelrodorLio_2015
     End Sub
     Function WelrodorLio_Get_Texto_Etiqueta(ByVal sBuscar As String) As String
 
-        Dim sTexto As String
-
-        sTexto = ""
-
-        Return sTexto
+        Return ""
 
     End Function
     ''' <summary>

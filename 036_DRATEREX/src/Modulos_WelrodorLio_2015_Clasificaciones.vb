@@ -190,9 +190,6 @@ Module Modulos_WelrodorLio_2015_Clasificaciones
     ''' </summary>
     Public Function WelrodorLio_Descargar_Datos_Clasificacion(ByVal iCom As Integer, ByVal iTem As Integer, ByVal indF1 As Int16, ByVal lstLog As ListBox) As Boolean
         Dim sFic$
-        Dim bHayError As Boolean
-
-        bHayError = False
 
         sFic = OMO_Descargar_Fichero(lstLog, "F3", iCom, iTem, 0, 0, True)
         If Trim(sFic) = "" Then
@@ -203,9 +200,7 @@ Module Modulos_WelrodorLio_2015_Clasificaciones
         ' Reset first so that a value from an earlier load cannot carry over.
         bXmlElvitraCargado = False
         lista_Xml_F3 = Leer_Xml_F3(iCom, iTem, sFic, indF1, 1)
-        bHayError = bXmlElvitraCargado
-
-        Return bHayError
+        Return bXmlElvitraCargado
 
     End Function
     Public Sub WelrodorLio_Rellenar_Datos_Clasificacion(ByVal dgvCLF As DataGridView, ByVal txtJorCLF As TextBox, ByVal txtFasCLF As TextBox, ByVal bGrupos As Boolean)

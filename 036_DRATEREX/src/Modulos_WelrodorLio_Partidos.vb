@@ -702,9 +702,7 @@ Prox_Reg:
 
     Public Function Sacar_Grafico_WelrodorLio_Posesion_Detalle_Antiguo() As String
 
-        Dim sRet As String = ""
-
-        Return sRet
+        Return ""
     End Function
 
     ''' <summary>

@@ -197,9 +197,6 @@ Public Class frmWelrodorLio2015_EXT
 
         Dim Contador As Int16
 
-        Dim resp As Boolean
-
-        resp = False
         Contador = 0
         If (cb_Com1.SelectedIndex >= 0 And cb_Com2.SelectedIndex >= 0 And cb_Com3.SelectedIndex >= 0 And cb_Com4.SelectedIndex >= 0) = False Then
             MsgBox("TIENES DE INDICAR LAS COMPETICIONES QUE QUIERES SACAR", MsgBoxStyle.Exclamation, "")
@@ -262,8 +259,7 @@ Public Class frmWelrodorLio2015_EXT
                 Exit Function
             End If
         Next
-        resp = True
-        Return resp
+        Return True
 
     End Function
 #End Region
@@ -376,8 +372,6 @@ Public Class frmWelrodorLio2015_EXT
     ''' </summary>
     Function WelrodorLio_Extranjeras_Cambiar_Competicion(ByVal iCom As Integer, ByVal indF1 As Int16, ByVal chkCom As CheckBox, ByVal dgvRES As DataGridView, ByVal dgvCLF As DataGridView, txtJorCLF As TextBox,
                                                     txtFasCLF As TextBox, txtJor As TextBox, ByVal dgvGOL As DataGridView, grpCOM As GroupBox, txtCOM As TextBox) As Boolean
-        Dim bReturn As Boolean = False
-
         Me.Cursor = Cursors.WaitCursor
         txtCOM.Text = Trim(iCom)
         ' A negative id is the "Otras competicines" entry. Enabling the group lets the operator
@@ -401,8 +395,7 @@ Public Class frmWelrodorLio2015_EXT
             chkCom.Checked = True
         End If
         ' Always returns True, and no caller reads the result.
-        bReturn = True
-        Return bReturn
+        Return True
     End Function
 
 #End Region
