@@ -981,7 +981,7 @@ Module Modulos_Xml_Motor
             lista_MR1.team = GetAliasEquipo(dt.Rows(i)("idEquipo"), Trim(dt.Rows(i)("nbEquipo")), 1)
             lista_MR1.team_carbike = lista_MR1.team
             lista_MR1.team_engine = lista_MR1.team
-            lista_MR1.points = GetPuntosPilotoJornada(idCompe, CInt(dt.Rows(i)("idJugador")), CInt(Jornada))
+            lista_MR1.points = GetPuntosPilotoJornada(idCompe, CInt(dt.Rows(i)("idJugador")), Jornada)
 
 
             ' A retirement shows the laps completed, for example "Abn(12)". Riders a lap or more
