@@ -534,8 +534,7 @@ Namespace Illustrator
         Friend Copia As PageItem
         <System.Runtime.CompilerServices.Extension>
         Friend Function Duplicar(ByVal p As PageItem) As PageItem
-            Dim e = DirectCast(Elemento.DeXml(p.AXml()), PageItem)
-            Return e
+            Return DirectCast(Elemento.DeXml(p.AXml()), PageItem)
         End Function
     End Module
 
