@@ -175,7 +175,7 @@ Public Class FrmConfiguracion
 
         ' A negative indice means the machine has no disk. DirectorioOnline stays empty and the
         ' directory check is skipped.
-        If CInt(Ind) < 0 Then
+        If Ind < 0 Then
             'No hay ningun disco, nos salimos
             DirectorioOnline = ""
         Else
