@@ -60,8 +60,7 @@ Module Modulos_sql_Servidores
     ''' Always returns "c:" and never consults the database.
     ''' </summary>
     Public Function Sacar_Unidad_Servidor() As String
-        Dim r As String = "c:"
-        Return r
+        Return "c:"
     End Function
     '
 End Module
