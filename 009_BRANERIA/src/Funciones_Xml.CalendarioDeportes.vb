@@ -165,15 +165,15 @@ Partial Module Funciones_Xml
                             ' digits. Sport 12 in language 2 gives "JP2_<camp>_00012_", and a
                             ' modality in five digits is appended later. sFicZ is a complete name,
                             ' so it has no trailing underscore.
-                            sFicP = "JOP_" & Globales.sCodCampeonato & "_" & String.Format("{0:00000}", CInt(iCodDeporte)) & "_"
-                            sFicR = "JOR_" & Globales.sCodCampeonato & "_" & String.Format("{0:00000}", CInt(iCodDeporte)) & "_"
-                            sFicQ = "JOQ_" & Globales.sCodCampeonato & "_" & String.Format("{0:00000}", CInt(iCodDeporte)) & "_"
-                            sFicZ = "JOZ_" & Globales.sCodCampeonato & "_" & String.Format("{0:00000}", CInt(iCodDeporte))
+                            sFicP = "JOP_" & Globales.sCodCampeonato & "_" & String.Format("{0:00000}", iCodDeporte) & "_"
+                            sFicR = "JOR_" & Globales.sCodCampeonato & "_" & String.Format("{0:00000}", iCodDeporte) & "_"
+                            sFicQ = "JOQ_" & Globales.sCodCampeonato & "_" & String.Format("{0:00000}", iCodDeporte) & "_"
+                            sFicZ = "JOZ_" & Globales.sCodCampeonato & "_" & String.Format("{0:00000}", iCodDeporte)
                         Case Else
-                            sFicP = "JP" & Trim(idIdioma) & "_" & Globales.sCodCampeonato & "_" & String.Format("{0:00000}", CInt(iCodDeporte)) & "_"
-                            sFicR = "JR" & Trim(idIdioma) & "_" & Globales.sCodCampeonato & "_" & String.Format("{0:00000}", CInt(iCodDeporte)) & "_"
-                            sFicQ = "JQ" & Trim(idIdioma) & "_" & Globales.sCodCampeonato & "_" & String.Format("{0:00000}", CInt(iCodDeporte)) & "_"
-                            sFicZ = "JZ" & Trim(idIdioma) & "_" & Globales.sCodCampeonato & "_" & String.Format("{0:00000}", CInt(iCodDeporte))
+                            sFicP = "JP" & Trim(idIdioma) & "_" & Globales.sCodCampeonato & "_" & String.Format("{0:00000}", iCodDeporte) & "_"
+                            sFicR = "JR" & Trim(idIdioma) & "_" & Globales.sCodCampeonato & "_" & String.Format("{0:00000}", iCodDeporte) & "_"
+                            sFicQ = "JQ" & Trim(idIdioma) & "_" & Globales.sCodCampeonato & "_" & String.Format("{0:00000}", iCodDeporte) & "_"
+                            sFicZ = "JZ" & Trim(idIdioma) & "_" & Globales.sCodCampeonato & "_" & String.Format("{0:00000}", iCodDeporte)
                     End Select
 
                     sFicheros = ""

@@ -1303,7 +1303,7 @@ Module Mdl_Stats_1
         Dim rsTmp As New Data.DataTable
         Try
             Dim dataAdapter As New OdbcDataAdapter(sqlTmp, odbcMysql)
-            dataAdapter.SelectCommand.Parameters.AddWithValue("@idConceptoElvitra", Trim(CStr(idConceptoElvitra)))
+            dataAdapter.SelectCommand.Parameters.AddWithValue("@idConceptoElvitra", Trim(idConceptoElvitra))
             dataAdapter.Fill(rsTmp)
             dataAdapter.Dispose()
         Catch ex As Exception
@@ -1320,7 +1320,7 @@ Module Mdl_Stats_1
                 & " AND idConceptoElvitra = ?"
             Try
                 Dim cmdTmp As New OdbcCommand(sqlTmp, odbcMysql)
-                cmdTmp.Parameters.AddWithValue("@idConceptoElvitra", Trim(CStr(idConceptoElvitra)))
+                cmdTmp.Parameters.AddWithValue("@idConceptoElvitra", Trim(idConceptoElvitra))
                 cmdTmp.ExecuteNonQuery()
 
             Catch ex As Exception

@@ -51,18 +51,18 @@ Module Mdl_Xml_DepDrasara
         ' Builds a 14-digit stamp, year first. For example, hour 9, minute 5 and second 7 end the
         ' stamp in "090507".
         Dim dtTS As DateTime = My.Computer.Clock.LocalTime
-        sLinea = sLinea & " TS=""" & CStr(Format(dtTS.Year, "0000")) & CStr(Format(dtTS.Month, "00")) & _
-                 CStr(Format(dtTS.Day, "00")) & CStr(Format(dtTS.Hour, "00")) & _
-                 CStr(Format(dtTS.Minute, "00")) & CStr(Format(dtTS.Second, "00")) & """"
+        sLinea = sLinea & " TS=""" & Format(dtTS.Year, "0000") & Format(dtTS.Month, "00") & _
+                 Format(dtTS.Day, "00") & Format(dtTS.Hour, "00") & _
+                 Format(dtTS.Minute, "00") & Format(dtTS.Second, "00") & """"
         sLinea = sLinea & "></DG>"
         streamWriter.WriteLine(sLinea)
 
         ' The send record is filled here so that it describes the same file name (FG and FN) and
         ' the same sport code 999 as the DG element.
         ResetStrArchivoEnviar()
-        strDatosEnvio.SiglasServicio = CStr("JOQ")
+        strDatosEnvio.SiglasServicio = "JOQ"
         strDatosEnvio.nbServicio = sFic
-        strDatosEnvio.SiglasServicioEnHeader = CStr("JOQ")
+        strDatosEnvio.SiglasServicioEnHeader = "JOQ"
         strDatosEnvio.idCompe = iCodCampeonato
         strDatosEnvio.idCompeUnico = idCompeUnico
         strDatosEnvio.idTemp = idTemporada
