@@ -246,9 +246,7 @@ Partial Public Class FrmResultados
 
     Function Modificar_Resultados_NroFinal() As Boolean
 
-        Dim bResultado As Boolean = True
-
-        Return bResultado
+        Return True
 
     End Function
 

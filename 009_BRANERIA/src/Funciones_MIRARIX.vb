@@ -23,9 +23,7 @@ Module Funciones_MIRARIX
     Public Function Sacar_Unidad_Servidor() As String
 
         ' Always returns the C drive.
-        Dim sUnidad As String = "c:"
-
-        Return sUnidad
+        Return "c:"
     End Function
 
 

@@ -70,9 +70,7 @@ Module Mdl_Stats_1
     End Sub
     Public Function SecondsFrom1970() As String
         Dim epochDate As New Date(1970, 1, 1, 0, 0, 0)
-        Dim srt As String
-        srt = Trim(CStr((Date.UtcNow - epochDate).TotalMilliseconds \ 1000))
-        Return srt
+        Return Trim(CStr((Date.UtcNow - epochDate).TotalMilliseconds \ 1000))
     End Function
     Public Function StatsCrearURLDescarga(ByVal idDeporte As String, idCompeStats As String, ByVal idApi As String, ByVal sParam As String) As String
         Dim cryptojs_sha256 As String = SHA.GenerateSHA256String(StatsAccess.key & StatsAccess.secret & SecondsFrom1970())
