@@ -142,7 +142,7 @@ Partial Public Class FrmAgendaPruebasStats
         Dim sOpciones1, sOpciones2, SOpciones4, soptions As String
         Dim sError As String
         Dim iLength As Short
-        Dim typu As Short
+        Dim iTipo As Short
         Dim valores As New List(Of Object)
 
         sError = CheckCamposEntrada()
@@ -151,7 +151,7 @@ Partial Public Class FrmAgendaPruebasStats
             Exit Sub
         End If
         soptions = cbDep.SelectedItem.indicealfa
-        typu = Funciones.GetCampoResultado(soptions, "idTipo")
+        iTipo = Funciones.GetCampoResultado(soptions, "idTipo")
 
         sql = "SELECT * FROM CalendarioPruebas WHERE IdCompe = " & Trim(iCodCampeonato)
         sql = sql & " AND idCal= ?"
@@ -165,7 +165,7 @@ Partial Public Class FrmAgendaPruebasStats
 
         ' Only types 1 and 3 filter on Orden, so series are told apart. For any other type, one
         ' existing row with the same day, session and event blocks the insert.
-        If typu = 1 Then
+        If iTipo = 1 Then
             If CbSerie.Items.Count > 0 Then
                 If CbSerie.SelectedIndex > -1 Then
                     sql = sql & " AND Orden = ?"
@@ -176,7 +176,7 @@ Partial Public Class FrmAgendaPruebasStats
             Else
                 sql = sql & " AND Orden = " & 0
             End If
-        ElseIf typu = 3 Then
+        ElseIf iTipo = 3 Then
             If CbSerie.Items.Count > 0 Then
                 If CbSerie.SelectedIndex > -1 Then
                     sql = sql & " AND Orden = ?"

@@ -15,7 +15,7 @@ Partial Module Funciones
         Dim ds As DataTable
         Dim sql As String
         Dim i As Integer
-        Dim sSeSeSe As String
+        Dim sAtributos As String
         Dim sExtra As String
         Dim sajuste As String
 
@@ -55,17 +55,17 @@ Partial Module Funciones
             ' Each item carries its attributes as "key"="value" pairs joined by "##", for example
             ' "idDeporte"="5"##"idTipoParticipante"="2". Readers of the item split on that
             ' separator, so keep the key names and the order intact.
-            sSeSeSe = """idDeporte""=" & """" & Trim(ds.Rows(i).Item("idConceptoElvitra")) & """"
-            sSeSeSe = sSeSeSe & "##" & """idTipoParticipante""=" & """" & Trim(ds.Rows(i).Item("idTipoParticipante")) & """"
-            sSeSeSe = sSeSeSe & "##" & """" & "idDeporteStats" & """=" & """" & Trim(ds.Rows(i).Item("nbConceptoGsm")) & """"
-            sSeSeSe = sSeSeSe & "##" & """" & "idModalidad" & """=" & """" & Trim(ds.Rows(i).Item("HistoricoRes")) & """"
-            sSeSeSe = sSeSeSe & "##" & """" & "idTipoEnfrentamiento" & """=" & """" & Trim(ds.Rows(i).Item("abrConceptoElvitra")) & """"
+            sAtributos = """idDeporte""=" & """" & Trim(ds.Rows(i).Item("idConceptoElvitra")) & """"
+            sAtributos = sAtributos & "##" & """idTipoParticipante""=" & """" & Trim(ds.Rows(i).Item("idTipoParticipante")) & """"
+            sAtributos = sAtributos & "##" & """" & "idDeporteStats" & """=" & """" & Trim(ds.Rows(i).Item("nbConceptoGsm")) & """"
+            sAtributos = sAtributos & "##" & """" & "idModalidad" & """=" & """" & Trim(ds.Rows(i).Item("HistoricoRes")) & """"
+            sAtributos = sAtributos & "##" & """" & "idTipoEnfrentamiento" & """=" & """" & Trim(ds.Rows(i).Item("abrConceptoElvitra")) & """"
             '
             Select Case UCase(sTipo)
                 Case "L"
-                    controlLista.Items.Add(New EListaIntChar((Trim(ds.Rows(i).Item("nbConcepto"))), ds.Rows(i).Item("idConcepto"), sSeSeSe))
+                    controlLista.Items.Add(New EListaIntChar((Trim(ds.Rows(i).Item("nbConcepto"))), ds.Rows(i).Item("idConcepto"), sAtributos))
                 Case "C"
-                    controlCombo.Items.Add(New EListaIntChar((Trim(ds.Rows(i).Item("nbConcepto"))), ds.Rows(i).Item("idConcepto"), sSeSeSe))
+                    controlCombo.Items.Add(New EListaIntChar((Trim(ds.Rows(i).Item("nbConcepto"))), ds.Rows(i).Item("idConcepto"), sAtributos))
             End Select
         Next
         ds = Nothing
@@ -97,7 +97,7 @@ Partial Module Funciones
         Dim ds As DataTable
         Dim sql As String
         Dim i As Integer
-        Dim sSeSeSe As String
+        Dim sAtributos As String
         Dim sExtra As String
         Dim sajuste As String
 
@@ -131,16 +131,16 @@ Partial Module Funciones
         End Try
 
         For i = 0 To ds.Rows.Count - 1
-            sSeSeSe = """idDeporte""=" & """" & Trim(ds.Rows(i).Item("idConceptoElvitra")) & """"
-            sSeSeSe = sSeSeSe & "##" & """" & "idPrueba" & """=" & """" & Trim(ds.Rows(i).Item("nbConceptoGsm")) & """"
-            sSeSeSe = sSeSeSe & "##" & """" & "ClfGeneral" & """=" & """" & Trim(ds.Rows(i).Item("HistoricoRes")) & """"
+            sAtributos = """idDeporte""=" & """" & Trim(ds.Rows(i).Item("idConceptoElvitra")) & """"
+            sAtributos = sAtributos & "##" & """" & "idPrueba" & """=" & """" & Trim(ds.Rows(i).Item("nbConceptoGsm")) & """"
+            sAtributos = sAtributos & "##" & """" & "ClfGeneral" & """=" & """" & Trim(ds.Rows(i).Item("HistoricoRes")) & """"
 
             Select Case UCase(sTipo)
                 Case "L"
                     ' Phases show abrConcepto, not nbConcepto.
-                    controlLista.Items.Add(New EListaIntChar((Trim(ds.Rows(i).Item("abrConcepto"))), ds.Rows(i).Item("idConcepto"), sSeSeSe))
+                    controlLista.Items.Add(New EListaIntChar((Trim(ds.Rows(i).Item("abrConcepto"))), ds.Rows(i).Item("idConcepto"), sAtributos))
                 Case "C"
-                    controlCombo.Items.Add(New EListaIntChar((Trim(ds.Rows(i).Item("abrConcepto"))), ds.Rows(i).Item("idConcepto"), sSeSeSe))
+                    controlCombo.Items.Add(New EListaIntChar((Trim(ds.Rows(i).Item("abrConcepto"))), ds.Rows(i).Item("idConcepto"), sAtributos))
             End Select
         Next
         ds = Nothing
@@ -170,7 +170,7 @@ Partial Module Funciones
         Dim ds As DataTable
         Dim sql As String
         Dim i As Integer
-        Dim sSeSeSe As String
+        Dim sAtributos As String
         Dim sExtra As String
         Dim sajuste As String
         '
@@ -205,17 +205,17 @@ Partial Module Funciones
                 ' Stored rounds with a blank abrConcepto are skipped, because that field is the
                 ' text shown in the control.
                 If Trim(ds.Rows(i).Item("abrConcepto")) <> "" Then
-                    sSeSeSe = """idDeporte""=" & """" & Trim(ds.Rows(i).Item("idConceptoElvitra")) & """"
-                    sSeSeSe = sSeSeSe & "##" & """" & "idPrueba" & """=" & """" & Trim(ds.Rows(i).Item("nbConceptoGsm")) & """"
-                    sSeSeSe = sSeSeSe & "##" & """" & "idFase" & """=" & """" & Trim(ds.Rows(i).Item("HistoricoRes")) & """"
-                    sSeSeSe = sSeSeSe & "##" & """idEvent""=" & """" & Trim(ds.Rows(i).Item("abrConceptoElvitra")) & """"
-                    sSeSeSe = sSeSeSe & "##" & """" & "ClfFase" & """=" & """" & Trim(ds.Rows(i).Item("idTipoParticipante")) & """"
+                    sAtributos = """idDeporte""=" & """" & Trim(ds.Rows(i).Item("idConceptoElvitra")) & """"
+                    sAtributos = sAtributos & "##" & """" & "idPrueba" & """=" & """" & Trim(ds.Rows(i).Item("nbConceptoGsm")) & """"
+                    sAtributos = sAtributos & "##" & """" & "idFase" & """=" & """" & Trim(ds.Rows(i).Item("HistoricoRes")) & """"
+                    sAtributos = sAtributos & "##" & """idEvent""=" & """" & Trim(ds.Rows(i).Item("abrConceptoElvitra")) & """"
+                    sAtributos = sAtributos & "##" & """" & "ClfFase" & """=" & """" & Trim(ds.Rows(i).Item("idTipoParticipante")) & """"
 
                     Select Case UCase(sTipo)
                         Case "L"
-                            controlLista.Items.Add(New EListaIntChar((Trim(ds.Rows(i).Item("abrConcepto"))), ds.Rows(i).Item("idConcepto"), sSeSeSe))
+                            controlLista.Items.Add(New EListaIntChar((Trim(ds.Rows(i).Item("abrConcepto"))), ds.Rows(i).Item("idConcepto"), sAtributos))
                         Case "C"
-                            controlCombo.Items.Add(New EListaIntChar((Trim(ds.Rows(i).Item("abrConcepto"))), ds.Rows(i).Item("idConcepto"), sSeSeSe))
+                            controlCombo.Items.Add(New EListaIntChar((Trim(ds.Rows(i).Item("abrConcepto"))), ds.Rows(i).Item("idConcepto"), sAtributos))
                     End Select
                 End If
 
@@ -242,17 +242,17 @@ Partial Module Funciones
             For i = 0 To ds.Rows.Count - 1
                 ' The default items carry the caller's sport, event and phase rather than the
                 ' row's fields, with idEvent fixed to "0" and ClfFase fixed to "F".
-                sSeSeSe = """idDeporte""=" & """" & Trim(iDeporte) & """"
-                sSeSeSe = sSeSeSe & "##" & """" & "idPrueba" & """=" & """" & Trim(idPrueba) & """"
-                sSeSeSe = sSeSeSe & "##" & """" & "idFase" & """=" & """" & Trim(idFase) & """"
-                sSeSeSe = sSeSeSe & "##" & """idEvent""=" & """0"""
-                sSeSeSe = sSeSeSe & "##" & """" & "ClfFase" & """=" & """F"""
+                sAtributos = """idDeporte""=" & """" & Trim(iDeporte) & """"
+                sAtributos = sAtributos & "##" & """" & "idPrueba" & """=" & """" & Trim(idPrueba) & """"
+                sAtributos = sAtributos & "##" & """" & "idFase" & """=" & """" & Trim(idFase) & """"
+                sAtributos = sAtributos & "##" & """idEvent""=" & """0"""
+                sAtributos = sAtributos & "##" & """" & "ClfFase" & """=" & """F"""
 
                 Select Case UCase(sTipo)
                     Case "L"
-                        sSeSeSe = controlLista.Items.Add(New EListaIntChar(("Jornada " & Trim((i + 1))), i + 1, sSeSeSe))
+                        sAtributos = controlLista.Items.Add(New EListaIntChar(("Jornada " & Trim((i + 1))), i + 1, sAtributos))
                     Case "C"
-                        controlCombo.Items.Add(New EListaIntChar(("Jornada " & Trim((i + 1))), i + 1, sSeSeSe))
+                        controlCombo.Items.Add(New EListaIntChar(("Jornada " & Trim((i + 1))), i + 1, sAtributos))
                 End Select
             Next
             ds = Nothing
@@ -307,11 +307,11 @@ Partial Module Funciones
         Dim j As Short
         Dim ititem As Short
         Dim nregs As Short
-        Dim sSeSeSe As String
+        Dim sAtributos As String
 
         Dim ds As DataTable
         Dim sql As String
-        Dim ark0() As String
+        Dim arrTipos() As String
         Dim sit0 As String
         Dim Lprocesa As Boolean
         '
@@ -327,12 +327,12 @@ Partial Module Funciones
         sit0 = Replace(INtipo, "(", "")
         sit0 = Replace(sit0, ")", "")
 
-        ark0 = Split(sit0, ",")
+        arrTipos = Split(sit0, ",")
 
         ' Split of an empty string still returns one empty element, so the count is set to zero
         ' from the text itself. A count of zero means every sport is listed.
         If sit0 <> "" Then
-            nregs = UBound(ark0) + 1
+            nregs = UBound(arrTipos) + 1
         Else
             nregs = 0
         End If
@@ -360,8 +360,8 @@ Partial Module Funciones
             '--->FILTRAR PARA QUEDARNOS SOLO CON LOS MISMOS TIPOS 
             If nregs > 0 Then
                 Lprocesa = False
-                For j = 0 To UBound(ark0)
-                    If idConceptoTmp = Trim(ark0(j)) Then
+                For j = 0 To UBound(arrTipos)
+                    If idConceptoTmp = Trim(arrTipos(j)) Then
                         Lprocesa = True
                         Exit For
                     End If

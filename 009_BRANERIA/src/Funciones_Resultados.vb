@@ -542,10 +542,10 @@ Module Funciones_Resultados
         Dim idClfLoc As Integer
         Dim loop2 As Int16
         Dim loopa As Int16
-        Dim bMostrarAvisoResultadoParecePitufo As Boolean = False
-        Dim bEsResultadoPaleto As Boolean
+        Dim bMostrarAvisoResultadoDudoso As Boolean = False
+        Dim bResultadoPareceCorrecto As Boolean
 
-        bEsResultadoPaleto = True
+        bResultadoPareceCorrecto = True
 
         'Buscamos qué resultados tiene este evento
         sSql = "SELECT * FROM Noticias WHERE idSeccion = " & Trim(CStr(5000))
@@ -690,7 +690,7 @@ Module Funciones_Resultados
 
                     ' The flag is only recomputed for types 3 to 6. For any other type it stays
                     ' True, so no row turns orange.
-                    bEsResultadoPaleto = CheckIfSiResultadoPareceCorrecto(GetCampoResultado(sResultados, "Resultado"))
+                    bResultadoPareceCorrecto = CheckIfSiResultadoPareceCorrecto(GetCampoResultado(sResultados, "Resultado"))
 
                 Case 1 'Sólo es el local
                 Case 2 '
@@ -710,8 +710,8 @@ Module Funciones_Resultados
             DG1.Rows(DG1.RowCount - 1).Cells(COL_FLEXRES_ORDEN).Value = GetCampoResultado(sResultados, "Resultado") 'El resultado del valor en los tiempos y saber quien es mejor amrk o mas
             DG1.Rows(DG1.RowCount - 1).Cells(COL_FLEXRES_TIPORES).Value = Trim(DT1.Rows(loop1)("Prioridad")) 'No se muestra
 
-            If bEsResultadoPaleto = False Then
-                bMostrarAvisoResultadoParecePitufo = True
+            If bResultadoPareceCorrecto = False Then
+                bMostrarAvisoResultadoDudoso = True
                 For loopa = 0 To DG1.Columns.Count - 1
                     DG1(loopa, DG1.RowCount - 1).Style.BackColor = Color.Orange
                 Next
@@ -720,7 +720,7 @@ Module Funciones_Resultados
         Next
         DT1 = Nothing
 
-        If bMostrarAvisoResultadoParecePitufo = True Then MsgBox("POSIBLES ERRORES EN EL RESULTADO ENCONTRADOS, marcados en naranja. COMPRUEBA Y CAMBIA EL RESULTADO SI ES NECESARIO.", MsgBoxStyle.Critical)
+        If bMostrarAvisoResultadoDudoso = True Then MsgBox("POSIBLES ERRORES EN EL RESULTADO ENCONTRADOS, marcados en naranja. COMPRUEBA Y CAMBIA EL RESULTADO SI ES NECESARIO.", MsgBoxStyle.Critical)
     End Sub
     Sub CargarMedallasCombo(ByVal cb1 As ComboBox, ByVal idTipoEnfrentamiento As Integer)
         cb1.Text = ""
