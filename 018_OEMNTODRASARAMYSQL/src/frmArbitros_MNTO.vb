@@ -223,7 +223,7 @@ Public Class frmArbitros_MNTO
         btnEliminar.Enabled = Not bActivo
 
         Select Case Nivel_Usuario
-            Case 99
+            Case USUARIO_NIVEL_ADMIN
                 btnEliminar.Enabled = True
         End Select
 

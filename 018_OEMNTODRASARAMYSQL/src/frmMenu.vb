@@ -12,7 +12,7 @@ Public Class frmMenu
         If bActivateMain = True Then
             bActivateMain = False
 
-            iModoTrabajo = 2
+            iModoTrabajo = FrmModo.ModoTrabajo.iWebGarbetoServidor
             '
             bMySqlConnection = False
             Nivel_Usuario = -1
@@ -23,7 +23,7 @@ Public Class frmMenu
                 Nivel_Usuario = USUARIO_NIVEL_ADMIN
                 '
                 If Trim$(LineaComandos) <> "" Then
-                    If iModoTrabajo <> 2 Then
+                    If iModoTrabajo <> FrmModo.ModoTrabajo.iWebGarbetoServidor Then
                         Cerrar_BBDD_MySQL_ODBC()
                     End If
                 End If
@@ -32,10 +32,10 @@ Public Class frmMenu
                 Maquina = CheckIfMaquinaDefinida(Maquina)
                 '
                 Select Case iModoTrabajo
-                    Case 1
+                    Case FrmModo.ModoTrabajo.iLocal
                         Unidad_Servidor = "C:"
                         '
-                    Case 2
+                    Case FrmModo.ModoTrabajo.iWebGarbetoServidor
                         'OBTENER UNIDAD SERVIDOR CON LA TABLA SERVIDORES
                         Unidad_Servidor = Sacar_Unidad_Servidor()
                         If Trim$(Unidad_Servidor) = "" Then
@@ -75,7 +75,7 @@ Public Class frmMenu
                     Maquina = CheckIfMaquinaDefinida(Maquina)
                 Else
                     'Modo Aplicación
-                    iModoTrabajo = 2
+                    iModoTrabajo = FrmModo.ModoTrabajo.iWebGarbetoServidor
                     'Tomar Servidor
                     bMySqlConnection = Abrir_BBDD_MySQL_ODBC("W", bX64, User_MySQL)
                 End If
@@ -97,7 +97,7 @@ Public Class frmMenu
             '
             'Por el momento nada más funciona el mantenimiento a nivel1
             Select Case Nivel_Usuario
-                Case 99
+                Case USUARIO_NIVEL_ADMIN
                     '
                 Case Else
                     btnOtros.Enabled = False

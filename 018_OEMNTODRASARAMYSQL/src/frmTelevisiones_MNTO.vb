@@ -32,7 +32,7 @@ Public Class frmTelevisiones_MNTO
         ' Level 99 keeps the grids' default scrollbars, while every other level gets vertical
         ' only.
         Select Case Nivel_Usuario
-            Case 99
+            Case USUARIO_NIVEL_ADMIN
             Case Else
                 Me.dgvTV.ScrollBars = ScrollBars.Vertical
                 Me.dgvTVcom.ScrollBars = ScrollBars.Vertical
@@ -446,7 +446,7 @@ Public Class frmTelevisiones_MNTO
 
         ' Only user level 99 can change category or type and delete a channel.
         Select Case Nivel_Usuario
-            Case 99
+            Case USUARIO_NIVEL_ADMIN
                 Me.cbCat.Enabled = True
                 Me.cbTipo.Enabled = True
                 Me.btnEliminar.Enabled = True
