@@ -147,7 +147,7 @@ Public Class ClassThread
                             Transmitir(indiceElementoEnviar)
                             WriteLogThread(FicheroLog, "Fin proceso de transmitir el servicio  (IndiceCliente: " & Trim(indiceCliente) & ", IndiceElementoEnviar: " & Trim(indiceElementoEnviar) & ") NbServicio= " & arrServicios(indiceElementoEnviar).nbServicio, 0, NivelTrace)
                             TiempoSinTrabajo = 0
-                        Case ESTADO_TRS_ENVIADO
+                        Case ESTADO_TRS_RETRASADO_POR_ERROR
                             TiempoSinTrabajo = 0
                             arrTransmisiones(indiceCliente, indiceElementoEnviar).SegundosDesdeUltimoIntento = arrTransmisiones(indiceCliente, indiceElementoEnviar).SegundosDesdeUltimoIntento + (TimeToSleep \ 1000)
                             If arrTransmisiones(indiceCliente, indiceElementoEnviar).SegundosDesdeUltimoIntento > TIEMPO_VIDA_SIN_TRABAJO Then
@@ -273,7 +273,7 @@ Public Class ClassThread
                         If iResultado = 0 Then
                             arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = SERVICIO_TRANSMITIDO
                         Else
-                            arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = ESTADO_TRS_ENVIADO
+                            arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = ESTADO_TRS_RETRASADO_POR_ERROR
                             arrTransmisiones(indiceCliente, indiceElemento).nReintentos = arrTransmisiones(indiceCliente, indiceElemento).nReintentos + 1
                             If NumMaxReintentos > 0 And arrTransmisiones(indiceCliente, indiceElemento).nReintentos > NumMaxReintentos Then
                                 arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = ESTADO_TRS_FIN_REINTENTOS
@@ -315,7 +315,7 @@ Public Class ClassThread
                         If iResultado = 0 Then
                             arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = SERVICIO_TRANSMITIDO
                         Else
-                            arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = ESTADO_TRS_ENVIADO
+                            arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = ESTADO_TRS_RETRASADO_POR_ERROR
                             arrTransmisiones(indiceCliente, indiceElemento).nReintentos = arrTransmisiones(indiceCliente, indiceElemento).nReintentos + 1
                             If NumMaxReintentos > 0 And arrTransmisiones(indiceCliente, indiceElemento).nReintentos > NumMaxReintentos Then
                                 If arrClientes(indiceCliente).bEmailError AndAlso arrClientes(indiceCliente).EmailErrorAdd <> "" Then
@@ -357,7 +357,7 @@ Public Class ClassThread
                         If iResultado = 0 Then
                             arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = SERVICIO_TRANSMITIDO
                         Else
-                            arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = ESTADO_TRS_ENVIADO
+                            arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = ESTADO_TRS_RETRASADO_POR_ERROR
                             arrTransmisiones(indiceCliente, indiceElemento).nReintentos = arrTransmisiones(indiceCliente, indiceElemento).nReintentos + 1
                             If NumMaxReintentos > 0 And arrTransmisiones(indiceCliente, indiceElemento).nReintentos > NumMaxReintentos Then
                                 If arrClientes(indiceCliente).bEmailError AndAlso arrClientes(indiceCliente).EmailErrorAdd <> "" Then
@@ -396,7 +396,7 @@ Public Class ClassThread
                         If iResultado = 0 Then
                             arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = SERVICIO_TRANSMITIDO
                         Else
-                            arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = ESTADO_TRS_ENVIADO
+                            arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = ESTADO_TRS_RETRASADO_POR_ERROR
                             arrTransmisiones(indiceCliente, indiceElemento).nReintentos = arrTransmisiones(indiceCliente, indiceElemento).nReintentos + 1
                             If NumMaxReintentos > 0 And arrTransmisiones(indiceCliente, indiceElemento).nReintentos > NumMaxReintentos Then
                                 arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = ESTADO_TRS_FIN_REINTENTOS
@@ -434,7 +434,7 @@ Public Class ClassThread
                         If iResultado = 0 Then
                             arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = SERVICIO_TRANSMITIDO
                         Else
-                            arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = ESTADO_TRS_ENVIADO
+                            arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = ESTADO_TRS_RETRASADO_POR_ERROR
                             arrTransmisiones(indiceCliente, indiceElemento).nReintentos = arrTransmisiones(indiceCliente, indiceElemento).nReintentos + 1
                             If NumMaxReintentos > 0 And arrTransmisiones(indiceCliente, indiceElemento).nReintentos > NumMaxReintentos Then
                                 arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = ESTADO_TRS_FIN_REINTENTOS
@@ -472,7 +472,7 @@ Public Class ClassThread
                         If iResultado = 0 Then
                             arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = SERVICIO_TRANSMITIDO
                         Else
-                            arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = ESTADO_TRS_ENVIADO
+                            arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = ESTADO_TRS_RETRASADO_POR_ERROR
                             arrTransmisiones(indiceCliente, indiceElemento).nReintentos = arrTransmisiones(indiceCliente, indiceElemento).nReintentos + 1
                             If NumMaxReintentos > 0 And arrTransmisiones(indiceCliente, indiceElemento).nReintentos > NumMaxReintentos Then
                                 arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = ESTADO_TRS_FIN_REINTENTOS
@@ -509,7 +509,7 @@ Public Class ClassThread
             arrClientes(indiceCliente).Estado = 2
 
             GuardarComoCorreo(odbcMySqlTH, "SelvaNix_64Error Transmisor", "Maquina: " & Maquina & ", Cliente: " & arrClientes(indiceCliente).Cliente & ", Servicio: " & arrServicios(indiceElemento).nbServicio & ". Transmitir: " & ex.ToString)
-            arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = ESTADO_TRS_ENVIADO
+            arrTransmisiones(indiceCliente, indiceElemento).idEstadoTrs = ESTADO_TRS_RETRASADO_POR_ERROR
             arrTransmisiones(indiceCliente, indiceElemento).nReintentos = arrTransmisiones(indiceCliente, indiceElemento).nReintentos + 1
             bRet = False
         End Try
@@ -691,14 +691,14 @@ Public Class ClassThread
             SqlSentence = SqlSentence & "," & Trim(iTipoEnvio)
             SqlSentence = SqlSentence & ",'" & EscaparSql(Trim(HoraInicioEnvio)) & "'"
             SqlSentence = SqlSentence & "," & Trim(EnvioCorreo)
-            Dim Respuesta14 As String
-            Respuesta14 = Replace(Respuesta, "\", "\\")
-            Respuesta14 = Replace(Respuesta14, "'", "\'")
-            Respuesta14 = Replace(Respuesta14, """", "\""")
-            Respuesta14 = Replace(Respuesta14, vbCr, "-")
-            Respuesta14 = Replace(Respuesta14, vbLf, "-")
-            Respuesta14 = Replace(Respuesta14, vbTab, " ")
-            SqlSentence = SqlSentence & ",'" & Respuesta14 & "'"
+            Dim RespuestaEscapada As String
+            RespuestaEscapada = Replace(Respuesta, "\", "\\")
+            RespuestaEscapada = Replace(RespuestaEscapada, "'", "\'")
+            RespuestaEscapada = Replace(RespuestaEscapada, """", "\""")
+            RespuestaEscapada = Replace(RespuestaEscapada, vbCr, "-")
+            RespuestaEscapada = Replace(RespuestaEscapada, vbLf, "-")
+            RespuestaEscapada = Replace(RespuestaEscapada, vbTab, " ")
+            SqlSentence = SqlSentence & ",'" & RespuestaEscapada & "'"
             SqlSentence = SqlSentence & ",'" & EscaparSql(Trim(Maquina)) & "'"
             SqlSentence = SqlSentence & ",'" & EscaparSql(Trim(FicheroEnviado)) & "'"
             SqlSentence = SqlSentence & ",'" & EscaparSql(Trim(idFicheroEnviado)) & "'"

@@ -24,10 +24,10 @@ Module Mdl_Globales_64
 
     ' Estado de cada servicio para un cliente (idEstadoTrs), los mismos numeros que SERVICIO_*
     Public Const ESTADO_TRS_A_ENVIAR As Short = SERVICIO_PENDIENTE_TRANSMITIR
-    Public Const ESTADO_TRS_ENVIADO As Short = SERVICIO_RETRASADO_POR_ERROR
+    Public Const ESTADO_TRS_RETRASADO_POR_ERROR As Short = SERVICIO_RETRASADO_POR_ERROR
     Public Const ESTADO_TRS_FIN_REINTENTOS As Short = SERVICIO_FINALIZADO_POR_REINTENTOS
     ' Estado del cliente mientras su hilo transmite
-    Public Const ESTADO_TRS_ENVIANDO As Short = ESTADO_TRS_TRANSMITIENOD
+    Public Const ESTADO_TRS_ENVIANDO As Short = ESTADO_TRS_TRANSMITIENDO
 
     ' Dias de archivos que se dejan al limpiar cada directorio
     Public Enum TiposDirectorio As Short

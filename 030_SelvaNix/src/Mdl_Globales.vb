@@ -166,7 +166,7 @@ Module Mdl_Globales
     Public Const DEFAULT_NUM_MAX_REINTENTOS As Short = 10
     Public NumMaxReintentos As Short
 
-    Public Const ESTADO_TRS_TRANSMITIENOD As Short = 2
+    Public Const ESTADO_TRS_TRANSMITIENDO As Short = 2
     ' Estados de los transmisores: ver modulo transmisores
     Public arrayEstados() As String = {"Vacio", "Conectando", "Conectando 2", "Libre", "Transmitiendo", "Cerrando", "Cerrado"}
     Public ESTADO_TRS_LIBRE As Short = 1
