@@ -237,30 +237,30 @@ Module Mdl_FuncionesBaseDatos
         Dim FileToReadStr
         Dim szFileTmp
         Dim FF As Integer
-        Dim UnicodeEstructure As System.Text.Encoding
+        Dim Codificacion As System.Text.Encoding
         Dim fileByteArray() As Byte
         Dim FichData() As Char
 
         ' Encoding.Default is the system ANSI code page, unlike GetFileInString3, which reads
         ' UTF-8.
-        UnicodeEstructure = System.Text.Encoding.Default
+        Codificacion = System.Text.Encoding.Default
         fileByteArray = My.Computer.FileSystem.ReadAllBytes(szfile)
 
-        GetFileInString2 = UnicodeEstructure.GetString(fileByteArray)
+        GetFileInString2 = Codificacion.GetString(fileByteArray)
     End Function
 
 
     Public Function GetFileInString3(szfile As String) As String
 
-        Dim UnicodeEstructure As System.Text.Encoding
+        Dim Codificacion As System.Text.Encoding
         Dim fileByteArray() As Byte
         Dim fileCharArray() As Char
         Dim szCad As String
 
-        UnicodeEstructure = System.Text.Encoding.UTF8
+        Codificacion = System.Text.Encoding.UTF8
         fileByteArray = My.Computer.FileSystem.ReadAllBytes(szfile)
 
-        szCad = New String(UnicodeEstructure.GetChars(fileByteArray))
+        szCad = New String(Codificacion.GetChars(fileByteArray))
 
         ' Encoding.UTF8.GetChars keeps a byte order mark as the character U+FEFF. So when the
         ' first byte is 239, the first byte of that mark, the first character is dropped. An empty

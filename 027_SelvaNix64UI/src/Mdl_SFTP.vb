@@ -21,13 +21,13 @@ Module Mdl_SFTP
                     Call My.Computer.FileSystem.DeleteFile(strFileName)
                 Catch exSql As Exception
                     'Si no puedes borrar el archivo porque está bloqueado. 
-                    Dim kkWriter As IO.StreamWriter
+                    Dim swVaciar As IO.StreamWriter
                     Try
                         ' If the file cannot be deleted, it is cut down to one line so the old
                         ' key text is gone.
-                        kkWriter = My.Computer.FileSystem.OpenTextFileWriter(strFileName, False)
-                        kkWriter.WriteLine("a")
-                        kkWriter.Close()
+                        swVaciar = My.Computer.FileSystem.OpenTextFileWriter(strFileName, False)
+                        swVaciar.WriteLine("a")
+                        swVaciar.Close()
                     Catch exSql2 As Exception
                     End Try
                 End Try
