@@ -197,9 +197,9 @@ salir:
                         ' Only the exact text MODO_LOCAL, after trimming, selects local mode. Any
                         ' other value, blank included, selects server mode.
                         If Trim(CStr(dt.Rows(i)("paramValue"))) = "MODO_LOCAL" Then
-                            iModoTrabajo = 1
+                            iModoTrabajo = MODO_TRABAJO_EN_LOCAL
                         Else
-                            iModoTrabajo = 2
+                            iModoTrabajo = MODO_TRABAJO_EN_SERVIDOR
                         End If
                     Case "TIEMPO_BUCLE"
                         ' Non-numeric values are skipped, so the setting keeps its previous value.
@@ -220,7 +220,7 @@ salir:
 
             ' The log shows the resulting values, including ones that no row changed.
             sTmp = "Cambios en los Parametros: "
-            If iModoTrabajo = 1 Then
+            If iModoTrabajo = MODO_TRABAJO_EN_LOCAL Then
                 sTmp = sTmp + vbLf + vbCr + "MODO_TRABAJO = MODO_TRABAJO_EN_LOCAL "
             Else
                 sTmp = sTmp + vbLf + vbCr + "MODO_TRABAJO = MODO_TRABAJO_EN_SERVIDOR "

@@ -74,9 +74,9 @@ Module Modulos_Connection_String_odbc
                 ' the server name empty. Each name ends in "; " to separate it from Initial
                 ' Catalog.
                 Select Case iModoTrabajo
-                    Case 1
+                    Case MODO_TRABAJO_EN_LOCAL
                         cNombreServidor = "(local)\SQLEXPRESS; "  'Si queremos local
-                    Case 2
+                    Case MODO_TRABAJO_EN_SERVIDOR
                         cNombreServidor = "sqlserver.example; "  'Si queremos servidor
                 End Select
 
@@ -110,7 +110,7 @@ Module Modulos_Connection_String_odbc
 
         Select Case iModoTrabajo
 
-            Case 1  'Local
+            Case MODO_TRABAJO_EN_LOCAL  'Local
 
                 If Dir("C:\Drasara\Config\CFG_MYSQL_CONNECTION.Xml") = "" Then
                     MsgBox("Sacar_String_Conexion_XML, ERR : NO EXISTE EL FICHERO DE CONFIGURACIÓN" & vbCr & vbCr & "C:\Drasara\Config\CFG_MYSQL_CONNECTION.Xml", MsgBoxStyle.OkOnly)
@@ -119,7 +119,7 @@ Module Modulos_Connection_String_odbc
                     Sacar_String_ConexionOdbc_XML = Leer_String_ConexionOdbc_XML(TipoAcceso, bIs64BitProcess, sUser)
                 End If
 
-            Case 2  'Servidor
+            Case MODO_TRABAJO_EN_SERVIDOR  'Servidor
 
                 If My.Computer.FileSystem.FileExists("C:\Drasara\Config\CFG_MYSQL_CONNECTION.Xml") Then
 
@@ -175,17 +175,17 @@ Module Modulos_Connection_String_odbc
         odoNodeList = Nothing
         If bIs64BitProcess Then '09/11/2015
             Select Case iModoTrabajo
-                Case 1  'Local
+                Case MODO_TRABAJO_EN_LOCAL  'Local
                     odoNodeList = oXmlDom.SelectNodes("Configuracion/ParametrosBBDD_Local_MySQL_64/DataBase")
-                Case 2  'Servidor
+                Case MODO_TRABAJO_EN_SERVIDOR  'Servidor
                     odoNodeList = oXmlDom.SelectNodes("Configuracion/ParametrosBBDD_Servidor_MySQL_64/DataBase")
             End Select
 
         Else
             Select Case iModoTrabajo
-                Case 1  'Local
+                Case MODO_TRABAJO_EN_LOCAL  'Local
                     odoNodeList = oXmlDom.SelectNodes("Configuracion/ParametrosBBDD_Local_MySQL/DataBase")
-                Case 2  'Servidor
+                Case MODO_TRABAJO_EN_SERVIDOR  'Servidor
                     odoNodeList = oXmlDom.SelectNodes("Configuracion/ParametrosBBDD_Servidor_MySQL/DataBase")
 
             End Select
@@ -204,9 +204,9 @@ Module Modulos_Connection_String_odbc
                     ' here.
                     bHayConectadoAlgunServidor = False
                     Select Case iModoTrabajo
-                        Case 1
+                        Case MODO_TRABAJO_EN_LOCAL
                             bHayConectadoAlgunServidor = True
-                        Case 2
+                        Case MODO_TRABAJO_EN_SERVIDOR
                             bHayConectadoAlgunServidor = True
                     End Select
 
