@@ -117,7 +117,7 @@ Public Class FrmMain
 
             Else
 
-                iModoTrabajo = CShort(ModoTrabajo.iWebGarbetoServidor)
+                iModoTrabajo = ModoTrabajo.iWebGarbetoServidor
 
             End If
 
