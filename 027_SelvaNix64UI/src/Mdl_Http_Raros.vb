@@ -195,8 +195,7 @@ Module Mdl_Http_Raros
         Dim code As Encoding = System.Text.Encoding.Default
         Dim myFileContents() As Byte = My.Computer.FileSystem.ReadAllBytes(szfile)
         ' HttpUtility.UrlEncode on bytes percent-encodes them and turns spaces into "+".
-        Dim strMyFileContents As String = System.Web.HttpUtility.UrlEncode(myFileContents)
-        Return strMyFileContents
+        Return System.Web.HttpUtility.UrlEncode(myFileContents)
     End Function
 
     ''' <summary>
