@@ -38,16 +38,16 @@ Public Class FrmCargarGsm
 
         ' Cb1's indicealfa holds two "&"-separated parts, first idCompeUnicoGsm and then
         ' idSeasonGsm. cb2's holds Jornada first and idGpGsm second, the reverse order.
-        Dim matInjectComeUn As String() = Split(Cb1.SelectedItem.indicealfa, "&")
-        Dim matInjectComeDos As String() = Split(cb2.SelectedItem.indicealfa, "&")
+        Dim aCompeTemporada As String() = Split(Cb1.SelectedItem.indicealfa, "&")
+        Dim aJornadaGp As String() = Split(cb2.SelectedItem.indicealfa, "&")
 
         strPruebaMotor.idCompe = Cb1.SelectedItem.indice
-        strPruebaMotor.idCompeUnicoGsm = matInjectComeUn(0)
-        strPruebaMotor.idSeasonGsm = matInjectComeUn(1)
+        strPruebaMotor.idCompeUnicoGsm = aCompeTemporada(0)
+        strPruebaMotor.idSeasonGsm = aCompeTemporada(1)
 
-        strPruebaMotor.idGpGsm = matInjectComeDos(1)
+        strPruebaMotor.idGpGsm = aJornadaGp(1)
         strPruebaMotor.idCal = cb2.SelectedItem.indice
-        strPruebaMotor.Jornada = matInjectComeDos(0)
+        strPruebaMotor.Jornada = aJornadaGp(0)
         strPruebaMotor.idClf = cb3.SelectedItem.indice
         strPruebaMotor.idDep = 211
 

@@ -568,7 +568,7 @@ Module FuncionesComunes
         Dim Dia6Invierno As Integer
         Dim FechaInicioVerano As String
         Dim FechaInicioInvierno As String
-        Dim Vszr As String
+        Dim sFechaDiaMesAno As String
         Dim DiaJuliano As Integer
         Dim DiaJulianoInicioInvierno As Integer
         Dim DiaJulianoInicioVerano As Integer
@@ -587,7 +587,7 @@ Module FuncionesComunes
         End If
         ' FechaPartido is yyyymmdd and is rebuilt as day-first dd/mm/yyyy text. DateDiff turns
         ' that text into a date under the current culture.
-        Vszr = Mid(FechaPartido, 7, 2) & "/" & Mid(FechaPartido, 5, 2) & "/" & Mid(FechaPartido, 1, 4)  ' dd/mm/yyyy
+        sFechaDiaMesAno = Mid(FechaPartido, 7, 2) & "/" & Mid(FechaPartido, 5, 2) & "/" & Mid(FechaPartido, 1, 4)  ' dd/mm/yyyy
 
         sSql = "SELECT MesVerano, MesInvierno, DomingoVerano, DomingoInvierno, UTCVerano, UTCInvierno FROM TimeZones"
         sSql = sSql & " WHERE ID = " & Trim(idZonaHoraria)
@@ -620,7 +620,7 @@ Module FuncionesComunes
         ' Day numbers count from 1 on the first of January. Only whole days are compared, so the
         ' hour of the change is ignored: the summer offset applies from the summer start day
         ' itself, and the winter offset from the winter start day.
-        DiaJuliano = DateDiff("d", "01/01/" & String.Format("{0:0000}", Year), Vszr, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) + 1
+        DiaJuliano = DateDiff("d", "01/01/" & String.Format("{0:0000}", Year), sFechaDiaMesAno, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) + 1
         DiaJulianoInicioVerano = DateDiff("d", "01/01/" & String.Format("{0:0000}", Year), FechaInicioVerano, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) + 1
         DiaJulianoInicioInvierno = DateDiff("d", "01/01/" & String.Format("{0:0000}", Year), FechaInicioInvierno, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) + 1
 

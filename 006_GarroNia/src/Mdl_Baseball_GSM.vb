@@ -1066,7 +1066,7 @@ Module Mdl_Baseball_GSM
         Dim nNombrePartido As String
         Dim nHora As String
 
-        Dim reemplazoF2 As String
+        Dim sFechaUTCAnterior As String
 
         Try
 
@@ -1160,7 +1160,7 @@ Module Mdl_Baseball_GSM
                 ' as a date change.
                 If Not (Trim(oRs("FechaUTC").Value) = strParNBA.dateUTC) And Not strNBA.bPlayoff Then
                     '***** ha cambiado la Fecha ********
-                    reemplazoF2 = Trim(oRs("FechaUTC").Value)
+                    sFechaUTCAnterior = Trim(oRs("FechaUTC").Value)
                     oRs("FechaUTC").Value = strParNBA.dateUTC
                     Dim horari As String = ""
                     oRs("Fecha").Value = FechaLocal(horari)
@@ -1178,7 +1178,7 @@ Module Mdl_Baseball_GSM
                         '***** Se ha modificado la Jornada **********
                         Try
                             nNombrePartido = Trim(oRs("CodFase").Value) & " - " & Trim(oRs("Jornada").Value) & " - " & Trim(oRs("nbLoc").Value) & " - " & Trim(oRs("nbVis").Value)
-                            nHora = "El partido " & nNombrePartido & " ha cambiado la jornada y/o fecha: " & "Jornada anterior: " & Trim(i) & " jornada nueva = " & Trim(oRs("Jornada").Value) & ", fecha UTC antigua = " & reemplazoF2 & " fecha UTC nueva = " & Trim(oRs("FechaUTC").Value)
+                            nHora = "El partido " & nNombrePartido & " ha cambiado la jornada y/o fecha: " & "Jornada anterior: " & Trim(i) & " jornada nueva = " & Trim(oRs("Jornada").Value) & ", fecha UTC antigua = " & sFechaUTCAnterior & " fecha UTC nueva = " & Trim(oRs("FechaUTC").Value)
                             ' A failure while building or sending the mail is ignored, so the row
                             ' is still saved.
                             Enviarcorreo("", "Importer de Resultados MLB. Cambio de Jornada/Fecha, partido: " & nNombrePartido, nHora, 2)

@@ -1072,7 +1072,7 @@ Procesado:
     Public Function FormarIdDeDobles(ByVal iCodLV As Short) As Integer
         Dim iJug As Short
         Dim iJugAux As Short
-        Dim sTempqo As String
+        Dim sIdDobles As String
         Dim sJug As String
         Dim iLen As Short
         'Vamos a crear el id del equipo concatenando los ids de los dos jugadores
@@ -1083,7 +1083,7 @@ Procesado:
         End If
         ' Dos jugadores de dobles
 
-        sTempqo = ""
+        sIdDobles = ""
         For iJug = 0 To 1
             ' Como maximo las 5 ultimas cifras del NidJug
             sJug = Trim(CStr(strJugador(iJugAux + iJug).NidGs))
@@ -1095,12 +1095,12 @@ Procesado:
             ' example, 123 and 4567 give 1234567, and 123456 and 7 give 234567. Two five-digit ids
             ' give ten digits above 2147483647, so CInt throws and the caller's handler absorbs
             ' it.
-            sTempqo = sTempqo & Mid(sJug, Len(sJug) - iLen + 1)
+            sIdDobles = sIdDobles & Mid(sJug, Len(sJug) - iLen + 1)
         Next iJug
 
         'Este valor de LEN Y SCORETOTAL es clave para que funcione lo de dobles en el fichero de inscripciones.
-        If IsNumeric(sTempqo) Then
-            FormarIdDeDobles = CInt(sTempqo)
+        If IsNumeric(sIdDobles) Then
+            FormarIdDeDobles = CInt(sIdDobles)
         Else
             FormarIdDeDobles = 0
         End If

@@ -331,12 +331,12 @@ Module mdl_Stats_Clfs
     Public Sub CalculoGBGrupo(ByVal idCompe As Integer, ByVal iGrupo As Integer, ByVal Jornada As Int16)
         Dim rs As Recordset
         Dim sSQL As String
-        Dim GruLt, PerLt As Integer
+        Dim GanadosLider, PerdidosLider As Integer
         Dim Valor1, Valor2 As Integer
         Dim difEq As Integer
 
-        GruLt = 0
-        PerLt = 0
+        GanadosLider = 0
+        PerdidosLider = 0
 
         sSQL = "SELECT * FROM Clasificacion WHERE idCompe = " & Trim(idCompe)
         sSQL = sSQL & " AND Jornada = " & Trim(Jornada)
@@ -349,11 +349,11 @@ Module mdl_Stats_Clfs
             ' The leader's totals are captured when the row with Puesto 1 is read. ORDER BY Puesto
             ' makes that row come first, so any row sorted before it is compared against 0-0.
             If rs.Fields("Puesto").Value = 1 Then
-                GruLt = rs.Fields("NPartidosGanados").Value
-                PerLt = rs.Fields("NPartidosPerdidos").Value
+                GanadosLider = rs.Fields("NPartidosGanados").Value
+                PerdidosLider = rs.Fields("NPartidosPerdidos").Value
                 rs.Fields("GB").Value = 0
             Else
-                Valor1 = (GruLt - rs.Fields("NPartidosGanados").Value) + (rs.Fields("NPartidosPerdidos").Value - PerLt)
+                Valor1 = (GanadosLider - rs.Fields("NPartidosGanados").Value) + (rs.Fields("NPartidosPerdidos").Value - PerdidosLider)
 
                 ' GB is stored in hundredths of a game. It is half the sum of the win gap and the
                 ' loss gap to the leader. Example: leader 40-10, team 35-15 gives Valor1 = 5 + 5 =
