@@ -645,7 +645,7 @@ Public Class frmCarrusel_TENIS_DTO
     Public Function Comprobar_ResultadoTotal_con_SumaParciales() As Boolean
         Dim bSigue As Boolean
         Dim iPosi, iRow, iCol As Short
-        Dim iNumpar, iReocal, iReoVis As Short
+        Dim iNumpar, iSetsLocal, iSetsVisit As Short
         Dim iSumal, iSumav, iSUma_total_sets As Short
 
         bSigue = True
@@ -667,8 +667,8 @@ Public Class frmCarrusel_TENIS_DTO
             ' 2-1 means three finished sets.
             iSUma_total_sets = CShort(dgvDto.Item(3, iRow).Value) + CShort(dgvDto.Item(3, iRow + 1).Value)
 
-            iReocal = dgvDto.Item(3, iRow).Value
-            iReoVis = dgvDto.Item(3, iRow + 1).Value
+            iSetsLocal = dgvDto.Item(3, iRow).Value
+            iSetsVisit = dgvDto.Item(3, iRow + 1).Value
 
             'no puede haber más de 5
             If iSUma_total_sets > 5 Then
@@ -712,11 +712,11 @@ Public Class frmCarrusel_TENIS_DTO
                 Next iCol
 
 
-                If iReocal <> iSumal Then
+                If iSetsLocal <> iSumal Then
                     bSigue = False
                     Marcar_Celda_Con_Error(3, iRow)
                 End If
-                If iReoVis <> iSumav Then
+                If iSetsVisit <> iSumav Then
                     bSigue = False
                     Marcar_Celda_Con_Error(3, iRow + 1)
                 End If
