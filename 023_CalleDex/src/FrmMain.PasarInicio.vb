@@ -188,9 +188,9 @@ Partial Friend Class FrmMain
 	Private Sub FrmMain_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
 
 		Dim j As Short
-		Dim Ocx As FrmSelDir2
+		Dim FrmDir As FrmSelDir2
 		Dim FrmTp As FrmTipoPartido
-		Dim Ocxec As FrmEspectadores
+		Dim FrmEspec As FrmEspectadores
 		Dim lEst As Short
 		Dim lError As MsgBoxResult
 		Dim lIdPrb As Short
@@ -223,10 +223,10 @@ Partial Friend Class FrmMain
 		If TipoNarracion = 2 Then
 			' Set just before ShowDialog, so it is in place while the dialog runs.
 			iFormatoProcedencia = 200
-			Ocx = New FrmSelDir2
-			Ocx.ShowDialog()
-			Ocx.Dispose()
-			Ocx = Nothing
+			FrmDir = New FrmSelDir2
+			FrmDir.ShowDialog()
+			FrmDir.Dispose()
+			FrmDir = Nothing
 		Else
 			MnOnline.Enabled = False
 		End If
@@ -367,10 +367,10 @@ Partial Friend Class FrmMain
 		lEst = GetColFromTabla("Pruebas", "Estado", "PrbIdClf", strPrueba.IdClf)
 
 		If bEncontrado = False And TipoNarracion = 2 Then
-			Ocxec = New FrmEspectadores
-			Ocxec.ShowDialog()
-			Ocxec.Dispose()
-			Ocxec = Nothing
+			FrmEspec = New FrmEspectadores
+			FrmEspec.ShowDialog()
+			FrmEspec.Dispose()
+			FrmEspec = Nothing
 		End If
 
 		CargarDatosIniciales()
