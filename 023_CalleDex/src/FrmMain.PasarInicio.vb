@@ -403,10 +403,10 @@ Partial Friend Class FrmMain
 
 
 		'Buscamos el archivo de la competición inicial
-		sAQue = "CGF_" & CStr(String.Format("{0:00000}", CodigoCompeticion)) & ".Xml"
+		sAQue = "CGF_" & String.Format("{0:00000}", CodigoCompeticion) & ".Xml"
 		ArchivoCGF = DiscoBase & "\Drasara\Directo\" & sAQue 'Nombre y drive del archivo que leera la aplicación
 
-		sAQue = "CMP_" & CStr(String.Format("{0:00000}", CodigoCompeticion)) & ".Xml"
+		sAQue = "CMP_" & String.Format("{0:00000}", CodigoCompeticion) & ".Xml"
 		ArchivoCMP = DiscoBase & "\Drasara\Directo\" & sAQue 'Nombre y drive del archivo que leera la aplicación
 
 

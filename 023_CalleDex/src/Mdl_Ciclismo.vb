@@ -341,7 +341,6 @@ Module Mdl_Ciclismo
         Dim wTable As DataTable
         Dim sCondi, sOrden As String
         Dim Rows() As DataRow
-        Dim lId As Int32
 
         wTable = DsBaseDatos.Tables("Situacion")
         ' As with Itos, deleted situations keep their ids, so numbering never goes back. An empty
@@ -350,8 +349,7 @@ Module Mdl_Ciclismo
         sOrden = "IDSituacion DESC"
         Rows = wTable.Select(sCondi, sOrden)
         If Rows.Count > 0 Then
-            lId = CInt(Rows(0).Item("IDSituacion") + 1)
-            Return lId
+            Return CInt(Rows(0).Item("IDSituacion") + 1)
         Else
             Return 1
         End If
