@@ -786,18 +786,18 @@ Public Class FrmDatos
                 ' A FormatoPartido other than 1 or 2 leaves the score unchanged, and the same
                 ' applies in the tie-break branch.
                 Select Case FormatoPartido
-                    Case 2
+                    Case FORMATO_PARTIDO_FAST4
                         ActualizarMarcadorNormalFAST4(1)
-                    Case 1
+                    Case FORMATO_PARTIDO_TRADICIONAL
                         ActualizarMarcadorNormal(1)
                 End Select
 
             Else
 
                 Select Case FormatoPartido
-                    Case 1
+                    Case FORMATO_PARTIDO_TRADICIONAL
                         ActualizarMarcadorTieBreak(1)
-                    Case 2
+                    Case FORMATO_PARTIDO_FAST4
                         ActualizarMarcadorTieBreakFAST4(1)
                 End Select
 

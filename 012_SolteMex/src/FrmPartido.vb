@@ -166,9 +166,9 @@ Public Class FrmPartido
             End If
 
             Select Case FormatoPartido
-                Case 2
+                Case FORMATO_PARTIDO_FAST4
                     LabelTipoPartido.Text = Mensajes(335)
-                Case 1
+                Case FORMATO_PARTIDO_TRADICIONAL
                     LabelTipoPartido.Text = Mensajes(334)
             End Select
 
@@ -799,14 +799,14 @@ Public Class FrmPartido
                     ' The 10-point offer appears only at 6-6 in the set of a best-of-5 match with
                     ' FormatoPartido 1 and a count other than 10. With FormatoPartido 1 and a
                     ' count of 10, the offer is to go back to 7.
-                    If strMarcador(CurrentSet - 1).Local = 6 And strMarcador(CurrentSet - 1).Visitante = 6 And NumeroSets = 5 And NumTantosTiebreak <> 10 And FormatoPartido = 1 Then
+                    If strMarcador(CurrentSet - 1).Local = 6 And strMarcador(CurrentSet - 1).Visitante = 6 And NumeroSets = 5 And NumTantosTiebreak <> 10 And FormatoPartido = FORMATO_PARTIDO_TRADICIONAL Then
                         Dim Resp As MsgBoxResult
                         Resp = MsgBox("En nº de tantos del 'Tie-Break' es " & Trim(NumTantosTiebreak) & " ¿Quieres que sea " & Trim(10) & "?", MsgBoxStyle.YesNo, "Atención")
                         If Resp = MsgBoxResult.Yes Then
                             NumTantosTiebreak = 10
 
                         End If
-                    ElseIf FormatoPartido = 1 And NumTantosTiebreak = 10 Then
+                    ElseIf FormatoPartido = FORMATO_PARTIDO_TRADICIONAL And NumTantosTiebreak = 10 Then
                         Dim Resp As MsgBoxResult
                         Resp = MsgBox("En nº de tantos del 'Tie-Break' es " & Trim(NumTantosTiebreak) & " ¿Quieres que sea " & Trim(7) & "?", MsgBoxStyle.YesNo, "Atención")
                         If Resp = MsgBoxResult.Yes Then
@@ -1229,9 +1229,9 @@ Public Class FrmPartido
         ' The same label mapping as in Paint: FormatoPartido 2 uses message 335, 1 uses 334, and
         ' other values leave the label unchanged.
         Select Case FormatoPartido
-            Case 2
+            Case FORMATO_PARTIDO_FAST4
                 LabelTipoPartido.Text = Mensajes(335)
-            Case 1
+            Case FORMATO_PARTIDO_TRADICIONAL
                 LabelTipoPartido.Text = Mensajes(334)
         End Select
 

@@ -70,7 +70,7 @@ Public Class FrmTipoPartido
                 OptionSitio_0.Checked = True
                 OptionSitio_0.Visible = False
             Case FORMATO_TIPO_PARTIDO
-                FormatoPartido = 1
+                FormatoPartido = FORMATO_PARTIDO_TRADICIONAL
                 Me.Text = Mensajes(333)
                 CmdCancelar.Visible = False
                 Frame1.Visible = False
@@ -281,8 +281,8 @@ Public Class FrmTipoPartido
                 End Select
             Case FORMATO_TIPO_PARTIDO
                 Select Case FormatoPartido
-                    Case 1
-                    Case 2
+                    Case FORMATO_PARTIDO_TRADICIONAL
+                    Case FORMATO_PARTIDO_FAST4
                         ' Format 2 forces 5 tiebreak points and 5 sets. Only NumSets is written to
                         ' the table; NumTantosTiebreak changes in memory only.
                         NumTantosTiebreak = 5
@@ -402,7 +402,7 @@ Public Class FrmTipoPartido
             Case 1003
                 TipoNarracion = 2
             Case FORMATO_TIPO_PARTIDO
-                FormatoPartido = 1
+                FormatoPartido = FORMATO_PARTIDO_TRADICIONAL
             Case FORMATO_SITIO
                 TipoEnvio = 1
             Case FORMATO_GANADOR
@@ -415,7 +415,7 @@ Public Class FrmTipoPartido
             Case 1003
                 TipoNarracion = 1
             Case FORMATO_TIPO_PARTIDO
-                FormatoPartido = 2
+                FormatoPartido = FORMATO_PARTIDO_FAST4
             Case FORMATO_SITIO
                 TipoEnvio = 2
             Case FORMATO_GANADOR

@@ -246,15 +246,15 @@ Module FuncionesTenis
             Try
                 FormatoPartido = QRows(0).Item("FormatoPartido")
             Catch e
-                FormatoPartido = 1
+                FormatoPartido = FORMATO_PARTIDO_TRADICIONAL
 
             End Try
             ' Only format 2 sets the tiebreak target, to 5. Every other format keeps whatever
             ' NumTantosTiebreak already held.
             Select Case FormatoPartido
                 Case 0
-                Case 1
-                Case 2
+                Case FORMATO_PARTIDO_TRADICIONAL
+                Case FORMATO_PARTIDO_FAST4
                     NumTantosTiebreak = 5
                 Case 3
 
