@@ -478,8 +478,8 @@ Module Funciones_Xml
             ' FN and FG both carry the XML file name.
             sMsg = sMsg & "FN=" & Chr(34) & sFileXml & Chr(34) & " "
             sMsg = sMsg & "FG=" & Chr(34) & sFileXml & Chr(34) & " "
-            sMsg = sMsg & "FR=" & Chr(34) & CStr(Trim(oRows(0).Item("FinR"))) & Chr(34) & " "
-            sMsg = sMsg & "NS=" & Chr(34) & CStr(Trim(oRows(0).Item("NumSets"))) & Chr(34) & " "
+            sMsg = sMsg & "FR=" & Chr(34) & Trim(oRows(0).Item("FinR")) & Chr(34) & " "
+            sMsg = sMsg & "NS=" & Chr(34) & Trim(oRows(0).Item("NumSets")) & Chr(34) & " "
             ' When reading idUnico or Temporada throws, the catch appends "-1" for IDUNICO and
             ' TEMP.
             Try
