@@ -231,12 +231,7 @@ Module Mdl_Envios
         bytesFile = My.Computer.FileSystem.ReadAllBytes(szfile)
 
         'paso a string
-        Dim sResul As String
-        sResul = ""
-
-        sResul = iso.GetString(bytesFile)
-
-        Return sResul
+        Return iso.GetString(bytesFile)
 
 
     End Function
