@@ -16,7 +16,7 @@ Public Class FrmCiclismo
             nRet = SetColInTabla("DatosGenerales", "FinR", "Jornada", Jornada, "1", 2)
 
             'Cargamos datos de Tiempo en formato standar
-            iFormatoProcedencia = 200
+            iFormatoProcedencia = FORMATO_ONLINE
             Dim NewFrmDir2 As New FrmSelDir2
             NewFrmDir2.ShowDialog()
             NewFrmDir2 = Nothing
@@ -640,7 +640,7 @@ Public Class FrmCiclismo
         End If
 
         ' With 1001 nothing is recorded: the panel only closes and a send is made.
-        If iFormatoProcedencia <> 1001 Then
+        If iFormatoProcedencia <> FORMATO_EDITAR Then
             ResetAccion()
 
             'grabar la jugada
@@ -855,7 +855,7 @@ Public Class FrmCiclismo
     Private Sub MnSitio_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnSitio.Click
 
         If TipoEnvio = 1 Then
-            iFormatoProcedencia = 603
+            iFormatoProcedencia = FORMATO_SEL_URL_ENVIO
             Dim NewFrmDir2 As New FrmSelDir2
             NewFrmDir2.ShowDialog()
             NewFrmDir2 = Nothing
@@ -863,7 +863,7 @@ Public Class FrmCiclismo
             iFormatoProcedencia = 0
         Else
             'Cargamos datos de Tiempo en formato standar
-            iFormatoProcedencia = 200
+            iFormatoProcedencia = FORMATO_ONLINE
             Dim NewFrmDir2 As New FrmSelDir2
             NewFrmDir2.ShowDialog()
             NewFrmDir2 = Nothing
@@ -876,7 +876,7 @@ Public Class FrmCiclismo
     End Sub
 
     Private Sub MnIdm_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnIdm.Click
-        iFormatoProcedencia = 601
+        iFormatoProcedencia = FORMATO_IDIOMA_DOC
         Dim NewFrmTipoPartido As New FrmTipoPartido
         NewFrmTipoPartido.ShowDialog()
         NewFrmTipoPartido = Nothing

@@ -62,7 +62,7 @@ Public Class FrmDaytona
         End If
         ' iFormatoProcedencia tells each shared dialog which caller opened it, so it is set before
         ' each ShowDialog.
-        iFormatoProcedencia = 200
+        iFormatoProcedencia = FORMATO_ONLINE
         Dim FrmSelDir2 As FrmSelDir2 = New FrmSelDir2()
         FrmSelDir2.ShowDialog()
         FrmSelDir2 = Nothing
@@ -248,7 +248,7 @@ Public Class FrmDaytona
 
         ' 1001 means an existing entry, IdEditado, is being edited in place. Otherwise a new entry
         ' is recorded.
-        If iFormatoProcedencia = 1001 Then
+        If iFormatoProcedencia = FORMATO_EDITAR Then
             Call ActualizarComentarioDaytona(IdEditado)
             iFormatoProcedencia = 0
         Else
@@ -287,7 +287,7 @@ Public Class FrmDaytona
 
         bGenerarPelicula = True
 
-        If iFormatoProcedencia = 1001 Then iFormatoProcedencia = 0
+        If iFormatoProcedencia = FORMATO_EDITAR Then iFormatoProcedencia = 0
 
     End Sub
 
@@ -306,7 +306,7 @@ Public Class FrmDaytona
 
     Private Sub MnEliminar_Click(sender As Object, e As EventArgs) Handles MnEliminar.Click
 
-        iFormatoProcedencia = 1001
+        iFormatoProcedencia = FORMATO_EDITAR
         Dim FrmNJugada As FrmNJugada = New FrmNJugada()
         FrmNJugada.ShowDialog()
         FrmNJugada = Nothing
@@ -315,7 +315,7 @@ Public Class FrmDaytona
         ' editing.
         If IdEditado > 0 Then
             ObtenerComentario(TxtComentario, IdEditado)
-            iFormatoProcedencia = 1001
+            iFormatoProcedencia = FORMATO_EDITAR
         Else
             iFormatoProcedencia = 0
         End If
@@ -489,12 +489,12 @@ fin:
 
     Private Sub MnOnline_Click(sender As Object, e As EventArgs) Handles MnOnline.Click
         If TipoEnvio = 1 Then 'Envio por servidor
-            iFormatoProcedencia = 603
+            iFormatoProcedencia = FORMATO_SEL_URL_ENVIO
             Dim FrmSelDir2 As FrmSelDir2 = New FrmSelDir2()
             FrmSelDir2.ShowDialog()
             FrmSelDir2 = Nothing
         Else
-            iFormatoProcedencia = 200
+            iFormatoProcedencia = FORMATO_ONLINE
             Dim FrmSelDir2 As FrmSelDir2 = New FrmSelDir2()
             FrmSelDir2.ShowDialog()
             FrmSelDir2 = Nothing
@@ -537,7 +537,7 @@ fin:
         End If
         GuardarEstado()
         SalvarCopiaPartido()
-        iFormatoProcedencia = 200
+        iFormatoProcedencia = FORMATO_ONLINE
         Dim Frm2 As New FrmSelDir2
         Frm2.ShowDialog()
         iFormatoProcedencia = 0
@@ -624,7 +624,7 @@ fin:
     End Sub
 
     Private Sub MnIdm_Click(sender As Object, e As EventArgs) Handles MnIdm.Click
-        iFormatoProcedencia = 601
+        iFormatoProcedencia = FORMATO_IDIOMA_DOC
         Dim FF As New FrmTipoPartido
         FF.ShowDialog()
         iFormatoProcedencia = 0

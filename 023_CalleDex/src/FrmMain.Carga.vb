@@ -618,7 +618,7 @@ Partial Friend Class FrmMain
             GuardarEstado()
             SalvarCopiaPartido()
 
-            iFormatoProcedencia = 200
+            iFormatoProcedencia = FORMATO_ONLINE
             Dim Frm2 As FrmSelDir2
             Frm2 = New FrmSelDir2
             Frm2.ShowDialog()

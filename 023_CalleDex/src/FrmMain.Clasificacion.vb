@@ -10,13 +10,13 @@ Partial Friend Class FrmMain
 
         ' Both branches open the same dialog; only iFormatoProcedencia differs.
         If TipoEnvio = 1 Then
-            iFormatoProcedencia = 603
+            iFormatoProcedencia = FORMATO_SEL_URL_ENVIO
             Dim MenuForm1 As New FrmSelDir2
             MenuForm1.ShowDialog()
             MenuForm1.Dispose()
             MenuForm1 = Nothing
         Else
-            iFormatoProcedencia = 200
+            iFormatoProcedencia = FORMATO_ONLINE
             Dim MenuForm1 As New FrmSelDir2
             MenuForm1.ShowDialog()
             MenuForm1.Dispose()
@@ -374,7 +374,7 @@ Partial Friend Class FrmMain
     End Sub
 
     Private Sub MnIdm_Click(sender As System.Object, e As System.EventArgs) Handles MnIdm.Click
-        iFormatoProcedencia = 601
+        iFormatoProcedencia = FORMATO_IDIOMA_DOC
         Dim FF As New FrmTipoPartido
         FF.ShowDialog()
         FF.Dispose()

@@ -222,7 +222,7 @@ Partial Friend Class FrmMain
 
 		If TipoNarracion = 2 Then
 			' Set just before ShowDialog, so it is in place while the dialog runs.
-			iFormatoProcedencia = 200
+			iFormatoProcedencia = FORMATO_ONLINE
 			FrmDir = New FrmSelDir2
 			FrmDir.ShowDialog()
 			FrmDir.Dispose()

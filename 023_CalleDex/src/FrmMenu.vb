@@ -113,7 +113,7 @@ Partial Friend Class FrmMenu
             '
             ' 25/03/2022
             ' A partir de mayo menú independiente para Efootball y E-sports
-            iFormatoProcedencia = 604
+            iFormatoProcedencia = FORMATO_SEL_DEPORTE
             '
             ' Antiguamente se mostraba el formulario ocn el menú de diálogo de selección de tipos de partidos.
             ' 25/03/2022 quitams esta opción hasta decidir si se crea un nuevo deporte, estilo SportRadar.
@@ -130,7 +130,7 @@ Partial Friend Class FrmMenu
                 ' Si pongo el Tipo de envío a 0, en el formulariode textos al descripciones a los diferentes
                 ' equipos, se carga la lista de jugadores en los TextBox para que pueda modificar la
                 ' estadística.
-                iFormatoProcedencia = 601
+                iFormatoProcedencia = FORMATO_IDIOMA_DOC
                 Dim FormTipo As New FrmTipoPartido
                 FormTipo.ShowDialog()
                 FormTipo = Nothing
@@ -273,7 +273,7 @@ Partial Friend Class FrmMenu
 
 
         ' FrmSelDir2 is also opened from Paint with 604; 99 marks the drive-change call.
-        iFormatoProcedencia = 99
+        iFormatoProcedencia = FORMATO_SEL_DISCO
         Dim Seldisc As New FrmSelDir2
         Seldisc.ShowDialog()
         Seldisc = Nothing

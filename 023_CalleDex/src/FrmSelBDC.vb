@@ -685,7 +685,7 @@ Friend Class FrmSelBDC
 
 
         ' Must be set before FrmSelDir2 opens.
-        iFormatoProcedencia = 200
+        iFormatoProcedencia = FORMATO_ONLINE
 
         FrmDir = New FrmSelDir2
         FrmDir.ShowDialog()

@@ -39,7 +39,7 @@ Public Class FrmSelDir2
 
         Select Case iFormatoProcedencia
 
-            Case 99    'ventana de datos
+            Case FORMATO_SEL_DISCO    'ventana de datos
 
                 Me.Text = MensajesMotor(375)
                 Frame3(0).Visible = True
@@ -48,7 +48,7 @@ Public Class FrmSelDir2
                 Frame3(0).Text = MensajesMotor(375)
                 CargarMaquinasMySql(cbMaquinas(0), "")
 
-            Case 604    'seleccionar deporte
+            Case FORMATO_SEL_DEPORTE    'seleccionar deporte
 
                 Frame3(0).Visible = True
                 Frame3(1).Visible = False
@@ -57,7 +57,7 @@ Public Class FrmSelDir2
                 Me.Text = MensajesMotor(331)
                 CargarDeportes(cbMaquinas(0))
 
-            Case 200
+            Case FORMATO_ONLINE
 
                 Me.Text = MensajesMotor(167)
                 Frame3(0).Text = MensajesMotor(169)
@@ -87,7 +87,7 @@ Public Class FrmSelDir2
         '
 
         Select Case iFormatoProcedencia
-            Case 99
+            Case FORMATO_SEL_DISCO
 
                 Select Case TipoEnvio
                     Case 1
@@ -105,7 +105,7 @@ Public Class FrmSelDir2
                 ' Runs for every TipoEnvio, including when no machine was stored.
                 CrearDirNecesarios()
 
-            Case 604
+            Case FORMATO_SEL_DEPORTE
                 If cbMaquinas(0).SelectedIndex < 0 Then MsgBox(MensajesMotor(332), MsgBoxStyle.Critical, MensajesMotor(14)) : Exit Sub
                 DeporteElegido = cbMaquinas(0).SelectedItem.indice
                 sDeporteElegido = cbMaquinas(0).SelectedItem.nombre
@@ -114,7 +114,7 @@ Public Class FrmSelDir2
                     TipoNarracion = 2 'disparjo a cámaras
                 End If
 
-            Case 200
+            Case FORMATO_ONLINE
                 If cbMaquinas(0).SelectedIndex() = -1 Then MsgBox(MensajesMotor(124), MsgBoxStyle.Critical, MensajesMotor(14)) : cbMaquinas(0).Focus() : Exit Sub
                 Dim sDiscoRecibe As String
                 Dim Transmisor As String = cbMaquinas(0).SelectedItem.nombre
@@ -175,7 +175,7 @@ Public Class FrmSelDir2
         If bActivatePar = False Then
             bActivatePar = True
             Select Case iFormatoProcedencia
-                Case 604
+                Case FORMATO_SEL_DEPORTE
                     ' With a single sport it is taken without Aceptar; this path does not set
                     ' TipoNarracion.
                     If cbMaquinas(0).Items.Count = 1 Then
@@ -184,7 +184,7 @@ Public Class FrmSelDir2
                         sDeporteElegido = cbMaquinas(0).Items(0).nombre
                         Me.Close()
                     End If
-                Case 200
+                Case FORMATO_ONLINE
                     Dim sdisco As String = ""
                     ' Search starts at position 3 to skip a leading "\\". E.g. "\\PC01\Trans"
                     ' gives i = 7 and "PC01"; "c:\Trans" and "REMOTO" give an empty name, so

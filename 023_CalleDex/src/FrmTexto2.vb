@@ -20,7 +20,7 @@ Public Class FrmTexto2
             Frame1.Text = MensajesMotor(102)
         End If
 
-        If iFormatoProcedencia = 1001 Then
+        If iFormatoProcedencia = FORMATO_EDITAR Then
             TxtTexto.Text = GetComentario(IdEditado)
         Else
             TxtTexto.Text = ""
@@ -40,7 +40,7 @@ Public Class FrmTexto2
         If InStr(Trim(TxtTexto.Text), Chr(9)) <> 0 Then TxtTexto.Text = Replace(Trim(TxtTexto.Text), Chr(9), " ")
 
         ' Mode 1001 only rewrites the comment of clip IdEditado and records no race event.
-        If iFormatoProcedencia = 1001 Then
+        If iFormatoProcedencia = FORMATO_EDITAR Then
             ActualizarComentario(IdEditado)
         Else
             ResetAccion()

@@ -31,7 +31,7 @@ Friend Class FrmTipoPartido
 		
 		Select Case iFormatoProcedencia
 			
-			Case 601
+			Case FORMATO_IDIOMA_DOC
 				If CbMaquinas.SelectedIndex > -1 Then ' Selecciona el inidioma
                     ' Option Strict Off makes these calls late-bound, so every combo item must
                     ' expose indicealfa and nombre, or the call fails at run time.
@@ -107,7 +107,7 @@ Friend Class FrmTipoPartido
 		
 		Select Case iFormatoProcedencia
 			' caso TIPO DE INFO ENVIAR
-			Case 601
+			Case FORMATO_IDIOMA_DOC
 				Me.Text = MensajesMotor(155)
 				Frame1.Text = MensajesMotor(155)
 				Frame1.Visible = True
