@@ -90,7 +90,7 @@ Module Mdl_Plantillas
         Try
             XmlEvents = XmlFileEv.SelectNodes("SoccerFeed/SoccerDocument/Team")
             len = XmlEvents.Count
-            For x = CInt(0) To len - 1
+            For x = 0 To len - 1
                 sidEquipoElvitra = Trim(XmlEvents.Item(x).SelectSingleNode("@uID").Value)
                 ' Example: "t186" becomes "186". Every "t" in the value is removed, not only the
                 ' prefix.
@@ -492,7 +492,7 @@ Module Mdl_Plantillas
             ' Player nodes from every team are read as one flat list.
             XmlEvents = XmlFileEv.SelectNodes("SoccerFeed/SoccerDocument/Team/Player")
             len = XmlEvents.Count
-            For i = CInt(0) To len - 1
+            For i = 0 To len - 1
                 sidJugadorElvitra = Trim(XmlEvents.Item(i).SelectSingleNode("@uID").Value)
                 ' Example: "p40720" becomes "40720". Every "p" in the value is removed.
                 sidJugadorElvitra = Replace(sidJugadorElvitra, "p", "")
