@@ -252,21 +252,21 @@ Module Mdl_Comunes
     ''' and then "d:\A\B".
     ''' </summary>
     Public Sub CrearDirectoriosNecesarios(ByVal sDiscoBase As String, ByVal szDir As String)
-        Dim sWiski() As String
+        Dim sCarpetas() As String
         Dim sPath As String
         Dim iPos As Short
 
-        sWiski = Split(szDir, "\")
+        sCarpetas = Split(szDir, "\")
         If Mid(sDiscoBase, Len(sDiscoBase), 1) <> "\" Then
             sPath = sDiscoBase & "\"
         Else
             sPath = sDiscoBase
         End If
 
-        For iPos = 0 To sWiski.Length - 1
+        For iPos = 0 To sCarpetas.Length - 1
             ' Empty segments, from leading or doubled backslashes, are skipped.
-            If Trim(sWiski(iPos)) <> "" Then
-                sPath = sPath & sWiski(iPos)
+            If Trim(sCarpetas(iPos)) <> "" Then
+                sPath = sPath & sCarpetas(iPos)
 
                 If Not My.Computer.FileSystem.DirectoryExists(sPath) Then
                     My.Computer.FileSystem.CreateDirectory(sPath)
