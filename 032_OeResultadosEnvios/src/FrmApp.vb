@@ -42,7 +42,7 @@ Public Class FrmApp
             ' picks the filter for each one.
             Select Case iFormatoProcedencia
 
-                Case 1002               'Lista de transmisores para Arrancar o Parar
+                Case FORMATO_APP_TRS               'Lista de transmisores para Arrancar o Parar
 
                     Label1.Visible = True
                     Label1.Text = "Parar un transmisor 'Dobleclick' sobre él"
@@ -51,7 +51,7 @@ Public Class FrmApp
 
                     ListarTransmisores(False)
 
-                Case 1004               'Resultados actualizados por Fecha/Destino
+                Case FORMATO_LRM               'Resultados actualizados por Fecha/Destino
 
                     Frame7.Visible = True
                     Frame8.Visible = True
@@ -78,7 +78,7 @@ Public Class FrmApp
 
                     Btn1.Text = "Volver a calcular"
 
-                Case 1005               'Lista de conectados al Web de Menús
+                Case FORMATO_APP_MENU               'Lista de conectados al Web de Menús
 
                     PonerCabecera()
 
@@ -152,7 +152,7 @@ Public Class FrmApp
 
             Select Case iFormatoProcedencia
 
-                Case 1002
+                Case FORMATO_APP_TRS
 
                     Label1.Visible = True
                     Label1.Text = "Parar un transmisor 'Dobleclick' sobre él"
@@ -162,7 +162,7 @@ Public Class FrmApp
                     sSql &= " AND FinCopia LIKE '%TRS-%'"
                     sSql &= " ORDER BY InicioCopia DESC"
 
-                Case 1013
+                Case FORMATO_APP_TENIS
 
                     Label1.Visible = True
                     Label1.Text = "Parar un importer de Tenis 'Dobleclick' sobre él"
@@ -170,7 +170,7 @@ Public Class FrmApp
                     sSql &= " AND (FinCopia LIKE 'IMP-TENIS-%' OR FinCopia LIKE 'INAC-IMP-TENIS%')"
                     sSql &= " ORDER BY InicioCopia DESC"
 
-                Case 1003
+                Case FORMATO_APP_IMP
 
                     Label1.Visible = True
                     Label1.Text = "Parar un importer de resultados 'Dobleclick' sobre él"
@@ -180,7 +180,7 @@ Public Class FrmApp
 
                 ' 1015 sets no label text, and the double-click handler has no 1015 case, so this
                 ' list is view-only.
-                Case 1015
+                Case FORMATO_START_PROCESS
 
                     sSql &= " AND (FinCopia LIKE 'PRS-%')"
                     sSql &= " ORDER BY InicioCopia DESC"
@@ -194,7 +194,7 @@ Public Class FrmApp
 
             Select Case iFormatoProcedencia
 
-                Case 1002
+                Case FORMATO_APP_TRS
 
                     Label1.Visible = True
                     Label1.Text = "Parar un transmisor 'Dobleclick' sobre él"
@@ -205,7 +205,7 @@ Public Class FrmApp
                     sSql &= " WHERE FinCopia LIKE '%TRS-%'"
                     sSql &= " ORDER BY InicioCopia DESC"
 
-                Case 1013
+                Case FORMATO_APP_TENIS
 
                     Label1.Visible = True
                     Label1.Text = "Parar un importer de Tenis 'Dobleclick' sobre él"
@@ -214,7 +214,7 @@ Public Class FrmApp
                     sSql &= " WHERE FinCopia LIKE 'IMP-TENIS-%' OR FinCopia LIKE 'INAC-IMP-TENIS%'"
                     sSql &= " ORDER BY InicioCopia DESC"
 
-                Case 1003
+                Case FORMATO_APP_IMP
 
                     Label1.Visible = True
                     Label1.Text = "Parar un importer de resultados 'Dobleclick' sobre él"
@@ -225,7 +225,7 @@ Public Class FrmApp
                     sSql &= " ORDER BY  InicioCopia DESC, FinCopia DESC"
 
 
-                Case 1015
+                Case FORMATO_START_PROCESS
 
                     sSql = "SELECT * FROM Seguridad "
                     sSql &= " WHERE (FinCopia LIKE 'PRS-%')"
@@ -257,7 +257,7 @@ Public Class FrmApp
                 dCell = New DataGridViewTextBoxCell
 
                 Select Case iFormatoProcedencia
-                    Case 1002
+                    Case FORMATO_APP_TRS
                         ' Column 0 must end up holding the bare machine name. The double-click
                         ' handler reads it back at 483 and puts PARAR-TRS- in front of it.
                         stem = Trim(Trim(MyTable.Rows(i).Item("FinCopia")))
@@ -270,13 +270,13 @@ Public Class FrmApp
                                 dCell.Value = Replace(Trim(MyTable.Rows(i).Item("FinCopia")), "TRS-", "")
                             End If
                         End If
-                    Case 1013
+                    Case FORMATO_APP_TENIS
                         dCell.Value = Replace(Trim(MyTable.Rows(i).Item("FinCopia")), "GEX-", "")
                         dCell.Value = Replace(CStr(dCell.Value), "INAC-", "")
-                    Case 1003
+                    Case FORMATO_APP_IMP
                         dCell.Value = Replace(Trim(MyTable.Rows(i).Item("FinCopia")), "IMP-", "")
                         dCell.Value = Replace(CStr(dCell.Value), "INAC-", "")
-                    Case 1015
+                    Case FORMATO_START_PROCESS
                         dCell.Value = Replace(Trim(MyTable.Rows(i).Item("FinCopia")), "PRS-", "")
                 End Select
 
@@ -316,7 +316,7 @@ Public Class FrmApp
 
         Select Case iFormatoProcedencia
 
-            Case 1004               'Resultados actualizados por Fecha/Destino
+            Case FORMATO_LRM               'Resultados actualizados por Fecha/Destino
 
                 ' The text boxes are passed as typed. An empty or malformed value goes straight
                 ' into BETWEEN.
@@ -324,7 +324,7 @@ Public Class FrmApp
 
                 MsgBox("Calculo realizado")
 
-            Case 1005               'Lista de conectados al Web de Menús
+            Case FORMATO_APP_MENU               'Lista de conectados al Web de Menús
 
                 PonerCabecera()
 
@@ -360,7 +360,7 @@ Public Class FrmApp
 
         Select Case iFormatoProcedencia
 
-            Case 1002
+            Case FORMATO_APP_TRS
                 ' The request is stamped with the current UTC time as yyyy-MM-ddTHH:mm:ss. Under
                 ' ORDER BY InicioCopia DESC it therefore lists as the newest row.
                 sTimestamp = String.Format("{0:0000}", My.Computer.Clock.GmtTime.Year) & "-" & String.Format("{0:00}", My.Computer.Clock.GmtTime.Month) & "-" & String.Format("{0:00}", My.Computer.Clock.GmtTime.Day)
@@ -411,7 +411,7 @@ Public Class FrmApp
 
                 End If
 
-            Case 1003
+            Case FORMATO_APP_IMP
 
                 sTimestamp = String.Format("{0:0000}", My.Computer.Clock.GmtTime.Year) & "-" & String.Format("{0:00}", My.Computer.Clock.GmtTime.Month) & "-" & String.Format("{0:00}", My.Computer.Clock.GmtTime.Day)
                 sTimestamp &= "T" & String.Format("{0:00}", My.Computer.Clock.GmtTime.Hour) & ":" & String.Format("{0:00}", My.Computer.Clock.GmtTime.Minute) & ":" & String.Format("{0:00}", My.Computer.Clock.GmtTime.Second)
@@ -454,7 +454,7 @@ Public Class FrmApp
 
                 End If
 
-            Case 1013
+            Case FORMATO_APP_TENIS
 
                 sTimestamp = String.Format("{0:0000}", My.Computer.Clock.GmtTime.Year) & "-" & String.Format("{0:00}", My.Computer.Clock.GmtTime.Month) & "-" & String.Format("{0:00}", My.Computer.Clock.GmtTime.Day)
                 sTimestamp &= "T" & String.Format("{0:00}", My.Computer.Clock.GmtTime.Hour) & ":" & String.Format("{0:00}", My.Computer.Clock.GmtTime.Minute) & ":" & String.Format("{0:00}", My.Computer.Clock.GmtTime.Second)
@@ -498,7 +498,7 @@ Public Class FrmApp
 
                 End If
 
-            Case 1004
+            Case FORMATO_LRM
 
         End Select
 

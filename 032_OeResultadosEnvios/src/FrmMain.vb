@@ -79,7 +79,7 @@ Public Class FrmMain
     End Sub
 
     Private Sub ResumenDeEnviosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ResumenDeEnviosToolStripMenuItem.Click
-        iFormatoProcedencia = 1000
+        iFormatoProcedencia = FORMATO_RESULTADOS_RESUMEN
         Dim ObjCrDlg As New FrmSelCriterios
         ObjCrDlg.ShowDialog()
         ' If the criteria dialog is cancelled, the open children stay as they are.
@@ -97,7 +97,7 @@ Public Class FrmMain
     End Sub
 
     Private Sub DetalleDeResultadosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DetalleDeResultadosToolStripMenuItem.Click
-        iFormatoProcedencia = 1001
+        iFormatoProcedencia = FORMATO_RESULTADOS_DETALLE
         Dim ObjCrDlg As New FrmSelCriterios
         ObjCrDlg.ShowDialog()
         If Not bBusquedaCancelada Then
@@ -117,7 +117,7 @@ Public Class FrmMain
     Private Sub MnTrsActivos_Click(sender As Object, e As EventArgs) Handles MnTrsActivos.Click
         ' Same code as TransmisoresActivosToolStripMenuItem_Click. This item is hidden in the
         ' designer.
-        iFormatoProcedencia = 1002
+        iFormatoProcedencia = FORMATO_APP_TRS
         Dim idx As Integer
         For idx = 0 To MdiChildren.Length - 1
             MdiChildren(idx).Close()
@@ -133,7 +133,7 @@ Public Class FrmMain
     Private Sub ProgramDeImportarActivosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ProgramDeImportarActivosToolStripMenuItem.Click
         ' Same code as ImporterDeResultadosActivosToolStripMenuItem_Click. This item is hidden in
         ' the designer.
-        iFormatoProcedencia = 1003
+        iFormatoProcedencia = FORMATO_APP_IMP
         Dim idx As Integer
         For idx = 0 To MdiChildren.Length - 1
             MdiChildren(idx).Close()
@@ -155,7 +155,7 @@ Public Class FrmMain
 
     Private Sub MenusActivosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MenusActivosToolStripMenuItem.Click
         ' Hidden in the designer, so this runs only if the item is made visible.
-        iFormatoProcedencia = 1005
+        iFormatoProcedencia = FORMATO_APP_MENU
         Dim idx As Integer
         For idx = 0 To MdiChildren.Length - 1
             MdiChildren(idx).Close()
@@ -169,7 +169,7 @@ Public Class FrmMain
 
 
     Private Sub ArrancarUnImporterToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ArrancarUnImporterToolStripMenuItem.Click
-        iFormatoProcedencia = 1010
+        iFormatoProcedencia = FORMATO_ARR_IMP
         Dim idx As Integer
         For idx = 0 To MdiChildren.Length - 1
             MdiChildren(idx).Close()
@@ -183,7 +183,7 @@ Public Class FrmMain
     End Sub
 
     Private Sub ArrancarUnTransmisorToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ArrancarUnTransmisorToolStripMenuItem.Click
-        iFormatoProcedencia = 1011
+        iFormatoProcedencia = FORMATO_ARR_TRS
         Dim idx As Integer
         For idx = 0 To MdiChildren.Length - 1
             MdiChildren(idx).Close()
@@ -223,7 +223,7 @@ Public Class FrmMain
     Private Sub ProgramasDeIMporterResultadosDeTenisToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ProgramasDeIMporterResultadosDeTenisToolStripMenuItem.Click
         ' Same code as GneradorXmlImporterDeTenisToolStripMenuItem_Click. This item is hidden in
         ' the designer.
-        iFormatoProcedencia = 1013
+        iFormatoProcedencia = FORMATO_APP_TENIS
         Dim idx As Integer
         For idx = 0 To MdiChildren.Length - 1
             MdiChildren(idx).Close()
@@ -237,7 +237,7 @@ Public Class FrmMain
     End Sub
 
     Private Sub ArrancarUnImporterDeTenisToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ArrancarUnImporterDeTenisToolStripMenuItem.Click
-        iFormatoProcedencia = 1012
+        iFormatoProcedencia = FORMATO_ARR_TENIS
         Dim idx As Integer
         For idx = 0 To MdiChildren.Length - 1
             MdiChildren(idx).Close()
@@ -251,7 +251,7 @@ Public Class FrmMain
     End Sub
 
     Private Sub TraerLogsDeUnaMaquinaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TraerLogsDeUnaMaquinaToolStripMenuItem.Click
-        iFormatoProcedencia = 1014
+        iFormatoProcedencia = FORMATO_TRAER_LOGS
         Dim idx As Integer
         For idx = 0 To MdiChildren.Length - 1
             MdiChildren(idx).Close()
@@ -266,7 +266,7 @@ Public Class FrmMain
     Private Sub SevidoresConProcessStarterToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SevidoresConProcessStarterToolStripMenuItem.Click
         ' Same code as ControladoresDeProcesosActivosToolStripMenuItem_Click. This item is hidden
         ' in the designer.
-        iFormatoProcedencia = 1015
+        iFormatoProcedencia = FORMATO_START_PROCESS
         Dim idx As Integer
         For idx = 0 To MdiChildren.Length - 1
             MdiChildren(idx).Close()
@@ -279,7 +279,7 @@ Public Class FrmMain
     End Sub
 
     Private Sub ActualizarFicheroDeConfiguracionToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ActualizarFicheroDeConfiguracionToolStripMenuItem.Click
-        iFormatoProcedencia = 1016
+        iFormatoProcedencia = FORMATO_ACT_CONFIGURACION
         Dim idx As Integer
         For idx = 0 To MdiChildren.Length - 1
             MdiChildren(idx).Close()
@@ -309,7 +309,7 @@ Public Class FrmMain
     End Sub
 
     Private Sub TransmisoresActivosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TransmisoresActivosToolStripMenuItem.Click
-        iFormatoProcedencia = 1002
+        iFormatoProcedencia = FORMATO_APP_TRS
         Dim idx As Integer
         For idx = 0 To MdiChildren.Length - 1
             MdiChildren(idx).Close()
@@ -323,7 +323,7 @@ Public Class FrmMain
     End Sub
 
     Private Sub ImporterDeResultadosActivosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ImporterDeResultadosActivosToolStripMenuItem.Click
-        iFormatoProcedencia = 1003
+        iFormatoProcedencia = FORMATO_APP_IMP
         Dim idx As Integer
         For idx = 0 To MdiChildren.Length - 1
             MdiChildren(idx).Close()
@@ -337,7 +337,7 @@ Public Class FrmMain
     End Sub
 
     Private Sub GneradorXmlImporterDeTenisToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles GneradorXmlImporterDeTenisToolStripMenuItem.Click
-        iFormatoProcedencia = 1013
+        iFormatoProcedencia = FORMATO_APP_TENIS
         Dim idx As Integer
         For idx = 0 To MdiChildren.Length - 1
             MdiChildren(idx).Close()
@@ -358,7 +358,7 @@ Public Class FrmMain
     End Sub
 
     Private Sub ControladoresDeProcesosActivosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ControladoresDeProcesosActivosToolStripMenuItem.Click
-        iFormatoProcedencia = 1015
+        iFormatoProcedencia = FORMATO_START_PROCESS
         Dim idx As Integer
         For idx = 0 To MdiChildren.Length - 1
             MdiChildren(idx).Close()
@@ -372,7 +372,7 @@ Public Class FrmMain
     End Sub
 
     Private Sub MLPToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MLPToolStripMenuItem.Click
-        iFormatoProcedencia = 1004
+        iFormatoProcedencia = FORMATO_LRM
 
         Dim idx As Integer
         For idx = 0 To MdiChildren.Length - 1

@@ -11,12 +11,12 @@ Public Class FrmRes
 
         Me.Cursor = Cursors.WaitCursor
         Select Case iFormatoProcedencia
-            Case 1000
+            Case FORMATO_RESULTADOS_RESUMEN
                 ' "Resumen/ Exito"
                 PonerCabecerasResumen()
                 SacarResultadosResumen()
                 MarcarErrores()
-            Case 1001
+            Case FORMATO_RESULTADOS_DETALLE
                 ' Resultados
                 PonerCabecerasDetalle()
                 SacarResultadosDetalle()
@@ -345,9 +345,9 @@ Public Class FrmRes
         Dim szFecha As String = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
         szFecha = szFecha & "T" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) & "_" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) & "_" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Second)
         Select Case iFormatoProcedencia
-            Case 1000
+            Case FORMATO_RESULTADOS_RESUMEN
                 szFile = "c:\drasara\doc\ResumenResultadoEmvios_" & szFecha & ".xls"
-            Case 1001
+            Case FORMATO_RESULTADOS_DETALLE
                 szFile = "c:\drasara\doc\DetalleResultadoEmvios_" & szFecha & ".xls"
         End Select
 
@@ -492,10 +492,10 @@ Public Class FrmRes
         Dim szFileTmp As String
 
         Select Case iFormatoProcedencia
-            Case 1000
+            Case FORMATO_RESULTADOS_RESUMEN
                 ' "Resumen/ Exito"
 
-            Case 1001
+            Case FORMATO_RESULTADOS_DETALLE
                 ' "Resultados
                 Dim Proceso As System.Diagnostics.Process
 
@@ -519,9 +519,9 @@ Public Class FrmRes
 
     Private Sub DG1_CellMouseClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DG1.CellMouseClick
         Select Case iFormatoProcedencia
-            Case 1000
+            Case FORMATO_RESULTADOS_RESUMEN
                 ' "Resumen/ Exito"
-            Case 1001
+            Case FORMATO_RESULTADOS_DETALLE
                 Try
                     Dim iCurrentRow As Integer
                     Dim j As Int16

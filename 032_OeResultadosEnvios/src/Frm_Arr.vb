@@ -35,23 +35,23 @@ Public Class Frm_Arr
             ' enabled for them.
             BtnAceptar.Enabled = False
             Select Case iFormatoProcedencia
-                Case 1013, 1015
-                Case 1010
+                Case FORMATO_APP_TENIS, FORMATO_START_PROCESS
+                Case FORMATO_ARR_IMP
                     CargarMaquinasConProcesosCorriendo(cbMaquinas)
                     Frame1.Text = " Selecciona la máquina donde quieres arrancar un Importer de Resultados"
-                Case 1012
+                Case FORMATO_ARR_TENIS
                     CargarMaquinasConProcesosCorriendo(cbMaquinas)
                     Frame1.Text = " Selecciona la máquina donde quieres arrancar un Importer de Tenis "
-                Case 1011
+                Case FORMATO_ARR_TRS
                     CargarMaquinasConProcesosCorriendo(cbMaquinas)
                     Frame1.Text = " Selecciona la máquina donde quieres arrancar un Transmisor"
-                Case 1014
+                Case FORMATO_TRAER_LOGS
                     ' The date picker is shown for 1014 and 1016, but only the indice 2 log order
                     ' reads its value.
                     Frame3.Visible = True
                     Frame1.Text = " Selecciona la máquina de donde quieres traer los logs"
                     CargarMaquinasConProcesosCorriendo(cbMaquinas)
-                Case 1016
+                Case FORMATO_ACT_CONFIGURACION
                     Frame3.Visible = True
                     Frame1.Text = " Selecciona la máquina de donde quieres ue se actualice el fichero de configuracion"
                     CargarMaquinasConProcesosCorriendo(cbMaquinas)
@@ -201,8 +201,8 @@ Public Class Frm_Arr
         Select Case (cbMaquinas.SelectedItem.indice)
             Case 1
                 Select Case iFormatoProcedencia
-                    Case 1013
-                    Case 1011
+                    Case FORMATO_APP_TENIS
+                    Case FORMATO_ARR_TRS
                         ' A machine name containing "GARBETO" anywhere, in any case, gets the 64-bit
                         ' builds; every other name gets the 32-bit ones.
                         If InStr(UCase(cbMaquinas.SelectedItem.indicealfa), "GARBETO") > 0 Then
@@ -231,7 +231,7 @@ Public Class Frm_Arr
                             MsgBox("Error accediendo a la base datos, Err: " & ex.ToString)
                         End Try
 
-                    Case 1010
+                    Case FORMATO_ARR_IMP
                         If InStr(UCase(cbMaquinas.SelectedItem.indicealfa), "GARBETO") > 0 Then
                             sFinCopia = "?,'ARRANCAR_PROGRAMA','PROCESS_STARTER_ORDER_START', 'OE_IMP_RESULTADOS_64.exe','OE_IMP_RESULTADOS_64.exe'"
                         Else
@@ -252,7 +252,7 @@ Public Class Frm_Arr
                             MsgBox("Error accediendo a la base datos, Err: " & ex.ToString)
                         End Try
 
-                    Case 1012
+                    Case FORMATO_ARR_TENIS
                         If InStr(UCase(cbMaquinas.SelectedItem.indicealfa), "GARBETO") > 0 Then
                             sFinCopia = "?,'ARRANCAR_PROGRAMA','PROCESS_STARTER_ORDER_START', 'OE_Xml_Generador_64.exe,OE_DLL_XML_MYSQL_64.dll,QUABEFEN.dll','OE_Xml_Generador_64.exe'"
                         Else
@@ -273,7 +273,7 @@ Public Class Frm_Arr
                             MsgBox("Error accediendo a la base datos, Err: " & ex.ToString)
                         End Try
 
-                    Case 1014
+                    Case FORMATO_TRAER_LOGS
                         ' Log orders go into Seguridad rather than ServidorMySql, with FinCopia
                         ' set to "LOG##" followed by the upper-cased machine name.
                         sFinCopia = "LOG##" + UCase(cbMaquinas.SelectedItem.indicealfa)
@@ -301,7 +301,7 @@ Public Class Frm_Arr
                 sFinCopia = sFinCopia & ", 'PROCESS_STARTER_ORDER_START'"
                 sFinCopia = sFinCopia & ", 'ARRANCAR_PROGRAMA'"
                 Select Case iFormatoProcedencia
-                    Case 1011
+                    Case FORMATO_ARR_TRS
                         If InStr(UCase(cbMaquinas.SelectedItem.indicealfa), "GARBETO") > 0 Then
                             ' For the transmitter, database and option both receive only the
                             ' executable name.
@@ -321,7 +321,7 @@ Public Class Frm_Arr
                         Catch ex As Exception
                             MsgBox("Error accediendo a la base datos, Err: " & ex.ToString)
                         End Try
-                    Case 1010
+                    Case FORMATO_ARR_IMP
                         sMensaje = "Orden de arrancar programa enviada y guardada.  Puede tardar hasta 15 minutos en ejecutarse."
                         If InStr(UCase(cbMaquinas.SelectedItem.indicealfa), "GARBETO") > 0 Then
                             sFinCopia = sFinCopia & ", 'OE_IMP_RESULTADOS_64.exe', 'OE_IMP_RESULTADOS_64.exe'"
@@ -341,7 +341,7 @@ Public Class Frm_Arr
                             MsgBox("Error accediendo a la base datos, Err: " & ex.ToString)
                         End Try
 
-                    Case 1012
+                    Case FORMATO_ARR_TENIS
                         If InStr(UCase(cbMaquinas.SelectedItem.indicealfa), "GARBETO") > 0 Then
                             sFinCopia = sFinCopia & ", 'OE_Xml_Generador_64.exe', 'OE_Xml_Generador_64.exe,QUABEFEN.dll,OE_DLL_XML_MYSQL_64.dll'"
                         Else
@@ -360,7 +360,7 @@ Public Class Frm_Arr
                         Catch ex As Exception
                             MsgBox("Error accediendo a la base datos, Err: " & ex.ToString)
                         End Try
-                    Case 1014
+                    Case FORMATO_TRAER_LOGS
                         sFinCopia = "LOG##" + UCase(cbMaquinas.SelectedItem.indicealfa)
                         sMensaje = "Orden de traer logs de la maquina " & Trim(UCase(cbMaquinas.SelectedItem.indicealfa)) & " enviada y guardada."
                         ' Midnight of the chosen day, with colons in the time part, e.g.
@@ -379,7 +379,7 @@ Public Class Frm_Arr
                         Catch ex As Exception
                             MsgBox("Error accediendo a la base datos, Err: " & ex.ToString)
                         End Try
-                    Case 1016
+                    Case FORMATO_ACT_CONFIGURACION
                         ' The same column list as above. Both option and database are sent as
                         ' empty strings for a configuration refresh.
                         sOptions = "`host`, `password`, `user`, `option`, `database`"
