@@ -1152,11 +1152,9 @@ siguiente_equipo:
     ''' Rows whose value is null count together as one distinct value.
     ''' </summary>
     Public Function GetNumRegDiferentes(ByVal szTabla As String, ByVal szCol As String) As Short
-        Dim nRows As Short = 0
         Dim Rows = From row In Mdl_Dataset.DsClasificacion.Tables(szTabla)
                    Select Grupo = row.Field(Of String)(szCol)
-        nRows = Rows.Distinct.Count
-        Return nRows
+        Return Rows.Distinct.Count
     End Function
 
     ''' <summary>

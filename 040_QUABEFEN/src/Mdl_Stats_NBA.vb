@@ -305,7 +305,6 @@ Module Mdl_Stats_NBA
                                           ByVal sParam As String) As String
         Dim sUrl As String
         Dim sCripto As String
-        Dim newUrl As String
         Dim CompeApi As String
 
 
@@ -325,9 +324,7 @@ Module Mdl_Stats_NBA
         sUrl = Replace(DatosGenerales.StatsAccess.url, "DEPORTE", idDeporte)
         ' COMPE is replaced by "competition/endpoint", for example "nba/standings".
         CompeApi = idCompeStats & "/" & idApi
-        newUrl = (Replace(Replace(Replace(sUrl, "COMPE", CompeApi), "STATSKEY", DatosGenerales.StatsAccess.key), "CRIPTOSECRET", sCripto))
-
-        StatsCrearURLDescarga = newUrl
+        StatsCrearURLDescarga = (Replace(Replace(Replace(sUrl, "COMPE", CompeApi), "STATSKEY", DatosGenerales.StatsAccess.key), "CRIPTOSECRET", sCripto))
     End Function
 
     Public Sub STATS_Configuracion()

@@ -156,8 +156,6 @@ Module Modulos_Generales
     End Sub
     Public Function GetnbFicheroLog() As String
 
-        Dim nbFichero As String = ""
-
         ' yyyyMMdd folder name, so each day gets its own log folder.
         Dim Hoy As String = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
 
@@ -168,9 +166,7 @@ Module Modulos_Generales
         ' The drive and folder must match those passed to CrearDirectoriosNecesarios above.
         Directorio = "c:\drasara\log\" & Hoy & "\GarriTor_32.log"
 
-        nbFichero = Directorio
-
-        Return nbFichero
+        Return Directorio
 
     End Function
     Public Function ComprobarSiCambioDeLog() As Boolean
