@@ -559,7 +559,6 @@ Salida_Sacar_Equipo_Nombre:
     ''' the groups are visible. From equal to To is accepted.
     ''' </summary>
     Public Function Comprobar_Datos_Entrada() As Boolean
-        Dim bDatosOK As Boolean = False
         If GroupBoxELI.Visible Then
             If cbFas.SelectedIndex < 0 Then
                 MsgBox("DEBE DE ELEGIR UNA FASE", MsgBoxStyle.Exclamation, "")
@@ -589,8 +588,7 @@ Salida_Sacar_Equipo_Nombre:
             End If
         End If
 
-        bDatosOK = True
-        Return bDatosOK
+        Return True
     End Function
 
 

@@ -770,11 +770,8 @@ Module MdlCalendarios
     End Function
     Function GetPartidoSystemID(ByVal lIdElvitra As Integer) As String
         'Buscar el código interno Gs que corresponde al código sistema Elvitra 
-        Dim szSystemId As String
 
-        szSystemId = "SSTZ"
-
-        GetPartidoSystemID = szSystemId
+        GetPartidoSystemID = "SSTZ"
 
     End Function
     ''' <summary>

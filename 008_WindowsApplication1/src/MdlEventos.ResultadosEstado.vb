@@ -79,7 +79,6 @@ Partial Module MdlEventos
     ''' in NumGolesLanzaPenaltys and returns "home-away". Here each row counts for its own CodLV.
     ''' </summary>
     Public Function GetResultadosFromLPenaltis(ByVal bdTmp As DAO.Database) As String
-        Dim ReturnedString As String
         Dim iGL, iGV As Short
         Dim Grec As DAO.Recordset
         Dim strSql As String
@@ -123,9 +122,7 @@ Partial Module MdlEventos
         End If
         Grec.Close()
 
-        ReturnedString = Trim(CStr(iGL)) & "-" & Trim(CStr(iGV))
-
-        Return ReturnedString
+        Return Trim(CStr(iGL)) & "-" & Trim(CStr(iGV))
     End Function
     ''' <summary>
     ''' Derives per-team play counts, possession counts and possession time from JugadasFlow. Then

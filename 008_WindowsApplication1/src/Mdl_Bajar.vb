@@ -1623,7 +1623,7 @@ Module Mdl_Bajar
     End Sub
 
     Public Function GetPathArchicoF1(ByVal lidCElvitra As Integer, ByVal idSeason As Integer) As String
-        Dim szPaht, szFile As String
+        Dim szFile As String
         Dim szFich As String
         Dim szPath As String
 
@@ -1635,8 +1635,7 @@ Module Mdl_Bajar
 
         szFile = Replace(szFile, "-CCC", "-" & Trim(lidCElvitra))
         szFile = Replace(szFile, "-SSSS", "-" & Trim(idSeason))
-        szPaht = szPath & szFile
-        GetPathArchicoF1 = szPaht
+        GetPathArchicoF1 = szPath & szFile
 
     End Function
 

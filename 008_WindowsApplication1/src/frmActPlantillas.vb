@@ -1200,11 +1200,9 @@ Public Class frmActPlantillas
         Dim i As Int16
         Dim oColumn As DataGridViewColumn
         Dim bExErr As Boolean
-        Dim bResp As Boolean
 
         sDorsal = ""
         bExErr = False
-        bResp = True
 
         For i = 0 To dgv.RowCount - 1
             dgv.Rows(i).DefaultCellStyle.BackColor = Color.White
@@ -1237,9 +1235,8 @@ Public Class frmActPlantillas
             End If
             sDorsal = Trim(dgv.Item(sCol, i).Value)
         Next
-        bResp = bExErr
 
-        Return bResp
+        Return bExErr
     End Function
 
     ''' <summary>
