@@ -6,7 +6,7 @@ Public Class FrmConfiguracion
 
         ' With 3012 the form closes during Load and clears DirectorioOnline.
         Select Case iFormatoProcedencia
-            Case 3012
+            Case FORMATO_COMPLETOS
                 DirectorioOnline = ""
                 Me.Close()
         End Select
@@ -20,7 +20,7 @@ Public Class FrmConfiguracion
         sMensaje = ""
 
         Select Case iFormatoProcedencia
-            Case 3012
+            Case FORMATO_COMPLETOS
                 Exit Sub
         End Select
 
@@ -52,7 +52,7 @@ Public Class FrmConfiguracion
     End Sub
 
     Private Sub BtnAddSrv_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnAddSrv.Click
-        iFormatoProcedencia = 3001
+        iFormatoProcedencia = FORMATO_ANADIR_SERVIDOR
 
         Dim Formulario As New WindowsApplication1.FrmServidor
 
@@ -73,7 +73,7 @@ Public Class FrmConfiguracion
     End Sub
 
     Private Sub MtnModif_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MtnModif.Click
-        iFormatoProcedencia = 3002
+        iFormatoProcedencia = FORMATO_MODIFICAR_SERVIDOR
 
         Dim Formulario As New WindowsApplication1.FrmServidor
 

@@ -16,7 +16,7 @@ Public Class FrmImportar
             Call PonerCabecerasBusquedaDG()
             ' Other format values list no files and keep the designer title.
             Select Case Globales.iFormatoProcedencia
-                Case 2001
+                Case FORMATO_IMPORTAR_PLANTILLAS
                     Me.Text = "Importar archivos de plantillas de Elvitra"
                     i = 1
 
@@ -36,7 +36,7 @@ Public Class FrmImportar
                     ' importing.
                     Me.DG1.AllowUserToAddRows = False
 
-                Case 2002
+                Case FORMATO_IMPORTAR_CALENDARIOS
                     Me.Text = "Casar calendarios de Elvitra"
                     i = 1
 
@@ -52,7 +52,7 @@ Public Class FrmImportar
                     Next
                     Me.DG1.AllowUserToAddRows = False
 
-                Case 2003
+                Case FORMATO_IMPORTAR_EVENTOS
                     Me.Text = "Importing F24 files"
                     i = 1
 
@@ -101,7 +101,7 @@ Public Class FrmImportar
         ' With any other format nothing is imported, but the completion message still shows and
         ' the button is disabled.
         Select Case Globales.iFormatoProcedencia
-            Case 2001
+            Case FORMATO_IMPORTAR_PLANTILLAS
                 For i = 0 To DG1.RowCount - 1
                     Fichero = Trim(DG1.Rows(i).Cells(0).Value)
                     CargarPlantillasElvitra(Fichero)
@@ -127,7 +127,7 @@ Public Class FrmImportar
                     End Try
                 Next
 
-            Case 2002
+            Case FORMATO_IMPORTAR_CALENDARIOS
                 For i = 0 To Me.DG1.RowCount - 1
                     Fichero = Trim(Me.DG1.Rows(i).Cells(0).Value)
                     CasarCalendario(Fichero)
@@ -148,7 +148,7 @@ Public Class FrmImportar
                     End Try
                 Next
 
-            Case 2003
+            Case FORMATO_IMPORTAR_EVENTOS
                 ' The calendar database is opened once for all event files and closed after the
                 ' loop.
                 Globales.bd2 = New DaoBase

@@ -59,7 +59,7 @@ Public Class FrmLst
         ' 3010 --> casar calendario de elvitra
 
         Select Case iFormatoProcedencia
-            Case 3100, 3101
+            Case FORMATO_PLANTILLAS, FORMATO_PLANTILLAS_EQUIPO
                 Select Case CodigoDeporte
                     Case 1
                         ListaCompeticionesMixtas(0, 0, sOrden)
@@ -73,21 +73,21 @@ Public Class FrmLst
                 Btn1.Left = Frame2.Left + Btn1.Width
                 Btn1.Text = "Cargar plantillas de Elvitra"
                 Btn1.Visible = False
-            Case 3010
+            Case FORMATO_CALENDARIOS
                 ' The button stays visible here, because pairing needs only a selected competition
                 ' and no match list.
                 ListaCompeticionesMixtas(0, 0, sOrden)
-            Case 3013
+            Case FORMATO_CALENDARIOS_MANUAL
                 ListaCompeticionesMixtas(0, 0, sOrden)
                 Btn1.Visible = False
-            Case 3011
+            Case FORMATO_FICHAS
                 ' Loads the F7 configuration before the list is built.
                 CargarConfiguracionF07()
                 ListaCompeticionesMixtas(0, 0, sOrden)
                 Btn1.Left = Frame2.Left + Btn1.Width
                 Btn1.Text = "Importar Fichas"
                 Btn1.Visible = False
-            Case 3012
+            Case FORMATO_COMPLETOS
                 ChkSoloEstadisticas.Visible = False
                 CargarConfiguracion()
                 ' Level 1 lists only competitions whose idDirectosElvitra is exactly 1, not every
@@ -96,12 +96,12 @@ Public Class FrmLst
                 Btn1.Left = Frame2.Left + Btn1.Width
                 Btn1.Text = "Importar partidos completos"
                 Btn1.Visible = False
-            Case 3120
+            Case FORMATO_IMPORTAR_CALENDARIO_ELVITRA
                 ListaCompeticionesMixtas(0, 0, sOrden)
                 Btn1.Left = Frame2.Left + Btn1.Width
                 Btn1.Text = "Importar Calendario"
                 Btn1.Visible = False
-            Case 3130
+            Case FORMATO_PREVIAS
                 ChkSoloEstadisticas.Visible = True
                 ChkSoloEstadisticas.CheckState = CheckState.Unchecked
                 CargarConfiguracion()
@@ -109,14 +109,14 @@ Public Class FrmLst
                 Btn1.Left = Frame2.Left + Btn1.Width
                 Btn1.Text = "Importar alineaciones previas de partidos"
                 Btn1.Visible = False
-            Case 3140
+            Case FORMATO_POP_PO3
                 ChkSoloEstadisticas.Visible = False
                 CargarConfiguracion()
                 ListaCompeticionesMixtas(1, 0, sOrden)
                 Btn1.Left = Frame2.Left + Btn1.Width
                 Btn1.Text = "Obtener POP,PO3 y PF5"
                 Btn1.Visible = False
-            Case 3141
+            Case FORMATO_F24_GRAFICO
                 ChkSoloEstadisticas.Visible = False
                 ' Uses its own query based on services, not the sport filter.
                 ListaCompeticionesGraficoAs()
@@ -213,7 +213,7 @@ Public Class FrmLst
         DirectorioXML = ""
 
         Select Case Global_Renamed
-            Case 3010 ' casar calendario de elvitra'
+            Case FORMATO_CALENDARIOS ' casar calendario de elvitra'
                 If Me.Lst1.SelectedIndex > -1 Then
                     Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
                     sSelect = "SELECT idCompeElvitra, idSeasonElvitra, idDirectosElvitra FROM Competiciones "
@@ -232,7 +232,7 @@ Public Class FrmLst
                     MsgBox("Proceso de casar calendario de " & Trim(Lst1.SelectedItem.nombre) & " realizado", vbInformation, "Atención")
                     Lst1.SelectedItems.Clear()
                 End If
-            Case 3011  ' importar fichas
+            Case FORMATO_FICHAS  ' importar fichas
                 ' The answer is read again only at the end, to decide whether to report the output
                 ' folders.
                 Respuesta = MsgBox("¿Quieres generar los archivos POP (Xml) de estas fichas?", vbYesNo, "Atención")
@@ -352,7 +352,7 @@ Public Class FrmLst
                 MsgBox("Proceso de obtención de fichas ha finalizado", vbInformation, "Atención")
                 Me.Close()
 
-            Case 3012  ' importar resultados
+            Case FORMATO_COMPLETOS  ' importar resultados
                 Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
                 sSelect = "SELECT idCompeElvitra, idSeasonElvitra FROM Competiciones "
                 sSelect = sSelect & " WHERE idCompe = " & Trim(Lst1.SelectedItem.indice)
@@ -414,7 +414,7 @@ Public Class FrmLst
                 MsgBox("Proceso de carga de partidos completos ha finalizado", vbInformation, "Atención")
                 Me.Close()
 
-            Case 3130 ' Importar alineaciones
+            Case FORMATO_PREVIAS ' Importar alineaciones
                 Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
 
@@ -460,7 +460,7 @@ Public Class FrmLst
 
             ' Rebuilds the POP, PO3 and PF5 files from match bases already downloaded. Nothing is
             ' fetched from the provider.
-            Case 3140
+            Case FORMATO_POP_PO3
                 Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
                 For i = 0 To (LstPar.CheckedItems.Count - 1)
@@ -505,7 +505,7 @@ Public Class FrmLst
 
                 MsgBox("El proceso de generacion de archivos ha finalizado", vbInformation, "Atención")
                 Me.Close()
-            Case 3141 ' lo uso para bajar f24s para grafico
+            Case FORMATO_F24_GRAFICO ' lo uso para bajar f24s para grafico
                 Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
                 sSelect = "SELECT idCompeElvitra, idSeasonElvitra FROM Competiciones "
@@ -558,8 +558,8 @@ Public Class FrmLst
         Global_Renamed = iFormatoProcedencia
 
         Select Case Global_Renamed
-            Case 3010 ' casar calendario de elvitra
-            Case 3013
+            Case FORMATO_CALENDARIOS ' casar calendario de elvitra
+            Case FORMATO_CALENDARIOS_MANUAL
                 If Me.Lst1.SelectedIndex > -1 Then
                     ' An empty indicealfa marks a competition with no provider season. The dialog
                     ' is not opened.
@@ -581,7 +581,7 @@ Public Class FrmLst
                         fCasarPartidos = Nothing
                     End If
                 End If
-            Case 3011  ' importar fichas
+            Case FORMATO_FICHAS  ' importar fichas
 
                 If Me.Lst1.SelectedIndex > -1 Then
                     Frame2.Visible = True
@@ -602,7 +602,7 @@ Public Class FrmLst
                         FrameJ.Text = "Selecciona Fase - Jornada"
                     End If
                 End If
-            Case 3012  ' importar partidos completos
+            Case FORMATO_COMPLETOS  ' importar partidos completos
                 If Me.Lst1.SelectedIndex > -1 Then
                     Frame2.Visible = True
                     LstPar.Visible = False
@@ -619,7 +619,7 @@ Public Class FrmLst
                         FrameJ.Text = "Selecciona Fase - Jornada"
                     End If
                 End If
-            Case 3140   ' superpop del futuro
+            Case FORMATO_POP_PO3   ' superpop del futuro
                 If Me.Lst1.SelectedIndex > -1 Then
                     Frame2.Visible = True
                     LstPar.Visible = False
@@ -637,7 +637,7 @@ Public Class FrmLst
                     End If
                 End If
 
-            Case 3100, 3101  ' actualizar plantillas'
+            Case FORMATO_PLANTILLAS, FORMATO_PLANTILLAS_EQUIPO  ' actualizar plantillas'
                 If Me.Lst1.SelectedIndex > -1 Then
                     If Lst1.SelectedItem.indicealfa = "" Then
                         MsgBox("la competición elegida no esta casada con una de Elvitra. Usa el programa de Mtno. Drasara para casarlas e intentalo de nuevo.", MsgBoxStyle.Critical, "Atención")
@@ -659,7 +659,7 @@ Public Class FrmLst
                         fActPlantillas = Nothing
                     End If
                 End If
-            Case 3120  ' Importar calendario
+            Case FORMATO_IMPORTAR_CALENDARIO_ELVITRA  ' Importar calendario
                 If Me.Lst1.SelectedIndex > -1 Then
                     If Lst1.SelectedItem.indicealfa = "" Then
                         MsgBox("la competición elegida no esta casada con una de Elvitra. Usa el programa de Mtno. Drasara para casarlas e intentalo de nuevo.", MsgBoxStyle.Critical, "Atención")
@@ -684,7 +684,7 @@ Public Class FrmLst
                         fCompeticion = Nothing
                     End If
                 End If
-            Case 3130
+            Case FORMATO_PREVIAS
                 If Me.Lst1.SelectedIndex > -1 Then
                     Frame2.Visible = True
                     LstPar.Visible = False
@@ -701,7 +701,7 @@ Public Class FrmLst
                         FrameJ.Text = "Selecciona Fase - Jornada"
                     End If
                 End If
-            Case 3141
+            Case FORMATO_F24_GRAFICO
                 ' f24 grafico
                 If Me.Lst1.SelectedIndex > -1 Then
                     Frame2.Visible = True
@@ -745,7 +745,7 @@ Public Class FrmLst
         Global_Renamed = iFormatoProcedencia
 
         Select Case Global_Renamed
-            Case 3012  'importar resultados'
+            Case FORMATO_COMPLETOS  'importar resultados'
                 LbDirectos.Visible = True
                 LbDirectos.Text = "De los partidos hechos en directo no se generan archivos XML"
             Case Else
@@ -773,7 +773,7 @@ Public Class FrmLst
 
                 Select Case Global_Renamed
 
-                    Case 3012  'importar resultados'
+                    Case FORMATO_COMPLETOS  'importar resultados'
                         LbDirectos.Visible = True
                         LbDirectos.Text = "De los partidos hechos en directo no se generan archivos XML"
                     Case Else
@@ -804,7 +804,7 @@ Public Class FrmLst
             Global_Renamed = iFormatoProcedencia
 
             Select Case Global_Renamed
-                Case 3012  'importar resultados'
+                Case FORMATO_COMPLETOS  'importar resultados'
                     LbDirectos.Visible = True
                     LbDirectos.Text = "De los partidos hechos en directo no se generan archivos XML"
                 Case Else

@@ -149,7 +149,7 @@ Public Class FrmMain
         Dim result As DialogResult = folderBrowserDialog1.ShowDialog()
         If result = DialogResult.OK Then
             DirectorioImportar = folderBrowserDialog1.SelectedPath
-            iFormatoProcedencia = 2001
+            iFormatoProcedencia = FORMATO_IMPORTAR_PLANTILLAS
 
             FrmT = New FrmImportar
             FrmT.ShowDialog()
@@ -163,7 +163,7 @@ Public Class FrmMain
         Dim FrmT As FrmLst
         Dim folderBrowserDialog1 As New System.Windows.Forms.FolderBrowserDialog
 
-        iFormatoProcedencia = 3010
+        iFormatoProcedencia = FORMATO_CALENDARIOS
         FrmT = New FrmLst
 
         FrmT.ShowDialog()
@@ -195,7 +195,7 @@ Public Class FrmMain
     Private Sub BtnFichas_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnFichas.Click
         Dim FrmT As FrmLst
 
-        iFormatoProcedencia = 3011
+        iFormatoProcedencia = FORMATO_FICHAS
         FrmT = New FrmLst
 
         FrmT.ShowDialog()
@@ -251,7 +251,7 @@ Public Class FrmMain
         Dim FrmT As FrmLst
 
         ' FrmConfiguracion is shown first and FrmLst second, both with this value already set.
-        iFormatoProcedencia = 3012
+        iFormatoProcedencia = FORMATO_COMPLETOS
         Fr = New FrmConfiguracion
 
         Fr.ShowDialog()
@@ -426,7 +426,7 @@ Public Class FrmMain
     Private Sub BtnCasarMn_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnCasarMn.Click
         Dim FrmT As FrmLst
 
-        iFormatoProcedencia = 3013
+        iFormatoProcedencia = FORMATO_CALENDARIOS_MANUAL
         FrmT = New FrmLst
 
         FrmT.ShowDialog()
@@ -437,7 +437,7 @@ Public Class FrmMain
     Private Sub btnActPlantillas_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnActPlantillas.Click
         Dim FrmT As FrmLst
 
-        iFormatoProcedencia = 3100
+        iFormatoProcedencia = FORMATO_PLANTILLAS
         FrmT = New FrmLst
 
         FrmT.ShowDialog()
@@ -460,7 +460,7 @@ Public Class FrmMain
 
         Me.Cursor = Cursors.Default
 
-        iFormatoProcedencia = 3101
+        iFormatoProcedencia = FORMATO_PLANTILLAS_EQUIPO
         FrmT = New FrmLst
 
         FrmT.ShowDialog()
@@ -504,7 +504,7 @@ Public Class FrmMain
 
         Dim FrmT As FrmLst
 
-        iFormatoProcedencia = 3120
+        iFormatoProcedencia = FORMATO_IMPORTAR_CALENDARIO_ELVITRA
         FrmT = New FrmLst
 
         FrmT.ShowDialog()
@@ -531,7 +531,7 @@ Public Class FrmMain
     ''' </summary>
     Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
 
-        iFormatoProcedencia = 3011
+        iFormatoProcedencia = FORMATO_FICHAS
         Dim FrmT As FrmCasarArbitros
         FrmT = New FrmCasarArbitros
 
@@ -543,7 +543,7 @@ Public Class FrmMain
     Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
         Dim FrmT As FrmLst
 
-        iFormatoProcedencia = 3141
+        iFormatoProcedencia = FORMATO_F24_GRAFICO
         FrmT = New FrmLst
 
         FrmT.ShowDialog()

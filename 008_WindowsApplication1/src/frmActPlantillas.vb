@@ -114,7 +114,7 @@ Public Class frmActPlantillas
                 ' empty and the user sets it.
                 Select Case iFormatoProcedencia
 
-                    Case 3100 'existe el equipo con el identificador de la competición
+                    Case FORMATO_PLANTILLAS 'existe el equipo con el identificador de la competición
                         dgvEqu(4, dgvEqu.Rows.Count - 1).Value = "X"
 
                 End Select
@@ -1173,7 +1173,7 @@ Public Class frmActPlantillas
         estilo2.BackColor = Color.White
 
         Select Case iFormatoProcedencia
-            Case 3100 'inicio temporada (prevista)
+            Case FORMATO_PLANTILLAS 'inicio temporada (prevista)
                 Exit Sub
         End Select
 

@@ -8,7 +8,7 @@ Public Class FrmServidor
         ' defaults.
         Select Case Globales.iFormatoProcedencia
 
-            Case 3001
+            Case FORMATO_ANADIR_SERVIDOR
                 'FORMATO DE AÑADIR
                 BtnAdd.Text = "Añadir servidor"
                 Text = "Añadir datos de un servidor de Base de datos"
@@ -23,7 +23,7 @@ Public Class FrmServidor
                 TxtId.Text = ""
                 LbId.Visible = False
 
-            Case 3002
+            Case FORMATO_MODIFICAR_SERVIDOR
 
                 BtnAdd.Text = "Modificar datos servidor"
                 'FORMATO DE VER Y MODIFICAR DATOS
@@ -64,7 +64,7 @@ Public Class FrmServidor
 
 
         Select Case Globales.iFormatoProcedencia
-            Case 3001
+            Case FORMATO_ANADIR_SERVIDOR
                 'CONTROL SI ES NUEVO ID
                 StrSql = "SELECT idServidor FROM ServidorMySql ORDER BY idServidor DESC"
                 recNovedad = Db.OpenRecordset(StrSql, DAO.RecordsetTypeEnum.dbOpenDynaset)
@@ -93,7 +93,7 @@ Public Class FrmServidor
 
                 MsgBox("Servidor añadido", vbInformation, "Atención")
 
-            Case 3002
+            Case FORMATO_MODIFICAR_SERVIDOR
                 'RECUPERAR NOVEDAD
                 StrSql = "SELECT * FROM ServidorMySql WHERE idServidor = " & CStr(CLng(Val(Trim(TxtId.Text))))
                 recNovedad = Db.OpenRecordset(StrSql, DAO.RecordsetTypeEnum.dbOpenDynaset)
