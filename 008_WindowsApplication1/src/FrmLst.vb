@@ -199,7 +199,7 @@ Public Class FrmLst
         Dim sNbBaseGenerando As String
         Dim sNbBasePartido As String
         Dim bGenerarPop As Boolean
-        Dim Global_Renamed As Short
+        Dim iFormato As Short
         Dim ficF24 As String
         Dim rCompet As ADODB.Recordset
         Dim sSelect As String
@@ -207,12 +207,12 @@ Public Class FrmLst
         Dim aCadena() As String
         Dim i As Short
 
-        Global_Renamed = iFormatoProcedencia
+        iFormato = iFormatoProcedencia
         ' Cleared so the closing message of this run does not report a folder left from an earlier
         ' run.
         DirectorioXML = ""
 
-        Select Case Global_Renamed
+        Select Case iFormato
             Case FORMATO_CALENDARIOS ' casar calendario de elvitra'
                 If Me.Lst1.SelectedIndex > -1 Then
                     Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
@@ -552,12 +552,12 @@ Public Class FrmLst
         Dim fCompeticion As FrmImportarCal
         Dim fActPlantillas As frmActPlantillas
         Dim fCasarPartidos As FrmCasarPartidos
-        Dim Global_Renamed As Short
+        Dim iFormato As Short
         Dim iLen As Short
         Dim aCadena() As String
-        Global_Renamed = iFormatoProcedencia
+        iFormato = iFormatoProcedencia
 
-        Select Case Global_Renamed
+        Select Case iFormato
             Case FORMATO_CALENDARIOS ' casar calendario de elvitra
             Case FORMATO_CALENDARIOS_MANUAL
                 If Me.Lst1.SelectedIndex > -1 Then
@@ -728,7 +728,7 @@ Public Class FrmLst
     ''' Frame2 is hidden until then.
     ''' </summary>
     Private Sub DateTimePicker1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DateTimePicker1.ValueChanged
-        Dim Global_Renamed As Short
+        Dim iFormato As Short
         ' Date key as yyyymmdd, e.g. 7 March 2014 gives "20140307".
         FechaHoy = string.Format("{0:0000}", DateTimePicker1.Value.Date.Year)
         FechaHoy = FechaHoy & string.Format("{0:00}", DateTimePicker1.Value.Date.Month)
@@ -742,9 +742,9 @@ Public Class FrmLst
         ListarPartidos(LstPar, Lst1.SelectedItem.indice, FechaHoy)
         BtnSel.Text = "Seleccionar todos"
         SelTodos = 0
-        Global_Renamed = iFormatoProcedencia
+        iFormato = iFormatoProcedencia
 
-        Select Case Global_Renamed
+        Select Case iFormato
             Case FORMATO_COMPLETOS  'importar resultados'
                 LbDirectos.Visible = True
                 LbDirectos.Text = "De los partidos hechos en directo no se generan archivos XML"
@@ -756,7 +756,7 @@ Public Class FrmLst
     End Sub
 
     Private Sub CbFases_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CbFases.SelectedIndexChanged
-        Dim Global_Renamed As Short
+        Dim iFormato As Short
 
         If Me.CbFases.SelectedIndex > -1 Then
             ' A phase whose indice is 0 lists matches directly with phase and round 0. Any other
@@ -769,9 +769,9 @@ Public Class FrmLst
 
                 BtnSel.Text = "Seleccionar todos"
                 SelTodos = 0
-                Global_Renamed = iFormatoProcedencia
+                iFormato = iFormatoProcedencia
 
-                Select Case Global_Renamed
+                Select Case iFormato
 
                     Case FORMATO_COMPLETOS  'importar resultados'
                         LbDirectos.Visible = True
@@ -788,7 +788,7 @@ Public Class FrmLst
     End Sub
 
     Private Sub CbJornada_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CbJornada.SelectedIndexChanged
-        Dim Global_Renamed As Short
+        Dim iFormato As Short
 
         If Me.CbJornada.SelectedIndex > -1 Then
             LstPar.Visible = True
@@ -801,9 +801,9 @@ Public Class FrmLst
                     ' Needs a phase selected in CbFases.
                     ListarPartidosFaseJornada(LstPar, lCodCSel, CbFases.SelectedItem.indice, CbJornada.SelectedItem.indice, 7)
             End Select
-            Global_Renamed = iFormatoProcedencia
+            iFormato = iFormatoProcedencia
 
-            Select Case Global_Renamed
+            Select Case iFormato
                 Case FORMATO_COMPLETOS  'importar resultados'
                     LbDirectos.Visible = True
                     LbDirectos.Text = "De los partidos hechos en directo no se generan archivos XML"

@@ -438,7 +438,7 @@ Module Mdl_Bajar
         Dim szFich As String
         Dim szPath As String
         Dim szUrl As String
-        Dim error_Renamed As System.Exception
+        Dim excepcion As System.Exception
 
         BajarArchivoTipoCompeticion = ""
 
@@ -487,8 +487,8 @@ Module Mdl_Bajar
         Try
             XmlFileEv = New XmlDocument
             XmlFileEv.Load(szUrl)
-        Catch error_Renamed
-            MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & error_Renamed.ToString, MsgBoxStyle.Critical, "Atnción")
+        Catch excepcion
+            MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
             Exit Function
         End Try
 
@@ -496,8 +496,8 @@ Module Mdl_Bajar
             XmlFileEv.Save(szPaht)
             XmlEvents = Nothing
             BajarArchivoTipoCompeticion = szPaht
-        Catch error_Renamed
-            MsgBox("BajarArchivoTipoCompeticion: No se ha podido salvar el archivo: " & szPaht & ". Err:" & error_Renamed.ToString, MsgBoxStyle.Critical, "Atnción")
+        Catch excepcion
+            MsgBox("BajarArchivoTipoCompeticion: No se ha podido salvar el archivo: " & szPaht & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
         End Try
 
     End Function
@@ -509,7 +509,7 @@ Module Mdl_Bajar
         Dim szUrl As String
         Dim vA() As String
         Dim i As Short
-        Dim error_Renamed As System.Exception
+        Dim excepcion As System.Exception
 
         BajarArchivoTipoPartido = ""
 
@@ -534,8 +534,8 @@ Module Mdl_Bajar
                 Try
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
-                Catch error_Renamed
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & error_Renamed.ToString, MsgBoxStyle.Critical, "Atención")
+                Catch excepcion
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                     Exit Function
                 End Try
 
@@ -543,8 +543,8 @@ Module Mdl_Bajar
                     XmlFileEv.Save(szPathK)
                     XmlEvents = Nothing
                     BajarArchivoTipoPartido = szPathK
-                Catch error_Renamed
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido salvar el archivo: " & szPathK & ". Err:" & error_Renamed.ToString, MsgBoxStyle.Critical, "Atención")
+                Catch excepcion
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido salvar el archivo: " & szPathK & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                 End Try
 
                 szUrl = strOMO.OMO_URL & strOMO.OMO_IDIOMA
@@ -558,8 +558,8 @@ Module Mdl_Bajar
                 Try
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
-                Catch error_Renamed
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & error_Renamed.ToString, MsgBoxStyle.Critical, "Atención")
+                Catch excepcion
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                     Exit Function
                 End Try
 
@@ -567,8 +567,8 @@ Module Mdl_Bajar
                     XmlFileEv.Save(szPathK)
                     XmlEvents = Nothing
                     BajarArchivoTipoPartido = szPathK
-                Catch error_Renamed
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido salvar el archivo: " & szPathK & ". Err:" & error_Renamed.ToString, MsgBoxStyle.Critical, "Atención")
+                Catch excepcion
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido salvar el archivo: " & szPathK & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                 End Try
 
                 szUrl = strOMO.OMO_URL & strOMO.OMO_IDIOMA
@@ -582,8 +582,8 @@ Module Mdl_Bajar
                 Try
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
-                Catch error_Renamed
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & error_Renamed.ToString, MsgBoxStyle.Critical, "Atnción")
+                Catch excepcion
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
                     Exit Function
                 End Try
 
@@ -591,8 +591,8 @@ Module Mdl_Bajar
                     XmlFileEv.Save(szPathK)
                     XmlEvents = Nothing
                     BajarArchivoTipoPartido = szPathK
-                Catch error_Renamed
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido salvar el archivo: " & szPathK & ". Err:" & error_Renamed.ToString, MsgBoxStyle.Critical, "Atención")
+                Catch excepcion
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido salvar el archivo: " & szPathK & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                 End Try
 
 
@@ -608,8 +608,8 @@ Module Mdl_Bajar
                 Try
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
-                Catch error_Renamed
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & error_Renamed.ToString, MsgBoxStyle.Critical, "Atención")
+                Catch excepcion
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                     Exit Function
                 End Try
 
@@ -617,8 +617,8 @@ Module Mdl_Bajar
                     XmlFileEv.Save(szPathK)
                     XmlEvents = Nothing
                     BajarArchivoTipoPartido = szPathK
-                Catch error_Renamed
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido salvar el archivo: " & szPathK & ". Err:" & error_Renamed.ToString, MsgBoxStyle.Critical, "Atención")
+                Catch excepcion
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido salvar el archivo: " & szPathK & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                 End Try
 
                 szUrl = strOMO.OMO_URL & strOMO.OMO_IDIOMA
@@ -632,8 +632,8 @@ Module Mdl_Bajar
                 Try
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
-                Catch error_Renamed
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & error_Renamed.ToString, MsgBoxStyle.Critical, "Atención")
+                Catch excepcion
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                     Exit Function
                 End Try
 
@@ -641,8 +641,8 @@ Module Mdl_Bajar
                     XmlFileEv.Save(szPathK)
                     XmlEvents = Nothing
                     BajarArchivoTipoPartido = szPathK
-                Catch error_Renamed
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido salvar el archivo: " & szPathK & ". Err:" & error_Renamed.ToString, MsgBoxStyle.Critical, "Atención")
+                Catch excepcion
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido salvar el archivo: " & szPathK & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                 End Try
 
             Case "F9", "F7", "F8", "F2"
@@ -656,8 +656,8 @@ Module Mdl_Bajar
                 Try
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
-                Catch error_Renamed
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & error_Renamed.ToString, MsgBoxStyle.Critical, "Atención")
+                Catch excepcion
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                     Exit Function
                 End Try
 
@@ -671,8 +671,8 @@ Module Mdl_Bajar
                         My.Computer.FileSystem.CopyFile(szPathK, szFich, True)
                     Catch ex As Exception
                     End Try
-                Catch error_Renamed
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido salvar el archivo: " & szPathK & ". Err:" & error_Renamed.ToString, MsgBoxStyle.Critical, "Atención")
+                Catch excepcion
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido salvar el archivo: " & szPathK & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                 End Try
 
             Case "F4"
@@ -687,8 +687,8 @@ Module Mdl_Bajar
                 Try
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
-                Catch error_Renamed
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & error_Renamed.ToString, MsgBoxStyle.Critical, "Atención")
+                Catch excepcion
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                     Exit Function
                 End Try
 
@@ -696,8 +696,8 @@ Module Mdl_Bajar
                     XmlFileEv.Save(szPathK)
                     XmlEvents = Nothing
                     BajarArchivoTipoPartido = szPathK
-                Catch error_Renamed
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido salvar el archivo: " & szPathK & ". Err:" & error_Renamed.ToString, MsgBoxStyle.Critical, "Atención")
+                Catch excepcion
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido salvar el archivo: " & szPathK & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                 End Try
 
                 szUrl = strOMO.OMO_URL & strOMO.OMO_PARTIDO
@@ -711,8 +711,8 @@ Module Mdl_Bajar
                 Try
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
-                Catch error_Renamed
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & error_Renamed.ToString, MsgBoxStyle.Critical, "Atención")
+                Catch excepcion
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                     Exit Function
                 End Try
 
@@ -720,8 +720,8 @@ Module Mdl_Bajar
                     XmlFileEv.Save(szPathK)
                     XmlEvents = Nothing
                     BajarArchivoTipoPartido = szPathK
-                Catch error_Renamed
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido salvar el archivo: " & szPathK & ". Err:" & error_Renamed.ToString, MsgBoxStyle.Critical, "Atención")
+                Catch excepcion
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido salvar el archivo: " & szPathK & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                 End Try
 
             Case "F31"
@@ -735,8 +735,8 @@ Module Mdl_Bajar
                 Try
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
-                Catch error_Renamed
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & error_Renamed.ToString, MsgBoxStyle.Critical, "Atención")
+                Catch excepcion
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                     Exit Function
                 End Try
 
@@ -744,8 +744,8 @@ Module Mdl_Bajar
                     XmlFileEv.Save(szPathK)
                     XmlEvents = Nothing
                     BajarArchivoTipoPartido = szPathK
-                Catch error_Renamed
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido salvar el archivo: " & szPathK & ". Err:" & error_Renamed.ToString, MsgBoxStyle.Critical, "Atención")
+                Catch excepcion
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido salvar el archivo: " & szPathK & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                 End Try
 
             Case "F27"
@@ -760,16 +760,16 @@ Module Mdl_Bajar
                     Try
                         XmlFileEv = New XmlDocument
                         XmlFileEv.Load(szUrl)
-                    Catch error_Renamed
-                        MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & error_Renamed.ToString, MsgBoxStyle.Critical, "Atnción")
+                    Catch excepcion
+                        MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
                         Exit For
                     End Try
                     Try
                         XmlFileEv.Save(szPathK)
                         XmlEvents = Nothing
                         BajarArchivoTipoPartido = szPathK
-                    Catch error_Renamed
-                        MsgBox("BajarArchivoTipoCompeticion: No se ha podido salvar el archivo: " & szPathK & ". Err:" & error_Renamed.ToString, MsgBoxStyle.Critical, "Atnción")
+                    Catch excepcion
+                        MsgBox("BajarArchivoTipoCompeticion: No se ha podido salvar el archivo: " & szPathK & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
                     End Try
                 Next
 
@@ -787,8 +787,8 @@ Module Mdl_Bajar
                 Try
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
-                Catch error_Renamed
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & error_Renamed.ToString, MsgBoxStyle.Critical, "Atención")
+                Catch excepcion
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                     Exit Function
                 End Try
 
@@ -796,8 +796,8 @@ Module Mdl_Bajar
                     XmlFileEv.Save(szPathK)
                     XmlEvents = Nothing
                     BajarArchivoTipoPartido = szPathK
-                Catch error_Renamed
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido salvar el archivo: " & szPathK & ". Err:" & error_Renamed.ToString, MsgBoxStyle.Critical, "Atención")
+                Catch excepcion
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido salvar el archivo: " & szPathK & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                 End Try
 
             Case "F71", "F72", "F73", "F74", "F75", "F76"
@@ -828,8 +828,8 @@ Module Mdl_Bajar
                 Try
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
-                Catch error_Renamed
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & error_Renamed.ToString, MsgBoxStyle.Critical, "Atnción")
+                Catch excepcion
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
                     Exit Function
                 End Try
 
@@ -837,8 +837,8 @@ Module Mdl_Bajar
                     XmlFileEv.Save(szPathK)
                     XmlEvents = Nothing
                     BajarArchivoTipoPartido = szPathK
-                Catch error_Renamed
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido salvar el archivo: " & szPathK & ". Err:" & error_Renamed.ToString, MsgBoxStyle.Critical, "Atnción")
+                Catch excepcion
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido salvar el archivo: " & szPathK & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
                 End Try
 
             Case Else
@@ -852,8 +852,8 @@ Module Mdl_Bajar
                 Try
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
-                Catch error_Renamed
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & error_Renamed.ToString, MsgBoxStyle.Critical, "Atnción")
+                Catch excepcion
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
                     Exit Function
                 End Try
 
@@ -861,8 +861,8 @@ Module Mdl_Bajar
                     XmlFileEv.Save(szPathK)
                     XmlEvents = Nothing
                     BajarArchivoTipoPartido = szPathK
-                Catch error_Renamed
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido salvar el archivo: " & szPathK & ". Err:" & error_Renamed.ToString, MsgBoxStyle.Critical, "Atnción")
+                Catch excepcion
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido salvar el archivo: " & szPathK & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
                 End Try
 
         End Select
@@ -916,7 +916,7 @@ Module Mdl_Bajar
         Dim szFich As String
         Dim szPath As String
         Dim szUrl As String
-        Dim error_Renamed As System.Exception
+        Dim excepcion As System.Exception
 
         szFich = String.Format("{0:00000}", lidCElvitra)
 
@@ -969,16 +969,16 @@ Module Mdl_Bajar
         Try
             XmlFileEv = New XmlDocument
             XmlFileEv.Load(szUrl)
-        Catch error_Renamed
-            MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & error_Renamed.ToString, MsgBoxStyle.Critical, "Atnción")
+        Catch excepcion
+            MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
             Exit Sub
         End Try
 
         Try
             XmlFileEv.Save(szPaht)
             XmlEvents = Nothing
-        Catch error_Renamed
-            MsgBox("BajarArchivoTipoCompeticion: No se ha podido salvar el archivo: " & szPaht & ". Err:" & error_Renamed.ToString, MsgBoxStyle.Critical, "Atnción")
+        Catch excepcion
+            MsgBox("BajarArchivoTipoCompeticion: No se ha podido salvar el archivo: " & szPaht & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
         End Try
 
     End Sub
@@ -1236,7 +1236,7 @@ Module Mdl_Bajar
     End Function
 
     Public Function CargarPartidosF1(ByVal szElvitraF1 As String) As Short
-        Dim error_Renamed As System.Exception
+        Dim excepcion As System.Exception
         Dim i, k, totRecs As Short
         Dim sTmp As String
 
@@ -1244,7 +1244,7 @@ Module Mdl_Bajar
         Try
             XmlFileEv = New XmlDocument
             XmlFileEv.Load(szElvitraF1)
-        Catch error_Renamed
+        Catch excepcion
             CargarPartidosF1 = 1000
             Exit Function
         End Try
@@ -1483,7 +1483,7 @@ Module Mdl_Bajar
         Dim k, totRecs As Short
         Dim DTEq As DataTable
         Dim drEq As DataRow
-        Dim error_Renamed As System.Exception
+        Dim excepcion As System.Exception
 
         DTEq = DsBaseDatos.Tables.Item("Equipos")
         DTEq.Rows.Clear()
@@ -1500,8 +1500,8 @@ Module Mdl_Bajar
                 DTEq.Rows.Add(drEq)
             Next
             XmlEvents = Nothing
-        Catch error_Renamed
-            MsgBox(error_Renamed.ToString)
+        Catch excepcion
+            MsgBox(excepcion.ToString)
         End Try
 
     End Sub
@@ -1509,7 +1509,7 @@ Module Mdl_Bajar
         Dim DTEq As DataTable
         Dim sqlClause As String
         Dim drE() As DataRow
-        Dim error_Renamed As System.Exception
+        Dim excepcion As System.Exception
 
         GetDSTeamName = ""
         Try
@@ -1521,8 +1521,8 @@ Module Mdl_Bajar
                 GetDSTeamName = drE(0).Item("team_name")
 
             End If
-        Catch error_Renamed
-            MsgBox(error_Renamed.ToString)
+        Catch excepcion
+            MsgBox(excepcion.ToString)
         End Try
 
     End Function

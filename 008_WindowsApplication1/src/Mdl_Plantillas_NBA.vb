@@ -711,10 +711,10 @@ Module Mdl_Plantillas_NBA
     End Function
 
     Public Function SecondsFrom1970() As String
-        Dim CurrentDateTime As DateTime = New DateTime(1970, 1, 1, 0, 0, 0)
+        Dim UnixEpoch As DateTime = New DateTime(1970, 1, 1, 0, 0, 0)
 
         ' Integer division drops the fraction, e.g. 1700000000999 ms → "1700000000".
-        SecondsFrom1970 = Trim((DateTime.UtcNow - CurrentDateTime).TotalMilliseconds \ 1000)
+        SecondsFrom1970 = Trim((DateTime.UtcNow - UnixEpoch).TotalMilliseconds \ 1000)
 
     End Function
 
