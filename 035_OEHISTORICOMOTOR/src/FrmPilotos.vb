@@ -15,7 +15,7 @@ Public Class FrmPilotos
         Me.Left = 0
 
         'Cargamos deportes
-        Modulos_sql_deportes.Cargar_Deportes_Combo(cbDep, " AND idConcepto IN(" & Trim(DEPORTE_MOTONAUTICA) & "," & Trim(DEPORTE_MOTOCICLISMO) & ")", False)
+        Modulos_sql_deportes.Cargar_Deportes_Combo(cbDep, " AND idConcepto IN(" & Trim(DEPORTE_AUTOMOVILISMO) & "," & Trim(DEPORTE_MOTOCICLISMO) & ")", False)
 
         'Cargamos temporadas
         CargarTemporadas(cbTem, True)
@@ -60,7 +60,7 @@ Public Class FrmPilotos
             ' Sets the comma-separated idCompeUnico list for the chosen sport. The listings put it
             ' straight into an IN(...) clause, so it must stay a non-empty list of numbers.
             Select Case cbDep.SelectedItem.indice
-                Case DEPORTE_MOTONAUTICA
+                Case DEPORTE_AUTOMOVILISMO
                     sCompesUnicos = "7303"
                 Case DEPORTE_MOTOCICLISMO
                     sCompesUnicos = "7300,7301,7302"
@@ -269,7 +269,7 @@ Public Class FrmPilotos
 
             'Puesto la categoria SOLO si es Moto
             Select Case cbDep.SelectedItem.indice
-                Case DEPORTE_MOTONAUTICA
+                Case DEPORTE_AUTOMOVILISMO
                     DG1.Columns(5).Visible = False
                 Case DEPORTE_MOTOCICLISMO
 
@@ -613,7 +613,7 @@ Public Class FrmPilotos
 
             'Puesto la categoria SOLO si es Moto
             Select Case cbDep.SelectedItem.indice
-                Case DEPORTE_MOTONAUTICA
+                Case DEPORTE_AUTOMOVILISMO
                     DG1.Columns(5).Visible = False
                 Case DEPORTE_MOTOCICLISMO
 

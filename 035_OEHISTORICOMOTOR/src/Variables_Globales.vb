@@ -66,7 +66,7 @@ Module Variables_Globales
     ' Deportes del histórico (idConcepto de Conceptos): F1 (competición 7303) y motociclismo (7300-7302).
     Public Const C_F1 As Integer = DEP_AUT
     Public Const C_MOTO As Integer = DEP_MOT
-    Public Const DEPORTE_MOTONAUTICA As Integer = DEP_AUT
+    Public Const DEPORTE_AUTOMOVILISMO As Integer = DEP_AUT
     Public Const DEPORTE_MOTOCICLISMO As Integer = DEP_MOT
 
     ' Tipos de información de FrmPilotos: los códigos de CargarTipoInfo.
