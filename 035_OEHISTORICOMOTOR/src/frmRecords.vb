@@ -33,7 +33,7 @@ Public Class frmRecords
         End If
 
         Select Case iOpcionMenu
-            Case 1
+            Case OPC_MENU_VRAPIDA
                 'VUELTA RÁPIDA SOBRE EL CIRCUITO
                 Label2.Enabled = True
                 cbTem.Enabled = True
@@ -43,7 +43,7 @@ Public Class frmRecords
 
                 Me.Text = "VUELTA RÁPIDA"
 
-            Case 3
+            Case OPC_MENU_POLE_RAPIDA
                 'POLE RÁPIDA POR TEMPORADA
                 Label2.Enabled = True
                 cbTem.Enabled = True
@@ -52,7 +52,7 @@ Public Class frmRecords
                 txt_Año.Enabled = True
                 Me.Text = "POLE RÁPIDA POR TEMPORADA"
 
-            Case 4
+            Case OPC_MENU_VELOCIDAD
                 'VELOCIDAD MÁXIMA POR TEMPORADA
                 Label2.Enabled = True
                 cbTem.Enabled = True
@@ -72,7 +72,7 @@ Public Class frmRecords
                 Label8.Enabled = True
                 txt_Año.Enabled = True
 
-            Case 2
+            Case OPC_MENU_RECORD
                 'HISTÓRICO DE CIRCUITOS
                 Label2.Enabled = False
                 cbTem.Enabled = False
@@ -174,22 +174,22 @@ Public Class frmRecords
         ' The menu option doubles as the record type stored in Tipo: 1 is fast lap, 3 is pole and
         ' 4 is top speed. Option 2 uses the circuit history table instead.
         Select Case iOpcionMenu
-            Case 1
+            Case OPC_MENU_VRAPIDA
                 'VUELTA RÁPIDA SOBRE EL CIRCUITO
                 Cargar_Calendario_Velocidad_Pole()
-                Cargar_Records_Velocidad_Pole(1)
+                Cargar_Records_Velocidad_Pole(OPC_MENU_VRAPIDA)
 
-            Case 3
+            Case OPC_MENU_POLE_RAPIDA
                 'POLE RÁPIDA POR TEMPORADA
                 Cargar_Calendario_Velocidad_Pole()
-                Cargar_Records_Velocidad_Pole(3)
+                Cargar_Records_Velocidad_Pole(OPC_MENU_POLE_RAPIDA)
 
-            Case 4
+            Case OPC_MENU_VELOCIDAD
                 'VELOCIDAD MÁXIMA POR TEMPORADA
                 Cargar_Calendario_Velocidad_Pole()
-                Cargar_Records_Velocidad_Pole(4)
+                Cargar_Records_Velocidad_Pole(OPC_MENU_VELOCIDAD)
 
-            Case 2
+            Case OPC_MENU_RECORD
                 'HISTÓRICO DE CIRCUITOS
                 Cargar_Records_Historico()
         End Select
@@ -369,7 +369,7 @@ Public Class frmRecords
 
     Private Sub btnBuscar_Click(sender As System.Object, e As System.EventArgs) Handles btnBuscar.Click
         Select Case iOpcionMenu
-            Case 1
+            Case OPC_MENU_VRAPIDA
 
         End Select
     End Sub
@@ -427,7 +427,7 @@ Public Class frmRecords
         ' Both grid layouts used by these modes carry a Temporada column, so the year box is
         ' filled from the row.
         Select Case iOpcionMenu
-            Case 2
+            Case OPC_MENU_RECORD
                 'HISTÓRICO DE CIRCUITOS
                 txt_Año.Text = Trim(dgv.Item("Temporada", iRowItem).Value)
             Case 1, 3, 4
@@ -449,20 +449,20 @@ Public Class frmRecords
         If Not Chequear_Campos() Then Exit Sub
 
         Select Case iOpcionMenu
-            Case 1
+            Case OPC_MENU_VRAPIDA
                 'VUELTA RÁPIDA
-                Grabar_PoleRapida_Velocidad(1)
+                Grabar_PoleRapida_Velocidad(OPC_MENU_VRAPIDA)
 
-            Case 3
+            Case OPC_MENU_POLE_RAPIDA
                 'POLE RÁPIDA
-                Grabar_PoleRapida_Velocidad(3)
+                Grabar_PoleRapida_Velocidad(OPC_MENU_POLE_RAPIDA)
 
-            Case 4
+            Case OPC_MENU_VELOCIDAD
 
                 'VELOCIDAD MÁXIMA
-                Grabar_PoleRapida_Velocidad(4)
+                Grabar_PoleRapida_Velocidad(OPC_MENU_VELOCIDAD)
 
-            Case 2
+            Case OPC_MENU_RECORD
                 'HISTÓRICO DE CIRCUITOS
                 Grabar_Records_Historico()
 
@@ -527,7 +527,7 @@ Public Class frmRecords
             End Select
 
             Select Case iOpcionMenu
-                Case 4
+                Case OPC_MENU_VELOCIDAD
                     If Trim(txt_Tiempo_Min.Text) = "" Then
                         MsgBox("DEBES DE INTRODUCIR LOS KILOMETROS", MsgBoxStyle.Exclamation, "")
                         txt_Tiempo_Min.Focus()
@@ -624,7 +624,7 @@ Public Class frmRecords
         rsHis.Fields("Pais").Value = Trim(txt_Pais.Text)
 
         Select Case iTipo
-            Case 4
+            Case OPC_MENU_VELOCIDAD
                 rsHis.Fields("Tiempo").Value = Trim(txt_Tiempo_Min.Text) & ":" & String.Format("{0:000}", CInt(txt_Tiempo_Seg.Text)) & "."
             Case Else
                 rsHis.Fields("Tiempo").Value = Trim(txt_Tiempo_Min.Text) & ":" & String.Format("{0:00}", CInt(txt_Tiempo_Seg.Text)) & "." & _
@@ -791,7 +791,7 @@ Public Class frmRecords
         rsHis.Fields("Pais").Value = Trim(txt_Pais.Text)
 
         Select Case iTipo
-            Case 4
+            Case OPC_MENU_VELOCIDAD
                 ' Speed is stored as kilometres, a colon, the metres padded to three digits, then
                 ' a trailing dot. So 312 km and 45 m become "312:045.".
                 rsHis.Fields("Tiempo").Value = Trim(txt_Tiempo_Min.Text) & ":" & String.Format("{0:000}", CInt(txt_Tiempo_Seg.Text)) & "."
