@@ -27,9 +27,9 @@ As String
             Case 3
                 sCadenaServer = ""
                 Select Case iModoTrabajo
-                    Case 1
+                    Case MODO_TRABAJO_EN_LOCAL
                         sCadenaServer = "(local)\SQLEXPRESS; "
-                    Case 2
+                    Case MODO_TRABAJO_EN_SERVIDOR
                         sCadenaServer = "dbserver2.example; "
                 End Select
 
@@ -56,7 +56,7 @@ As String
 
         sSCON = ""
         Select Case iModoTrabajo
-            Case 1 'local
+            Case MODO_TRABAJO_EN_LOCAL 'local
                 ' In local mode a missing file ends the application. In server mode it is only
                 ' logged and "" is returned.
                 If Dir("C:\Drasara\Config\CFG_MYSQL_CONNECTION.Xml") = "" Then
@@ -66,7 +66,7 @@ As String
                     sSCON = Leer_String_ConexionOdbc_XML(TipoAcceso, bIs64BitProcess)
                 End If
 
-            Case 2 'Servidor
+            Case MODO_TRABAJO_EN_SERVIDOR 'Servidor
                 If My.Computer.FileSystem.FileExists("C:\Drasara\Config\CFG_MYSQL_CONNECTION.Xml") Then
                     Try
                         sSCON = Leer_String_ConexionOdbc_XML(TipoAcceso, bIs64BitProcess)
@@ -109,16 +109,16 @@ As String
         ' 2, xn1 stays Nothing.
         If bIs64BitProcess Then
             Select Case iModoTrabajo
-                Case 1
+                Case MODO_TRABAJO_EN_LOCAL
                     xn1 = xmlDE.SelectNodes("Configuracion/ParametrosBBDD_Local_MySQL_64/DataBase")
-                Case 2
+                Case MODO_TRABAJO_EN_SERVIDOR
                     xn1 = xmlDE.SelectNodes("Configuracion/ParametrosBBDD_Servidor_MySQL_64/DataBase")
             End Select
         Else
             Select Case iModoTrabajo
-                Case 1
+                Case MODO_TRABAJO_EN_LOCAL
                     xn1 = xmlDE.SelectNodes("Configuracion/ParametrosBBDD_Local_MySQL/DataBase")
-                Case 2
+                Case MODO_TRABAJO_EN_SERVIDOR
                     xn1 = xmlDE.SelectNodes("Configuracion/ParametrosBBDD_Servidor_MySQL/DataBase")
             End Select
         End If
@@ -131,9 +131,9 @@ As String
 
                     bok = False
                     Select Case iModoTrabajo
-                        Case 1 'local
+                        Case MODO_TRABAJO_EN_LOCAL 'local
                             bok = True
-                        Case 2 'Servidor
+                        Case MODO_TRABAJO_EN_SERVIDOR 'Servidor
                             bok = True
                     End Select
 
