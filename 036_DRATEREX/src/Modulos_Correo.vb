@@ -125,7 +125,7 @@ Module Modulos_Correo
                 ' recipients.
                 If sListCorreosRSCH(i) <> "" Then mail.To.Add(sListCorreosRSCH(i))
             Next
-            If iModoTrabajo = 2 Then
+            If iModoTrabajo = MODO_TRABAJO_EN_SERVIDOR Then
                 ' An empty array has UBound -1, so no address is added. If the array was never
                 ' created, UBound throws and the outer handler shows the error.
                 For i = 0 To UBound(strCorreosTo)

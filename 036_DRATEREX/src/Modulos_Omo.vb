@@ -109,7 +109,7 @@ Module Modulos_Omo
         End Select
         SiNo = vbYes
         Select Case Nivel_Usuario
-            Case 100
+            Case USUARIO_NIVEL_DESARROLLADOR
                 If My.Computer.FileSystem.FileExists(sFic) Then
                     SiNo = vbNo
                 End If

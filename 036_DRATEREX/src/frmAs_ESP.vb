@@ -11,7 +11,7 @@ Public Class frmAs_ESP
         Me.Left = frmMenu.Left
 
         Select Case Nivel_Usuario
-            Case 100
+            Case USUARIO_NIVEL_DESARROLLADOR
                 Button1.Visible = True
         End Select
 

@@ -166,10 +166,10 @@ Public Class frmFTP
                 sCuerpoMsg = sCuerpoMsg & vbCrLf & "Un saludo"
 
                 Select Case Nivel_Usuario
-                    Case 100
-                        Enviarcorreo(Trim(txt_emailErrorAdd.Text), "", titulo_mail, sCuerpoMsg, 2)
+                    Case USUARIO_NIVEL_DESARROLLADOR
+                        Enviarcorreo(Trim(txt_emailErrorAdd.Text), "", titulo_mail, sCuerpoMsg, TIPO_MAIL_2)
                     Case Else
-                        Enviarcorreo(Trim(txt_emailErrorAdd.Text), "", titulo_mail, sCuerpoMsg, 2)
+                        Enviarcorreo(Trim(txt_emailErrorAdd.Text), "", titulo_mail, sCuerpoMsg, TIPO_MAIL_2)
                 End Select
         End Select
         ' GUARDAR EL LOG 

@@ -11,7 +11,7 @@ Public Class frmMenu
         If bActivateMain = True Then
             bActivateMain = False
 
-            iModoTrabajo = 2
+            iModoTrabajo = MODO_TRABAJO_EN_SERVIDOR
             bMySqlConnection = False
 
             Unidad_Servidor = "c:"

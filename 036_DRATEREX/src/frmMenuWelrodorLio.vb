@@ -32,7 +32,7 @@ Public Class frmMenuWelrodorLio
         ' Only level 100 shows btnVarios. The designer hides it for everyone else.
         Select Case Nivel_Usuario
 
-            Case 100
+            Case USUARIO_NIVEL_DESARROLLADOR
                 btnVarios.Visible = True
 
         End Select
