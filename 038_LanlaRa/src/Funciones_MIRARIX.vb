@@ -499,10 +499,9 @@ Module Funciones_MIRARIX
     End Sub
 
     Public Function Sacar_Unidad_ServidorMySql(ByVal bdMySQLTmp As ADODB.Connection) As String
-        Dim szUnidad As String        'Unidad donde se encuentra la estructura de directorios del parque
+        'Unidad donde se encuentra la estructura de directorios del parque
         ' Always returns "C:". The connection argument is not read.
-        szUnidad = "C:"
-        Return szUnidad
+        Return "C:"
     End Function
 
     Public Sub CargarMaquinasMySql(ByVal CbC As ComboBox, ByVal sCond As String)

@@ -558,7 +558,6 @@ Module Mdl_BasesDatos
     ''' days are counted from FechaHoy, not from szFecha.
     ''' </summary>
     Public Function GetListaPartidos(ByVal szFecha As String, ByVal iEstado As Short, ByVal iEstadoPartido As Short) As String
-        Dim szResultado As String
         Dim rsImport As DAO.Recordset
         Dim szPartidosImportandose As String 'Es el texto que contiene los PARTIDOS, que se están importando
         Dim szSql As String
@@ -603,9 +602,7 @@ Module Mdl_BasesDatos
             szPartidosImportandose = "None"
         End If
 
-        szResultado = szPartidosImportandose
-
-        Return szResultado
+        Return szPartidosImportandose
     End Function
 
     ''' <summary>

@@ -259,7 +259,6 @@ Module Mdl_Estadisticas
         Dim rsTmp As DAO.Recordset
 
         Dim szRet As String = ""
-        Dim TmpGetDatosEventoFromPartido As String = ""
         strSQL = "SELECT * FROM " & szTabla & " ORDER BY IDParte, MinutoPartido, SegundoPartido"
         rsTmp = bdTmp.OpenRecordset(strSQL, DAO.RecordsetTypeEnum.dbOpenDynaset)
 
@@ -274,8 +273,7 @@ Module Mdl_Estadisticas
         End If
 
         rsTmp.Close()
-        TmpGetDatosEventoFromPartido = szRet
-        GetDatosEventoFromPartido = TmpGetDatosEventoFromPartido
+        GetDatosEventoFromPartido = szRet
 
     End Function
 
@@ -284,7 +282,6 @@ Module Mdl_Estadisticas
         Dim iNReg As Short
         Dim strSQL As String
         Dim rsTmp As DAO.Recordset
-        Dim TmpGetNumeroEventoFromPartido As Short
         iNReg = 0
         strSQL = "SELECT * FROM " & szTabla & " ORDER BY IDParte, MinutoPartido, SegundoPartido"
 
@@ -298,8 +295,7 @@ Module Mdl_Estadisticas
             iNReg = 0
         End If
         rsTmp.Close()
-        TmpGetNumeroEventoFromPartido = iNReg
-        GetNumeroEventoFromPartido = TmpGetNumeroEventoFromPartido
+        GetNumeroEventoFromPartido = iNReg
 
     End Function
 
@@ -314,7 +310,6 @@ Module Mdl_Estadisticas
         Dim iQ As Short, i As Short
         Dim sTag As String
         Dim oXmlNodes As XmlNodeList
-        Dim TmpGetQualifier As Boolean
 
 
         Try
@@ -342,7 +337,6 @@ Module Mdl_Estadisticas
 
         End Try
 EOT:
-        TmpGetQualifier = GetQualifier
 
     End Function
 
@@ -356,7 +350,6 @@ EOT:
         Dim iQ As Short, i As Short
         Dim sTag As String
         Dim oXmlNodes As XmlNodeList
-        Dim TmpGetQualifierValue As String
 
 
         Try
@@ -386,7 +379,6 @@ EOT:
         End Try
 
 EOT:
-        TmpGetQualifierValue = GetQualifierValue
 
     End Function
 
@@ -398,19 +390,16 @@ EOT:
     Public Function GetDorsal(ByVal bdTmp As DAO.Database, ByVal idJugElvitra As Integer) As Short
 
         Dim strSQL As String, rsAlineacion As DAO.Recordset
-        Dim TmpGetDorsal As Short
 
         strSQL = "SELECT Dorsal FROM Alineacion WHERE idElvitra = " + Trim(idJugElvitra)
         rsAlineacion = bdTmp.OpenRecordset(strSQL, DAO.RecordsetTypeEnum.dbOpenDynaset)
 
         If Not rsAlineacion.EOF Then
-            TmpGetDorsal = rsAlineacion.Fields("Dorsal").Value
+            GetDorsal = rsAlineacion.Fields("Dorsal").Value
         Else
             WriteLog("Error el jugador idElvitra = " + Trim(idJugElvitra) + " no esta en la Alineación", 1)
-            TmpGetDorsal = 0
+            GetDorsal = 0
         End If
-
-        GetDorsal = TmpGetDorsal
 
     End Function
 
@@ -707,7 +696,6 @@ EOT:
         Dim iTotalNodos As Integer, iTypeId As Integer
 
         Dim iOutcomeOfOrigenEvent As Short
-        Dim TmpGetReceptorFaltaPenalty As Integer
 
         GetReceptorFaltaPenalty = -1
 
@@ -753,7 +741,6 @@ EOT:
             GetReceptorFaltaPenalty = -1
         End Try
 
-        TmpGetReceptorFaltaPenalty = GetReceptorFaltaPenalty
 
     End Function
 
@@ -867,7 +854,6 @@ EOT:
         Dim iNReg As Short
         Dim strSQL As String
         Dim rsTmp As DAO.Recordset
-        Dim TmpGetNumeroRematesSinCasar As Short
         iNReg = 0
         ' MinutoGrabacion 0 marks a row not yet tied to a feed event.
         strSQL = "SELECT * FROM RematePuerta WHERE MinutoGrabacion = 0"
@@ -881,8 +867,7 @@ EOT:
         End If
         rsTmp.Close()
 
-        TmpGetNumeroRematesSinCasar = iNReg
-        GetNumeroRematesSinCasar = TmpGetNumeroRematesSinCasar
+        GetNumeroRematesSinCasar = iNReg
 
     End Function
 
