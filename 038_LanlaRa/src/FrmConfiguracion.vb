@@ -299,7 +299,7 @@ Public Class FrmConfiguracion
         '
         'Tenemos que añadr un servidor de Base de Datos
         '
-        iFormatoProcedencia = 3001
+        iFormatoProcedencia = FORMATO_ANADIR_SERVIDOR
         Dim Frm As New FrmServidor
         Frm.ShowDialog()
         Frm.Dispose()
@@ -334,7 +334,7 @@ Public Class FrmConfiguracion
         '
         'Modificamos los datos del servidor de Base de Datos
         '
-        iFormatoProcedencia = 3002
+        iFormatoProcedencia = FORMATO_MODIFICAR_SERVIDOR
         Dim Frm As New FrmServidor
         Frm.ShowDialog()
         Frm.Dispose()

@@ -203,7 +203,7 @@ Public Class FrmPartidos
         ' Fills Lst1 with calendar matches not yet in the import list. iFormatoProcedencia 1002
         ' then makes BtnALista insert them from MySQL.
         Call SeleccionarPartidosMySql(FechaHoy)
-        iFormatoProcedencia = 1002
+        iFormatoProcedencia = FORMATO_ANADIENDO
 
         BtnALista.Text = "Añadir partidos"
 
@@ -259,7 +259,7 @@ Public Class FrmPartidos
         ' of Partidos, 5005 for matches whose kits are to be updated.
         Select Case iFormatoProcedencia
 
-            Case Is = 1002
+            Case Is = FORMATO_ANADIENDO
                 Cursor = Cursors.WaitCursor
                 'Pasar dos cosas
                 For i As Int16 = 0 To Lst1.CheckedItems.Count - 1
@@ -273,7 +273,7 @@ Public Class FrmPartidos
                 Next
                 Cursor = Cursors.Default
 
-            Case Is = 1001
+            Case Is = FORMATO_MODIFICANDO
                 Cursor = Cursors.WaitCursor
                 sz = "SELECT EstadoImportacion, Servicios, ServiciosFin, CodLocal, CodVisitante, CodTV,  IdCompeticion  FROM Partidos"
 
@@ -324,7 +324,7 @@ Public Class FrmPartidos
 
                 Cursor = Cursors.Default
 
-            Case Is = 5005
+            Case Is = FORMATO_ACTUALIZAR_EQUIPACIONES
 
                 If Lst1.CheckedItems.Count <= 0 Then
 
@@ -405,7 +405,7 @@ Public Class FrmPartidos
 
 
         rs = bdImport.OpenRecordset(sz, DAO.RecordsetTypeEnum.dbOpenDynaset)
-        iFormatoProcedencia = 1001
+        iFormatoProcedencia = FORMATO_MODIFICANDO
         Lst1.Items.Clear()
 
         Do While rs.EOF = False
@@ -1176,7 +1176,7 @@ Public Class FrmPartidos
 
         ' 5000 routes BtnEstado to the state change, and 1001 marks Lst1 as holding Partidos rows.
         ' Only FechaHoy matches are listed.
-        iFormatoEstado = 5000
+        iFormatoEstado = FORMATO_CAMBIAR_ESTADO_PARTIDO
         Frame2.Top = Frame1.Top
         Frame2.Left = Frame2.Left + 50
         Frame3.Left = Frame2.Left + Frame2.Width + 2
@@ -1199,7 +1199,7 @@ Public Class FrmPartidos
 
 
         rs = bdImport.OpenRecordset(sz, DAO.RecordsetTypeEnum.dbOpenDynaset)
-        iFormatoProcedencia = 1001
+        iFormatoProcedencia = FORMATO_MODIFICANDO
         Lst1.Items.Clear()
         Do While rs.EOF = False
 
@@ -1253,7 +1253,7 @@ Public Class FrmPartidos
         ' MnEstado, changes the match state. CbEstados holds types, machines or states according
         ' to the mode.
         Select Case iFormatoEstado
-            Case Is = 5002
+            Case Is = FORMATO_CAMBIAR_TIPO_IMPORTACION
                 If CbEstados.SelectedIndex < 0 Then
 
 
@@ -1300,7 +1300,7 @@ Public Class FrmPartidos
                 Call ListarPartidosEnCurso()
                 Frame2.Left = Frame2.Left - 50
 
-            Case Is = 5004
+            Case Is = FORMATO_MOVER_PARTIDO
 
                 If CbEstados.SelectedIndex < 0 Then
 
@@ -1495,7 +1495,7 @@ Public Class FrmPartidos
         Dim sz As String
         Dim rs As DAO.Recordset
 
-        iFormatoEstado = 5002
+        iFormatoEstado = FORMATO_CAMBIAR_TIPO_IMPORTACION
         Frame2.Top = Frame1.Top
         Frame2.Left = Frame2.Left + 50
         Frame3.Left = Frame2.Left + Frame2.Width + 2
@@ -1518,7 +1518,7 @@ Public Class FrmPartidos
 
 
         rs = bdImport.OpenRecordset(sz, DAO.RecordsetTypeEnum.dbOpenDynaset)
-        iFormatoProcedencia = 1001
+        iFormatoProcedencia = FORMATO_MODIFICANDO
         Lst1.Items.Clear()
         Dim sz2 As String
         Do While rs.EOF = False
@@ -1629,7 +1629,7 @@ Public Class FrmPartidos
         Cursor = Cursors.WaitCursor
 
         Call SeleccionarPartidosMySql(FechaHoy)
-        iFormatoProcedencia = 1002
+        iFormatoProcedencia = FORMATO_ANADIENDO
 
         BtnALista.Text = "Añadir partidos"
         ' The type is set before the empty check. Nothing is pre-ticked here, and selecting an
@@ -1664,7 +1664,7 @@ Public Class FrmPartidos
     Private Sub MnServicios_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnServicios.Click
         ' 5003 makes CbEstados_SelectedIndexChanged start the edit as soon as a match is picked;
         ' BtnEstado is hidden in this mode.
-        iFormatoProcedencia = 5003
+        iFormatoProcedencia = FORMATO_CAMBIAR_SEVICIOS
 
         Frame2.Top = Frame1.Top
         Frame2.Left = Frame2.Left + 50
@@ -1695,7 +1695,7 @@ Public Class FrmPartidos
 
         ' Clearing the selection below raises this event again, and the SelectedIndex check ends
         ' that second call.
-        If (iFormatoProcedencia = 5003) Then
+        If (iFormatoProcedencia = FORMATO_CAMBIAR_SEVICIOS) Then
             If (CbEstados.SelectedIndex > -1) Then
                 sz = CbEstados.SelectedItem.nombre
                 sz1 = GetServicios(CbEstados.SelectedItem.indice, CbEstados.SelectedItem.indicealfa)
@@ -1754,7 +1754,7 @@ Public Class FrmPartidos
         MsgBox("Esta opción solo debe usarse si quieres mover un partido a otra máquina para continuarlo con GsMix. Asegurate que la máquina esta arrancada.", vbExclamation, "Atención")
         ' 5004 routes BtnEstado to the move. The combo holds machines from CargarMaquinasMySql,
         ' and only FechaHoy matches are listed.
-        iFormatoEstado = 5004
+        iFormatoEstado = FORMATO_MOVER_PARTIDO
         Frame2.Top = Frame1.Top
         Frame2.Left = Frame2.Left + 50
         Frame3.Left = Frame2.Left + Frame2.Width + 2
@@ -1889,7 +1889,7 @@ Public Class FrmPartidos
     Private Sub ActualizarEquipacionesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ActualizarEquipacionesToolStripMenuItem.Click
         ' 5005 routes BtnALista to one FrmEquipaciones dialog per ticked match. Only FechaHoy
         ' matches are listed.
-        iFormatoProcedencia = 5005
+        iFormatoProcedencia = FORMATO_ACTUALIZAR_EQUIPACIONES
 
 
         Frame2.Top = Frame1.Top

@@ -5,7 +5,7 @@ Public Class FrmServidor
         ' Set iFormatoProcedencia before showing the form. Any value other than 3001 or 3002 keeps
         ' the designer defaults, with the ID field visible and editable.
         Select Case iFormatoProcedencia
-            Case Is = 3001
+            Case Is = FORMATO_ANADIR_SERVIDOR
                 ''Añadir
                 Me.BtnAdd.Text = "Añadir servidor"
                 Me.Text = "Añadir datos de un servidor de Base de datos"
@@ -18,7 +18,7 @@ Public Class FrmServidor
                 Me.TxtId.Text = ""
                 Me.LbId.Visible = False
 
-            Case Is = 3002
+            Case Is = FORMATO_MODIFICAR_SERVIDOR
                 ''Modificar
                 Me.BtnAdd.Text = "Modificar datos servidor"
                 Me.Text = "Modificar/ver datos de un servidor de Base de datos"
