@@ -16,11 +16,11 @@ Module Modulos_Calendario
         ' Types 1, 7 and 8 select by round, 4 and 5 by day, and 2, 6 and 11 by phase, round and
         ' group. Other types leave every combo unchanged.
         Select Case iTipoCompe
-            Case 1, 7, 8
+            Case TIPO_LIGA, TIPO_ETAPAS, TIPO_RANKING
                 cbJor.Enabled = True : cbFas.Enabled = False : cbGru.Enabled = False : cbFec.Enabled = False
 
                 Select Case idDeporte
-                    Case 9, 109
+                    Case DEP_CIC_MAS, DEP_CIC_FEM
                         ' Sports 9 and 109 number rounds from 0. All others start at 1.
                         l = 0
                     Case Else
@@ -30,7 +30,7 @@ Module Modulos_Calendario
                 For i = l To iJornadasCompe
                     cbJor.Items.Add(New addLista(Trim(CStr(i)), i, 0))
                 Next i
-            Case 4, 5 ' Tenis - Basket (NBA)
+            Case TIPO_NBA, TIPO_FECHAS ' Tenis - Basket (NBA)
                 cbJor.Enabled = False : cbFas.Enabled = False : cbGru.Enabled = False : cbFec.Enabled = True
                 sFecNBA = Trim(sFecIniCompe) : sFec = Trim(sFecFinCompe)
 
@@ -51,7 +51,7 @@ Module Modulos_Calendario
                     sFecAux = Mid(sFecAux, 7, 4) & Mid(sFecAux, 4, 2) & Mid(sFecAux, 1, 2)
                 Loop
 
-            Case 2, 6, 11
+            Case TIPO_ELIMINATORIAS, TIPO_PLAYOFF, TIPO_COPADAVIS
                 cbJor.Enabled = True : cbFas.Enabled = True : cbGru.Enabled = False : cbFec.Enabled = False
                 ' With no phase chosen, only the phase list is loaded. After one is chosen, the
                 ' call rebuilds rounds and groups for that phase instead.
@@ -201,13 +201,13 @@ Module Modulos_Calendario
         Else
             ' A competition type not listed here gets no ORDER BY.
             Select Case iTipoCompe
-                Case 1
+                Case TIPO_LIGA
                     If paramCAL.iJor >= 0 Then
                         sql = sql & " AND Jornada = " & Trim(paramCAL.iJor)
                     End If
 
                     sql = sql & " ORDER BY Jornada, Fecha, Hora, idCompe, nbLoc"
-                Case 2, 6, 11
+                Case TIPO_ELIMINATORIAS, TIPO_PLAYOFF, TIPO_COPADAVIS
                     If paramCAL.iFas >= 0 Then
                         sql = sql & " AND CodFase = " & Trim(paramCAL.iFas)
                         If paramCAL.iJor >= 0 Then
@@ -218,13 +218,13 @@ Module Modulos_Calendario
                         End If
                     End If
                     sql = sql & " ORDER BY CodFase DESC, Jornada, Orden, Fecha, Hora, idCompe, nbLoc"
-                Case 4, 5
+                Case TIPO_NBA, TIPO_FECHAS
                     '' EL DE LOS DIAS NBA NEGRITA Y COMO PIVOTE de FECHA
                     sql = sql & " AND FechaNBA LIKE '"
                     sql = sql & Escapar_SQL(Formatear_Fechas(paramCAL.sFecNBA, "D-M-A", "AMD"))
                     sql = sql & "%'"
                     sql = sql & " ORDER BY Fecha, Hora, idCompe, nbLoc"
-                Case 7, 8
+                Case TIPO_ETAPAS, TIPO_RANKING
                     sql = sql & " ORDER BY Jornada, Fecha, Hora, idCompe, nbLoc"
             End Select
         End If
@@ -239,117 +239,117 @@ Module Modulos_Calendario
                 ' Rows.Count - 1 is the row just added only while AllowUserToAddRows is False, as
                 ' set in Sacar_Partidos_Calendario_Cabeceras. Otherwise the last row would be the
                 ' blank new-row placeholder.
-                dgvPar.Item(16, dgvPar.Rows.Count - 1).Value = "Planificar"
-                dgvPar.Item(21, dgvPar.Rows.Count - 1).Value = Trim(rsn.Fields("idCal").Value)
-                dgvPar.Item(23, dgvPar.Rows.Count - 1).Value = Trim(rsn.Fields("CodFase").Value)
+                dgvPar.Item(COL_CAL_BTN, dgvPar.Rows.Count - 1).Value = "Planificar"
+                dgvPar.Item(COL_CAL_IDCAL, dgvPar.Rows.Count - 1).Value = Trim(rsn.Fields("idCal").Value)
+                dgvPar.Item(COL_CAL_IDFAS, dgvPar.Rows.Count - 1).Value = Trim(rsn.Fields("CodFase").Value)
 
-                dgvPar.Item(0, dgvPar.Rows.Count - 1).Value = Trim(rsn.Fields("Jornada").Value)
+                dgvPar.Item(COL_CAL_JOR, dgvPar.Rows.Count - 1).Value = Trim(rsn.Fields("Jornada").Value)
 
                 Select Case iTipoCompe
-                    Case 2, 6, 11
+                    Case TIPO_ELIMINATORIAS, TIPO_PLAYOFF, TIPO_COPADAVIS
                         If Not IsDBNull(rsn.Fields("Grupo").Value) Then
                             If Trim(rsn.Fields("Grupo").Value) <> "" Then
-                                dgvPar.Item(22, dgvPar.Rows.Count - 1).Value = Trim(rsn.Fields("Grupo").Value)
+                                dgvPar.Item(COL_CAL_IDGRU, dgvPar.Rows.Count - 1).Value = Trim(rsn.Fields("Grupo").Value)
 
                                 '' 1ºJuni Grupo 19
-                                dgvPar.Item(1, dgvPar.Rows.Count - 1).Value = Trim(rsn.Fields("Grupo").Value)
+                                dgvPar.Item(COL_CAL_GRU, dgvPar.Rows.Count - 1).Value = Trim(rsn.Fields("Grupo").Value)
                             Else
                                 ' Knockout rows with no group get a phase letter plus Orden
                                 ' (CodFase 2, Orden 3 gives "S3").
                                 Select Case rsn.Fields("CodFase").Value
                                     Case 1
-                                        dgvPar.Item(1, dgvPar.Rows.Count - 1).Value = "F" & Trim(rsn.Fields("Orden").Value)
+                                        dgvPar.Item(COL_CAL_GRU, dgvPar.Rows.Count - 1).Value = "F" & Trim(rsn.Fields("Orden").Value)
                                     Case 2
-                                        dgvPar.Item(1, dgvPar.Rows.Count - 1).Value = "S" & Trim(rsn.Fields("Orden").Value)
+                                        dgvPar.Item(COL_CAL_GRU, dgvPar.Rows.Count - 1).Value = "S" & Trim(rsn.Fields("Orden").Value)
                                     Case 3
-                                        dgvPar.Item(1, dgvPar.Rows.Count - 1).Value = "C" & Trim(rsn.Fields("Orden").Value)
+                                        dgvPar.Item(COL_CAL_GRU, dgvPar.Rows.Count - 1).Value = "C" & Trim(rsn.Fields("Orden").Value)
                                     Case 4
-                                        dgvPar.Item(1, dgvPar.Rows.Count - 1).Value = "O" & Trim(rsn.Fields("Orden").Value)
+                                        dgvPar.Item(COL_CAL_GRU, dgvPar.Rows.Count - 1).Value = "O" & Trim(rsn.Fields("Orden").Value)
                                     Case Else
                                         '' VER SI DA MAS CASUISTICA
-                                        dgvPar.Item(1, dgvPar.Rows.Count - 1).Value = "P" & Trim(rsn.Fields("Orden").Value)
+                                        dgvPar.Item(COL_CAL_GRU, dgvPar.Rows.Count - 1).Value = "P" & Trim(rsn.Fields("Orden").Value)
                                 End Select
                             End If
                         End If
                 End Select
 
-                dgvPar.Item(24, dgvPar.Rows.Count - 1).Value = iCompe_ACTIVA
+                dgvPar.Item(COL_CAL_IDCOM, dgvPar.Rows.Count - 1).Value = iCompe_ACTIVA
 
-                dgvPar.Item(2, dgvPar.Rows.Count - 1).Value = Trim(rsn.Fields("nbLoc").Value)
-                dgvPar.Item(3, dgvPar.Rows.Count - 1).Value = Trim(rsn.Fields("nbVis").Value)
+                dgvPar.Item(COL_CAL_LOC, dgvPar.Rows.Count - 1).Value = Trim(rsn.Fields("nbLoc").Value)
+                dgvPar.Item(COL_CAL_VIS, dgvPar.Rows.Count - 1).Value = Trim(rsn.Fields("nbVis").Value)
 
                 '1ºJuni 20 GESCOMP-196. invento dobles
                 Select Case idDeporte
                     Case 12, 112, 212
                         ' Doubles pairs are shown as "name # name2" in a single cell.
                         If rsn.Fields("idLoc2").Value > 0 Then
-                            dgvPar.Item(2, dgvPar.Rows.Count - 1).Value += " # " & Trim(rsn.Fields("nbLoc2").Value)
+                            dgvPar.Item(COL_CAL_LOC, dgvPar.Rows.Count - 1).Value += " # " & Trim(rsn.Fields("nbLoc2").Value)
                         End If
                         If rsn.Fields("idVis2").Value > 0 Then
-                            dgvPar.Item(3, dgvPar.Rows.Count - 1).Value += " # " & Trim(rsn.Fields("nbVis2").Value)
+                            dgvPar.Item(COL_CAL_VIS, dgvPar.Rows.Count - 1).Value += " # " & Trim(rsn.Fields("nbVis2").Value)
                         End If
                 End Select
 
                 '' FECHA
                 If Not IsDBNull(rsn.Fields("Fecha").Value) Then
                     If Trim(rsn.Fields("Fecha").Value) <> "" Then
-                        dgvPar.Item(4, dgvPar.Rows.Count - 1).Value = Formatear_Fechas(rsn.Fields("Fecha").Value, "AMD", "D-M-A")
+                        dgvPar.Item(COL_CAL_FEC, dgvPar.Rows.Count - 1).Value = Formatear_Fechas(rsn.Fields("Fecha").Value, "AMD", "D-M-A")
                     End If
                 End If
 
                 '' HORA
                 If Not IsDBNull(rsn.Fields("Hora").Value) Then
                     If Trim(rsn.Fields("Hora").Value) <> "" Then
-                        dgvPar.Item(6, dgvPar.Rows.Count - 1).Value = Trim(rsn.Fields("Hora").Value)
+                        dgvPar.Item(COL_CAL_HOR, dgvPar.Rows.Count - 1).Value = Trim(rsn.Fields("Hora").Value)
                     End If
                 End If
 
                 If Not IsDBNull(rsn.Fields("idTV").Value) Then
-                    dgvPar.Item(26, dgvPar.Rows.Count - 1).Value = Trim(rsn.Fields("idTV").Value)
+                    dgvPar.Item(COL_CAL_IDTV, dgvPar.Rows.Count - 1).Value = Trim(rsn.Fields("idTV").Value)
                     ' Channel 0 means no broadcaster and leaves the TV cell blank.
                     If rsn.Fields("idTV").Value = 0 Then
-                        dgvPar.Item(13, dgvPar.Rows.Count - 1).Value = ""
+                        dgvPar.Item(COL_CAL_TV, dgvPar.Rows.Count - 1).Value = ""
                     ElseIf Not IsDBNull(rsn.Fields("nbTV").Value) Then
-                        dgvPar.Item(13, dgvPar.Rows.Count - 1).Value = Trim(rsn.Fields("nbTV").Value)
+                        dgvPar.Item(COL_CAL_TV, dgvPar.Rows.Count - 1).Value = Trim(rsn.Fields("nbTV").Value)
                     End If
                 Else
-                    dgvPar.Item(13, dgvPar.Rows.Count - 1).Value = ""
+                    dgvPar.Item(COL_CAL_TV, dgvPar.Rows.Count - 1).Value = ""
                 End If
 
-                dgvPar.Item(15, dgvPar.Rows.Count - 1).Value = Trim(rsn.Fields("GSDirecto").Value)
+                dgvPar.Item(COL_CAL_GSDTO, dgvPar.Rows.Count - 1).Value = Trim(rsn.Fields("GSDirecto").Value)
 
                 ' The match code and column 41 are filled only for matches with GSDirecto above 0.
                 If rsn.Fields("GSDirecto").Value > 0 Then
-                    dgvPar.Item(25, dgvPar.Rows.Count - 1).Value = GetCodigoPartido(iCompe_ACTIVA, idDeporte, Trim(rsn.Fields("CodFase").Value), Trim(rsn.Fields("Jornada").Value), Trim(rsn.Fields("idLoc").Value), Trim(rsn.Fields("idVis").Value), Trim(rsn.Fields("IdCal").Value))
-                    dgvPar.Item(41, dgvPar.Rows.Count - 1).Value = Trim(rsn.Fields("idCalElvitra").Value)  ' ELVITRA (mayo 2022)
+                    dgvPar.Item(COL_CAL_FICPOP, dgvPar.Rows.Count - 1).Value = GetCodigoPartido(iCompe_ACTIVA, idDeporte, Trim(rsn.Fields("CodFase").Value), Trim(rsn.Fields("Jornada").Value), Trim(rsn.Fields("idLoc").Value), Trim(rsn.Fields("idVis").Value), Trim(rsn.Fields("IdCal").Value))
+                    dgvPar.Item(COL_CAL_IDCALOPTA, dgvPar.Rows.Count - 1).Value = Trim(rsn.Fields("idCalElvitra").Value)  ' ELVITRA (mayo 2022)
                 End If
 
                 Select Case rsn.Fields("GSDirecto").Value
                     Case 0
                     Case Else
-                        dgvPar.Item(4, dgvPar.Rows.Count - 1).Style.BackColor = System.Drawing.Color.PaleGreen
+                        dgvPar.Item(COL_CAL_FEC, dgvPar.Rows.Count - 1).Style.BackColor = System.Drawing.Color.PaleGreen
                 End Select
 
                 ' Column 40 is a sort key: the yyyymmdd date, then Hora, then the home team. A
                 ' missing date becomes "00000000" and a missing time "0000", so those rows sort
                 ' first.
-                dgvPar.Item(40, dgvPar.Rows.Count - 1).Value = ""
+                dgvPar.Item(COL_CAL_SORT, dgvPar.Rows.Count - 1).Value = ""
                 If Not IsDBNull(rsn.Fields("Fecha").Value) AndAlso Trim(rsn.Fields("Fecha").Value) <> "" Then
-                    dgvPar.Item(40, dgvPar.Rows.Count - 1).Value += Trim(rsn.Fields("Fecha").Value)
+                    dgvPar.Item(COL_CAL_SORT, dgvPar.Rows.Count - 1).Value += Trim(rsn.Fields("Fecha").Value)
                 Else
-                    dgvPar.Item(40, dgvPar.Rows.Count - 1).Value += "00000000"
+                    dgvPar.Item(COL_CAL_SORT, dgvPar.Rows.Count - 1).Value += "00000000"
                 End If
 
                 ' This tests the grid cell, not the field, so a null Hora counts as missing.
-                If Trim(dgvPar.Item(6, dgvPar.Rows.Count - 1).Value) <> "" Then
-                    dgvPar.Item(40, dgvPar.Rows.Count - 1).Value += Trim(rsn.Fields("Hora").Value)
+                If Trim(dgvPar.Item(COL_CAL_HOR, dgvPar.Rows.Count - 1).Value) <> "" Then
+                    dgvPar.Item(COL_CAL_SORT, dgvPar.Rows.Count - 1).Value += Trim(rsn.Fields("Hora").Value)
                 Else
-                    dgvPar.Item(40, dgvPar.Rows.Count - 1).Value += "0000"
+                    dgvPar.Item(COL_CAL_SORT, dgvPar.Rows.Count - 1).Value += "0000"
                 End If
 
-                dgvPar.Item(40, dgvPar.Rows.Count - 1).Value += Trim(rsn.Fields("nbLoc").Value)
+                dgvPar.Item(COL_CAL_SORT, dgvPar.Rows.Count - 1).Value += Trim(rsn.Fields("nbLoc").Value)
 
-                dgvPar.Item(33, dgvPar.Rows.Count - 1).Value = Trim(idDeporte)
+                dgvPar.Item(COL_CAL_IDDEP, dgvPar.Rows.Count - 1).Value = Trim(idDeporte)
 
                 '' VER LOS DOCS
 
@@ -365,30 +365,30 @@ Module Modulos_Calendario
                 rs.Open(sql, bdMySQL)
                 ' Role id columns default to "0" so a match with no one in a role carries 0 rather
                 ' than an empty cell.
-                dgvPar.Item(27, dgvPar.Rows.Count - 1).Value = "0" : dgvPar.Item(28, dgvPar.Rows.Count - 1).Value = "0"
-                dgvPar.Item(29, dgvPar.Rows.Count - 1).Value = "0" : dgvPar.Item(30, dgvPar.Rows.Count - 1).Value = "0"
-                dgvPar.Item(31, dgvPar.Rows.Count - 1).Value = "0" : dgvPar.Item(32, dgvPar.Rows.Count - 1).Value = "0"
+                dgvPar.Item(COL_CAL_IDDOC1, dgvPar.Rows.Count - 1).Value = "0" : dgvPar.Item(COL_CAL_IDDOC2, dgvPar.Rows.Count - 1).Value = "0"
+                dgvPar.Item(COL_CAL_IDMAN, dgvPar.Rows.Count - 1).Value = "0" : dgvPar.Item(COL_CAL_IDPOSTC, dgvPar.Rows.Count - 1).Value = "0"
+                dgvPar.Item(COL_CAL_IDPOSTL, dgvPar.Rows.Count - 1).Value = "0" : dgvPar.Item(COL_CAL_IDFNAR, dgvPar.Rows.Count - 1).Value = "0"
                 sDocFutN = ""
                 Do While Not rs.EOF
                     Select Case rs.Fields("idTipoPlan").Value
                         Case 1 ' Analista 1
-                            dgvPar.Item(7, dgvPar.Rows.Count - 1).Value = Trim(rs.Fields("nbDoc").Value)
-                            dgvPar.Item(27, dgvPar.Rows.Count - 1).Value = Trim(rs.Fields("idDoc").Value)
+                            dgvPar.Item(COL_CAL_DOC1, dgvPar.Rows.Count - 1).Value = Trim(rs.Fields("nbDoc").Value)
+                            dgvPar.Item(COL_CAL_IDDOC1, dgvPar.Rows.Count - 1).Value = Trim(rs.Fields("idDoc").Value)
                         Case 2 ' Analista 2
-                            dgvPar.Item(8, dgvPar.Rows.Count - 1).Value = Trim(rs.Fields("nbDoc").Value)
-                            dgvPar.Item(28, dgvPar.Rows.Count - 1).Value = Trim(rs.Fields("idDoc").Value)
+                            dgvPar.Item(COL_CAL_DOC2, dgvPar.Rows.Count - 1).Value = Trim(rs.Fields("nbDoc").Value)
+                            dgvPar.Item(COL_CAL_IDDOC2, dgvPar.Rows.Count - 1).Value = Trim(rs.Fields("idDoc").Value)
                         Case 3 ' Manager
-                            dgvPar.Item(9, dgvPar.Rows.Count - 1).Value = Trim(rs.Fields("nbDoc").Value)
-                            dgvPar.Item(29, dgvPar.Rows.Count - 1).Value = Trim(rs.Fields("idDoc").Value)
+                            dgvPar.Item(COL_CAL_MAN, dgvPar.Rows.Count - 1).Value = Trim(rs.Fields("nbDoc").Value)
+                            dgvPar.Item(COL_CAL_IDMAN, dgvPar.Rows.Count - 1).Value = Trim(rs.Fields("idDoc").Value)
                         Case 4 ' Post Match Completo
-                            dgvPar.Item(10, dgvPar.Rows.Count - 1).Value = Trim(rs.Fields("nbDoc").Value)
-                            dgvPar.Item(30, dgvPar.Rows.Count - 1).Value = Trim(rs.Fields("idDoc").Value)
+                            dgvPar.Item(COL_CAL_POSTC, dgvPar.Rows.Count - 1).Value = Trim(rs.Fields("nbDoc").Value)
+                            dgvPar.Item(COL_CAL_IDPOSTC, dgvPar.Rows.Count - 1).Value = Trim(rs.Fields("idDoc").Value)
                         Case 5 ' Post Match Light
-                            dgvPar.Item(11, dgvPar.Rows.Count - 1).Value = Trim(rs.Fields("nbDoc").Value)
-                            dgvPar.Item(31, dgvPar.Rows.Count - 1).Value = Trim(rs.Fields("idDoc").Value)
+                            dgvPar.Item(COL_CAL_POSTL, dgvPar.Rows.Count - 1).Value = Trim(rs.Fields("nbDoc").Value)
+                            dgvPar.Item(COL_CAL_IDPOSTL, dgvPar.Rows.Count - 1).Value = Trim(rs.Fields("idDoc").Value)
                         Case 6 ' Narrador
-                            dgvPar.Item(12, dgvPar.Rows.Count - 1).Value = Trim(rs.Fields("nbDoc").Value)
-                            dgvPar.Item(32, dgvPar.Rows.Count - 1).Value = Trim(rs.Fields("idDoc").Value)
+                            dgvPar.Item(COL_CAL_FNAR, dgvPar.Rows.Count - 1).Value = Trim(rs.Fields("nbDoc").Value)
+                            dgvPar.Item(COL_CAL_IDFNAR, dgvPar.Rows.Count - 1).Value = Trim(rs.Fields("idDoc").Value)
                     End Select
                     If Trim(rs.Fields("FechaDoc").Value) <> "" Then
                         sDocFutN = Formatear_Fechas(Trim(rs.Fields("FechaDoc").Value), "AMD", "D-M-A")
@@ -400,8 +400,8 @@ Module Modulos_Calendario
 
                 ' Both sides are dd-mm-yyyy. The delayed date is shown only when it differs from
                 ' the match date.
-                If dgvPar.Item(4, dgvPar.Rows.Count - 1).Value <> sDocFutN Then
-                    dgvPar.Item(5, dgvPar.Rows.Count - 1).Value = sDocFutN
+                If dgvPar.Item(COL_CAL_FEC, dgvPar.Rows.Count - 1).Value <> sDocFutN Then
+                    dgvPar.Item(COL_CAL_FECDIF, dgvPar.Rows.Count - 1).Value = sDocFutN
                 End If
 
                 rsn.MoveNext()
@@ -410,7 +410,7 @@ Module Modulos_Calendario
 
             If dgvPar.RowCount > 0 Then
                 ' Puts the selection on the Planificar button cell of the first row.
-                dgvPar.Item(16, 0).Selected = True
+                dgvPar.Item(COL_CAL_BTN, 0).Selected = True
             End If
 
         End If

@@ -127,7 +127,7 @@ Public Class frmPlanificar
         Dim iRespuesta As Int16
 
         For i = 0 To frmPla_CAL_FEC.dgvCal.RowCount - 1
-            If frmPla_CAL_FEC.dgvCal.Item(39, i).Value = "X" Then
+            If frmPla_CAL_FEC.dgvCal.Item(COL_CAL_MARCA, i).Value = "X" Then
                 iRespuesta = MsgBox("SE HAN ENCONTRADO PARTIDOS QUE NO SE HA GRABADO LA PLANIFICACIÓN" & vbCr & vbCr & "¿ DESEAS SALIR DEL PROGRAMA ?", vbQuestion + vbYesNo + vbDefaultButton2)
                 If iRespuesta = vbNo Then
                     ' CANCELAMOS LA SALIDA DEL PROGRAMA

@@ -321,47 +321,47 @@ Public Class frmPlanificar_DOC_CAL_FEC
                     ' Each role column from 7 to 12 shows the name (indice2), and the column 20
                     ' places further on holds the id (indice). The "X" in column 39 marks the row
                     ' for btnGrabar_Click.
-                    dgvCal.Item(7, Fila).Value = cbDoc.SelectedItem.indice2
-                    dgvCal.Item(27, Fila).Value = cbDoc.SelectedItem.indice
-                    dgvCal.Item(39, Fila).Value = "X"
+                    dgvCal.Item(COL_CAL_DOC1, Fila).Value = cbDoc.SelectedItem.indice2
+                    dgvCal.Item(COL_CAL_IDDOC1, Fila).Value = cbDoc.SelectedItem.indice
+                    dgvCal.Item(COL_CAL_MARCA, Fila).Value = "X"
                 End If
             Case 8
                 If cbDoc.SelectedIndex >= 0 Then
-                    dgvCal.Item(8, Fila).Value = cbDoc.SelectedItem.indice2
-                    dgvCal.Item(28, Fila).Value = cbDoc.SelectedItem.indice
-                    dgvCal.Item(39, Fila).Value = "X"
+                    dgvCal.Item(COL_CAL_DOC2, Fila).Value = cbDoc.SelectedItem.indice2
+                    dgvCal.Item(COL_CAL_IDDOC2, Fila).Value = cbDoc.SelectedItem.indice
+                    dgvCal.Item(COL_CAL_MARCA, Fila).Value = "X"
                 End If
             Case 10
                 If cbDoc.SelectedIndex >= 0 Then
-                    dgvCal.Item(10, Fila).Value = cbDoc.SelectedItem.indice2
-                    dgvCal.Item(30, Fila).Value = cbDoc.SelectedItem.indice
-                    dgvCal.Item(39, Fila).Value = "X"
+                    dgvCal.Item(COL_CAL_POSTC, Fila).Value = cbDoc.SelectedItem.indice2
+                    dgvCal.Item(COL_CAL_IDPOSTC, Fila).Value = cbDoc.SelectedItem.indice
+                    dgvCal.Item(COL_CAL_MARCA, Fila).Value = "X"
                 End If
             Case 9
                 If cbDoc.SelectedIndex >= 0 Then
-                    dgvCal.Item(9, Fila).Value = cbDoc.SelectedItem.indice2
-                    dgvCal.Item(29, Fila).Value = cbDoc.SelectedItem.indice
-                    dgvCal.Item(39, Fila).Value = "X"
+                    dgvCal.Item(COL_CAL_MAN, Fila).Value = cbDoc.SelectedItem.indice2
+                    dgvCal.Item(COL_CAL_IDMAN, Fila).Value = cbDoc.SelectedItem.indice
+                    dgvCal.Item(COL_CAL_MARCA, Fila).Value = "X"
                 End If
             Case 11
                 If cbDoc.SelectedIndex >= 0 Then
-                    dgvCal.Item(11, Fila).Value = cbDoc.SelectedItem.indice2
-                    dgvCal.Item(31, Fila).Value = cbDoc.SelectedItem.indice
-                    dgvCal.Item(39, Fila).Value = "X"
+                    dgvCal.Item(COL_CAL_POSTL, Fila).Value = cbDoc.SelectedItem.indice2
+                    dgvCal.Item(COL_CAL_IDPOSTL, Fila).Value = cbDoc.SelectedItem.indice
+                    dgvCal.Item(COL_CAL_MARCA, Fila).Value = "X"
                 End If
             Case 12
                 If cbDoc.SelectedIndex >= 0 Then
-                    dgvCal.Item(12, Fila).Value = cbDoc.SelectedItem.indice2
-                    dgvCal.Item(32, Fila).Value = cbDoc.SelectedItem.indice
-                    dgvCal.Item(39, Fila).Value = "X"
+                    dgvCal.Item(COL_CAL_FNAR, Fila).Value = cbDoc.SelectedItem.indice2
+                    dgvCal.Item(COL_CAL_IDFNAR, Fila).Value = cbDoc.SelectedItem.indice
+                    dgvCal.Item(COL_CAL_MARCA, Fila).Value = "X"
                 End If
             Case 5
                 ' Column 15 set to 0 marks a deferred match, and only those rows accept a deferred
                 ' date.
-                If dgvCal.Item(15, Fila).Value = 0 Then
+                If dgvCal.Item(COL_CAL_GSDTO, Fila).Value = 0 Then
                     If Trim(txtFechaDiferido.Text) <> "" Then
-                        dgvCal.Item(5, Fila).Value = txtFechaDiferido.Text
-                        dgvCal.Item(39, Fila).Value = "X"
+                        dgvCal.Item(COL_CAL_FECDIF, Fila).Value = txtFechaDiferido.Text
+                        dgvCal.Item(COL_CAL_MARCA, Fila).Value = "X"
                     Else
                         MsgBox("DEBE DE ELEGIR UNA FECHA", vbExclamation)
                         txtFechaDiferido.Focus()
@@ -423,12 +423,12 @@ Public Class frmPlanificar_DOC_CAL_FEC
             Select Case cbPar.SelectedItem.indice
                 Case 1 ' directo
                     ' oculto los que no sean directos
-                    If dgvCal.Item(15, i).Value = 0 Then
+                    If dgvCal.Item(COL_CAL_GSDTO, i).Value = 0 Then
                         dgvCal.Rows(i).Visible = False
                     End If
                 Case 2 ' diferido
                     ' oculto los que no sean diferidos
-                    If dgvCal.Item(15, i).Value <> 0 Then
+                    If dgvCal.Item(COL_CAL_GSDTO, i).Value <> 0 Then
                         dgvCal.Rows(i).Visible = False
                     End If
             End Select
@@ -458,21 +458,21 @@ Public Class frmPlanificar_DOC_CAL_FEC
         End If
 
         For i As Short = 0 To dgvCal.RowCount - 1
-            If dgvCal.Item(39, i).Value = "X" Then
+            If dgvCal.Item(COL_CAL_MARCA, i).Value = "X" Then
                 ' This refills the shared documenter arrays from this row before its records are
                 ' built.
                 Mover_Documetador_a_Array(i)
 
                 ' borro los partidos planificados:
                 sql = "DELETE  FROM Documentadores_Planificacion"
-                sql = sql + " WHERE idCompe    = " & CLng(Trim(dgvCal.Item(24, i).Value))
-                sql = sql + "   AND idCal      = " & CLng(Trim(dgvCal.Item(21, i).Value))
+                sql = sql + " WHERE idCompe    = " & CLng(Trim(dgvCal.Item(COL_CAL_IDCOM, i).Value))
+                sql = sql + "   AND idCal      = " & CLng(Trim(dgvCal.Item(COL_CAL_IDCAL, i).Value))
                 bdMySQL.Execute(sql)
 
                 '  y grabo los nuevos
                 sql = "SELECT * FROM Documentadores_Planificacion"
-                sql = sql + " WHERE idCompe    = " & CLng(Trim(dgvCal.Item(24, i).Value))
-                sql = sql + "   AND idCal      = " & CLng(Trim(dgvCal.Item(21, i).Value))
+                sql = sql + " WHERE idCompe    = " & CLng(Trim(dgvCal.Item(COL_CAL_IDCOM, i).Value))
+                sql = sql + "   AND idCal      = " & CLng(Trim(dgvCal.Item(COL_CAL_IDCAL, i).Value))
                 rsDoc = New ADODB.Recordset
                 ' The recordset is opened just after the delete, so it starts empty and is used
                 ' only to add records.
@@ -485,25 +485,25 @@ Public Class frmPlanificar_DOC_CAL_FEC
                         rsDoc.AddNew()
 
                         rsDoc.Fields("idTipoPlan").Value = k
-                        rsDoc.Fields("idCompe").Value = Trim(dgvCal.Item(24, i).Value)
-                        rsDoc.Fields("idCal").Value = Trim(dgvCal.Item(21, i).Value)
+                        rsDoc.Fields("idCompe").Value = Trim(dgvCal.Item(COL_CAL_IDCOM, i).Value)
+                        rsDoc.Fields("idCal").Value = Trim(dgvCal.Item(COL_CAL_IDCAL, i).Value)
                         rsDoc.Fields("idDoc").Value = array_idDoc_partido(k)
-                        rsDoc.Fields("idDeporte").Value = Trim(dgvCal.Item(33, i).Value)
+                        rsDoc.Fields("idDeporte").Value = Trim(dgvCal.Item(COL_CAL_IDDEP, i).Value)
 
-                        rsDoc.Fields("Fecha").Value = Formatear_Fechas(Trim(dgvCal.Item(4, i).Value), "D-M-A", "AMD")
-                        rsDoc.Fields("EquipoLoc").Value = Trim(dgvCal.Item(2, i).Value)
-                        rsDoc.Fields("EquipoVis").Value = Trim(dgvCal.Item(3, i).Value)
+                        rsDoc.Fields("Fecha").Value = Formatear_Fechas(Trim(dgvCal.Item(COL_CAL_FEC, i).Value), "D-M-A", "AMD")
+                        rsDoc.Fields("EquipoLoc").Value = Trim(dgvCal.Item(COL_CAL_LOC, i).Value)
+                        rsDoc.Fields("EquipoVis").Value = Trim(dgvCal.Item(COL_CAL_VIS, i).Value)
 
                         ' A "0" in column 15 marks a deferred match. Live matches always store the
                         ' match date as FechaDoc.
-                        Select Case Trim(dgvCal.Item(15, i).Value)
+                        Select Case Trim(dgvCal.Item(COL_CAL_GSDTO, i).Value)
                             Case "0"
-                                If Trim(dgvCal.Item(4, i).Value) <> "" Then
-                                    rsDoc.Fields("FechaDoc").Value = Formatear_Fechas(Trim(dgvCal.Item(5, i).Value), "D-M-A", "AMD")
+                                If Trim(dgvCal.Item(COL_CAL_FEC, i).Value) <> "" Then
+                                    rsDoc.Fields("FechaDoc").Value = Formatear_Fechas(Trim(dgvCal.Item(COL_CAL_FECDIF, i).Value), "D-M-A", "AMD")
                                 Else
-                                    rsDoc.Fields("FechaDoc").Value = Formatear_Fechas(Trim(dgvCal.Item(4, i).Value), "D-M-A", "AMD")
+                                    rsDoc.Fields("FechaDoc").Value = Formatear_Fechas(Trim(dgvCal.Item(COL_CAL_FEC, i).Value), "D-M-A", "AMD")
                                 End If
-                            Case Else : rsDoc.Fields("FechaDoc").Value = Formatear_Fechas(Trim(dgvCal.Item(4, i).Value), "D-M-A", "AMD")
+                            Case Else : rsDoc.Fields("FechaDoc").Value = Formatear_Fechas(Trim(dgvCal.Item(COL_CAL_FEC, i).Value), "D-M-A", "AMD")
                         End Select
 
                         rsDoc.Update()
@@ -511,7 +511,7 @@ Public Class frmPlanificar_DOC_CAL_FEC
                 Next
 
                 ' The mark is cleared once the row is saved, so saving again does not rewrite it.
-                dgvCal.Item(39, i).Value = ""
+                dgvCal.Item(COL_CAL_MARCA, i).Value = ""
                 rsDoc.Close()
                 rsDoc = Nothing
 
@@ -536,12 +536,12 @@ Public Class frmPlanificar_DOC_CAL_FEC
 
         ' MAIN, ANCHOR, PR1, PR2, RESERVA, EXTRA, DIRECTOR
 
-        If dgvCal.Item(27, iRow).Value <> "0" Then array_nbDoc_partido(1) = dgvCal.Item(7, iRow).Value : array_idDoc_partido(1) = dgvCal.Item(27, iRow).Value
-        If dgvCal.Item(28, iRow).Value <> "0" Then array_nbDoc_partido(2) = dgvCal.Item(8, iRow).Value : array_idDoc_partido(2) = dgvCal.Item(28, iRow).Value
-        If dgvCal.Item(29, iRow).Value <> "0" Then array_nbDoc_partido(3) = dgvCal.Item(9, iRow).Value : array_idDoc_partido(3) = dgvCal.Item(29, iRow).Value
-        If dgvCal.Item(30, iRow).Value <> "0" Then array_nbDoc_partido(4) = dgvCal.Item(10, iRow).Value : array_idDoc_partido(4) = dgvCal.Item(30, iRow).Value
-        If dgvCal.Item(31, iRow).Value <> "0" Then array_nbDoc_partido(5) = dgvCal.Item(11, iRow).Value : array_idDoc_partido(5) = dgvCal.Item(31, iRow).Value
-        If dgvCal.Item(32, iRow).Value <> "0" Then array_nbDoc_partido(6) = dgvCal.Item(12, iRow).Value : array_idDoc_partido(6) = dgvCal.Item(32, iRow).Value
+        If dgvCal.Item(COL_CAL_IDDOC1, iRow).Value <> "0" Then array_nbDoc_partido(1) = dgvCal.Item(COL_CAL_DOC1, iRow).Value : array_idDoc_partido(1) = dgvCal.Item(COL_CAL_IDDOC1, iRow).Value
+        If dgvCal.Item(COL_CAL_IDDOC2, iRow).Value <> "0" Then array_nbDoc_partido(2) = dgvCal.Item(COL_CAL_DOC2, iRow).Value : array_idDoc_partido(2) = dgvCal.Item(COL_CAL_IDDOC2, iRow).Value
+        If dgvCal.Item(COL_CAL_IDMAN, iRow).Value <> "0" Then array_nbDoc_partido(3) = dgvCal.Item(COL_CAL_MAN, iRow).Value : array_idDoc_partido(3) = dgvCal.Item(COL_CAL_IDMAN, iRow).Value
+        If dgvCal.Item(COL_CAL_IDPOSTC, iRow).Value <> "0" Then array_nbDoc_partido(4) = dgvCal.Item(COL_CAL_POSTC, iRow).Value : array_idDoc_partido(4) = dgvCal.Item(COL_CAL_IDPOSTC, iRow).Value
+        If dgvCal.Item(COL_CAL_IDPOSTL, iRow).Value <> "0" Then array_nbDoc_partido(5) = dgvCal.Item(COL_CAL_POSTL, iRow).Value : array_idDoc_partido(5) = dgvCal.Item(COL_CAL_IDPOSTL, iRow).Value
+        If dgvCal.Item(COL_CAL_IDFNAR, iRow).Value <> "0" Then array_nbDoc_partido(6) = dgvCal.Item(COL_CAL_FNAR, iRow).Value : array_idDoc_partido(6) = dgvCal.Item(COL_CAL_IDFNAR, iRow).Value
 
     End Sub
 
@@ -553,9 +553,9 @@ Public Class frmPlanificar_DOC_CAL_FEC
     Public Function Comprobar_Partidos_Diferido() As Boolean
         Dim bSonDoc As Boolean, bError As Boolean = False
         For i As Short = 0 To dgvCal.RowCount - 1
-            dgvCal.Item(5, i).Style.BackColor = Color.White
-            dgvCal.Item(5, i).Style.ForeColor = Color.Black
-            Select Case Trim(dgvCal.Item(15, i).Value)
+            dgvCal.Item(COL_CAL_FECDIF, i).Style.BackColor = Color.White
+            dgvCal.Item(COL_CAL_FECDIF, i).Style.ForeColor = Color.Black
+            Select Case Trim(dgvCal.Item(COL_CAL_GSDTO, i).Value)
                 Case "0"
                     bSonDoc = False
 
@@ -570,10 +570,10 @@ Public Class frmPlanificar_DOC_CAL_FEC
 
                     If bSonDoc Then
                         ' si hay documentasción compruebo si hay fecha:
-                        If Trim(dgvCal.Item(5, i).Value) = "" Then
+                        If Trim(dgvCal.Item(COL_CAL_FECDIF, i).Value) = "" Then
                             bError = True
-                            dgvCal.Item(5, i).Style.BackColor = Color.Red
-                            dgvCal.Item(5, i).Style.ForeColor = Color.White
+                            dgvCal.Item(COL_CAL_FECDIF, i).Style.BackColor = Color.Red
+                            dgvCal.Item(COL_CAL_FECDIF, i).Style.ForeColor = Color.White
                         End If
                     End If
             End Select
