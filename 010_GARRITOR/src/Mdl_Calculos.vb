@@ -1242,7 +1242,7 @@ Module Mdl_Calculos
     ''' </summary>
     Function CheckIfHanJugadoTodosContraTodos(szTabla As String) As Boolean
 
-        Dim pNScalar As Integer
+        Dim nPartidosFinalizados As Integer
         Dim idx As Short
         Dim sSql As String
         Dim aRows() As DataRow
@@ -1307,9 +1307,9 @@ Module Mdl_Calculos
                 rsAux = New ADODB.Recordset
                 rsAux.Open(sSql, bdMySQL, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 If rsAux.EOF = False Then
-                    pNScalar = rsAux.Fields("NPAR").Value
+                    nPartidosFinalizados = rsAux.Fields("NPAR").Value
                 Else
-                    pNScalar = 0
+                    nPartidosFinalizados = 0
                 End If
 
                 rsAux.Close()
@@ -1342,7 +1342,7 @@ Module Mdl_Calculos
                     If rsAux.Fields("NPAR").Value > 0 Then
                         CheckIfHanJugadoTodosContraTodos = False
                     Else
-                        If pNScalar > 0 Then
+                        If nPartidosFinalizados > 0 Then
                             CheckIfHanJugadoTodosContraTodos = True
                         Else
                             CheckIfHanJugadoTodosContraTodos = False
