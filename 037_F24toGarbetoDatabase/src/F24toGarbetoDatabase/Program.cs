@@ -67,7 +67,6 @@ namespace F24toGarbetoDatabase
 
       private static void ProcessEvents(string databasePath, string feedPath)
       {
-         Garvalor.Feed.Parsers.EventDetails.Garbeto.Information.Players playersInfo = new Garvalor.Feed.Parsers.EventDetails.Garbeto.Information.Players();
          GarbetoDatabaseWriter databaseWriter = new GarbetoDatabaseWriter(databasePath);
          // Must open before ElvaNors is built, because the team ids and names are read from the
          // database.
