@@ -362,7 +362,7 @@ Public Class frmXml_Equipaciones
                 rs.Fields("idPrenda").Value = i
                 ' Reverses the byte order from RRGGBB to BBGGRR, the integer layout with red in
                 ' the low byte. E.g. "1a2b3c" becomes "3c2b1a", which is 3943194.
-                Dim aa As String = CStr(Mid(txt_equipacion(indEqu, iEquipacion, i).Text, 5, 2)) & CStr(Mid(txt_equipacion(indEqu, iEquipacion, i).Text, 3, 2)) & CStr(Mid(txt_equipacion(indEqu, iEquipacion, i).Text, 1, 2))
+                Dim aa As String = Mid(txt_equipacion(indEqu, iEquipacion, i).Text, 5, 2) & Mid(txt_equipacion(indEqu, iEquipacion, i).Text, 3, 2) & Mid(txt_equipacion(indEqu, iEquipacion, i).Text, 1, 2)
                 Dim codigo As Integer = Convert.ToInt32(aa, 16)
                 rs.Fields("codColor").Value = codigo
                 rs.Fields("codColorHtml").Value = Trim(txt_equipacion(indEqu, iEquipacion, i).Text)
@@ -470,7 +470,7 @@ Public Class frmXml_Equipaciones
             ' codColorHtml is read as RRGGBB with 1-based Mid: characters 1 to 2 are red, 3 to 4
             ' green, and 5 to 6 blue.
             pic_equipacion(indEqu, idEquipacion, idPrenda).BackColor = System.Drawing.Color.FromArgb(Convert.ToInt32(Mid(Cod, 1, 2), 16), Convert.ToInt32(Mid(Cod, 3, 2), 16), Convert.ToInt32(Mid(Cod, 5, 2), 16))
-            txt_equipacion(indEqu, idEquipacion, idPrenda).Text = CStr(Cod)
+            txt_equipacion(indEqu, idEquipacion, idPrenda).Text = Cod
             rs.MoveNext()
         End While
         rs.Close()
