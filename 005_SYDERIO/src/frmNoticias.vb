@@ -75,7 +75,7 @@ Public Class frmNoticias
                         Next
 
                         Select Case strNoticia.tProt
-                            Case 3, 4
+                            Case TIPO_PROTA_EQUIP, TIPO_PROTA_JUGAD
                                 sql = "SELECT * FROM Noticias_Protagonistas"
                                 sql = sql & " WHERE idNoticia =" & Trim(strNoticia.idNot)
                                 Dim rsNoticia_Protagonistas As New ADODB.Recordset
@@ -98,7 +98,7 @@ Public Class frmNoticias
                                 ' item has teams, players or a match.
                                 GroupBox7.Visible = True
 
-                            Case 2
+                            Case TIPO_PROTA_PARTI
                                 sql = "SELECT * FROM Noticias_Protagonistas"
                                 sql = sql & " WHERE idNoticia =" & Trim(strNoticia.idNot)
                                 Dim rsNoticia_Protagonistas As New ADODB.Recordset
@@ -225,15 +225,15 @@ Public Class frmNoticias
         End If
 
         Select Case cbTipoProta.Items(cbTipoProta.SelectedIndex).indice
-            Case 1
+            Case TIPO_PROTA_COMPE
 
-            Case 2
+            Case TIPO_PROTA_PARTI
                 GroupBox6.Text = "Partidos"
                 Sacar_Partidos()
-            Case 3
+            Case TIPO_PROTA_EQUIP
                 GroupBox6.Text = "Equipos"
                 Sacar_Equipos()
-            Case 4
+            Case TIPO_PROTA_JUGAD
                 GroupBox6.Text = "Deportistas"
                 ' Sport 1 reads players from the competition's own database. Other sports read
                 ' from InfoDeportistas, filtered by sport.
@@ -244,7 +244,7 @@ Public Class frmNoticias
                         Sacar_Deportistas()
                 End Select
 
-            Case 6 '-Para Quavizo, paises
+            Case TIPO_PROTA_PAIS '-Para Quavizo, paises
                 GroupBox6.Text = "Paises QuaviZo"
                 Sacar_PaisesQuaviZo()
 
@@ -427,15 +427,15 @@ Public Class frmNoticias
 
     Private Sub lstProta_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstProta.SelectedIndexChanged
         Select Case cbTipoProta.Items(cbTipoProta.SelectedIndex).indice
-            Case 1
-            Case 2
+            Case TIPO_PROTA_COMPE
+            Case TIPO_PROTA_PARTI
                 ' With CheckOnClick, picking a row also checks it, so a second check is undone on
                 ' the row just picked.
                 If lstProta.CheckedIndices.Count > 1 Then
                     MsgBox("SÓLO PUEDE ELEGIR UN PARTIDO", MsgBoxStyle.Exclamation)
                     lstProta.SetItemChecked(lstProta.SelectedIndex, False)
                 End If
-            Case 3, 4
+            Case TIPO_PROTA_EQUIP, TIPO_PROTA_JUGAD
 
             Case Else
 
@@ -486,7 +486,7 @@ Public Class frmNoticias
 
         '-Para Quavizo. control sobre titulo con codigo country
         If es_Quavizo = True Then
-            If cbTipoProta.SelectedItem.indice <> 6 Then
+            If cbTipoProta.SelectedItem.indice <> TIPO_PROTA_PAIS Then
                 MsgBox("Para Quavizo hay que seleccionar como tipo de protagonista un Pais.", 16, "Atención")
                 Exit Sub
             End If
@@ -726,15 +726,15 @@ Public Class frmNoticias
         Grabar_Log_Tiempo("Entra en Grabar_Protagonistas")
 
         Select Case cbTipoProta.Items(cbTipoProta.SelectedIndex).indice
-            Case 1 '-Competición
+            Case TIPO_PROTA_COMPE '-Competición
                 Grabar_Protagonistas_Competicion(idNoticia)
-            Case 2 '-Partido
+            Case TIPO_PROTA_PARTI '-Partido
                 Grabar_Protagonistas_Partido(idNoticia)
-            Case 3 '-Equipos
+            Case TIPO_PROTA_EQUIP '-Equipos
                 Grabar_Protagonistas_Equipos_Jugadores(idNoticia)
-            Case 4 '-Jugador
+            Case TIPO_PROTA_JUGAD '-Jugador
                 Grabar_Protagonistas_Equipos_Jugadores(idNoticia)
-            Case 6 '-Para Quavizo, paises
+            Case TIPO_PROTA_PAIS '-Para Quavizo, paises
                 Grabar_Protagonistas_Paises(idNoticia)
             Case Else
         End Select
@@ -824,15 +824,15 @@ Public Class frmNoticias
 
         '-Protagonistas
         Select Case cbTipoProta.Items(cbTipoProta.SelectedIndex).indice
-            Case 1 '-Competición
+            Case TIPO_PROTA_COMPE '-Competición
                 Grabar_Protagonistas_Competicion(strNoticia.idNot)
-            Case 2 '-Partido
+            Case TIPO_PROTA_PARTI '-Partido
                 Grabar_Protagonistas_Partido(strNoticia.idNot)
-            Case 3 '-Equipos
+            Case TIPO_PROTA_EQUIP '-Equipos
                 Grabar_Protagonistas_Equipos_Jugadores(strNoticia.idNot)
-            Case 4 '-Jugador
+            Case TIPO_PROTA_JUGAD '-Jugador
                 Grabar_Protagonistas_Equipos_Jugadores(strNoticia.idNot)
-            Case 6 '-Para Quavizo, paises
+            Case TIPO_PROTA_PAIS '-Para Quavizo, paises
                 Grabar_Protagonistas_Paises(strNoticia.idNot)
 
         End Select
