@@ -103,7 +103,7 @@ Public Class FrmCronica
 
         ' Four-digit year, then two-digit month and day, zero padded: month 3 and day 5 end the
         ' string in "0305".
-        sFecha = CStr(String.Format("{0:0000}", DateTimePicker1.Value.Year)) + CStr(String.Format("{0:00}", DateTimePicker1.Value.Month)) + CStr(String.Format("{0:00}", DateTimePicker1.Value.Day))
+        sFecha = String.Format("{0:0000}", DateTimePicker1.Value.Year) + String.Format("{0:00}", DateTimePicker1.Value.Month) + String.Format("{0:00}", DateTimePicker1.Value.Day)
 
         cbPar.Visible = True
 
