@@ -1,9 +1,7 @@
 Module Funciones_MIRARIX
     Function Sacar_Unidad_Servidor(ByVal DiscoDefecto As String) As String
-        Dim sUnidad As String
         ' Every call returns "c:" whatever DiscoDefecto holds.
-        sUnidad = "c:"
-        Return sUnidad
+        Return "c:"
     End Function
     Function Leer_Nombre_Usuario() As String
         Dim arroba As Short
@@ -23,9 +21,7 @@ Module Funciones_MIRARIX
         Try
             Return My.Computer.Name
         Catch ex As Exception
-            Dim sMaquina As String
-            sMaquina = ""
-            Return sMaquina
+            Return ""
         End Try
     End Function
     ''' <summary>

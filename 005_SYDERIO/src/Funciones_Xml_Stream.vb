@@ -721,10 +721,7 @@ Module Funciones_Xml_Stream
     ''' </summary>
     Public Function Xml_Limpiar_Noticia(ByVal sNot As String) As String
 
-        Dim sNotCon As String
-
         Dim sNotAux As String
-        sNotCon = ""
 
         'Para que el item esté completo se borrará <p> y </p> del 
         'principio y el final respectivamente
@@ -742,8 +739,7 @@ Module Funciones_Xml_Stream
         sNotAux = Replace(sNotAux, vbCr, "")
         sNotAux = Replace(sNotAux, vbNewLine, "")
 
-        sNotCon = sNotAux
-        Return sNotCon
+        Return sNotAux
     End Function
     ''' <summary>
     ''' Writes CVN_&lt;idCompFichero&gt;.Xml with one IDM element per language. NV is the largest
