@@ -1,7 +1,7 @@
 -- 005_SYDERIO (news and match reports): tables and columns its jobs read and write, and rows that let them run.
 USE rallalin_allsports;
 
--- Job 1-4: news, sections, protagonists, news clients
+-- News, sections, protagonists, news clients
 CREATE TABLE IF NOT EXISTS Noticias (idNoticia INT AUTO_INCREMENT PRIMARY KEY);
 ALTER TABLE Noticias ADD COLUMN IF NOT EXISTS idSeccion INT, ADD COLUMN IF NOT EXISTS Noticia TEXT,
   ADD COLUMN IF NOT EXISTS idAccion INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS idRevision INT NOT NULL DEFAULT 0,
@@ -71,7 +71,7 @@ CREATE TABLE IF NOT EXISTS infodeportistas.Jugadores (NidJugador INT NOT NULL PR
   idDeporte INT NOT NULL DEFAULT 0, CodigoEquipo INT NOT NULL DEFAULT 0);
 INSERT IGNORE INTO infodeportistas.Jugadores (NidJugador, Jugador, idDeporte, CodigoEquipo) VALUES (5001, 'Deportista 005', 905, 5001);
 
--- Job 7: match reports of the matches 5001 and 5002 of the competition 5001 (list 5001 of type 4); job 9 puts them in Excel
+-- Match reports of the matches 5001 and 5002 of the competition 5001 (list 5001 of type 4), also put in Excel
 INSERT IGNORE INTO Listas (idLista, idTipoLista, nbLista) VALUES (5001, 4, 'Lista cronicas 005');
 -- Listas_Items has no unique key: the row is put back once, not added again at each load.
 DELETE FROM Listas_Items WHERE idLista = 5001;
