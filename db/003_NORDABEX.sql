@@ -210,7 +210,7 @@ INSERT INTO Carrusel (idCompe, idCal, idAccion, Parte, Minuto, idEquipo, idJugad
 CREATE TABLE IF NOT EXISTS TimeZones (idZona INT NOT NULL PRIMARY KEY);
 ALTER TABLE TimeZones ADD COLUMN IF NOT EXISTS UTCVerano VARCHAR(10) NOT NULL DEFAULT '', ADD COLUMN IF NOT EXISTS UTCInvierno VARCHAR(10) NOT NULL DEFAULT '';
 INSERT IGNORE INTO TimeZones (idZona, UTCVerano, UTCInvierno) VALUES (30001, '+2', '+1');
--- The list of job 10 (CCO) holds the league.
+-- The CCO list holds the league.
 CREATE TABLE IF NOT EXISTS Listas_Items (idLista INT NOT NULL DEFAULT 0, KEY (idLista));
 ALTER TABLE Listas_Items ADD COLUMN IF NOT EXISTS idItem INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS idTipoItem INT NOT NULL DEFAULT 0;
 INSERT INTO Listas_Items (idLista, idItem, idTipoItem) SELECT 30001, 30001, 0 FROM DUAL

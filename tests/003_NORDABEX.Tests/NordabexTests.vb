@@ -62,7 +62,7 @@ Public Class NordabexTests
         Assert.Equal("30011:1,30012:2,30013:3", CStr(Valor("SELECT GROUP_CONCAT(idEquipo, ':', Puesto ORDER BY idEquipo) FROM Clasificacion WHERE idCompe = 30003")))
     End Sub
 
-    ' Jobs 4 and 5: a match of the round to play, its line-ups saved, then the kits, then the systems dialog.
+    ' A match of the round to play, its line-ups saved, then the kits, then the systems dialog.
     <Fact>
     Public Sub Partido_alineaciones_y_equipaciones_se_graban()
         Dim frm = Menu()
@@ -92,7 +92,7 @@ Public Class NordabexTests
         Assert.Equal(16711680, CInt(Valor("SELECT codColor FROM Equipaciones WHERE idEquipo = 30012 AND idEquipacion = 2 AND idPrenda = 2")))
     End Sub
 
-    ' Job 12 with job 4: in mode 2 (OPCION=2) the automatic POP and PRF of a match with complete line-ups are queued.
+    ' In mode 2 (OPCION=2) the automatic POP and PRF of a match with complete line-ups are queued.
     <Fact>
     Public Sub Modo_2_encola_POP_y_PRF_y_avisa_de_arbitros()
         Dim frm = Menu()
@@ -126,7 +126,7 @@ Public Class NordabexTests
         Assert.Equal("CAL,CSF", CStr(Valor("SELECT GROUP_CONCAT(Siglas ORDER BY idEnvioPendiente) FROM EnviosPendientes WHERE idCompe = 30001 AND Enviado = 0")))
     End Sub
 
-    ' Jobs 6-8: the pools, TV and country feeds go to the transmitter chosen in FrmTransmisor.
+    ' The pools, TV and country feeds go to the transmitter chosen in FrmTransmisor.
     <Fact>
     Public Sub Television_TTV_tras_elegir_transmisor()
         Dim frm = Menu()
@@ -138,7 +138,7 @@ Public Class NordabexTests
         Assert.Contains("FICHEROS GENERADOS", txt)
     End Sub
 
-    ' Job 7: the TV schedule (PTV) from today on, after the transmitter is chosen.
+    ' The TV schedule (PTV) from today on, after the transmitter is chosen.
     <Fact>
     Public Sub Television_PTV_con_la_programacion_del_dia()
         Dim frm = Menu()
@@ -150,7 +150,7 @@ Public Class NordabexTests
         Assert.Equal({Format(Today, "dd-MM-yyyy"), "Copa en directo"}, {dia.@FCH, dia.Element("PGM").@DES})
     End Sub
 
-    ' Job 2 (btn_CRF): the carousel competitions with matches today; a click shows the matches, Generar writes the CRF.
+    ' btn_CRF: the carousel competitions with matches today; a click shows the matches, Generar writes the CRF.
     <Fact>
     Public Sub Carrusel_CRF_de_los_partidos_del_dia()
         Dim frm = Menu()
@@ -165,7 +165,7 @@ Public Class NordabexTests
         Assert.Equal({"Cinca UD", "Jugador 3-09"}, {par.@NBL, par.Element("ACC").@NB})
     End Sub
 
-    ' Job 6: COM=0 is the quiniela in force (idTipoCompe 10, idEstado 0), JOR=0 its round in play.
+    ' COM=0 is the quiniela in force (idTipoCompe 10, idEstado 0), JOR=0 its round in play.
     <Fact>
     Public Sub Quiniela_QUC_y_QUJ_de_la_quiniela_en_vigor()
         Dim frm = Menu()
@@ -176,7 +176,7 @@ Public Class NordabexTests
         Assert.True(IO.File.Exists("/Drasara/Flash/" & sQui & "/QUC_" & sQui & ".Xml"))
     End Sub
 
-    ' Job 2: end of season of the motor championship (CMP, then CMJ for sport 11) and the league's scorers (DCG).
+    ' End of season of the motor championship (CMP, then CMJ for sport 11) and the league's scorers (DCG).
     <Fact>
     Public Sub Fin_de_temporada_CMJ_y_goleadores_DCG()
         Dim frm = Menu()
@@ -197,7 +197,7 @@ Public Class NordabexTests
         Assert.Equal({"Jugador 1-09|2|1", "Jugador 1-10|1|2", "Jugador 2-09|1|2", "Jugador 3-09|1|2"}, jug.Select(Function(j) j.@NB & "|" & j.@GOL & "|" & j.@PUE))
     End Sub
 
-    ' Job 4 in mode 1: the automatic POP (line-ups) and PRF (preview) files of a match with complete line-ups.
+    ' In mode 1, the automatic POP (line-ups) and PRF (preview) files of a match with complete line-ups.
     <Fact>
     Public Sub Partido_genera_POP_y_PRF()
         Dim frm = Menu()
@@ -220,7 +220,7 @@ Public Class NordabexTests
         Assert.Contains("Deba CD", IO.File.ReadAllText("/Drasara/Flash/30001/PRF_30001_8.Xml"))
     End Sub
 
-    ' Jobs 9 and 10 in mode 1: the competitions of all (TCM) and of a client (TC1), and of a list (CCO).
+    ' In mode 1, the competitions of all (TCM) and of a client (TC1), and of a list (CCO).
     <Fact>
     Public Sub Clientes_TCM_TC1_y_listas_CCO()
         Dim frm = Menu()
@@ -244,7 +244,7 @@ Public Class NordabexTests
         Assert.Contains("Liga NORDABEX", IO.File.ReadAllText("/Drasara/Flash/09999/CCO_09999_30001.Xml"))
     End Sub
 
-    ' Job 11: an old season of a league without phases (type 1) offers its rounds; the CSF of the chosen one is written.
+    ' An old season of a league without phases (type 1) offers its rounds; the CSF of the chosen one is written.
     <Fact>
     Public Sub Temporada_anterior_CSF_de_la_jornada_elegida()
         Dim frm = Menu()
@@ -270,7 +270,7 @@ Public Class NordabexTests
         Assert.Contains("NB=""Arga CF""", IO.File.ReadAllText("/Drasara/Flash/30003/CSF_30003.Xml"))
     End Sub
 
-    ' Jobs 9-11 in mode 2: the client list, the competition lists and an old season's calendar.
+    ' In mode 2, the client list, the competition lists and an old season's calendar.
     <Fact>
     Public Sub Clientes_listas_y_temporadas_anteriores()
         Dim frm = Menu()
