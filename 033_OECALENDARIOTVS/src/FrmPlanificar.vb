@@ -35,7 +35,7 @@ Public Class FrmPlanificar
         If Not bActivateMain Then Exit Sub
 
         bActivateMain = False
-        iModoTrabajo = 2    'por defecto
+        iModoTrabajo = MODO_TRABAJO_EN_SERVIDOR    'por defecto
         bMySQLAbierta = False
         Nivel_Usuario = -1
 
@@ -84,9 +84,9 @@ Public Class FrmPlanificar
                 Maquina = CheckIfMaquinaDefinida(Maquina)
 
                 Select Case iModoTrabajo
-                    Case 1
+                    Case MODO_TRABAJO_EN_LOCAL
                         Unidad_Servidor = "C:"
-                    Case 2
+                    Case MODO_TRABAJO_EN_SERVIDOR
                         Unidad_Servidor = Sacar_Unidad_Servidor()
                         If Trim(Unidad_Servidor) = "" Then
                             End
@@ -193,7 +193,7 @@ Public Class FrmPlanificar
         Dim Consulta As String
         Dim Rs As ADODB.Recordset
 
-        Consulta = "SELECT * FROM Listas" & " WHERE idTipoLista = " & Trim(5) & " ORDER BY nblista"
+        Consulta = "SELECT * FROM Listas" & " WHERE idTipoLista = " & Trim(TIPO_LISTA_COMPETICIONES_CON_TV) & " ORDER BY nblista"
         Rs = New ADODB.Recordset
 
         Rs.Open(Consulta, bdMySQL)
