@@ -16,12 +16,8 @@ Module Mdl_Comunes
 
 
     Function Sacar_Unidad_Servidor(bdMySqlTmp As ADODB.Connection) As String
-        Dim szDisco As String
-
         ' Always returns "C:", whatever connection is passed.
-        szDisco = "C:"
-
-        Sacar_Unidad_Servidor = szDisco
+        Sacar_Unidad_Servidor = "C:"
     End Function
 
 
