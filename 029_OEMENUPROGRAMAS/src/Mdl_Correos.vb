@@ -6,11 +6,7 @@ Imports System.Xml
 Module Mdl_Correos
 
     Public Function FormatMysqlText(ByVal sTexto As String) As String
-        Dim sReturn As String
-
-        sReturn = Replace(sTexto, "'", "''")
-
-        FormatMysqlText = sReturn
+        FormatMysqlText = Replace(sTexto, "'", "''")
     End Function
 
     ''' <summary>

@@ -63,11 +63,7 @@ Module Modulos_Funciones_MIRARIX
     End Function
 
     Public Function CheckIfMaquinaDefinida(nbMaquina As String) As String
-        Dim sNombreMaquina As String
-
-        sNombreMaquina = My.Computer.Name
-
-        Return sNombreMaquina
+        Return My.Computer.Name
     End Function
 
     Public Function ANSI_To_UTF8(ByVal sAnsi As String) As String
@@ -422,9 +418,7 @@ Module Modulos_Funciones_MIRARIX
     End Function
 
     Public Function QuitarTodosLosBlancos(sTexto As String) As String
-        Dim sDestino As String
-        sDestino = Replace(sTexto, " ", "")
-        QuitarTodosLosBlancos = sDestino
+        QuitarTodosLosBlancos = Replace(sTexto, " ", "")
     End Function
 
     Public Function Fecha_Correcta(bAdmiteSoloAño As Boolean, sTitulo As String, sFecha As String, sFormato As String, iLong As Integer, sSeparador As String, bMensaje As Boolean) As Boolean
