@@ -788,7 +788,7 @@ Module Modulos_Funciones_MIRARIX
     End Sub
 
     Public Sub LeerConfiguracionGeneral(cnfFile As String)
-        Dim nZinf As XmlNodeList
+        Dim nodos As XmlNodeList
         Dim objRoot As XmlDocument : objRoot = New XmlDocument
         objRoot.XmlResolver = Nothing
 
@@ -805,41 +805,41 @@ Module Modulos_Funciones_MIRARIX
         paramGenerales.subdirIllustratorCS4 = "/illustratorCS4"
         paramGenerales.Prefijo_IP = "10.216"
 
-        nZinf = objRoot.SelectNodes("Configuracion/URLConfiguraciones/url")
-        If nZinf.Count > 0 Then
-            paramGenerales.urlDescargaConfig = nZinf.Item(0).InnerText
+        nodos = objRoot.SelectNodes("Configuracion/URLConfiguraciones/url")
+        If nodos.Count > 0 Then
+            paramGenerales.urlDescargaConfig = nodos.Item(0).InnerText
         End If
-        nZinf = Nothing
+        nodos = Nothing
 
-        nZinf = objRoot.SelectNodes("Configuracion/URLConfiguraciones/dir-config")
-        If nZinf.Count > 0 Then
-            paramGenerales.dirConfig = nZinf.Item(0).InnerText
+        nodos = objRoot.SelectNodes("Configuracion/URLConfiguraciones/dir-config")
+        If nodos.Count > 0 Then
+            paramGenerales.dirConfig = nodos.Item(0).InnerText
         End If
-        nZinf = Nothing
+        nodos = Nothing
 
-        nZinf = objRoot.SelectNodes("Configuracion/URLConfiguraciones/dir-programas")
-        If nZinf.Count > 0 Then
-            paramGenerales.dirPgm = nZinf.Item(0).InnerText
+        nodos = objRoot.SelectNodes("Configuracion/URLConfiguraciones/dir-programas")
+        If nodos.Count > 0 Then
+            paramGenerales.dirPgm = nodos.Item(0).InnerText
         End If
-        nZinf = Nothing
+        nodos = Nothing
 
-        nZinf = objRoot.SelectNodes("Configuracion/URLConfiguraciones/sub-dir-programa-illustratorCS4")
-        If nZinf.Count > 0 Then
-            paramGenerales.subdirIllustratorCS4 = nZinf.Item(0).InnerText
+        nodos = objRoot.SelectNodes("Configuracion/URLConfiguraciones/sub-dir-programa-illustratorCS4")
+        If nodos.Count > 0 Then
+            paramGenerales.subdirIllustratorCS4 = nodos.Item(0).InnerText
         End If
-        nZinf = Nothing
+        nodos = Nothing
 
-        nZinf = objRoot.SelectNodes("Configuracion/URLConfiguraciones/dir-plantillas")
-        If nZinf.Count > 0 Then
-            paramGenerales.dirPlantillas = nZinf.Item(0).InnerText
+        nodos = objRoot.SelectNodes("Configuracion/URLConfiguraciones/dir-plantillas")
+        If nodos.Count > 0 Then
+            paramGenerales.dirPlantillas = nodos.Item(0).InnerText
         End If
-        nZinf = Nothing
+        nodos = Nothing
 
-        nZinf = objRoot.SelectNodes("Configuracion/IPSOFICINA/IP2G")
-        If nZinf.Count > 0 Then
-            paramGenerales.Prefijo_IP = nZinf.Item(0).InnerText
+        nodos = objRoot.SelectNodes("Configuracion/IPSOFICINA/IP2G")
+        If nodos.Count > 0 Then
+            paramGenerales.Prefijo_IP = nodos.Item(0).InnerText
         End If
-        nZinf = Nothing
+        nodos = Nothing
 
 
         objRoot = Nothing
