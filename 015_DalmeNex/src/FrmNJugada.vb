@@ -558,15 +558,13 @@ Friend Class FrmNJugada
         Dim iPunto As Short
         Dim sMin As String
         Dim sSeg As String
-        Dim IValorEnSegundos As Short
 
         iPunto = InStr(sMinSeg, ":")
 
         sMin = Mid(sMinSeg, 1, iPunto - 1)
         sSeg = Mid(sMinSeg, iPunto + 1)
 
-        IValorEnSegundos = CShort(sMin) * 60 + CShort(sSeg)
-        Return IValorEnSegundos
+        Return CShort(sMin) * 60 + CShort(sSeg)
     End Function
 	
     Private Sub ListarBasket2(ByVal iEqAct As Short)

@@ -338,7 +338,7 @@ Module Mdl_Comunes
                 ' lanzamos el recorrido del los ficheros de definición
                 nn = XmlNCnf.Count
                 Dim iDeporte As Integer
-                LeerDeportesConfiguracion = CInt(nn)
+                LeerDeportesConfiguracion = nn
 
                 ' The combo is cleared only after a successful load, so on a load failure it keeps
                 ' its old items. If an entry is bad, the items added before it stay.
@@ -396,7 +396,7 @@ Module Mdl_Comunes
 
             ' lanzamos el recorrido del los ficheros de definición
             nn = XmlNCnf.Count
-            LeerIdiomasNarracion = CInt(nn)
+            LeerIdiomasNarracion = nn
 
             cbDep.Items.Clear()
             For i = 0 To nn - 1
