@@ -45,18 +45,18 @@ Friend Class FrmEspectadores
         With DsBaseDatos.Tables("DatosGenerales")
             vSql = "IDPAR > 0"
 
-            Dim bjustDataRows = .Select(vSql)
+            Dim dRows = .Select(vSql)
             ' Only the first row with IDPAR > 0 is updated; with no such row nothing is stored and
             ' the form still closes.
-            If bjustDataRows.Count > 0 Then
-                bjustDataRows(0)("PorcentajeOcupacion") = CType(Me.CbPorcentaje.Text, Short)
-                bjustDataRows(0)("NumeroEspectadores") = CType(Me.MaskEdNumero.Text, Integer)
+            If dRows.Count > 0 Then
+                dRows(0)("PorcentajeOcupacion") = CType(Me.CbPorcentaje.Text, Short)
+                dRows(0)("NumeroEspectadores") = CType(Me.MaskEdNumero.Text, Integer)
                 If CapacidadEstadio = 0 AndAlso CShort(Me.CbPorcentaje.Text) <> 0 Then
                     ' Capacity is derived as count * 100 \ percentage; for example, 12000
                     ' spectators at 40 percent gives 30000.
-                    CapacidadEstadio = CType((bjustDataRows(0)("NumeroEspectadores") * 100 \ bjustDataRows(0)("PorcentajeOcupacion")), Integer)
+                    CapacidadEstadio = CType((dRows(0)("NumeroEspectadores") * 100 \ dRows(0)("PorcentajeOcupacion")), Integer)
                 End If
-                bjustDataRows(0)("Capacidad") = CapacidadEstadio
+                dRows(0)("Capacidad") = CapacidadEstadio
             End If
 
         End With
