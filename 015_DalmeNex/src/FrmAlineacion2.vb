@@ -95,7 +95,7 @@ Public Class FrmAlineacion2
         LstEq(1).Enabled = True
 
         ' TipoEnvio 2 reads from the MySQL database. Any other value reads the local XML files.
-        If TipoEnvio = 2 Then
+        If TipoEnvio = TIPO_COPIA Then
             CargarAlineacionPredefinidaMySql()
 
         Else
@@ -111,7 +111,7 @@ Public Class FrmAlineacion2
         LstEq(0).Enabled = True
         LstEq(1).Enabled = True
 
-        If TipoEnvio = 2 Then
+        If TipoEnvio = TIPO_COPIA Then
             CargarJugadoresPlantillasMySql()
         Else
             CargarPlantillas()
@@ -151,7 +151,7 @@ Public Class FrmAlineacion2
         NombrePartido = DiscoBase & "\Drasara\Directo\" & FicheroPartido
         FicheroTemporal = DiscoBase & "\Drasara\Descarga\" & FicheroPartido
 
-        If TipoEnvio = 1 Then
+        If TipoEnvio = TIPO_REMOTO Then
 
         Else
             'Los archivos estan ubicados en el servidor
@@ -237,7 +237,7 @@ Public Class FrmAlineacion2
         FicheroTemporal = DiscoBase & "\Drasara\Descarga\" & FicheroPartido
         ' With TipoEnvio 1 the local file is used as it is. Other values refresh it from the
         ' server drive.
-        If TipoEnvio = 1 Then
+        If TipoEnvio = TIPO_REMOTO Then
         Else
             'Los archivos estan ubicados en el servidor
             'Actualizar el Archivo de partido desde el servidor

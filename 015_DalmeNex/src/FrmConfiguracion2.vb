@@ -60,7 +60,7 @@ Public Class FrmConfiguracion2
 
             ' TipoEnvio 1 shows the active send addresses as name:url in two boxes; any other
             ' value shows the three folders.
-            If TipoEnvio = 1 Then
+            If TipoEnvio = TIPO_REMOTO Then
                 Me.Frame1.Text = Mensajes(542)
                 TxtDir(0).Text = strURLs(UrlActiva).Nombre & ":" & strURLs(UrlActiva).url
                 TxtDir(1).Text = strURLsEnvio(UrlActivaEnvio).Nombre & ":" & strURLsEnvio(UrlActivaEnvio).url

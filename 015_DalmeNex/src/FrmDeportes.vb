@@ -28,7 +28,7 @@ Public Class FrmDeportes
 
             ' Si estamos enviado a SITE pedimos el directorio ... y cargamos los datos
 
-            If TipoEnvio = 2 Then
+            If TipoEnvio = TIPO_COPIA Then
                 Dim FrmSel As New FrmSelDir2
                 FrmSel.ShowDialog()
                 FrmSel = Nothing
@@ -531,7 +531,7 @@ Public Class FrmDeportes
         End If
 
         ' Nothing is done here for TipoEnvio 1.
-        If TipoEnvio = 1 Then
+        If TipoEnvio = TIPO_REMOTO Then
         End If
     End Sub
 
@@ -1089,7 +1089,7 @@ Public Class FrmDeportes
     Private Sub MnSitio_Click(sender As System.Object, e As System.EventArgs) Handles MnSitio.Click
         ' Only TipoEnvio is changed here. The directory prompt in Activated runs on the first
         ' activation only, so it does not reappear.
-        TipoEnvio = 2
+        TipoEnvio = TIPO_COPIA
     End Sub
 
     Private Sub MnCnfPrm_Click(sender As System.Object, e As System.EventArgs) Handles MnCnfPrm.Click
@@ -1100,7 +1100,7 @@ Public Class FrmDeportes
 
     Private Sub MnCnfMqn_Click(sender As System.Object, e As System.EventArgs) Handles MnCnfMqn.Click
         ' The dialog mode depends on the delivery type and must be set before the dialog opens.
-        If TipoEnvio = 1 Then
+        If TipoEnvio = TIPO_REMOTO Then
             iFormatoProcedencia = 206
         Else
             iFormatoProcedencia = 0

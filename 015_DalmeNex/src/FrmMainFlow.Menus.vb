@@ -114,7 +114,7 @@ Partial Friend Class FrmMainFlow
     Public Sub MnCnfMqn_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MnCnfMqn.Click
         ' Machine configuration opens in mode 206 only when TipoEnvio is 1. MnSitio sets TipoEnvio
         ' to 2.
-        If TipoEnvio = 1 Then
+        If TipoEnvio = TIPO_REMOTO Then
             iFormatoProcedencia = 206
         Else
             iFormatoProcedencia = 0
@@ -303,7 +303,7 @@ Partial Friend Class FrmMainFlow
         f = Nothing
     End Sub
     Public Sub MnSitio_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MnSitio.Click
-        TipoEnvio = 2
+        TipoEnvio = TIPO_COPIA
     End Sub
     Public Sub MnSuspender_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MnSuspender.Click
         ' Finishing the match becomes available once it is suspended.

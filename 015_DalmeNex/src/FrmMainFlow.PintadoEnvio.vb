@@ -38,7 +38,7 @@ Partial Friend Class FrmMainFlow
 		
 		' With TipoEnvio 2, FrmSelDir2 is shown modally and must close before the send statistics
 		' are filled in.
-		If TipoEnvio = 2 Then
+		If TipoEnvio = TIPO_COPIA Then
 			Dim F As New FrmSelDir2
             F.ShowDialog()
             F.Dispose()

@@ -66,7 +66,7 @@ Partial Friend Class FrmMenu
             CargarTextos(Idioma)
 
             'Bases mysql
-            TipoEnvio = 2
+            TipoEnvio = TIPO_COPIA
             ' Opened after the connection settings are read above. The result is only stored, and
             ' startup continues either way.
             bMySqlConnection = Abrir_BBDD_MySQL_ODBC("W", bX64, User_Mysql)

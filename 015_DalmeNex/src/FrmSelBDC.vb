@@ -52,7 +52,7 @@ Friend Class FrmSelBDC
         Dim lTotalJornadas As Short
 
 
-        If TipoEnvio = 2 Then
+        If TipoEnvio = TIPO_COPIA Then
 
             RellenarDatosPartidoFromMySql(CodigoCompeticion, lIndiceCombinado)
 
@@ -495,7 +495,7 @@ Friend Class FrmSelBDC
 
             sFecha = CbFechas.SelectedItem.nombre
 
-            If TipoEnvio = 2 Then
+            If TipoEnvio = TIPO_COPIA Then
 
                 CargarPartidosFechasMySql(List1, CbFechas, CodigoCompeticion, sFecha)
             Else
@@ -542,7 +542,7 @@ Friend Class FrmSelBDC
 
         ' Introduce las competiciones desde el calendario
 
-        If TipoEnvio = 2 Then
+        If TipoEnvio = TIPO_COPIA Then
 
             CargarCompeticionesMySql(LstDescripcion, DeporteElegido)
 
@@ -581,7 +581,7 @@ Friend Class FrmSelBDC
 
         ' The MySQL path returns here, so in that mode this handler sets neither
         ' DirectorioDePartidos nor XmlCalendario.
-        If TipoEnvio = 2 Then
+        If TipoEnvio = TIPO_COPIA Then
             'Modificamos las propiedades del Frame 2:
             Frame2.Visible = True
             Frame2.Text = Mensajes(58)
@@ -599,7 +599,7 @@ Friend Class FrmSelBDC
 
         ' Según el envio recuperar el archivo calendario
 
-        If TipoEnvio <> 1 Then
+        If TipoEnvio <> TIPO_REMOTO Then
 
             ' When TipoEnvio is not 1, the calendar comes from the server. The per-competition
             ' folder is tried first and the flash root is the fallback.
@@ -873,7 +873,7 @@ Friend Class FrmSelBDC
 
         CbFechas.Text = sFecha
 
-        If TipoEnvio = 2 Then
+        If TipoEnvio = TIPO_COPIA Then
 
             CargarPartidosFechasMySql(List1, CbFechas, CodigoCompeticion, sFecha)
         Else

@@ -14,8 +14,8 @@ Public Class FrmSelDir2
         ' machines.
         Select Case iFormatoProcedencia
             Case 99
-                If TipoEnvio = 1 Then
-                ElseIf TipoEnvio = 2 Then
+                If TipoEnvio = TIPO_REMOTO Then
+                ElseIf TipoEnvio = TIPO_COPIA Then
                     Text = Mensajes(5)
                     Frame01.Text = Mensajes(5)
                     Frame02.Visible = False
@@ -106,8 +106,8 @@ Public Class FrmSelDir2
 
         Select Case iFormatoProcedencia
             Case 99
-                If TipoEnvio = 1 Then
-                ElseIf TipoEnvio = 2 Then
+                If TipoEnvio = TIPO_REMOTO Then
+                ElseIf TipoEnvio = TIPO_COPIA Then
                     ' Only send type 2 requires a base disk; any other type closes without
                     ' changes.
                     If CbMaquinas0.SelectedIndex < 0 Then

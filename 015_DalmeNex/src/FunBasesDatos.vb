@@ -101,7 +101,7 @@ Module FunBasesDatos
                 dtRows.Item("Dorsal") = shtDorsal
                 ' With TipoEnvio 2 the data comes from MySQL and the demarcation travels in the
                 ' list item; otherwise it is read from the match or competition XML.
-                If TipoEnvio = 2 Then
+                If TipoEnvio = TIPO_COPIA Then
                     dtRows.Item("CodDemarcacion") = CShort(objItem.indicealfa)
                 Else
                     dtRows.Item("CodDemarcacion") = GetDemarcacionJugador(lNid)
@@ -194,7 +194,7 @@ Module FunBasesDatos
 
         dtRows.Item("CodEstadio") = NidEstadio
         dtRows.Item("Estadio") = Estadio
-        If TipoEnvio = 2 Then
+        If TipoEnvio = TIPO_COPIA Then
             ' TipoEnvio 2 reads stadium and country from MySQL; otherwise they come from the CMP
             ' XML, where an unknown stadium gives "-1" and an unknown team "".
             dtRows.Item("Capacidad") = GetAttrEstadioMySql(NidEstadio, "Capacidad")
@@ -245,14 +245,14 @@ Module FunBasesDatos
                 Call CopiarFicherosFrasesFPL()
                 Dim szFrasesPath As String = DiscoBase + "\Drasara\Config\GS_TEXTOS_FPL.Xml"
                 Call CargarFrasesEnBD(szFrasesPath)
-                If TipoEnvio = 2 Then
+                If TipoEnvio = TIPO_COPIA Then
                     Call CargarJugadoresFrommysql()
                 Else
                     Call InsertarJugadores()
                 End If
 
             Case Else
-                If TipoEnvio = 2 Then
+                If TipoEnvio = TIPO_COPIA Then
                     Call CargarJugadoresFrommysql()
                 Else
                     Call InsertarJugadores()
@@ -631,7 +631,7 @@ Salida:
             dRows(0)("EC2") = "FFFFFF"
             dRows(0)("EC3") = "FFFFFF"
 
-            If TipoEnvio = 2 Then
+            If TipoEnvio = TIPO_COPIA Then
                 Dim oDaEqp As Odbc.OdbcDataAdapter
                 Dim dtTabEqp As DataTable
                 Dim sSQLEqp As String

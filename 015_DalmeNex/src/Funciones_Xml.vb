@@ -83,7 +83,7 @@ Module Funciones_Xml
         streamWriter.Close()
         streamWriter = Nothing
 
-        If TipoEnvio = 1 Then
+        If TipoEnvio = TIPO_REMOTO Then
             'Es un fichero mp4
 
         Else

@@ -181,7 +181,7 @@ Module MdlDeportes
 
         ' With TipoEnvio 1 the source path is not resolved, so FicheroTemporal keeps the value it
         ' already had.
-        If TipoEnvio = 1 Then
+        If TipoEnvio = TIPO_REMOTO Then
             'no actualizamos, ya usamos el de control de generación
             'de ficheros de html y archivos Xml
         Else
@@ -453,7 +453,7 @@ Module MdlDeportes
                     ' TipoEnvio 1 only flags the match for sending and returns 2. Other modes copy
                     ' the file and rebuild the carrusel, returning 1, or 0 on error.
                     Select Case TipoEnvio
-                        Case 1
+                        Case TIPO_REMOTO
                             bTransmitirOtrDep = True
                             TDesdeEnvio = 2
                             EnviarPartidoOtrDep = 2
