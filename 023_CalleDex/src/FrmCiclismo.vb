@@ -161,7 +161,7 @@ Public Class FrmCiclismo
 
             ' TipoEnvio 1 has no database connection, so the flag is forced off and the label left
             ' blank.
-            If TipoEnvio = 1 Then
+            If TipoEnvio = TIPO_REMOTO Then
                 LbConectado.Text = ""
                 bConexionMySql = False
             Else
@@ -326,7 +326,7 @@ Public Class FrmCiclismo
             SalvaPartidoEnLaBase()
         End If
 
-        If TipoEnvio = 2 And bEntornoPruebas = 0 Then
+        If TipoEnvio = TIPO_COPIA And bEntornoPruebas = 0 Then
             ExportarPartido()
         End If
 
@@ -709,7 +709,7 @@ Public Class FrmCiclismo
     Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer1.Tick
         ' TipoEnvio 1 works without the MySQL connection, in line with the blank LbConectado set
         ' at startup.
-        If TipoEnvio = 1 Then
+        If TipoEnvio = TIPO_REMOTO Then
             Exit Sub
         End If
 
@@ -854,7 +854,7 @@ Public Class FrmCiclismo
 
     Private Sub MnSitio_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnSitio.Click
 
-        If TipoEnvio = 1 Then
+        If TipoEnvio = TIPO_REMOTO Then
             iFormatoProcedencia = FORMATO_SEL_URL_ENVIO
             Dim NewFrmDir2 As New FrmSelDir2
             NewFrmDir2.ShowDialog()

@@ -173,7 +173,7 @@ Public Class FrmDaytona
             Contador = 0
         End If
 
-        If TipoEnvio = 1 Then 'Envio por servidor
+        If TipoEnvio = TIPO_REMOTO Then 'Envio por servidor
         Else
             If TipoNarracion = 2 Then 'online
                 ContadorTiempoEnvioComentarios = ContadorTiempoEnvioComentarios + 1
@@ -216,7 +216,7 @@ Public Class FrmDaytona
         bGenerarClf = True
         bGenerarPelicula = True
         Call EnviarPartido()
-        If TipoEnvio = 2 And TipoNarracion = 2 And bEntornoPruebas = 0 Then
+        If TipoEnvio = TIPO_COPIA And TipoNarracion = 2 And bEntornoPruebas = 0 Then
             ExportarPartido()
         End If
         Cursor = Cursors.Default
@@ -488,7 +488,7 @@ fin:
     End Sub
 
     Private Sub MnOnline_Click(sender As Object, e As EventArgs) Handles MnOnline.Click
-        If TipoEnvio = 1 Then 'Envio por servidor
+        If TipoEnvio = TIPO_REMOTO Then 'Envio por servidor
             iFormatoProcedencia = FORMATO_SEL_URL_ENVIO
             Dim FrmSelDir2 As FrmSelDir2 = New FrmSelDir2()
             FrmSelDir2.ShowDialog()

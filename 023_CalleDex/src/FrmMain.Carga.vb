@@ -184,7 +184,7 @@ Partial Friend Class FrmMain
         Mn_ComTw.Text = MensajesMotor(523)
 
         MnVueltasCarrera.Text = MensajesMotor(254) 'Introducir vueltas de carrera.
-        If Mdl_Globales.TipoEnvio = 1 Then
+        If Mdl_Globales.TipoEnvio = TIPO_REMOTO Then
             MnOnline.Text = MensajesMotor(64) 'pasar a online
 
             bTransmisionOnLine = True
@@ -509,7 +509,7 @@ Partial Friend Class FrmMain
 
     Public Sub MnClfParrilla_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MnClfParrilla.Click
 
-        If Mdl_Globales.TipoEnvio = 2 Then
+        If Mdl_Globales.TipoEnvio = TIPO_COPIA Then
             Select Case strPrueba.IdClf
 
                 Case 1

@@ -9,7 +9,7 @@ Partial Friend Class FrmMain
     Public Sub MnOnline_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MnOnline.Click
 
         ' Both branches open the same dialog; only iFormatoProcedencia differs.
-        If TipoEnvio = 1 Then
+        If TipoEnvio = TIPO_REMOTO Then
             iFormatoProcedencia = FORMATO_SEL_URL_ENVIO
             Dim MenuForm1 As New FrmSelDir2
             MenuForm1.ShowDialog()
@@ -97,7 +97,7 @@ Partial Friend Class FrmMain
             SalvaPartidoEnLaBase()
         End If
 
-        If TipoEnvio = 2 And TipoNarracion = 2 And bEntornoPruebas = False Then
+        If TipoEnvio = TIPO_COPIA And TipoNarracion = 2 And bEntornoPruebas = False Then
             ExportarPartido()
         End If
 
@@ -172,7 +172,7 @@ Partial Friend Class FrmMain
         End If
 
         ' With TipoEnvio 1 the timer does nothing beyond the send counter.
-        If TipoEnvio = 1 Then
+        If TipoEnvio = TIPO_REMOTO Then
         Else
             If TipoNarracion = 2 Then
                 ContadorTiempoEnvioComentarios = ContadorTiempoEnvioComentarios + 1

@@ -143,7 +143,7 @@ Partial Friend Class FrmMenu
             ' La novedad es que primeramente se va a trabajar con los archivos Xml, si no se
             ' selecciona la posibilidad
 
-            TipoEnvio = 2
+            TipoEnvio = TIPO_COPIA
             '
             ' Para la versión 3.2.1: 2022-08-13 necesitamos conexión MySql
             bConexionMySql = Abrir_BBDD_MySQL_ODBC("W", bX64, User_MySQL)

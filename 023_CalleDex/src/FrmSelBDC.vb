@@ -44,7 +44,7 @@ Friend Class FrmSelBDC
 
         iIdPartido = List1.SelectedItem.indice
 
-        If TipoEnvio = 2 Then
+        If TipoEnvio = TIPO_COPIA Then
             IDPartido = iIdPartido
 
             Call RellenarDatosGPFromMySql(CodigoCompeticion, IDPartido)
@@ -164,7 +164,7 @@ Friend Class FrmSelBDC
                             InsertarDatosGenerales()
                             Call LoadFrasesMenu()
 
-                            If TipoEnvio = 2 Then
+                            If TipoEnvio = TIPO_COPIA Then
                                 Call CargarPruebasMotorMySql(CodigoCompeticion, IDPartido)
                             Else
                                 ' This must run before any loop that reuses iPart, because it
@@ -239,7 +239,7 @@ Friend Class FrmSelBDC
                             Call AnadirTablasMotor()
                             Call RecuperarCopiaPartido()
 
-                            If TipoEnvio = 2 Then
+                            If TipoEnvio = TIPO_COPIA Then
                                 Call CargarPruebasMotorMySql(CodigoCompeticion, IDPartido)
                             Else
                                 ds = DsBaseDatos
@@ -331,7 +331,7 @@ Friend Class FrmSelBDC
                             Call InsertarDatosGenerales()
                             Call LoadFrasesMenu()
 
-                            If TipoEnvio = 2 Then
+                            If TipoEnvio = TIPO_COPIA Then
                                 Call CargarPruebasMotorMySql(CodigoCompeticion, IDPartido)
                             Else
                                 XmlPilotos = XmlPartido.Item(iPart).ChildNodes
@@ -405,7 +405,7 @@ Friend Class FrmSelBDC
                             Call AnadirTablasMotor()
                             Call RecuperarCopiaPartido()
 
-                            If TipoEnvio = 2 Then
+                            If TipoEnvio = TIPO_COPIA Then
                                 Call CargarPruebasMotorMySql(CodigoCompeticion, IDPartido)
                             Else
                                 ds = DsBaseDatos
@@ -557,7 +557,7 @@ Friend Class FrmSelBDC
         ' MensajesMotor(10).
         CmdDescargar.Text = "Generar todos los XML (POB, PCx) de las carreras creadas con el programa de narración en directo"
 
-        If TipoEnvio = 2 Then
+        If TipoEnvio = TIPO_COPIA Then
             Call CargarCompeticionesMySql(LstDescripcion, DeporteElegido)
         Else
             ' Only a result of 0 leads to reading the TCM_09999 file. Any other result hides the

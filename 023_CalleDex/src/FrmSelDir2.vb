@@ -90,10 +90,10 @@ Public Class FrmSelDir2
             Case FORMATO_SEL_DISCO
 
                 Select Case TipoEnvio
-                    Case 1
+                    Case TIPO_REMOTO
                         '=== iTipoEnvio = 0 : solo consulta las maquinas
 
-                    Case 2
+                    Case TIPO_COPIA
                         '=== iTipoEnvio = 1 : tambien copia los ficheros temporales y si esta activado el envio FTP los envia
                         '=== iTipoEnvio = 2 : solo permite copiar a los locales
                         '                    * cuando se van a enviar los datos a la tabla Maquinas en todos los resultados

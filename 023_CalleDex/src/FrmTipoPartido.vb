@@ -69,8 +69,8 @@ Friend Class FrmTipoPartido
 				
 			Case 305 ' Tipos de envio
 				' This case only validates; TipoEnvio has already been set by the option handlers.
-				If TipoEnvio = 1 Then ' Oficial
-				ElseIf TipoEnvio = 2 Then 
+				If TipoEnvio = TIPO_REMOTO Then ' Oficial
+				ElseIf TipoEnvio = TIPO_COPIA Then 
 				Else
 					MsgBox(MensajesMotor(189),MsgBoxStyle.Critical + MsgBoxStyle.OkOnly,MensajesMotor(14))
 					Exit Sub
@@ -217,9 +217,9 @@ Friend Class FrmTipoPartido
 
             Case Else
                 If (OptionSitio2(0).Checked) Then
-                    TipoEnvio = 1
+                    TipoEnvio = TIPO_REMOTO
                 Else
-                    TipoEnvio = 2
+                    TipoEnvio = TIPO_COPIA
                 End If
         End Select
 
@@ -250,9 +250,9 @@ Friend Class FrmTipoPartido
 
             Case Else
                 If (OptionSitio2(0).Checked) Then
-                    TipoEnvio = 1
+                    TipoEnvio = TIPO_REMOTO
                 Else
-                    TipoEnvio = 2
+                    TipoEnvio = TIPO_COPIA
                 End If
         End Select
 

@@ -206,7 +206,7 @@ Module Funciones_BasesDatos
 
         TbDG.Rows.Add(NewRW)
 
-        If TipoEnvio = 2 Then
+        If TipoEnvio = TIPO_COPIA Then
         End If
 
     End Sub
@@ -264,7 +264,7 @@ Module Funciones_BasesDatos
 
         TbDG.Rows.Add(NewRW)
 
-        If TipoEnvio = 2 Then
+        If TipoEnvio = TIPO_COPIA Then
         End If
 
     End Sub

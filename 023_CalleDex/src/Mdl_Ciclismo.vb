@@ -483,7 +483,7 @@ Module Mdl_Ciclismo
             Call ConvertirEtapaXml_Twitt(ArchivoXml)
             'crear archivos de datos tennis, ciclismo, formula 1 ...
 
-            If TipoEnvio = 1 Then 'Fichero Normal ---------------------------------------------
+            If TipoEnvio = TIPO_REMOTO Then 'Fichero Normal ---------------------------------------------
                 bTransmitir = True
             Else 'Archivos Remotos-----------------------------------------------------------
                 'Comprobar si hay directorio de envio remoto     

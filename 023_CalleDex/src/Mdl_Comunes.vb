@@ -191,7 +191,7 @@ Module Mdl_Comunes
         '-------------------------------------------------------------------------------
 
         ActualizarArchivo = False
-        If TipoEnvio = 1 Then
+        If TipoEnvio = TIPO_REMOTO Then
             '--Es Directo, no existen los archivos de configuracion de ese nombre. Siempre está actualizado
             Return False
         End If
