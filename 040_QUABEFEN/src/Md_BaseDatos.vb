@@ -15,14 +15,14 @@ Module Md_BaseDatos
         Dim cmd As OdbcCommand
 
         If strClf.iJorFin = 0 Then iJorTmp = 1 Else iJorTmp = strClf.iJorFin
-        If Datos_Param.iClfFin = 1 Then szTabla = "ClasificacionFin" Else szTabla = "Clasificacion"
+        If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then szTabla = "ClasificacionFin" Else szTabla = "Clasificacion"
 
         sMensaje = ""
 
         Try
         ' En modo manual se conservan las filas (y su Puesto); si no, se borran las de la fase y jornada (toda la competición en ClasificacionFin).
         If strClf.bManual = False Then
-            If Datos_Param.iClfFin = 1 Then
+            If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
                 BorrarClasificaciones(szTabla, strCompe.idCompe, -1, -1)
             Else
                 BorrarClasificaciones(szTabla, strCompe.idCompe, strClf.iCodFase, iJorTmp)
@@ -71,7 +71,7 @@ Module Md_BaseDatos
                 Campo("ConG", rows(i).Item("PCG"))
                 Campo("ConP", rows(i).Item("PCP"))
                 Campo("idEstado", rows(i).Item("PST"))
-                If Datos_Param.iClfFin = 1 Then
+                If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
                     Campo("DifPuestos", 0)
                 Else
                     Campo("DifPuestos", GetVariacion(rows(i).Item("idEquipo"), CShort(Trim(rows(i).Item("Puesto")))))
@@ -119,7 +119,7 @@ Module Md_BaseDatos
         If strClf.iJorFin <= 1 Then Return 0
 
         Try
-            Dim cmd As New OdbcCommand("SELECT Puesto FROM " & If(Datos_Param.iClfFin = 1, "ClasificacionFin", "Clasificacion") &
+            Dim cmd As New OdbcCommand("SELECT Puesto FROM " & If(Datos_Param.iClfFin = ePartidoFinalizado.Confirmado, "ClasificacionFin", "Clasificacion") &
                                        " WHERE idCompe = ? AND CodFase = ? AND Jornada = ? AND idEquipo = ?", odbcMySQL)
             cmd.Parameters.AddWithValue("idCompe", strCompe.idCompe)
             cmd.Parameters.AddWithValue("CodFase", strClf.iCodFase)

@@ -30,7 +30,7 @@ Module Mdl_Calculos
                     szSql = "SELECT ifnull(MIN(CodFase), 0) as CodFase FROM CalendarioDavis"
                     szSql = szSql & " WHERE idCompe = " & Trim(strCompe.idCompe)
 
-                    If Datos_Param.iClfFin = 1 Then
+                    If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
                         szSql = szSql & " AND idEstado = 7"
                     Else
                         szSql = szSql & " AND idEstado > 0"
@@ -81,7 +81,7 @@ Module Mdl_Calculos
                     szSql = szSql & " WHERE idCompe = " & Trim(strCompe.idCompe)
                     szSql = szSql & " AND CodFase = " & Trim(strClf.iCodFase)
 
-                    If Datos_Param.iClfFin = 1 Then
+                    If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
                         szSql = szSql & " AND idEstado = 7"
                     Else
                         szSql = szSql & " AND idEstado > 0"
@@ -119,7 +119,7 @@ Module Mdl_Calculos
                     szSql = "SELECT ifnull(MIN(CodFase), 0) as CodFase FROM Calendario"
                     szSql = szSql & " WHERE idCompe = " & Trim(strCompe.idCompe)
 
-                    If Datos_Param.iClfFin = 1 Then
+                    If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
                         szSql = szSql & " AND idEstado = 7"
                     Else
                         szSql = szSql & " AND idEstado > 0"
@@ -161,7 +161,7 @@ Module Mdl_Calculos
                     szSql = szSql & " WHERE idCompe = " & Trim(strCompe.idCompe)
                     szSql = szSql & " AND CodFase = " & Trim(strClf.iCodFase)
 
-                    If Datos_Param.iClfFin = 1 Then
+                    If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
                         szSql = szSql & " AND idEstado = 7"
                     Else
                         szSql = szSql & " AND idEstado > 0"
@@ -490,7 +490,7 @@ Module Mdl_Calculos
 
                 ' With iClfFin = 1 only idEstado 7 counts. Otherwise any idEstado from 1 to 7
                 ' counts, so a row with idEstado 0 never counts in any of the six parts.
-                If Datos_Param.iClfFin = 1 Then
+                If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
                     wSql = wSql & " AND idEstado = 7"
                 Else
                     wSql = wSql & " AND idEstado > 0"
@@ -510,7 +510,7 @@ Module Mdl_Calculos
                 wSql = wSql & " AND Jornada >= " & Trim(strClf.iJorIni)
                 wSql = wSql & " AND Jornada <= " & Trim(strClf.iJorFin)
 
-                If Datos_Param.iClfFin = 1 Then
+                If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
                     wSql = wSql & " AND idEstado = 7"
                 Else
                     wSql = wSql & " AND idEstado > 0"
@@ -532,7 +532,7 @@ Module Mdl_Calculos
                 wSql = wSql & " AND Jornada >= " & Trim(strClf.iJorIni)
                 wSql = wSql & " AND Jornada <= " & Trim(strClf.iJorFin)
 
-                If Datos_Param.iClfFin = 1 Then
+                If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
                     wSql = wSql & " AND idEstado = 7"
                 Else
                     wSql = wSql & " AND idEstado > 0"
@@ -552,7 +552,7 @@ Module Mdl_Calculos
                 wSql = wSql & " AND Jornada >= " & Trim(strClf.iJorIni)
                 wSql = wSql & " AND Jornada <= " & Trim(strClf.iJorFin)
 
-                If Datos_Param.iClfFin = 1 Then
+                If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
                     wSql = wSql & " AND idEstado = 7"
                 Else
                     wSql = wSql & " AND idEstado > 0"
@@ -572,7 +572,7 @@ Module Mdl_Calculos
                 wSql = wSql & " AND Jornada >= " & Trim(strClf.iJorIni)
                 wSql = wSql & " AND Jornada <= " & Trim(strClf.iJorFin)
 
-                If Datos_Param.iClfFin = 1 Then
+                If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
                     wSql = wSql & " AND idEstado = 7"
                 Else
                     wSql = wSql & " AND idEstado > 0"
@@ -592,7 +592,7 @@ Module Mdl_Calculos
                 wSql = wSql & " AND Jornada >= " & Trim(strClf.iJorIni)
                 wSql = wSql & " AND Jornada <= " & Trim(strClf.iJorFin)
 
-                If Datos_Param.iClfFin = 1 Then
+                If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
                     wSql = wSql & " AND idEstado = 7"
                 Else
                     wSql = wSql & " AND idEstado > 0"
@@ -895,7 +895,7 @@ Module Mdl_Calculos
                 wSql = wSql & " AND Jornada <= " & Trim(strClf.iJorFin)
                 wSql = wSql & " AND idVis IN(" & Rivales & ")"
 
-                If Datos_Param.iClfFin = 1 Then
+                If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
                     wSql = wSql & " AND idEstado = 7"
                 Else
                     wSql = wSql & " AND idEstado > 0"
@@ -915,7 +915,7 @@ Module Mdl_Calculos
                 wSql = wSql & " AND Jornada <= " & Trim(strClf.iJorFin)
                 wSql = wSql & " AND idLoc IN(" & Rivales & ")"
 
-                If Datos_Param.iClfFin = 1 Then
+                If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
                     wSql = wSql & " AND idEstado = 7"
                 Else
                     wSql = wSql & " AND idEstado > 0"
@@ -935,7 +935,7 @@ Module Mdl_Calculos
                 wSql = wSql & " AND Jornada <= " & Trim(strClf.iJorFin)
                 wSql = wSql & " AND idVis IN(" & Rivales & ")"
 
-                If Datos_Param.iClfFin = 1 Then
+                If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
                     wSql = wSql & " AND idEstado = 7"
                 Else
                     wSql = wSql & " AND idEstado > 0"
@@ -955,7 +955,7 @@ Module Mdl_Calculos
                 wSql = wSql & " AND Jornada <= " & Trim(strClf.iJorFin)
                 wSql = wSql & " AND idLoc IN(" & Rivales & ")"
 
-                If Datos_Param.iClfFin = 1 Then
+                If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
                     wSql = wSql & " AND idEstado = 7"
                 Else
                     wSql = wSql & " AND idEstado > 0"
@@ -975,7 +975,7 @@ Module Mdl_Calculos
                 wSql = wSql & " AND Jornada <= " & Trim(strClf.iJorFin)
                 wSql = wSql & " AND idVis IN(" & Rivales & ")"
 
-                If Datos_Param.iClfFin = 1 Then
+                If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
                     wSql = wSql & " AND idEstado = 7"
                 Else
                     wSql = wSql & " AND idEstado > 0"
@@ -995,7 +995,7 @@ Module Mdl_Calculos
                 wSql = wSql & " AND Jornada <= " & Trim(strClf.iJorFin)
                 wSql = wSql & " AND idLoc IN(" & Rivales & ")"
 
-                If Datos_Param.iClfFin = 1 Then
+                If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
                     wSql = wSql & " AND idEstado = 7"
                 Else
                     wSql = wSql & " AND idEstado > 0"
@@ -1113,8 +1113,8 @@ Module Mdl_Calculos
 
                         ' For type 36 the PuntosProrrogas amounts are taken off, type 1 from GTF
                         ' and type 2 from GTC, using the same Rivales list.
-                        wSelect(i).Item("GTF") = wSelect(i).Item("GTF") - PuntosProrrogas(wSelect(i).Item("idCompe"), wSelect(i).Item("idEquipo"), strClf.iCodFase, Rivales, 1)
-                        wSelect(i).Item("GTC") = wSelect(i).Item("GTC") - PuntosProrrogas(wSelect(i).Item("idCompe"), wSelect(i).Item("idEquipo"), strClf.iCodFase, Rivales, 2)
+                        wSelect(i).Item("GTF") = wSelect(i).Item("GTF") - PuntosProrrogas(wSelect(i).Item("idCompe"), wSelect(i).Item("idEquipo"), strClf.iCodFase, Rivales, eTipoResultado.Local)
+                        wSelect(i).Item("GTC") = wSelect(i).Item("GTC") - PuntosProrrogas(wSelect(i).Item("idCompe"), wSelect(i).Item("idEquipo"), strClf.iCodFase, Rivales, eTipoResultado.Visitante)
                 End Select
             Next
             Select Case strClf.iTipoClf
@@ -1381,7 +1381,7 @@ Module Mdl_Calculos
                 ' For a final table (iClfFin = 1), any match not at idEstado 7 counts as open. For
                 ' a provisional table only idEstado 0 counts as open, since matches at 1 to 6 are
                 ' already included in the totals.
-                If Datos_Param.iClfFin = 1 Then
+                If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
                     wSql = wSql & " AND idEstado < 7"
                 Else
                     wSql = wSql & " AND idEstado = 0"
@@ -1452,7 +1452,7 @@ Module Mdl_Calculos
         wSql = wSql & " WHERE idCompe = " & Trim(strCompe.idCompe)
         wSql = wSql & " AND idLoc = " & Trim(idEquipo)
 
-        If Datos_Param.iClfFin = 1 Then
+        If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
             wSql = wSql & " AND idEstado = 7"
         Else
             wSql = wSql & " AND idEstado > 0"
@@ -1482,7 +1482,7 @@ Module Mdl_Calculos
         wSql = wSql & " WHERE idCompe = " & Trim(strCompe.idCompe)
         wSql = wSql & " AND idVis = " & Trim(idEquipo)
 
-        If Datos_Param.iClfFin = 1 Then
+        If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
             wSql = wSql & " AND idEstado = 7"
         Else
             wSql = wSql & " AND idEstado > 0"
@@ -1774,7 +1774,7 @@ Module Mdl_Calculos
             wSql = wSql & " AND Jornada <= " & Trim(strClf.iJorFin)
             wSql = wSql & " AND idVis IN(" & Rivales & ")"
 
-            If Datos_Param.iClfFin = 1 Then
+            If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
                 wSql = wSql & " AND idEstado = 7"
             Else
                 wSql = wSql & " AND idEstado > 0"
@@ -1793,7 +1793,7 @@ Module Mdl_Calculos
             wSql = wSql & " AND Jornada <= " & Trim(strClf.iJorFin)
             wSql = wSql & " AND idLoc IN(" & Rivales & ")"
 
-            If Datos_Param.iClfFin = 1 Then
+            If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
                 wSql = wSql & " AND idEstado = 7"
             Else
                 wSql = wSql & " AND idEstado > 0"
@@ -1812,7 +1812,7 @@ Module Mdl_Calculos
             wSql = wSql & " AND Jornada <= " & Trim(strClf.iJorFin)
             wSql = wSql & " AND idVis IN(" & Rivales & ")"
 
-            If Datos_Param.iClfFin = 1 Then
+            If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
                 wSql = wSql & " AND idEstado = 7"
             Else
                 wSql = wSql & " AND idEstado > 0"
@@ -1831,7 +1831,7 @@ Module Mdl_Calculos
             wSql = wSql & " AND Jornada <= " & Trim(strClf.iJorFin)
             wSql = wSql & " AND idLoc IN(" & Rivales & ")"
 
-            If Datos_Param.iClfFin = 1 Then
+            If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
                 wSql = wSql & " AND idEstado = 7"
             Else
                 wSql = wSql & " AND idEstado > 0"
@@ -1850,7 +1850,7 @@ Module Mdl_Calculos
             wSql = wSql & " AND Jornada <= " & Trim(strClf.iJorFin)
             wSql = wSql & " AND idVis IN(" & Rivales & ")"
 
-            If Datos_Param.iClfFin = 1 Then
+            If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
                 wSql = wSql & " AND idEstado = 7"
             Else
                 wSql = wSql & " AND idEstado > 0"
@@ -1869,7 +1869,7 @@ Module Mdl_Calculos
             wSql = wSql & " AND Jornada <= " & Trim(strClf.iJorFin)
             wSql = wSql & " AND idLoc IN(" & Rivales & ")"
 
-            If Datos_Param.iClfFin = 1 Then
+            If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
                 wSql = wSql & " AND idEstado = 7"
             Else
                 wSql = wSql & " AND idEstado > 0"
@@ -2120,7 +2120,7 @@ Module Mdl_Calculos
             wSql = wSql & " AND idLoc = " & Trim(idEquipo)
             wSql = wSql & " AND CodFase = " & Trim(idFase)
             wSql = wSql & " AND idVis IN (" & sRivales & ")"
-            If Datos_Param.iClfFin = 1 Then
+            If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
                 wSql = wSql & " AND idEstado = 7"
             Else
                 wSql = wSql & " AND idEstado > 0"
@@ -2137,7 +2137,7 @@ Module Mdl_Calculos
             wSql = wSql & " AND CodFase = " & Trim(idFase)
             wSql = wSql & " AND idLoc IN (" & sRivales & ")"
 
-            If Datos_Param.iClfFin = 1 Then
+            If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
                 wSql = wSql & " AND idEstado = 7"
             Else
                 wSql = wSql & " AND idEstado > 0"
@@ -2154,7 +2154,7 @@ Module Mdl_Calculos
             wSql = wSql & " AND CodFase = " & Trim(idFase)
             wSql = wSql & " AND idVis IN (" & sRivales & ")"
 
-            If Datos_Param.iClfFin = 1 Then
+            If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
                 wSql = wSql & " AND idEstado = 7"
             Else
                 wSql = wSql & " AND idEstado > 0"
@@ -2171,7 +2171,7 @@ Module Mdl_Calculos
             wSql = wSql & " AND CodFase = " & Trim(idFase)
             wSql = wSql & " AND idLoc IN (" & sRivales & ")"
 
-            If Datos_Param.iClfFin = 1 Then
+            If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
                 wSql = wSql & " AND idEstado = 7"
             Else
                 wSql = wSql & " AND idEstado > 0"
@@ -2188,7 +2188,7 @@ Module Mdl_Calculos
             wSql = wSql & " AND CodFase = " & Trim(idFase)
             wSql = wSql & " AND idVis IN (" & sRivales & ")"
 
-            If Datos_Param.iClfFin = 1 Then
+            If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
                 wSql = wSql & " AND idEstado = 7"
             Else
                 wSql = wSql & " AND idEstado > 0"
@@ -2205,7 +2205,7 @@ Module Mdl_Calculos
             wSql = wSql & " AND CodFase = " & Trim(idFase)
             wSql = wSql & " AND idLoc IN (" & sRivales & ")"
 
-            If Datos_Param.iClfFin = 1 Then
+            If Datos_Param.iClfFin = ePartidoFinalizado.Confirmado Then
                 wSql = wSql & " AND idEstado = 7"
             Else
                 wSql = wSql & " AND idEstado > 0"
