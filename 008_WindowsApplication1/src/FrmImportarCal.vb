@@ -40,7 +40,7 @@ Public Class FrmImportarCal
         ' the competition already has calendar rows. If it has none, the groups stay hidden and
         ' the whole feed calendar is saved.
         Select Case iTipoCompeticion
-            Case 2
+            Case TIPO_ELIMINATORIAS
                 GroupBoxJOR.Visible = True
                 GroupBoxELI.Visible = True
 
@@ -856,7 +856,7 @@ Salir_Graba:
         sql = sql & " WHERE idCompe = " & Trim(lCodCSel)
         If GroupBoxJOR.Visible Then
             Select Case iTipoCompeticion
-                Case 2
+                Case TIPO_ELIMINATORIAS
                     sql = sql & " AND codFase = " & Trim(cbFas.SelectedItem.indice)
                     sql = sql & " AND Jornada BETWEEN " & CInt(txt_DesdeJor.Text) & " AND " & CInt(txt_HastaJor.Text)
                 Case Else

@@ -593,7 +593,7 @@ Public Class FrmLst
                     CargarFasesJornadas(lCodCSel, iTipoCompeticion, CbFases, CbJornada)
                     ' Type 1 competitions have rounds only, so the phase box is hidden. For other
                     ' types the round box waits until a phase is chosen.
-                    If iTipoCompeticion = 1 Then
+                    If iTipoCompeticion = TIPO_LIGA Then
                         CbFases.Visible = False
                         FrameJ.Text = "Selecciona jornada"
                     Else
@@ -610,7 +610,7 @@ Public Class FrmLst
                     sCompeticionSel = Lst1.SelectedItem.nombre
                     iTipoCompeticion = GetTipoCompeticionB(lCodCSel)
                     CargarFasesJornadas(lCodCSel, iTipoCompeticion, CbFases, CbJornada)
-                    If iTipoCompeticion = 1 Then
+                    If iTipoCompeticion = TIPO_LIGA Then
                         CbFases.Visible = False
                         FrameJ.Text = "Selecciona jornada"
                     Else
@@ -627,7 +627,7 @@ Public Class FrmLst
                     sCompeticionSel = Lst1.SelectedItem.nombre
                     iTipoCompeticion = GetTipoCompeticionB(lCodCSel)
                     CargarFasesJornadas(lCodCSel, iTipoCompeticion, CbFases, CbJornada)
-                    If iTipoCompeticion = 1 Then
+                    If iTipoCompeticion = TIPO_LIGA Then
                         CbFases.Visible = False
                         FrameJ.Text = "Selecciona jornada"
                     Else
@@ -675,7 +675,7 @@ Public Class FrmLst
                         iTipoCompeticion = GetTipoCompeticionB(lCodCSel)
                         ' Type 2 competitions get a warning before the import dialog opens.
                         Select Case iTipoCompeticion
-                            Case 2
+                            Case TIPO_ELIMINATORIAS
                                 MsgBox("¡¡¡  CUIDADO  !!!" & vbCr & vbCr & "ESTE ES UN FORMATO ESPECIAL Y SE TIENEN QUE METER UNOS DATOS DE FORMA MANUAL" & vbCr _
                                  & vbCr & "SI NO ESTÁS SEGURO DE COMO HACERLO.. ¡NO LO HAGAS. PREGUNTA!", MsgBoxStyle.Exclamation, "")
                         End Select
@@ -692,7 +692,7 @@ Public Class FrmLst
                     sCompeticionSel = Lst1.SelectedItem.nombre
                     iTipoCompeticion = GetTipoCompeticionB(lCodCSel)
                     CargarFasesJornadas(lCodCSel, iTipoCompeticion, CbFases, CbJornada)
-                    If iTipoCompeticion = 1 Then
+                    If iTipoCompeticion = TIPO_LIGA Then
                         CbFases.Visible = False
                         FrameJ.Text = "Selecciona jornada"
                     Else
@@ -710,7 +710,7 @@ Public Class FrmLst
                     sCompeticionSel = Lst1.SelectedItem.nombre
                     iTipoCompeticion = GetTipoCompeticionB(lCodCSel)
                     CargarFasesJornadas(lCodCSel, iTipoCompeticion, CbFases, CbJornada)
-                    If iTipoCompeticion = 1 Then
+                    If iTipoCompeticion = TIPO_LIGA Then
                         CbFases.Visible = False
                         FrameJ.Text = "Selecciona jornada"
                     Else
@@ -795,7 +795,7 @@ Public Class FrmLst
             Btn1.Visible = True
             ' Type 1 uses phase 0, since its phase box is hidden and has no selection.
             Select Case iTipoCompeticion
-                Case 1
+                Case TIPO_LIGA
                     ListarPartidosFaseJornada(LstPar, lCodCSel, 0, CbJornada.SelectedItem.indice, 7)
                 Case Else
                     ' Needs a phase selected in CbFases.
