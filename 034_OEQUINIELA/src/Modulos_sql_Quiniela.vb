@@ -72,7 +72,7 @@ Module Modulos_sql_Quiniela
         dgv.ReadOnly = True
 
         Select Case Nivel_Usuario
-            Case 99
+            Case USUARIO_NIVEL_ADMIN
             Case Else
         End Select
 

@@ -52,7 +52,7 @@ Public Class frmQuiniela
         If bActivateMain = False Then Exit Sub
 
         bActivateMain = False
-        iModoTrabajo = 2            ' Por si acaso no se lo pasan por la línea de comandos
+        iModoTrabajo = MODO_TRABAJO_EN_SERVIDOR            ' Por si acaso no se lo pasan por la línea de comandos
 
         Nivel_Usuario = -1          ' Desactivar el nivel de seguridad para que no moleste durante la carga del formulario
 
@@ -88,15 +88,15 @@ Public Class frmQuiniela
                 '-----------------------------------------------------------------
                 'Si metemos por la línea de comandos el servidor y la forma de trabajo ya están metidos los valores que hemos puesto antes, que es el que ha elegido el usuario
                 If Trim(LineaComandos) <> "" Then       ' Si le pasamos el servidor por línea de comandos lo cogemos por la línea de comandos
-                    If iModoTrabajo <> 2 Then Cerrar_BBDD_MySQL_ODBC()     ' Fuerzo el cerrar la base de datos
+                    If iModoTrabajo <> MODO_TRABAJO_EN_SERVIDOR Then Cerrar_BBDD_MySQL_ODBC()     ' Fuerzo el cerrar la base de datos
                 End If
                 '------------------------------------------------------------------
                 bMySqlConnection = Abrir_BBDD_MySQL_ODBC("W", bX64, User_Mysql)         'Abrimos la conexión MySQL
 
                 Select Case iModoTrabajo
-                    Case 1
+                    Case MODO_TRABAJO_EN_LOCAL
                         Unidad_Servidor = "C:"
-                    Case 2
+                    Case MODO_TRABAJO_EN_SERVIDOR
                         Unidad_Servidor = Sacar_Unidad_Servidor()         'Saco el nombre del servidor de vídeo
                         If Trim(Unidad_Servidor) = "" Then End
                 End Select
@@ -105,15 +105,15 @@ Public Class frmQuiniela
                 '--------------------------------------------------------------------------
                 '------------------------------------------------------------------
                 If Trim(LineaComandos) <> "" Then       ' Si le pasamos el servidor por linea de comandos lo cogemos por la línea de comandos
-                    If iModoTrabajo <> 2 Then Cerrar_BBDD_MySQL_ODBC()     ' Fuerzo el cerrar la base de datos
+                    If iModoTrabajo <> MODO_TRABAJO_EN_SERVIDOR Then Cerrar_BBDD_MySQL_ODBC()     ' Fuerzo el cerrar la base de datos
                 End If
                 '------------------------------------------------------------------
                 bMySqlConnection = Abrir_BBDD_MySQL_ODBC("W", bX64, User_Mysql)         'Abrimos la conexión MySQL
 
                 Select Case iModoTrabajo
-                    Case 1
+                    Case MODO_TRABAJO_EN_LOCAL
                         Unidad_Servidor = "C:"
-                    Case 2
+                    Case MODO_TRABAJO_EN_SERVIDOR
                         Unidad_Servidor = Sacar_Unidad_Servidor()         'Saco el nombre del servidor de Vídeo
                         If Trim(Unidad_Servidor) = "" Then End
                 End Select
@@ -216,7 +216,7 @@ Public Class frmQuiniela
         End Select
 
         Select Case Nivel_Usuario
-            Case 99
+            Case USUARIO_NIVEL_ADMIN
                 cbTrans.DrawMode = DrawMode.OwnerDrawFixed
         End Select
     End Sub
