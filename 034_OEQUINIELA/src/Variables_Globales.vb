@@ -47,7 +47,7 @@ Module Variables_Globales
     Public Const BBDD_ACCESS As Integer = 1                         'BASE DE DATOS ACCESS
     Public Const BBDD_ACCESS97 As Integer = 2                       'BASE DE DATOS ACCESS 97
     Public Const BBDD_SQLSERVER As Integer = 3                      'BASE DE DATOS SQL SERVER
-    Public Const BBDD_MYsqltmp As Integer = 4                       'BASE DE DATOS SQL MYSQL
+    Public Const BBDD_MYSQL As Integer = 4                       'BASE DE DATOS SQL MYSQL
     Public Const BBDD_ACCESS_ODBC As Integer = 10                   'BASE DE DATOS ACCESS VIA ODBC
 
 
