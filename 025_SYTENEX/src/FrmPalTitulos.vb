@@ -53,14 +53,14 @@ Public Class FrmPalTitulos
             Exit Sub
         End If
         If cbEqu.SelectedIndex < 0 Then
-            Dim bFalg As Boolean = False
+            Dim bEquipoMarcado As Boolean = False
             For I = 0 To lstEqu.Items.Count - 1
                 If lstEqu.GetItemChecked(I) = True Then
-                    bFalg = True
+                    bEquipoMarcado = True
                     Exit For
                 End If
             Next
-            If bFalg = False Then
+            If bEquipoMarcado = False Then
                 MsgBox("DEBE DE ELEGIR ALGÚN EQUIPO", MsgBoxStyle.Exclamation, "")
                 Exit Sub
             End If
@@ -353,14 +353,14 @@ Public Class FrmPalTitulos
             Exit Sub
         End If
         If cbEqu.SelectedIndex < 0 Then
-            Dim bFalg As Boolean = False
+            Dim bEquipoMarcado As Boolean = False
             For I = 0 To lstEqu.Items.Count - 1
                 If lstEqu.GetItemChecked(I) = True Then
-                    bFalg = True
+                    bEquipoMarcado = True
                     Exit For
                 End If
             Next
-            If bFalg = False Then
+            If bEquipoMarcado = False Then
                 MsgBox("DEBE DE ELEGIR ALGÚN EQUIPO", MsgBoxStyle.Exclamation, "")
                 Exit Sub
             End If

@@ -10,9 +10,9 @@ Module Mdl_Xml
     Public Function xml_Palmares_Equipos(ByVal iOpc As Integer, ByVal iDep As Integer, ByVal iCom As Integer, ByVal sEqu As String) As Integer
 
         Dim iIdUnico As Integer
-        Dim iAu1 As Integer
+        Dim idEquipoAnt As Integer
         Dim iIncrementoYear As Short
-        Dim iAu2 As Integer
+        Dim idTituloAnt As Integer
         Dim rsAux2 As Recordset
         Dim rsAux As Recordset
 
@@ -123,13 +123,13 @@ Module Mdl_Xml
         rsAux = New Recordset
         rsAux.Open(sql, bdMySQL, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not rsAux.EOF Then
-            iAu1 = 0
-            iAu2 = 0
+            idEquipoAnt = 0
+            idTituloAnt = 0
             Do While Not rsAux.EOF
                 ' Grouping depends on the ORDER BY keeping each team's rows together and, within a
                 ' team, each title's rows together. 0 marks "no group open yet".
-                If iAu1 <> rsAux.Fields("idEquipo").Value Then
-                    If iAu1 <> 0 Then
+                If idEquipoAnt <> rsAux.Fields("idEquipo").Value Then
+                    If idEquipoAnt <> 0 Then
                         sLinea = vbTab & vbTab & vbTab & "</TIT>"
                         sw.WriteLine(sLinea)
 
@@ -143,11 +143,11 @@ Module Mdl_Xml
                     sw.WriteLine(vbTab & vbTab & sLinea)
                     ' Resetting this makes a new team always open its own TIT, even when its first
                     ' title id matches the previous team's last one.
-                    iAu2 = 0
+                    idTituloAnt = 0
                 End If
 
-                If iAu2 <> rsAux.Fields("idTitulo").Value Then
-                    If iAu2 <> 0 Then
+                If idTituloAnt <> rsAux.Fields("idTitulo").Value Then
+                    If idTituloAnt <> 0 Then
                         sLinea = vbTab & vbTab & vbTab & "</TIT>"
                         sw.WriteLine(sLinea)
                     End If
@@ -189,8 +189,8 @@ Module Mdl_Xml
                 sLinea = sLinea & """"
                 sLinea = sLinea & "></TEM>"
                 sw.WriteLine(vbTab & vbTab & vbTab & vbTab & sLinea)
-                iAu1 = rsAux.Fields("idEquipo").Value
-                iAu2 = rsAux.Fields("idTitulo").Value
+                idEquipoAnt = rsAux.Fields("idEquipo").Value
+                idTituloAnt = rsAux.Fields("idTitulo").Value
 
                 rsAux.MoveNext()
 
