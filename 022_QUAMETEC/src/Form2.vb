@@ -22,7 +22,7 @@ Public Class Form2
     Public Sub Sacar_Cabeceras_Datagrid(ByVal dataGrid As DataGridView)
         ' Dim with upper bound 50 gives 51 columns, c0 to c50, so the fixed header indices 7 to 11
         ' below are always in range.
-        Dim numreticas(50) As DataGridViewColumn
+        Dim cols(50) As DataGridViewColumn
         If dataGrid.ColumnCount > 0 Then
             For i As Int16 = 0 To dataGrid.ColumnCount - 1
                 ' Names built here must follow the "c" plus index pattern set below, or the
@@ -35,13 +35,13 @@ Public Class Form2
         dataGrid.AllowUserToDeleteRows = False
         dataGrid.AllowUserToOrderColumns = False
         dataGrid.ReadOnly = False
-        For i As Int16 = 0 To UBound(numreticas)
-            numreticas(i) = New DataGridViewTextBoxColumn
-            numreticas(i).Name = "c" + Trim(CStr(i))
-            numreticas(i).Width = 100
+        For i As Int16 = 0 To UBound(cols)
+            cols(i) = New DataGridViewTextBoxColumn
+            cols(i).Name = "c" + Trim(CStr(i))
+            cols(i).Width = 100
         Next
-        dataGrid.Columns.AddRange(numreticas)
-        For i As Int16 = 0 To UBound(numreticas)
+        dataGrid.Columns.AddRange(cols)
+        For i As Int16 = 0 To UBound(cols)
             ' Index i matches column "c" plus i only because all earlier columns were removed
             ' before AddRange.
             dataGrid.Columns(i).HeaderText = Trim(CStr(i))

@@ -412,7 +412,7 @@ Partial Public Class frmResultados_CLF
         '
         '===== Marcar el Usuario y la hora que lo ha calculado ====
         '
-        Dim CamNuUs As String = Mid(sFechaHoy & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) _
+        Dim sMomento As String = Mid(sFechaHoy & "-" & String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) _
                                   & "-" & Trim(Nid_Usuario) & "-" & Trim(Maquina), 1, 50)
         '
         Orden = 0
@@ -465,7 +465,7 @@ Partial Public Class frmResultados_CLF
             sqlTmp += ")"
             Try
                 Dim cmSQL As OdbcCommand = New OdbcCommand(sqlTmp, odbcMysql)
-                cmSQL.Parameters.AddWithValue("?", CamNuUs)
+                cmSQL.Parameters.AddWithValue("?", sMomento)
                 cmSQL.ExecuteNonQuery()
             Catch ex As Exception
                 MsgBox("sqlTmp = " & Trim(sqlTmp) & ", Err: " & ex.ToString)
