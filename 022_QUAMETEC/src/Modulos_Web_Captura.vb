@@ -375,10 +375,7 @@ Module Modulos_Web_Captura
 
         'reemplazar caracteres extraños y guardar nombre webs
 
-        Dim RESULTADO As String
-
-        RESULTADO = Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(nbDeportista, "ě", "e"), UCase("ě"), "E"), "Š", "S"), LCase("Š"), "s"), "Č", "C"), LCase("Č"), "c"), "Ý", "Y"), LCase("Ý"), "y"), "ž", "z"), UCase("ž"), "Z")
-        QuitarCaracteresRaros = RESULTADO
+        QuitarCaracteresRaros = Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(Replace(nbDeportista, "ě", "e"), UCase("ě"), "E"), "Š", "S"), LCase("Š"), "s"), "Č", "C"), LCase("Č"), "c"), "Ý", "Y"), LCase("Ý"), "y"), "ž", "z"), UCase("ž"), "Z")
 
 
     End Function

@@ -612,11 +612,9 @@ Public Class frmWEB_TENIS
 
     End Function
     Function Quitar_Pais_del_Nombre(sNombre As String) As String
-        Dim sNombreApartado As String = ""
         ' Keeps the text before the first "(". With no bracket, the whole trimmed name is
         ' returned.
-        sNombreApartado = Trim(Split(Trim(sNombre), "(")(0))
-        Quitar_Pais_del_Nombre = sNombreApartado
+        Quitar_Pais_del_Nombre = Trim(Split(Trim(sNombre), "(")(0))
 
     End Function
     ''' <summary>
