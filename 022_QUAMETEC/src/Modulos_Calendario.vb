@@ -316,15 +316,15 @@ Module Modulos_Calendario
                             ' gives "P".
                             Select Case dtb_Partidos.Rows(iRow).Item("CodFase") ' NO PORQUE LO PUEDEN CAMBIAR
                                 Case 1 ' Fase Final
-                                    dgvPar.Item(1, (dgvPar.Rows.Count - 1)).Value = CStr("F") & Trim(CStr(dtb_Partidos.Rows(iRow).Item("Orden")))
+                                    dgvPar.Item(1, (dgvPar.Rows.Count - 1)).Value = "F" & Trim(CStr(dtb_Partidos.Rows(iRow).Item("Orden")))
                                 Case 2 ' Semifinal
-                                    dgvPar.Item(1, (dgvPar.Rows.Count - 1)).Value = CStr("S") & Trim(CStr(dtb_Partidos.Rows(iRow).Item("Orden")))
+                                    dgvPar.Item(1, (dgvPar.Rows.Count - 1)).Value = "S" & Trim(CStr(dtb_Partidos.Rows(iRow).Item("Orden")))
                                 Case 3 ' Cuartofinal
-                                    dgvPar.Item(1, (dgvPar.Rows.Count - 1)).Value = CStr("C") & Trim(CStr(dtb_Partidos.Rows(iRow).Item("Orden")))
+                                    dgvPar.Item(1, (dgvPar.Rows.Count - 1)).Value = "C" & Trim(CStr(dtb_Partidos.Rows(iRow).Item("Orden")))
                                 Case 4 ' Octavo
-                                    dgvPar.Item(1, (dgvPar.Rows.Count - 1)).Value = CStr("O") & Trim(CStr(dtb_Partidos.Rows(iRow).Item("Orden")))
+                                    dgvPar.Item(1, (dgvPar.Rows.Count - 1)).Value = "O" & Trim(CStr(dtb_Partidos.Rows(iRow).Item("Orden")))
                                 Case Else ' Previa
-                                    dgvPar.Item(1, (dgvPar.Rows.Count - 1)).Value = CStr("P") & Trim(CStr(dtb_Partidos.Rows(iRow).Item("Orden")))
+                                    dgvPar.Item(1, (dgvPar.Rows.Count - 1)).Value = "P" & Trim(CStr(dtb_Partidos.Rows(iRow).Item("Orden")))
                             End Select
                         End If
                     End If
