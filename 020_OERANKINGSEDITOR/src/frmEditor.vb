@@ -842,7 +842,7 @@ Public Class frmEditor
                 Select Case Nivel_Usuario
                     ' Only user level 99 gets the delete button. Every other level keeps the
                     ' disabled state set by Limpiar_Campos.
-                    Case 99
+                    Case USUARIO_NIVEL_ADMIN
                         btnEliminar.Enabled = True
                 End Select
 
