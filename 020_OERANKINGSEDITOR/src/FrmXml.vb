@@ -62,9 +62,6 @@ Public Class frmXml
         dgv.AllowUserToOrderColumns = False
         dgv.ReadOnly = True
 
-        Dim Nivel_Usuario As Short = 0
-        Nivel_Usuario = Variables_Comunes.Nivel_Usuario
-
         dgv.Columns("idCompe").Width = 50
         dgv.Columns("nbCompe").Width = 300
         dgv.Columns("idCompe").DefaultCellStyle.BackColor = Color.SkyBlue
@@ -129,9 +126,6 @@ Public Class frmXml
         dgv.AllowUserToDeleteRows = False
         dgv.AllowUserToOrderColumns = False
         dgv.ReadOnly = True
-
-        Dim Nivel_Usuario As Short = 0
-        Nivel_Usuario = Variables_Comunes.Nivel_Usuario
 
         dgv.Columns("siglasProducto").Width = 50
         dgv.Columns("idTabla").Width = 50
