@@ -82,12 +82,8 @@ Module Modulos_sql_Servidores
 
     Function Sacar_Unidad_Servidor() As String
 
-        Dim sMaquinaServidor As String
-
         ' Always returns "c:". No setting or query is consulted.
-        sMaquinaServidor = "c:"
-
-        Return sMaquinaServidor
+        Return "c:"
 
     End Function
 
