@@ -251,8 +251,8 @@ Module MdlFutbolCalendarios
         Rs = New ADODB.Recordset
 
         Try
-            Dim sIdCompeElvitra As String = CStr(Trim(strF1.idCompeElvitra))
-            Dim sIdSeasonElvitra As String = CStr(Trim(strF1.idSeasonElvitra))
+            Dim sIdCompeElvitra As String = Trim(strF1.idCompeElvitra)
+            Dim sIdSeasonElvitra As String = Trim(strF1.idSeasonElvitra)
             Dim Cmd As New ADODB.Command
             Cmd.ActiveConnection = bdMySqlTmp
             Cmd.CommandText = sCad
@@ -371,7 +371,7 @@ Module MdlFutbolCalendarios
                     strF1.Clf = ActualizarClfSiNecesarioMySql(bdMySqlM, bConexionMySql)
                     ActualizarDatosPartidoEnMySql(bdMySqlM, bConexionMySql)
                 Else
-                    TextoCorreo = TextoCorreo & " Elvitra game_id = " & Trim(strF1.game_id) & ", Round_Type: " & Trim(strF1.round_type) & ", Matchday: " & Trim(CShort(strF1.matchday)) & ", Round_Number: " & Trim(CShort(strF1.round_number)) & vbNewLine
+                    TextoCorreo = TextoCorreo & " Elvitra game_id = " & Trim(strF1.game_id) & ", Round_Type: " & Trim(strF1.round_type) & ", Matchday: " & Trim(strF1.matchday) & ", Round_Number: " & Trim(strF1.round_number) & vbNewLine
                 End If
             Else
                 ' An unmatched team is reported only if the game is not already linked by its feed

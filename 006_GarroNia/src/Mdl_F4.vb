@@ -182,7 +182,7 @@ Module Mdl_F4
 
             ' The value 60 must match the alias id used in the GetAliasFromAliasTable calls,
             ' or teams that qualify here would get empty aliases.
-            sSQL = sSQL & " AND idAlias = " & Trim(CInt(60))
+            sSQL = sSQL & " AND idAlias = " & Trim(60)
             sSQL = sSQL & " AND (idItemElvitra = " & Trim(strF4.home_team_id) & " OR idItemElvitra = " & Trim(strF4.away_team_id) & ")"
 
 
@@ -487,7 +487,7 @@ Module Mdl_F4
                     szResultado = ""
 
                     'Metemos aqui el Lang_id
-                    Res = GetDatosEnvio(CInt(3), CInt(Rs.Fields("competition_id").Value), Trim(Rs.Fields("lang_id").Value))
+                    Res = GetDatosEnvio(3, CInt(Rs.Fields("competition_id").Value), Trim(Rs.Fields("lang_id").Value))
                     ' When GetDatosEnvio returns False, nothing is sent and Enviado stays 0.
                     ' The row is picked up again on the next run.
                     If Res = True Then
@@ -580,7 +580,7 @@ Module Mdl_F4
 
                         szResultado = ""
 
-                        Res = GetDatosEnvio(CInt(3), CInt(Rs.Fields("competition_id").Value), Trim(Rs.Fields("lang_id").Value))
+                        Res = GetDatosEnvio(3, CInt(Rs.Fields("competition_id").Value), Trim(Rs.Fields("lang_id").Value))
                         If Res = True Then
                             Res = EnviarMensajes(strUrlEnvio.url, strUrlEnvio.user, strUrlEnvio.password, FicheroXmlMensajeF4, szResultado, iEncodingType)
                             If Res Then

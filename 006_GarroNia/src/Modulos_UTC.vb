@@ -421,7 +421,7 @@ Module Modulos_UTC
         If sTime = "" Then
             sTmp = String.Format("{0:0000}", CInt(vArrayFecha(2))) & "-" & String.Format("{0:00}", CInt(vArrayFecha(1))) & "-" & String.Format("{0:00}", CInt(vArrayFecha(0))) & "T"
         Else
-            sTmp = String.Format("{0:0000}", CInt(vArrayFecha(2))) & "-" & String.Format("{0:00}", CInt(vArrayFecha(1))) & "-" & String.Format("{0:00}", CInt(vArrayFecha(0))) & "T" & String.Format("{0:00}", CInt(iHora)) & ":" & String.Format("{0:00}", CInt(iMin)) & ":00"
+            sTmp = String.Format("{0:0000}", CInt(vArrayFecha(2))) & "-" & String.Format("{0:00}", CInt(vArrayFecha(1))) & "-" & String.Format("{0:00}", CInt(vArrayFecha(0))) & "T" & String.Format("{0:00}", iHora) & ":" & String.Format("{0:00}", iMin) & ":00"
         End If
 
         CacularFechaHoraConDesplazamiento = sTmp
