@@ -690,11 +690,7 @@ Module FuncionesComunes
     ''' </summary>
     Function GetDesplazamientoHoraMadridMySql(ByVal bdMySqlTmp As Connection, ByVal szFecha As String) As String
 
-        Dim sResult As String
-
-        sResult = GetDesplazamientoUTCDeZHMySql(bdMySqlTmp, 146, szFecha)
-
-        GetDesplazamientoHoraMadridMySql = sResult
+        GetDesplazamientoHoraMadridMySql = GetDesplazamientoUTCDeZHMySql(bdMySqlTmp, 146, szFecha)
 
     End Function
 

@@ -1322,7 +1322,6 @@ Module Mdb_Basket_GSM
         ' Sacamos la fecha en USA
         Dim utcTime As DateTime
         Dim easternTimeZone As TimeZoneInfo
-        Dim sFecha As String
         Dim sAAAA As String
         Dim sMM As String
         Dim sDD As String
@@ -1339,8 +1338,7 @@ Module Mdb_Basket_GSM
             sDD = String.Format("{0:00}", utcTime.Day)
             ' The time part follows the current culture's short time format, e.g. "20:00" or "8:00
             ' PM". Only the first 10 characters have a fixed layout for sorting and LIKE matching.
-            sFecha = sAAAA + "-" + sMM + "-" + sDD + "T" + utcTime.ToShortTimeString
-            FechaNBA = sFecha
+            FechaNBA = sAAAA + "-" + sMM + "-" + sDD + "T" + utcTime.ToShortTimeString
 
         Catch e As Exception
             FechaNBA = sFechaUTC

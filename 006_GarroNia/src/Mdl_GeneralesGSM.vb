@@ -548,8 +548,7 @@ Module Mdl_GeneralesGSM
                 ' Jornada 0 marks the new row for PonerJornadaLigaEliminatoria, which numbers only
                 ' rows still at 0.
                 rs.Fields("Jornada").Value = 0
-                Dim Hoy As String = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
-                FechaHora = Hoy
+                FechaHora = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) & String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
                 ' usrAlta takes the form yyyyMMdd-<Maquina>-AUTO de GSM. FechaHora and usr are
                 ' shared variables overwritten on every insert.
                 usr = FechaHora & "-" & Maquina & "-AUTO de GSM"

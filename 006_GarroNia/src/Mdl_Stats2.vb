@@ -21,7 +21,6 @@ Module Mdl_Stats2
     Function SecondsFrom1970() As String
 
         Dim UnixEpoch As Date
-        Dim SecondsSinceEpoch As String
         Dim ts As Long
         Dim fechaactual As Date
         UnixEpoch = New Date(1970, 1, 1, 0, 0, 0)
@@ -29,8 +28,7 @@ Module Mdl_Stats2
         ' TotalMilliseconds is a Double that is converted to Long here. The integer division on
         ' the next line then drops the milliseconds, so 1700000000999 ms becomes "1700000000".
         ts = fechaactual.Subtract(UnixEpoch).TotalMilliseconds
-        SecondsSinceEpoch = Trim(ts \ 1000)
-        SecondsFrom1970 = SecondsSinceEpoch
+        SecondsFrom1970 = Trim(ts \ 1000)
     End Function
 
     Sub ResetStrSTATS()

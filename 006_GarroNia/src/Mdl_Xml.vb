@@ -2103,8 +2103,6 @@ Procesado:
         Dim d As Short
 
 
-        Dim szTempQ As String
-
         y = CInt(Mid(szFechaUTC, 1, 4))
         M = CInt(Mid(szFechaUTC, 6, 2))
         d = CInt(Mid(szFechaUTC, 9, 2))
@@ -2121,9 +2119,7 @@ Procesado:
         Second = dTemp.ToLocalTime.Second
 
 
-        szTempQ = String.Format("{0:0000}", Year) & "-" & String.Format("{0:00}", Month) & "-" & String.Format("{0:00}", Day)
-
-        Return szTempQ
+        Return String.Format("{0:0000}", Year) & "-" & String.Format("{0:00}", Month) & "-" & String.Format("{0:00}", Day)
     End Function
 
     ''' <summary>
