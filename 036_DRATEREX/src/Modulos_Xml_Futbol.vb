@@ -1907,8 +1907,8 @@ Module Modulos_Xml_Futbol
         For Each L In lDatos_F1
             Dim sr As String = L.EQUL & " - " & L.EQUV
             ' Items are added to whatever cbPar already holds. Each shows "home - away" and is
-            ' built with idPartido converted to Integer.
-            cbPar.Items.Add(New addListaIntChar(sr, CType(L.idPartido, Integer), ""))
+            ' built with idPartido.
+            cbPar.Items.Add(New addListaIntChar(sr, L.idPartido, ""))
         Next
         Return lDatos_F1
     End Function
