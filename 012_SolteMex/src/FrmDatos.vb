@@ -37,7 +37,7 @@ Public Class FrmDatos
             Frame2.Visible = True
             Frame2.Text = Mensajes(211)
             ' Every point starts on the first serve, from the server recorded in strServicio.
-            strEvento.iEv = 1
+            strEvento.iEv = EVENTO_TANTO
 
             strEvento.NidJugSirve = strServicio.NidJug
             strEvento.NbJugSirve = strServicio.NbJug

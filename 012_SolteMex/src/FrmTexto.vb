@@ -71,7 +71,7 @@ Public Class FrmTexto
             ' The shared event is cleared before type 5 and the comment are set, so no fields left
             ' over from an earlier event are saved with it.
             LimpiarEvento(0)
-            strEvento.iEv = 5
+            strEvento.iEv = EVENTO_COMENTARIO
             strEvento.Comentario = Trim(TxtTexto.Text)
             ' The event is saved first and the XML files are regenerated last, so the output files
             ' include this comment.

@@ -34,7 +34,7 @@ Public Class FrmTwitt
 
         LimpiarEvento(0)
 
-        strEvento.iEv = 20
+        strEvento.iEv = EVENTO_TWITTER
         strEvento.Comentario = Trim(TxtTwitt.Text)
 
         GrabarOtroTiposJugada(idPeliculaSel)

@@ -1247,13 +1247,13 @@ Module FuncionesTenis
                     wRow.Item("NbJug1") = strEvento.NbJugSirve
 
                     ' This origin is a fixed pair of values rather than strEvento's coordinates.
-                    wRow.Item("CxGOrigen") = CShort(329)
-                    wRow.Item("CyGOrigen") = CShort(1950)
+                    wRow.Item("CxGOrigen") = X_SERVICIO
+                    wRow.Item("CyGOrigen") = Y_SERVICIO
 
                     wRow.Item("CxGResultado") = strEvento.CxGResultado
                     wRow.Item("CyGResultado") = strEvento.CyGResultado
 
-                    wRow.Item("CodAcc") = CShort(2)
+                    wRow.Item("CodAcc") = EVENTO_TANTO_SAQUE
 
                     ' C3 is overwritten with RTanto. RecuperarJugadas reads this C3 back as the
                     ' serve result for CodAcc 2 rows.
@@ -1285,7 +1285,7 @@ Module FuncionesTenis
                     wRow.Item("CxGResultado") = -1
                     wRow.Item("CyGResultado") = -1
 
-                    wRow.Item("CodAcc") = CShort(2)
+                    wRow.Item("CodAcc") = EVENTO_TANTO_SAQUE
 
                     wRow.Item("C3") = strEvento.RTanto
 
@@ -1304,7 +1304,7 @@ Module FuncionesTenis
                 ' In point rows (CodAcc 1), C1 and C2 hold TGolpe and Zona instead of the serve
                 ' data. RecuperarJugadas reads them that way.
                 Case Else
-                    wRow.Item("CodAcc") = CShort(1)
+                    wRow.Item("CodAcc") = EVENTO_TANTO
                     wRow.Item("Borrado") = 0
                     wRow.Item("NJ") = NumJuegos
                     wRow.Item("TJ") = 0
@@ -1770,7 +1770,7 @@ Module FuncionesTenis
             ' Undoing a CodAcc 1 point needs the row with ID - 1 to be its serve (CodAcc 3).
             ' Otherwise the message is shown and nothing is subtracted or flagged.
             Select Case wRow.Item("CodAcc")
-                Case 1 'Codigo de acc (punto ganador ya marcado)
+                Case EVENTO_TANTO 'Codigo de acc (punto ganador ya marcado)
                     strEvento.TGolpe = wRow.Item("C1")
                     strEvento.Zona = wRow.Item("C2")
                     strEvento.RTanto = wRow.Item("C3")
@@ -1796,7 +1796,7 @@ Module FuncionesTenis
 
                     rows = .Select("ID = " & Trim(wRow.Item("ID") - 1))
                     If rows.Count > 0 Then
-                        If rows(0).Item("CodAcc") <> 3 Then
+                        If rows(0).Item("CodAcc") <> EVENTO_SAQUE Then
                             MsgBox(Mensajes(316), MsgBoxStyle.Critical, Mensajes(14))
                             Exit Sub
                         End If
@@ -1819,7 +1819,7 @@ Module FuncionesTenis
 
                     End If
 
-                Case 3 'Codigo de acc (Servicio a ubicar, él es el que tiene la última jugada)
+                Case EVENTO_SAQUE 'Codigo de acc (Servicio a ubicar, él es el que tiene la última jugada)
                     ''Antes de poner el servicio, miremos si la jugada anterior
 
                     strEvento.NServicio = wRow.Item("C1")
@@ -1837,7 +1837,7 @@ Module FuncionesTenis
                     ' statistics are removed.
                     rows = .Select("ID = " & Trim(wRow.Item("ID") + 1))
                     If rows.Count > 0 Then
-                        If rows(0).Item("CodAcc") <> 1 Then
+                        If rows(0).Item("CodAcc") <> EVENTO_TANTO Then
                             MsgBox(Mensajes(316), MsgBoxStyle.Critical, Mensajes(14))
                             Exit Sub
                         End If
@@ -1869,7 +1869,7 @@ Module FuncionesTenis
                     End If
                 ' CodAcc 2 rows carry both serve and point in one row, so there is no neighbouring
                 ' row to read or flag.
-                Case 2 'El que ganó el punto, pero al le pasamos fantasmitas de servicio porque no tenemos esos datos).
+                Case EVENTO_TANTO_SAQUE 'El que ganó el punto, pero al le pasamos fantasmitas de servicio porque no tenemos esos datos).
                     strEvento.RTanto = wRow.Item("C3")
                     strEvento.NidEqGana = wRow.Item("NidEq1")
                     strEvento.NbEqGana = wRow.Item("NbEq1")

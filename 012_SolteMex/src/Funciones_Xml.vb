@@ -149,7 +149,7 @@ Module Funciones_Xml
             ' Action code 20 carries its comment as a CDATA child with an empty COM attribute.
             ' Every other action puts the comment, passed through ANSI_To_UTF8, inside the COM
             ' attribute and closes the element straight away.
-            If (oRows(i).Item("CodAcc") = 20) Then
+            If (oRows(i).Item("CodAcc") = EVENTO_TWITTER) Then
                 sMsg = sMsg & "COM=" & Chr(34) & Chr(34)
                 sMsg = sMsg & " >"
                 streamWriter.WriteLine(sMsg)
