@@ -55,8 +55,7 @@ Module Modulos_Generales
         End If
         oDtRdo = Nothing
 
-        iMax = ITmp
-        Return iMax
+        Return ITmp
 
     End Function
 
@@ -94,8 +93,7 @@ Module Modulos_Generales
         End If
         oDtRdo = Nothing
 
-        iMax = ITmp
-        Return iMax
+        Return ITmp
 
     End Function
 

@@ -6,7 +6,6 @@ Module Modulos_Xml
     ''' </summary>
     Public Function Sacar_Xml_Partido() As String
 
-        Dim Rdo As String
         Dim iError As Integer
         Dim sError As String
 
@@ -74,8 +73,7 @@ Module Modulos_Xml
         ' these calls.
         OE_DLL_XML_MYSQL = Nothing
 
-        Rdo = sMsgRdo
-        Return Rdo
+        Return sMsgRdo
 
     End Function
 
@@ -86,7 +84,6 @@ Module Modulos_Xml
     ''' </summary>
     Public Function Sacar_Xml_Ranking(ByVal iCom As Integer) As String
 
-        Dim Rdo As String
         Dim iError As Integer
         Dim sError As String
 
@@ -118,8 +115,7 @@ Module Modulos_Xml
 
         OE_DLL_XML_MYSQL = Nothing
 
-        Rdo = sError
-        Return Rdo
+        Return sError
 
     End Function
 
