@@ -483,7 +483,7 @@ Module Modulos_Estadisticas
             dataGrid.Columns(0).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
             Select Case dataGrid.Name
                 Case "dgvEST", "dgvEST_POR"
-                    iCol = Buscar_Columna_Configuracion("NombreJugador", 0)
+                    iCol = Buscar_Columna_Configuracion("NombreJugador", TIPO_JUGADOR)
                     If iCol > 0 Then
                         For iCol_WEB = 0 To iCol
                             dataGrid.Columns(iCol_WEB).Frozen = True

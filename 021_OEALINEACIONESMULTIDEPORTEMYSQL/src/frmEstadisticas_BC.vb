@@ -9,9 +9,9 @@ Public Class frmEstadisticas_BC
         'Proceso de carga del formulario
         Call Sacar_Configuracion_Estadisticas_MySQL()
 
-        Call EST_Sacar_Cabeceras_DataGrid(dgvEST, False, 0)
-        Call EST_Sacar_Cabeceras_DataGrid(dgvEST_EQU, False, 0)
-        Call EST_Sacar_Cabeceras_DataGrid(dgvAUX, False, 0)
+        Call EST_Sacar_Cabeceras_DataGrid(dgvEST, False, TIPO_JUGADOR)
+        Call EST_Sacar_Cabeceras_DataGrid(dgvEST_EQU, False, TIPO_JUGADOR)
+        Call EST_Sacar_Cabeceras_DataGrid(dgvAUX, False, TIPO_JUGADOR)
         Call Cargar_Competiciones_Combo(cbCom, CodigoDeporte)
 
         ' The paste grid is laid exactly over dgvEST and stays hidden until something is pasted.
@@ -117,9 +117,9 @@ Public Class frmEstadisticas_BC
         chkDatosEqu.Checked = sParam_WEB(0).bDatosEqu
         txtDesplazar.Text = Trim(sParam_WEB(0).iDesplazarNro)
 
-        Call EST_Sacar_Cabeceras_DataGrid(dgvEST, False, 0)
-        Call EST_Sacar_Cabeceras_DataGrid(dgvEST_EQU, False, 0)
-        Call EST_Sacar_Cabeceras_DataGrid(dgvAUX, False, 0)
+        Call EST_Sacar_Cabeceras_DataGrid(dgvEST, False, TIPO_JUGADOR)
+        Call EST_Sacar_Cabeceras_DataGrid(dgvEST_EQU, False, TIPO_JUGADOR)
+        Call EST_Sacar_Cabeceras_DataGrid(dgvAUX, False, TIPO_JUGADOR)
 
         btnPegar.Enabled = False
         If bConfig_Paste Then btnPegar.Enabled = True
@@ -134,11 +134,11 @@ Public Class frmEstadisticas_BC
     End Sub
     Private Sub cbEqu_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbEqu.SelectedIndexChanged
 
-        Call EST_Sacar_Cabeceras_DataGrid(dgvEST, False, 0)
-        Call EST_Sacar_Cabeceras_DataGrid(dgvEST_EQU, False, 0)
+        Call EST_Sacar_Cabeceras_DataGrid(dgvEST, False, TIPO_JUGADOR)
+        Call EST_Sacar_Cabeceras_DataGrid(dgvEST_EQU, False, TIPO_JUGADOR)
 
         If bConfig_Paste Then
-            Call EST_Sacar_Cabeceras_DataGrid(dgvPASTE, True, 0)
+            Call EST_Sacar_Cabeceras_DataGrid(dgvPASTE, True, TIPO_JUGADOR)
         End If
 
         'Funcion para saber el nro de partidos jugados del equipo
@@ -174,14 +174,14 @@ Public Class frmEstadisticas_BC
             Exit Sub
         End If
 
-        Call EST_Sacar_Cabeceras_DataGrid(dgvEST, False, 0)
+        Call EST_Sacar_Cabeceras_DataGrid(dgvEST, False, TIPO_JUGADOR)
 
         ' The order matters. The first call returns the played count that the player list call
         ' needs, and the statistics call runs again with -1 after the player list has been loaded.
-        Dim numPartidos As String = Sacar_Estadisticas_Equipos_Jugadores_MySQL(dgvEST, cbCom.SelectedItem.indice, cbEqu.SelectedItem.indice, 0, 0)
+        Dim numPartidos As String = Sacar_Estadisticas_Equipos_Jugadores_MySQL(dgvEST, cbCom.SelectedItem.indice, cbEqu.SelectedItem.indice, 0, TIPO_JUGADOR)
         Call Sacar_Equipos_Jugadores_MySQL(dgvEST, cbCom.SelectedItem.indice, cbEqu.SelectedItem.indice, numPartidos, 0)
 
-        Call Sacar_Estadisticas_Equipos_Jugadores_MySQL(dgvEST, cbCom.SelectedItem.indice, cbEqu.SelectedItem.indice, -1, 0)
+        Call Sacar_Estadisticas_Equipos_Jugadores_MySQL(dgvEST, cbCom.SelectedItem.indice, cbEqu.SelectedItem.indice, -1, TIPO_JUGADOR)
         Call Sacar_Estadisticas_Equipos_MySQL(dgvEST_EQU, cbCom.SelectedItem.indice, cbEqu.SelectedItem.indice, 0, 0)
 
     End Sub
@@ -489,7 +489,7 @@ Public Class frmEstadisticas_BC
     End Sub
     Private Sub btnPegar_Click(sender As Object, e As EventArgs) Handles btnPegar.Click
 
-        Call EST_Sacar_Cabeceras_DataGrid(dgvPASTE, True, 0)
+        Call EST_Sacar_Cabeceras_DataGrid(dgvPASTE, True, TIPO_JUGADOR)
 
         Call Pegar_Datos_Web_Datagrid(dgvPASTE)
 
@@ -537,7 +537,7 @@ Public Class frmEstadisticas_BC
             Exit Sub
         End If
 
-        iColJugador = Buscar_Columna_Configuracion("NombreJugador", 0)
+        iColJugador = Buscar_Columna_Configuracion("NombreJugador", TIPO_JUGADOR)
 
         If cbEqu.SelectedIndex < 0 Then
             MsgBox("DEBES DE ELEGIR UN EQUIPO", MsgBoxStyle.Exclamation, "")
@@ -563,7 +563,7 @@ Public Class frmEstadisticas_BC
             Exit Sub
         End If
 
-        iColJugador = Buscar_Columna_Configuracion("NombreJugador", 0)
+        iColJugador = Buscar_Columna_Configuracion("NombreJugador", TIPO_JUGADOR)
 
         If cbEqu.SelectedIndex < 0 Then
             MsgBox("DEBES DE ELEGIR UN EQUIPO", MsgBoxStyle.Exclamation, "")
@@ -594,7 +594,7 @@ Public Class frmEstadisticas_BC
         varibles_Publices.iRowJugador = iRowJugador
 
         'Buscamos la columna del nombre de jugador
-        iColJugador = Buscar_Columna_Configuracion("NombreJugador", 0)
+        iColJugador = Buscar_Columna_Configuracion("NombreJugador", TIPO_JUGADOR)
 
         Select Case iCel
             Case 0
@@ -659,7 +659,7 @@ Public Class frmEstadisticas_BC
         Dim iColJugador As Int16
 
         'Buscamos la columna del nombre de jugador
-        iColJugador = Buscar_Columna_Configuracion("NombreJugador", 0)
+        iColJugador = Buscar_Columna_Configuracion("NombreJugador", TIPO_JUGADOR)
 
         Call Identificar_Nombre_Jugador(varibles_Publices.iRowJugador, iColJugador)
 

@@ -12,13 +12,13 @@ Public Class frmEstadisticas_BM
 
         Sacar_Configuracion_Estadisticas_MySQL()
 
-        EST_Sacar_Cabeceras_DataGrid(dgvEST, False, 0)
-        EST_Sacar_Cabeceras_DataGrid(dgvEST_POR, False, 1)
+        EST_Sacar_Cabeceras_DataGrid(dgvEST, False, TIPO_JUGADOR)
+        EST_Sacar_Cabeceras_DataGrid(dgvEST_POR, False, TIPO_PORTERO)
 
-        EST_Sacar_Cabeceras_DataGrid(dgvEST_EQU, False, 0)
-        EST_Sacar_Cabeceras_DataGrid(dgvEST_EQU_POR, False, 1)
+        EST_Sacar_Cabeceras_DataGrid(dgvEST_EQU, False, TIPO_JUGADOR)
+        EST_Sacar_Cabeceras_DataGrid(dgvEST_EQU_POR, False, TIPO_PORTERO)
 
-        EST_Sacar_Cabeceras_DataGrid(dgvAUX, False, 0)
+        EST_Sacar_Cabeceras_DataGrid(dgvAUX, False, TIPO_JUGADOR)
 
         Cargar_Competiciones_Combo(cbCom, CodigoDeporte)
 
@@ -128,11 +128,11 @@ Public Class frmEstadisticas_BM
         txtDesplazarPOR.Text = Trim(sParam_WEB(1).iDesplazarNro)
 
         ' The grids are rebuilt after the competition's settings change.
-        EST_Sacar_Cabeceras_DataGrid(dgvEST, False, 0)
-        EST_Sacar_Cabeceras_DataGrid(dgvEST_POR, False, 1)
-        EST_Sacar_Cabeceras_DataGrid(dgvEST_EQU, False, 0)
-        EST_Sacar_Cabeceras_DataGrid(dgvEST_EQU_POR, False, 1)
-        EST_Sacar_Cabeceras_DataGrid(dgvAUX, False, 0)
+        EST_Sacar_Cabeceras_DataGrid(dgvEST, False, TIPO_JUGADOR)
+        EST_Sacar_Cabeceras_DataGrid(dgvEST_POR, False, TIPO_PORTERO)
+        EST_Sacar_Cabeceras_DataGrid(dgvEST_EQU, False, TIPO_JUGADOR)
+        EST_Sacar_Cabeceras_DataGrid(dgvEST_EQU_POR, False, TIPO_PORTERO)
+        EST_Sacar_Cabeceras_DataGrid(dgvAUX, False, TIPO_JUGADOR)
 
         btnPegar.Enabled = False
         If bConfig_Paste = True Then btnPegar.Enabled = True
@@ -150,15 +150,15 @@ Public Class frmEstadisticas_BM
         btnGrabarGenerar.Enabled = False
         If cbEqu.SelectedIndex < 0 Then Exit Sub
 
-        EST_Sacar_Cabeceras_DataGrid(dgvEST, False, 0)
-        EST_Sacar_Cabeceras_DataGrid(dgvEST_POR, False, 1)
-        EST_Sacar_Cabeceras_DataGrid(dgvEST_EQU, False, 0)
-        EST_Sacar_Cabeceras_DataGrid(dgvEST_EQU_POR, False, 1)
+        EST_Sacar_Cabeceras_DataGrid(dgvEST, False, TIPO_JUGADOR)
+        EST_Sacar_Cabeceras_DataGrid(dgvEST_POR, False, TIPO_PORTERO)
+        EST_Sacar_Cabeceras_DataGrid(dgvEST_EQU, False, TIPO_JUGADOR)
+        EST_Sacar_Cabeceras_DataGrid(dgvEST_EQU_POR, False, TIPO_PORTERO)
 
         ' The paste grids are rebuilt only when paste settings exist for the competition.
         If bConfig_Paste Then
-            EST_Sacar_Cabeceras_DataGrid(dgvPASTE, True, 0)
-            EST_Sacar_Cabeceras_DataGrid(dgvPASTE_POR, True, 1)
+            EST_Sacar_Cabeceras_DataGrid(dgvPASTE, True, TIPO_JUGADOR)
+            EST_Sacar_Cabeceras_DataGrid(dgvPASTE_POR, True, TIPO_PORTERO)
         End If
 
         ' A new team invalidates the previous check, so saving needs a fresh Comprobar pass.
@@ -187,7 +187,7 @@ Public Class frmEstadisticas_BM
         iRowSel = dgvEST.CurrentCell.RowIndex
         iColSel = dgvEST.CurrentCell.ColumnIndex
         iRowJugador = iRowSel
-        iColTmpNomJugador = Buscar_Columna_Configuracion("NombreJugador", 0)
+        iColTmpNomJugador = Buscar_Columna_Configuracion("NombreJugador", TIPO_JUGADOR)
 
         Select Case iColSel
             Case 0 'subir flecha
@@ -262,21 +262,21 @@ Public Class frmEstadisticas_BM
         End If
 
         ' Seleccionar las CELDAS EN BLANCO
-        Comprobar_Celdas_en_Blanco(dgvEST, 0, "C001", "PARTIDOS JUGADOS")
-        Comprobar_Celdas_en_Blanco(dgvEST_POR, 1, "C024", "PARADAS TOTALES")
-        Comprobar_Celdas_en_Blanco(dgvEST_EQU, 0, "C001", "PARTIDOS JUGADOS")
-        Comprobar_Celdas_en_Blanco(dgvEST_EQU_POR, 1, "C024", "PARADAS TOTALES")
+        Comprobar_Celdas_en_Blanco(dgvEST, TIPO_JUGADOR, "C001", "PARTIDOS JUGADOS")
+        Comprobar_Celdas_en_Blanco(dgvEST_POR, TIPO_PORTERO, "C024", "PARADAS TOTALES")
+        Comprobar_Celdas_en_Blanco(dgvEST_EQU, TIPO_JUGADOR, "C001", "PARTIDOS JUGADOS")
+        Comprobar_Celdas_en_Blanco(dgvEST_EQU_POR, TIPO_PORTERO, "C024", "PARADAS TOTALES")
 
         Try ' Para JUGADORES
 
             ' COMPROBAR GOLES TOTALES ES LA SUMA DE LOS GOLESDE TODOS LOS TIPOS
-            iColGolesJugador = Buscar_Columna_Configuracion("C003", 0)
-            Dim iColGolSiete As Int16 = Buscar_Columna_Configuracion("C005", 0)
-            Dim iColGolPenalti As Int16 = Buscar_Columna_Configuracion("C011", 0)
-            Dim iColGolContraAtaque As Int16 = Buscar_Columna_Configuracion("C009", 0)
-            Dim iColGolPivote As Int16 = Buscar_Columna_Configuracion("C013", 0)
-            Dim iColGolLadosPista As Int16 = Buscar_Columna_Configuracion("C007", 0)
-            Dim iColGolEspecialOfensivo As Int16 = Buscar_Columna_Configuracion("C015", 0)
+            iColGolesJugador = Buscar_Columna_Configuracion("C003", TIPO_JUGADOR)
+            Dim iColGolSiete As Int16 = Buscar_Columna_Configuracion("C005", TIPO_JUGADOR)
+            Dim iColGolPenalti As Int16 = Buscar_Columna_Configuracion("C011", TIPO_JUGADOR)
+            Dim iColGolContraAtaque As Int16 = Buscar_Columna_Configuracion("C009", TIPO_JUGADOR)
+            Dim iColGolPivote As Int16 = Buscar_Columna_Configuracion("C013", TIPO_JUGADOR)
+            Dim iColGolLadosPista As Int16 = Buscar_Columna_Configuracion("C007", TIPO_JUGADOR)
+            Dim iColGolEspecialOfensivo As Int16 = Buscar_Columna_Configuracion("C015", TIPO_JUGADOR)
 
             If dgvEST.RowCount > 0 Then
                 iGolesTotales = 0
@@ -337,13 +337,13 @@ Public Class frmEstadisticas_BM
         Try ' PARA LAS ESTADÍSTICAS DE PORTEROS  'PARADAS DE LOS PORTEROS  (SUMA PARADAS EN LA QUE NO HAY GOL)
             ' COMPROBAR PARADAS TOTALES Y LA SUMA DE LOS DISTINTOS TIPOS DE PARADAS
 
-            iColParadas = Buscar_Columna_Configuracion("C024", 1)
-            iColSiete = Buscar_Columna_Configuracion("C026", 1)
-            iColPenalti = Buscar_Columna_Configuracion("C032", 1)
-            iColContraAtaque = Buscar_Columna_Configuracion("C030", 1)
-            iColPivote = Buscar_Columna_Configuracion("C034", 1)
-            iColLadosPista = Buscar_Columna_Configuracion("C028", 1)
-            iColEspecialOfensivo = Buscar_Columna_Configuracion("C036", 1)
+            iColParadas = Buscar_Columna_Configuracion("C024", TIPO_PORTERO)
+            iColSiete = Buscar_Columna_Configuracion("C026", TIPO_PORTERO)
+            iColPenalti = Buscar_Columna_Configuracion("C032", TIPO_PORTERO)
+            iColContraAtaque = Buscar_Columna_Configuracion("C030", TIPO_PORTERO)
+            iColPivote = Buscar_Columna_Configuracion("C034", TIPO_PORTERO)
+            iColLadosPista = Buscar_Columna_Configuracion("C028", TIPO_PORTERO)
+            iColEspecialOfensivo = Buscar_Columna_Configuracion("C036", TIPO_PORTERO)
 
             If dgvEST_POR.RowCount > 0 Then
                 iGolesTotales = 0
@@ -396,13 +396,13 @@ Public Class frmEstadisticas_BM
         Try ' PARA LOS LANZAMIENTOS A LOS PORTEROS
             ' COMPROBAR LANZAMIETNOS TOTALES Y LA SUMA DE LOS DISTINTOS TIPOS DE LANZAMIENTOS
 
-            iColLanzam = Buscar_Columna_Configuracion("C025", 1)
-            iColSieteLanzam = Buscar_Columna_Configuracion("C027", 1)
-            iColPenaltiLanzam = Buscar_Columna_Configuracion("C033", 1)
-            iColCAtaqueLanzam = Buscar_Columna_Configuracion("C031", 1)
-            iColPivoteLanzam = Buscar_Columna_Configuracion("C035", 1)
-            iColPLateralLanzam = Buscar_Columna_Configuracion("C029", 1)
-            iColEspecialOfensLanzam = Buscar_Columna_Configuracion("C037", 1)
+            iColLanzam = Buscar_Columna_Configuracion("C025", TIPO_PORTERO)
+            iColSieteLanzam = Buscar_Columna_Configuracion("C027", TIPO_PORTERO)
+            iColPenaltiLanzam = Buscar_Columna_Configuracion("C033", TIPO_PORTERO)
+            iColCAtaqueLanzam = Buscar_Columna_Configuracion("C031", TIPO_PORTERO)
+            iColPivoteLanzam = Buscar_Columna_Configuracion("C035", TIPO_PORTERO)
+            iColPLateralLanzam = Buscar_Columna_Configuracion("C029", TIPO_PORTERO)
+            iColEspecialOfensLanzam = Buscar_Columna_Configuracion("C037", TIPO_PORTERO)
 
             If dgvEST_POR.RowCount > 0 Then
                 iGolesTotales = 0
@@ -444,13 +444,13 @@ Public Class frmEstadisticas_BM
 
             Dim iColEncajadosSiete, iColEncajadosPenalti, iColEncajadosCAtaque, iColEncajadosPivote, iColEncajadosPLateral, iColEncajadosEspecialOfens As Int16
 
-            iColEncajados = Buscar_Columna_Configuracion("C038", 1)
-            iColEncajadosSiete = Buscar_Columna_Configuracion("C039", 1)
-            iColEncajadosPLateral = Buscar_Columna_Configuracion("C040", 1)
-            iColEncajadosCAtaque = Buscar_Columna_Configuracion("C041", 1)
-            iColEncajadosPenalti = Buscar_Columna_Configuracion("C042", 1)
-            iColEncajadosPivote = Buscar_Columna_Configuracion("C043", 1)
-            iColEncajadosEspecialOfens = Buscar_Columna_Configuracion("C044", 1)
+            iColEncajados = Buscar_Columna_Configuracion("C038", TIPO_PORTERO)
+            iColEncajadosSiete = Buscar_Columna_Configuracion("C039", TIPO_PORTERO)
+            iColEncajadosPLateral = Buscar_Columna_Configuracion("C040", TIPO_PORTERO)
+            iColEncajadosCAtaque = Buscar_Columna_Configuracion("C041", TIPO_PORTERO)
+            iColEncajadosPenalti = Buscar_Columna_Configuracion("C042", TIPO_PORTERO)
+            iColEncajadosPivote = Buscar_Columna_Configuracion("C043", TIPO_PORTERO)
+            iColEncajadosEspecialOfens = Buscar_Columna_Configuracion("C044", TIPO_PORTERO)
 
             If dgvEST_POR.RowCount > 0 Then
                 For iRow = 0 To dgvEST_POR.RowCount - 1
@@ -519,7 +519,7 @@ Public Class frmEstadisticas_BM
             ' team row. The match type skips this check.
             Select Case iTipoEstadisticas
                 Case 1
-                    iColPartidosJugados = Buscar_Columna_Configuracion("C001", 0)
+                    iColPartidosJugados = Buscar_Columna_Configuracion("C001", TIPO_JUGADOR)
                     ' The cell value is compared with the text "0".
                     If dgvEST_EQU.Item(iColPartidosJugados, 0).Value = "0" Then
                         MsgBox("DEBE DE INDICAR EL NÚMERO DE PARTIDOS JUGADOS DEL EQUIPO", MsgBoxStyle.Exclamation, "")
@@ -538,9 +538,9 @@ Public Class frmEstadisticas_BM
             Exit Sub
         End Try
         ' COMPROBAR QUE LOS JUGADORES EXISTEN
-        iErrorTMP = Comprobar_Nombres_Jugadores(dgvEST, cbCom.SelectedItem.indice, cbEqu.SelectedItem.indice, 0)
+        iErrorTMP = Comprobar_Nombres_Jugadores(dgvEST, cbCom.SelectedItem.indice, cbEqu.SelectedItem.indice, TIPO_JUGADOR)
         If iErrorTMP = False Then
-            iErrorTMP = (Comprobar_Nombres_Jugadores(dgvEST_POR, cbCom.SelectedItem.indice, cbEqu.SelectedItem.indice, 1))
+            iErrorTMP = (Comprobar_Nombres_Jugadores(dgvEST_POR, cbCom.SelectedItem.indice, cbEqu.SelectedItem.indice, TIPO_PORTERO))
         End If
         If iErrorTMP = True Then
             MsgBox("LOS JUGADORES MARCADOS EN ROJO NO EXISTEN. PULSAR SOBRE EL NOMBRE PARA IDENTIFICARLO", MsgBoxStyle.Exclamation, "")
@@ -599,7 +599,7 @@ Public Class frmEstadisticas_BM
         End If
 
         ' The paste grid is rebuilt with paste headers before new data is pasted into it.
-        EST_Sacar_Cabeceras_DataGrid(dgvPASTE, True, 0)
+        EST_Sacar_Cabeceras_DataGrid(dgvPASTE, True, TIPO_JUGADOR)
 
         Pegar_Datos_Web_Datagrid(dgvPASTE)
 
@@ -650,7 +650,7 @@ Public Class frmEstadisticas_BM
             Exit Sub
         End If
 
-        EST_Sacar_Cabeceras_DataGrid(dgvPASTE_POR, True, 1)
+        EST_Sacar_Cabeceras_DataGrid(dgvPASTE_POR, True, TIPO_PORTERO)
 
         Pegar_Datos_Web_Datagrid(dgvPASTE_POR)
         ' Desplazar las columnas a la derecha
@@ -725,7 +725,7 @@ Public Class frmEstadisticas_BM
         iRowSel = dgvEST_POR.CurrentCell.RowIndex
         iColSel = dgvEST_POR.CurrentCell.ColumnIndex
         iRowJugador = iRowSel
-        iColTmpNomJugador = Buscar_Columna_Configuracion("NombreJugador", 1)
+        iColTmpNomJugador = Buscar_Columna_Configuracion("NombreJugador", TIPO_PORTERO)
 
         Select Case iColSel
             Case 0 'subir flecha
@@ -777,11 +777,11 @@ Public Class frmEstadisticas_BM
         btnComprobarPegar.Enabled = False
         btnComprobarPegarPOR.Enabled = False
 
-        EST_Sacar_Cabeceras_DataGrid(dgvEST, False, 0)
-        EST_Sacar_Cabeceras_DataGrid(dgvEST_POR, False, 1)
-        EST_Sacar_Cabeceras_DataGrid(dgvEST_EQU, False, 0)
-        EST_Sacar_Cabeceras_DataGrid(dgvEST_EQU_POR, False, 1)
-        EST_Sacar_Cabeceras_DataGrid(dgvAUX, False, 0)
+        EST_Sacar_Cabeceras_DataGrid(dgvEST, False, TIPO_JUGADOR)
+        EST_Sacar_Cabeceras_DataGrid(dgvEST_POR, False, TIPO_PORTERO)
+        EST_Sacar_Cabeceras_DataGrid(dgvEST_EQU, False, TIPO_JUGADOR)
+        EST_Sacar_Cabeceras_DataGrid(dgvEST_EQU_POR, False, TIPO_PORTERO)
+        EST_Sacar_Cabeceras_DataGrid(dgvAUX, False, TIPO_JUGADOR)
 
         If cbEqu.SelectedIndex < 0 Then
             MsgBox("DEBES DE ELEGIR UN EQUIPO", MsgBoxStyle.Exclamation, "")
@@ -789,23 +789,23 @@ Public Class frmEstadisticas_BM
         End If
 
         ' traer los datos de las estadísticas acumuladas JUGADORES (PRIMERO)
-        sTMP = Sacar_Estadisticas_Equipos_Jugadores_MySQL(dgvEST, cbCom.SelectedItem.indice, cbEqu.SelectedItem.indice, 0, 0)
+        sTMP = Sacar_Estadisticas_Equipos_Jugadores_MySQL(dgvEST, cbCom.SelectedItem.indice, cbEqu.SelectedItem.indice, 0, TIPO_JUGADOR)
         ' METER CADA UNO DE LOS JUGADORES RESTANTES
         Sacar_Equipos_Jugadores_MySQL(dgvEST, cbCom.SelectedItem.indice, cbEqu.SelectedItem.indice, sTMP, 0)
 
         ' Traer los datos de las estadísticas de PARTIDOS PARA CADA JUGADOR
-        Sacar_Estadisticas_Equipos_Jugadores_MySQL(dgvEST, cbCom.SelectedItem.indice, cbEqu.SelectedItem.indice, -1, 0)
+        Sacar_Estadisticas_Equipos_Jugadores_MySQL(dgvEST, cbCom.SelectedItem.indice, cbEqu.SelectedItem.indice, -1, TIPO_JUGADOR)
 
         ' traer los datos de las estadísticas acumuladas del EQUIPO (JUGADORES)
         Sacar_Estadisticas_Equipos_MySQL(dgvEST_EQU, cbCom.SelectedItem.indice, cbEqu.SelectedItem.indice, 0, 0)
 
         ' traer los datos de las estadísticas acumuladas PORTEROS (PRIMERO)
-        sTMP = Sacar_Estadisticas_Equipos_Jugadores_MySQL(dgvEST_POR, cbCom.SelectedItem.indice, cbEqu.SelectedItem.indice, 0, 1)
+        sTMP = Sacar_Estadisticas_Equipos_Jugadores_MySQL(dgvEST_POR, cbCom.SelectedItem.indice, cbEqu.SelectedItem.indice, 0, TIPO_PORTERO)
         ' METER CADA UNO DE LOS PORTEROS RESTANTES
         Sacar_Equipos_Jugadores_MySQL(dgvEST_POR, cbCom.SelectedItem.indice, cbEqu.SelectedItem.indice, sTMP, 1)
 
         ' Traer los datos de las estadísticas de PARTIDOS PARA CADA PORTERO
-        Sacar_Estadisticas_Equipos_Jugadores_MySQL(dgvEST_POR, cbCom.SelectedItem.indice, cbEqu.SelectedItem.indice, -1, 1)
+        Sacar_Estadisticas_Equipos_Jugadores_MySQL(dgvEST_POR, cbCom.SelectedItem.indice, cbEqu.SelectedItem.indice, -1, TIPO_PORTERO)
 
         ' traer los datos de las estadísticas acumuladas del EQUIPO (PORTEROS)
         Sacar_Estadisticas_Equipos_MySQL(dgvEST_EQU_POR, cbCom.SelectedItem.indice, cbEqu.SelectedItem.indice, 0, 1)
@@ -822,7 +822,7 @@ Public Class frmEstadisticas_BM
             Exit Sub
         End If
 
-        iColNombre = Buscar_Columna_Configuracion("NombreJugador", 0)
+        iColNombre = Buscar_Columna_Configuracion("NombreJugador", TIPO_JUGADOR)
         If cbEqu.SelectedIndex < 0 Then
             MsgBox("DEBES DE ELEGIR UN EQUIPO", MsgBoxStyle.Exclamation, "")
             Exit Sub
@@ -845,7 +845,7 @@ Public Class frmEstadisticas_BM
             MsgBox("DEBE DE 'ASIGNAR / COMPROBAR' LOS DATOS PEGADOS", MsgBoxStyle.Exclamation, "")
             Exit Sub
         End If
-        iColNombre = Buscar_Columna_Configuracion("NombreJugador", 0)
+        iColNombre = Buscar_Columna_Configuracion("NombreJugador", TIPO_JUGADOR)
 
         If cbEqu.SelectedIndex < 0 Then
             MsgBox("DEBES DE ELEGIR UN EQUIPO", MsgBoxStyle.Exclamation, "")
