@@ -881,7 +881,7 @@ Public Class frmEstadisticas_BM
 
     Private Sub cbTrans_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbTrans.SelectedIndexChanged
         Dim rdotmp As String
-        Dim ompTemp As String
+        Dim sNombreMaquina As String
 
         ' Clearing the selection also raises this event, which shows the message.
         If cbTrans.SelectedIndex = -1 Then
@@ -898,10 +898,10 @@ Public Class frmEstadisticas_BM
             Unidad_OnLine = Trim(My.Computer.Clock.LocalTime.Millisecond Mod 100)
         Else
             DirectorioOnline = "\Drasara\Online\"
-            ompTemp = My.Computer.Name
+            sNombreMaquina = My.Computer.Name
             ' When the transmitter entry contains this computer's name, the transmitter is local
             ' and the drive becomes "c:". For example, "PC01-D:" on machine PC01 gives "c:".
-            If (InStr(UCase(Unidad_OnLine), UCase(ompTemp), CompareMethod.Binary)) > 0 Then
+            If (InStr(UCase(Unidad_OnLine), UCase(sNombreMaquina), CompareMethod.Binary)) > 0 Then
                 Unidad_OnLine = "c:"
             End If
         End If
