@@ -1063,7 +1063,7 @@ Public Class FrmPartidos
             ' Only entries whose estadoImportacion is 1 are polled. sPartidosImportandose and
             ' NumPartidosImportandose are the ones HacerListaDePartidosImportandose is called to
             ' prepare when import starts.
-            If ((bBaseMySqlOPTAES_Abierta = True) AndAlso (sPartidosImportandose(i).estadoImportacion = 1)) Then
+            If ((bBaseMySqlOPTAES_Abierta = True) AndAlso (sPartidosImportandose(i).estadoImportacion = ESTADO_IMPORTANDOSE)) Then
                 ' The feed name comes from the match id: idpartido 1234 is looked for as
                 ' "F24_1234.Xml" in DirectorioF24.
                 szFilef24 = "F24_" + Trim(sPartidosImportandose(i).idpartido) & ".Xml"

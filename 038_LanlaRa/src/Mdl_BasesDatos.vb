@@ -1191,7 +1191,7 @@ Module Mdl_BasesDatos
         lIndice = 0
         Do While Not rs.EOF
             sPartidosImportandose(lIndice).idpartido = rs.Fields("idElvitra").Value
-            sPartidosImportandose(lIndice).estadoImportacion = 1 'Los que tienen EstadoIMPORTACION = 1
+            sPartidosImportandose(lIndice).estadoImportacion = ESTADO_IMPORTANDOSE 'Los que tienen EstadoIMPORTACION = 1
             lIndice = lIndice + 1 'Pasramos al siguiente partido
             rs.MoveNext()
         Loop

@@ -185,7 +185,7 @@ Module Mdl_Pelicula
                                 ' to 2, but the list entry keeps its old state and the case is
                                 ' logged and mailed.
                                 If sPartidosImportandose(IndiceListaPartidosImportandose).idpartido = strF24.idParElvitra Then
-                                    sPartidosImportandose(IndiceListaPartidosImportandose).estadoImportacion = 2
+                                    sPartidosImportandose(IndiceListaPartidosImportandose).estadoImportacion = ESTADO_NO_IMPORTANDOSE
                                 Else
                                     WriteLog("ERROR es id del partido no es el mismo en La Tabla que en lo leido en el F24, Partido: " & strF24.PartidoActivo & ", Archivo; " & sFicheroProcesar & ", id en la tabla: " & Trim(sPartidosImportandose(IndiceListaPartidosImportandose).idpartido) & "id en structura F24: " & Trim(strF24.idParElvitra), 1)
                                     Enviarcorreo("", "Error importando partido " & strF24.PartidoActivo, "ERROR es id del partido no es el mismo en La Tabla que en lo leido en el F24, Partido: " & strF24.PartidoActivo & ", Archivo; " & sFicheroProcesar & ", id en la tabla: " & Trim(sPartidosImportandose(IndiceListaPartidosImportandose).idpartido) & "id en structura F24: " & Trim(strF24.idParElvitra))
