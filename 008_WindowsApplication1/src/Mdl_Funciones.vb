@@ -251,7 +251,7 @@ Partial Module Mdl_Funciones
         Dim iCont As Integer
         Dim iMin, iPart As Short
         Dim Rs As DAO.Recordset
-        Dim sql, nidElvitra As String
+        Dim sql, sAtributo As String
         Dim codDem As Short
         'Para el curruptelea
         Dim lCorr As Integer
@@ -260,9 +260,9 @@ Partial Module Mdl_Funciones
         Dim codName As String
 
         'IdEvento
-        nidElvitra = Trim(XmlJug(iOrd).SelectSingleNode("@EventNumber").Value)
+        sAtributo = Trim(XmlJug(iOrd).SelectSingleNode("@EventNumber").Value)
         'Buscamos del jugador el nidElviTra
-        sql = "SELECT * FROM Gol WHERE EventNumber = " & Trim(CInt(nidElvitra))
+        sql = "SELECT * FROM Gol WHERE EventNumber = " & Trim(CInt(sAtributo))
         Rs = bdTmp.OpenRecordset(sql, DAO.RecordsetTypeEnum.dbOpenDynaset)
         If Rs.EOF = True Then
             'No existe el registro, lo creamos
@@ -272,21 +272,21 @@ Partial Module Mdl_Funciones
             Rs.Fields("Enviado").Value = 0
             Rs.Fields("Borrado").Value = 0
             Rs.Fields("Corregido").Value = 0
-            Rs.Fields("EventNumber").Value = CInt(nidElvitra)
+            Rs.Fields("EventNumber").Value = CInt(sAtributo)
             Rs.Fields("Period").Value = Trim(XmlJug(iOrd).SelectSingleNode("@Period").Value)
             'Top Seg para calcular el cirtirml
-            nidElvitra = Trim(XmlJug(iOrd).SelectSingleNode("@Time").Value)
-            lTiempoPartido = CShort(nidElvitra)
+            sAtributo = Trim(XmlJug(iOrd).SelectSingleNode("@Time").Value)
+            lTiempoPartido = CShort(sAtributo)
             Rs.Fields("Time").Value = lTiempoPartido
 
             ' GetTiempoPartidoDeEstado returns the Parte value and fills iMin by reference.
             Rs.Fields("Parte").Value = GetTiempoPartidoDeEstado(bdTmp, Rs.Fields("Period").Value, lTiempoPartido, iMin, iPart)
             Rs.Fields("Min").Value = iMin
 
-            nidElvitra = Trim(XmlJug(iOrd).SelectSingleNode("@PlayerRef").Value)
+            sAtributo = Trim(XmlJug(iOrd).SelectSingleNode("@PlayerRef").Value)
             ' The first character of the player reference is dropped before the rest is converted
             ' to an integer.
-            iCont = CInt(Mid(Trim(nidElvitra), 2))
+            iCont = CInt(Mid(Trim(sAtributo), 2))
             Rs.Fields("PlayerRef").Value = iCont
 
             'IdGs
@@ -300,15 +300,15 @@ Partial Module Mdl_Funciones
             Rs.Fields("CodLV").Value = iCodLV
             Rs.Fields("CodEq").Value = strEquipos(iCodLV - 1).nidGs
 
-            nidElvitra = Trim(XmlJug(iOrd).SelectSingleNode("@Type").Value)
-            Rs.Fields("Type").Value = nidElvitra
+            sAtributo = Trim(XmlJug(iOrd).SelectSingleNode("@Type").Value)
+            Rs.Fields("Type").Value = sAtributo
             '20240207
             'conversion gol
             ' 1 >> Normal 
             ' 2 >> Cabecera
             ' 3 >> Gol en propia
             ' 4 >> Penalty
-            Select Case UCase(Trim(nidElvitra))
+            Select Case UCase(Trim(sAtributo))
                 ' Only GOAL, PENALTY and OWN are mapped. Any other type is recorded as a normal
                 ' goal (1).
                 Case "GOAL"
@@ -468,7 +468,7 @@ Partial Module Mdl_Funciones
     End Sub
     Public Sub ActualizarCambio(ByVal bdTmp As DAO.Database, ByVal iOrd As Short, ByVal iCodLV As Integer)
         Dim iCont, lIdEvento As Integer
-        Dim sql, nidElvitra As String
+        Dim sql, sAtributo As String
         Dim iMin As Short
         Dim Rs As DAO.Recordset
         Dim lContOut As Object
@@ -477,10 +477,10 @@ Partial Module Mdl_Funciones
         Dim lContOut2, codDem As Short
 
         'IdEvento
-        nidElvitra = Trim(XmlJug(iOrd).SelectSingleNode("@EventNumber").Value)
+        sAtributo = Trim(XmlJug(iOrd).SelectSingleNode("@EventNumber").Value)
 
         'Buscamos del jugador el nidElviTra
-        sql = "SELECT * FROM Cambios WHERE EventNumber = " & Trim(CInt(nidElvitra))
+        sql = "SELECT * FROM Cambios WHERE EventNumber = " & Trim(CInt(sAtributo))
         ' Substitutions are keyed by EventNumber, as goals are. A repeated event only clears
         ' Borrado.
         Rs = bdTmp.OpenRecordset(sql, DAO.RecordsetTypeEnum.dbOpenDynaset)
@@ -491,19 +491,19 @@ Partial Module Mdl_Funciones
             Rs.Fields("Actualizado").Value = 0
             Rs.Fields("Borrado").Value = 0
             Rs.Fields("Corregido").Value = 0
-            Rs.Fields("EventNumber").Value = CInt(nidElvitra)
+            Rs.Fields("EventNumber").Value = CInt(sAtributo)
             Rs.Fields("Period").Value = Trim(XmlJug(iOrd).SelectSingleNode("@Period").Value)
 
             'Segundo Top Ordinal
-            nidElvitra = Trim(XmlJug(iOrd).SelectSingleNode("@Time").Value)
-            lTiempoPartido = CShort(nidElvitra)
+            sAtributo = Trim(XmlJug(iOrd).SelectSingleNode("@Time").Value)
+            lTiempoPartido = CShort(sAtributo)
             Rs.Fields("Time").Value = lTiempoPartido
 
             'El jugador que sale (SubOff)
-            nidElvitra = Trim(XmlJug(iOrd).SelectSingleNode("@SubOff").Value)
+            sAtributo = Trim(XmlJug(iOrd).SelectSingleNode("@SubOff").Value)
             ' SubOff and SubOn use the same reference format as PlayerRef, with the first
             ' character dropped.
-            iCont = CInt(Mid(Trim(nidElvitra), 2))
+            iCont = CInt(Mid(Trim(sAtributo), 2))
             Rs.Fields("SubOff").Value = iCont
             'El idGS de SubOff 
             codDem = 0
@@ -511,8 +511,8 @@ Partial Module Mdl_Funciones
             Rs.Fields("GsSubOff").Value = GetNIDGs(bdTmp, iCont, codDem, codName)
 
             'EL jugador que entra(SubOn)
-            nidElvitra = Trim(XmlJug(iOrd).SelectSingleNode("@SubOn").Value)
-            iCont = CInt(Mid(Trim(nidElvitra), 2))
+            sAtributo = Trim(XmlJug(iOrd).SelectSingleNode("@SubOn").Value)
+            iCont = CInt(Mid(Trim(sAtributo), 2))
             Rs.Fields("SubOn").Value = iCont
             'El idGS de SubOn 
             codDem = 0
