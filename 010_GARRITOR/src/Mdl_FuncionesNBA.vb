@@ -1280,20 +1280,16 @@ Module Mdl_FuncionesNBA
     ''' Obtiene el numero de filas diferentes en una columna
     ''' </summary>
     Public Function GetNumRegDiferentes(szTabla As String, szCol As String) As Short
-        Dim nValue As Short
         Dim Equipo As DataTable
         Dim Campos As IEnumerable(Of String)
 
-        nValue = 0
         Equipo = DsClasificacion.Tables(szTabla)
 
         ' A null value counts as one distinct value.
         Campos = (From item In Equipo
                          Select item.Field(Of String)(szCol)).Distinct
 
-        nValue = Campos.Count
-
-        GetNumRegDiferentes = nValue
+        GetNumRegDiferentes = Campos.Count
     End Function
 
     ''' <summary>

@@ -225,8 +225,7 @@ Module Mdl_Stats_NBA
         Dim origin As DateTime = New DateTime(1970, 1, 1, 0, 0, 0)
         Dim diff As TimeSpan = DateTime.UtcNow - origin
         ' Whole seconds since 1970 in UTC, dropping the millisecond part.
-        Dim secondsSinceEpoch As String = Trim(CLng(diff.TotalMilliseconds) \ 1000)
-        SecondsFrom1970 = secondsSinceEpoch
+        SecondsFrom1970 = Trim(CLng(diff.TotalMilliseconds) \ 1000)
     End Function
 
     ''' <summary>
