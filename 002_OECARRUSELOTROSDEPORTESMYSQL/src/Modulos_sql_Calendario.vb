@@ -69,9 +69,9 @@ Module Modulos_sql_Calendario
                 ' Both sports share the same row builder, so they share the same column layout.
                 ' Any other CodigoDeporte reads the rows but adds nothing to the grid.
                 Select Case CodigoDeporte
-                    Case 3, 103     'Baloncesto
+                    Case DEP_BC_MAS, DEP_BC_FEM     'Baloncesto
                         Call Formar_Linea_Partido_BC(dgvPar, Rs_Tmp, bEditarDto)
-                    Case 4, 104     'Balonmano
+                    Case DEP_BM_MAS, DEP_BM_FEM     'Balonmano
                         Call Formar_Linea_Partido_BC(dgvPar, Rs_Tmp, bEditarDto)
                 End Select
 

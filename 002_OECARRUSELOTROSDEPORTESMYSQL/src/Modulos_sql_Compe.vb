@@ -33,11 +33,11 @@ Module Modulos_sql_Compe
         sql = sql & " WHERE opcCarrusel <> 0"
 
         Select Case CodigoDeporte
-            Case 3, 103
+            Case DEP_BC_MAS, DEP_BC_FEM
                 ' Codes 3/103 and 4/104 are grouped the same way as in Sacar_Partidos_Calendario.
-                sql = sql & " AND idDeporte IN (" & Trim(3) & "," & Trim(103) & ")"
-            Case 4, 104
-                sql = sql & " AND idDeporte IN (" & Trim(4) & "," & Trim(104) & ")"
+                sql = sql & " AND idDeporte IN (" & Trim(DEP_BC_MAS) & "," & Trim(DEP_BC_FEM) & ")"
+            Case DEP_BM_MAS, DEP_BM_FEM
+                sql = sql & " AND idDeporte IN (" & Trim(DEP_BM_MAS) & "," & Trim(DEP_BM_FEM) & ")"
             Case Else
                 sql = sql & " AND idDeporte = " & Trim(CodigoDeporte)
         End Select

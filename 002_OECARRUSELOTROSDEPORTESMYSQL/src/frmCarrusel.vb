@@ -9,7 +9,7 @@ Public Class frmCarrusel
             Exit Sub
         End If
         varibles_Publices.bActivateMain = False
-        varibles_Publices.iModoTrabajo = 2
+        varibles_Publices.iModoTrabajo = MODO_TRABAJO_EN_SERVIDOR
         varibles_Publices.bMySQLAbierta = False
         varibles_Publices.Nivel_Usuario = -1
         '-------------------------------------------------------------------------------
@@ -61,7 +61,7 @@ Public Class frmCarrusel
             '-------------------------------------------------------------------------------
             varibles_Publices.Nid_Usuario = 0
             varibles_Publices.Unidad_Servidor = "c:"
-            varibles_Publices.CodigoDeporte = 3
+            varibles_Publices.CodigoDeporte = DEP_BC_MAS
             Abrir_BBDD_MySQL()
         End If
 
@@ -89,7 +89,7 @@ Public Class frmCarrusel
                 End Select
             End If
             '---------------------------------------------------------------------------------------- TODAVÍA NO ME DA OK
-            If varibles_Publices.iModoTrabajo <> 2 Then
+            If varibles_Publices.iModoTrabajo <> MODO_TRABAJO_EN_SERVIDOR Then
                 '----------------------------------------------------------------------------- MISMA VERSION QUE EL SERVIDOR
                 Cerrar_BBDD_MySQL()
             End If
@@ -97,10 +97,10 @@ Public Class frmCarrusel
             Abrir_BBDD_MySQL()
             '-------------------------------------------------------------------------------------------------------------------
             Select Case varibles_Publices.iModoTrabajo
-                Case 1
+                Case MODO_TRABAJO_EN_LOCAL
                     '------------------------------------------------------------------------------------------- CUANDO ES TERRITORIO
                     varibles_Publices.Unidad_Servidor = "C:"
-                Case 2
+                Case MODO_TRABAJO_EN_SERVIDOR
                     '----------------------------------------------------------------------------- CUANDO ES TRABAJO CON SERVIDOR
                     varibles_Publices.Unidad_Servidor = sacar_Unidad_Servidor()
                     If Trim(varibles_Publices.Unidad_Servidor) = "" Then
@@ -137,10 +137,10 @@ Public Class frmCarrusel
         End If
         '------------------------------------------------------------------------------------------------------------------
         Select Case varibles_Publices.CodigoDeporte
-            Case Is = 3, 103
+            Case Is = DEP_BC_MAS, DEP_BC_FEM
                 Me.Text = "BALONCESTO CARRUSEL. COMPETICIONES"
                 Cargar_Array_Estados(varibles_Publices.CodigoDeporte)
-            Case Is = 4, 104
+            Case Is = DEP_BM_MAS, DEP_BM_FEM
                 Me.Text = "BALONMANO CARRUSEL. COMPETICIONES"
                 Cargar_Array_Estados(Nothing)
         End Select
@@ -159,7 +159,7 @@ Public Class frmCarrusel
         PrintLine(10, "load 1")
         FileClose(10)
         '-------------------------------------------------------------------------------------------- ATAJO DE BASKET
-        varibles_Publices.CodigoDeporte = 3
+        varibles_Publices.CodigoDeporte = DEP_BC_MAS
         varibles_Publices.bCheckCom = False
         varibles_Publices.bCheckAuto = False
         varibles_Publices.iActualizar_Access = 2

@@ -21,7 +21,7 @@ Public Class frmCarrusel_CRR
         Next
 
         Select Case CodigoDeporte
-            Case 4, 104
+            Case DEP_BM_MAS, DEP_BM_FEM
                 Sacar_Partidos_Calendario_Cabeceras_BM(dgvPartidos)
             Case Else
                 Sacar_Partidos_Calendario_Cabeceras_BC(dgvPartidos)
