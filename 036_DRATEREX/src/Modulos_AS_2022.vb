@@ -408,7 +408,6 @@ Module Modulos_AS_2022
         Next jug
     End Sub
     Public Function GetTextoTarjetas() As String
-        Dim resu As String
         Dim dt As DataTable
         dt = DsBaseTarjetas.Tables("Tarjetas")
         Dim sortExpression, searchExpression As String
@@ -503,8 +502,7 @@ Module Modulos_AS_2022
         Next i
         ' Same trailing cut as for the red cards. With nobody listed, "Amarilla:" loses its colon.
         sTa = Mid(Trim(sTa), 1, Len(Trim(sTa)) - 1)
-        resu = sTarjetas & ". " & sTa
-        GetTextoTarjetas = resu
+        GetTextoTarjetas = sTarjetas & ". " & sTa
     End Function
     ''' <summary>
     ''' Sets the shared paths sFicheroOri, sFicheroFin and sFicheroDes, and copies the server
