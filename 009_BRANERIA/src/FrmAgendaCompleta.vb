@@ -661,7 +661,7 @@ Public Class FrmAgendaCompleta
         End If
 
         ' 10 marks the agenda XML as the origin for FrmTransmisor.
-        iProcedencia = 10
+        iProcedencia = PROCEDENCIA_TRANSMISOR
         Dim FrmTrans As New FrmTransmisor
         FrmTrans.ShowDialog()
 

@@ -363,7 +363,7 @@ Partial Public Class FrmAgendaPruebasStats
 
         ' iProcedencia is set before FrmTransmisor opens. ShowDialog blocks, so that form is
         ' closed before any file is generated.
-        iProcedencia = 10
+        iProcedencia = PROCEDENCIA_TRANSMISOR
         Dim FTmp = New FrmTransmisor
         FTmp.ShowDialog()
 

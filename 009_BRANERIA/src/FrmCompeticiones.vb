@@ -197,7 +197,7 @@ Public Class FrmCompeticiones
                     rowX = New DataGridViewRow
 
                     cellX = New DataGridViewTextBoxCell
-                    cellX.Value = GetNbConcepto(36, vCompeticionesII(0))
+                    cellX.Value = GetNbConcepto(TipoConceptos.Deportes_Modalidades_Olimpicas, vCompeticionesII(0))
                     rowX.Cells.Add(cellX)
 
                     cellX = New DataGridViewTextBoxCell

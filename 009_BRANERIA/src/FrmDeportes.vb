@@ -6,7 +6,7 @@ Public Class FrmDeportes
 
         ' Opened from menu 103, only level 99 users may edit. From anywhere else the group is
         ' always editable.
-        If iProcedencia_Menu = 103 Then '// Llamada desde Formulario Partidos
+        If iProcedencia_Menu = PROCEDENCIA_MENU_ESTADIOS Then '// Llamada desde Formulario Partidos
             If Nivel_Usuario <> 99 Then
                 GroupBox1.Enabled = False
             End If
@@ -99,7 +99,7 @@ Public Class FrmDeportes
             Next
 
             Select Case iProcedencia_Menu
-                Case 103 '// Llamada desde Formulario Partidos
+                Case PROCEDENCIA_MENU_ESTADIOS '// Llamada desde Formulario Partidos
                 Case Else
             End Select
         Else

@@ -333,7 +333,7 @@ Public Class FrmDeportesCal
                     c = New DataGridViewTextBoxCell
                     Select Case f
                         Case 0
-                            c.Value = GetNbConcepto(36, s(nd))
+                            c.Value = GetNbConcepto(TipoConceptos.Deportes_Modalidades_Olimpicas, s(nd))
                         Case 1
                             c.Value = s(nd)
                         Case Else
@@ -432,7 +432,7 @@ Public Class FrmDeportesCal
 
                 ' col 0
                 c = New DataGridViewTextBoxCell
-                c.Value = GetNbConcepto(36, s(nd))
+                c.Value = GetNbConcepto(TipoConceptos.Deportes_Modalidades_Olimpicas, s(nd))
                 r.Cells.Add(c)
 
                 ' col 1

@@ -206,7 +206,7 @@ Public Class FrmDeportesPruebasStats
             BtnModifFase.Visible = True
             Cargar_Fases_Stats(Nothing, cbFase, "C", cbDep.SelectedItem.indice, lstPru.SelectedItem.indice)
             txtPru.Text = lstPru.SelectedItem.nombre
-            TxtDesIng.Text = GetParamConceptoUsingColum(53, "idConcepto", lstPru.SelectedItem.indice, "nbConceptoING")
+            TxtDesIng.Text = GetParamConceptoUsingColum(TipoConceptos.Especialidades_ModalidadesStats, "idConcepto", lstPru.SelectedItem.indice, "nbConceptoING")
             Dim cmbidTipoParticipante, cmbidTipoEnfrentamiento As Int16
             Dim sqlTmp As String
             sqlTmp = lstPru.SelectedItem.indicealfa
@@ -357,7 +357,7 @@ Public Class FrmDeportesPruebasStats
             FrameSerie.Visible = True
             Cargar_Series_Stats(Nothing, CbSerie, "C", cbDep.SelectedItem.indice, lstPru.SelectedItem.indice, cbFase.SelectedItem.indice)
             TxtFase.Text = cbFase.SelectedItem.nombre
-            TxtFaseING.Text = GetParamConcepto(56, cbFase.SelectedItem.indice, "nbConceptoING")
+            TxtFaseING.Text = GetParamConcepto(TipoConceptos.FasesStats, cbFase.SelectedItem.indice, "nbConceptoING")
 
             ' Reads back the code written by BtnAnadirFase_Click and BtnModifFase_Click; anything
             ' other than "8" shows as a normal phase.
@@ -542,7 +542,7 @@ Public Class FrmDeportesPruebasStats
             TxtSerie.Text = CbSerie.SelectedItem.nombre
             Dim sqltmp As String
             sqltmp = CbSerie.SelectedItem.indicealfa
-            TxtSerieING.Text = GetParamConcepto(57, CbSerie.SelectedItem.indice, "nbConceptoING")
+            TxtSerieING.Text = GetParamConcepto(TipoConceptos.JornadasStats, CbSerie.SelectedItem.indice, "nbConceptoING")
 
             Dim ClfFase As String
             ClfFase = GetCampoResultado(sqltmp, "ClfFase")

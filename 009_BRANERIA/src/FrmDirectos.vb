@@ -570,8 +570,8 @@ Public Class FrmDirectos
             Select Case Globales.iProcedencia
                 ' For this source only the preselected fase is added, named by GetNbConcepto,
                 ' instead of loading the stats list.
-                Case Is = 998
-                    sTextoFase = Funciones.GetNbConcepto(56, Globales.strPruebaSel.idFase)
+                Case Is = PROCEDENCIA_BADMINTON
+                    sTextoFase = Funciones.GetNbConcepto(TipoConceptos.FasesStats, Globales.strPruebaSel.idFase)
                     cbFas.Items.Add(New ELista(sTextoFase, Globales.strPruebaSel.idFase))
                     cbFas.SelectedIndex = 0
                 Case Else

@@ -21,7 +21,7 @@ Public Class FrmMain
             bActivateMain = False
             Command()
             ' Comprobar modo Administrador
-            iModoTrabajo = 2
+            iModoTrabajo = MODO_TRABAJO_EN_SERVIDOR
             Nivel_Usuario = Get_Nivel_Usuario()
             ' A developer picks the mode and is then treated as admin. Everyone else starts at
             ' level 1.
@@ -318,14 +318,14 @@ Public Class FrmMain
 
     Private Sub btnDep_Click(sender As Object, e As EventArgs) Handles btnDep.Click
         ' FrmDeportesPruebasStats is given the same value before it is shown.
-        iProcedencia_Menu = 101
+        iProcedencia_Menu = PROCEDENCIA_MENU_DEFINICION
         Dim formDeportes As FrmDeportes = New FrmDeportes
         formDeportes.ShowDialog()
     End Sub
 
     Private Sub btnPru_Click(sender As Object, e As EventArgs) Handles btnPru.Click
         Dim formPruebas As FrmDeportesPruebasStats = New FrmDeportesPruebasStats
-        iProcedencia_Menu = 101
+        iProcedencia_Menu = PROCEDENCIA_MENU_DEFINICION
         formPruebas.ShowDialog()
     End Sub
 

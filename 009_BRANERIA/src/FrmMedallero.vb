@@ -71,7 +71,7 @@ Public Class FrmMedallero
     End Sub
 
     Private Sub btnXml_Click(sender As Object, e As EventArgs) Handles btnXml.Click
-        iProcedencia = 10
+        iProcedencia = PROCEDENCIA_TRANSMISOR
         Dim frmtrans As New FrmTransmisor
         frmtrans.ShowDialog()
 

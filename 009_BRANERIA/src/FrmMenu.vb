@@ -79,13 +79,13 @@ Public Class FrmMenu
     Private Sub btnTitulares_Click(sender As Object, e As EventArgs) Handles btnTitulares.Click
         Dim frm As New FrmTitulares
         ' FrmTitulares is shared with btnUltimaHora; 4 here and 5 there choose its mode.
-        iProcedencia = 4
+        iProcedencia = PROCEDENCIA_TITULAR
         frm.ShowDialog()
     End Sub
 
     Private Sub btnUltimaHora_Click(sender As Object, e As EventArgs) Handles btnUltimaHora.Click
         Dim frm As New FrmTitulares
-        iProcedencia = 5
+        iProcedencia = PROCEDENCIA_AHORA
         frm.ShowDialog()
     End Sub
 
@@ -118,12 +118,12 @@ Public Class FrmMenu
 
     Private Sub btnPru_Click_1(sender As Object, e As EventArgs) Handles btnPru.Click
         Dim frm As New FrmDeportesPruebasStats
-        iProcedencia_Menu = 102
+        iProcedencia_Menu = PROCEDENCIA_MENU_CAMPEONATO
         frm.ShowDialog()
     End Sub
 
     Private Sub BtnEstadios_Click(sender As Object, e As EventArgs)
-        iProcedencia_Menu = 103
+        iProcedencia_Menu = PROCEDENCIA_MENU_ESTADIOS
         Dim Frm As New FrmDeportes
         Frm.ShowDialog()
     End Sub
@@ -182,7 +182,7 @@ Public Class FrmMenu
     End Sub
 
     Private Sub BtnListaDeportistas_Click(sender As Object, e As EventArgs)
-        iProcedencia_Menu = 11
+        iProcedencia_Menu = FORMATO_PEGAR_DEPORTISTAS
         Dim frm As New frmExcel
         frm.ShowDialog()
         frm.Close()
@@ -192,12 +192,12 @@ Public Class FrmMenu
 
     Private Sub btnEsp_Click(sender As Object, e As EventArgs) Handles btnEsp.Click
         Dim frm As New FrmDirectos
-        iProcedencia = 998
+        iProcedencia = PROCEDENCIA_BADMINTON
         frm.ShowDialog()
     End Sub
 
     Private Sub BtnListaDeportistas_Click_1(sender As Object, e As EventArgs) Handles BtnListaDeportistas.Click
-        iProcedencia_Menu = 11
+        iProcedencia_Menu = FORMATO_PEGAR_DEPORTISTAS
         Dim frm As New frmExcel
         frm.ShowDialog()
         frm.Close()
@@ -211,7 +211,7 @@ Public Class FrmMenu
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         Cursor = Cursors.WaitCursor
-        iProcedencia = 10
+        iProcedencia = PROCEDENCIA_TRANSMISOR
         Dim frm_a As New FrmTransmisor
         frm_a.ShowDialog()
         ' The season is passed as 2020 whatever idTemporada holds.

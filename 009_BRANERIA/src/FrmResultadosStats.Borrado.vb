@@ -20,7 +20,7 @@ Partial Public Class FrmResultadosStats
                 pais_id_MED_LOC1 = Trim(DG1.Item(COL_FLEXRES_IDPAISLOC_ISO, i).Value)
                 ClfFinal_MED_LOC1 = Trim(DG1.Item(COL_FLEXRES_ID_MEDALLA_DET_LOC, i).Value)
 
-                Stats_Medallero_Añadir_Modificar(Trim(pais_id_MED_LOC1), cbDep.SelectedItem.indice, cbPru.SelectedItem.indice, cbMod.SelectedItem.indice, 0, Trim(DG1.Item(COL_FLEXRES_IDCLFLOC, i).Value), strPruebaSel.idTipoParticipante, "", 0, ClfFinal_MED_LOC1)
+                Stats_Medallero_Añadir_Modificar(Trim(pais_id_MED_LOC1), cbDep.SelectedItem.indice, cbPru.SelectedItem.indice, cbMod.SelectedItem.indice, 0, Trim(DG1.Item(COL_FLEXRES_IDCLFLOC, i).Value), strPruebaSel.idTipoParticipante, "", MEDALLA_BORRAR, ClfFinal_MED_LOC1)
             End If
 
             If Trim(DG1.Item(COL_FLEXRES_IDCLFVIS, i).Value) <> "0" And Trim(DG1.Item(COL_FLEXRES_IDCLFVIS, i).Value) <> "" Then
@@ -30,7 +30,7 @@ Partial Public Class FrmResultadosStats
                 pais_id_MED_VIS = Trim(DG1.Item(COL_FLEXRES_IDPAISVIS_ISO, i).Value)
                 ClfFinal_MED_VIS1 = Trim(DG1.Item(COL_FLEXRES_ID_MEDALLA_DET_VIS, i).Value)
 
-                Stats_Medallero_Añadir_Modificar(Trim(pais_id_MED_VIS), cbDep.SelectedItem.indice, cbPru.SelectedItem.indice, cbMod.SelectedItem.indice, 0, Trim(DG1.Item(COL_FLEXRES_IDCLFVIS, i).Value), strPruebaSel.idTipoParticipante, "", 0, ClfFinal_MED_VIS1)
+                Stats_Medallero_Añadir_Modificar(Trim(pais_id_MED_VIS), cbDep.SelectedItem.indice, cbPru.SelectedItem.indice, cbMod.SelectedItem.indice, 0, Trim(DG1.Item(COL_FLEXRES_IDCLFVIS, i).Value), strPruebaSel.idTipoParticipante, "", MEDALLA_BORRAR, ClfFinal_MED_VIS1)
             End If
 
         Next

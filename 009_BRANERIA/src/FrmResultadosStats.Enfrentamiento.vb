@@ -131,7 +131,7 @@ Partial Public Class FrmResultadosStats
                     ' Each side's medal entry is updated before the row is deleted, while its
                     ' stored ids are still available.
                     idEnTablaMedallasLoc = Trim(Stats_Medallero_Añadir_Modificar(Trim(cbPaisG.SelectedItem.indice), cbDep.SelectedItem.indice, cbPru.SelectedItem.indice, cbMod.SelectedItem.indice, 0,
-                idClasificadoLoc, strPruebaSel.idTipoParticipante, "", 0, idEnTablaMedallasLoc))
+                idClasificadoLoc, strPruebaSel.idTipoParticipante, "", MEDALLA_BORRAR, idEnTablaMedallasLoc))
 
                 End If
 
@@ -139,7 +139,7 @@ Partial Public Class FrmResultadosStats
 
                 If Trim(idClasificadoVis) <> "" And Trim(idClasificadoVis) <> "0" Then
                     idEnTablaMedallasVis = Trim(Stats_Medallero_Añadir_Modificar(Trim(cbPaisP.SelectedItem.indice), cbDep.SelectedItem.indice, cbPru.SelectedItem.indice, cbMod.SelectedItem.indice, 0,
-                        idClasificadoVis, strPruebaSel.idTipoParticipante, "", 0, idEnTablaMedallasVis))
+                        idClasificadoVis, strPruebaSel.idTipoParticipante, "", MEDALLA_BORRAR, idEnTablaMedallasVis))
                 End If
 
                 sqltmp = "DELETE FROM Noticias WHERE idSeccion = " & Trim(5000) & " AND idCompe = " & Trim(iCodCampeonato)
@@ -253,7 +253,7 @@ Partial Public Class FrmResultadosStats
 
     Private Sub btnXml_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnXml.Click
 
-        iProcedencia = 10
+        iProcedencia = PROCEDENCIA_TRANSMISOR
 
         Dim frmtrans As New FrmTransmisor
         frmtrans.ShowDialog()

@@ -153,13 +153,13 @@ Partial Public Class FrmResultadosStats
                 Dim idmedallas_loc As String = GetCampoResultado(strNoticiaModif, "idEnTablaMedallasLoc")
 
                 If (Trim(valorActualId) <> "" And Trim(valorActualId) <> "0") Then
-                    idmedallas_loc = Trim(Stats_Medallero_Añadir_Modificar(Trim(cbPaisG.SelectedItem.indice), cbDep.SelectedItem.indice, cbPru.SelectedItem.indice, cbMod.SelectedItem.indice, 0, CInt(valorActualId), strPruebaSel.idTipoParticipante, "", 0, idmedallas_loc))
+                    idmedallas_loc = Trim(Stats_Medallero_Añadir_Modificar(Trim(cbPaisG.SelectedItem.indice), cbDep.SelectedItem.indice, cbPru.SelectedItem.indice, cbMod.SelectedItem.indice, 0, CInt(valorActualId), strPruebaSel.idTipoParticipante, "", MEDALLA_BORRAR, idmedallas_loc))
                 End If
 
                 Dim idmedallas_vis As String = GetCampoResultado(strNoticiaModif, "idEnTablaMedallasVis")
 
                 If (Trim(valorActualIdVis) <> "" And Trim(valorActualIdVis) <> "0") Then
-                    idmedallas_vis = Trim(Stats_Medallero_Añadir_Modificar(Trim(cbPaisP.SelectedItem.indice), cbDep.SelectedItem.indice, cbPru.SelectedItem.indice, cbMod.SelectedItem.indice, 0, CInt(valorActualIdVis), strPruebaSel.idTipoParticipante, "", 0, idmedallas_vis))
+                    idmedallas_vis = Trim(Stats_Medallero_Añadir_Modificar(Trim(cbPaisP.SelectedItem.indice), cbDep.SelectedItem.indice, cbPru.SelectedItem.indice, cbMod.SelectedItem.indice, 0, CInt(valorActualIdVis), strPruebaSel.idTipoParticipante, "", MEDALLA_BORRAR, idmedallas_vis))
                 End If
 
                 ' Reset so a winner without a medal stores "0", and a new medal is added with "0"
@@ -169,13 +169,13 @@ Partial Public Class FrmResultadosStats
                 ' Only medal indexes 1, 2 and 3 create a medal-table entry, and the returned entry
                 ' ID is stored in the text.
                 If (cbMedallaG.SelectedItem.indice = 1 Or cbMedallaG.SelectedItem.indice = 2 Or cbMedallaG.SelectedItem.indice = 3) Then
-                    idmedallas_loc = Trim(Stats_Medallero_Añadir_Modificar(Trim(cbPaisG.SelectedItem.indice), cbDep.SelectedItem.indice, cbPru.SelectedItem.indice, cbMod.SelectedItem.indice, cbG.SelectedItem.indice, cbMedallaG.SelectedItem.indice, strPruebaSel.idTipoParticipante, cbG.SelectedItem.nombre, 1, idmedallas_loc))
+                    idmedallas_loc = Trim(Stats_Medallero_Añadir_Modificar(Trim(cbPaisG.SelectedItem.indice), cbDep.SelectedItem.indice, cbPru.SelectedItem.indice, cbMod.SelectedItem.indice, cbG.SelectedItem.indice, cbMedallaG.SelectedItem.indice, strPruebaSel.idTipoParticipante, cbG.SelectedItem.nombre, MEDALLA_ANADIR, idmedallas_loc))
                 End If
 
                 idmedallas_vis = "0"
 
                 If (cbMedallaP.SelectedItem.indice = 1 Or cbMedallaP.SelectedItem.indice = 2 Or cbMedallaP.SelectedItem.indice = 3) Then
-                    idmedallas_vis = Trim(Stats_Medallero_Añadir_Modificar(Trim(cbPaisP.SelectedItem.indice), cbDep.SelectedItem.indice, cbPru.SelectedItem.indice, cbMod.SelectedItem.indice, CbP.SelectedItem.indice, cbMedallaP.SelectedItem.indice, strPruebaSel.idTipoParticipante, CbP.SelectedItem.nombre, 1, idmedallas_vis))
+                    idmedallas_vis = Trim(Stats_Medallero_Añadir_Modificar(Trim(cbPaisP.SelectedItem.indice), cbDep.SelectedItem.indice, cbPru.SelectedItem.indice, cbMod.SelectedItem.indice, CbP.SelectedItem.indice, cbMedallaP.SelectedItem.indice, strPruebaSel.idTipoParticipante, CbP.SelectedItem.nombre, MEDALLA_ANADIR, idmedallas_vis))
                 End If
 
                 ' Records that do not have this key yet get the pair appended at the end of the

@@ -155,7 +155,7 @@ Partial Public Class FrmResultadosStats
                     ' record had no medal ("" or "0").
                     oldStrRes = Trim(Stats_Medallero_Añadir_Modificar(Trim(cbPais.SelectedItem.indice), cbDep.SelectedItem.indice,
                                                                                      cbPru.SelectedItem.indice, cbMod.SelectedItem.indice,
-                                                                                     0, oldIdClasifLoc, strPruebaSel.idTipoParticipante, "", 0,
+                                                                                     0, oldIdClasifLoc, strPruebaSel.idTipoParticipante, "", MEDALLA_BORRAR,
                                                                                      oldStrRes))
                 End If
 
@@ -168,7 +168,7 @@ Partial Public Class FrmResultadosStats
                     oldStrRes = Trim(Stats_Medallero_Añadir_Modificar(Trim(cbPais.SelectedItem.indice), cbDep.SelectedItem.indice,
                                                                               cbPru.SelectedItem.indice, cbMod.SelectedItem.indice,
                                                                               cbD.SelectedItem.indice, cbMedalla.SelectedItem.indice,
-                                                                              strPruebaSel.idTipoParticipante, cbD.SelectedItem.nombre, 1, oldStrRes))
+                                                                              strPruebaSel.idTipoParticipante, cbD.SelectedItem.nombre, MEDALLA_ANADIR, oldStrRes))
                 End If
 
                 ' Records without the key get the pair appended at the end of the text.
@@ -275,7 +275,7 @@ Partial Public Class FrmResultadosStats
                 If Trim(oldIdClasifLoc) <> "" And Trim(oldIdClasifLoc) <> "0" Then
                     newIdFK = Trim(Stats_Medallero_Añadir_Modificar(Trim(cbPais.SelectedItem.indice), cbDep.SelectedItem.indice,
                                                                                      cbPru.SelectedItem.indice, cbMod.SelectedItem.indice,
-                                                                                     0, oldIdClasifLoc, strPruebaSel.idTipoParticipante, "", 0,
+                                                                                     0, oldIdClasifLoc, strPruebaSel.idTipoParticipante, "", MEDALLA_BORRAR,
                                                                                      newIdFK))
                 End If
 

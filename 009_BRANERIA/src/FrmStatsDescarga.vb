@@ -70,7 +70,7 @@ Public Class FrmStatsDescarga
             End If
             idDiscipline = CInt(GetCampoResultado(cbDep.SelectedItem.indicealfa, "idDiscipline"))
             siglas = GetCampoResultado(cbDep.SelectedItem.indicealfa, "siglasDiscipline")
-            nbDeporte = GetNbConcepto(36, cbDep.SelectedItem.indice)
+            nbDeporte = GetNbConcepto(TipoConceptos.Deportes_Modalidades_Olimpicas, cbDep.SelectedItem.indice)
         End If
 
         Me.Cursor = Cursors.WaitCursor

@@ -23,10 +23,10 @@ salir:
 
         Dim r As Integer
         Select Case iProcedencia
-            Case 4 ''ppal
+            Case PROCEDENCIA_TITULAR ''ppal
                 Me.GroupBox2.Visible = True
                 Me.GroupBox7.Visible = True
-            Case 5
+            Case PROCEDENCIA_AHORA
                 Text = "ÚLTIMA HORA"
                 Me.GroupBox1.Text = "Última hora (max. 100 incluido blancos)"
                 Me.GroupBox4.Text = "Última hora"
@@ -106,9 +106,9 @@ salir:
         ' Section 7001 holds lines from iProcedencia 4 and 7002 holds those from 5 (última hora).
         ' Sacar_Titulares, delete and edit filter on the same pairing.
         Select Case iProcedencia
-            Case 4
+            Case PROCEDENCIA_TITULAR
                 idProgramacion = 7001
-            Case 5
+            Case PROCEDENCIA_AHORA
                 idProgramacion = 7002
 
         End Select
@@ -237,7 +237,7 @@ salir:
             MsgBox("DEBE INDICAR TIPO DE COMENTARIO, TEXTO O TWEET", MsgBoxStyle.Exclamation)
             Exit Function
         End If
-        If iProcedencia = 4 Then
+        If iProcedencia = PROCEDENCIA_TITULAR Then
             If cbCat.SelectedIndex = -1 Then
                 MsgBox("DEBE INDICAR LA CATEGORÍA DEL TITULAR", MsgBoxStyle.Exclamation)
                 Exit Function
@@ -248,7 +248,7 @@ salir:
             Exit Function
         End If
 
-        If iProcedencia = 4 Then
+        If iProcedencia = PROCEDENCIA_TITULAR Then
             ' Only for iProcedencia 4. Text containing ESPAÑA or ESPAÑOL, which also catches
             ' ESPAÑOLES, offers to tick chkESP. Answering No still lets the save go on.
             If InStr(UCase(txtTitular.Text), "ESPAÑA") > 0 Or InStr(UCase(txtTitular.Text), "ESPAÑOL") > 0 Then
@@ -294,11 +294,11 @@ salir:
 
         sqltmp = ""
         Select Case iProcedencia
-            Case 4
+            Case PROCEDENCIA_TITULAR
                 sqltmp = "SELECT * FROM Noticias WHERE idSeccion = " & Trim(7001)
                 sqltmp = sqltmp & " AND idCompe = " & Trim(iCodCampeonato)
 
-            Case 5
+            Case PROCEDENCIA_AHORA
                 sqltmp = "SELECT * FROM Noticias WHERE idSeccion = " & Trim(7002)
                 sqltmp = sqltmp & " AND idCompe = " & Trim(iCodCampeonato)
         End Select
@@ -423,10 +423,10 @@ salir:
         sql = "UPDATE Noticias SET idRevision= 100" ''nuevo 0, Leido 1, Borrado 100
 
         Select Case iProcedencia
-            Case 4
+            Case PROCEDENCIA_TITULAR
                 sql = sql & " WHERE idSeccion = " & Trim(7001)
 
-            Case 5
+            Case PROCEDENCIA_AHORA
                 sql = sql & " WHERE idSeccion = " & Trim(7002)
 
         End Select
@@ -485,10 +485,10 @@ salir:
         '''MIRAR SI EXISTE
         sql = ""
         Select Case iProcedencia
-            Case 4
+            Case PROCEDENCIA_TITULAR
                 sql = "SELECT * FROM Noticias WHERE idSeccion = " & Trim(7001)
 
-            Case 5
+            Case PROCEDENCIA_AHORA
                 sql = "SELECT * FROM Noticias WHERE idSeccion = " & Trim(7002)
 
         End Select
@@ -571,7 +571,7 @@ salir:
         ' Same save and restore of iProcedencia, but here it is put back as soon as the dialog
         ' closes, so the export below runs with the form's own value.
         y = iProcedencia
-        iProcedencia = 10
+        iProcedencia = PROCEDENCIA_TRANSMISOR
         Dim _formPopup As FrmTransmisor
         _formPopup = New FrmTransmisor
         _formPopup.ShowDialog()
@@ -626,7 +626,7 @@ salir:
         ' iProcedencia is saved and set to 10 around the export loop. It must be restored before
         ' leaving, since Load and the add, edit and delete handlers branch on it.
         y = iProcedencia
-        iProcedencia = 10
+        iProcedencia = PROCEDENCIA_TRANSMISOR
         _formPopup = New FrmTransmisor
 
 

@@ -8,7 +8,7 @@ Public Class FrmTransmisor
         Dim i As Integer
         Me.CenterToParent()
         Select Case iProcedencia
-            Case 9
+            Case PROCEDENCIA_PAISES
                 Me.Text = "IDENTIFICAR PAIS"
                 lbMaquina.Visible = False
                 Label1.Text = "Elige elranex que coresponde a - " & PaisDeportista & " -"
@@ -55,7 +55,7 @@ Public Class FrmTransmisor
 
     Private Sub btnAceptar_Click(sender As System.Object, e As System.EventArgs) Handles btnAceptar.Click
         Select Case iProcedencia
-            Case 9
+            Case PROCEDENCIA_PAISES
                 If cbTra.SelectedIndex = -1 Then
                     MsgBox("DEBE SELECCIONAR UN PAIS", MsgBoxStyle.Exclamation, "")
                     Exit Sub

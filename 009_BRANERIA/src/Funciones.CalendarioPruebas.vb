@@ -192,14 +192,14 @@ Partial Module Funciones
 
 
                 ' Nombre de la Prueba
-                dr_Calendario(0)("Prueba") = GetParamConcepto(53, dtTabla.Rows(i)("idPrueba"), "nbConcepto")
+                dr_Calendario(0)("Prueba") = GetParamConcepto(TipoConceptos.Especialidades_ModalidadesStats, dtTabla.Rows(i)("idPrueba"), "nbConcepto")
 
                 dr_Calendario(0)("idModalidad") = dtTabla.Rows(i)("session_id_GSM")
                 dr_Calendario(0)("Fecha") = dtTabla.Rows(i)("Fecha")
                 dr_Calendario(0)("Hora") = dtTabla.Rows(i)("Hora")
                 dr_Calendario(0)("CodCompe") = iCodCampeonato
                 dr_Calendario(0)("CodFase") = dtTabla.Rows(i)("Jornada")  ' Fase
-                dr_Calendario(0)("Fase") = GetParamConcepto(56, dtTabla.Rows(i)("Jornada"), "abrConcepto")
+                dr_Calendario(0)("Fase") = GetParamConcepto(TipoConceptos.FasesStats, dtTabla.Rows(i)("Jornada"), "abrConcepto")
                 dr_Calendario(0)("idEstado") = dtTabla.Rows(i)("idEstado")
 
                 sNbPrueba = Trim(dtTabla.Rows(i)("nbPrueba"))
@@ -240,7 +240,7 @@ Partial Module Funciones
                 dr_Calendario(0)("idEstadio") = CInt(dtTabla.Rows(i)("abrPrueba"))
                 dr_Calendario(0)("Estadio") = GetNbEstadioFromMySql(dr_Calendario(0)("idEstadio"))
                 dr_Calendario(0)("idSerie") = dtTabla.Rows(i)("Orden")
-                dr_Calendario(0)("Serie") = GetParamConcepto(57, dtTabla.Rows(i)("Orden"), "abrConcepto")
+                dr_Calendario(0)("Serie") = GetParamConcepto(TipoConceptos.JornadasStats, dtTabla.Rows(i)("Orden"), "abrConcepto")
                 dr_Calendario(0)("idTipoParticipante") = CInt(dtTabla.Rows(i)("DesUTC"))
                 dr_Calendario(0)("idEventoStats") = CInt(dtTabla.Rows(i)("idPruebaUnico"))
 
@@ -278,7 +278,7 @@ Partial Module Funciones
 
                 ' Nombre de la Prueba
 
-                Dr_Calendario_New("Prueba") = GetParamConcepto(53, dtTabla.Rows(i)("idPrueba"), "nbConcepto")
+                Dr_Calendario_New("Prueba") = GetParamConcepto(TipoConceptos.Especialidades_ModalidadesStats, dtTabla.Rows(i)("idPrueba"), "nbConcepto")
 
                 dr_Calendario_New("idModalidad") = dtTabla.Rows(i)("session_id_GSM")
                 dr_Calendario_New("Fecha") = dtTabla.Rows(i)("Fecha")
@@ -290,7 +290,7 @@ Partial Module Funciones
                 dr_Calendario_New("CodFase") = dtTabla.Rows(i)("Jornada")
                 dr_Calendario_New("Fase") = GetNbFaseIdiomaStats(0, dtTabla.Rows(i)("Jornada"), 0)
 
-                dr_Calendario_New("Fase") = GetParamConcepto(56, dtTabla.Rows(i)("Jornada"), "abrConcepto")
+                dr_Calendario_New("Fase") = GetParamConcepto(TipoConceptos.FasesStats, dtTabla.Rows(i)("Jornada"), "abrConcepto")
 
                 dr_Calendario_New("idEstado") = dtTabla.Rows(i)("idEstado")
 
@@ -326,7 +326,7 @@ Partial Module Funciones
                 Dr_Calendario_New("idEstadio") = CInt(dtTabla.Rows(i)("abrPrueba"))
                 Dr_Calendario_New("Estadio") = GetNbEstadioFromMySql(CInt(dtTabla.Rows(i)("abrPrueba")))
                 dr_Calendario_New("idSerie") = dtTabla.Rows(i)("Orden")
-                dr_Calendario_New("Serie") = GetParamConcepto(57, dtTabla.Rows(i)("Orden"), "abrConcepto")
+                dr_Calendario_New("Serie") = GetParamConcepto(TipoConceptos.JornadasStats, dtTabla.Rows(i)("Orden"), "abrConcepto")
                 dr_Calendario_New("idTipoParticipante") = CInt(dtTabla.Rows(i)("DesUTC"))
                 dr_Calendario_New("idEventoStats") = CInt(dtTabla.Rows(i)("idPruebaUnico"))
 

@@ -889,7 +889,7 @@ Module Funciones_Resultados
                                                                  strStatsResult.idClasificadoLoc, _
                                                                  strStatsPrueba.idTipoParticipante, _
                                                                  Trim(strStatsResult.nbPlayerStats), _
-                                                                 1, _
+                                                                 MEDALLA_ANADIR, _
                                                                  sResult)
 
                 'ESTA FUNCION DEVUELVE UN ID COMO RESULTADO, lo añadimos al tag de la noticia
@@ -907,7 +907,7 @@ Module Funciones_Resultados
                                                                strStatsResult2.idClasificadoVis, _
                                                                strStatsPrueba.idTipoParticipante, _
                                                                Trim(strStatsResult2.nbPlayerStats), _
-                                                               1, _
+                                                               MEDALLA_ANADIR, _
                                                                sResult)
                 ' This is the last pair, and it is written without a trailing "##"; anything
                 ' appended later needs its own separator.

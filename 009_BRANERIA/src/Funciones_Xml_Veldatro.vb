@@ -22,7 +22,7 @@ Module Funciones_Xml_Veldatro
                     ' Each list entry must parse as an integer that fits a Short at the CShort
                     ' calls. A bad entry throws, and the catch below stops the remaining sports.
                     TipoDeporteOlimpico = Funciones.GetTipoDeporteOlimpico(CInt(Deportes_Olimpicos(x)))
-                    nbDepo = Funciones.GetNbConcepto(36, CInt(Deportes_Olimpicos(x)))
+                    nbDepo = Funciones.GetNbConcepto(TipoConceptos.Deportes_Modalidades_Olimpicas, CInt(Deportes_Olimpicos(x)))
                     ' Only types 1 and 3 produce a file. Any other type is skipped without notice.
                     Select Case TipoDeporteOlimpico
                         Case Is = 1 'Deporte con pruebas

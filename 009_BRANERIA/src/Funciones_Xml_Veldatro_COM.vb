@@ -50,7 +50,7 @@ Module Funciones_Xml_Veldatro_COM
                 iDep = iDeporte
                 sDeporte = GetNbDeporteIdioma(idIdioma, iDeporte)
                 ' The parameter must be numeric: an empty or non-numeric value makes CShort throw.
-                If CShort(Trim(GetParamConcepto(36, iDeporte, "idTipoParticipante"))) = 4 Then
+                If CShort(Trim(GetParamConcepto(TipoConceptos.Deportes_Modalidades_Olimpicas, iDeporte, "idTipoParticipante"))) = 4 Then
                     sFichero = VeldaTro_Abrir_Fichero(idIdioma, iDeporte)
                     For i = 0 To UBound(aCompeticiones)
                         ' Each item needs at least three fields. Field 2 is the competition id and

@@ -925,7 +925,7 @@ Module Mdl_Stats2
         End If
     End Function
     Public Function StatsGetNbPrueba() As String
-        StatsGetNbPrueba = GetNbConcepto(53, CInt(strStatsDG.idPrueba))
+        StatsGetNbPrueba = GetNbConcepto(TipoConceptos.Especialidades_ModalidadesStats, CInt(strStatsDG.idPrueba))
     End Function
     Public Sub StatsSalvarResultadosPrueba(ByVal XmlNodo As Xml.XmlNode)
         Dim iHayResultados As Integer
@@ -1894,13 +1894,13 @@ Module Mdl_Stats2
                 ' 20/11/2018 Pyeongchan meto los datos del visor cuando son KO
                 idRevision = ""
                 If strStatsResult.idClasificadoLoc = "1" Or strStatsResult.idClasificadoLoc = "2" Or strStatsResult.idClasificadoLoc = "3" Then
-                    NidMedalla = Stats_Medallero_Añadir_Modificar(Trim(strStatsResult.idPaisISO), strStatsDG.idDeporteOlimpico, strStatsDG.idPrueba, strStatsDG.idGender, strStatsResult.idPlayerGarbeto, strStatsResult.idClasificadoLoc, strStatsPrueba.idTipoParticipante, Trim(strStatsResult.nbPlayerStats), 1, idRevision)
+                    NidMedalla = Stats_Medallero_Añadir_Modificar(Trim(strStatsResult.idPaisISO), strStatsDG.idDeporteOlimpico, strStatsDG.idPrueba, strStatsDG.idGender, strStatsResult.idPlayerGarbeto, strStatsResult.idClasificadoLoc, strStatsPrueba.idTipoParticipante, Trim(strStatsResult.nbPlayerStats), MEDALLA_ANADIR, idRevision)
                     usuario2 = usuario2 & """idEnTablaMedallasLoc""=" & """" + Trim(NidMedalla) + """" & "##"
                 Else
                     usuario2 = usuario2 & """idEnTablaMedallasLoc""=" & """" + Trim(NidMedalla) + """" & "##"
                 End If
                 If strStatsResult.idClasificadoVis = "1" Or strStatsResult.idClasificadoVis = "2" Or strStatsResult.idClasificadoVis = "3" Then
-                    NidMedalla = Stats_Medallero_Añadir_Modificar(strStatsResult2.idPaisISO, strStatsDG.idDeporteOlimpico, strStatsDG.idPrueba, strStatsDG.idGender, strStatsResult2.idPlayerGarbeto, strStatsResult.idClasificadoVis, strStatsPrueba.idTipoParticipante, Trim(strStatsResult2.nbPlayerStats), 1, idRevision)
+                    NidMedalla = Stats_Medallero_Añadir_Modificar(strStatsResult2.idPaisISO, strStatsDG.idDeporteOlimpico, strStatsDG.idPrueba, strStatsDG.idGender, strStatsResult2.idPlayerGarbeto, strStatsResult.idClasificadoVis, strStatsPrueba.idTipoParticipante, Trim(strStatsResult2.nbPlayerStats), MEDALLA_ANADIR, idRevision)
                     usuario2 = usuario2 & """idEnTablaMedallasVis""=" & """" + Trim(NidMedalla) + """"
                 Else
                     usuario2 = usuario2 & """idEnTablaMedallasVis""=" & """" + Trim(NidMedalla) + """"

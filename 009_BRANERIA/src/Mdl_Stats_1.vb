@@ -321,7 +321,7 @@ Module Mdl_Stats_1
             Case Else
                 strStatsDG.idGender = "1"
         End Select
-        strStatsDG.idDeporteOlimpico = GetParamConceptoUsingColum(36, "idConceptoElvitra", idDis, "idConcepto")
+        strStatsDG.idDeporteOlimpico = GetParamConceptoUsingColum(TipoConceptos.Deportes_Modalidades_Olimpicas, "idConceptoElvitra", idDis, "idConcepto")
         strStatsDG.idDeporteGarbeto = GetDeporteGarbeto(CInt(strStatsDG.idDeporteOlimpico), CInt(strStatsDG.idGender))
         Dim sNbPrueba As String
         sNbPrueba = Replace(nbDisciplina, " ", "_")
@@ -656,7 +656,7 @@ Module Mdl_Stats_1
             idDeporte = CInt(Trim(myReview(0)))
             Dim idCat As Integer
             idCat = CInt(Trim(myReview(1)))
-            nbDeporte = GetNbConcepto(36, idDeporte)
+            nbDeporte = GetNbConcepto(TipoConceptos.Deportes_Modalidades_Olimpicas, idDeporte)
             Call Drasara_Actualizar_Calendario_Deporte(idDeporte, idCompe, nbDeporte)
         Next
     End Sub
@@ -937,7 +937,7 @@ Module Mdl_Stats_1
             url_stats = url_result_Fase
             strCumullative = "0"
         Else
-            strCumullative = GetParamConceptoUsingColum(57, "idConcepto", strPruebaSel.idSerie, "idTipoParticipante")
+            strCumullative = GetParamConceptoUsingColum(TipoConceptos.JornadasStats, "idConcepto", strPruebaSel.idSerie, "idTipoParticipante")
             If strCumullative > "0" Then
                 url_stats = url_result_Fase
             Else
@@ -1579,7 +1579,7 @@ Module Mdl_Stats_1
             url_stats = url_result_Fase
             strCumullative = "0"
         Else
-            strCumullative = GetParamConceptoUsingColum(57, "idConcepto", strPruebaSel.idSerie, "idTipoParticipante")
+            strCumullative = GetParamConceptoUsingColum(TipoConceptos.JornadasStats, "idConcepto", strPruebaSel.idSerie, "idTipoParticipante")
             If strCumullative > "0" Then
                 url_stats = url_result_Fase
             Else

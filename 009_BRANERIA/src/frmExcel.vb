@@ -56,7 +56,7 @@ Public Class frmExcel
 
         ' In menu 11, -1 means the column is absent. The three target columns are moved to 37, 38
         ' and 31, which must stay below the 51 grid columns.
-        If iProcedencia_Menu = 11 Then
+        If iProcedencia_Menu = FORMATO_PEGAR_DEPORTISTAS Then
             Frame2.Visible = True
             Call Cargar_Deportes_Olimpiada(Nothing, Me.cbDep, "C", iCodCampeonato, "(1,2,3,5)")
             Call Cargar_Conceptos(Nothing, Me.cbMod, 39, "C")
@@ -121,7 +121,7 @@ Public Class frmExcel
     ''' the hidden country and classification columns that saving reads.
     ''' </summary>
     Private Sub btnComprobar_Click(sender As Object, e As EventArgs) Handles btnComprobar.Click
-        If iProcedencia_Menu = 11 Then
+        If iProcedencia_Menu = FORMATO_PEGAR_DEPORTISTAS Then
             If cbDep.SelectedIndex < 0 Then
                 MsgBox("Hay que elegir un deporte.", MsgBoxStyle.Critical)
                 Exit Sub
@@ -212,7 +212,7 @@ Public Class frmExcel
         Dim iRow, iCol As Int16
 
         'DESPLAZAMOS TODOS LOS CAMPOS A LA DERECHA
-        If Trim(txtColPto.Text) = "-1" And iProcedencia_Menu <> 11 Then
+        If Trim(txtColPto.Text) = "-1" And iProcedencia_Menu <> FORMATO_PEGAR_DEPORTISTAS Then
             iRow = 0
             For iRow = 0 To dgv.RowCount - 1
                 ' Copying runs from right to left so that each cell is copied before it is
@@ -314,7 +314,7 @@ Public Class frmExcel
                                 ' the pasted text in PaisDeportista. After the dialog closes,
                                 ' siglasPaisDeportista and idIsoPaisDeportista are copied into
                                 ' this row without any check that they were set for it.
-                                iProcedencia = 9
+                                iProcedencia = PROCEDENCIA_PAISES
                                 PaisDeportista = Trim(dgv.Item(CShort(txtColPais.Text), iRow).Value)
 
                                 Dim ifrmTMP As New FrmTransmisor
@@ -359,7 +359,7 @@ Public Class frmExcel
                                 dgv.Item(COL_FLEXRES_PAILOC_GARBETO, iRow).Value = rsTmp.Rows(0)("Pais")
                                 dgv.Item(COL_FLEXRES_IDPAISLOC_ISO, iRow).Value = Trim(rsTmp.Rows(0)("idPaisISO"))
                             Else
-                                iProcedencia = 9
+                                iProcedencia = PROCEDENCIA_PAISES
                                 PaisDeportista = Trim(dgv.Item(CShort(txtColPais.Text), iRow).Value)
 
                                 Dim ifrmTMP As New FrmTransmisor
@@ -397,7 +397,7 @@ Public Class frmExcel
                             dgv.Item(COL_FLEXRES_PAILOC_GARBETO, iRow).Value = rsTmp.Rows(0)("Pais")
                             dgv.Item(COL_FLEXRES_IDPAISLOC_ISO, iRow).Value = Trim(rsTmp.Rows(0)("idPaisISO"))
                         Else
-                            iProcedencia = 9
+                            iProcedencia = PROCEDENCIA_PAISES
                             PaisDeportista = Trim(dgv.Item(CShort(txtColNom.Text), iRow).Value)
 
                             Dim ifrmTMP As New FrmTransmisor
@@ -482,7 +482,7 @@ Public Class frmExcel
         ' Each row is saved on its own, so an exception partway through leaves the earlier rows
         ' saved.
         For Iterador = 0 To dgv.RowCount - 1
-            If iProcedencia_Menu <> 11 Then
+            If iProcedencia_Menu <> FORMATO_PEGAR_DEPORTISTAS Then
                 ' strStatsResult is reset before each row so that values from the previous row do
                 ' not carry over.
                 ResetstrResult()
