@@ -31,7 +31,7 @@ Public Class ADOconnection
                 ' minutes of failures.
                 HoraEnvioUltimoCorreoError = String.Format("{0:0000}", My.Computer.Clock.LocalTime.Year) + "-" + String.Format("{0:00}", My.Computer.Clock.LocalTime.Month) + "-" + String.Format("{0:00}", My.Computer.Clock.LocalTime.Day)
                 HoraEnvioUltimoCorreoError = HoraEnvioUltimoCorreoError & "T" + String.Format("{0:00}", My.Computer.Clock.LocalTime.Hour) + ":" + String.Format("{0:00}", My.Computer.Clock.LocalTime.Minute) + ":" + String.Format("{0:00}", My.Computer.Clock.LocalTime.Second)
-                Enviarcorreo("", "Importer Tenis/Basket/F1/F3/F4/F13, ERROR: No se puede abrir una base.", "Unidad de disco: " & sUnidadDisco & ", Directorio: " & sDirectorioBD & ", Nombre: " & sNombreBD & ".  Err: " & ex.ToString, 2)
+                Enviarcorreo("", "Importer Tenis/Basket/F1/F3/F4/F13, ERROR: No se puede abrir una base.", "Unidad de disco: " & sUnidadDisco & ", Directorio: " & sDirectorioBD & ", Nombre: " & sNombreBD & ".  Err: " & ex.ToString, TIPO_MAIL_2)
                 WriteLog("ERROR: No se puede abrir una base." + "Unidad de disco: " & sUnidadDisco & ", Directorio: " & sDirectorioBD & ", Nombre: " & sNombreBD & ".  Err: " & ex.ToString)
             End If
 

@@ -15,7 +15,7 @@ Public Class FrmImportar
             ThreadEnvios.Stopt()
             WriteLog("Operador finaliza proceso de Importación de Tenis/Basket")
             Enviarcorreo("", "ATENCION!!! Importer de Tenis/Resultados de Futbol/NBA...", " El programa que esta corriendo en la Máquina " & Maquina & " ha recibido una orden de fin de programa. " & _
-                         "Si no es una parada hecha por un operador, controla si la máquina se esta apagando o hay algún problema." & vbCrLf & "Contesta al correo si te haces cargo del la tarea de control y especifica cual fue la razón/problema.", 1)
+                         "Si no es una parada hecha por un operador, controla si la máquina se esta apagando o hay algún problema." & vbCrLf & "Contesta al correo si te haces cargo del la tarea de control y especifica cual fue la razón/problema.", TIPO_MAIL_1)
             bdImp.Close()
             bdB = Nothing
         Catch ex As Exception
@@ -219,7 +219,7 @@ Public Class FrmImportar
         Catch ex As Exception
             WriteLog("Error Generando CR3, err:" & ex.ToString)
             Enviarcorreo("", "Tenis Importer: Error Generando carrusel (CR3) (2)", " Comprueba todo. Si se repite continuamente, ademas de avisar, envialo manualmente.  " & _
-                         "Error Generando carrusel (CR3): " & ex.ToString, 1)
+                         "Error Generando carrusel (CR3): " & ex.ToString, TIPO_MAIL_1)
         End Try
     End Sub
 

@@ -105,7 +105,7 @@ Public Class FrmMenuPrincipal
             ' interactive branch below.
             Comando = Command()
             DiscoLocal = "c:"
-            iModoTrabajo = 2
+            iModoTrabajo = MODO_TRABAJO_EN_SERVIDOR
             If Trim(Comando) <> "" Then
                 Dim Parametro_Comando() As String, Parametro() As String, T As Integer
                 ' Parameters are separated by "&" and the loop starts at index 1, so the text
@@ -151,16 +151,16 @@ Public Class FrmMenuPrincipal
                     FrmMaquina.ShowDialog()
                     FrmMaquina = Nothing
                     If Trim(Comando) <> "" Then
-                        If iModoTrabajo <> 2 Then
+                        If iModoTrabajo <> MODO_TRABAJO_EN_SERVIDOR Then
                         End If
                     End If
                     ' The database has to be open first, because mode 2 reads the server drive
                     ' from it.
                     Call AbrirBaseMySql()
                     Select Case iModoTrabajo
-                        Case 1
+                        Case MODO_TRABAJO_EN_LOCAL
                             Unidad_Servidor = "C:"
-                        Case 2
+                        Case MODO_TRABAJO_EN_SERVIDOR
                             ' In mode 2 an empty server drive ends the program with End, which
                             ' skips FormClosing and the closing of children.
                             Unidad_Servidor = Sacar_Unidad_Servidor(bdMySqlM)
@@ -192,7 +192,7 @@ Public Class FrmMenuPrincipal
             FicheroConfiguracion = DiscoLocal & "\Drasara\Config\" & "GSP_CNF_00112.Xml"
             Call CrearDirectorios()
             ' Any mode other than 2 is reported as local mode in the title.
-            If iModoTrabajo <> 2 Then
+            If iModoTrabajo <> MODO_TRABAJO_EN_SERVIDOR Then
                 Me.Text = Me.Text & ". Trabajando en MODO LOCAL"
             End If
         Else

@@ -690,7 +690,7 @@ Module FuncionesComunes
     ''' </summary>
     Function GetDesplazamientoHoraMadridMySql(ByVal bdMySqlTmp As Connection, ByVal szFecha As String) As String
 
-        GetDesplazamientoHoraMadridMySql = GetDesplazamientoUTCDeZHMySql(bdMySqlTmp, 146, szFecha)
+        GetDesplazamientoHoraMadridMySql = GetDesplazamientoUTCDeZHMySql(bdMySqlTmp, ZONA_HORARIA_EUROPA_MADRID, szFecha)
 
     End Function
 
@@ -1160,7 +1160,7 @@ Salir:
 
         Catch ex As Exception
             WriteLog("Error: Generar_Fichero_Para_Envio_Automatic, err:" & ex.ToString)
-            Enviarcorreo("", "Tenis Importer: Error Generando fichero  " & sSiglas, "Generar_Fichero_Para_Envio_Automatico," & ex.ToString, 1)
+            Enviarcorreo("", "Tenis Importer: Error Generando fichero  " & sSiglas, "Generar_Fichero_Para_Envio_Automatico," & ex.ToString, TIPO_MAIL_1)
         End Try
 
     End Sub

@@ -62,7 +62,7 @@ Module Mdb_Basket_GSM
 
         Catch e As Exception
             WriteLogFutbol("Error, , Err: " + e.ToString)
-            Enviarcorreo(szArchivo, "Importer de Resultados  Error Importando calendario NBA", "Error importando el archivo: . ERR: " + e.ToString, 2)
+            Enviarcorreo(szArchivo, "Importer de Resultados  Error Importando calendario NBA", "Error importando el archivo: . ERR: " + e.ToString, TIPO_MAIL_2)
         End Try
     End Sub
     ''' <summary>
@@ -102,7 +102,7 @@ Module Mdb_Basket_GSM
 
         Catch e As Exception
             WriteLogFutbol("Error, ImportarF26, Err: " + e.ToString)
-            Enviarcorreo(szArchivo, "Importer de Resultados  Error Importando calendario NBA", "ActualizarCalendarioNBA: . ERR: " + e.ToString, 2)
+            Enviarcorreo(szArchivo, "Importer de Resultados  Error Importando calendario NBA", "ActualizarCalendarioNBA: . ERR: " + e.ToString, TIPO_MAIL_2)
         End Try
     End Sub
     Public Sub PruebaCargaUnArchivo()
@@ -120,7 +120,7 @@ Module Mdb_Basket_GSM
 
         Catch e As Exception
             WriteLogFutbol("Error, ImportarF26, Err: " + e.ToString)
-            Enviarcorreo("", "Importar archivos F26 de futbol, Error importando", "Error importando el archivo: . ERR: " + e.ToString, 2)
+            Enviarcorreo("", "Importar archivos F26 de futbol, Error importando", "Error importando el archivo: . ERR: " + e.ToString, TIPO_MAIL_2)
             Exit Sub
         End Try
 
@@ -148,7 +148,7 @@ Module Mdb_Basket_GSM
             XmlFileEv.Load(szFile)
         Catch e As Exception
             WriteLogFutbol("Error, Gsm_CargarCalendario_NBA, Err: " + e.ToString)
-            Enviarcorreo("", "Importar archivos Gsm NBA , Error importando", "Error importando el archivo: " + szFile + ". Gsm_CargarCalendario_NBA. ERR: " + e.ToString, 2)
+            Enviarcorreo("", "Importar archivos Gsm NBA , Error importando", "Error importando el archivo: " + szFile + ". Gsm_CargarCalendario_NBA. ERR: " + e.ToString, TIPO_MAIL_2)
             Exit Sub
         End Try
         Try
@@ -223,7 +223,7 @@ Module Mdb_Basket_GSM
             XmlFileEv = Nothing
         Catch e As Exception
             WriteLogFutbol("Error, Gsm_CargarCalendario_NBA, Err: " + e.ToString)
-            Enviarcorreo("", "Importar archivos Gsm NBA , Error importando", "Error importando el archivo: " + szFile + ". Gsm_CargarCalendario_NBA. ERR: " + e.ToString, 2)
+            Enviarcorreo("", "Importar archivos Gsm NBA , Error importando", "Error importando el archivo: " + szFile + ". Gsm_CargarCalendario_NBA. ERR: " + e.ToString, TIPO_MAIL_2)
         End Try
 
 
@@ -372,7 +372,7 @@ Module Mdb_Basket_GSM
         Catch e As Exception
             CerrarRecordset(rs)
             ' Insert or update errors are mailed and the loop continues with the next match.
-            Enviarcorreo("", "Error casando calendario NBA de GSM", e.ToString, 1)
+            Enviarcorreo("", "Error casando calendario NBA de GSM", e.ToString, TIPO_MAIL_1)
         End Try
     End Sub
     ''' <summary>
@@ -468,7 +468,7 @@ Module Mdb_Basket_GSM
             XmlFileEv = New System.Xml.XmlDocument
             XmlFileEv.Load(szFile)
         Catch e As Exception
-            Enviarcorreo(szFile, "Importer de Resultados : Error actualizando resultados GSM", "GSM_ActualizarResultadosDia, err: " + e.ToString, 1)
+            Enviarcorreo(szFile, "Importer de Resultados : Error actualizando resultados GSM", "GSM_ActualizarResultadosDia, err: " + e.ToString, TIPO_MAIL_1)
             Exit Sub
         End Try
 
@@ -491,7 +491,7 @@ Module Mdb_Basket_GSM
                 Exit Sub
             End If
         Catch e As Exception
-            Enviarcorreo(szFile, "Importer de Resultados : Error actualizando resultados GSM", "GSM_ActualizarResultadosDia, err: " + e.ToString, 1)
+            Enviarcorreo(szFile, "Importer de Resultados : Error actualizando resultados GSM", "GSM_ActualizarResultadosDia, err: " + e.ToString, TIPO_MAIL_1)
             Exit Sub
         End Try
 
@@ -547,7 +547,7 @@ Module Mdb_Basket_GSM
             Next
             XmlFileEv = Nothing
         Catch e As Exception
-            Enviarcorreo(szFile, "Importer de Resultados : Error actualizando resultados GSM", "GSM_ActualizarResultadosDia, err: " + e.ToString, 1)
+            Enviarcorreo(szFile, "Importer de Resultados : Error actualizando resultados GSM", "GSM_ActualizarResultadosDia, err: " + e.ToString, TIPO_MAIL_1)
         End Try
     End Sub
     ''' <summary>
@@ -670,10 +670,10 @@ Module Mdb_Basket_GSM
                 ' generated afterwards.
                 If iRet <> 0 Then
                     FuncionesComunes.WriteLog("Error Generando calendario (CNC), Importando resultados de la NBA de GSM, err:" + "" + sError)
-                    Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de la NBA de GSM, err: " + Trim(iRet) + ", " + sError, 1)
+                    Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de la NBA de GSM, err: " + Trim(iRet) + ", " + sError, TIPO_MAIL_1)
                 End If
             Catch e As Exception
-                Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de la NBA de GSM, err: " + "" + e.ToString, 1)
+                Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de la NBA de GSM, err: " + "" + e.ToString, TIPO_MAIL_1)
             End Try
 
 
@@ -703,11 +703,11 @@ Module Mdb_Basket_GSM
                 iRet = OE_DllClasificacion.Generar_Clasificacion(bdMySqlM, Unidad_Servidor, Unidad_Almacen, "\Drasara\Flash\", DiscoOnline, Directorio_Online, sParamC, sErrorC)
 
                 If iRet <> 0 Then
-                    Enviarcorreo("", "Importer de Resultados : Error Generando clasificacion", "Competicion: " + Trim(strNBA.compeOE) + ", ID = " + Trim(strNBA.idCompe) + " Comprueba todo. Si se repite continuamente, ademas de avisar, envialo manualmente.  Error Generando clasificacion, llamando a OE_DllGenerador.Generar_Xml, err: " + sErrorC, 1)
+                    Enviarcorreo("", "Importer de Resultados : Error Generando clasificacion", "Competicion: " + Trim(strNBA.compeOE) + ", ID = " + Trim(strNBA.idCompe) + " Comprueba todo. Si se repite continuamente, ademas de avisar, envialo manualmente.  Error Generando clasificacion, llamando a OE_DllGenerador.Generar_Xml, err: " + sErrorC, TIPO_MAIL_1)
 
                 End If
             Catch e As Exception
-                Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de la NBA de GSM, err: " + "" + e.ToString, 1)
+                Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de la NBA de GSM, err: " + "" + e.ToString, TIPO_MAIL_1)
             End Try
 
         End If
@@ -852,7 +852,7 @@ Module Mdb_Basket_GSM
 
         Catch e As Exception
             WriteLogFutbol("Error importando resultados de la NBA, error: " + e.ToString)
-            Enviarcorreo("", "Importer de Resultados . Error importando resultados de la NBA, ActualizarResultado, err:", e.ToString, 2)
+            Enviarcorreo("", "Importer de Resultados . Error importando resultados de la NBA, ActualizarResultado, err:", e.ToString, TIPO_MAIL_2)
         End Try
 
     End Function
@@ -872,7 +872,7 @@ Module Mdb_Basket_GSM
             XmlFileEv.Load(szFile)
         Catch e As Exception
             WriteLogFutbol("Error, Gsm_ActualizarCalendario_NBA, Err: " + e.ToString)
-            Enviarcorreo(szFile, "Importer de Resultados , Importar archivos Gsm NBA , Error importando", "Error importando el archivo: " + szFile + ". Gsm_ActualizarCalendario_NBA. ERR: " + e.ToString, 2)
+            Enviarcorreo(szFile, "Importer de Resultados , Importar archivos Gsm NBA , Error importando", "Error importando el archivo: " + szFile + ". Gsm_ActualizarCalendario_NBA. ERR: " + e.ToString, TIPO_MAIL_2)
             Exit Sub
         End Try
         Try
@@ -886,7 +886,7 @@ Module Mdb_Basket_GSM
             strNBA.seasonGsm = Trim(XmlEvents.Item(0).SelectSingleNode("@name").Value)
             XmlEvents = Nothing
         Catch e As Exception
-            Enviarcorreo(szFile, "Importer de Resultados , Importar archivos Gsm NBA , Error importando", "Error importando el archivo: " + szFile + ". Gsm_ActualizarCalendario_NBA. ERR: " + e.ToString, 2)
+            Enviarcorreo(szFile, "Importer de Resultados , Importar archivos Gsm NBA , Error importando", "Error importando el archivo: " + szFile + ". Gsm_ActualizarCalendario_NBA. ERR: " + e.ToString, TIPO_MAIL_2)
             Exit Sub
         End Try
 
@@ -949,7 +949,7 @@ Module Mdb_Basket_GSM
             Next
             XmlFileEv = Nothing
         Catch e As Exception
-            Enviarcorreo(szFile, "Importer de Resultados , Importar archivos Gsm NBA , Error importando", "Error importando el archivo: " + szFile + ". Gsm_ActualizarCalendario_NBA. ERR: " + e.ToString, 2)
+            Enviarcorreo(szFile, "Importer de Resultados , Importar archivos Gsm NBA , Error importando", "Error importando el archivo: " + szFile + ". Gsm_ActualizarCalendario_NBA. ERR: " + e.ToString, TIPO_MAIL_2)
         End Try
 
 
@@ -1083,10 +1083,10 @@ Module Mdb_Basket_GSM
                 iRet = OE_DllGenerador.Generar_Xml(bdMySqlM, "CAL", Unidad_Servidor, Unidad_Almacen, "\Drasara\Flash\", Unidad_Online, Directorio_Online, sParam, sError)
                 If iRet <> 0 Then
                     FuncionesComunes.WriteLog("Error Generando calendario (CNC), archivo: " + strPartidoF1_F3.FicheroF1_F3 + ", err:" + "" + sError)
-                    Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de la NBA de GSM, err: " + Trim(iRet) + ", " + sError, 1)
+                    Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de la NBA de GSM, err: " + Trim(iRet) + ", " + sError, TIPO_MAIL_1)
                 End If
             Catch e As Exception
-                Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de la NBA de GSM, err: " + "" + e.ToString, 1)
+                Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de la NBA de GSM, err: " + "" + e.ToString, TIPO_MAIL_1)
             End Try
 
             ' Generar la clasificacion
@@ -1112,11 +1112,11 @@ Module Mdb_Basket_GSM
                 Dim iRet As Integer
                 iRet = OE_DllClasificacion.Generar_Clasificacion(bdMySqlM, Unidad_Servidor, Unidad_Almacen, "\Drasara\Flash\", DiscoOnline, Directorio_Online, sParamC, sErrorC)
                 If iRet <> 0 Then
-                    Enviarcorreo("", "Importer de Resultados : Error Generando clasificacion", "Competicion: " + Trim(strNBA.compeOE) + ", ID = " + Trim(strNBA.idCompe) + " Comprueba todo. Si se repite continuamente, ademas de avisar, envialo manualmente.  Error Generando clasificacion, llamando a OE_DllGenerador.Generar_Xml, err: " + Trim(iRet) + ", " + sErrorC, 1)
+                    Enviarcorreo("", "Importer de Resultados : Error Generando clasificacion", "Competicion: " + Trim(strNBA.compeOE) + ", ID = " + Trim(strNBA.idCompe) + " Comprueba todo. Si se repite continuamente, ademas de avisar, envialo manualmente.  Error Generando clasificacion, llamando a OE_DllGenerador.Generar_Xml, err: " + Trim(iRet) + ", " + sErrorC, TIPO_MAIL_1)
                 End If
                 OE_DllClasificacion = Nothing
             Catch e As Exception
-                Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de la NBA de GSM, err: " + "" + e.ToString, 1)
+                Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de la NBA de GSM, err: " + "" + e.ToString, TIPO_MAIL_1)
             End Try
 
         End If
@@ -1254,7 +1254,7 @@ Module Mdb_Basket_GSM
                         Try
                             Dim sPartido = Trim(rs.Fields("CodFase").Value) + " - " + Trim(rs.Fields("Jornada").Value) + " - " + Trim(rs.Fields("nbLoc").Value) + " - " + Trim(rs.Fields("nbVis").Value)
                             sFechaAnt = "El partido " + sPartido + " ha cambiado la jornada y/o fecha: Jornada anterior: " + Trim(iJorAnt) + " jornada nueva = " + Trim(rs.Fields("Jornada").Value) + ", fecha UTC antigua = " + sFechaAnt + " fecha UTC nueva = " + Trim(rs.Fields("FechaUTC").Value)
-                            Enviarcorreo("", "Importer de Resultados . Cambio de Jornada/Fecha, partido: " + sPartido, sFechaAnt, 2)
+                            Enviarcorreo("", "Importer de Resultados . Cambio de Jornada/Fecha, partido: " + sPartido, sFechaAnt, TIPO_MAIL_2)
                         Catch e As Exception
                         End Try
                     End If
@@ -1275,7 +1275,7 @@ Module Mdb_Basket_GSM
         Catch e As Exception
             CerrarRecordset(rs)
             WriteLogFutbol("Error importando resultados de la NBA, error: " + e.ToString)
-            Enviarcorreo("", "Importer de Resultados . Error importando resultados de la NBA, ActualizarEnCalendarioGs, err:", e.ToString, 2)
+            Enviarcorreo("", "Importer de Resultados . Error importando resultados de la NBA, ActualizarEnCalendarioGs, err:", e.ToString, TIPO_MAIL_2)
         End Try
 
     End Function
@@ -1606,7 +1606,7 @@ Module Mdb_Basket_GSM
             rs = Nothing
 
         Catch e As Exception
-            Enviarcorreo("", "Error  CheckIfPartidosSinCasarGsm", e.ToString, 1)
+            Enviarcorreo("", "Error  CheckIfPartidosSinCasarGsm", e.ToString, TIPO_MAIL_1)
         End Try
 
     End Function
@@ -1636,7 +1636,7 @@ Module Mdb_Basket_GSM
 
         Catch e As Exception
             GetIdCal = -1
-            Enviarcorreo("", "Error  CheckIfPartidosSinCasarGsm", e.ToString, 1)
+            Enviarcorreo("", "Error  CheckIfPartidosSinCasarGsm", e.ToString, TIPO_MAIL_1)
         End Try
 
     End Function
@@ -1701,7 +1701,7 @@ Module Mdb_Basket_GSM
             rs.Close()
             rs = Nothing
         Catch e As Exception
-            Enviarcorreo("", "Error  PonerJornadaNBA", e.ToString, 1)
+            Enviarcorreo("", "Error  PonerJornadaNBA", e.ToString, TIPO_MAIL_1)
         End Try
 
     End Sub

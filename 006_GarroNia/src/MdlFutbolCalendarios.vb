@@ -18,7 +18,7 @@ Module MdlFutbolCalendarios
             XmlFileEv.Load(szElvitraF1)
         Catch ex As Exception
             WriteLogFutbol("Error, ImportarResultadosCalendarioFutbol, Err: " & ex.ToString)
-            Enviarcorreo(szElvitraF1, "Importer de Resultados , Error importando calendario", "Error importando el archivo: " & szElvitraF1 & ". ERR: " & ex.ToString, 2)
+            Enviarcorreo(szElvitraF1, "Importer de Resultados , Error importando calendario", "Error importando el archivo: " & szElvitraF1 & ". ERR: " & ex.ToString, TIPO_MAIL_2)
             Return 1000
         End Try
 
@@ -218,11 +218,11 @@ Module MdlFutbolCalendarios
                     ' and sent as a single mail at the end, not one mail per match.
                     If TextoCorreo <> "" Then
                         TextoCorreo = "Partidos sin casar y de los que no se han podido actualizar los datos:" & vbNewLine & vbNewLine & TextoCorreo
-                        Enviarcorreo("", "Importer de Resultados , ERROR Importando resultados, competicion " & strF1.Competicion, TextoCorreo, 2)
+                        Enviarcorreo("", "Importer de Resultados , ERROR Importando resultados, competicion " & strF1.Competicion, TextoCorreo, TIPO_MAIL_2)
                     End If
                 Catch ex As Exception
                     WriteLogFutbol("ImportarResultadosCalendarioFutbol: El archivo xml: " & Trim(szElvitraF1) & " No tiene la estructura esperada. ERR: " & ex.ToString)
-                    Enviarcorreo(szElvitraF1, "Tenis Importer: Error Generando calendario", "ImportarResultadosCalendarioFutbol. Archivo " & szElvitraF1 & "  No tiene la estructura esperada. game_id = " & Trim(strF1.game_id) & "· ERR: " & ex.ToString, 1)
+                    Enviarcorreo(szElvitraF1, "Tenis Importer: Error Generando calendario", "ImportarResultadosCalendarioFutbol. Archivo " & szElvitraF1 & "  No tiene la estructura esperada. game_id = " & Trim(strF1.game_id) & "· ERR: " & ex.ToString, TIPO_MAIL_1)
                     ImportarResultadosCalendarioFutbol = 1000
                 End Try
             Else
@@ -295,7 +295,7 @@ Module MdlFutbolCalendarios
             strF1.Temporada = -1
             strF1.Competicion = ""
             WriteLogFutbol("CheckIFCompeticionActualizable: Error, sentencia SQl = " & sCad & ". Err:" & ex.ToString)
-            Enviarcorreo("", "ERROR, Importer tenis/Basket/F1/F3/F4/F13, Importando resultados (F1)", "CheckIFCompeticionActualizable: Error, sentencia SQl = " & sCad & ". Err:" & ex.ToString, 2)
+            Enviarcorreo("", "ERROR, Importer tenis/Basket/F1/F3/F4/F13, Importando resultados (F1)", "CheckIFCompeticionActualizable: Error, sentencia SQl = " & sCad & ". Err:" & ex.ToString, TIPO_MAIL_2)
             ' A query failure here is treated as a lost connection, which the caller checks before
             ' doing anything else.
             bConexionMySqlTmp = False
@@ -379,7 +379,7 @@ Module MdlFutbolCalendarios
                 If (CheckIfPartidoCasadoMySqlF(bdMySqlM, bConexionMySql) <= 0 And bConexionMySql = True) Then
                     If (strF1.Venue <> "TBC") Then
                         WriteLogFutbol("ActualizarDatosPartidoEnCalendario: :ERROR, Importer tenis/Basket/F1/F3/F4/F13, Importando resultados. Hay algún equipo no casado con los id's de Elvitra en el partido : " & strF1.Competicion & " IdElvitraEqL=" & Trim(strF1.home_team_id) & ", idElvitraEqV= " & Trim(strF1.away_team_id))
-                        Enviarcorreo("", "ERROR, Importer tenis/Basket/F1/F3/F4/F13, Importando resultados", "ActualizarDatosPartidoEnCalendario: Hay algún equipo no casado con los id's de Elvitra en el partido : " & strF1.Competicion & " idElvitraEqL=" & Trim(strF1.home_team_id) & ", idElvitraEqV= " & Trim(strF1.away_team_id), 2)
+                        Enviarcorreo("", "ERROR, Importer tenis/Basket/F1/F3/F4/F13, Importando resultados", "ActualizarDatosPartidoEnCalendario: Hay algún equipo no casado con los id's de Elvitra en el partido : " & strF1.Competicion & " idElvitraEqL=" & Trim(strF1.home_team_id) & ", idElvitraEqV= " & Trim(strF1.away_team_id), TIPO_MAIL_2)
                     End If
                 End If
             End If
@@ -522,7 +522,7 @@ Module MdlFutbolCalendarios
             ' An invalid date sends a mail and blanks all three date fields.
             ' ActualizarDatosPartidoEnMySql then leaves the stored date untouched, because szFecha
             ' is empty.
-            Enviarcorreo("", "Importer de Resultados : Competición: " & Trim(strF1.Competicion) & ", Partido " & sCad1 & ". Fecha Incorrecta.", "Importer de Resultados : Competición: " & Trim(strF1.Competicion) & ", Partido " & sCad1 & ". la fecha del partido " & sCad1 & " no es valida. Fecha = " & sFecha & ". Esta fecha viene en el archivo " & strPartidoF1_F3.FicheroF1_F3 & ". Corrigela en la base de Elvitra o abre un ticket para que se corrija", 3)
+            Enviarcorreo("", "Importer de Resultados : Competición: " & Trim(strF1.Competicion) & ", Partido " & sCad1 & ". Fecha Incorrecta.", "Importer de Resultados : Competición: " & Trim(strF1.Competicion) & ", Partido " & sCad1 & ". la fecha del partido " & sCad1 & " no es valida. Fecha = " & sFecha & ". Esta fecha viene en el archivo " & strPartidoF1_F3.FicheroF1_F3 & ". Corrigela en la base de Elvitra o abre un ticket para que se corrija", TIPO_MAIL_3)
             strF1.szFecaUtc = ""
             strF1.szHora = ""
             strF1.szFecha = ""
@@ -577,7 +577,7 @@ Module MdlFutbolCalendarios
                     sIdentificadorPartido = sIdentificadorPartido & " - Equipo Local =  " & Trim(strF1.Loc) & " (idEqElvitra = " & Trim(strF1.home_team_id) & ", idEqGs = " & Trim(strF1.idLoc) & ")"
                     sIdentificadorPartido = sIdentificadorPartido & " - Equipo Visitante = " & Trim(strF1.Vis) & "(idEqElvitra = " & Trim(strF1.away_team_id) & ", idEqGs = " & Trim(strF1.idVis) & ")"
                     sIdentificadorPartido = sIdentificadorPartido & " - Codigo de Fase Gs = " & Trim(strF1.CodFase) & ", Jornada = " & Trim(strF1.Jornada)
-                    Enviarcorreo("", "Importar Resultados/Calendarios de Elvitra", "No se ha encontrado en el Calendario de Privabex el partido descrito a continuación:" & vbNewLine & sIdentificadorPartido, 2)
+                    Enviarcorreo("", "Importar Resultados/Calendarios de Elvitra", "No se ha encontrado en el Calendario de Privabex el partido descrito a continuación:" & vbNewLine & sIdentificadorPartido, TIPO_MAIL_2)
 
                 End If
                 AdivinarIdPartidoGs = -1
@@ -586,7 +586,7 @@ Module MdlFutbolCalendarios
             Rs = Nothing
         Catch ex As Exception
             WriteLogFutbol("AdivinarIdPartidoGs,  error: " & ex.ToString)
-            Enviarcorreo("", "ERROR: Importar Resultados/Calendarios de Elvitra", "Error: " & ex.ToString, 2)
+            Enviarcorreo("", "ERROR: Importar Resultados/Calendarios de Elvitra", "Error: " & ex.ToString, TIPO_MAIL_2)
         End Try
 
     End Function
@@ -618,7 +618,7 @@ Module MdlFutbolCalendarios
                 Rs.Update()
             Else
                 WriteLogFutbol("ERROR: Importar Resultados/Calendarios, no existe el idCal = " & Trim(strF1.idPartidoGs) & " en la competición: " & Trim(strF1.Competition) & "!!!")
-                Enviarcorreo("", "ERROR: Importar Resultados/Calendarios", "No existe el idCal = " & Trim(strF1.idPartidoGs) & " en la competición: " & Trim(strF1.Competition) & "!!!", 2)
+                Enviarcorreo("", "ERROR: Importar Resultados/Calendarios", "No existe el idCal = " & Trim(strF1.idPartidoGs) & " en la competición: " & Trim(strF1.Competition) & "!!!", TIPO_MAIL_2)
             End If
             Rs.Close()
             Rs = Nothing
@@ -686,7 +686,7 @@ Module MdlFutbolCalendarios
                     sIdentificadorPartido = sIdentificadorPartido & " - Codigo de Fase Gs = " & Trim(strF1.CodFase) & ", Jornada = " & Trim(strF1.Jornada)
                     sResultado = ". Resultado: " & Trim(strF1.home_score) & " - " & Trim(strF1.away_score) & ", Serie penaltis: " & Trim(strF1.home_penalty_score) & " - " & Trim(strF1.away_penalty_score)
                     WriteLogFutbol("ERROR en resultado: " & sIdentificadorPartido & sResultado)
-                    Enviarcorreo("", "ATENCION!!! Importar Resultados/Calendarios. Resultado de partido NO COMPLETO", "El resultado de los penaltis no es correcto. " & vbNewLine & sIdentificadorPartido & sResultado, 2)
+                    Enviarcorreo("", "ATENCION!!! Importar Resultados/Calendarios. Resultado de partido NO COMPLETO", "El resultado de los penaltis no es correcto. " & vbNewLine & sIdentificadorPartido & sResultado, TIPO_MAIL_2)
                     ActualizarClfSiNecesario = "?"
                 End If
             Case 2
@@ -726,7 +726,7 @@ Module MdlFutbolCalendarios
                         sIdentificadorPartido = sIdentificadorPartido & " - Codigo de Fase Gs = " & Trim(strF1.CodFase) & ", Jornada = " & Trim(strF1.Jornada)
                         sResultado = ". Resultado: " & Trim(strF1.home_score) & " - " & Trim(strF1.away_score) & ", Serie penaltis: " & Trim(strF1.home_penalty_score) & " - " & Trim(strF1.away_penalty_score)
                         WriteLogFutbol("ERROR en resultado: " & sIdentificadorPartido & sResultado)
-                        Enviarcorreo("", "ATENCION!!! Importar Resultados/Calendarios. Resultado de partido NO COMPLETO", "El resultado de los penaltis no es correcto. " & vbNewLine & sIdentificadorPartido & sResultado, 2)
+                        Enviarcorreo("", "ATENCION!!! Importar Resultados/Calendarios. Resultado de partido NO COMPLETO", "El resultado de los penaltis no es correcto. " & vbNewLine & sIdentificadorPartido & sResultado, TIPO_MAIL_2)
                         ActualizarClfSiNecesario = "?"
                     End If
                 Else
@@ -966,7 +966,7 @@ Module MdlFutbolCalendarios
 
         Catch ex As Exception
             WriteLogMensajes("Tenis/basket/F13 Importer, ImportarMensajesOnMobile Desde ficehro de resultados, CheckIfEnviarMensajeOnmobile: " & ex.ToString)
-            Enviarcorreo("", "Tenis/basket/F13 Importer, Error Importando Mensajes OnMobile Desde fichero de resultados. ", "Error importando un resultado desde el ficehro de resultados de ElviTra. Texto: " & ex.ToString & vbNewLine & ". Error: " & ex.ToString, 2)
+            Enviarcorreo("", "Tenis/basket/F13 Importer, Error Importando Mensajes OnMobile Desde fichero de resultados. ", "Error importando un resultado desde el ficehro de resultados de ElviTra. Texto: " & ex.ToString & vbNewLine & ". Error: " & ex.ToString, TIPO_MAIL_2)
         End Try
     End Sub
 
@@ -1063,10 +1063,10 @@ Module MdlFutbolCalendarios
             Rs = Nothing
 
             ' Every queued message also sends a notification mail.
-            Enviarcorreo("", "Tenis/basket/F13/F4 Importer, Mensage Onmobile Importado (resultado).", "Un mensaje Onmobile ha sido importado desde el fichero de resultados llegado de Elvitra y puesto en la cola de envios. Pais destino: " & sOnmobileFiltro & vbNewLine & ". Mensaje: " & sResultado, 2)
+            Enviarcorreo("", "Tenis/basket/F13/F4 Importer, Mensage Onmobile Importado (resultado).", "Un mensaje Onmobile ha sido importado desde el fichero de resultados llegado de Elvitra y puesto en la cola de envios. Pais destino: " & sOnmobileFiltro & vbNewLine & ". Mensaje: " & sResultado, TIPO_MAIL_2)
         Catch ex As Exception
             WriteLogMensajes("Tenis/basket/F13 Importer, ImportarMensajesOnMobile Desde ficehro de resultados: " & ex.ToString)
-            Enviarcorreo("", "Tenis/basket/F13 Importer, Error Importando Mensajes OnMobile Desde fichero de resultados. ", "Error importando un resultado desde el ficehro de resultados de ElviTra. Texto: " & sResultado & vbNewLine & ". Error: " & ex.ToString, 2)
+            Enviarcorreo("", "Tenis/basket/F13 Importer, Error Importando Mensajes OnMobile Desde fichero de resultados. ", "Error importando un resultado desde el ficehro de resultados de ElviTra. Texto: " & sResultado & vbNewLine & ". Error: " & ex.ToString, TIPO_MAIL_2)
         End Try
 
     End Sub
@@ -1383,7 +1383,7 @@ Module MdlFutbolCalendarios
                         ' The "not found" mail is sent only for games not yet started. Finished or
                         ' postponed games that are not found only reach the per-file summary mail.
                         If (strF1.estado = 0) Then
-                            Enviarcorreo("", "Importar Resultados/Calendarios de Elvitra", "No se ha encontrado en el Calendario de Privabex el partido descrito a continuación:" & vbNewLine & sIdentificadorPartido, 2)
+                            Enviarcorreo("", "Importar Resultados/Calendarios de Elvitra", "No se ha encontrado en el Calendario de Privabex el partido descrito a continuación:" & vbNewLine & sIdentificadorPartido, TIPO_MAIL_2)
                         End If
                     End If
 
@@ -1403,7 +1403,7 @@ Module MdlFutbolCalendarios
         Catch ex As Exception
             bConnectionMysql = False
             WriteLogFutbol("AdivinarIdPartidoGsMysql,  error: " & ex.ToString)
-            Enviarcorreo("", "ERROR: Importar Resultados/Calendarios de Elvitra", "Error: " & ex.ToString, 2)
+            Enviarcorreo("", "ERROR: Importar Resultados/Calendarios de Elvitra", "Error: " & ex.ToString, TIPO_MAIL_2)
             AdivinarIdPartidoGsMySql = -1
         End Try
 
@@ -1493,7 +1493,7 @@ Module MdlFutbolCalendarios
                     sIdentificadorPartido = sIdentificadorPartido & " - Codigo de Fase Gs = " & Trim(strF26.CodFase) & ", Jornada = " & Trim(strF26.Jornada)
                     sResultado = ". Resultado: " & Trim(strF26.home_score) & " - " & Trim(strF26.away_score) & ", Serie penaltis: " & Trim(strF26.home_penalty_score) & " - " & Trim(strF26.away_penalty_score)
                     WriteLogFutbol("ERROR en resultado: " & sIdentificadorPartido & sResultado)
-                    Enviarcorreo("", "ATENCION!!! Importar Resultados/Calendarios. Resultado de partido NO COMPLETO", "El resultado de los penaltis no es correcto. " & vbNewLine & sIdentificadorPartido & sResultado, 2)
+                    Enviarcorreo("", "ATENCION!!! Importar Resultados/Calendarios. Resultado de partido NO COMPLETO", "El resultado de los penaltis no es correcto. " & vbNewLine & sIdentificadorPartido & sResultado, TIPO_MAIL_2)
                     ActualizarClfSiNecesarioMySqlF26 = "?"
                 End If
             Case 2
@@ -1534,7 +1534,7 @@ Module MdlFutbolCalendarios
                         sIdentificadorPartido = sIdentificadorPartido & " - Codigo de Fase Gs = " & Trim(strF26.CodFase) & ", Jornada = " & Trim(strF26.Jornada)
                         sResultado = ". Resultado: " & Trim(strF26.home_score) & " - " & Trim(strF26.away_score) & ", Serie penaltis: " & Trim(strF26.home_penalty_score) & " - " & Trim(strF26.away_penalty_score)
                         WriteLogFutbol("ERROR en resultado: " & sIdentificadorPartido & sResultado)
-                        Enviarcorreo("", "ATENCION!!! Importar Resultados/Calendarios. Resultado de partido NO COMPLETO", "El resultado de los penaltis no es correcto. " & vbNewLine & sIdentificadorPartido & sResultado, 2)
+                        Enviarcorreo("", "ATENCION!!! Importar Resultados/Calendarios. Resultado de partido NO COMPLETO", "El resultado de los penaltis no es correcto. " & vbNewLine & sIdentificadorPartido & sResultado, TIPO_MAIL_2)
                         ActualizarClfSiNecesarioMySqlF26 = "?"
                     End If
                 Else
@@ -1585,7 +1585,7 @@ Module MdlFutbolCalendarios
             Rs = Nothing
         Catch ex As Exception
             WriteLogFutbol("CheckIHayQueCalcularClasificacion: Err: " & ex.ToString)
-            Enviarcorreo("", "Tenis/basket/F13-F1-F3 Importer, ERROR CheckIHayQueCalcularClasificacion", "CheckIHayQueCalcularClasificacion: Ejecuatnado la sentencia SQL = " & Sql & ". Error " & ex.ToString, 2)
+            Enviarcorreo("", "Tenis/basket/F13-F1-F3 Importer, ERROR CheckIHayQueCalcularClasificacion", "CheckIHayQueCalcularClasificacion: Ejecuatnado la sentencia SQL = " & Sql & ". Error " & ex.ToString, TIPO_MAIL_2)
             bConexionMySqlTmp = False
             Return True
         End Try
@@ -1636,7 +1636,7 @@ Module MdlFutbolCalendarios
         Catch ex As Exception
             bConexionMySqlTmp = False
             WriteLogFutbol(" CheckIfPartidoCasadoMySqlF,  error: " & ex.ToString)
-            Enviarcorreo("", "CheckIfPartidoCasadoMySqlF: ERROR: Importar Resultados/Calendarios de Elvitra", "SQL= " & sCad & ". Error: " & ex.ToString, 2)
+            Enviarcorreo("", "CheckIfPartidoCasadoMySqlF: ERROR: Importar Resultados/Calendarios de Elvitra", "SQL= " & sCad & ". Error: " & ex.ToString, TIPO_MAIL_2)
             CheckIfPartidoCasadoMySqlF = -1
         End Try
 

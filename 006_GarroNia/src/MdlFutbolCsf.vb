@@ -68,7 +68,7 @@ Module MdlFutbolCsf
                         Catch ex As Exception
                             WriteLogFutbol("Error Cargando calendario, archivo: " & szDocRenom & ", err:" & ex.ToString)
                             Call Enviarcorreo(szDocRenom, "Tenis Importer: Error Cargando calendario", " Archivo " & strPartidoF1_F3.FicheroF1_F3 & " Comprueba todo.   " & _
-                                              "Error cargando calendario: " & ex.ToString, 1)
+                                              "Error cargando calendario: " & ex.ToString, TIPO_MAIL_1)
                         End Try
                         If iPulsacion = 0 Then
                             If bConexionMySql = True Then
@@ -97,7 +97,7 @@ Module MdlFutbolCsf
         Catch Ex As Exception
             WriteLogFutbol("Error Intentando acceder a " & szDir & ".  Err:" & Ex.ToString)
             Enviarcorreo("", "Importer Tenis/Basket/F1,F3, F4, F13,: Error accediendo a máquina donde buscar archivos", _
-                               "Comprueba si esta accesible : " & PathArchivosFutbol & " Error: " & Ex.ToString, 1)
+                               "Comprueba si esta accesible : " & PathArchivosFutbol & " Error: " & Ex.ToString, TIPO_MAIL_1)
         End Try
     End Sub
     ''' <summary>
@@ -122,7 +122,7 @@ Module MdlFutbolCsf
         Catch ex As Exception
             sTexto = "Error cargando el archivo: " & szElvitraClfFile & ". Err: " & ex.ToString
             WriteLogFutbol("Error, CargarClfElvitra, Err: " & ex.ToString)
-            Enviarcorreo(szElvitraClfFile, "Importar archivos F1,F3 de futbol, Error importando clasificación", "Error importando el archivo: " & szElvitraClfFile & ". ERR: " & ex.ToString, 2)
+            Enviarcorreo(szElvitraClfFile, "Importar archivos F1,F3 de futbol, Error importando clasificación", "Error importando el archivo: " & szElvitraClfFile & ". ERR: " & ex.ToString, TIPO_MAIL_2)
             Return 1000
         End Try
         Try
@@ -221,7 +221,7 @@ Module MdlFutbolCsf
             CargarClfElvitra = 0
         Catch ex As Exception
             WriteLogFutbol("CargarClfElvitra, " & ex.ToString)
-            Enviarcorreo(szElvitraClfFile, "Importar archivos F1,F3 de futbol, Error importando clasificación", "Error importando el archivo: " & szElvitraClfFile & ". ERR: " & ex.ToString, 2)
+            Enviarcorreo(szElvitraClfFile, "Importar archivos F1,F3 de futbol, Error importando clasificación", "Error importando el archivo: " & szElvitraClfFile & ". ERR: " & ex.ToString, TIPO_MAIL_2)
             Return 100
         End Try
         XmlFileEv = Nothing
@@ -389,7 +389,7 @@ Module MdlFutbolCsf
             RsEquipos = Nothing
         Catch ex As Exception
             WriteLogFutbol("GrabarEquipoClasificacion. Err: " & ex.ToString)
-            Enviarcorreo("", "Importer Tenis/basket/F13/F1/F3/F4. GrabarEquipoClasificacion", ex.ToString, 1)
+            Enviarcorreo("", "Importer Tenis/basket/F13/F1/F3/F4. GrabarEquipoClasificacion", ex.ToString, TIPO_MAIL_1)
             CerrarRecordset(RsEquiposF)
             CerrarRecordset(RsEquipos)
         End Try
@@ -444,7 +444,7 @@ Module MdlFutbolCsf
         Catch ex As Exception
             WriteLogFutbol("CheckTipoClasificacion: Err: " & ex.ToString)
             Enviarcorreo("", "Tenis/basket/F13-F1-F3 Importer, ERROR Importando archivos F3", "CheckTipoClasificacion: Ejecutando la sentencia SQL = " & _
-                         strSql & ". Error " & ex.ToString, 2)
+                         strSql & ". Error " & ex.ToString, TIPO_MAIL_2)
             ' Clearing bConexionMySql stops the file loop in CargarArchivosF1_F3 after the current
             ' file.
             bConexionMySql = False
@@ -820,7 +820,7 @@ LABEL_FIN:
                                                         ". No se ha podido generar el archivo " & Siglas & ". NO SE ENVIA EL ARCHIVO. " & _
                                                         "Error: llamadas a OE_DllGenerador.Generar_Xml,  " & _
                                                         szParametrosLlamada & ControlChars.CrLf & _
-                                                        ". Err: " & szDocRespuesta, 1)
+                                                        ". Err: " & szDocRespuesta, TIPO_MAIL_1)
                                 ' First failure moves the row to 3 so the next pass tries it
                                 ' again. A failure on a row already at 3 moves it to 4 and drops
                                 ' it from the queue.
@@ -842,7 +842,7 @@ LABEL_FIN:
                                                             ". No se ha podido generar el archivo " & Siglas & ". NO SE ENVIA EL ARCHIVO. " & _
                                                             "Error: llamadas a OE_DllGenerador.Generar_Xml,  " & _
                                                             szParametrosLlamada & ControlChars.CrLf & _
-                                                            ". Err: " & szDocRespuesta, 1)
+                                                            ". Err: " & szDocRespuesta, TIPO_MAIL_1)
                                 End Try
                             End If
                         Catch ex As Exception
@@ -855,7 +855,7 @@ LABEL_FIN:
                                               "ComprobarEnviosPendientes: Competicion ID = " & Trim(idCompe) & _
                                               ". Comprueba todo. Si se repite continuamente, ademas de avisar, envialo manualmente.  " & _
                                               "Error Generando calendario, llamadas a OE_DllGenerador.Generar_Xml,  " & _
-                                              szParametrosLlamada & ControlChars.CrLf & ". Err: " & ex.ToString, 1)
+                                              szParametrosLlamada & ControlChars.CrLf & ". Err: " & ex.ToString, TIPO_MAIL_1)
                             If RsEnvios.Fields("Enviado").Value = 3 Then
                                 RsEnvios.Fields("Enviado").Value = 4
                             Else
@@ -869,7 +869,7 @@ LABEL_FIN:
                                                         "ComprobarEnviosPendientes. Error generando archivo " & Siglas, _
                                                         "Competicion ID = " & Trim(idCompe) & ". No se ha podido generar el archivo " & _
                                                         Siglas & ". NO SE ENVIA EL ARCHIVO. " & _
-                                                        "Error: llamadas a OE_DllGenerador.Generar_Xml (UPDATE),  " & ex1.ToString, 1)
+                                                        "Error: llamadas a OE_DllGenerador.Generar_Xml (UPDATE),  " & ex1.ToString, TIPO_MAIL_1)
                             End Try
                         End Try
                     Case "CSF"
@@ -902,7 +902,7 @@ LABEL_FIN:
                                                             "Error generando calendario (CNC)", "ComprobarEnviosPendientes, Competicion ID = " & _
                                                             Trim(idCompe) & ". No se ha podido generar el archivo de clasificación (CSF y CGF). " & _
                                                             "NO SE ENVIA EL ARCHIVO. " & _
-                                                            "Error: llamadas a OE_DllGenerador.Generar_Xml (UPDATE),  " & ex.ToString, 1)
+                                                            "Error: llamadas a OE_DllGenerador.Generar_Xml (UPDATE),  " & ex.ToString, TIPO_MAIL_1)
                                     End Try
                                 ' On 9999 the row is not touched. It keeps its Enviado value and
                                 ' is picked up again on the next pass.
@@ -921,7 +921,7 @@ LABEL_FIN:
                                                            "NO SE ENVIA EL ARCHIVO. " & _
                                                            "Error: llamadas a OE_DllGenerador.Generar_Xml,  " & _
                                                            szParametrosLlamada & ControlChars.CrLf & _
-                                                           ". Err: " & szDocRespuesta, 1)
+                                                           ". Err: " & szDocRespuesta, TIPO_MAIL_1)
                                     If RsEnvios.Fields("Enviado").Value = 3 Then
                                         RsEnvios.Fields("Enviado").Value = 4
                                     Else
@@ -942,7 +942,7 @@ LABEL_FIN:
                                                    "NO SE ENVIA EL ARCHIVO. " & _
                                                    "Error: llamadas a OE_DllGenerador.Generar_Xml,  " & _
                                                    szParametrosLlamada & ControlChars.CrLf & _
-                                                   ". Err: " & ex.ToString, 1)
+                                                   ". Err: " & ex.ToString, TIPO_MAIL_1)
                             If RsEnvios.Fields("Enviado").Value = 3 Then
                                 RsEnvios.Fields("Enviado").Value = 4
                             Else
@@ -956,12 +956,12 @@ LABEL_FIN:
                                                         "Error generando calendario (CSF)", "ComprobarEnviosPendientes, Competicion ID = " & _
                                                         Trim(idCompe) & ". No se ha podido generar el archivo de clasificación (CSF y CGF). " & _
                                                         "NO SE ENVIA EL ARCHIVO. " & _
-                                                        "Error: llamadas a OE_DllGenerador.Generar_Xml (UPDATE),  " & ex1.ToString, 1)
+                                                        "Error: llamadas a OE_DllGenerador.Generar_Xml (UPDATE),  " & ex1.ToString, TIPO_MAIL_1)
                             End Try
                         End Try
                     Case Else
                         Call Enviarcorreo("", "Importer de Resultados : Fichero no enviado (" & Siglas & ").", _
-                                         "ComprobarEnviosPendientes, Competicion ID = " & Trim(idCompe) & ". Este tipo de archivos no se puede generar en remoto. " & ControlChars.CrLf, 1)
+                                         "ComprobarEnviosPendientes, Competicion ID = " & Trim(idCompe) & ". Este tipo de archivos no se puede generar en remoto. " & ControlChars.CrLf, TIPO_MAIL_1)
                         ' Types that cannot be generated here are marked 2 so the query never
                         ' selects them again. One mail is sent for each such row.
                         RsEnvios.Fields("Enviado").Value = 2
@@ -975,7 +975,7 @@ LABEL_FIN:
         Catch ex As Exception
             szParametrosLlamada = "ComprobarEnviosPendientes, Esta fallando el acceso a Base de datos, sentencia SQL" & strSql & "."
             WriteLogFutbol(szParametrosLlamada & " Err: " & ex.ToString)
-            Enviarcorreo("", "Importer de Resultados : ComprobarEnviosPendientes", szParametrosLlamada & " Err: " & ex.ToString, 1)
+            Enviarcorreo("", "Importer de Resultados : ComprobarEnviosPendientes", szParametrosLlamada & " Err: " & ex.ToString, TIPO_MAIL_1)
             CerrarRecordset(RsEnvios)
         End Try
     End Sub
@@ -1031,7 +1031,7 @@ LABEL_FIN:
                                            Tipo & ". Parametros: " & cabParametros & ". NO SE ENVIA EL ARCHIVO. " & _
                                            "Error: llamadas a OE_DllGenerador.Generar_Xml,  " & _
                                            szParametrosLlamada & ControlChars.CrLf & _
-                                           ". Err: " & szDocRespuesta, 1)
+                                           ". Err: " & szDocRespuesta, TIPO_MAIL_1)
                     If RsEnvios.Fields("Finalizado").Value = 3 Then
                         RsEnvios.Fields("Finalizado").Value = 104
                     Else
@@ -1051,7 +1051,7 @@ LABEL_FIN:
                                            Tipo & "Parametros: " & cabParametros & ". NO SE ENVIA EL ARCHIVO. " & _
                                            "Error: llamadas a OE_DllGenerador.Generar_Xml,  " & _
                                            szParametrosLlamada & ControlChars.CrLf & _
-                                           ". Err: " & szMensaje, 1)
+                                           ". Err: " & szMensaje, TIPO_MAIL_1)
                     End Try
                 End If
                 RsEnvios.MoveNext()
@@ -1061,7 +1061,7 @@ LABEL_FIN:
         Catch ex As Exception
             szParametrosLlamada = "ComprobarEnviosPendientesAmplios. Esta fallando el acceso a Base de datos, sentencia SQL" & strSql & "."
             WriteLogFutbol(szParametrosLlamada & " Err: " & ex.ToString)
-            Enviarcorreo("", "Importer de Resultados : ComprobarEnviosPendientesAmplios", szParametrosLlamada & " Err: " & ex.ToString, 1)
+            Enviarcorreo("", "Importer de Resultados : ComprobarEnviosPendientesAmplios", szParametrosLlamada & " Err: " & ex.ToString, TIPO_MAIL_1)
             CerrarRecordset(RsEnvios)
         End Try
     End Sub

@@ -68,7 +68,7 @@ Module Mdl_Baseball_GSM
             WriteLogFutbol("Error, Importar baseball , Err: " & ex.ToString)
             ' The catch also covers a failed download, so the file named in the mail may not
             ' exist.
-            Enviarcorreo(nombreFich, "Importer de Resultados " & " Error Importando calendario MLB", "Error importando el archivo: . ERR: " & ex.ToString, 2)
+            Enviarcorreo(nombreFich, "Importer de Resultados " & " Error Importando calendario MLB", "Error importando el archivo: . ERR: " & ex.ToString, TIPO_MAIL_2)
 
         End Try
 
@@ -113,7 +113,7 @@ Module Mdl_Baseball_GSM
 
         Catch ex As Exception
             WriteLogFutbol("Error, Baseball , Err: " & ex.ToString)
-            Enviarcorreo(nombreFich, "Importer de Resultados " & " Error Importando calendario MLB", "ActualizarCalendarioMLB: . ERR: " & ex.ToString, 2)
+            Enviarcorreo(nombreFich, "Importer de Resultados " & " Error Importando calendario MLB", "ActualizarCalendarioMLB: . ERR: " & ex.ToString, TIPO_MAIL_2)
 
         End Try
     End Sub
@@ -140,7 +140,7 @@ Module Mdl_Baseball_GSM
 
         Catch ex As Exception
             WriteLogFutbol("Error, Gsm_CargarCalendarioMLB, Err: " & ex.ToString)
-            Enviarcorreo("", "Importar archivos Gsm MLB , Error importando", "Error importando el archivo: " & szFile & ". Gsm_CargarCalendarioMLB. ERR: " & ex.ToString, 2)
+            Enviarcorreo("", "Importar archivos Gsm MLB , Error importando", "Error importando el archivo: " & szFile & ". Gsm_CargarCalendarioMLB. ERR: " & ex.ToString, TIPO_MAIL_2)
 
             Exit Sub
         End Try
@@ -197,7 +197,7 @@ Module Mdl_Baseball_GSM
 
         Catch ex As Exception
             WriteLogFutbol("Error, Gsm_CargarCalendarioMLB, Err: " & ex.ToString)
-            Enviarcorreo(szFile, "Importar archivos Gsm MLB , Error importando", "Error importando el archivo: " & szFile & ". Gsm_CargarCalendarioMLB. ERR: " & ex.ToString, 2)
+            Enviarcorreo(szFile, "Importar archivos Gsm MLB , Error importando", "Error importando el archivo: " & szFile & ". Gsm_CargarCalendarioMLB. ERR: " & ex.ToString, TIPO_MAIL_2)
         End Try
 
 
@@ -358,7 +358,7 @@ Module Mdl_Baseball_GSM
             CerrarRecordset(oRs)
             oRs = Nothing
             WriteLogFutbol("Error, CasarEnCalendarioGS_SinHora, partido GSM " & Trim(strParNBA.game_id) & ", Err: " & ex.ToString)
-            Enviarcorreo("", "Importer de Resultados : Error insertando partido MLB", "CasarEnCalendarioGS_SinHora, partido GSM " & Trim(strParNBA.game_id) & ", err: " & ex.ToString, 2)
+            Enviarcorreo("", "Importer de Resultados : Error insertando partido MLB", "CasarEnCalendarioGS_SinHora, partido GSM " & Trim(strParNBA.game_id) & ", err: " & ex.ToString, TIPO_MAIL_2)
         End Try
 
     End Sub
@@ -381,7 +381,7 @@ Module Mdl_Baseball_GSM
             XmlFileEv.Load(szFile)
 
         Catch ex As Exception
-            Enviarcorreo(szFile, "Importer de Resultados : Error actualizando resultados GSM Baseball", "GSM_ActualizarResultadosDiaMLB, err: " & ex.ToString, 1)
+            Enviarcorreo(szFile, "Importer de Resultados : Error actualizando resultados GSM Baseball", "GSM_ActualizarResultadosDiaMLB, err: " & ex.ToString, TIPO_MAIL_1)
             Exit Sub
         End Try
 
@@ -406,7 +406,7 @@ Module Mdl_Baseball_GSM
             End If
 
         Catch ex As Exception
-            Enviarcorreo(szFile, "Importer de Resultados : Error actualizando resultados GSM Baseball", "GSM_ActualizarResultadosDiaMLB, err: " & ex.ToString, 1)
+            Enviarcorreo(szFile, "Importer de Resultados : Error actualizando resultados GSM Baseball", "GSM_ActualizarResultadosDiaMLB, err: " & ex.ToString, TIPO_MAIL_1)
             Exit Sub
         End Try
 
@@ -439,7 +439,7 @@ Module Mdl_Baseball_GSM
             XmlFileEv = Nothing
 
         Catch ex As Exception
-            Enviarcorreo(szFile, "Importer de Resultados : Error actualizando resultados GSM Baseball", "GSM_ActualizarResultadosDiaMLB, err: " & ex.ToString, 1)
+            Enviarcorreo(szFile, "Importer de Resultados : Error actualizando resultados GSM Baseball", "GSM_ActualizarResultadosDiaMLB, err: " & ex.ToString, TIPO_MAIL_1)
         End Try
 
 
@@ -601,11 +601,11 @@ Module Mdl_Baseball_GSM
                 ' standings step below still runs because it has its own Try.
                 If Contador <> 0 Then
                     FuncionesComunes.WriteLog("Error Generando calendario (CNC), Importando resultados de la MLB de GSM, err:" & nombre_fichero)
-                    Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de la MLB de GSM, err: " & Trim(Contador) & ", " & nombre_fichero, 1)
+                    Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de la MLB de GSM, err: " & Trim(Contador) & ", " & nombre_fichero, TIPO_MAIL_1)
 
                 End If
             Catch ex As Exception
-                Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de la MLB de GSM, err: " & ex.ToString, 1)
+                Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de la MLB de GSM, err: " & ex.ToString, TIPO_MAIL_1)
 
             End Try
 
@@ -626,12 +626,12 @@ Module Mdl_Baseball_GSM
                 OE_DllClasificacion = New GARRITOR.GARRITOR
                 Contador = OE_DllClasificacion.Generar_Clasificacion(bdMySqlM, Unidad_Servidor, Unidad_Almacen, "\Drasara\Flash\", DiscoOnline, Directorio_Online, StrFichero, nombre_fichero)
                 If Contador <> 0 Then
-                    Enviarcorreo("", "Importer de Resultados : Error Generando clasificacion", "Competicion: " & Trim(strNBA.compeOE) & ", ID = " & Trim(strNBA.idCompe) & " Comprueba todo. Si se repite continuamente, ademas de avisar, envialo manualmente.  Error Generando clasificacion, llamando a OE_DllGenerador.Generar_Xml, err: " & nombre_fichero, 1)
+                    Enviarcorreo("", "Importer de Resultados : Error Generando clasificacion", "Competicion: " & Trim(strNBA.compeOE) & ", ID = " & Trim(strNBA.idCompe) & " Comprueba todo. Si se repite continuamente, ademas de avisar, envialo manualmente.  Error Generando clasificacion, llamando a OE_DllGenerador.Generar_Xml, err: " & nombre_fichero, TIPO_MAIL_1)
 
 
                 End If
             Catch ex As Exception
-                Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de la MLB de GSM, err: " & ex.ToString, 1)
+                Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de la MLB de GSM, err: " & ex.ToString, TIPO_MAIL_1)
 
             End Try
 
@@ -771,7 +771,7 @@ Module Mdl_Baseball_GSM
             If HayCambios Then ResOK = True
         Catch ex As Exception
             WriteLogFutbol("Error importando resultados de " & strNBA.compeOE & ", error: " & ex.ToString)
-            Enviarcorreo("", "Importer de Resultados " & ". Error importando resultados de  " & strNBA.compeOE & " ActualizarResultado, err:", ex.ToString, 2)
+            Enviarcorreo("", "Importer de Resultados " & ". Error importando resultados de  " & strNBA.compeOE & " ActualizarResultado, err:", ex.ToString, TIPO_MAIL_2)
             CerrarRecordset(oRs)
             oRs = Nothing
 
@@ -798,7 +798,7 @@ Module Mdl_Baseball_GSM
 
         Catch ex As Exception
             WriteLogFutbol("Error, Gsm_ActualizarCalendario_MLB, Err: " & ex.ToString)
-            Enviarcorreo(szFile, "Importer de Resultados , Importar archivos Gsm MLB , Error importando", "Error importando el archivo: " & szFile & ". Gsm_ActualizarCalendario_MLB. ERR: " & ex.ToString, 2)
+            Enviarcorreo(szFile, "Importer de Resultados , Importar archivos Gsm MLB , Error importando", "Error importando el archivo: " & szFile & ". Gsm_ActualizarCalendario_MLB. ERR: " & ex.ToString, TIPO_MAIL_2)
 
             Exit Sub
         End Try
@@ -816,7 +816,7 @@ Module Mdl_Baseball_GSM
             XmlEvents = Nothing
 
         Catch ex As Exception
-            Enviarcorreo(szFile, "Importer de Resultados , Importar archivos Gsm MLB , Error importando", "Error importando el archivo: " & szFile & ". Gsm_ActualizarCalendario_MLB. ERR: " & ex.ToString, 2)
+            Enviarcorreo(szFile, "Importer de Resultados , Importar archivos Gsm MLB , Error importando", "Error importando el archivo: " & szFile & ". Gsm_ActualizarCalendario_MLB. ERR: " & ex.ToString, TIPO_MAIL_2)
 
             Exit Sub
         End Try
@@ -851,7 +851,7 @@ Module Mdl_Baseball_GSM
             XmlFileEv = Nothing
 
         Catch ex As Exception
-            Enviarcorreo(szFile, "Importer de Resultados , Importar archivos Gsm MLB , Error importando", "Error importando el archivo: " & szFile & ". Gsm_ActualizarCalendario_MLB. ERR: " & ex.ToString, 2)
+            Enviarcorreo(szFile, "Importer de Resultados , Importar archivos Gsm MLB , Error importando", "Error importando el archivo: " & szFile & ". Gsm_ActualizarCalendario_MLB. ERR: " & ex.ToString, TIPO_MAIL_2)
 
         End Try
     End Sub
@@ -1010,11 +1010,11 @@ Module Mdl_Baseball_GSM
                 Contador = OE_DllGenerador.Generar_Xml(bdMySqlM, "CAL", Unidad_Servidor, Unidad_Almacen, "\Drasara\Flash\", Unidad_Online, Directorio_Online, StrFichero, nombre_fichero)
                 If Contador <> 0 Then
                     FuncionesComunes.WriteLog("Error Generando calendario (CNC), archivo: " & strPartidoF1_F3.FicheroF1_F3 & ", err:" & nombre_fichero)
-                    Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de la MLB de GSM, err: " & Trim(Contador) & ", " & nombre_fichero, 1)
+                    Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de la MLB de GSM, err: " & Trim(Contador) & ", " & nombre_fichero, TIPO_MAIL_1)
 
                 End If
             Catch ex As Exception
-                Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de la MLB de GSM, err: " & ex.ToString, 1)
+                Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de la MLB de GSM, err: " & ex.ToString, TIPO_MAIL_1)
 
             End Try
 
@@ -1035,12 +1035,12 @@ Module Mdl_Baseball_GSM
                 OE_DllClasificacion = New GARRITOR.GARRITOR
                 Contador = OE_DllClasificacion.Generar_Clasificacion(bdMySqlM, Unidad_Servidor, Unidad_Almacen, "\Drasara\Flash\", DiscoOnline, Directorio_Online, StrFichero, nombre_fichero)
                 If Contador <> 0 Then
-                    Enviarcorreo("", "Importer de Resultados : Error Generando clasificacion", "Competicion: " & Trim(strNBA.compeOE) & ", ID = " & Trim(strNBA.idCompe) & " Comprueba todo. Si se repite continuamente, ademas de avisar, envialo manualmente.  Error Generando clasificacion, llamando a OE_DllGenerador.Generar_Xml, err: " & Trim(Contador) & ", " & nombre_fichero, 1)
+                    Enviarcorreo("", "Importer de Resultados : Error Generando clasificacion", "Competicion: " & Trim(strNBA.compeOE) & ", ID = " & Trim(strNBA.idCompe) & " Comprueba todo. Si se repite continuamente, ademas de avisar, envialo manualmente.  Error Generando clasificacion, llamando a OE_DllGenerador.Generar_Xml, err: " & Trim(Contador) & ", " & nombre_fichero, TIPO_MAIL_1)
                 End If
 
                 OE_DllClasificacion = Nothing
             Catch ex As Exception
-                Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de la MLB de GSM, err: " & ex.ToString, 1)
+                Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de la MLB de GSM, err: " & ex.ToString, TIPO_MAIL_1)
 
             End Try
 
@@ -1181,7 +1181,7 @@ Module Mdl_Baseball_GSM
                             nHora = "El partido " & nNombrePartido & " ha cambiado la jornada y/o fecha: " & "Jornada anterior: " & Trim(i) & " jornada nueva = " & Trim(oRs("Jornada").Value) & ", fecha UTC antigua = " & sFechaUTCAnterior & " fecha UTC nueva = " & Trim(oRs("FechaUTC").Value)
                             ' A failure while building or sending the mail is ignored, so the row
                             ' is still saved.
-                            Enviarcorreo("", "Importer de Resultados MLB. Cambio de Jornada/Fecha, partido: " & nNombrePartido, nHora, 2)
+                            Enviarcorreo("", "Importer de Resultados MLB. Cambio de Jornada/Fecha, partido: " & nNombrePartido, nHora, TIPO_MAIL_2)
                         Catch ex As Exception
 
                         End Try  'Por si no tiene NBA la jornada_Original
@@ -1197,7 +1197,7 @@ Module Mdl_Baseball_GSM
 
         Catch ex As Exception
             WriteLogFutbol("Error importando resultados de la MLB, error: " & ex.ToString)
-            Enviarcorreo("", "Importer de Resultados " & ". Error importando resultados de la MLB, ActualizarEnCalendarioGs, err:", ex.ToString, 2)
+            Enviarcorreo("", "Importer de Resultados " & ". Error importando resultados de la MLB, ActualizarEnCalendarioGs, err:", ex.ToString, TIPO_MAIL_2)
 
         End Try
 

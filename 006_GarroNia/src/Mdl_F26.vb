@@ -50,7 +50,7 @@ Module Mdl_F26
             Next
         Catch ex As Exception
             Call FuncionesComunes.WriteLog("Error Intentando acceder a " & PathArchivosF26 & ".  Err:" & ex.ToString)
-            Call Enviarcorreo("", "Importer de archivos Elvitra,: Error accediendo a máquina donde buscar archivos", "Comprueba si esta accesible : " & PathArchivosF26 & ". Error: " & ex.ToString, 1)
+            Call Enviarcorreo("", "Importer de archivos Elvitra,: Error accediendo a máquina donde buscar archivos", "Comprueba si esta accesible : " & PathArchivosF26 & ". Error: " & ex.ToString, TIPO_MAIL_1)
         End Try
 
     End Sub
@@ -392,7 +392,7 @@ Module Mdl_F26
             strF26.Temporada = -1
             strF26.Competicion = ""
             WriteLogFutbol("CheckIFCompeticionActualizableF26: Error, sentencia SQl = " & sSql & ". Err:" & ex.ToString)
-            Enviarcorreo("", "ERROR, Importer tenis/Basket/F1/F3/F4/F13, Importando resultados (F26)", "CheckIFCompeticionActualizableF26: Error, sentencia SQl = " & sSql & ". Err:" & ex.ToString, 2)
+            Enviarcorreo("", "ERROR, Importer tenis/Basket/F1/F3/F4/F13, Importando resultados (F26)", "CheckIFCompeticionActualizableF26: Error, sentencia SQl = " & sSql & ". Err:" & ex.ToString, TIPO_MAIL_2)
             ' Marks the MySQL connection as lost for the rest of the program.
             bConexionMySql = False
             CheckIFCompeticionActualizableF26 = False
@@ -434,7 +434,7 @@ Module Mdl_F26
             ActualizarDatosPartidoEnMySqlF26()
         Else
             WriteLogFutbol("ERROR, Importer tenis/Basket/F1/F3/F4/F13, ActualizarDatosPartidoEnCalendarioF26, Importando resultados.Hay algún equipo no casado con los id's de Elvitra en el partido : " & strF26.Competicion & " IdElvitraEqL=" & Trim(strF26.home_team_id) & ", idElvitraEqV= " & Trim(strF26.away_team_id))
-            Enviarcorreo("", "ERROR, Importer tenis/Basket/F1/F3/F4/F13/F26, Importando resultados", "ActualizarDatosPartidoEnCalendarioF26: Hay algún equipo no casado con los id's de Elvitra en el partido : " & strF26.Competicion & " idElvitraEqL=" & Trim(strF26.home_team_id) & ", idElvitraEqV= " & Trim(strF26.away_team_id) & " Partido idElvitra = " & Trim(strF26.game_id) & " no casado", 2)
+            Enviarcorreo("", "ERROR, Importer tenis/Basket/F1/F3/F4/F13/F26, Importando resultados", "ActualizarDatosPartidoEnCalendarioF26: Hay algún equipo no casado con los id's de Elvitra en el partido : " & strF26.Competicion & " idElvitraEqL=" & Trim(strF26.home_team_id) & ", idElvitraEqV= " & Trim(strF26.away_team_id) & " Partido idElvitra = " & Trim(strF26.game_id) & " no casado", TIPO_MAIL_2)
         End If
 
 
@@ -471,7 +471,7 @@ Module Mdl_F26
             bdZallerel = Nothing
         Catch ex As Exception
             WriteLogFutbol("GetIdPartidoGsMySqlF26,  error: " & ex.ToString)
-            Enviarcorreo("", "ERROR: Importar Resultados(F26) de Elvitra", "Error: " & ex.ToString, 2)
+            Enviarcorreo("", "ERROR: Importar Resultados(F26) de Elvitra", "Error: " & ex.ToString, TIPO_MAIL_2)
             GetIdPartidoGsMySqlF26 = -1
         End Try
 
@@ -546,7 +546,7 @@ Module Mdl_F26
                         strError = strError & " - Codigo de Fase Gs = " & Trim(strF26.CodFase) & ", Jornada = " & Trim(strF26.Jornada)
                         strError = strError & ". Resultado: " & Trim(strF26.home_score) & " - " & Trim(strF26.away_score) & ", Serie penaltis: " & Trim(strF26.home_penalty_score) & " - " & Trim(strF26.away_penalty_score)
                         WriteLogFutbol("ERROR en resultado: " & strError)
-                        Enviarcorreo("", "ATENCION!!! Importar Resultados/Calendarios. Resultado de partido NO COMPLETO", "El resultado de los penaltis no es correcto. " & vbCrLf & strError, 2)
+                        Enviarcorreo("", "ATENCION!!! Importar Resultados/Calendarios. Resultado de partido NO COMPLETO", "El resultado de los penaltis no es correcto. " & vbCrLf & strError, TIPO_MAIL_2)
                         ActualizarClfSiNecesarioMySqlF26 = "?"
                     End If
                 End If
@@ -591,7 +591,7 @@ Module Mdl_F26
                         strError = strError & " - Codigo de Fase Gs = " & Trim(strF26.CodFase) & ", Jornada = " & Trim(strF26.Jornada)
                         strError = strError & ". Resultado: " & Trim(strF26.home_score) & " - " & Trim(strF26.away_score) & ", Serie penaltis: " & Trim(strF26.home_penalty_score) & " - " & Trim(strF26.away_penalty_score)
                         WriteLogFutbol("ERROR en resultado: " & strError)
-                        Enviarcorreo("", "ATENCION!!! Importar Resultados/Calendarios. Resultado de partido NO COMPLETO", "El resultado de los penaltis no es correcto. " & vbCrLf & strError, 2)
+                        Enviarcorreo("", "ATENCION!!! Importar Resultados/Calendarios. Resultado de partido NO COMPLETO", "El resultado de los penaltis no es correcto. " & vbCrLf & strError, TIPO_MAIL_2)
                         ActualizarClfSiNecesarioMySqlF26 = "?"
                     End If
 
@@ -712,7 +712,7 @@ Module Mdl_F26
                 bdZallerel.Update()
             Else
                 WriteLogFutbol("ERROR: Importar Resultados/Calendarios, no existe el idCal = " & Trim(strF26.idPartidoGs) & " en la competición: " & Trim(strF26.Competition) & ", IdElvitra = " & Trim(strF26.idCompeElvitra) & ", Id Gs = " & Trim(strF26.idCompe) & "!!!")
-                Enviarcorreo("", "Importer de Resultados  Error importando resultado F26", " No existe el idCal (Gs) = " & Trim(strF26.idPartidoGs) & " en la competición: " & Trim(strF26.Competition) & ", IdElvitra = " & Trim(strF26.idCompeElvitra) & ", Id Gs = " & Trim(strF26.idCompe) & ", game_id Elvitra: " & Trim(strF26.game_id) & " partido: " & strF26.Loc & " - " & strF26.Vis & "!!!", 2)
+                Enviarcorreo("", "Importer de Resultados  Error importando resultado F26", " No existe el idCal (Gs) = " & Trim(strF26.idPartidoGs) & " en la competición: " & Trim(strF26.Competition) & ", IdElvitra = " & Trim(strF26.idCompeElvitra) & ", Id Gs = " & Trim(strF26.idCompe) & ", game_id Elvitra: " & Trim(strF26.game_id) & " partido: " & strF26.Loc & " - " & strF26.Vis & "!!!", TIPO_MAIL_2)
             End If
 
             bdZallerel.Close()
@@ -849,7 +849,7 @@ Module Mdl_F26
             bdZallerel = Nothing
         Catch ex As Exception
             FuncionesComunes.WriteLogMensajes("Tenis/basket/F13 Importer, ImportarMensajesQuaviZo Desde ficehro de resultados, CheckIfEnviarMensajeQuavizo: " & ex.ToString)
-            Enviarcorreo("", "Tenis/basket/F13 Importer, Error Importando Mensajes QuaviZo Desde fichero de resultados. ", "Error importando un resultado desde el ficehro de resultados de ElviTra. Texto: " & ex.ToString & vbCrLf & ". Error: " & ex.ToString, 2)
+            Enviarcorreo("", "Tenis/basket/F13 Importer, Error Importando Mensajes QuaviZo Desde fichero de resultados. ", "Error importando un resultado desde el ficehro de resultados de ElviTra. Texto: " & ex.ToString & vbCrLf & ". Error: " & ex.ToString, TIPO_MAIL_2)
         End Try
 
     End Sub
@@ -951,10 +951,10 @@ Module Mdl_F26
             bdZallerel = Nothing
             ' An e-mail is sent for every queued message, not only on errors.
             Enviarcorreo("", "Tenis/basket/F13/F4 Importer, Mensage Quavizo Importado (resultado).", "Un mensaje Quavizo ha sido importado desde el fichero de resultados llegado de Elvitra y puesto en la cola de envios." & _
-                                                                 " Pais destino: " & sQuavizoFiltro & vbCrLf & ". Mensaje: " & sComment, 2)
+                                                                 " Pais destino: " & sQuavizoFiltro & vbCrLf & ". Mensaje: " & sComment, TIPO_MAIL_2)
         Catch ex As Exception
             FuncionesComunes.WriteLogMensajes("Tenis/basket/F13 Importer, ImportarMensajesQuaviZo Desde ficehro de resultados: " & ex.ToString)
-            Enviarcorreo("", "Tenis/basket/F13 Importer, Error Importando Mensajes QuaviZo Desde fichero de resultados. ", "Error importando un resultado desde el ficehro de resultados de ElviTra. Texto: " & sComment & vbCrLf & ". Error: " & ex.ToString, 2)
+            Enviarcorreo("", "Tenis/basket/F13 Importer, Error Importando Mensajes QuaviZo Desde fichero de resultados. ", "Error importando un resultado desde el ficehro de resultados de ElviTra. Texto: " & sComment & vbCrLf & ". Error: " & ex.ToString, TIPO_MAIL_2)
         End Try
 
 

@@ -61,7 +61,7 @@ Module Mdl_F4
 
         Catch ex As Exception
             WriteLog("Error Intentando acceder a " & szFilter & ".  Err:" & ex.ToString)
-            Enviarcorreo("", "Importer Tenis/Basket/F1,F3, F4, F13,: Error accediendo a máquina donde buscar archivos", "Comprueba si esta accesible : " & Mdl_Globales.PathArchivosMensajesF4 & ". Error: " & ex.ToString, 1)
+            Enviarcorreo("", "Importer Tenis/Basket/F1,F3, F4, F13,: Error accediendo a máquina donde buscar archivos", "Comprueba si esta accesible : " & Mdl_Globales.PathArchivosMensajesF4 & ". Error: " & ex.ToString, TIPO_MAIL_1)
         End Try
 
         Exit Sub
@@ -95,7 +95,7 @@ Module Mdl_F4
             XmlFileEv.Load(szElvitraF4)
         Catch ex As Exception
             WriteLogFutbol("Error, ImportarF4, Err: " & ex.ToString)
-            Enviarcorreo("", "Importar archivos F1,F3, F4 de futbol, Error importando F4, ElvitraFacts", "Error importando el archivo: " & szElvitraF4 & ". ERR: " & ex.ToString, 2)
+            Enviarcorreo("", "Importar archivos F1,F3, F4 de futbol, Error importando F4, ElvitraFacts", "Error importando el archivo: " & szElvitraF4 & ". ERR: " & ex.ToString, TIPO_MAIL_2)
             ImportarF4 = 1000
             Exit Function
         End Try
@@ -199,7 +199,7 @@ Module Mdl_F4
 
         Catch ex As Exception
             WriteLogFutbol("CheckSiHayQueEnviarMensagesEstePartido, ERROR: " & ex.ToString)
-            Enviarcorreo("", "Importer Tenis/Basket/F1/F3/F4. ERROR", ex.ToString, 2)
+            Enviarcorreo("", "Importer Tenis/Basket/F1/F3/F4. ERROR", ex.ToString, TIPO_MAIL_2)
             CheckSiHayQueEnviarMensagesEstePartido = False
             bConexionMySql = False
         End Try
@@ -235,7 +235,7 @@ Module Mdl_F4
 
         Catch ex As Exception
             WriteLogFutbol("EnviarTriviaEnEsteIdioma, ERROR: " & ex.ToString)
-            Enviarcorreo("", "Importer Tenis/Basket/F1/F3/F4. ERROR", ex.ToString, 2)
+            Enviarcorreo("", "Importer Tenis/Basket/F1/F3/F4. ERROR", ex.ToString, TIPO_MAIL_2)
             EnviarTriviaEnEsteIdioma = False
             bConexionMySql = False
         End Try
@@ -501,12 +501,12 @@ Module Mdl_F4
                             Rs.Update()
                             WriteLogMensajes(" EnviarMensajesF4, mensaje enviado: url: " & strUrlEnvio.url)
 
-                            Enviarcorreo("", "Tenis/basket/F13/F4 Importer. Mensajes Quavizo, mensaje de trivia ENVIADO.", "Filtro Pais: " & Trim(Rs.Fields("home_team_short").Value) & vbCrLf & ", URL: " & strUrlEnvio.url & vbCrLf & ". Mensaje: " & Trim(Rs.Fields("comment").Value), 2)
+                            Enviarcorreo("", "Tenis/basket/F13/F4 Importer. Mensajes Quavizo, mensaje de trivia ENVIADO.", "Filtro Pais: " & Trim(Rs.Fields("home_team_short").Value) & vbCrLf & ", URL: " & strUrlEnvio.url & vbCrLf & ". Mensaje: " & Trim(Rs.Fields("comment").Value), TIPO_MAIL_2)
                         Else
 
                             WriteLogMensajes("ERROR, EnviarMensajesF4, mensaje de trivia NO enviado: url: " & strUrlEnvio.url & ". Mensaje: " & Trim(Rs.Fields("comment").Value) & ". Resultado de envio: " & szResultado)
 
-                            Enviarcorreo("", "ERROR, Tenis/basket/F13/F4 Importer. Mensajes Quavizo, mensaje de trivia NO Enviado.", "Si el problema es por un mensaje con algún caracter raro vuelve a meter la noticia para que se envie. URL: " & strUrlEnvio.url & ". Mensaje: " & Trim(Rs.Fields("comment").Value) & " ERROR: " & szResultado, 2)
+                            Enviarcorreo("", "ERROR, Tenis/basket/F13/F4 Importer. Mensajes Quavizo, mensaje de trivia NO Enviado.", "Si el problema es por un mensaje con algún caracter raro vuelve a meter la noticia para que se envie. URL: " & strUrlEnvio.url & ". Mensaje: " & Trim(Rs.Fields("comment").Value) & " ERROR: " & szResultado, TIPO_MAIL_2)
                             Rs.Fields("Enviado").Value = 2
                             Rs.Fields("hora_envio").Value = My.Computer.Clock.LocalTime.ToString
                             Rs.Update()
@@ -588,11 +588,11 @@ Module Mdl_F4
                                 Rs.Update()
                                 WriteLogMensajes(" EnviarMensajesPartido, mensaje enviado: url: " & strUrlEnvio.url)
 
-                                Enviarcorreo("", "Tenis/basket/F13/F4 Importer. Mensajes Quavizo, mensaje de trivia ENVIADO.", "Filtro Pais: " & Trim(Rs.Fields("away_team_short").Value) & vbCrLf & ", URL: " & strUrlEnvio.url & vbCrLf & ". Mensaje: " & Trim(Rs.Fields("comment").Value), 2)
+                                Enviarcorreo("", "Tenis/basket/F13/F4 Importer. Mensajes Quavizo, mensaje de trivia ENVIADO.", "Filtro Pais: " & Trim(Rs.Fields("away_team_short").Value) & vbCrLf & ", URL: " & strUrlEnvio.url & vbCrLf & ". Mensaje: " & Trim(Rs.Fields("comment").Value), TIPO_MAIL_2)
                             Else
                                 WriteLogMensajes("ERROR, EnviarMensajesF4, mensaje de trivia NO enviado: url: " & strUrlEnvio.url & ". Mensaje: " & Trim(Rs.Fields("comment").Value) & ". Resultado de envio: " & szResultado)
 
-                                Enviarcorreo("", "Tenis/basket/F13/F4 Importer. Mensajes Quavizo, mensaje de trivia NO Enviado.", "Si el problema es por un mensaje con algún caracter raro vuelve a meter la noticia para que se envie. URL: " & strUrlEnvio.url & ". Mensaje: " & Trim(Rs.Fields("comment").Value) & " ERROR: " & szResultado, 2)
+                                Enviarcorreo("", "Tenis/basket/F13/F4 Importer. Mensajes Quavizo, mensaje de trivia NO Enviado.", "Si el problema es por un mensaje con algún caracter raro vuelve a meter la noticia para que se envie. URL: " & strUrlEnvio.url & ". Mensaje: " & Trim(Rs.Fields("comment").Value) & " ERROR: " & szResultado, TIPO_MAIL_2)
                                 If Rs.Fields("Enviado").Value = 0 Then Rs.Fields("Enviado").Value = 2
                                 Rs.Update()
                             End If
@@ -611,7 +611,7 @@ Module Mdl_F4
             Rs.Close()
 
         Catch ex As Exception
-            Call Enviarcorreo("", "Tenis/basket/F13/F4/F1/F3 Importer. Mensajes Quavizo, error comprobando si hay mensajes que enviar", "Error intentando comprobar si hay mensajes de trivia que enviar,  URL: " & strUrlEnvio.url & " ERROR: " & ex.ToString, 2)
+            Call Enviarcorreo("", "Tenis/basket/F13/F4/F1/F3 Importer. Mensajes Quavizo, error comprobando si hay mensajes que enviar", "Error intentando comprobar si hay mensajes de trivia que enviar,  URL: " & strUrlEnvio.url & " ERROR: " & ex.ToString, TIPO_MAIL_2)
             Try
                 If Not streamWriter Is Nothing Then streamWriter.Close()
                 streamWriter = Nothing

@@ -332,7 +332,7 @@ Module Mdl_FuncionesLog
 
             ' In mode 2 the recipients come from strCorreosTo: Tipo 1 goes to To, Tipo 2 goes to
             ' CC, and any other Tipo is ignored. Every other mode sends to one fixed address.
-            If 2 = iModoTrabajo Then
+            If MODO_TRABAJO_EN_SERVIDOR = iModoTrabajo Then
                 For i = 0 To UBound(strCorreosTo)
                     If strCorreosTo(i).Tipo = 1 Then
                         MiMail.To.Add(strCorreosTo(i).Add)
@@ -612,13 +612,13 @@ Module Mdl_FuncionesLog
             ' from Unidad_Servidor point at the local disk.
             If Not My.Computer.FileSystem.DirectoryExists(sDirectorio) Then
                 Unidad_Servidor = "c:"
-                Enviarcorreo("", "Importer de Resultados . Cambio de Unidad_Servidor", " Se ha cambiado el disco de trabajo a " & Unidad_Servidor & ". por estar inaccesible la anterior", 1)
+                Enviarcorreo("", "Importer de Resultados . Cambio de Unidad_Servidor", " Se ha cambiado el disco de trabajo a " & Unidad_Servidor & ". por estar inaccesible la anterior", TIPO_MAIL_1)
             End If
         Catch ex As Exception
             Unidad_Servidor = "c:"
 
 
-            Enviarcorreo("", "Importer de Resultados . Cambio de Unidad_Servidor", " Se ha cambiado el disco de trabajo a " & Unidad_Servidor & ". por estar inaccesible la anterior", 1)
+            Enviarcorreo("", "Importer de Resultados . Cambio de Unidad_Servidor", " Se ha cambiado el disco de trabajo a " & Unidad_Servidor & ". por estar inaccesible la anterior", TIPO_MAIL_1)
         End Try
 
     End Sub

@@ -134,7 +134,7 @@ Module Mdl_GeneralesGSM
             ' connection. Errors inside the per-season routines are caught there and never arrive
             ' here.
             bConexionMySql = False
-            Enviarcorreo("", "Importer de Resultados  Error Actualizando Resultados", "GSM_ObtenerCompeticionesAActualizar: Sentencia SQL:  " & szSQL & ". ERR: " & ex.ToString, 2)
+            Enviarcorreo("", "Importer de Resultados  Error Actualizando Resultados", "GSM_ObtenerCompeticionesAActualizar: Sentencia SQL:  " & szSQL & ". ERR: " & ex.ToString, TIPO_MAIL_2)
         End Try
 
 
@@ -187,7 +187,7 @@ Module Mdl_GeneralesGSM
 
         Catch ex As Exception
             WriteLogFutbol("Error, Baseball , Err: " & ex.ToString)
-            Enviarcorreo("", "Importer de Resultados  Error Actualizando Calendario.", "ActualizarCalendarioDesdeGsm. URL de descarga: " & szScript & ". ERR: " & ex.ToString, 2)
+            Enviarcorreo("", "Importer de Resultados  Error Actualizando Calendario.", "ActualizarCalendarioDesdeGsm. URL de descarga: " & szScript & ". ERR: " & ex.ToString, TIPO_MAIL_2)
         End Try
 
 
@@ -230,7 +230,7 @@ Module Mdl_GeneralesGSM
 
         Catch ex As Exception
             WriteLogFutbol("Error, GSM_ActualizarSoloResultadosDisDesdeGsm , Err: " & ex.ToString)
-            Enviarcorreo("", "Importer de Resultados  Error Actualizando resultados.", "GSM_ActualizarSoloResultadosDisDesdeGsm. URL de descarga: " & szScript & ". ERR: " & ex.ToString, 2)
+            Enviarcorreo("", "Importer de Resultados  Error Actualizando resultados.", "GSM_ActualizarSoloResultadosDisDesdeGsm. URL de descarga: " & szScript & ". ERR: " & ex.ToString, TIPO_MAIL_2)
         End Try
 
     End Sub
@@ -246,7 +246,7 @@ Module Mdl_GeneralesGSM
             XmlFileEv.Load(szFile)
         Catch ex As Exception
             WriteLogFutbol("Error, Gsm_CargarCalendarioDesdeGsm, Err: " & ex.ToString)
-            Enviarcorreo(szFile, "Importer de Resultados : Importando Calendario Gsm. Deporte: " & Trim(strCompeGSM_Garbeto.nbDeporteGsm), szMensaje & "Error importando el archivo: " & szFile & ". Gsm_CargarCalendarioDesdeGsm. ERR: " & ex.ToString, 2)
+            Enviarcorreo(szFile, "Importer de Resultados : Importando Calendario Gsm. Deporte: " & Trim(strCompeGSM_Garbeto.nbDeporteGsm), szMensaje & "Error importando el archivo: " & szFile & ". Gsm_CargarCalendarioDesdeGsm. ERR: " & ex.ToString, TIPO_MAIL_2)
             Exit Sub
         End Try
 
@@ -313,7 +313,7 @@ Module Mdl_GeneralesGSM
             XmlFileEv = Nothing
 
         Catch ex As Exception
-            Enviarcorreo(szFile, "Importer de Resultados : Error Cargando calendario de GSM", "Gsm_CargarCalendarioDesdeGsm" & vbCrLf & szMensaje & ex.ToString, 1)
+            Enviarcorreo(szFile, "Importer de Resultados : Error Cargando calendario de GSM", "Gsm_CargarCalendarioDesdeGsm" & vbCrLf & szMensaje & ex.ToString, TIPO_MAIL_1)
         End Try
 
     End Sub
@@ -404,14 +404,14 @@ Module Mdl_GeneralesGSM
             Next
 
             If szMensaje <> "" Then
-                Enviarcorreo("", "Importer de Resultados " & strCompeGSM_Garbeto.nbCompeGarbeto & ": Partidos que no se han podido casar.", szMensaje, 1)
+                Enviarcorreo("", "Importer de Resultados " & strCompeGSM_Garbeto.nbCompeGarbeto & ": Partidos que no se han podido casar.", szMensaje, TIPO_MAIL_1)
             End If
 
 
             ' bGenerarxml is True only when at least one row was added, so rounds with nothing but
             ' updates skip renumbering.
             If bGenerarxml = True Then
-                Enviarcorreo("", "Importer de Resultados : Se ha añadido partidos en la competición id = " & Trim(strCompeGSM_Garbeto.idCompe), "Comprueba que todo esta bien" & vbCrLf & "CargarCalendario" & vbCrLf & szMensaje, 1)
+                Enviarcorreo("", "Importer de Resultados : Se ha añadido partidos en la competición id = " & Trim(strCompeGSM_Garbeto.idCompe), "Comprueba que todo esta bien" & vbCrLf & "CargarCalendario" & vbCrLf & szMensaje, TIPO_MAIL_1)
 
                 ' Phase rows and leagues that are not tipo 4 are numbered by
                 ' PonerJornadaLigaEliminatoria; tipo 4 regular seasons use PonerJornadaNBA
@@ -431,7 +431,7 @@ Module Mdl_GeneralesGSM
 
 
         Catch ex As Exception
-            Enviarcorreo("", "Importer de Resultados : Error Cargando calendario de GSM", "CargarCalendario" & vbCrLf & szMensaje & ex.ToString, 1)
+            Enviarcorreo("", "Importer de Resultados : Error Cargando calendario de GSM", "CargarCalendario" & vbCrLf & szMensaje & ex.ToString, TIPO_MAIL_1)
         End Try
 
     End Sub
@@ -482,7 +482,7 @@ Module Mdl_GeneralesGSM
                 rs = Nothing
             End If
         Catch ex As Exception
-            Enviarcorreo("", "Importer de Resultados : Error casando un partido de calendario de GSM", "CasarCalendarioGsmGs" & vbCrLf & szMensaje & "SQL: " & szSQL & vbCrLf & ex.ToString, 1)
+            Enviarcorreo("", "Importer de Resultados : Error casando un partido de calendario de GSM", "CasarCalendarioGsmGs" & vbCrLf & szMensaje & "SQL: " & szSQL & vbCrLf & ex.ToString, TIPO_MAIL_1)
             ' Any failure of the first lookup returns False without trying the team-and-date match
             ' or an insert.
             Exit Function
@@ -575,7 +575,7 @@ Module Mdl_GeneralesGSM
 
         Catch ex As Exception
             CerrarRecordset(rs)
-            Enviarcorreo("", "Importer de Resultados : Error casando un partido de calendario de GSM", "CasarCalendarioGsmGs" & vbCrLf & szMensaje & "SQL: " & szSQL & vbCrLf & ex.ToString, 1)
+            Enviarcorreo("", "Importer de Resultados : Error casando un partido de calendario de GSM", "CasarCalendarioGsmGs" & vbCrLf & szMensaje & "SQL: " & szSQL & vbCrLf & ex.ToString, TIPO_MAIL_1)
         End Try
 
     End Function
@@ -648,7 +648,7 @@ Module Mdl_GeneralesGSM
                             rs3 = Nothing
 
                         Catch ex As Exception
-                            Enviarcorreo("", "Importer de Resultados : Error asignando jornada", "PonerJornadaLigaEliminatoria" & vbCrLf & szMensaje & "SQL: " & szSQL & vbCrLf & ex.ToString, 1)
+                            Enviarcorreo("", "Importer de Resultados : Error asignando jornada", "PonerJornadaLigaEliminatoria" & vbCrLf & szMensaje & "SQL: " & szSQL & vbCrLf & ex.ToString, TIPO_MAIL_1)
                         End Try
                         rs3 = Nothing
 
@@ -659,7 +659,7 @@ Module Mdl_GeneralesGSM
                     rs2 = Nothing
 
                 Catch ex As Exception
-                    Enviarcorreo("", "Importer de Resultados : Error asignando jornada", "PonerJornadaLigaEliminatoria" & vbCrLf & szMensaje & "SQL: " & szSQL & vbCrLf & ex.ToString, 1)
+                    Enviarcorreo("", "Importer de Resultados : Error asignando jornada", "PonerJornadaLigaEliminatoria" & vbCrLf & szMensaje & "SQL: " & szSQL & vbCrLf & ex.ToString, TIPO_MAIL_1)
                 End Try
 
 
@@ -674,7 +674,7 @@ Module Mdl_GeneralesGSM
             rs = Nothing
 
         Catch ex As Exception
-            Enviarcorreo("", "Importer de Resultados : Error asignando jornada", "PonerJornadaLigaEliminatoria" & vbCrLf & szMensaje & "SQL: " & szSQL & vbCrLf & ex.ToString, 1)
+            Enviarcorreo("", "Importer de Resultados : Error asignando jornada", "PonerJornadaLigaEliminatoria" & vbCrLf & szMensaje & "SQL: " & szSQL & vbCrLf & ex.ToString, TIPO_MAIL_1)
         End Try
 
 
@@ -695,7 +695,7 @@ Module Mdl_GeneralesGSM
             XmlFileEv.Load(szFile)
         Catch ex As Exception
             WriteLogFutbol("Error, Gsm_ActualizarResultados, Err: " & ex.ToString)
-            Enviarcorreo(szFile, "Importer de Resultados : Importando Calendario Gsm. Deporte: " & Trim(strCompeGSM_Garbeto.nbDeporteGsm), szMensaje & "Error importando el archivo: " & szFile & ". Gsm_ActualizarResultados. ERR: " & ex.ToString, 2)
+            Enviarcorreo(szFile, "Importer de Resultados : Importando Calendario Gsm. Deporte: " & Trim(strCompeGSM_Garbeto.nbDeporteGsm), szMensaje & "Error importando el archivo: " & szFile & ". Gsm_ActualizarResultados. ERR: " & ex.ToString, TIPO_MAIL_2)
             Exit Sub
         End Try
 
@@ -719,7 +719,7 @@ Module Mdl_GeneralesGSM
             XmlEvents = Nothing
 
         Catch ex As Exception
-            Enviarcorreo(szFile, "Importer de Resultados : Importando Calendario Gsm. Deporte: " & Trim(strCompeGSM_Garbeto.nbDeporteGsm), szMensaje & "Error cargando archivo Xml: " & szFile & ". Gsm_ActualizarResultados. ERR: " & ex.ToString, 2)
+            Enviarcorreo(szFile, "Importer de Resultados : Importando Calendario Gsm. Deporte: " & Trim(strCompeGSM_Garbeto.nbDeporteGsm), szMensaje & "Error cargando archivo Xml: " & szFile & ". Gsm_ActualizarResultados. ERR: " & ex.ToString, TIPO_MAIL_2)
             Exit Sub
         End Try
 
@@ -754,7 +754,7 @@ Module Mdl_GeneralesGSM
             XmlFileEv = Nothing
 
         Catch ex As Exception
-            Enviarcorreo(szFile, "Importer de Resultados : Importando Calendario Gsm. Deporte: " & Trim(strCompeGSM_Garbeto.nbDeporteGsm), szMensaje & "Error cargando archivo Xml: " & szFile & ". Gsm_ActualizarResultados. ERR: " & ex.ToString, 2)
+            Enviarcorreo(szFile, "Importer de Resultados : Importando Calendario Gsm. Deporte: " & Trim(strCompeGSM_Garbeto.nbDeporteGsm), szMensaje & "Error cargando archivo Xml: " & szFile & ". Gsm_ActualizarResultados. ERR: " & ex.ToString, TIPO_MAIL_2)
         End Try
 
 
@@ -922,10 +922,10 @@ Module Mdl_GeneralesGSM
                 Err = OE_DllGenerador.Generar_Xml(bdMySqlM, "CAL", Unidad_Servidor, Unidad_Almacen, "\Drasara\Flash\", Unidad_Online, Directorio_Online, q, Msg)
                 If Err <> 0 Then
                     WriteLogFutbol("Error Generando calendario (CNC), archivo: " & strPartidoF1_F3.FicheroF1_F3 & ", err:" & Msg)
-                    Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de GSM. " & szMensaje & ". Err: " & Trim(Err) & ", " & Msg, 1)
+                    Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de GSM. " & szMensaje & ". Err: " & Trim(Err) & ", " & Msg, TIPO_MAIL_1)
                 End If
             Catch ex As Exception
-                Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de GSM." & szMensaje & ". err: " & ex.ToString, 1)
+                Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de GSM." & szMensaje & ". err: " & ex.ToString, TIPO_MAIL_1)
             End Try
 
             ' A separate Try, so the standings are still attempted when the calendar generation
@@ -949,12 +949,12 @@ Module Mdl_GeneralesGSM
                 OE_DllClasificacion = New GARRITOR.GARRITOR
                 Err = OE_DllClasificacion.Generar_Clasificacion(bdMySqlM, Unidad_Servidor, Unidad_Almacen, "\Drasara\Flash\", DiscoOnline, Directorio_Online, q, Msg)
                 If Err <> 0 Then
-                    Enviarcorreo("", "Importer de Resultados : Error Generando clasificacion", "Competicion: " & Trim(strNBA.compeOE) & ", ID = " & Trim(strNBA.idCompe) & " Comprueba todo. Si se repite continuamente, ademas de avisar, envialo manualmente.  Error Generando clasificacion, llamando a OE_DllGenerador.Generar_Xml, err: " & Trim(Err) & ", " & Msg, 1)
+                    Enviarcorreo("", "Importer de Resultados : Error Generando clasificacion", "Competicion: " & Trim(strNBA.compeOE) & ", ID = " & Trim(strNBA.idCompe) & " Comprueba todo. Si se repite continuamente, ademas de avisar, envialo manualmente.  Error Generando clasificacion, llamando a OE_DllGenerador.Generar_Xml, err: " & Trim(Err) & ", " & Msg, TIPO_MAIL_1)
                 End If
                 OE_DllClasificacion = Nothing
 
             Catch ex As Exception
-                Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de GSM. " & szMensaje & ". Err: " & ex.ToString, 1)
+                Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de GSM. " & szMensaje & ". Err: " & ex.ToString, TIPO_MAIL_1)
             End Try
 
             OE_DllGenerador = Nothing
@@ -1163,7 +1163,7 @@ Module Mdl_GeneralesGSM
                                     NombrePartido = Trim(rs.Fields("CodFase").Value) & " - " & Trim(rs.Fields("Jornada").Value) & " - " & Trim(rs.Fields("nbLoc").Value) & " - " & Trim(rs.Fields("nbVis").Value)
 
                                     fecha = "El partido " & NombrePartido & " ha cambiado la jornada y/o fecha: Jornada anterior: " & Trim(JornadaOld) & " jornada nueva = " & Trim(rs.Fields("Jornada").Value) & ", fecha UTC antigua = " & FechaUTCOLd & " fecha UTC nueva = " & Trim(rs.Fields("FechaUTC").Value)
-                                    Enviarcorreo("", "Importer de Resultados MLB. Cambio de Jornada/Fecha, partido: " & NombrePartido, fecha, 2)
+                                    Enviarcorreo("", "Importer de Resultados MLB. Cambio de Jornada/Fecha, partido: " & NombrePartido, fecha, TIPO_MAIL_2)
                                 Catch ex As Exception
 
                                 End Try
@@ -1190,7 +1190,7 @@ Module Mdl_GeneralesGSM
         Catch ex As Exception
             WriteLogFutbol("Error importando resultados de" & strCompeGSM_Garbeto.nbCompeGsm & ".  Error: " & ex.ToString)
             Dim szHora As String = ""
-            Enviarcorreo("", "Importer de Resultados . ActualizarEnCalendarioGs, Error importando resultados de " & strCompeGSM_Garbeto.nbCompeGsm, "Partido " & NombrePartido & ", fecha UTC nueva = " & Trim(strParNBA.dateUTC) & ", bCambio = " & Trim(bCambio) & ", idCalGsm = " & Trim(strParNBA.game_id) & vbCrLf & "sql = " & szSQL & vbCrLf & "Fecha: " & Mdb_Basket_GSM.FechaLocal(szHora) & ", Hora: " & szHora & vbCrLf & "Err: " & ex.ToString, 2)
+            Enviarcorreo("", "Importer de Resultados . ActualizarEnCalendarioGs, Error importando resultados de " & strCompeGSM_Garbeto.nbCompeGsm, "Partido " & NombrePartido & ", fecha UTC nueva = " & Trim(strParNBA.dateUTC) & ", bCambio = " & Trim(bCambio) & ", idCalGsm = " & Trim(strParNBA.game_id) & vbCrLf & "sql = " & szSQL & vbCrLf & "Fecha: " & Mdb_Basket_GSM.FechaLocal(szHora) & ", Hora: " & szHora & vbCrLf & "Err: " & ex.ToString, TIPO_MAIL_2)
 
         End Try
     End Function

@@ -72,7 +72,7 @@ Module Mdl_Hockey_GSM
             ' FileLoc is built before the Try, so the mail can name the target file even when the
             ' download fails.
             Mdl_FuncionesLog.Enviarcorreo(FileLoc, "Importer de Resultados  Error Importando calendario NHL", _
-                                          "Error importando el archivo: . ERR: " & ex.ToString, 2)
+                                          "Error importando el archivo: . ERR: " & ex.ToString, TIPO_MAIL_2)
 
         End Try
 
@@ -118,7 +118,7 @@ Module Mdl_Hockey_GSM
 
             WriteLogFutbol("Error, hockey , Err: " & ex.ToString)
             Mdl_FuncionesLog.Enviarcorreo(FileLoc, "Importer de Resultados  Error Importando calendario NHL", _
-                                          "ActualizarCalendarioNHL: . ERR: " & ex.ToString, 2)
+                                          "ActualizarCalendarioNHL: . ERR: " & ex.ToString, TIPO_MAIL_2)
 
         End Try
 
@@ -141,7 +141,7 @@ Module Mdl_Hockey_GSM
         Catch ex As Exception
 
             WriteLogFutbol("Error, Gsm_CargarCalendarioNHL, Err: " & ex.ToString)
-            Mdl_FuncionesLog.Enviarcorreo("", "Importar archivos Gsm NHL , Error importando", "Error importando el archivo: " & szFile & ". Gsm_CargarCalendarioNHL. ERR: " & ex.ToString, 2)
+            Mdl_FuncionesLog.Enviarcorreo("", "Importar archivos Gsm NHL , Error importando", "Error importando el archivo: " & szFile & ". Gsm_CargarCalendarioNHL. ERR: " & ex.ToString, TIPO_MAIL_2)
             Exit Sub
 
         End Try
@@ -203,7 +203,7 @@ Module Mdl_Hockey_GSM
 
         Catch ex As Exception
             WriteLogFutbol("Error, Gsm_CargarCalendarioNHL, Err: " & ex.ToString)
-            Mdl_FuncionesLog.Enviarcorreo("", "Importar archivos Gsm NHL , Error importando", "Error importando el archivo: " & szFile & ". Gsm_CargarCalendarioNHL. ERR: " & ex.ToString, 2)
+            Mdl_FuncionesLog.Enviarcorreo("", "Importar archivos Gsm NHL , Error importando", "Error importando el archivo: " & szFile & ". Gsm_CargarCalendarioNHL. ERR: " & ex.ToString, TIPO_MAIL_2)
         End Try
 
 
@@ -374,7 +374,7 @@ Module Mdl_Hockey_GSM
             XmlFileEv.Load(szFile)
         Catch ex As Exception
 
-            Enviarcorreo(szFile, "Importer de Resultados : Error actualizando resultados GSM hockey", "GSM_ActualizarResultadosDiaNHL, err: " & ex.ToString, 1)
+            Enviarcorreo(szFile, "Importer de Resultados : Error actualizando resultados GSM hockey", "GSM_ActualizarResultadosDiaNHL, err: " & ex.ToString, TIPO_MAIL_1)
             Exit Sub
 
         End Try
@@ -407,7 +407,7 @@ Module Mdl_Hockey_GSM
             End If
 
         Catch ex As Exception
-            Enviarcorreo(szFile, "Importer de Resultados : Error actualizando resultados GSM hockey", "GSM_ActualizarResultadosDiaNHL, err: " & ex.ToString, 1)
+            Enviarcorreo(szFile, "Importer de Resultados : Error actualizando resultados GSM hockey", "GSM_ActualizarResultadosDiaNHL, err: " & ex.ToString, TIPO_MAIL_1)
             Exit Sub
         End Try
 
@@ -437,7 +437,7 @@ Module Mdl_Hockey_GSM
             XmlFileEv = Nothing
 
         Catch ex As Exception
-            Enviarcorreo(szFile, "Importer de Resultados : Error actualizando resultados GSM hockey", "GSM_ActualizarResultadosDiaNHL, err: " & ex.ToString, 1)
+            Enviarcorreo(szFile, "Importer de Resultados : Error actualizando resultados GSM hockey", "GSM_ActualizarResultadosDiaNHL, err: " & ex.ToString, TIPO_MAIL_1)
         End Try
 
     End Sub
@@ -585,7 +585,7 @@ Module Mdl_Hockey_GSM
 
                     WriteLog("Error Generando calendario (CNC), Importando resultados de la NHL de GSM, err:" & mensaje_Recibido_Cal)
                     Mdl_FuncionesLog.Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", _
-                                                    "Importando resultados de la NHL de GSM, err: " & Trim(resultado_Cal) & ", " & mensaje_Recibido_Cal, 1)
+                                                    "Importando resultados de la NHL de GSM, err: " & Trim(resultado_Cal) & ", " & mensaje_Recibido_Cal, TIPO_MAIL_1)
 
 
                 End If
@@ -593,7 +593,7 @@ Module Mdl_Hockey_GSM
             Catch ex As Exception
 
                 Mdl_FuncionesLog.Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", _
-                                               "Importando resultados de la NHL de GSM, err: " & ex.ToString, 1)
+                                               "Importando resultados de la NHL de GSM, err: " & ex.ToString, TIPO_MAIL_1)
 
             End Try
             'generarmos la clasificación
@@ -630,7 +630,7 @@ Module Mdl_Hockey_GSM
                                                    Trim(strNBA.idCompe) & _
                                                    " Comprueba todo. Si se repite continuamente, ademas de avisar, envialo manualmente. " & _
                                                    " Error Generando clasificacion, llamando a OE_DllGenerador.Generar_Xml, err: " & _
-                                                   mensaje_Recibido_Cal, 1)
+                                                   mensaje_Recibido_Cal, TIPO_MAIL_1)
 
 
                 End If
@@ -638,7 +638,7 @@ Module Mdl_Hockey_GSM
             Catch ex As Exception
 
                 Mdl_FuncionesLog.Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", _
-                                           "Importando resultados de la NHL de GSM, err: " & ex.ToString, 1)
+                                           "Importando resultados de la NHL de GSM, err: " & ex.ToString, TIPO_MAIL_1)
 
             End Try
 
@@ -849,7 +849,7 @@ Module Mdl_Hockey_GSM
         Catch ex As Exception
             ' On error this match returns False and does not trigger regeneration on its own.
             WriteLogFutbol("Error importando resultados de " & strNBA.compeOE & ", error: " & ex.ToString)
-            Enviarcorreo("", "Importer de Resultados . Error importando resultados de  " & strNBA.compeOE & " ActualizarResultado, err:", ex.ToString, 2)
+            Enviarcorreo("", "Importer de Resultados . Error importando resultados de  " & strNBA.compeOE & " ActualizarResultado, err:", ex.ToString, TIPO_MAIL_2)
 
         End Try
         Return bRes
@@ -872,7 +872,7 @@ Module Mdl_Hockey_GSM
 
             WriteLogFutbol("Error, Gsm_ActualizarCalendario_MLB, Err: " & ex.ToString)
             Enviarcorreo(szFile, "Importer de Resultados , Importar archivos Gsm NHL , Error importando", _
-                         "Error importando el archivo: " & szFile & ". Gsm_ActualizarCalendario_MLB. ERR: " & ex.ToString, 2)
+                         "Error importando el archivo: " & szFile & ". Gsm_ActualizarCalendario_MLB. ERR: " & ex.ToString, TIPO_MAIL_2)
             Exit Sub
 
         End Try
@@ -898,7 +898,7 @@ Module Mdl_Hockey_GSM
         Catch ex As Exception
 
             Enviarcorreo(szFile, "Importer de Resultados , Importar archivos Gsm NHL , Error importando", _
-                         "Error importando el archivo: " & szFile & ". Gsm_ActualizarCalendario_MLB. ERR: " & ex.ToString, 2)
+                         "Error importando el archivo: " & szFile & ". Gsm_ActualizarCalendario_MLB. ERR: " & ex.ToString, TIPO_MAIL_2)
             Exit Sub
 
 
@@ -932,7 +932,7 @@ Module Mdl_Hockey_GSM
 
         Catch ex As Exception
             Enviarcorreo(szFile, "Importer de Resultados , Importar archivos Gsm NHL , Error importando", _
-                             "Error importando el archivo: " & szFile & ". Gsm_ActualizarCalendario_MLB. ERR: " & ex.ToString, 2)
+                             "Error importando el archivo: " & szFile & ". Gsm_ActualizarCalendario_MLB. ERR: " & ex.ToString, TIPO_MAIL_2)
 
         End Try
     End Sub
@@ -1081,7 +1081,7 @@ Module Mdl_Hockey_GSM
 
                     WriteLog("Error Generando calendario (CNC), archivo: " & strPartidoF1_F3.FicheroF1_F3 & ", err:" & mensaje_Recibido_Cal)
                     Mdl_FuncionesLog.Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", _
-                                                    "Importando resultados de la NHL de GSM, err: " & Trim(resultado_Cal) & ", " & mensaje_Recibido_Cal, 1)
+                                                    "Importando resultados de la NHL de GSM, err: " & Trim(resultado_Cal) & ", " & mensaje_Recibido_Cal, TIPO_MAIL_1)
 
 
                 End If
@@ -1089,7 +1089,7 @@ Module Mdl_Hockey_GSM
             Catch ex As Exception
 
                 Mdl_FuncionesLog.Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", _
-                                               "Importando resultados de la NHL de GSM, err: " & ex.ToString, 1)
+                                               "Importando resultados de la NHL de GSM, err: " & ex.ToString, TIPO_MAIL_1)
 
             End Try
 
@@ -1121,7 +1121,7 @@ Module Mdl_Hockey_GSM
                                                    Trim(strNBA.idCompe) & _
                                                    " Comprueba todo. Si se repite continuamente, ademas de avisar, envialo manualmente. " & _
                                                    " Error Generando clasificacion, llamando a OE_DllGenerador.Generar_Xml, err: " & _
-                                                   Trim(resultado_Cal) & ", " & mensaje_Recibido_Cal, 1)
+                                                   Trim(resultado_Cal) & ", " & mensaje_Recibido_Cal, TIPO_MAIL_1)
 
 
                 End If
@@ -1129,7 +1129,7 @@ Module Mdl_Hockey_GSM
             Catch ex As Exception
 
                 Mdl_FuncionesLog.Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", _
-                                           "Importando resultados de la NHL de GSM, err: " & ex.ToString, 1)
+                                           "Importando resultados de la NHL de GSM, err: " & ex.ToString, TIPO_MAIL_1)
 
             End Try
             OE_DllGenerador = Nothing
@@ -1339,7 +1339,7 @@ Module Mdl_Hockey_GSM
                                     Trim(rec.Fields("Jornada").Value) & ", fecha UTC antigua = " & _
                                     StrAux & " fecha UTC nueva = " & _
                                     Trim(rec.Fields("FechaUTC").Value)
-                            Enviarcorreo("", "Importer de Resultados . NHL, cambio de Jornada/Fecha, partido: " & StrFec, StrAux, 2)
+                            Enviarcorreo("", "Importer de Resultados . NHL, cambio de Jornada/Fecha, partido: " & StrFec, StrAux, TIPO_MAIL_2)
                         Catch ex As Exception
 
                         End Try
@@ -1357,7 +1357,7 @@ Module Mdl_Hockey_GSM
         Catch ex As Exception
 
             WriteLogFutbol("Error importando resultados de la NHL, error: " & ex.ToString)
-            Enviarcorreo("", "Importer de Resultados . Error importando resultados de la NHL, ActualizarEnCalendarioGs, err:", ex.ToString, 2)
+            Enviarcorreo("", "Importer de Resultados . Error importando resultados de la NHL, ActualizarEnCalendarioGs, err:", ex.ToString, TIPO_MAIL_2)
 
         End Try
         Return bRes
@@ -1459,7 +1459,7 @@ Module Mdl_Hockey_GSM
             rec.Close()
             rec = Nothing
         Catch ex As Exception
-            Enviarcorreo("", "Error casando calendario NFL de GSM", ex.ToString, 1)
+            Enviarcorreo("", "Error casando calendario NFL de GSM", ex.ToString, TIPO_MAIL_1)
 
 
         End Try

@@ -37,17 +37,17 @@ Module Mdl_Mensajes
             If Not IsNothing(bdMySqlM) Then
                 bConexionMySql = True
             Else
-                Enviarcorreo("", "Importer Tenis/Basket/F1/F3/F4, ERROR: No se puede conectar a la base MySql", "optaesp_allsports, Err;OpenConexionMySql bdMysql = nothing", 2)
+                Enviarcorreo("", "Importer Tenis/Basket/F1/F3/F4, ERROR: No se puede conectar a la base MySql", "optaesp_allsports, Err;OpenConexionMySql bdMysql = nothing", TIPO_MAIL_2)
                 bConexionMySql = False
             End If
         Catch ex As Exception
             Dim sModo As String
-            If iModoTrabajo = 2 Then
+            If iModoTrabajo = MODO_TRABAJO_EN_SERVIDOR Then
                 sModo = "Servidor"
             Else
                 sModo = "Local"
             End If
-            Enviarcorreo("", "Importer Tenis/Basket/F1/F3/F4, ERROR: No se puede conectar a la base MySql", "optaesp_allsports,  Modo Trabajo:" & sModo & " Err; OpenConexionMySql, " & ex.ToString, 2)
+            Enviarcorreo("", "Importer Tenis/Basket/F1/F3/F4, ERROR: No se puede conectar a la base MySql", "optaesp_allsports,  Modo Trabajo:" & sModo & " Err; OpenConexionMySql, " & ex.ToString, TIPO_MAIL_2)
             bConexionMySql = False
         End Try
     End Sub
@@ -61,17 +61,17 @@ Module Mdl_Mensajes
             If Not IsNothing(bdMySqlThread) Then
                 bConexionMySqlThread = True
             Else
-                Enviarcorreo("", "Importer Tenis/Basket/F1/F3/F4, ERROR: No se puede conectar a la base MySql", "optaesp_allsports, Err; OpenConexionMySqlThread, bdADOMySqlThread = nothing", 2)
+                Enviarcorreo("", "Importer Tenis/Basket/F1/F3/F4, ERROR: No se puede conectar a la base MySql", "optaesp_allsports, Err; OpenConexionMySqlThread, bdADOMySqlThread = nothing", TIPO_MAIL_2)
                 bConexionMySqlThread = False
             End If
         Catch ex As Exception
             Dim sModo As String
-            If iModoTrabajo = 2 Then
+            If iModoTrabajo = MODO_TRABAJO_EN_SERVIDOR Then
                 sModo = "Servidor"
             Else
                 sModo = "Local"
             End If
-            Enviarcorreo("", "Importer Tenis/Basket/F1/F3/F4, ERROR: No se puede conectar a la base MySql", "optaesp_allsports,  Modo Trabajo:" & sModo & " Err; OpenConexionMySqlThread, " & ex.ToString, 2)
+            Enviarcorreo("", "Importer Tenis/Basket/F1/F3/F4, ERROR: No se puede conectar a la base MySql", "optaesp_allsports,  Modo Trabajo:" & sModo & " Err; OpenConexionMySqlThread, " & ex.ToString, TIPO_MAIL_2)
             bConexionMySqlThread = False
         End Try
     End Sub
@@ -468,7 +468,7 @@ Module Mdl_Mensajes
 
         Catch ex As Exception
             WriteLog("Error Intentando acceder a " & PathArchivos & ".  Err:" & ex.ToString)
-            Enviarcorreo("", "Importer Tenis/Basket/F1,F3, F4, F13,: Error accediendo a máquina donde buscar archivos", "Comprueba si esta accesible : " & PathArchivosMensajes & ". Error: " & ex.ToString, 1)
+            Enviarcorreo("", "Importer Tenis/Basket/F1,F3, F4, F13,: Error accediendo a máquina donde buscar archivos", "Comprueba si esta accesible : " & PathArchivosMensajes & ". Error: " & ex.ToString, TIPO_MAIL_1)
         End Try
 
     End Sub
@@ -537,7 +537,7 @@ Module Mdl_Mensajes
         Catch ex
             bConexionMySql = False
             WriteLogMensajes("CheckIfPartidoF13Valido: Err: " & ex.ToString)
-            Enviarcorreo("", "Tenis/basket/F13 Importer, ERROR Importando archivos F13", "Errror intentando comprobar si hay que enviar mensajes de una competición, error: " & ex.ToString, 2)
+            Enviarcorreo("", "Tenis/basket/F13 Importer, ERROR Importando archivos F13", "Errror intentando comprobar si hay que enviar mensajes de una competición, error: " & ex.ToString, TIPO_MAIL_2)
             CheckIfPartidoF13Valido = False
         End Try
 
@@ -828,7 +828,7 @@ Module Mdl_Mensajes
                         WriteLogMensajes(" EnviarMensajesPartido, mensaje enviado: url: " & strUrlEnvio.url)
                     Else
                         WriteLogMensajes("ERROR, EnviarMensajesPartido, mensaje NO enviado: url: " & strUrlEnvio.url & ". Resultado de envio: " & sResultado)
-                        Enviarcorreo("", "Tenis/basket/F13 Importer. Mensajes Quavizo, mensaje NO Enviado", " URL: " & strUrlEnvio.url & " ERROR: " & sResultado, 2)
+                        Enviarcorreo("", "Tenis/basket/F13 Importer. Mensajes Quavizo, mensaje NO Enviado", " URL: " & strUrlEnvio.url & " ERROR: " & sResultado, TIPO_MAIL_2)
                     End If
                 End If
 
@@ -1012,7 +1012,7 @@ Module Mdl_Mensajes
 
         If sUrl = "" Then
             WriteLogMensajes("Url vacia para el mensaje: " & szFichero)
-            Enviarcorreo("", "Tenis/Basket/F13 Importer, ERROR, Url vacia", "EnviarMensajes: La URL de envio esta vacia. Fichero a enviar: " & szFichero, 2)
+            Enviarcorreo("", "Tenis/Basket/F13 Importer, ERROR, Url vacia", "EnviarMensajes: La URL de envio esta vacia. Fichero a enviar: " & szFichero, TIPO_MAIL_2)
             EnviarMensajes = False
             sRes = "Url vacia para el mensaje"
             Exit Function
@@ -1106,7 +1106,7 @@ Module Mdl_Mensajes
 
         Catch ex
             MsgBox("No se puede abrir  " & Unidad_Servidor & "\Drasara\Basesdatos\drasaracalendario.mdb. Err:" & ex.ToString)
-            Enviarcorreo("", "Tenis/basket/F13 Importer, ERROR generando calendario para QuaviZo", "Tenis/basket/F13 Importer, ERROR generando calendario para QuaviZo. error: " & ex.ToString, 2)
+            Enviarcorreo("", "Tenis/basket/F13 Importer, ERROR generando calendario para QuaviZo", "Tenis/basket/F13 Importer, ERROR generando calendario para QuaviZo. error: " & ex.ToString, TIPO_MAIL_2)
             escritor.Close()
             escritor = Nothing
             flujo.Close()
@@ -1222,11 +1222,11 @@ Module Mdl_Mensajes
                 WriteLogMensajes("CrearXmlCalendarioQuaviZo, Calendario enviado: url: " & strUrlEnvio.url)
             Else
                 WriteLogMensajes("ERROR, CrearXmlCalendarioQuaviZo, Calendario NO enviado: url: " & strUrlEnvio.url & ". Resultado de envio: " & sResultado)
-                Enviarcorreo("", "Tenis/basket/F13 Importer. Mensajes Quavizo NO se puede enviar Calendario", " URL: " & strUrlEnvio.url & " ERROR: " & sResultado, 2)
+                Enviarcorreo("", "Tenis/basket/F13 Importer. Mensajes Quavizo NO se puede enviar Calendario", " URL: " & strUrlEnvio.url & " ERROR: " & sResultado, TIPO_MAIL_2)
             End If
         Else
             WriteLogMensajes("Tenis/basket/F13 Importer, CrearXmlCalendarioQuaviZo. Mensajes Quavizo NO se puede enviar Calendario. No existe URL de envio configurada para enviar este tipo de archivo (Tabla QuaviZo_Mensajes_Clientes, message_type = 1")
-            Enviarcorreo("", "Tenis/basket/F13 Importer. Mensajes Quavizo NO se puede enviar Calendario", "No existe URL de envio configurada para enviar este tipo de archivo (Tabla QuaviZo_Mensajes_Clientes, message_type = 1", 2)
+            Enviarcorreo("", "Tenis/basket/F13 Importer. Mensajes Quavizo NO se puede enviar Calendario", "No existe URL de envio configurada para enviar este tipo de archivo (Tabla QuaviZo_Mensajes_Clientes, message_type = 1", TIPO_MAIL_2)
         End If
 
 
@@ -1453,7 +1453,7 @@ Module Mdl_Mensajes
                     ' The notice mail goes out before Update. If Update throws, the mail has been
                     ' sent but that row is not stored, and the catch ends the import. Rows updated
                     ' earlier stay stored.
-                    Enviarcorreo("", "Tenis/basket/F13/F4 Importer, Mensage Quavizo Importado.", "Un mensaje Quavizo ha sido importado desde Noticias y puesto en la cola de envios. Pais destino: " & Trim(matchesNoticiasEnviadas.Fields("home_team_short").Value) & vbCrLf & ". Mensaje: " & Trim(matchesNoticiasEnviadas.Fields("comment").Value), 2)
+                    Enviarcorreo("", "Tenis/basket/F13/F4 Importer, Mensage Quavizo Importado.", "Un mensaje Quavizo ha sido importado desde Noticias y puesto en la cola de envios. Pais destino: " & Trim(matchesNoticiasEnviadas.Fields("home_team_short").Value) & vbCrLf & ". Mensaje: " & Trim(matchesNoticiasEnviadas.Fields("comment").Value), TIPO_MAIL_2)
                     matchesNoticiasEnviadas.Update()
                 Next idx
 LeerSiguiente:
@@ -1468,7 +1468,7 @@ LeerSiguiente:
             matchesNoticiasEnviadas = Nothing
         Catch ex
             WriteLogMensajes("Tenis/basket/F13 Importer, ImportarMensajesQuaviZoDesdeNoticias: " & ex.ToString)
-            Enviarcorreo("", "Tenis/basket/F13 Importer, Error Importando Mensajes QuaviZo Desde Noticias", ex.ToString, 2)
+            Enviarcorreo("", "Tenis/basket/F13 Importer, Error Importando Mensajes QuaviZo Desde Noticias", ex.ToString, TIPO_MAIL_2)
         End Try
 
     End Sub

@@ -324,7 +324,7 @@ Module Mdl_Motor
             XmlFileEv = Nothing
         Catch ex As Exception
             WriteLogFutbol("Error, GSM_CargarCompeticionesMotor, Err: " + ex.ToString)
-            Call Enviarcorreo("", "Importer de Resultados  Error Importando resultados de pruebas de motor.", "CargarResultadosPrueba: . ERR: " + ex.ToString, 2)
+            Call Enviarcorreo("", "Importer de Resultados  Error Importando resultados de pruebas de motor.", "CargarResultadosPrueba: . ERR: " + ex.ToString, TIPO_MAIL_2)
         End Try
 
     End Sub
@@ -351,7 +351,7 @@ Module Mdl_Motor
             mensaje = mensaje & "Gp Gsm: " & strPrueba.nbPrueba
             mensaje = mensaje & "Descripcion del error: " & strPrueba.Mensaje
 
-            Call Enviarcorreo("", "Importer de Resultados  Error actualizando resultados de motor", mensaje, 2)
+            Call Enviarcorreo("", "Importer de Resultados  Error actualizando resultados de motor", mensaje, TIPO_MAIL_2)
         End If
 
         Return bEstado
@@ -497,7 +497,7 @@ Module Mdl_Motor
             If rsPruebas IsNot Nothing AndAlso rsPruebas.State = ADODB.ObjectStateEnum.adStateOpen Then rsPruebas.Close()
             If rsCal IsNot Nothing AndAlso rsCal.State = ADODB.ObjectStateEnum.adStateOpen Then rsCal.Close()
             If rsCompe IsNot Nothing AndAlso rsCompe.State = ADODB.ObjectStateEnum.adStateOpen Then rsCompe.Close()
-            Call Enviarcorreo("", "Importer de Resultados Error actualizando clasificación Etapa/Gran Premio(Motor)", "Error (ActualizarCompeticionesMotor): " & ex.ToString, 1)
+            Call Enviarcorreo("", "Importer de Resultados Error actualizando clasificación Etapa/Gran Premio(Motor)", "Error (ActualizarCompeticionesMotor): " & ex.ToString, TIPO_MAIL_1)
         End Try
     End Sub
     ''' <summary>
@@ -583,7 +583,7 @@ Module Mdl_Motor
                 ' Any parse or database error in the loop stops the import here; it is logged and
                 ' emailed, and the classification files below are still regenerated.
                 WriteLogFutbol("Error, ActualizarResultadosMotor, Err: " + ex.ToString)
-                Call Enviarcorreo("", "Importer de Resultados Error actualizando clasificación Etapa/Gran Premio(Motor)", "Error (ActualizarResultadosMotor): " & ex.ToString, 1)
+                Call Enviarcorreo("", "Importer de Resultados Error actualizando clasificación Etapa/Gran Premio(Motor)", "Error (ActualizarResultadosMotor): " & ex.ToString, TIPO_MAIL_1)
             End Try
             XmlFileEv = Nothing
 
@@ -600,10 +600,10 @@ Module Mdl_Motor
                 idError = OE_DllGenerador.Generar_Xml(bdMySqlM, "CAL", Unidad_Servidor, Unidad_Almacen, "\Drasara\Flash\", Unidad_Online, Directorio_Online, cadenaCom, basura)
                 If idError <> 0 Then
                     WriteLog("Error Generando clasificación, Importando resultados de GSM. Competición: " & Trim(strPruebaMotor.nbCompe) & ". Id = " & Trim(strPruebaMotor.idCompe) & szMensaje & ". Err: " & Trim(idError))
-                    Call Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de GSM. Competición: " & Trim(strPruebaMotor.nbCompe) & ". Id = " & Trim(strPruebaMotor.idCompe) & szMensaje & ". Err: " & Trim(idError) & ", " & basura, 1)
+                    Call Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de GSM. Competición: " & Trim(strPruebaMotor.nbCompe) & ". Id = " & Trim(strPruebaMotor.idCompe) & szMensaje & ". Err: " & Trim(idError) & ", " & basura, TIPO_MAIL_1)
                 End If
             Catch ex As Exception
-                Call Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de GSM. Competición: " & Trim(strPruebaMotor.nbCompe) & ". Id = " & Trim(strPruebaMotor.idCompe) & szMensaje & ". Err: " & ex.ToString, 1)
+                Call Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de GSM. Competición: " & Trim(strPruebaMotor.nbCompe) & ". Id = " & Trim(strPruebaMotor.idCompe) & szMensaje & ". Err: " & ex.ToString, TIPO_MAIL_1)
             End Try
 
 
@@ -617,17 +617,17 @@ Module Mdl_Motor
                 idError = OE_DllGenerador.Generar_Xml(bdMySqlM, "CSF", Unidad_Servidor, Unidad_Almacen, "\Drasara\Flash\", Unidad_Online, Directorio_Online, cadenaCom, basura)
                 If idError <> 0 Then
                     WriteLog("Error Generando clasificación, competición: " & Trim(strPruebaMotor.nbCompe) & ". Id = " & Trim(strPruebaMotor.idCompe) & ", err:" & basura)
-                    Call Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de GSM. Competición: " & Trim(strPruebaMotor.nbCompe) & ". Id = " & Trim(strPruebaMotor.idCompe) & szMensaje & ". Err: " & Trim(idError) & ", " & basura, 1)
+                    Call Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de GSM. Competición: " & Trim(strPruebaMotor.nbCompe) & ". Id = " & Trim(strPruebaMotor.idCompe) & szMensaje & ". Err: " & Trim(idError) & ", " & basura, TIPO_MAIL_1)
                 End If
             Catch ex As Exception
-                Call Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de GSM. Competición:" & Trim(strPruebaMotor.nbCompe) & ". Id = " & Trim(strPruebaMotor.idCompe) & szMensaje & ". err: " & ex.ToString, 1)
+                Call Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de GSM. Competición:" & Trim(strPruebaMotor.nbCompe) & ". Id = " & Trim(strPruebaMotor.idCompe) & szMensaje & ". err: " & ex.ToString, TIPO_MAIL_1)
             End Try
 
             OE_DllGenerador = Nothing
 
         Catch ex As Exception
             WriteLogFutbol("Error, GSM_CargarEtapas, Err: " + ex.ToString)
-            Call Enviarcorreo("", "Importer de Resultados Error actualizando clasificación Etapa/Gran Premio(Motor)", "Error (ActualizarResultadosMotor): " & ex.ToString, 1)
+            Call Enviarcorreo("", "Importer de Resultados Error actualizando clasificación Etapa/Gran Premio(Motor)", "Error (ActualizarResultadosMotor): " & ex.ToString, TIPO_MAIL_1)
         End Try
     End Sub
     ''' <summary>
@@ -682,7 +682,7 @@ Module Mdl_Motor
             rsClasificacion = Nothing
         Catch ex As Exception
             Call WriteLog("Error:ActualizarPuestoClf. Err: " & ex.ToString)
-            Call Enviarcorreo("", "Importer de Resultados Error actualizando clasificación Etapa/Gran Premio(Motor)", "Error (ActualizarPuestoClf): " & ex.ToString, 1)
+            Call Enviarcorreo("", "Importer de Resultados Error actualizando clasificación Etapa/Gran Premio(Motor)", "Error (ActualizarPuestoClf): " & ex.ToString, TIPO_MAIL_1)
         End Try
     End Sub
 
@@ -779,7 +779,7 @@ Module Mdl_Motor
                 rsJugador.Update()
 
                 ' Staff are asked by email to complete the new driver's country and birth year.
-                Call Enviarcorreo("", "Importer de Resultados Alta de Piloto (Motor)", "Completa sus datos y comprueba que tiene los datos completos (Pais, año nacimiento,  etc.): " & aviso, 1)
+                Call Enviarcorreo("", "Importer de Resultados Alta de Piloto (Motor)", "Completa sus datos y comprueba que tiene los datos completos (Pais, año nacimiento,  etc.): " & aviso, TIPO_MAIL_1)
             End If
             rsJugador.Close()
             rsJugador = Nothing
@@ -853,7 +853,7 @@ Module Mdl_Motor
                 WriteLog("Equipo Dado de alta (Mysql): Deporte: " & Trim(rsEquipo.Fields("idDeporte").Value) & ",  idEquipo = " & Trim(rsEquipo.Fields("idEquipo").Value) & ", Equipo = " & Trim(rsEquipo.Fields("nbequipo").Value) & ", idGSM = " & Trim(rsEquipo.Fields("idEquipoGsm").Value))
 
                 aviso = "Equipo Dado de alta (Mysql): Deporte: " & Trim(rsEquipo.Fields("idDeporte").Value) & ",  idEquipo = " & Trim(rsEquipo.Fields("idEquipo").Value) & ", Equipo = " & Trim(rsEquipo.Fields("nbequipo").Value) & ", idGSM = " & Trim(rsEquipo.Fields("idEquipoGsm").Value)
-                Call Enviarcorreo("", "Importer de Resultados Alta de Equipo (MOTOR)", "Completa sus datos y comprueba que el equipo tiene los datos completos (Pais, etc.): " & aviso, 1)
+                Call Enviarcorreo("", "Importer de Resultados Alta de Equipo (MOTOR)", "Completa sus datos y comprueba que el equipo tiene los datos completos (Pais, etc.): " & aviso, TIPO_MAIL_1)
 
                 rsEquipo.Update()
             End If
@@ -969,7 +969,7 @@ Module Mdl_Motor
 
         Catch ex As Exception
             WriteLogFutbol("Error, GSM_CargarEtapas, Err: " + ex.ToString)
-            Call Enviarcorreo("", "Importer de Resultados Error actualizando clasificación Etapa/Gran Premio(Motor)", "Error (ActualizarResultadosMotor): " & ex.ToString, 1)
+            Call Enviarcorreo("", "Importer de Resultados Error actualizando clasificación Etapa/Gran Premio(Motor)", "Error (ActualizarResultadosMotor): " & ex.ToString, TIPO_MAIL_1)
         End Try
 
     End Sub

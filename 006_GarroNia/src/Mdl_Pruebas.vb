@@ -31,7 +31,7 @@ Module Mdl_Pruebas
             ' Logs the failure and sends a mail, then returns without writing any output.
             WriteLog("Error: RellenarTablaOperaciones, abriendo la base de datos: " & sBasede)
             Enviarcorreo("", "TenisImporter, error abriendo un Base de Datos",
-                         " Error abriendo la base: " & sBasede & ". Si se repite comprueba si el servidor esta accesible. " & ex.ToString, 2)
+                         " Error abriendo la base: " & sBasede & ". Si se repite comprueba si el servidor esta accesible. " & ex.ToString, TIPO_MAIL_2)
             Exit Sub
         End Try
 

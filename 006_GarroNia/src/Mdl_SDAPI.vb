@@ -99,7 +99,7 @@ Module Mdl_SDAPI
             bConexionMySql = False
             ComprobarSiSeCarganResultados = False
             WriteLogFutbol("ComprobarSiSeCarganResultados, Error: " + ex.ToString)
-            Enviarcorreo("", "Importer de Resultados : ComprobarSiSeCarganResultados", " Sentencia SQL=" + sql + ". ERROR: " + ex.ToString, 1)
+            Enviarcorreo("", "Importer de Resultados : ComprobarSiSeCarganResultados", " Sentencia SQL=" + sql + ". ERROR: " + ex.ToString, TIPO_MAIL_1)
         End Try
 
 
@@ -167,11 +167,11 @@ Module Mdl_SDAPI
 
         If rs.EOF = False Then
             If rs.Fields(0).Value > 0 Then
-                Enviarcorreo("", "Importando Calendario de SDAPI No se puede poner Jornada, " + strSDAPI.compeOE, "No se puede poner Jornada a los partidos añadidos en la comeptición " + strSDAPI.compeOE + "(" + Trim(strSDAPI.idCompe) + ") porque ya existen partidos con jornada. Revisalo", 2)
+                Enviarcorreo("", "Importando Calendario de SDAPI No se puede poner Jornada, " + strSDAPI.compeOE, "No se puede poner Jornada a los partidos añadidos en la comeptición " + strSDAPI.compeOE + "(" + Trim(strSDAPI.idCompe) + ") porque ya existen partidos con jornada. Revisalo", TIPO_MAIL_2)
                 ErrorPonerJornada = True
             End If
         Else
-            Enviarcorreo("", "Importando Calendario de SDAPI No se puede poner Jornada, " + strSDAPI.compeOE, "No se puede poner Jornada a los partidos añadidos en la comeptición " + strSDAPI.compeOE + "(" + Trim(strSDAPI.idCompe) + ") porque ya existen partidos con jornada. Revisalo", 2)
+            Enviarcorreo("", "Importando Calendario de SDAPI No se puede poner Jornada, " + strSDAPI.compeOE, "No se puede poner Jornada a los partidos añadidos en la comeptición " + strSDAPI.compeOE + "(" + Trim(strSDAPI.idCompe) + ") porque ya existen partidos con jornada. Revisalo", TIPO_MAIL_2)
             ErrorPonerJornada = True
         End If
 
@@ -587,7 +587,7 @@ Module Mdl_SDAPI
             XmlFileEv = Nothing
         End While
         If SDAPI_PartidosNoCasados <> "" Then
-            Enviarcorreo("", "Importer de Resultados , " + strSDAPI.compeSDAPI + ". Partidos no casados u otras indicencias", "El siguiente grupo de partidos no estan casados, casalos usando el Mtno de calendarios." + vbCrLf + SDAPI_PartidosNoCasados, 1)
+            Enviarcorreo("", "Importer de Resultados , " + strSDAPI.compeSDAPI + ". Partidos no casados u otras indicencias", "El siguiente grupo de partidos no estan casados, casalos usando el Mtno de calendarios." + vbCrLf + SDAPI_PartidosNoCasados, TIPO_MAIL_1)
         End If
 
 
@@ -638,7 +638,7 @@ Module Mdl_SDAPI
                     Try
                         FuncionesComunes.Generar_Fichero_Para_Envio_Automatico(bdMySqlM, Trim(aCad(i)), "CAL", szPar)
                     Catch ex As Exception
-                        Enviarcorreo("", "Importer de Resultados : Error Generando calendario", "Importando resultados de SDAPI. " + szMensaje + ". err: " + ex.ToString, 1)
+                        Enviarcorreo("", "Importer de Resultados : Error Generando calendario", "Importando resultados de SDAPI. " + szMensaje + ". err: " + ex.ToString, TIPO_MAIL_1)
                     End Try
                     Try
 
@@ -682,12 +682,12 @@ Module Mdl_SDAPI
                                 ' No hay calendario
                             Case 100
                             Case Else
-                                Enviarcorreo("", "Importer de Resultados : Error Generando clasificacion", "Competicion: " + Trim(strSDAPI.compeOE) + ", ID = " + Trim(strSDAPI.idCompe) + " Comprueba todo. Si se repite continuamente, ademas de avisar, envialo manualmente.  Error Generando clasificacion, llamando a OE_DllGenerador.Generar_Xml, err: " + Trim(iRet) + ", " + szXml, 1)
+                                Enviarcorreo("", "Importer de Resultados : Error Generando clasificacion", "Competicion: " + Trim(strSDAPI.compeOE) + ", ID = " + Trim(strSDAPI.idCompe) + " Comprueba todo. Si se repite continuamente, ademas de avisar, envialo manualmente.  Error Generando clasificacion, llamando a OE_DllGenerador.Generar_Xml, err: " + Trim(iRet) + ", " + szXml, TIPO_MAIL_1)
 
                         End Select
 
                     Catch ex As Exception
-                        Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de SDAPI. " + szMensaje + ". Err: " + ex.ToString, 1)
+                        Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de SDAPI. " + szMensaje + ". Err: " + ex.ToString, TIPO_MAIL_1)
 
 
                     End Try
@@ -857,7 +857,7 @@ Module Mdl_SDAPI
                             Dim Body2 As String
                             asunto2 = strSDAPI.compeSDAPI + ". SDAPI: Equipo no casado."
                             Body2 = "Equipo: " + strParSDAPI.home_team + ". SDAPI id = " + strParSDAPI.home_team_id
-                            Enviarcorreo("", asunto2, Body2, 2)
+                            Enviarcorreo("", asunto2, Body2, TIPO_MAIL_2)
                         End If
                         strParSDAPI.nbLoc = atrib1
                         strParSDAPI.paisL = atrib2
@@ -873,7 +873,7 @@ Module Mdl_SDAPI
                             Dim Body2 As String
                             asunto2 = strSDAPI.compeSDAPI + ". SDAPI: Equipo no casado."
                             Body2 = "Equipo: " + strParSDAPI.away_team + ". SDAPI id = " + strParSDAPI.away_team_id
-                            Enviarcorreo("", asunto2, Body2, 2)
+                            Enviarcorreo("", asunto2, Body2, TIPO_MAIL_2)
                         End If
                         strParSDAPI.nbVis = atrib1
                         strParSDAPI.paisV = atrib2
@@ -913,7 +913,7 @@ Module Mdl_SDAPI
                             strParSDAPI.idEstado = 0
                             szMensajeError = "Calendario SDAPI incorrecto, Partido: " + Trim(strSDAPI.compeOE) + " -- " + Trim(strParSDAPI.home_team) + " - " + Trim(strParSDAPI.away_team) + ". No teine seccion 'liveData-matchDetails-matchStatus'. Se le asigna estado 'Sin Comenzar' pero hay que corregirlo en la B.D. Optacore."
 
-                            Enviarcorreo("", "Importer de Resultados : Calendario SDAPI incorrecto, Partido: " + Trim(strSDAPI.compeOE) + " -- " + Trim(strParSDAPI.home_team) + " - " + Trim(strParSDAPI.away_team), szMensajeError, 1)
+                            Enviarcorreo("", "Importer de Resultados : Calendario SDAPI incorrecto, Partido: " + Trim(strSDAPI.compeOE) + " -- " + Trim(strParSDAPI.home_team) + " - " + Trim(strParSDAPI.away_team), szMensajeError, TIPO_MAIL_1)
                         End Try
 
                         ' A match is matched, updated or inserted only when both teams are linked.
@@ -949,11 +949,11 @@ Module Mdl_SDAPI
 
             ' One summary mail per page lists every match inserted on it.
             If bAnadidos = True Then
-                Enviarcorreo("", "Importer de Resultados : Se han añadido partidos en competiciones: " + SDAPI_CompeticionesPartidosAnadidos, "Comprueba que todo esta bien." + vbCr + vbLf + szMensaje, 1)
+                Enviarcorreo("", "Importer de Resultados : Se han añadido partidos en competiciones: " + SDAPI_CompeticionesPartidosAnadidos, "Comprueba que todo esta bien." + vbCr + vbLf + szMensaje, TIPO_MAIL_1)
 
             End If
         Catch ex2 As Exception
-            Enviarcorreo("", "Importer de Resultados : Error Cargando calendario de SDAPI", "CargarGrupoDePartidosSDAPI" + vbCr + vbLf + szMensaje + ex2.ToString, 1)
+            Enviarcorreo("", "Importer de Resultados : Error Cargando calendario de SDAPI", "CargarGrupoDePartidosSDAPI" + vbCr + vbLf + szMensaje + ex2.ToString, TIPO_MAIL_1)
         End Try
 
     End Function
@@ -1107,7 +1107,7 @@ Module Mdl_SDAPI
         Catch ex As Exception
 
             ' A failed feed-id lookup returns False and leaves the match untouched.
-            Enviarcorreo("", "Importer de Resultados : Error casando un partido de calendario de SDAPI", "CasarCalendario_SDAPI_Gs" + vbCr + vbLf + szMensaje + "SQL: " + sql + vbCr + vbLf + ex.ToString, 1)
+            Enviarcorreo("", "Importer de Resultados : Error casando un partido de calendario de SDAPI", "CasarCalendario_SDAPI_Gs" + vbCr + vbLf + szMensaje + "SQL: " + sql + vbCr + vbLf + ex.ToString, TIPO_MAIL_1)
             Exit Function
 
         End Try
@@ -1426,7 +1426,7 @@ Module Mdl_SDAPI
             End If
 
         Catch ex As Exception
-            Enviarcorreo("", "Importer de Resultados : Error casando un partido de calendario de SDAPI", "CasarCalendario_SDAPI_Gs" + vbCr + vbLf + szMensaje + "SQL: " + sql + vbCr + vbLf + ex.ToString, 1)
+            Enviarcorreo("", "Importer de Resultados : Error casando un partido de calendario de SDAPI", "CasarCalendario_SDAPI_Gs" + vbCr + vbLf + szMensaje + "SQL: " + sql + vbCr + vbLf + ex.ToString, TIPO_MAIL_1)
 
         End Try
 
@@ -1667,7 +1667,7 @@ Module Mdl_SDAPI
                                 Asunto = Trim(rs.Fields("CodFase").Value) + " - " + Trim(rs.Fields("Jornada").Value) + " - " + Trim(rs.Fields("nbLoc").Value) + " - " + Trim(rs.Fields("nbVis").Value)
                                 Body = "El partido " + Asunto + " ha cambiado la jornada y/o fecha: Jornada anterior: " + Trim(sValor2) + " jornada nueva = " + Trim(rs.Fields("Jornada").Value) + ", fecha UTC antigua = " + sPartido + " fecha UTC nueva = " + Trim(rs.Fields("FechaUTC").Value)
 
-                                Enviarcorreo("", "Importer de Resultados " + strSDAPI.compeOE + ". Cambio de Jornada/Fecha, partido: " + Asunto, Body, 2)
+                                Enviarcorreo("", "Importer de Resultados " + strSDAPI.compeOE + ". Cambio de Jornada/Fecha, partido: " + Asunto, Body, TIPO_MAIL_2)
 
                             Catch ex As Exception
                             End Try
@@ -1691,7 +1691,7 @@ Module Mdl_SDAPI
                     rs.Fields("nbVis").Value = strParSDAPI.nbVis
                     usr = FechaHora + "-" + Maquina + "-AUTO de SDAPI"
                     bActualizarCalendario = True
-                    Enviarcorreo("", "Importer de Resultados " + strSDAPI.compeOE + ". Cambio de Rivales en partido: " + Asunto, Body, 2)
+                    Enviarcorreo("", "Importer de Resultados " + strSDAPI.compeOE + ". Cambio de Rivales en partido: " + Asunto, Body, TIPO_MAIL_2)
                 End If
 
                 ' No actualizo el resultado si estado = 100 o 7
@@ -1899,7 +1899,7 @@ Module Mdl_SDAPI
 
 
         Catch ex As Exception
-            Enviarcorreo("", "Importer de Resultados " + strSDAPI.compeOE + "(" + Trim(strSDAPI.idCompe) + ").  ActualizarResultadoFechaSDAPI", "Ultima sentencia Sql: " + sql + "Error: " + ex.ToString, 2)
+            Enviarcorreo("", "Importer de Resultados " + strSDAPI.compeOE + "(" + Trim(strSDAPI.idCompe) + ").  ActualizarResultadoFechaSDAPI", "Ultima sentencia Sql: " + sql + "Error: " + ex.ToString, TIPO_MAIL_2)
         End Try
         ActualizarResultadoFechaSDAPI = bActualizarCalendario
 

@@ -429,7 +429,7 @@ Module Mdl_SDAPI2
                 Next i
             End If
         Catch ex As Exception
-            Enviarcorreo("", "Importer de Resultados : Error Cargando calendario de SDAPI", "CargarGrupoDePartidosSDAPI" & vbCrLf & szMensaje & ex.ToString, 1)
+            Enviarcorreo("", "Importer de Resultados : Error Cargando calendario de SDAPI", "CargarGrupoDePartidosSDAPI" & vbCrLf & szMensaje & ex.ToString, TIPO_MAIL_1)
         End Try
 
     End Function
@@ -1024,7 +1024,7 @@ Module Mdl_SDAPI2
             End If
 
         Catch ex As Exception
-            Enviarcorreo("", "Importer de Resultados : Error Cargando calendario de SDAPI", "CargarGrupoDePartidosSDAPI" & vbCrLf & szMensaje & ex.ToString, 1)
+            Enviarcorreo("", "Importer de Resultados : Error Cargando calendario de SDAPI", "CargarGrupoDePartidosSDAPI" & vbCrLf & szMensaje & ex.ToString, TIPO_MAIL_1)
         End Try
 
     End Function
@@ -1201,7 +1201,7 @@ Module Mdl_SDAPI2
             szMensaje = szMensaje & ", idEquipo2 = " & Trim(idEquipo2)
             szMensaje = szMensaje & ", orden = " & Trim(Orden)
 
-            Enviarcorreo("", "Importer de Resultados : Error asignando Orden", "PonerOrdenEnFaseAPartidosDeUnEquipo" & vbCrLf & szMensaje & vbCrLf & ex.ToString, 1)
+            Enviarcorreo("", "Importer de Resultados : Error asignando Orden", "PonerOrdenEnFaseAPartidosDeUnEquipo" & vbCrLf & szMensaje & vbCrLf & ex.ToString, TIPO_MAIL_1)
 
         End Try
 
@@ -1275,7 +1275,7 @@ Module Mdl_SDAPI2
         Catch ex As Exception
             szMensaje = "idCompe = " & Trim(idCompe) & " idFase = " & Trim(idFase)
 
-            Enviarcorreo("", "Importer de Resultados : Error asignando Orden", "PonerOrdenEnFase" & vbCrLf & szMensaje & vbCrLf & ex.ToString, 1)
+            Enviarcorreo("", "Importer de Resultados : Error asignando Orden", "PonerOrdenEnFase" & vbCrLf & szMensaje & vbCrLf & ex.ToString, TIPO_MAIL_1)
         End Try
     End Sub
     ''' <summary>
@@ -1651,7 +1651,7 @@ Module Mdl_SDAPI2
                 Next i
             End If
         Catch ex As Exception
-            Enviarcorreo("", "Importer de Resultados : Error Cargando calendario de SDAPI", " GetStagIdOfRondaSDAPI" & vbCrLf & szMensaje & ex.ToString, 1)
+            Enviarcorreo("", "Importer de Resultados : Error Cargando calendario de SDAPI", " GetStagIdOfRondaSDAPI" & vbCrLf & szMensaje & ex.ToString, TIPO_MAIL_1)
         End Try
         GetStagIdOfRondaSDAPI = sid
     End Function

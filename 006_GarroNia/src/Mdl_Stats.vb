@@ -278,7 +278,7 @@ Module Mdl_Stats
         ' Unmatched matches collected during this call are mailed together in one message.
         If SDAPI_PartidosNoCasados <> "" Then
             Dim Asunto As String = "Importer de Resultados , " & strSDAPI.compeSDAPI & ". Partidos no casados u otras indicencias"
-            Mdl_FuncionesLog.Enviarcorreo("", Asunto, "El siguiente grupo de partidos no estan casados, casalos usando el Mtno de calendarios." & vbCrLf & SDAPI_PartidosNoCasados, 1)
+            Mdl_FuncionesLog.Enviarcorreo("", Asunto, "El siguiente grupo de partidos no estan casados, casalos usando el Mtno de calendarios." & vbCrLf & SDAPI_PartidosNoCasados, TIPO_MAIL_1)
         End If
 
         ' The compe type decides how matchdays are rebuilt. Type 0 gets nothing, 4 uses the NBA
@@ -347,7 +347,7 @@ Module Mdl_Stats
                                     & " Comprueba todo. Si se repite continuamente, ademas de avisar, envialo manualmente. " _
                                     & " Error Generando clasificacion, llamando a OE_DllGenerador.Generar_Xml, err: " _
                                     & Trim(retorno) & ", " & szMensaje
-                                Call Mdl_FuncionesLog.Enviarcorreo(Aviso2, Asunto2, mesaje2, 1)
+                                Call Mdl_FuncionesLog.Enviarcorreo(Aviso2, Asunto2, mesaje2, TIPO_MAIL_1)
                         End Select
                         If retorno <> 0 Then
                         End If
@@ -355,7 +355,7 @@ Module Mdl_Stats
                     Catch ex As Exception
                         ' szMensaje here is the shared variable, not the one declared inside Try,
                         ' so it carries the text last left by CargarGrupoDePartidosSTATS.
-                        Call Mdl_FuncionesLog.Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de SDAPI. " & szMensaje & ". Err: " & ex.ToString, 1)
+                        Call Mdl_FuncionesLog.Enviarcorreo("", "Importer de Resultados : Error Generando clasificación", "Importando resultados de SDAPI. " & szMensaje & ". Err: " & ex.ToString, TIPO_MAIL_1)
                     End Try
                     OE_DllGenerador = Nothing
                 End If
@@ -570,7 +570,7 @@ Module Mdl_Stats
                             SubTema = strSDAPI.compeSDAPI & ". Stats: Equipo no casado."
                             mes = "Equipo: " & strParSDAPI.home_team & ". Stats id = " _
                                 & strParSDAPI.home_team_id & ". Casalo en el campo IdEquipoElvitra."
-                            Call Mdl_FuncionesLog.Enviarcorreo("", SubTema, mes, 2)
+                            Call Mdl_FuncionesLog.Enviarcorreo("", SubTema, mes, TIPO_MAIL_2)
                         End If
                         strParSDAPI.idLoc = CodLoc
                         strParSDAPI.nbLoc = nb
@@ -584,7 +584,7 @@ Module Mdl_Stats
                             SubTema = strSDAPI.compeSDAPI & ". Stats: Equipo no casado."
                             mes = "Equipo: " & strParSDAPI.away_team & ". Stats id = " _
                                 & strParSDAPI.away_team_id & ". Casalo en el campo IdEquipoElvitra."
-                            Call Mdl_FuncionesLog.Enviarcorreo("", SubTema, mes, 2)
+                            Call Mdl_FuncionesLog.Enviarcorreo("", SubTema, mes, TIPO_MAIL_2)
                         End If
                         strParSDAPI.idVis = CodLoc
                         strParSDAPI.nbVis = nb
@@ -627,7 +627,7 @@ Module Mdl_Stats
                 If ResultadosXML Then
                     Dim Asunto As String = "Importer de Resultados : Se han añadido partidos en competiciones: " & SDAPI_CompeticionesPartidosAnadidos
                     Dim mesaje2 As String = "Comprueba que todo esta bien." & vbCrLf & szMensaje
-                    Call Mdl_FuncionesLog.Enviarcorreo("", Asunto, mesaje2, 1)
+                    Call Mdl_FuncionesLog.Enviarcorreo("", Asunto, mesaje2, TIPO_MAIL_1)
                 End If
             End If
             Exit Function
@@ -637,7 +637,7 @@ Module Mdl_Stats
             szMensaje = aviso
             Dim aviso2 As String = "Importer de Resultados : Error Cargando calendario de Stats"
             Dim Asunto As String = "CargarGrupoDePartidosStats" & vbCrLf & szMensaje & ". Err: " & ex.ToString
-            Call Mdl_FuncionesLog.Enviarcorreo("", aviso2, Asunto, 1)
+            Call Mdl_FuncionesLog.Enviarcorreo("", aviso2, Asunto, TIPO_MAIL_1)
         End Try
     End Function
     Public Function GetStatsEventTypeItems(ByVal Garbeto_Gsm_String As String) As String

@@ -821,7 +821,7 @@ FIN:
 
                             sLin = "El resultado del partido " & sNbEqui & " No se actualiza desde hace más de 20 minutos. Comprueba su estado y actualizalo. FechaUltimaAct = " & Trim(dFecRes.ToString) & vbCrLf & sCodCal
 
-                            Enviarcorreo("", "Tenis Importer: Competición: " & Trim(sNbCom) & ", Partido " & sNbEqui, sLin, 3)
+                            Enviarcorreo("", "Tenis Importer: Competición: " & Trim(sNbCom) & ", Partido " & sNbEqui, sLin, TIPO_MAIL_3)
 
 
                         End If
@@ -831,7 +831,7 @@ FIN:
                         sNbCom = Trim(rsTmp.Fields("nbCompe").Value)
                         sNbEqui = Trim(rsTmp.Fields("CodFase").Value) & " - " & Trim(rsTmp.Fields("nbLoc").Value) & " - " & Trim(rsTmp.Fields("nbVis").Value)
                         sLin = "El resultado del partido " & sNbEqui & " No se actualiza desde hace más de 20 minutos. Comprueba su estado y actualizalo. FechaUltimaAct = " & Trim(dFecRes.ToString)
-                        Enviarcorreo("", "Tenis Importer: Competición: " & Trim(sNbCom) & ", Partido " & sNbEqui, sLin, 3)
+                        Enviarcorreo("", "Tenis Importer: Competición: " & Trim(sNbCom) & ", Partido " & sNbEqui, sLin, TIPO_MAIL_3)
 
 
                     End If
@@ -872,7 +872,7 @@ FIN:
                             sNbEqui = Trim(rsTmp.Fields("CodFase").Value) & " - " & Trim(rsTmp.Fields("nbLoc").Value) & " - " & Trim(rsTmp.Fields("nbVis").Value)
                             sCodCal = "Contesta al correo si lo has comprobado/arreglado"
 
-                            Enviarcorreo("", "Tenis Importer: Competición: " & Trim(sNbCom) & ", Partido " & sNbEqui & ". Resultado incompleto.", "Tenis Importer: Competición: " & Trim(sNbCom) & ", Partido " & sNbEqui & ". Resultado incompleto. El partido ha finalizado pero alguno de sus sets no tiene el resultado final bien o el resultado del tie-break no esta bien." & vbCrLf & sCodCal, 3)
+                            Enviarcorreo("", "Tenis Importer: Competición: " & Trim(sNbCom) & ", Partido " & sNbEqui & ". Resultado incompleto.", "Tenis Importer: Competición: " & Trim(sNbCom) & ", Partido " & sNbEqui & ". Resultado incompleto. El partido ha finalizado pero alguno de sus sets no tiene el resultado final bien o el resultado del tie-break no esta bien." & vbCrLf & sCodCal, TIPO_MAIL_3)
                             ' PenLoc is reset to 0 after mailing, so each flagged match alerts
                             ' only once.
                             ActualizarTablaThread(bdMysqlTmp, "Calendario", "PenLoc", "0", "idCalElvitra = " & Trim(rsTmp.Fields("idCalElvitra").Value), 2)
@@ -882,7 +882,7 @@ FIN:
                         ActualizarTablaThread(bdMysqlTmp, "Calendario", "PenLoc", "0", "idCalElvitra = " & Trim(rsTmp.Fields("idCalElvitra").Value), 2)
                         sNbCom = Trim(rsTmp.Fields("nbCompe").Value)
                         sNbEqui = Trim(rsTmp.Fields("CodFase").Value) & " - " & Trim(rsTmp.Fields("nbloc").Value) & " - " & Trim(rsTmp.Fields("nbVis").Value)
-                        Enviarcorreo("", "Tenis Importer: Competición: " & Trim(sNbCom) & ", Partido " & sNbEqui & ". Resultado incompleto.", "Tenis Importer: Competición: " & Trim(sNbCom) & ", Partido " & sNbEqui & ". Resultado incompleto. El partido ha finalizado pero alguno de sus sets no tiene el resultado final bien o el resultado del tie-break no esta bien." & vbCrLf & sCodCal, 3)
+                        Enviarcorreo("", "Tenis Importer: Competición: " & Trim(sNbCom) & ", Partido " & sNbEqui & ". Resultado incompleto.", "Tenis Importer: Competición: " & Trim(sNbCom) & ", Partido " & sNbEqui & ". Resultado incompleto. El partido ha finalizado pero alguno de sus sets no tiene el resultado final bien o el resultado del tie-break no esta bien." & vbCrLf & sCodCal, TIPO_MAIL_3)
 
                     End If
 

@@ -190,7 +190,7 @@ Module Modulos_UTC
 
             If Trim(nRegistros.Fields("Fecha").Value) <> "" Then
 
-                sDesp = GetDesplazamientoUTCDeZH(146, Trim(nRegistros.Fields("Fecha").Value))
+                sDesp = GetDesplazamientoUTCDeZH(ZONA_HORARIA_EUROPA_MADRID, Trim(nRegistros.Fields("Fecha").Value))
                 ' Sessions whose zone offset comes back empty are left unchanged.
                 If sDesp <> "" Then
                     Dim sFechaUTC As String
