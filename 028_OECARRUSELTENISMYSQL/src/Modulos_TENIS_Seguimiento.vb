@@ -117,11 +117,11 @@ Module Modulos_TENIS_Seguimiento
         Do While Not rs.EOF
             dataGrid.Rows.Add()
             Select Case rs.Fields("idDeporte").Value
-                Case 12
+                Case DEP_TENIS_MAS
                     dataGrid.Item(0, dataGrid.Rows.Count - 1).Value = "M"
-                Case 112
+                Case DEP_TENIS_FEM
                     dataGrid.Item(0, dataGrid.Rows.Count - 1).Value = "F"
-                Case 212
+                Case DEP_TENIS_MIX
                     dataGrid.Item(0, dataGrid.Rows.Count - 1).Value = "X"
             End Select
 

@@ -8,7 +8,7 @@ Public Class frmCarrusel_TENIS
         If bActivateMain = False Then Exit Sub 'hay que salir
         bActivateMain = False 'bandera de activado este formulario
 
-        iModoTrabajo = 2
+        iModoTrabajo = MODO_TRABAJO_EN_SERVIDOR
         bMySQLAbierta = False
         Nivel_Usuario = -1 'significa que no ha sido inicializado
 
@@ -67,7 +67,7 @@ Public Class frmCarrusel_TENIS
                         FrmModo.ShowDialog() 'modos de trabajo
                 End Select
                 'ya me identifique, puedo necesitar servidor
-                If iModoTrabajo <> 2 Then Cerrar_BBDD_MySQL() 'ya no necesito la BBDD
+                If iModoTrabajo <> MODO_TRABAJO_EN_SERVIDOR Then Cerrar_BBDD_MySQL() 'ya no necesito la BBDD
 
 
 
@@ -78,9 +78,9 @@ Public Class frmCarrusel_TENIS
 
 
             Select Case iModoTrabajo
-                Case 1
+                Case MODO_TRABAJO_EN_LOCAL
                     Unidad_Servidor = "C:"
-                Case 2
+                Case MODO_TRABAJO_EN_SERVIDOR
                     'preguntar donde esta el servidor
                     Unidad_Servidor = Sacar_Unidad_Servidor()
                     If Trim(Unidad_Servidor) = "" Then
