@@ -12,7 +12,7 @@ Module Mdl_Calculos
         Dim sSql As String
 
         Select Case strCompe.idTipoCompe
-            Case 11
+            Case TIPO_COPADAVIS
                 'Buscar Fase
                 If Datos_Param.iCodFase = 0 Then
 
@@ -205,7 +205,7 @@ Module Mdl_Calculos
         GetEquiposFromCalendario = 0
         DtAux = DsClasificacion.Tables(szTabla)
         'inicializaciones
-        If strCompe.idTipoCompe = 2 Then
+        If strCompe.idTipoCompe = TIPO_ELIMINATORIAS Then
             'buscar fase 
             If strClf.iCodFase = 0 Then
                 ' For competition type 2 with no phase chosen, the highest phase is used instead.
@@ -223,7 +223,7 @@ Module Mdl_Calculos
 
             Select Case strCompe.idTipoCompe
 
-                Case 4
+                Case TIPO_NBA
 
                     ' UNION removes duplicates, so a team that appears both at home and away gives
                     ' one row. Since the group is part of the row, a team listed under two groups
@@ -249,7 +249,7 @@ Module Mdl_Calculos
 
                         ' For sports 12, 112 and 212 the idEquipoLoc or idEquipoVis value is
                         ' carried as idDobles. It replaces idEquipo when non-zero.
-                        Case 12, 112, 212
+                        Case DEP_TENIS_MAS, DEP_TENIS_FEM, DEP_TENIS_MIX
                             sSql = "" _
                                                 & "SELECT DISTINCT idLoc as idEq, Grupo as Gr, idEquipoLoc as idDobles" _
                                                 & " FROM Calendario" _
@@ -394,14 +394,14 @@ Module Mdl_Calculos
         Dim szColVisCalendario As String
 
         Select Case strCompe.idTipoCompe
-            Case 11
+            Case TIPO_COPADAVIS
                 TbCalendario = "CalendarioDavis"
                 szColLocCalendario = "idLoc"
                 szColVisCalendario = "idVis"
             Case Else
                 TbCalendario = "Calendario"
                 Select Case strCompe.idDeporte
-                    Case 112, 212, 12
+                    Case DEP_TENIS_FEM, DEP_TENIS_MIX, DEP_TENIS_MAS
                         If strCompe.Division = 2 Then
                             szColLocCalendario = "idEquipoLoc"
                             szColVisCalendario = "idEquipoVis"
@@ -2394,7 +2394,7 @@ Module Mdl_Calculos
     Function GetNbEquipo(idEquipo As String) As String
 
         ' Sports 12, 112 and 212 always return an empty name without querying.
-        If strCompe.idDeporte = 12 Or strCompe.idDeporte = 112 Or strCompe.idDeporte = 212 Then
+        If strCompe.idDeporte = DEP_TENIS_MAS Or strCompe.idDeporte = DEP_TENIS_FEM Or strCompe.idDeporte = DEP_TENIS_MIX Then
             Return ""
         End If
 

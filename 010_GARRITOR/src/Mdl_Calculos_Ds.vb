@@ -16,7 +16,7 @@ Module Mdl_Calculos_Ds
 
         ' Only type 2 replaces phase 0 with the highest phase. For other types, 0 is used as the
         ' phase as given.
-        If strCompe.idTipoCompe = 2 Then
+        If strCompe.idTipoCompe = TIPO_ELIMINATORIAS Then
             If strClf.iCodFase = 0 Then
                 iCodFase = GetFaseMasAlta()
             Else
@@ -32,7 +32,7 @@ Module Mdl_Calculos_Ds
             Select Case strCompe.idTipoCompe
 
                 'Tipo 11 Copa Davis
-                Case 11
+                Case TIPO_COPADAVIS
                     szSQL = ""
                     szSQL = szSQL & "SELECT DISTINCT CAL.idLoc as idEq, CAL.Grupo as Gr, 0 as idDobles "
                     szSQL = szSQL & " FROM CalendarioDavis CAL, Equipos EQ"
@@ -55,7 +55,7 @@ Module Mdl_Calculos_Ds
                     szSQL = szSQL & " AND idEstado <> 100"
                     szSQL = szSQL & " AND EQ.idEquipo = CAL.idVis"
 
-                Case 4
+                Case TIPO_NBA
                     ' The group comes from Equipos here rather than from the calendar row.
                     szSQL = "SELECT DISTINCT CAL.idLoc as idEq, EQ.Grupo as Gr, 0 as idDobles  FROM Calendario CAL, Equipos EQ"
                     szSQL = szSQL & " WHERE idCompe =" & Trim(strCompe.idCompe)
@@ -73,7 +73,7 @@ Module Mdl_Calculos_Ds
 
                 Case Else
                     Select Case strCompe.idDeporte
-                        Case 12, 112, 212
+                        Case DEP_TENIS_MAS, DEP_TENIS_FEM, DEP_TENIS_MIX
                             'MODIFICACION AL BUSCAR EQUIPOS
                             'Revisamos la diferencia entre dobles-individuales
                             szSQL = ""
@@ -195,7 +195,7 @@ Module Mdl_Calculos_Ds
 
         Dim szCalendario As String
         ' Davis competitions read their totals from CalendarioDavis instead of Calendario.
-        If strCompe.idTipoCompe = 11 Then
+        If strCompe.idTipoCompe = TIPO_COPADAVIS Then
             'Tipo 11 Copa Davis
             szCalendario = "CalendarioDavis"
         Else
@@ -214,7 +214,7 @@ Module Mdl_Calculos_Ds
             'MODIFICACION AL BUSCAR CONTRARIOS
             'Revisamos diferencia de grupos-individuales para cada deporte
             Select Case strCompe.idDeporte
-                Case 112, 212, 12
+                Case DEP_TENIS_FEM, DEP_TENIS_MIX, DEP_TENIS_MAS
                     ' The listing stores idEquipoLoc/idEquipoVis ids whenever they are nonzero,
                     ' but the totals only search those columns when Division is 2. Otherwise the
                     ' stored ids are matched against idLoc and idVis.
