@@ -832,12 +832,12 @@ Public Class frmGoles
 
         rsGol.Fields("idEstado").Value = 999
         rsGol.Fields("Identificador").Value = CShort(0)
-        rsGol.Fields("UsrBaja").Value = CStr(Format(My.Computer.Clock.LocalTime.Year, "0000")) & _
-                                        CStr(Format(My.Computer.Clock.LocalTime.Month, "00")) & _
-                                        CStr(Format(My.Computer.Clock.LocalTime.Day, "00")) & "-" & _
-                                        CStr(Format(My.Computer.Clock.LocalTime.Hour, "00")) & _
-                                        CStr(Format(My.Computer.Clock.LocalTime.Minute, "00")) & _
-                                        CStr(Format(My.Computer.Clock.LocalTime.Second, "00")) & _
+        rsGol.Fields("UsrBaja").Value = Format(My.Computer.Clock.LocalTime.Year, "0000") & _
+                                        Format(My.Computer.Clock.LocalTime.Month, "00") & _
+                                        Format(My.Computer.Clock.LocalTime.Day, "00") & "-" & _
+                                        Format(My.Computer.Clock.LocalTime.Hour, "00") & _
+                                        Format(My.Computer.Clock.LocalTime.Minute, "00") & _
+                                        Format(My.Computer.Clock.LocalTime.Second, "00") & _
                                         "-ELVITRA-BAJA_MANUAL-" & Nid_Usuario & "-" & Maquina
 
         sNbJug = Trim(rsGol.Fields("nbJugador").Value)
@@ -1004,12 +1004,12 @@ Public Class frmGoles
         ' Identificador is 103 for a row created by a change, 101 for an added row and 0 for a row
         ' marked deleted.
         rsCrrNew.Fields("Identificador").Value = CShort(103)
-        sFecHor = CStr(Format(My.Computer.Clock.LocalTime.Year, "0000")) & _
-                  CStr(Format(My.Computer.Clock.LocalTime.Month, "00")) & _
-                  CStr(Format(My.Computer.Clock.LocalTime.Day, "00")) & "-" & _
-                  CStr(Format(My.Computer.Clock.LocalTime.Hour, "00")) & _
-                  CStr(Format(My.Computer.Clock.LocalTime.Minute, "00")) & _
-                  CStr(Format(My.Computer.Clock.LocalTime.Second, "00"))
+        sFecHor = Format(My.Computer.Clock.LocalTime.Year, "0000") & _
+                  Format(My.Computer.Clock.LocalTime.Month, "00") & _
+                  Format(My.Computer.Clock.LocalTime.Day, "00") & "-" & _
+                  Format(My.Computer.Clock.LocalTime.Hour, "00") & _
+                  Format(My.Computer.Clock.LocalTime.Minute, "00") & _
+                  Format(My.Computer.Clock.LocalTime.Second, "00")
         rsCrrNew.Fields("UsrAlta").Value = sFecHor & "-ELVITRA-MOD-MANUAL-" & Nid_Usuario & "-" & Maquina
 
         rsCrrNew.Update()
@@ -1151,8 +1151,8 @@ Public Class frmGoles
         Next
 
         ' FechaReal is stored as yyyyMMdd and HoraReal as HHmmss, both from the local clock.
-        rsGol.Fields("FechaReal").Value = CStr(Format(My.Computer.Clock.LocalTime.Year, "0000")) & CStr(Format(My.Computer.Clock.LocalTime.Month, "00")) & CStr(Format(My.Computer.Clock.LocalTime.Day, "00"))
-        rsGol.Fields("HoraReal").Value = CStr(Format(My.Computer.Clock.LocalTime.Hour, "00")) & CStr(Format(My.Computer.Clock.LocalTime.Minute, "00")) & CStr(Format(My.Computer.Clock.LocalTime.Second, "00"))
+        rsGol.Fields("FechaReal").Value = Format(My.Computer.Clock.LocalTime.Year, "0000") & Format(My.Computer.Clock.LocalTime.Month, "00") & Format(My.Computer.Clock.LocalTime.Day, "00")
+        rsGol.Fields("HoraReal").Value = Format(My.Computer.Clock.LocalTime.Hour, "00") & Format(My.Computer.Clock.LocalTime.Minute, "00") & Format(My.Computer.Clock.LocalTime.Second, "00")
         rsGol.Fields("idCompe").Value = frmCHK.dgvPar(COL_PAR_IDCOMPE, iLineaParti).Value
         If frmCHK.dgvPar(COL_PAR_CODFAS, iLineaParti).Value = "0" Then
             rsGol.Fields("Jornada").Value = frmCHK.dgvPar(COL_PAR_JOR, iLineaParti).Value
@@ -1220,12 +1220,12 @@ Public Class frmGoles
         ' (GARBETO).
         rsGol.Fields("idCalElvitra").Value = 0
         rsGol.Fields("Identificador").Value = CShort(101)
-        rsGol.Fields("UsrAlta").Value = CStr(Format(My.Computer.Clock.LocalTime.Year, "0000")) & _
-                                        CStr(Format(My.Computer.Clock.LocalTime.Month, "00")) & _
-                                        CStr(Format(My.Computer.Clock.LocalTime.Day, "00")) & "-" & _
-                                        CStr(Format(My.Computer.Clock.LocalTime.Hour, "00")) & _
-                                        CStr(Format(My.Computer.Clock.LocalTime.Minute, "00")) & _
-                                        CStr(Format(My.Computer.Clock.LocalTime.Second, "00")) & _
+        rsGol.Fields("UsrAlta").Value = Format(My.Computer.Clock.LocalTime.Year, "0000") & _
+                                        Format(My.Computer.Clock.LocalTime.Month, "00") & _
+                                        Format(My.Computer.Clock.LocalTime.Day, "00") & "-" & _
+                                        Format(My.Computer.Clock.LocalTime.Hour, "00") & _
+                                        Format(My.Computer.Clock.LocalTime.Minute, "00") & _
+                                        Format(My.Computer.Clock.LocalTime.Second, "00") & _
                                         "-ELVITRA-ALT-MANUAL-" & Nid_Usuario & "-" & Maquina
         rsGol.Update()
         rsGol.Close()
