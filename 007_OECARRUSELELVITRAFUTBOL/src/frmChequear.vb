@@ -438,8 +438,6 @@ Public Class frmChequear
         Dim rs As ADODB.Recordset
         Dim sCom As String = String.Format("{0:00000}", iCompe)
         Dim sListaEqu As String = ""
-        Dim Res As String
-        Res = ""
 
         sql = "SELECT TEM.idEquipo"
         sql = sql & ", idEquipoElvitra"
@@ -460,8 +458,7 @@ Public Class frmChequear
         rs.Close()
         rs = Nothing
 
-        Res = sListaEqu
-        Return Res
+        Return sListaEqu
 
 
     End Function
@@ -564,7 +561,6 @@ Public Class frmChequear
         Dim bDuplicada As Boolean
         Dim sCompe As String
         Dim I As Integer
-        Dim Res As Boolean
 
         sCompe = ""
         bDuplicada = False
@@ -591,8 +587,7 @@ Public Class frmChequear
 
             End If
         Next
-        Res = bDuplicada
-        Return Res
+        Return bDuplicada
 
 
     End Function
