@@ -71,7 +71,7 @@ Module Modulos_Carrusel_F26_BD_Goles
             Select Case estr_F26(indF26).game_teams(i).team_scoreGS
                 Case estr_F26(indF26).game_teams(i).team_score
                     Grabar_Log_Pruebas(indF26, vbTab & ">>> COMPRUEBA GOLEADORES GS = OP (" & estr_F26(indF26).game_teams(i).team_name & ")")
-                    ae = F26_Regrabar_Carrusel_Goles(indF26, i, estr_F26(indF26).game_teams(i).team_scoreGS, 1, True)
+                    ae = F26_Regrabar_Carrusel_Goles(indF26, i, estr_F26(indF26).game_teams(i).team_scoreGS, ACCION_GOL, True)
 
                     ' A result of -100 or -200 inserts nothing. Any other value is the number of
                     ' active rows already stored, and the missing goals are added after it.
@@ -82,7 +82,7 @@ Module Modulos_Carrusel_F26_BD_Goles
                         Case Else
                             For ind = ae + 1 To estr_F26(indF26).game_teams(i).team_score
                                 If estr_F26(indF26).game_teams(i).team_goal(ind).goal_typeGS <> 30 Then
-                                    F26_Alta_Carrusel_Goles(indF26, i, ind, 1, estr_F26(indF26).game_teams(i).team_goal(ind))
+                                    F26_Alta_Carrusel_Goles(indF26, i, ind, ACCION_GOL, estr_F26(indF26).game_teams(i).team_goal(ind))
                                     msgError = ">>> (=) GOL DE .... " & estr_F26(indF26).game_teams(i).team_goal(ind).goal_player_name & " (" & estr_F26(indF26).game_teams(i).team_name & ")"
                                     msgError = msgError & " parte: " & Trim(estr_F26(indF26).game_teams(i).team_goal(ind).goal_period) & " minuto: " & Trim(CStr(estr_F26(indF26).game_teams(i).team_goal(ind).goal_time))
                                     Grabar_Log_Pruebas(indF26, vbTab & vbTab & msgError)
@@ -93,7 +93,7 @@ Module Modulos_Carrusel_F26_BD_Goles
                 Case Is < estr_F26(indF26).game_teams(i).team_score
                     Grabar_Log_Pruebas(indF26, vbTab & ">>> COMPRUEBA GOLEADORES GS < OP (" & estr_F26(indF26).game_teams(i).team_name & ")")
                     ' Faltan goles por insertar y goles que comprobar y calificar como errores
-                    Call F26_Regrabar_Carrusel_Goles(indF26, i, estr_F26(indF26).game_teams(i).team_scoreGS, 1, False)
+                    Call F26_Regrabar_Carrusel_Goles(indF26, i, estr_F26(indF26).game_teams(i).team_scoreGS, ACCION_GOL, False)
 
                     If estr_F26(indF26).game_teams(i).team_scoreGS + 1 <= estr_F26(indF26).game_teams(i).team_total Then
                         ' >>>>>>>>>>>>>>>> AÑADIR GOLES QUE NO ESTÁN GRABADOS EN EL CARRUSEL
@@ -101,7 +101,7 @@ Module Modulos_Carrusel_F26_BD_Goles
                             ' Goals of type 30 or 0 are not inserted from here. The equal-count
                             ' branch above skips only type 30.
                             If estr_F26(indF26).game_teams(i).team_goal(ind).goal_typeGS <> 30 AndAlso estr_F26(indF26).game_teams(i).team_goal(ind).goal_typeGS <> 0 Then
-                                F26_Alta_Carrusel_Goles(indF26, i, ind, 1, estr_F26(indF26).game_teams(i).team_goal(ind))
+                                F26_Alta_Carrusel_Goles(indF26, i, ind, ACCION_GOL, estr_F26(indF26).game_teams(i).team_goal(ind))
                                 msgError = ">>> (<) GOL DE .... " & estr_F26(indF26).game_teams(i).team_goal(ind).goal_player_name & " (" & estr_F26(indF26).game_teams(i).team_name & ")"
                                 msgError = msgError & " parte: " & Trim(estr_F26(indF26).game_teams(i).team_goal(ind).goal_period) & " minuto: " & Trim(CStr(estr_F26(indF26).game_teams(i).team_goal(ind).goal_time))
                                 Grabar_Log_Pruebas(indF26, vbTab & vbTab & msgError)
@@ -116,9 +116,9 @@ Module Modulos_Carrusel_F26_BD_Goles
                     ' Sobran goles que hay que eliminar
                     Grabar_Log_Pruebas(indF26, vbTab & ">>> BAJA GOLEADORES GS > OP (" & estr_F26(indF26).game_teams(i).team_name & ")")
 
-                    F26_Eliminar_Carrusel_Goles(indF26, i, estr_F26(indF26).game_teams(i).team_score, 1)
+                    F26_Eliminar_Carrusel_Goles(indF26, i, estr_F26(indF26).game_teams(i).team_score, ACCION_GOL)
 
-                    Call F26_Regrabar_Carrusel_Goles(indF26, i, estr_F26(indF26).game_teams(i).team_score, 1, False)
+                    Call F26_Regrabar_Carrusel_Goles(indF26, i, estr_F26(indF26).game_teams(i).team_score, ACCION_GOL, False)
 
             End Select
 
@@ -216,13 +216,13 @@ Module Modulos_Carrusel_F26_BD_Goles
 
             Select Case array_gol.goal_typeGS
                 Case 1
-                    rsCrr.Fields("idAccion").Value = 1
+                    rsCrr.Fields("idAccion").Value = ACCION_GOL
                 Case 4
-                    rsCrr.Fields("idAccion").Value = 4
+                    rsCrr.Fields("idAccion").Value = ACCION_GOL_PENALTY
                 Case 3
-                    rsCrr.Fields("idAccion").Value = 3
+                    rsCrr.Fields("idAccion").Value = ACCION_GOL_PP
                 Case 30
-                    rsCrr.Fields("idAccion").Value = 30
+                    rsCrr.Fields("idAccion").Value = ACCION_GOL_TANDA_PENALTIS
                 Case Else
                     Select Case Nivel_Usuario
                         Case 99, 100
@@ -392,9 +392,9 @@ Salir_F26_Alta_Carrusel_Goles:
 
         Select Case sTipo
             Case "G"
-                sql = sql & "   AND idAccion IN (" & Trim(1) & "," & Trim(4) & "," & Trim(3) & ")"
+                sql = sql & "   AND idAccion IN (" & Trim(ACCION_GOL) & "," & Trim(ACCION_GOL_PENALTY) & "," & Trim(ACCION_GOL_PP) & ")"
             Case "T"
-                sql = sql & "   AND idAccion IN (" & Trim(2) & ")"
+                sql = sql & "   AND idAccion IN (" & Trim(ACCION_TARJETA_ROJA) & ")"
         End Select
 
         sql = sql & " ORDER BY Parte, Minuto, Segundo, idAccion"
@@ -423,9 +423,9 @@ Salir_F26_Alta_Carrusel_Goles:
             End Select
 
             ' si el gol no está borrado lo contabilizo 
-            If rsCrr.Fields("idAccion").Value = 1 OrElse _
-               rsCrr.Fields("idAccion").Value = 4 OrElse _
-               rsCrr.Fields("idAccion").Value = 3 Then
+            If rsCrr.Fields("idAccion").Value = ACCION_GOL OrElse _
+               rsCrr.Fields("idAccion").Value = ACCION_GOL_PENALTY OrElse _
+               rsCrr.Fields("idAccion").Value = ACCION_GOL_PP Then
                 ' Rows with idEstado 999 are left out of the running score but still printed.
                 If rsCrr.Fields("idEstado").Value <> 999 Then
                     Select Case rsCrr.Fields("idEquipo").Value
@@ -530,10 +530,10 @@ Salir_F26_Alta_Carrusel_Goles:
 
 
             Select Case iAccion
-                Case 1
-                    sql = sql & "   AND idAccion IN (" & Trim(1) & "," & Trim(4) & "," & Trim(3) & ")"
-                Case 30  ' SÓLO CUANDO MODIFICO JUGADOR
-                    sql = sql & "   AND idAccion IN (" & Trim(30) & ")"
+                Case ACCION_GOL
+                    sql = sql & "   AND idAccion IN (" & Trim(ACCION_GOL) & "," & Trim(ACCION_GOL_PENALTY) & "," & Trim(ACCION_GOL_PP) & ")"
+                Case ACCION_GOL_TANDA_PENALTIS  ' SÓLO CUANDO MODIFICO JUGADOR
+                    sql = sql & "   AND idAccion IN (" & Trim(ACCION_GOL_TANDA_PENALTIS) & ")"
             End Select
 
             ' Only active rows take part. Rows marked 999 are skipped, so a goal marked as deleted
@@ -757,10 +757,10 @@ Salir_F26_Alta_Carrusel_Goles:
             sql = sql & "   AND idEquipo = " & Trim(estr_F26(indF26).game_teams(indEqu).team_idGS)
 
             Select Case iAccion
-                Case 1
-                    sql = sql & "   AND idAccion IN (" & Trim(1) & "," & Trim(4) & "," & Trim(3) & ")"
-                Case 30  ' SÓLO CUANDO MODIFICO JUGADOR
-                    sql = sql & "   AND idAccion IN (" & Trim(30) & ")"
+                Case ACCION_GOL
+                    sql = sql & "   AND idAccion IN (" & Trim(ACCION_GOL) & "," & Trim(ACCION_GOL_PENALTY) & "," & Trim(ACCION_GOL_PP) & ")"
+                Case ACCION_GOL_TANDA_PENALTIS  ' SÓLO CUANDO MODIFICO JUGADOR
+                    sql = sql & "   AND idAccion IN (" & Trim(ACCION_GOL_TANDA_PENALTIS) & ")"
             End Select
 
             sql = sql & " AND idEstado = 0"

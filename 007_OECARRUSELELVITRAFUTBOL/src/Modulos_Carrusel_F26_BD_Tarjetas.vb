@@ -48,7 +48,7 @@ Module Modulos_Carrusel_F26_BD_Tarjetas
         sql = sql & " WHERE idCompe  = " & Trim(datos_Partido(indF26).idCompe)
         sql = sql & "   AND idCal    = " & Trim(datos_Partido(indF26).idCal)
         sql = sql & "   AND idEquipo = " & Trim(estr_F26(indF26).game_teams(indEqu).team_idGS)
-        sql = sql & "   AND idAccion = " & Trim(CStr(2))
+        sql = sql & "   AND idAccion = " & Trim(CStr(ACCION_TARJETA_ROJA))
         sql = sql & "   AND idEstado = 0"
 
         rsCrr = New ADODB.Recordset
@@ -75,7 +75,7 @@ Module Modulos_Carrusel_F26_BD_Tarjetas
         sql = sql & " WHERE idCompe  = " & Trim(datos_Partido(indF26).idCompe)
         sql = sql & "   AND idCal    = " & Trim(datos_Partido(indF26).idCal)
         sql = sql & "   AND idEquipo = " & Trim(estr_F26(indF26).game_teams(indEqu).team_idGS)
-        sql = sql & "   AND idAccion = " & Trim(CStr(2))
+        sql = sql & "   AND idAccion = " & Trim(CStr(ACCION_TARJETA_ROJA))
 
         bdMySQL.Execute(sql)
 
@@ -99,7 +99,7 @@ Module Modulos_Carrusel_F26_BD_Tarjetas
                 sql = sql & " WHERE idCompe       = " & Trim(datos_Partido(indF26).idCompe)
                 sql = sql & "   AND idCal         = " & Trim(datos_Partido(indF26).idCal)
                 sql = sql & "   AND idEquipo      = " & Trim(estr_F26(indF26).game_teams(indEqu).team_idGS)
-                sql = sql & "   AND idAccion      = " & Trim(CStr(2))
+                sql = sql & "   AND idAccion      = " & Trim(CStr(ACCION_TARJETA_ROJA))
                 sql = sql & "   AND Parte         = " & Trim(CStr(estr_F26(indF26).game_teams(indEqu).team_cards(Dum_Num_Datos).card_periodGS))
                 sql = sql & "   AND Minuto        = " & Trim(CStr(estr_F26(indF26).game_teams(indEqu).team_cards(Dum_Num_Datos).card_timeGS))
                 sql = sql & "   AND idJugadorElvitra = " & Trim(estr_F26(indF26).game_teams(indEqu).team_cards(Dum_Num_Datos).card_player_id)
@@ -109,7 +109,7 @@ Module Modulos_Carrusel_F26_BD_Tarjetas
                 rscrrEstado.Open(sql, bdMySQL, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
                 If rscrrEstado.EOF = True Then
-                    F26_Alta_Carrusel_Tarjeta(indF26, indEqu, Dum_Num_Datos, 2, estr_F26(indF26).game_teams(indEqu).team_cards(Dum_Num_Datos))
+                    F26_Alta_Carrusel_Tarjeta(indF26, indEqu, Dum_Num_Datos, ACCION_TARJETA_ROJA, estr_F26(indF26).game_teams(indEqu).team_cards(Dum_Num_Datos))
 
                     Texto = ">>> (+) TARJETA ROJA DE .... " & estr_F26(indF26).game_teams(indEqu).team_cards(Dum_Num_Datos).card_player_name & " (" & estr_F26(indF26).game_teams(indEqu).team_name & ")"
                     Texto = Texto & " parte: " & Trim(estr_F26(indF26).game_teams(indEqu).team_cards(Dum_Num_Datos).card_period)
@@ -234,7 +234,7 @@ Module Modulos_Carrusel_F26_BD_Tarjetas
             Select Case array_tar.card_typeGS
                 Case 2
                     'ROJA
-                    rsCrr.Fields("idAccion").Value = 2
+                    rsCrr.Fields("idAccion").Value = ACCION_TARJETA_ROJA
             End Select
 
             'DORSAL JUGADOR

@@ -1003,7 +1003,7 @@ Public Class frmGoles
         rsCrrNew.Fields("idCalElvitra").Value = 0
         ' Identificador is 103 for a row created by a change, 101 for an added row and 0 for a row
         ' marked deleted.
-        rsCrrNew.Fields("Identificador").Value = CShort(103)
+        rsCrrNew.Fields("Identificador").Value = IDENTIFICADOR_GARBETO_MOD_ALTA
         sFecHor = Format(My.Computer.Clock.LocalTime.Year, "0000") & _
                   Format(My.Computer.Clock.LocalTime.Month, "00") & _
                   Format(My.Computer.Clock.LocalTime.Day, "00") & "-" & _
@@ -1219,7 +1219,7 @@ Public Class frmGoles
         ' This final 0 overrides the value set above, so the new row is listed as manual
         ' (GARBETO).
         rsGol.Fields("idCalElvitra").Value = 0
-        rsGol.Fields("Identificador").Value = CShort(101)
+        rsGol.Fields("Identificador").Value = IDENTIFICADOR_GARBETO_ALTA
         rsGol.Fields("UsrAlta").Value = Format(My.Computer.Clock.LocalTime.Year, "0000") & _
                                         Format(My.Computer.Clock.LocalTime.Month, "00") & _
                                         Format(My.Computer.Clock.LocalTime.Day, "00") & "-" & _
