@@ -8,7 +8,7 @@ Module Modulos_Carrusel_F26_BD_Goles
     Public Sub Actualizar_Partidos_Carrusel_Goles(ByVal indF26 As Int16)
         Dim ind As Int16
         Dim i As Int16
-        Dim ae As Int16 = 0
+        Dim iGolesActivos As Int16 = 0
         Dim indGolEliminar As Int16
         Dim indGolModificados As Int16
         Dim iPenCrrL As Int16
@@ -71,16 +71,16 @@ Module Modulos_Carrusel_F26_BD_Goles
             Select Case estr_F26(indF26).game_teams(i).team_scoreGS
                 Case estr_F26(indF26).game_teams(i).team_score
                     Grabar_Log_Pruebas(indF26, vbTab & ">>> COMPRUEBA GOLEADORES GS = OP (" & estr_F26(indF26).game_teams(i).team_name & ")")
-                    ae = F26_Regrabar_Carrusel_Goles(indF26, i, estr_F26(indF26).game_teams(i).team_scoreGS, ACCION_GOL, True)
+                    iGolesActivos = F26_Regrabar_Carrusel_Goles(indF26, i, estr_F26(indF26).game_teams(i).team_scoreGS, ACCION_GOL, True)
 
                     ' A result of -100 or -200 inserts nothing. Any other value is the number of
                     ' active rows already stored, and the missing goals are added after it.
                     ' Example: the stored score and the feed both say 3 but only 1 active row
                     ' exists, so the function returns 1 and goals 2 and 3 are inserted.
-                    Select Case ae
+                    Select Case iGolesActivos
                         Case -100, -200
                         Case Else
-                            For ind = ae + 1 To estr_F26(indF26).game_teams(i).team_score
+                            For ind = iGolesActivos + 1 To estr_F26(indF26).game_teams(i).team_score
                                 If estr_F26(indF26).game_teams(i).team_goal(ind).goal_typeGS <> 30 Then
                                     F26_Alta_Carrusel_Goles(indF26, i, ind, ACCION_GOL, estr_F26(indF26).game_teams(i).team_goal(ind))
                                     msgError = ">>> (=) GOL DE .... " & estr_F26(indF26).game_teams(i).team_goal(ind).goal_player_name & " (" & estr_F26(indF26).game_teams(i).team_name & ")"
@@ -505,7 +505,7 @@ Salir_F26_Alta_Carrusel_Goles:
         Dim jugCrr As String
         Dim jugElvitra As String
         Dim cadMsgError As String
-        Dim ae As Int16
+        Dim iGolesActivos As Int16
         Dim sEquipo As String
         Dim jug As Integer
         Dim dorsal As Int16
@@ -518,7 +518,7 @@ Salir_F26_Alta_Carrusel_Goles:
         ' also when an exception ends the read. The caller treats both cases as "nothing to add".
         ' It becomes -200 when there are more active rows than iHastaGol, and the count of rows
         ' read when there are fewer and bControlGoles is True.
-        ae = -100
+        iGolesActivos = -100
 
 
         Try
@@ -559,7 +559,7 @@ Salir_F26_Alta_Carrusel_Goles:
                 ' Rows past iHastaGol are only counted here, never changed. Removing them is left
                 ' to F26_Eliminar_Carrusel_Goles.
                 If iCont2 > iHastaGol Then
-                    ae = -200
+                    iGolesActivos = -200
                     Grabar_Log_Pruebas(indF26, vbTab & "!!!! EL CARRUSEL TIENE MAS GOLES QUE EL XML !!!!")
                 Else
                     bDatoValidoCampo = True
@@ -699,7 +699,7 @@ Salir_F26_Alta_Carrusel_Goles:
             If bControlGoles = True AndAlso iCont2 < iHastaGol Then
                 ' están saltando goles que alguien anula y crean de nuevo. En este caso, cuando  se termina el bucle
                 ' CARGAR LOS QUE LE FALTAN
-                ae = iCont2
+                iGolesActivos = iCont2
                 Grabar_Log_Pruebas(indF26, vbTab & "!!!! EL CARRUSEL TIENE MENOS GOLES QUE EL XML !!!!")
             End If
 
@@ -725,7 +725,7 @@ Salir_F26_Alta_Carrusel_Goles:
 
         End Try
 
-        F26_Regrabar_Carrusel_Goles = ae
+        F26_Regrabar_Carrusel_Goles = iGolesActivos
 
     End Function
 

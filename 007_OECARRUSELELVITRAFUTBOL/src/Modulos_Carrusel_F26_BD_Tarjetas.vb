@@ -87,33 +87,33 @@ Module Modulos_Carrusel_F26_BD_Tarjetas
         Dim rscrrEstado As ADODB.Recordset
 
         Dim DeVariosAcontando_Historicamente_En_BD As Short
-        Dim Dum_Num_Datos As Short
+        Dim indTar As Short
 
         Dim Texto As String
 
-        For Dum_Num_Datos = 0 To estr_F26(indF26).game_teams(indEqu).team_red_card
+        For indTar = 0 To estr_F26(indF26).game_teams(indEqu).team_red_card
 
-            If estr_F26(indF26).game_teams(indEqu).team_cards(Dum_Num_Datos).card_player_id > 0 Then
+            If estr_F26(indF26).game_teams(indEqu).team_cards(indTar).card_player_id > 0 Then
 
                 sql = "SELECT * FROM Carrusel"
                 sql = sql & " WHERE idCompe       = " & Trim(datos_Partido(indF26).idCompe)
                 sql = sql & "   AND idCal         = " & Trim(datos_Partido(indF26).idCal)
                 sql = sql & "   AND idEquipo      = " & Trim(estr_F26(indF26).game_teams(indEqu).team_idGS)
                 sql = sql & "   AND idAccion      = " & Trim(CStr(ACCION_TARJETA_ROJA))
-                sql = sql & "   AND Parte         = " & Trim(CStr(estr_F26(indF26).game_teams(indEqu).team_cards(Dum_Num_Datos).card_periodGS))
-                sql = sql & "   AND Minuto        = " & Trim(CStr(estr_F26(indF26).game_teams(indEqu).team_cards(Dum_Num_Datos).card_timeGS))
-                sql = sql & "   AND idJugadorElvitra = " & Trim(estr_F26(indF26).game_teams(indEqu).team_cards(Dum_Num_Datos).card_player_id)
+                sql = sql & "   AND Parte         = " & Trim(CStr(estr_F26(indF26).game_teams(indEqu).team_cards(indTar).card_periodGS))
+                sql = sql & "   AND Minuto        = " & Trim(CStr(estr_F26(indF26).game_teams(indEqu).team_cards(indTar).card_timeGS))
+                sql = sql & "   AND idJugadorElvitra = " & Trim(estr_F26(indF26).game_teams(indEqu).team_cards(indTar).card_player_id)
 
                 rscrrEstado = New ADODB.Recordset
 
                 rscrrEstado.Open(sql, bdMySQL, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
                 If rscrrEstado.EOF = True Then
-                    F26_Alta_Carrusel_Tarjeta(indF26, indEqu, Dum_Num_Datos, ACCION_TARJETA_ROJA, estr_F26(indF26).game_teams(indEqu).team_cards(Dum_Num_Datos))
+                    F26_Alta_Carrusel_Tarjeta(indF26, indEqu, indTar, ACCION_TARJETA_ROJA, estr_F26(indF26).game_teams(indEqu).team_cards(indTar))
 
-                    Texto = ">>> (+) TARJETA ROJA DE .... " & estr_F26(indF26).game_teams(indEqu).team_cards(Dum_Num_Datos).card_player_name & " (" & estr_F26(indF26).game_teams(indEqu).team_name & ")"
-                    Texto = Texto & " parte: " & Trim(estr_F26(indF26).game_teams(indEqu).team_cards(Dum_Num_Datos).card_period)
-                    Texto = Texto & " minuto: " & Trim(CStr(estr_F26(indF26).game_teams(indEqu).team_cards(Dum_Num_Datos).card_time))
+                    Texto = ">>> (+) TARJETA ROJA DE .... " & estr_F26(indF26).game_teams(indEqu).team_cards(indTar).card_player_name & " (" & estr_F26(indF26).game_teams(indEqu).team_name & ")"
+                    Texto = Texto & " parte: " & Trim(estr_F26(indF26).game_teams(indEqu).team_cards(indTar).card_period)
+                    Texto = Texto & " minuto: " & Trim(CStr(estr_F26(indF26).game_teams(indEqu).team_cards(indTar).card_time))
 
                     Grabar_Log_Pruebas(indF26, vbTab & vbTab & Texto)
 
