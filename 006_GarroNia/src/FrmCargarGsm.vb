@@ -15,7 +15,7 @@ Public Class FrmCargarGsm
         Btn2.Visible = False
 
         ' 211 here must match idDep in Btn1_Click.
-        GSM_CargarCompeticionesGarbeto(Cb1, 211, True)
+        GSM_CargarCompeticionesGarbeto(Cb1, DEP_MOTOR_DAKAR, True)
     End Sub
     Private Sub Cb1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles Cb1.SelectedIndexChanged
         If Cb1.SelectedIndex > -1 Then
@@ -49,7 +49,7 @@ Public Class FrmCargarGsm
         strPruebaMotor.idCal = cb2.SelectedItem.indice
         strPruebaMotor.Jornada = aJornadaGp(0)
         strPruebaMotor.idClf = cb3.SelectedItem.indice
-        strPruebaMotor.idDep = 211
+        strPruebaMotor.idDep = DEP_MOTOR_DAKAR
 
         ' The columns are rebuilt before loading. AllowUserToAddRows is False, so the blank new
         ' row is not counted in the Rows.Count check below.

@@ -189,11 +189,11 @@ Procesado:
             szComp = Trim(XmlEvents.Item(0).SelectSingleNode("@sex").Value)
             Select Case UCase(szComp)
                 Case "MENS"
-                    strPartido.idDep = 12
+                    strPartido.idDep = DEP_TENIS_MAS
                 Case "WOMENS"
-                    strPartido.idDep = 112
+                    strPartido.idDep = DEP_TENIS_FEM
                 Case Else
-                    strPartido.idDep = 212
+                    strPartido.idDep = DEP_TENIS_MIX
             End Select
             szTipo = Trim(XmlEvents.Item(0).SelectSingleNode("@type").Value)
             ' Anything other than SINGLES is handled as doubles (iCat 2).
@@ -996,7 +996,7 @@ Procesado:
                     ' order because the name search writes the feed id onto the player it finds.
                     If CheckIfJugadorCasadoMysql(bdMySqlTmp, iCodJugAux + iCod) = False AndAlso CheckIfPosibleCasarloMySql(bdMySqlTmp, iCodJugAux + iCod) = False Then
                         'O no esta casado o no lo hemos podido casar y por tanto hay que darlo de alta.
-                        If strPartido.idDep <> 212 Then
+                        If strPartido.idDep <> DEP_TENIS_MIX Then
                             Nid1 = GetNidJugadorNuevoMySql(bdMySqlTmp, strPartido.idDep)
                             AnadirJugadorMySql(bdMySqlTmp, Nid1, iCodJugAux + iCod)
                         Else 'Tenis Mixto
@@ -1610,7 +1610,7 @@ Procesado:
 
             ' A mixed event has no player pool of its own, so the search covers both idDeporte 12
             ' and 112.
-            If strPartido.idDep = 212 Then 'Tenis mixto
+            If strPartido.idDep = DEP_TENIS_MIX Then 'Tenis mixto
                 szCMD = "SELECT idJugador, ncJugador, Pais FROM Jugadores WHERE (idDeporte = 12 OR idDeporte = 112) AND idJugadorElvitra = " & Trim(strJugador(indice).NidElvitra)
 
             Else
@@ -1656,7 +1656,7 @@ Procesado:
             rs = New Recordset
             szCMD = "SELECT * FROM Jugadores "
             szCMD = szCMD & " WHERE "
-            If strPartido.idDep = 212 Then 'Tenis mixto
+            If strPartido.idDep = DEP_TENIS_MIX Then 'Tenis mixto
                 szCMD = szCMD & " (idDeporte = 12 OR idDeporte = 112)"
             Else
                 szCMD = szCMD & " idDeporte = " & Trim(strPartido.idDep)

@@ -138,7 +138,7 @@ Module Mdl_XmlCalendarios
                     ' For sports 12, 112 and 212 every query is limited to this sport and
                     ' competition. For any other sport no such filter is added and every
                     ' Calendario row counts.
-                    Case 12, 112, 212
+                    Case DEP_TENIS_MAS, DEP_TENIS_FEM, DEP_TENIS_MIX
 
                         sSelect = "SELECT MIN(CodFase) FROM Calendario "
                         sSelect = sSelect & " WHERE Estado = 1"
@@ -165,7 +165,7 @@ Module Mdl_XmlCalendarios
                 sSelect = sSelect & " WHERE Estado = 7"
 
                 Select Case iDeporte
-                    Case 12, 112, 212
+                    Case DEP_TENIS_MAS, DEP_TENIS_FEM, DEP_TENIS_MIX
                         sSelect = sSelect & " AND idDeporte = " & Trim(CStr(iDeporte))
                         sSelect = sSelect & " AND Codigo    = " & Trim(CStr(iCompe))
                 End Select
@@ -193,7 +193,7 @@ Module Mdl_XmlCalendarios
                 sSelect = sSelect & " WHERE Estado = 0 AND CodigoLocal > 0 AND CodigoVisitante > 0"
 
                 Select Case iDeporte
-                    Case 12, 112, 212
+                    Case DEP_TENIS_MAS, DEP_TENIS_FEM, DEP_TENIS_MIX
                         sSelect = sSelect & " AND idDeporte = " & Trim(CStr(iDeporte))
                         sSelect = sSelect & " AND Codigo    = " & Trim(CStr(iCompe))
                 End Select
@@ -471,7 +471,7 @@ Module Mdl_XmlCalendarios
         End Select
 
         Select Case Ideporte
-            Case 12, 112, 212
+            Case DEP_TENIS_MAS, DEP_TENIS_FEM, DEP_TENIS_MIX
                 sSelect = sSelect & " AND idDeporte = " & Trim(Ideporte)
                 sSelect = sSelect & " AND Codigo    = " & Trim(CStr(iCompe))
         End Select
@@ -697,7 +697,7 @@ FIN:
     Public Function GetCodigoPartido(ByVal lCodC As Long, ByVal iDep As Int16, ByVal rsTmp As Recordset) As String
         Dim sCodPar As String
         Select Case iDep
-            Case 12, 112, 212
+            Case DEP_TENIS_MAS, DEP_TENIS_FEM, DEP_TENIS_MIX
                 sCodPar = "POB_"
 
                 sCodPar = sCodPar & String.Format("{0:00000}", lCodC) & "_" & String.Format("{0:00}", rsTmp.Fields("CodFase").Value) & _
