@@ -57,7 +57,7 @@ Module Modulos_TENIS_Seguimiento
         ' the competition list and the match grids will disagree.
         sql = sql & "   AND idTipoCompe IN (" & Trim(2) & "," & Trim(11) & ")"
         If Not bTodas Then sql = sql & "   AND Division = 1"
-        sql = sql & " AND idDeporte IN(" & 12.ToString & "," & 112.ToString & ")"
+        sql = sql & " AND idDeporte IN(" & DEP_TENIS_MAS.ToString & "," & DEP_TENIS_FEM.ToString & ")"
         sql = sql & " ORDER BY nbCompe"
 
         rs = New Recordset
@@ -104,7 +104,7 @@ Module Modulos_TENIS_Seguimiento
         sql = sql & " AND idTipoCompe IN (" & Trim(2) & "," & Trim(11) & ")"
         sql = sql & " AND idLoc > 0"
         sql = sql & " AND idVis > 0"
-        sql = sql & " AND idDeporte IN(" & Trim(12) & "," & Trim(112) & ")"
+        sql = sql & " AND idDeporte IN(" & Trim(DEP_TENIS_MAS) & "," & Trim(DEP_TENIS_FEM) & ")"
         sql = sql & sOrder
 
         rs = New Recordset

@@ -7,7 +7,7 @@ Public Class frmCarrusel_TENIS_CRR
 
         Label_Unidad.Text = Unidad_Servidor
 
-        Cargar_Array_Estados(12)
+        Cargar_Array_Estados(DEP_TENIS_MAS)
 
 
         ' Both grids get the same layout because rows are copied between them by column index.
