@@ -17,15 +17,13 @@ Module Modulos_Carrusel_F26_CargaXml
     Public Function Leer_Xml_F26(ByVal sFic As String) As Short
 
         Dim id_Competicion As Integer
-        Dim lContador As Short = 0
 
         xmlFile = New XmlDocument
 
         Try
             xmlFile.Load(sFic)
         Catch ex As Exception
-            lContador = 9
-            Leer_Xml_F26 = lContador
+            Leer_Xml_F26 = 9
             Exit Function
         End Try
 
@@ -259,7 +257,7 @@ Module Modulos_Carrusel_F26_CargaXml
 
         Grabar_Log_Carga_Xml(sFic, "............................ FIN carga " & sFic)
 
-        Leer_Xml_F26 = lContador
+        Leer_Xml_F26 = 0
 
     End Function
 
