@@ -23,7 +23,7 @@ Module Modulos_Carrusel_F26_CargaXml
         Try
             xmlFile.Load(sFic)
         Catch ex As Exception
-            Leer_Xml_F26 = 9
+            Leer_Xml_F26 = RET_XML_ERROR
             Exit Function
         End Try
 
@@ -257,7 +257,7 @@ Module Modulos_Carrusel_F26_CargaXml
 
         Grabar_Log_Carga_Xml(sFic, "............................ FIN carga " & sFic)
 
-        Leer_Xml_F26 = 0
+        Leer_Xml_F26 = RET_XML_OK
 
     End Function
 

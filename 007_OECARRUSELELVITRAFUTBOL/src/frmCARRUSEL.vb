@@ -644,7 +644,7 @@ Public Class frmCarrusel
 
             Select Case lCod_Error
 
-                Case 0
+                Case RET_XML_OK
 
                     'ok RECEPCION CORRECTO
                     Crear_SubDirectorios_F26_Local("Procesados", iCompeElvitra)
@@ -660,7 +660,7 @@ Public Class frmCarrusel
 
                     End Try
 
-                Case 9
+                Case RET_XML_ERROR
 
                     'error leer Xml
                     Crear_SubDirectorios_F26_Local("Erroneos", iCompeElvitra)
