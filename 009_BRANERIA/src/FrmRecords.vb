@@ -461,26 +461,29 @@ Public Class FrmRecords
         Dim irow As Integer
         Dim i As Short
         irow = dgvRec.CurrentCell.RowIndex
+        ' The combo handlers below reload the grid, so the clicked row's cells are read from the row
+        ' itself and not by its index.
+        Dim fila As DataGridViewRow = dgvRec.Rows(irow)
 
         ' Modalidad
         For i = 0 To cbMod.Items.Count - 1
             ' The grid stores ids as trimmed strings, and they are compared with each combo item's
             ' indice.
-            If Trim(dgvRec.Item(11, irow).Value) = cbMod.Items(i).indice Then
+            If Trim(fila.Cells(11).Value) = cbMod.Items(i).indice Then
                 cbMod.SelectedIndex = i
                 Exit For
             End If
         Next
         ' Prueba
         For i = 0 To cbPru.Items.Count - 1
-            If Trim(dgvRec.Item(10, irow).Value) = cbPru.Items(i).indice Then
+            If Trim(fila.Cells(10).Value) = cbPru.Items(i).indice Then
                 cbPru.SelectedIndex = i
                 Exit For
             End If
         Next
 
         For i = 0 To cbTipo.Items.Count - 1
-            If dgvRec.Item(8, irow).Value = cbTipo.Items(i).indice Then
+            If fila.Cells(8).Value = cbTipo.Items(i).indice Then
                 cbTipo.SelectedIndex = i
                 Exit For
             End If
@@ -490,17 +493,17 @@ Public Class FrmRecords
         ' selected. The other combos keep their previous selection when nothing matches.
         cbPais.SelectedIndex = -1
         For i = 0 To cbPais.Items.Count - 1
-            If Trim(dgvRec.Item(13, irow).Value) = (cbPais.Items(i).indice) Then
+            If Trim(fila.Cells(13).Value) = (cbPais.Items(i).indice) Then
                 cbPais.SelectedIndex = i
                 Exit For
             End If
         Next
 
-        txtJug.Text = dgvRec.Item(3, irow).Value
-        txtMar.Text = dgvRec.Item(5, irow).Value
-        txtLug.Text = dgvRec.Item(6, irow).Value
-        txtFec.Text = dgvRec.Item(7, irow).Value
-        txtIdRec.Text = dgvRec.Item(9, irow).Value
+        txtJug.Text = fila.Cells(3).Value
+        txtMar.Text = fila.Cells(5).Value
+        txtLug.Text = fila.Cells(6).Value
+        txtFec.Text = fila.Cells(7).Value
+        txtIdRec.Text = fila.Cells(9).Value
 
         ' Only a row click enables modify and delete. Limpiar_Campos turns them off again, so
         ' delete always uses the id of the last clicked row.

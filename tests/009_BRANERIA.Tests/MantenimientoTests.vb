@@ -70,6 +70,41 @@ Public Class MantenimientoTests
     End Sub
 
     <Fact>
+    Public Sub Records_ElClicEnUnRecordDeOtraModalidadCargaEseRecord()
+        Menu()
+        ' Three records of event 9001 (ids 9500001-9500003), no modality chosen: the clicked row's modality (1) leaves two rows.
+        Sql("DELETE FROM Noticias WHERE idSeccion = 7004 AND idDeporte = 9001")
+        For Each r In {"9500001, 2, 9001, 'Ana'", "9500002, 1, 9001, 'Taro'", "9500003, 1, 9002, 'Kenji'"}
+            Sql("INSERT INTO Noticias (idNoticia, TipoProtagonista, idAccion, SubTitulo, idSeccion, idCompe, idDeporte) VALUES (" & r & ", 7004, 9001, 9001)")
+        Next
+        Sql("UPDATE Noticias SET Noticia = CONCAT('""Deportista""=""', SubTitulo, '""##""idPaisIso""=""9001""') WHERE idNoticia BETWEEN 9500001 AND 9500003")
+        Dim jugador = "", id = ""
+        Try
+            Dim m = Guion(Sub() BRANERIA.My.MyProject.Forms.FrmMain.ShowDialog(), Acceso(),
+                          Paso(Of FrmMain)(Function(f)
+                                               If bActivateMain OrElse Application.OpenForms.OfType(Of FrmAcceso)().Any() Then Return False
+                                               f.btnRec.PerformClick()
+                                               f.Close()
+                                               Return True
+                                           End Function),
+                          Paso(Of FrmRecords)(Function(f)
+                                                  f.cbDep.SelectedIndex = f.cbDep.Items.Cast(Of Object).ToList().FindIndex(Function(x) CInt(x.indice) = 9001)
+                                                  ' Taro's row, clicked as the grid raises it.
+                                                  Dim fila = f.dgvRec.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(9).Value) = "9500002").Index
+                                                  f.dgvRec.CurrentCell = f.dgvRec.Item(0, fila)
+                                                  GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+                                                      Invoke(f.dgvRec, {New DataGridViewCellEventArgs(0, fila)})
+                                                  jugador = f.txtJug.Text : id = f.txtIdRec.Text
+                                                  f.Close()
+                                                  Return True
+                                              End Function))
+            Assert.True(jugador = "Taro" AndAlso id = "9500002", jugador & " " & id & " | " & m)
+        Finally
+            Sql("DELETE FROM Noticias WHERE idNoticia BETWEEN 9500001 AND 9500003")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Competiciones_AnadirSinElegirNoCierraLaVentana()
         Menu()
         Dim antes = CStr(Valor("SELECT InfoAdicional FROM Competiciones WHERE idCompe = 9001"))
