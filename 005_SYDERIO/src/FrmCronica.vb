@@ -357,7 +357,7 @@ Public Class FrmCronica
         '==> SubTitulo = FicheroXmlCabecera
 
         sFechaRevision = String.Format("{0:0000}", DateTimePicker1.Value.Year) + String.Format("{0:00}", DateTimePicker1.Value.Month) + String.Format("{0:00}", DateTimePicker1.Value.Day)
-        sHoraRevision = CDbl(String.Format("{0:00}", DateTimePicker1.Value.Hour) + String.Format("{0:00}", DateTimePicker1.Value.Minute)) + CDbl(String.Format("{0:00}", DateTimePicker1.Value.Second))
+        sHoraRevision = String.Format("{0:00}", DateTimePicker1.Value.Hour) + String.Format("{0:00}", DateTimePicker1.Value.Minute) + String.Format("{0:00}", DateTimePicker1.Value.Second)
 
         Dim SUsrModif As String
         ' User stamp: today's date, hour and minute as four digits, user id and machine, joined by

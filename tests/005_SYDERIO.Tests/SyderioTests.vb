@@ -128,6 +128,23 @@ Public Class SyderioTests
         Sql("DELETE " & CRONICA)
     End Sub
 
+    ' The report's creation time is the picker's hour, minute and second as digits: 09:05:30 is "090530".
+    <Fact>
+    Public Sub Cronica_guarda_la_hora_de_creacion_como_hhmmss()
+        Const CRONICA As String = "FROM Noticias WHERE TipoProtagonista = 10 AND idCompe = 5001 AND idAccion = 5001"
+        Sql("DELETE " & CRONICA)
+        Responder(Of FrmCronica)(Sub() Menu().btnCronica.PerformClick(),
+            Sub(f)
+                Elegir(f.cb1, "Lista cronicas 005")
+                Elegir(f.CbCompe, "Liga 005")
+                f.DateTimePicker1.Value = New Date(2024, 1, 15, 9, 5, 30)
+                Elegir(f.cbPar, "Locales 005 - Visitantes 005")
+                f.CmdAceptar.PerformClick()
+            End Sub)
+        Assert.Equal("090530", CStr(Valor("SELECT HoraCreacion " & CRONICA)))
+        Sql("DELETE " & CRONICA)
+    End Sub
+
     ''' <summary>In FrmCronica: the list, competition and day of db/005's matches, and the match partido (its report read in).</summary>
     Private Function Partido_Cronica(f As FrmCronica, Optional partido As String = "Locales 005 - Visitantes 005") As FrmCronica
         Elegir(f.cb1, "Lista cronicas 005")
