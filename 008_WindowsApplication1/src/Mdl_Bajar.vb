@@ -488,7 +488,7 @@ Module Mdl_Bajar
             XmlFileEv = New XmlDocument
             XmlFileEv.Load(szUrl)
         Catch excepcion
-            MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
+            MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & Replace(szUrl, "psw=" & strOMO.OMO_Password, "psw=****") & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
             Exit Function
         End Try
 
@@ -535,7 +535,7 @@ Module Mdl_Bajar
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
                 Catch excepcion
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & Replace(szUrl, "psw=" & strOMO.OMO_Password, "psw=****") & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                     Exit Function
                 End Try
 
@@ -559,7 +559,7 @@ Module Mdl_Bajar
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
                 Catch excepcion
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & Replace(szUrl, "psw=" & strOMO.OMO_Password, "psw=****") & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                     Exit Function
                 End Try
 
@@ -583,7 +583,7 @@ Module Mdl_Bajar
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
                 Catch excepcion
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & Replace(szUrl, "psw=" & strOMO.OMO_Password, "psw=****") & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
                     Exit Function
                 End Try
 
@@ -609,7 +609,7 @@ Module Mdl_Bajar
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
                 Catch excepcion
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & Replace(szUrl, "psw=" & strOMO.OMO_Password, "psw=****") & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                     Exit Function
                 End Try
 
@@ -633,7 +633,7 @@ Module Mdl_Bajar
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
                 Catch excepcion
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & Replace(szUrl, "psw=" & strOMO.OMO_Password, "psw=****") & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                     Exit Function
                 End Try
 
@@ -657,7 +657,7 @@ Module Mdl_Bajar
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
                 Catch excepcion
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & Replace(szUrl, "psw=" & strOMO.OMO_Password, "psw=****") & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                     Exit Function
                 End Try
 
@@ -688,7 +688,7 @@ Module Mdl_Bajar
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
                 Catch excepcion
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & Replace(szUrl, "psw=" & strOMO.OMO_Password, "psw=****") & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                     Exit Function
                 End Try
 
@@ -712,7 +712,7 @@ Module Mdl_Bajar
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
                 Catch excepcion
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & Replace(szUrl, "psw=" & strOMO.OMO_Password, "psw=****") & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                     Exit Function
                 End Try
 
@@ -736,7 +736,7 @@ Module Mdl_Bajar
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
                 Catch excepcion
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & Replace(szUrl, "psw=" & strOMO.OMO_Password, "psw=****") & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                     Exit Function
                 End Try
 
@@ -761,7 +761,7 @@ Module Mdl_Bajar
                         XmlFileEv = New XmlDocument
                         XmlFileEv.Load(szUrl)
                     Catch excepcion
-                        MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
+                        MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & Replace(szUrl, "psw=" & strOMO.OMO_Password, "psw=****") & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
                         Exit For
                     End Try
                     Try
@@ -788,7 +788,7 @@ Module Mdl_Bajar
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
                 Catch excepcion
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & Replace(szUrl, "psw=" & strOMO.OMO_Password, "psw=****") & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                     Exit Function
                 End Try
 
@@ -829,7 +829,7 @@ Module Mdl_Bajar
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
                 Catch excepcion
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & Replace(szUrl, "psw=" & strOMO.OMO_Password, "psw=****") & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
                     Exit Function
                 End Try
 
@@ -853,7 +853,7 @@ Module Mdl_Bajar
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
                 Catch excepcion
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & Replace(szUrl, "psw=" & strOMO.OMO_Password, "psw=****") & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
                     Exit Function
                 End Try
 
@@ -970,7 +970,7 @@ Module Mdl_Bajar
             XmlFileEv = New XmlDocument
             XmlFileEv.Load(szUrl)
         Catch excepcion
-            MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & szUrl & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
+            MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & Replace(szUrl, "psw=" & OMO_PASSWORD, "psw=****") & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
             Exit Sub
         End Try
 

@@ -77,6 +77,26 @@ Public Class ElvitraTests
         Assert.Contains("808001", IO.File.ReadAllText(fichero))
     End Sub
 
+    ''' <summary>Bajar archivos de equipo (BajarArchivoTipoEquipo) when the feed can't be reached: the message gives the URL with
+    ''' the password masked.</summary>
+    <Fact>
+    Public Sub Bajar_archivo_de_equipo_fallido_no_muestra_la_clave()
+        Principal()
+        Dim texto = Responder(Sub() BajarArchivoTipoEquipo(8023, 2024, "F30", 8001))
+        Assert.Contains("psw=****", texto)
+        Assert.DoesNotContain("psw=" & OMO_PASSWORD, texto)
+    End Sub
+
+    ''' <summary>Fichas F07 with the feed down: the message of the F7 that can't be loaded gives its URL with the password masked.</summary>
+    <Fact>
+    Public Sub Fichas_F07_sin_feed_no_muestran_la_clave()
+        Dim frm = Recargar()
+        Sql("UPDATE Calendario SET idCalElvitra = 808001, idEstado = 7 WHERE idCompe = 8001 AND idCal = 1")
+        Dim texto = Responder(Sub() EnDialogo(Of FrmLst)(Sub() Pulsar(frm.BtnFichas), AddressOf Importar_partido))
+        Assert.Contains("psw=****", texto)
+        Assert.DoesNotContain("psw=" & OMO_PASSWORD, texto)
+    End Sub
+
     ''' <summary>Importar calendario (3120): FrmImportarCal loads the F1 games into its grid and writes them as the competition's calendar.</summary>
     <Fact>
     Public Sub Importar_calendario_da_de_alta_los_partidos_del_feed()
@@ -122,6 +142,15 @@ Public Class ElvitraTests
     <Fact>
     Public Sub Zona_de_porteria_11_de_un_remate_alto()
         Assert.Equal(11S, GetZonaPorteriaConCoordenadasElvitra(470, 450))
+    End Sub
+
+    ''' <summary>The feed game id of a calendar match (GetGameIdElvitra, as the pools' calendar fills it): competition 8001's match 1
+    ''' paired with 808001.</summary>
+    <Fact>
+    Public Sub Id_del_feed_de_un_partido_del_calendario()
+        Recargar()
+        Sql("UPDATE Calendario SET idCalElvitra = 808001 WHERE idCompe = 8001 AND idCal = 1")
+        Assert.Equal(808001, GetGameIdElvitra(8001, 1))
     End Sub
 
     ''' <summary>Datos gráfico (3141): the F24 of each checked match gives per-team figures in PartidosFutbol.</summary>
@@ -218,6 +247,18 @@ Public Class ElvitraTests
         Dim texto = Responder(Sub() EnDialogo(Of FrmCasarArbitros)(Sub() Pulsar(frm.Button4), Sub(f) f.Btn1.PerformClick()))
         Assert.Contains("Casados: 2", texto)
         Assert.Equal("8501-8502", CStr(Valor("SELECT CONCAT(E.idEntrenadorElvitra, '-', P.idPresidenteElvitra) FROM Entrenadores E, Presidentes P WHERE E.idEntrenador = 8001 AND P.idPresidente = 8001")))
+    End Sub
+
+    ''' <summary>Casar entrenadores y presidentes of team 8001 whose coach was linked in an earlier run (8501) and whose president
+    ''' was not (-1): the president is linked and the coach is not offered again.</summary>
+    <Fact>
+    Public Sub Casar_el_presidente_de_un_equipo_con_el_entrenador_ya_casado()
+        Dim frm = Recargar()
+        Sql("UPDATE Entrenadores SET idEntrenadorElvitra = 8501 WHERE idEntrenador = 8001")
+        Sql("UPDATE Presidentes SET idPresidenteElvitra = -1 WHERE idPresidente = 8001")
+        Dim texto = Responder(Sub() EnDialogo(Of FrmCasarArbitros)(Sub() Pulsar(frm.Button4), Sub(f) f.Btn1.PerformClick()))
+        Assert.Contains("Casados: 1", texto)
+        Assert.Equal(8502, CInt(Valor("SELECT idPresidenteElvitra FROM Presidentes WHERE idPresidente = 8001")))
     End Sub
 
     ''' <summary>Plantillas NBA (Button6): the STATS squad of team 8103 renews the team's season squad and adds the new player.</summary>
@@ -319,6 +360,20 @@ Public Class ElvitraTests
                           "(SELECT GROUP_CONCAT(J ORDER BY J SEPARATOR ' ') FROM (SELECT CONCAT('L', Numero, ':', NumRemates) J FROM " & b & "EquipoLocal " &
                           "WHERE NumRemates > 0 UNION ALL SELECT CONCAT('V', Numero, ':', NumRemates) FROM " & b & "EquipoVisitante WHERE NumRemates > 0) R))"))
     End Function
+
+    ''' <summary>Partidos completos F24: a player who came on (position 2, "J") and is sent off (ActualizarPuesto, operation 3)
+    ''' gets the sent-off substitute's position, 6 "Y", in the match base's Alineacion.</summary>
+    <Fact>
+    Public Sub Partidos_completos_F24_dan_al_suplente_expulsado_el_puesto_6()
+        Importar_F24(Recargar())
+        Const b = "`08001_00_01_8001_8002`."
+        Sql("UPDATE " & b & "Alineacion SET CodPuesto = 2, Puesto = 'J' WHERE CodLV = 1 AND Dorsal = 11")
+        Dim oDao As New DaoBase
+        Dim bd = oDao.OpenDatabase("c:\Drasara\Partidos\08001\08001_00_01_8001_8002.Mdb")
+        ActualizarPuesto(bd, 3, 11, 1)
+        oDao.CloseDatabase(bd)
+        Assert.Equal("6-Y", CStr(Valor("SELECT CONCAT(CodPuesto, '-', Puesto) FROM " & b & "Alineacion WHERE CodLV = 1 AND Dorsal = 11")))
+    End Sub
 
     ''' <summary>Partidos completos F24 (Button2, 3012) of match 808001 (finished: idEstado 7); the message boxes' texts.</summary>
     Private Function Importar_F24(frm As FrmMain) As String
