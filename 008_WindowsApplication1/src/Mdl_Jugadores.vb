@@ -1605,6 +1605,39 @@ Module Mdl_Jugadores
     Public Sub ComprobarLosBorradosEnElvitra()
 
     End Sub
+    ''' <summary>
+    ''' A feed Player row read over DBCon (id, CONCAT('F', birth_date), player_known_name, player_first_name,
+    ''' player_last_name, height, weight, preferred_foot, affiliation_id and, when selected, city) is put into the
+    ''' columns of the F40 squad row and added by the DataRow version below.
+    ''' </summary>
+    Public Function AnadirJugadorDeElvitraADrasara_MySQL(ByVal drData As IDataReader, ByVal iEqu As Integer, ByVal sDesdeDonde As String) As Integer
+        Dim tJug As New DataTable
+        Dim rRow As DataRow
+        Dim iDor As Short
+        Dim idGsTeam As Integer
+        Dim sNomEq As String = ""
+        Dim i As Integer
+
+        For Each sCol As String In New String() {"idJugElvitra", "sName", "Apell", "sAlias", "Fecha", "Alt", "Peso", "Demar", "Pais", "Ciudad"}
+            tJug.Columns.Add(sCol)
+        Next
+        rRow = tJug.NewRow
+        rRow("idJugElvitra") = drData.Item("id")
+        rRow("sName") = "" & drData.Item("player_first_name")
+        rRow("Apell") = "" & drData.Item("player_last_name")
+        rRow("sAlias") = "" & drData.Item("player_known_name")
+        rRow("Fecha") = Mid("" & drData.Item(1), 2, 10)
+        rRow("Alt") = Val("" & drData.Item("height"))
+        rRow("Peso") = Val("" & drData.Item("weight"))
+        rRow("Demar") = GetDemarcacionElvitra(drData.Item("id"), iDor, idGsTeam, sNomEq)
+        rRow("Pais") = GetPaisDeElvitra(Val("" & drData.Item("affiliation_id")))
+        rRow("Ciudad") = ""
+        For i = 0 To drData.FieldCount - 1
+            If drData.GetName(i) = "city" Then rRow("Ciudad") = "" & drData.Item(i)
+        Next
+
+        AnadirJugadorDeElvitraADrasara_MySQL = AnadirJugadorDeElvitraADrasara_MySQL(rRow, iEqu, sDesdeDonde)
+    End Function
     Public Function AnadirJugadorDeElvitraADrasara_MySQL(ByVal rRow As DataRow, ByVal iEqu As Integer, ByVal sDesdeDonde As String) As Integer
         Dim LId As Integer
         Dim bAnadido As Boolean

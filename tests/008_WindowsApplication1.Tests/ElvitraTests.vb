@@ -240,6 +240,27 @@ Public Class ElvitraTests
                           "(SELECT Dorsal FROM Jugadores WHERE idJugador = 8520))"))
     End Function
 
+    ''' <summary>New feed players (TraerLosNuevosJugadoresElvitra) over the feed base of server 3801: player 9500001, above the
+    ''' last one imported, is added to Jugadores with the F40 row's fields, its country from its affiliation (38: E38).</summary>
+    <Fact>
+    Public Sub Jugadores_nuevos_del_feed_se_dan_de_alta()
+        Principal()
+        Sql("DELETE FROM Jugadores WHERE idJugador = 9500001")
+        Sql("REPLACE INTO elvitra038.Player (id, birth_date, player_known_name, player_first_name, player_last_name, height, weight, preferred_foot, affiliation_id, city) " &
+            "VALUES (9500001, '1990-05-12', 'Nuevo', 'Juan', 'Nuevo Feed', 180, 75, 1, 38, 'Bilbao')")
+        Try
+            GetDatosServidorBDMySql(3801)
+            Assert.True(AbrirBaseElvitra())
+            Dim texto = Responder(Sub() TraerLosNuevosJugadoresElvitra(9500000, "PRUEBA"))
+            Assert.Equal("", texto)
+            Assert.Equal("Juan Nuevo Feed|Nuevo|19900512|180|E38|Bilbao", CStr(Valor("SELECT CONCAT_WS('|', ncJugador, nbJugador, FechaNac, Altura, PaisNac, LocalidadNac) " &
+                                                                                  "FROM Jugadores WHERE idJugador = 9500001")))
+        Finally
+            Sql("DELETE FROM elvitra038.Player WHERE id = 9500001")
+            Sql("DELETE FROM Jugadores WHERE idJugador = 9500001")
+        End Try
+    End Sub
+
     ''' <summary>Casar entrenadores y presidentes (Button4, hidden by its designer: clicked through OnClick): FrmCasarArbitros links team 8001's coach and president to the analysis base (type 6).</summary>
     <Fact>
     Public Sub Casar_entrenadores_y_presidentes_con_la_base_de_analisis()
