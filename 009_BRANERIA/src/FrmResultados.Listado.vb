@@ -159,10 +159,10 @@ Partial Public Class FrmResultados
         R1 = Nothing
     End Sub
     ''' <summary>
-    ''' iNoSerie starts at 1 for sports 13, 36 and 39 and at 0 for the rest. It keeps that value
-    ''' unless a series number is found.
+    ''' Returns the last series number stored. iNoSerie starts at 1 for sports 13, 36 and 39 and
+    ''' at 0 for the rest, and is returned as is unless a series number is found.
     ''' </summary>
-    Sub Sacar_Resultados_Ultima_Serie()
+    Function Sacar_Resultados_Ultima_Serie() As Short
         Dim R1 As Recordset
 
         Dim iNoSerie As Short
@@ -224,7 +224,8 @@ Partial Public Class FrmResultados
         R1.Close()
         R1 = Nothing
 
-    End Sub
+        Return iNoSerie
+    End Function
 
     ''' <summary>
     ''' Loads cbLOC and cbVIS with the same competitor list. It takes the home code (Subtitulo) and

@@ -11,7 +11,7 @@ Imports BRANERIA
 ''' </summary>
 Friend Module Entorno
     Friend ReadOnly Raiz As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
-    Private Const CADENA As String = "DRIVER={MariaDB Unicode};SERVER=localhost;DATABASE=rallalin_allsports;UID=drasara;PWD=drasara"
+    Friend Const CADENA As String = "DRIVER={MariaDB Unicode};SERVER=localhost;DATABASE=rallalin_allsports;UID=drasara;PWD=drasara"
     Friend ReadOnly Mensajes As New List(Of String)
     Friend Respuesta As DialogResult = DialogResult.Yes
     Private Arrancado As Boolean

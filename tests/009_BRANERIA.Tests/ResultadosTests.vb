@@ -267,4 +267,26 @@ Public Class ResultadosTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub UltimaSerie_DevuelveLaSerieGuardada()
+        Menu()
+        ' A result of series 3 of an event of its own (9500011), phase 9001 (swimming is of type 1: the phase is HoraCreacion).
+        Sql("DELETE FROM Noticias WHERE idNoticia = 9500011")
+        Sql("INSERT INTO Noticias (idNoticia, idSeccion, idCompe, idDeporte, TipoProtagonista, Titulo, idIdioma, HoraCreacion, FechaRevision) " &
+            "VALUES (9500011, 5000, 9001, 9001, 1, '9500011', 0, '9001', '3')")
+        Try
+            bdMySQL = New ADODB.Connection
+            bdMySQL.Open(CADENA)
+            Using f As New FrmResultados
+                f.cbDep.Items.Add(New ELista("Natación", 9001)) : f.cbDep.SelectedIndex = 0
+                f.cbMod.Items.Add(New ELista("Masculino", 1)) : f.cbMod.SelectedIndex = 0
+                f.cbPru.Items.Add(New ELista("Prueba 9500011", 9500011)) : f.cbPru.SelectedIndex = 0
+                f.cbFas.Items.Add(New ELista("Series", 9001)) : f.cbFas.SelectedIndex = 0
+                Assert.Equal(3, CInt(f.Sacar_Resultados_Ultima_Serie()))
+            End Using
+        Finally
+            Sql("DELETE FROM Noticias WHERE idNoticia = 9500011")
+        End Try
+    End Sub
+
 End Class
