@@ -91,7 +91,7 @@ Module Mdl_BajarXml
                     ' Descargamos los datos
                     XmlFileEv.Load(szFichaFeedXml)
                 Catch ex As Exception
-                    MsgBox(" ActualizarEstadisticasCompeticionDesdeF30: No se ha podido cargar el archivo: " & szFichaFeedXml & ". Err:" & ex.ToString, vbCritical, "Atención")
+                    MsgBox(" ActualizarEstadisticasCompeticionDesdeF30: No se ha podido cargar el archivo: " & Replace(szFichaFeedXml, OMO_PASSWORD, "****") & ". Err:" & ex.ToString, vbCritical, "Atención")
                     ' A failed download shows the message and the run goes on with the next team.
                     rsT.MoveNext()
                     Continue Do

@@ -128,4 +128,15 @@ Public Class EstadisticasAutomaticasTests
         Dim rs = SYTENEX.bdMySQL.Execute("SELECT NPJ, NGF, NTA FROM Palmares_Estadisticas_Equipos WHERE idEquipo = 11001 AND Year = 2026 AND idCompeUnico = 11001")
         Assert.Equal("1 2 3", String.Join(" ", rs.Fields(0).Value, rs.Fields(1).Value, rs.Fields(2).Value))
     End Sub
+
+    ' With the feed down each failed download is shown, its URL with the password masked.
+    <Fact>
+    Public Sub Sin_Servidor_El_Aviso_Oculta_La_Contrasena()
+        Dim f = XmlTests.Principal()
+        XmlTests.Mensajes.Clear()
+        f.EstadistciasAuntomaticasToolStripMenuItem.PerformClick()
+        Dim aviso = XmlTests.Mensajes.First(Function(m) m.Contains("ActualizarEstadisticasCompeticionDesdeF30"))
+        Assert.Contains("&psw=****", aviso)
+        Assert.DoesNotContain("&psw=omo", aviso)
+    End Sub
 End Class

@@ -2,7 +2,7 @@
 ' through OE_DLL_XML_TOOLS (011). Data: db/011_OEDLLXMLTOOLS.sql and db/025_SYTENEX.sql. Run from out/Pgm as run.sh does.
 Public Class XmlTests
     Friend Shared ReadOnly Raiz As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
-    Private Shared ReadOnly Mensajes As New List(Of String)
+    Friend Shared ReadOnly Mensajes As New List(Of String)
     Private Shared Responder As Timer
 
     ''' <summary>FrmMain shown and painted once (its start: command line, bdMySQL, DiscoBase); every message box answered.</summary>
@@ -16,7 +16,8 @@ Public Class XmlTests
             AddHandler Responder.Tick, Sub()
                                            For Each m As Form In Application.OpenForms.Cast(Of Form)().ToList()
                                                If m.GetType().Name.Contains("MessageBox") Then
-                                                   Mensajes.Add(m.Text)
+                                                   Mensajes.Add(String.Join(" ", m.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+                                                                Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(m)))))
                                                    m.DialogResult = DialogResult.OK
                                                End If
                                            Next
