@@ -408,7 +408,7 @@ Module Mdl_Motor
         End Try
     End Sub
     ''' <summary>
-    ''' Imports results for every session of every linked race in the window below.
+    ''' Imports results for every linked session of every linked race in the window below.
     ''' </summary>
     Public Sub ActualizarCompeticionesMotor()
         ' DateSerial rolls day 0 back to the last day of the previous month, so this stays valid
@@ -465,8 +465,10 @@ Module Mdl_Motor
 
                     Sql = "SELECT * FROM CalendarioPruebas WHERE idCompe = " & Trim(rsCompe.Fields("idCompe").Value)
                     Sql = Sql & " AND idCal = " & Trim(rsCal.Fields("idCal").Value)
-                    ' Rows with idPruebaUnico of -100 or lower are never imported.
+                    ' Rows with idPruebaUnico of -100 or lower are never imported, nor sessions not
+                    ' linked to the feed.
                     Sql = Sql & " AND idPruebaUnico > -100"
+                    Sql = Sql & " AND session_id_GSM > 0"
                     rsPruebas = New ADODB.Recordset()
                     rsPruebas.Open(Sql, bdMySqlM)
                     While Not rsPruebas.EOF
@@ -476,6 +478,8 @@ Module Mdl_Motor
                         strPruebaMotor.idPruebaUnico = -1 * rsPruebas.Fields("idPruebaUnico").Value
                         ' Imported classifications always use idClf 1.
                         strPruebaMotor.idClf = 1
+                        ' Each session is downloaded by its own feed id.
+                        strPruebaMotor.idGpGsm = rsPruebas.Fields("session_id_GSM").Value
 
                         ' Each session triggers a full download, stored-row update and file
                         ' regeneration.
@@ -521,7 +525,8 @@ Module Mdl_Motor
         Dim I1, I2 As Integer
         Dim felul As String
         felul = "http://api.core.garvalor.com/motorsports/get_sessions?type=session&id=SSS&detailed=yes&username=YOUR_USERNAME&authkey=YOUR_AUTHKEY"
-        ' The session id sent to the feed is the race's idCalGsm taken from Calendario.
+        ' The session id sent to the feed is the session's session_id_GSM taken from
+        ' CalendarioPruebas.
         felul = Replace(felul, "SSS", Trim(strPruebaMotor.idGpGsm))
 
         Try
