@@ -62,13 +62,13 @@ Public Class FrmCasarArbitros
 
         iCasados = 0
 
-        mySQL = "SELECT EQU.idEquipoElvitra, EQU.IdEquipo, EQU.idEntrenador, EQU.idPresidente, ENT.ncEntrenador, PRE.nbPresidente FROM Equipos EQU, Entrenadores ENT, Presidentes PRE"
+        mySQL = "SELECT EQU.idEquipoElvitra, EQU.IdEquipo, EQU.idEntrenador, EQU.idPresidente, ENT.ncEntrenador, ENT.idEntrenadorElvitra, PRE.nbPresidente FROM Equipos EQU, Entrenadores ENT, Presidentes PRE"
         mySQL += " WHERE EQU.idDeporte = 1"
         mySQL += " AND EQU.idEntrenador = ENT.idEntrenador"
         mySQL += " AND EQU.idEntrenador <> 0"
-        ' Only coaches with a negative idEntrenadorElvitra are taken. Once a coach is linked he drops
-        ' out on the next run, but presidents have no such filter and are checked again every run.
-        mySQL += " AND ENT.idEntrenadorElvitra < 0"
+        ' Only teams whose coach or president has a negative id (not linked) are taken. Once a coach
+        ' is linked he is not offered again; the president of a team taken is checked every run.
+        mySQL += " AND (ENT.idEntrenadorElvitra < 0 OR PRE.idPresidenteElvitra < 0)"
         mySQL += " AND EQU.idPresidente = PRE.idPresidente"
 
         rc = New ADODB.Recordset
@@ -91,7 +91,7 @@ Public Class FrmCasarArbitros
             rcElvitra.Open(mySQL, bdSoccerAnalysis)
 
             ' If several rows match, only the first is used.
-            If rcElvitra.EOF = False Then
+            If rcElvitra.EOF = False AndAlso rc.Fields("idEntrenadorElvitra").Value < 0 Then
                 nbGarbeto = Trim(rc.Fields("ncEntrenador").Value)
                 nbElvitra = ""
                 ' Null parts are skipped, so "Jose", null, "Garcia" gives "Jose Garcia".
