@@ -139,7 +139,7 @@ Partial Module MdlEventos
                             rsTmp.Fields("Puesto").Value = "E"
 
                         Case 2
-                            rsTmp.Fields("CodPuesto").Value = 5
+                            rsTmp.Fields("CodPuesto").Value = 6
                             rsTmp.Fields("Puesto").Value = "Y"
 
                         Case 3
