@@ -228,7 +228,7 @@ Module Mdl_Chapu
     Function GetGameIdElvitra(ByVal idCompe As Integer, ByVal idCAl As Integer) As Integer
         Dim rs As ADODB.Recordset
         Dim SQL As String
-        SQL = "SELECT idCalElvitra "
+        SQL = "SELECT idCalElvitra FROM Calendario "
         SQL = SQL & " WHERE idCompe = " & Trim(idCompe)
         SQL = SQL & "   AND idCal = " & Trim(idCAl)
 
