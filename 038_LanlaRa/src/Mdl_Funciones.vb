@@ -1039,7 +1039,7 @@ Module Mdl_Funciones
 
                 Case 3
 
-                    ' Changes made: 1 to 5 "E", 2 to 5 "Y", 3 to 7 "P", 4 to 8 "Q", and 10 to 14
+                    ' Changes made: 1 to 5 "E", 2 to 6 "Y", 3 to 7 "P", 4 to 8 "Q", and 10 to 14
                     ' "M". Codes 5 to 9, 11 and 14 match empty cases and stay as they are, since
                     ' VB does not fall through.
                     Select Case Rs.Fields("CodPuesto").Value
@@ -1048,7 +1048,7 @@ Module Mdl_Funciones
                             Rs.Fields("CodPuesto").Value = 5
                             Rs.Fields("Puesto").Value = "E"
                         Case 2
-                            Rs.Fields("CodPuesto").Value = 5
+                            Rs.Fields("CodPuesto").Value = 6
                             Rs.Fields("Puesto").Value = "Y"
                         Case 3
                             Rs.Fields("CodPuesto").Value = 7

@@ -208,6 +208,21 @@ Public Class LanlaRaTests
         Assert.Equal(2, iRes)
     End Sub
 
+    ''' <summary>A red card (move 3) to a player who came on (CodPuesto 2) gives him 6 "Y", as the film's own red card does.</summary>
+    <Fact>
+    Public Sub Expulsado_que_entro_de_suplente_queda_en_el_puesto_6()
+        Borrar_Partido()
+        Importador(Sub(f)
+                       Importar_F24(f)
+                       Valor("UPDATE `38001_01_01_38001_38002`.Alineacion SET CodPuesto = 2, Puesto = 'J' WHERE CodLV = 1 AND Dorsal = 11")
+                       Dim oDao As New DaoBase
+                       Dim bd = oDao.OpenDatabase(DiscoBases & "\Drasara\Partidos\38001\38001_01_01_38001_38002.Mdb")
+                       ActualizarPuesto(bd, 3, 11, 1)
+                       oDao.CloseDatabase(bd)
+                   End Sub)
+        Assert.Equal("6-Y", Valor("SELECT CONCAT(CodPuesto, '-', Puesto) FROM `38001_01_01_38001_38002`.Alineacion WHERE CodLV = 1 AND Dorsal = 11"))
+    End Sub
+
     ''' <summary>Comenzar: a player who retires hurt (type 20) goes into the film with his own shirt number.</summary>
     <Fact>
     Public Sub Comenzar_filma_al_jugador_retirado_con_su_dorsal()
