@@ -240,7 +240,7 @@ Partial Module MdlEventos
         Catch ex As Exception
             ' No existe el fichero en la URL especificada.
             WriteLog("CargarFicheroEventosmysql: No se ha podido cargar el archivo: " & szFile & " Err:" & ex.ToString, 1)
-            MensajeError = "It is not possible to download the file: " & Replace(szFile, "psw=" & OMO_PASSWORD, "psw=****") & ". Err: " & ex.ToString
+            MensajeError = "It is not possible to download the file: " & UrlSinClave(szFile) & ". Err: " & ex.ToString
             CargarFicheroEventosMySql = 1
             Exit Function
         End Try
@@ -505,7 +505,7 @@ Partial Module MdlEventos
             ' Every exception after the feed was loaded returns 1 with this message and the
             ' exception details.
             WriteLog("The file " & szFile & " doesn't exist. Err: " & ex.ToString, 1)
-            MensajeError = "The file " & Replace(szFile, "psw=" & OMO_PASSWORD, "psw=****") & " doesn't exist. Err: " & ex.ToString
+            MensajeError = "The file " & UrlSinClave(szFile) & " doesn't exist. Err: " & ex.ToString
             CargarFicheroEventosMySql = 1
         End Try
     End Function

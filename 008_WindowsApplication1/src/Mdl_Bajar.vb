@@ -3,6 +3,12 @@ Imports System.IO
 Imports System.Xml
 
 Module Mdl_Bajar
+    ''' <summary>
+    ''' A feed URL as a message shows it: the account password after psw= is masked.
+    ''' </summary>
+    Public Function UrlSinClave(ByVal sUrl As String) As String
+        Return Replace(sUrl, "psw=" & OMO_PASSWORD, "psw=****")
+    End Function
 
     Structure STR_FUTBOL_F1
         Dim TipoFixture As Short
@@ -488,7 +494,7 @@ Module Mdl_Bajar
             XmlFileEv = New XmlDocument
             XmlFileEv.Load(szUrl)
         Catch excepcion
-            MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & Replace(szUrl, "psw=" & strOMO.OMO_Password, "psw=****") & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
+            MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & UrlSinClave(szUrl) & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
             Exit Function
         End Try
 
@@ -535,7 +541,7 @@ Module Mdl_Bajar
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
                 Catch excepcion
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & Replace(szUrl, "psw=" & strOMO.OMO_Password, "psw=****") & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & UrlSinClave(szUrl) & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                     Exit Function
                 End Try
 
@@ -559,7 +565,7 @@ Module Mdl_Bajar
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
                 Catch excepcion
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & Replace(szUrl, "psw=" & strOMO.OMO_Password, "psw=****") & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & UrlSinClave(szUrl) & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                     Exit Function
                 End Try
 
@@ -583,7 +589,7 @@ Module Mdl_Bajar
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
                 Catch excepcion
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & Replace(szUrl, "psw=" & strOMO.OMO_Password, "psw=****") & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & UrlSinClave(szUrl) & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
                     Exit Function
                 End Try
 
@@ -609,7 +615,7 @@ Module Mdl_Bajar
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
                 Catch excepcion
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & Replace(szUrl, "psw=" & strOMO.OMO_Password, "psw=****") & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & UrlSinClave(szUrl) & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                     Exit Function
                 End Try
 
@@ -633,7 +639,7 @@ Module Mdl_Bajar
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
                 Catch excepcion
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & Replace(szUrl, "psw=" & strOMO.OMO_Password, "psw=****") & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & UrlSinClave(szUrl) & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                     Exit Function
                 End Try
 
@@ -657,7 +663,7 @@ Module Mdl_Bajar
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
                 Catch excepcion
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & Replace(szUrl, "psw=" & strOMO.OMO_Password, "psw=****") & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & UrlSinClave(szUrl) & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                     Exit Function
                 End Try
 
@@ -688,7 +694,7 @@ Module Mdl_Bajar
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
                 Catch excepcion
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & Replace(szUrl, "psw=" & strOMO.OMO_Password, "psw=****") & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & UrlSinClave(szUrl) & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                     Exit Function
                 End Try
 
@@ -712,7 +718,7 @@ Module Mdl_Bajar
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
                 Catch excepcion
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & Replace(szUrl, "psw=" & strOMO.OMO_Password, "psw=****") & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & UrlSinClave(szUrl) & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                     Exit Function
                 End Try
 
@@ -736,7 +742,7 @@ Module Mdl_Bajar
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
                 Catch excepcion
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & Replace(szUrl, "psw=" & strOMO.OMO_Password, "psw=****") & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & UrlSinClave(szUrl) & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                     Exit Function
                 End Try
 
@@ -761,7 +767,7 @@ Module Mdl_Bajar
                         XmlFileEv = New XmlDocument
                         XmlFileEv.Load(szUrl)
                     Catch excepcion
-                        MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & Replace(szUrl, "psw=" & strOMO.OMO_Password, "psw=****") & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
+                        MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & UrlSinClave(szUrl) & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
                         Exit For
                     End Try
                     Try
@@ -788,7 +794,7 @@ Module Mdl_Bajar
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
                 Catch excepcion
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & Replace(szUrl, "psw=" & strOMO.OMO_Password, "psw=****") & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & UrlSinClave(szUrl) & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atención")
                     Exit Function
                 End Try
 
@@ -829,7 +835,7 @@ Module Mdl_Bajar
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
                 Catch excepcion
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & Replace(szUrl, "psw=" & strOMO.OMO_Password, "psw=****") & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & UrlSinClave(szUrl) & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
                     Exit Function
                 End Try
 
@@ -853,7 +859,7 @@ Module Mdl_Bajar
                     XmlFileEv = New XmlDocument
                     XmlFileEv.Load(szUrl)
                 Catch excepcion
-                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & Replace(szUrl, "psw=" & strOMO.OMO_Password, "psw=****") & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
+                    MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & UrlSinClave(szUrl) & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
                     Exit Function
                 End Try
 
@@ -970,7 +976,7 @@ Module Mdl_Bajar
             XmlFileEv = New XmlDocument
             XmlFileEv.Load(szUrl)
         Catch excepcion
-            MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & Replace(szUrl, "psw=" & OMO_PASSWORD, "psw=****") & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
+            MsgBox("BajarArchivoTipoCompeticion: No se ha podido cargar el archivo: " & UrlSinClave(szUrl) & ". Err:" & excepcion.ToString, MsgBoxStyle.Critical, "Atnción")
             Exit Sub
         End Try
 

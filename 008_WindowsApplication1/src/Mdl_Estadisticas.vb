@@ -38,7 +38,7 @@ Module Mdl_Estadisticas
             XmlDoc.Load(FileF24)
 
         Catch ex As Exception
-            MsgBox("No se puede abrir el archivo " & Replace(FileF24, "psw=" & OMO_PASSWORD, "psw=****") & ". Err: " & ex.ToString)
+            MsgBox("No se puede abrir el archivo " & UrlSinClave(FileF24) & ". Err: " & ex.ToString)
             Exit Sub
         End Try
 
@@ -1776,7 +1776,7 @@ Module Mdl_Estadisticas
             XmlDoc.XmlResolver = Nothing
             XmlDoc.Load(FileF24)
         Catch ex As Exception
-            MsgBox("No se puede abrir el archivo " & Replace(FileF24, "psw=" & OMO_PASSWORD, "psw=****") & ". Err: " & ex.ToString)
+            MsgBox("No se puede abrir el archivo " & UrlSinClave(FileF24) & ". Err: " & ex.ToString)
             Exit Function
         End Try
 
@@ -1855,7 +1855,7 @@ Module Mdl_Estadisticas
             XmlDoc.XmlResolver = Nothing
             XmlDoc.Load(FileF24)
         Catch ex As Exception
-            MsgBox("No se puede abrir el archivo " & Replace(FileF24, "psw=" & OMO_PASSWORD, "psw=****") & ". Err: " & ex.ToString)
+            MsgBox("No se puede abrir el archivo " & UrlSinClave(FileF24) & ". Err: " & ex.ToString)
             Exit Sub
         End Try
 

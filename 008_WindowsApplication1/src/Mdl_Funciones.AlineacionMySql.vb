@@ -118,7 +118,7 @@ Partial Module Mdl_Funciones
             ' Damos de baja el partido de la tabla ListaPartidosProcesados. Lo habiamos metido al empezar a procesar.
             DarDeBajaPartidoEnLaBasePartidos(DiscoBase & "\Drasara\BasesDatos\Partidos" & Format(lCodC, "00000"), stgPosi)
 
-            StringError = "CargarAlineacionElvitraTradicionalMySql: No se ha podido cargar el archivo: " & Replace(szFileXmlElvitra, "psw=" & OMO_PASSWORD, "psw=****") & " Err:" & ex.ToString
+            StringError = "CargarAlineacionElvitraTradicionalMySql: No se ha podido cargar el archivo: " & UrlSinClave(szFileXmlElvitra) & " Err:" & ex.ToString
             CargarAlineacionElvitraTradicionalMySql = False
 
             WriteLog("CargarAlineacionElvitraTradicionalMySql: No se ha podido cargar el archivo: " & szFileXmlElvitra & " Err:" & ex.ToString, 1)

@@ -15,7 +15,7 @@ Partial Module Mdl_Funciones
             xmlDoc = New System.Xml.XmlDocument
             xmlDoc.Load(FileF24)
         Catch objException As Exception
-            MsgBox("No se puede abrir el archivo " & Replace(FileF24, "psw=" & OMO_PASSWORD, "psw=****") & ". Err: " & objException.ToString())
+            MsgBox("No se puede abrir el archivo " & UrlSinClave(FileF24) & ". Err: " & objException.ToString())
             Exit Sub
         End Try
 

@@ -132,7 +132,7 @@ Public Class FrmCargarPartidos
             XmlFileEv = New XmlDocument
             XmlFileEv.Load(urlF9)
         Catch ex As Exception
-            MsgBox("CargarDatosPartidoF9Automaticamente: No se ha podido cargar el archivo: " & Replace(urlF9, OMO_PASSWORD, "****") & ". Err:" & ex.ToString, MsgBoxStyle.Critical, "Atención")
+            MsgBox("CargarDatosPartidoF9Automaticamente: No se ha podido cargar el archivo: " & UrlSinClave(urlF9) & ". Err:" & ex.ToString, MsgBoxStyle.Critical, "Atención")
             Return False
         End Try
         'Cargar el archivo F9 desde la web. Guardarlo primero en físico para poder trabajar con él después

@@ -1,5 +1,12 @@
 Module Mdl_BajarXml
     ''' <summary>
+    ''' A feed URL as a message shows it: the account password after psw= is masked.
+    ''' </summary>
+    Public Function UrlSinClave(ByVal sUrl As String) As String
+        Return Replace(sUrl, "psw=" & OMO_PASSWORD, "psw=****")
+    End Function
+
+    ''' <summary>
     ''' These documents and node lists are shared by every method of the module, so calls must not
     ''' overlap; each method reassigns them before use.
     ''' </summary>
@@ -91,7 +98,7 @@ Module Mdl_BajarXml
                     ' Descargamos los datos
                     XmlFileEv.Load(szFichaFeedXml)
                 Catch ex As Exception
-                    MsgBox(" ActualizarEstadisticasCompeticionDesdeF30: No se ha podido cargar el archivo: " & Replace(szFichaFeedXml, OMO_PASSWORD, "****") & ". Err:" & ex.ToString, vbCritical, "Atención")
+                    MsgBox(" ActualizarEstadisticasCompeticionDesdeF30: No se ha podido cargar el archivo: " & UrlSinClave(szFichaFeedXml) & ". Err:" & ex.ToString, vbCritical, "Atención")
                     ' A failed download shows the message and the run goes on with the next team.
                     rsT.MoveNext()
                     Continue Do

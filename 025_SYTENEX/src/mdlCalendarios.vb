@@ -1086,7 +1086,7 @@ Module MdlCalendarios
             xmlDoc.Load(sURLF9)
 
         Catch Ex As Exception
-            MsgBox("CargarDatosPartidoF9Automaticamente: No se ha podido cargar el archivo: " & Replace(sURLF9, OMO_PASSWORD, "****") & ". Err:" & Ex.ToString, MsgBoxStyle.Critical, "Atención")
+            MsgBox("CargarDatosPartidoF9Automaticamente: No se ha podido cargar el archivo: " & UrlSinClave(sURLF9) & ". Err:" & Ex.ToString, MsgBoxStyle.Critical, "Atención")
             Return False
 
         End Try
