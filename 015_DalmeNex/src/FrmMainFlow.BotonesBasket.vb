@@ -376,12 +376,11 @@ Partial Friend Class FrmMainFlow
             Case 8 ' PARTIDO
                 Dim i As Short
                 Dim iRes As Integer
-                ' Parte is incremented before the state check, so both branches see the new value.
-                Parte = Parte + 1
                 ' A new period starts only from state 0 (before the match), 2 (between periods) or
-                ' 6 to 9. Any other state falls through to the branch that restarts the clock for
-                ' the current part.
+                ' 6 to 9, and only then does Parte move on. Any other state falls through to the
+                ' branch that restarts the clock for the current part.
                 If CodEstadoPartido = 0 Or CodEstadoPartido = 2 Or (CodEstadoPartido > 5 And CodEstadoPartido < 10) Then
+                    Parte = Parte + 1
                     iFormatoProcedencia = 214
                     sJugada.Hch = 9
                     ' The match start time, in UTC with its offset, is written only on the first

@@ -53,8 +53,8 @@ Module Mdl_Baloncesto
     End Sub
 
     ''' <summary>
-    ''' Applies the same Cambios code to every player in ListLocal with IDPelicula 0. Each item must
-    ''' expose an indice member, which is late-bound.
+    ''' Applies the same Cambios code to every player in ListLocal and ListVisitante with IDPelicula 0.
+    ''' Each item must expose an indice member, which is late-bound.
     ''' </summary>
     Public Sub ActualizarTiempoJugadores(ByVal iCod As Short)
 
@@ -65,8 +65,8 @@ Module Mdl_Baloncesto
 
         Next
 
-        For I = 0 To FrmMainFlow.ListLocal.Items.Count - 1
-            ActulizarTiempoEntradaSalida(FrmMainFlow.ListLocal.Items.Item(I).indice, iCod, 0)
+        For I = 0 To FrmMainFlow.ListVisitante.Items.Count - 1
+            ActulizarTiempoEntradaSalida(FrmMainFlow.ListVisitante.Items.Item(I).indice, iCod, 0)
 
         Next
 

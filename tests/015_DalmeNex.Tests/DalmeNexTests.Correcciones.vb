@@ -21,6 +21,27 @@ Partial Public Class DalmeNexTests
     End Sub
 
     <Fact>
+    Public Sub Comienzo_de_parte_abre_un_tramo_a_cada_jugador_de_los_dos_equipos()
+        Narracion()
+        Dim alineacion = DsBaseDatos.Tables("Alineacion"), cambios = DsBaseDatos.Tables("Cambios")
+        For Each lv In {1, 2}
+            Dim jugador = CInt(alineacion.Select("CodLV = " & lv & " AND CodPuesto = 1", "Dorsal DESC")(0)("NIDJugador"))
+            Assert.Equal(1, cambios.Select("NIDJugador = " & jugador & " AND ParteEntra = 1").Length)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Reanudar_el_reloj_con_la_parte_en_juego_sigue_en_la_misma_parte()
+        Dim f = Narracion()
+        Assert.True(f._CmdBasket_8.Enabled)
+        Dim enJuego = Parte, estado = CodEstadoPartido
+        Dim textos = Guion(Sub() f._CmdBasket_8.PerformClick())
+        Assert.Equal(enJuego, Parte)
+        Assert.Equal(estado, CodEstadoPartido)
+        Assert.Contains(Mensajes(190) & " " & enJuego & " " & Mensajes(118), textos)
+    End Sub
+
+    <Fact>
     Public Sub Configuracion_aplica_el_idioma_del_fichero()
         Dim antes = {CInt(Idioma), TipoEnvio, TipoNarracion, GarbetoFormat, ElvitraFormat}, narracion = IdiomaNarracion
         Dim cnf = IO.Path.Combine(IO.Path.GetTempPath(), "GSP_CNF_idioma.Xml")
