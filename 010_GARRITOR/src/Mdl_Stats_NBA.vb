@@ -165,6 +165,7 @@ Module Mdl_Stats_NBA
             ' If the team has no standings row for this round, nothing is written; an unmapped
             ' team is looked up with id -1.
             If Not Tb.EOF Then
+                Tb.Fields("Puesto").Value = Trim(sPuestoD)
                 Tb.Fields("PuestoC").Value = Trim(sPuestoC)
                 Tb.Update()
             End If

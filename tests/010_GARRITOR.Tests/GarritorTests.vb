@@ -66,9 +66,9 @@ Public Class GarritorTests
         Assert.Equal(4, Filas("SELECT idEquipo FROM Clasificacion WHERE idCompe = 91001 AND Jornada = 3").Length)
     End Sub
 
-    ' Job 4: NBA conference ranks from the STATS feed (teams by idEquipoElvitra) and the copy of the feed kept.
+    ' Job 4: NBA conference and division ranks from the STATS feed (teams by idEquipoElvitra) and the copy of the feed kept.
     <Fact>
-    Public Sub NBA_Toma_El_Puesto_De_Conferencia_Del_Feed_STATS()
+    Public Sub NBA_Toma_Los_Puestos_De_Conferencia_Y_Division_Del_Feed_STATS()
         Dim hoy As String = Format(Now, "yyyyMMdd")
         Using srv As Process = Process.Start(New ProcessStartInfo("python3", "-m http.server 8093 --bind 127.0.0.1 --directory " &
                                                 Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "stats")) With {.UseShellExecute = False, .RedirectStandardError = True})
@@ -79,7 +79,7 @@ Public Class GarritorTests
                 srv.Kill()
             End Try
         End Using
-        Assert.Equal({"91021:11:1:1", "91022:11:2:2", "91023:21:1:2", "91024:21:2:1"},
+        Assert.Equal({"91021:11:1:1", "91022:11:2:2", "91023:21:2:2", "91024:21:1:1"},
                      Filas("SELECT idEquipo, Grupo, Puesto, PuestoC FROM Clasificacion WHERE idCompe = 91002 AND Jornada = 2 ORDER BY idEquipo"))
         Assert.Contains(Directory.GetFiles(".").Concat(Directory.GetFiles("/Drasara/stats/Clasificaciones/nba")),
                         Function(f) f.Contains("nba\file_Compes_basketball_nba_" & hoy) OrElse f.Contains("nba/file_Compes_basketball_nba_" & hoy))
