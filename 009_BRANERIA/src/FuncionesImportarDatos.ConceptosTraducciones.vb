@@ -501,10 +501,10 @@ Partial Module FuncionesImportarDatos
                     If dt.Rows.Count > 0 Then
                         szSql = "UPDATE Conceptos SET "
                         szSql += "nbConcepto='" & FormatMysqlText(drIdioma(i).Item("nbPais")) & "'"
-                        ' In this branch a failure formatting nbPaisING is not caught locally. It
+                        ' In this branch a failure formatting nbPaisENG is not caught locally. It
                         ' reaches the outer Catch and ends the whole run, whereas the INSERT
                         ' branch falls back to an empty string.
-                        szSql += ",nbConceptoING='" & FormatMysqlText(drIdioma(i).Item("nbPaisING")) & "'"
+                        szSql += ",nbConceptoING='" & FormatMysqlText(drIdioma(i).Item("nbPaisENG")) & "'"
                         szSql += " WHERE idTipo = " & Trim(idTipo) & " AND idConcepto = ?"
                     Else
 
@@ -552,10 +552,10 @@ Partial Module FuncionesImportarDatos
                         ' row.
                         szSql += ",'" & "abrConcepto=PaisIso,abrConceptoElvitra=PaisCoi,nbConceptoGsm=PaisGarbeto" & "'"
 
-                        ' If nbPaisING cannot be read or formatted, nbConceptoING is stored as an
+                        ' If nbPaisENG cannot be read or formatted, nbConceptoING is stored as an
                         ' empty string and the insert still runs.
                         Try
-                            szSql += ",'" & FormatMysqlText(drIdioma(i).Item("nbPaisING")) & "'"
+                            szSql += ",'" & FormatMysqlText(drIdioma(i).Item("nbPaisENG")) & "'"
                         Catch ex As Exception
                             szSql += ",''"
                         End Try

@@ -159,4 +159,58 @@ Public Class ImportacionTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Series_CadaResultadoTomaLaSerieDeSuPropiaFila()
+        Menu()
+        ' Two section 5000 results of one competition, in series 1 and 2.
+        Sql("DELETE FROM Noticias WHERE idCompe = 9720000")
+        Sql("DELETE FROM Conceptos WHERE idTipo = 47 AND idConceptoElvitra = 9720000")
+        Sql("INSERT INTO Noticias (idSeccion, idCompe, idDeporte, FechaRevision) VALUES (5000, 9720000, 9720000, '1'), (5000, 9720000, 9720000, '2')")
+        Try
+            Dim m = Guion(Sub() DefinirSeriesAPartirResultados(9720000))
+            Dim series = CStr(Valor("SELECT GROUP_CONCAT(c.nbConcepto ORDER BY n.idNoticia SEPARATOR '|') FROM Noticias n JOIN Conceptos c ON c.idTipo = 47 AND c.idConcepto = n.FechaRevision WHERE n.idCompe = 9720000"))
+            Assert.True("Serie 1|Serie 2" = series, series & " | " & m)
+        Finally
+            Sql("DELETE FROM Noticias WHERE idCompe = 9720000")
+            Sql("DELETE FROM Conceptos WHERE idTipo = 47 AND idConceptoElvitra = 9720000")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Paises_GuardaCadaTextoEnSuColumnaYLosRepasa()
+        Menu()
+        Sql("DELETE FROM Conceptos WHERE idTipo = 9720000")
+        Try
+            ' The countries of the Castellano file: added, then (their texts cleared) written again.
+            Dim alta As String = Nothing
+            Dim m = Guion(Sub()
+                              GuardarNbPaises(0, 9720000)
+                              alta = CStr(Valor("SELECT CONCAT_WS('|', abrConcepto, nbConcepto, nbConceptoGsm, abrConceptoElvitra, nbConceptoING) FROM Conceptos WHERE idTipo = 9720000 AND idConcepto = 9001"))
+                              Sql("UPDATE Conceptos SET nbConcepto = '', nbConceptoING = '' WHERE idTipo = 9720000")
+                              GuardarNbPaises(0, 9720000)
+                          End Sub)
+            Assert.True("JPN|Japón|JPN|JPN|Japan" = alta, alta & " | " & m)
+            Assert.True("Japón|Japan" = CStr(Valor("SELECT CONCAT(nbConcepto, '|', nbConceptoING) FROM Conceptos WHERE idTipo = 9720000 AND idConcepto = 9001")), m)
+        Finally
+            Sql("DELETE FROM Conceptos WHERE idTipo = 9720000")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FasesVacias_LaSerieSinAbreviaturaTomaSuNombreInglesEnElFicheroDeSeries()
+        Menu()
+        Dim fases = "/Drasara/Config/IDM_OLIMPICOS_FASES_STATS_00.Xml"
+        Dim series = "/Drasara/Config/IDM_OLIMPICOS_SERIES_STATS_00.Xml"
+        Dim antes = {IO.File.ReadAllBytes(fases), IO.File.ReadAllBytes(series)}
+        IO.File.WriteAllText(series, "<?xml version=""1.0"" standalone=""yes""?><NewDataSet><IdiomasSeriesStats><nbSerie>Serie 1</nbSerie><nbSerieING>Heat 1</nbSerieING>" &
+                             "<nbSerieAbr /><idDeporte>9720000</idDeporte><idPrueba>9720000</idPrueba><idFase>9720000</idFase><idSerie>9720001</idSerie></IdiomasSeriesStats></NewDataSet>")
+        Try
+            Dim m = Guion(Sub() CorregirFasesVacias(0))
+            Assert.True(IO.File.ReadAllText(series).Contains("<nbSerieAbr>Heat 1</nbSerieAbr>"), IO.File.ReadAllText(series) & " | " & m)
+        Finally
+            IO.File.WriteAllBytes(fases, antes(0))
+            IO.File.WriteAllBytes(series, antes(1))
+        End Try
+    End Sub
+
 End Class
