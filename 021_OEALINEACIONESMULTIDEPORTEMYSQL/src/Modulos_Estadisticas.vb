@@ -1973,8 +1973,8 @@ Salir:
         sql = sql + " WHERE idCompe = " + Trim(iCom)
         sql = sql + "   AND idEquipo = " + Trim(iEqu)
         ' idTipoJugador is part of the grouping. A player with match rows under two types gives
-        ' two groups that share one season row by idJugador. The later group updates the row the
-        ' earlier one inserted.
+        ' two groups that share one season row by idJugador. The later group adds its sums to the
+        ' row the earlier one inserted.
         sql += " GROUP BY idCompe, idEquipo, idJugador, idTipoJugador"
         Tabla = New DataTable
         Try
@@ -2011,16 +2011,16 @@ Salir:
                     ' C002 is summed in seconds and stored as whole minutes by integer division,
                     ' which drops the remainder: 5459 seconds gives 90.
                     If j = 2 Then
-                        sql = sql + ",C" + String.Format("{0:000}", j) + "=" + Trim(Tabla.Rows(i).Item("C" + String.Format("{0:000}", j)) \ 60)
+                        sql = sql + ",C" + String.Format("{0:000}", j) + "=C" + String.Format("{0:000}", j) + "+" + Trim(Tabla.Rows(i).Item("C" + String.Format("{0:000}", j)) \ 60)
                     Else
-                        sql = sql + ",C" + String.Format("{0:000}", j) + "=" + Trim(Tabla.Rows(i).Item("C" + String.Format("{0:000}", j)))
+                        sql = sql + ",C" + String.Format("{0:000}", j) + "=C" + String.Format("{0:000}", j) + "+" + Trim(Tabla.Rows(i).Item("C" + String.Format("{0:000}", j)))
                     End If
                 Next
                 sql = sql + " WHERE idCompe = " + Trim(iCom)
                 sql = sql + "   AND idEquipo    = " + Trim(Tabla.Rows(i).Item("idEquipo"))
                 sql = sql + "   AND idJugador   = " + Trim(Tabla.Rows(i).Item("idJugador"))
                 ' Grabar Estadisticas jugadores
-                Tabla = New DataTable
+                Tabla_jug = New DataTable
                 Try
                     Cmd = New OdbcCommand(sql, odbcMysql)
                     Cmd.ExecuteNonQuery()

@@ -55,6 +55,26 @@ Public Class AlineacionesTests
         Assert.Equal(80, Valor("SELECT C019 FROM Estadisticas_OD_Equipos_Acumuladas WHERE idCompe = 2101 AND idEquipo = 2101"))
     End Sub
 
+    ''' <summary>A player whose earlier match was saved under another player type: his season row adds both, and the players after him get theirs.</summary>
+    <Fact>
+    Public Sub Totales_de_temporada_con_un_jugador_de_dos_tipos()
+        Recargar()
+        Sql("INSERT INTO Estadisticas_OD_Jugadores_Partidos (idCompe, idCal, idEquipo, idJugador, idTipoJugador, C002, C019) VALUES (2101, 9740001, 2101, 210101, 1, 600, 5)")
+        Try
+            Partido(Sub(est)
+                        Elegir(est.cbEqu, 2101)
+                        Pegar(est, MADRID)
+                        est.btnComprobar.PerformClick()
+                        est.btnGrabar.PerformClick()
+                    End Sub)
+            Assert.Equal("36|22", Valor("SELECT CONCAT(C002, '|', C019) FROM Estadisticas_OD_Jugadores_Acumuladas WHERE idCompe = 2101 AND idJugador = 210101"))
+            Assert.Equal(5L, Valor("SELECT COUNT(*) FROM Estadisticas_OD_Jugadores_Acumuladas WHERE idCompe = 2101 AND idEquipo = 2101"))
+        Finally
+            Sql("DELETE FROM Estadisticas_OD_Jugadores_Partidos WHERE idCal = 9740001")
+            Recargar()
+        End Try
+    End Sub
+
     ''' <summary>Season totals: a pasted name not in the squad is identified in frmJugadoresEQU, then saved.</summary>
     <Fact>
     Public Sub Estadisticas_acumuladas_con_jugador_identificado()
