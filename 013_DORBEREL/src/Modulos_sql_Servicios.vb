@@ -308,7 +308,7 @@ Module Modulos_sql_Servicios
         sql = "SELECT DISTINCT SER.idCompe as idCompe"
         sql = sql & ", nbCompe"
         sql = sql & ", idDeporte "
-        sql = sql & " FROM Competiciones COM, Servicios SER"
+        sql = sql & " FROM Competiciones COM, Agencia_Servicios SER"
 
         sql = sql & " WHERE idServicio > 0 "
         sql = sql & "   AND COM.idCompe = SER.idCompe"

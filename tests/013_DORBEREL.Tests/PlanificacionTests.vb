@@ -132,6 +132,15 @@ Public Class PlanificacionTests
             End Sub)
     End Sub
 
+    ''' <summary>The competitions combo of a client's services: the competition of its services, under its sport's line.</summary>
+    <Fact>
+    Public Sub Competiciones_de_los_servicios_de_un_cliente()
+        Recargar()
+        Dim cb As New ComboBox
+        Cargar_Servicios_Competiciones_Combo(cb, 13001, -1)
+        Assert.Equal({"-1", "-9", "13001"}, cb.Items.Cast(Of Object).Select(Function(x) CStr(x.indice)).ToArray())
+    End Sub
+
     ''' <summary>"Todos" assigns the collaborator to every service of the match; each row it assigns is marked, not the row opened.</summary>
     <Fact>
     Public Sub Asignar_a_todos_marca_cada_servicio_asignado()
