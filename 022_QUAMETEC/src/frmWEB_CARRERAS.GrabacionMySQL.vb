@@ -39,15 +39,15 @@ Partial Public Class frmWEB_CARRERAS
         parametros.Add(Trim(txt_idPruebaUnico.Text))
 
         ' This idClf filter must match the idClf value written by the INSERT below, so the delete
-        ' removes exactly the rows this save recreates: 1 for idPruebaUnico 1 to 5, 99 for 101 to
-        ' 105 and 107. Other idPruebaUnico values for sports 9, 109 and 211 add no filter and so
-        ' delete every idClf.
+        ' removes exactly the rows this save recreates: 1 for idPruebaUnico 1 to 5 and 7, 99 for 101
+        ' to 105, 107 and 181. Other idPruebaUnico values for sports 9, 109 and 211 add no filter
+        ' and so delete every idClf.
         Select Case varibles_Publices.idDeporte
             Case 9, 109, 211
                 Select Case CShort(txt_idPruebaUnico.Text)
-                    Case 1, 2, 3, 4, 5
+                    Case 1, 2, 3, 4, 5, 7
                         texto = texto & "   AND idClf = 1"
-                    Case 101, 102, 103, 104, 105, 107
+                    Case 101, 102, 103, 104, 105, 107, 181
                         texto = texto & "   AND idClf = 99"
                 End Select
             Case 10, 11, 111
@@ -78,9 +78,9 @@ Partial Public Class frmWEB_CARRERAS
         Select Case varibles_Publices.idDeporte
             Case 9, 109, 211
                 Select Case CShort(txt_idPruebaUnico.Text)
-                    Case 1, 2, 3, 4, 5
+                    Case 1, 2, 3, 4, 5, 7
                         texto = texto & "   AND idClf = 1"
-                    Case 101, 102, 103, 104, 105, 107
+                    Case 101, 102, 103, 104, 105, 107, 181
                         texto = texto & "   AND idClf = 99"
                 End Select
             Case 10, 11, 111
@@ -125,9 +125,9 @@ Partial Public Class frmWEB_CARRERAS
                 Select Case varibles_Publices.idDeporte
                     Case 9, 109, 211
                         Select Case CShort(txt_idPruebaUnico.Text)
-                            Case 1, 2, 3, 4, 5
+                            Case 1, 2, 3, 4, 5, 7
                                 texto = texto & ",1"
-                            Case 101, 102, 103, 104, 105, 107
+                            Case 101, 102, 103, 104, 105, 107, 181
                                 texto = texto & ",99"
                         End Select
                     Case 10, 11, 111

@@ -104,6 +104,35 @@ Public Class ResultadosTareasWebTests
     End Sub
 
     <Fact>
+    Public Sub Web_carreras_graba_las_pruebas_por_puntos_7_y_181()
+        Recargar()
+        Sql("INSERT INTO CalendarioPruebas (idCompe, idCal, idPrueba, idPruebaUnico, nbPrueba, Jornada, Fecha, Hora, idEstado) VALUES (22009, 1, 9750, 7, 'Puntos', 1, '20240301', '1200', 0), (22009, 1, 9751, 181, 'Puntos', 1, '20240301', '1200', 0)")
+        Sql("INSERT INTO CalendarioPruebasPlantilla (idCompe, idPruebaUnico, idCompeUnico, colPuesto, colDorsal, colNombre, colTiempo) VALUES (22009, 7, 22009, 0, 1, 2, 3), (22009, 181, 22009, 0, 1, 2, 3)")
+        Try
+            Dim f = Menu()
+            Dim msgs = Dialogo(Of frmWEB)(Sub() f.Button5.PerformClick(),
+                Sub(w)
+                    Dialogo(Of FrmTipoCompe)(Sub() Elegir(w.cbDep.ComboBox, 9), Sub(t) t.btnCarreras.PerformClick())
+                    Dim c = frmWEB_CIC
+                    Elegir(c.cbCom, 22009) : Elegir(c.cbJor, 1)
+                    For Each pru In {7, 181}
+                        Elegir(c.cbPruUnico, pru)
+                        Clipboard.SetText("1" & vbTab & "2" & vbTab & "Juan Pedales" & vbTab & "25" & vbCrLf & "2" & vbTab & "1" & vbTab & "Pedro Ruedas" & vbTab & "18")
+                        c.btnPegar.PerformClick()
+                        c.btnComprobar.PerformClick()
+                        c.btnGrabar.PerformClick()
+                    Next
+                End Sub)
+            ' Points, stored times ten, under the event's own classification (idClf 1) below 100 and idClf 99 above.
+            Assert.True("7:1:22202:250,7:1:22201:180,181:99:22202:250,181:99:22201:180" = $"{Valor("SELECT GROUP_CONCAT(CONCAT_WS(':', idPruebaUnico, idClf, idJugador, ROUND(Puntos)) ORDER BY idPrueba, Puesto) FROM ClasificacionPruebas WHERE idCompe = 22009 AND idPrueba IN (9750, 9751)")}", msgs)
+        Finally
+            Sql("DELETE FROM ClasificacionPruebas WHERE idCompe = 22009 AND idPrueba IN (9750, 9751)")
+            Sql("DELETE FROM CalendarioPruebas WHERE idCompe = 22009 AND idPrueba IN (9750, 9751)")
+            Sql("DELETE FROM CalendarioPruebasPlantilla WHERE idCompe = 22009 AND idPruebaUnico IN (7, 181)")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Web_tenis_sin_fecha_elegida_no_deja_pegar()
         Recargar()
         Dim f = Menu()
