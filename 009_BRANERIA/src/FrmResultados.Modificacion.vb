@@ -43,14 +43,14 @@ Partial Public Class FrmResultados
             ' Borramos los puestos si estaban clasificados
             Try
             cCampo = GetCampoResultado(idNoticia, "idClasificadoLoc")
-            ' CInt raises if the stored value is not numeric. Only places 1 to 3 are medals,
-            ' so only those are taken off the table.
-            Select Case (CInt(cCampo))
+            ' A missing or non-numeric stored value counts as no place. Only places 1 to 3 are
+            ' medals, so only those are taken off the table.
+            Select Case (Val(cCampo))
                 Case 1, 2, 3
                     Medallero_Borrar(CInt(cCampo), TIPO_LOCAL)
             End Select
             cCampo = GetCampoResultado(idNoticia, "idClasificadoVis")
-            Select Case (CInt(cCampo))
+            Select Case (Val(cCampo))
                 Case 1, 2, 3
                     Medallero_Borrar(CInt(cCampo), TIPO_VISITANTE)
             End Select
@@ -270,12 +270,12 @@ Partial Public Class FrmResultados
             ' Borramos los puestos si estaban clasificados
             Try
             cCampo = GetCampoResultado(cNoticia, "idClasificadoLOC")
-            Select Case (CInt(cCampo))
+            Select Case (Val(cCampo))
                 Case 1, 2, 3
                     Medallero_Borrar(CInt(cCampo), TIPO_LOCAL)
             End Select
             cCampo = GetCampoResultado(cNoticia, "idClasificadoVIS")
-            Select Case (CInt(cCampo))
+            Select Case (Val(cCampo))
                 Case 1, 2, 3
                     Medallero_Borrar(CInt(cCampo), TIPO_VISITANTE)
             End Select

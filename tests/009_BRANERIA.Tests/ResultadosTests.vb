@@ -268,6 +268,47 @@ Public Class ResultadosTests
     End Sub
 
     <Fact>
+    Public Sub Resultados_SeBorraElResultadoDeUnDeporteSinRival()
+        Menu()
+        ' Sport 9710001 (type 2: one competitor a row, no loser) and a result of its agenda row 9710001 as the results
+        ' window saves it for that type, with no loser keys.
+        Sql("REPLACE INTO Conceptos (idTipo, idConcepto, nbConcepto, HistoricoRes, idTipoParticipante, Where_In) " &
+            "VALUES (36, 9710001, 'Remo 9710001', '99', 2, '""idTipo""=""2""##""idModalidades""=""99""')")
+        Sql("DELETE FROM Noticias WHERE idSeccion = 5000 AND FechaCreacion = '9710001'")
+        Sql("INSERT INTO Noticias (idSeccion, idCompe, idDeporte, TipoProtagonista, Titulo, idIdioma, FechaCreacion, HoraCreacion, HoraRevision, FechaRevision, idAccion, Prioridad, SubTitulo, Noticia) " &
+            "VALUES (5000, 9001, 9710001, 1, '9001', 0, '9710001', '9001', '0', '0', 1, 0, '9002', '""idDeporte""=""9710001""##""idAgenda""=""9710001""##""idPrueba""=""9001""##" &
+            """idModalidad""=""1""##""idSubPrueba""=""0""##""idTipoParticipante""=""2""##""CodFase""=""9001""##""PuestoFinal""=""0""##""idSerie""=""0""##""Puesto""=""1""##" &
+            """TipoResultado""=""0""##""CodigoLoc""=""9002""##""EquipoLoc""=""Estados Unidos""##""Serie""=""Final""##""PaisLoc""=""USA""##""idPaisLoc""=""9002""##" &
+            """Observaciones""="" ""##""Resultado""=""5:40.10""##""ClasificadoLOC""="" ""##""idClasificadoLOC""=""0""##""Puntos""=""0""##')")
+        Try
+            bdMySQL = New ADODB.Connection
+            bdMySQL.Open(CADENA)
+            ' What the agenda's Results button sets before it opens the window.
+            strPruebaSel.idAgenda = "9710001" : strPruebaSel.idDeporte = 9710001 : strPruebaSel.idCompe = 9001
+            strPruebaSel.idModalidad = 1 : strPruebaSel.idPrueba = 9001 : strPruebaSel.idFase = 9001 : strPruebaSel.idSerie = 0
+            strPruebaSel.idTipoParticipante = 2
+            Dim m = Guion(Sub()
+                              Using f As New FrmResultados
+                                  f.ShowDialog()
+                              End Using
+                          End Sub,
+                          Paso(Of FrmResultados)(Function(f)
+                                                     ' The row clicked as the grid raises it, then deleted.
+                                                     f.DG1.CurrentCell = f.DG1.Item(COL_FLEXRES_PUESTO, 0)
+                                                     GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+                                                         Invoke(f.DG1, {New DataGridViewCellEventArgs(COL_FLEXRES_PUESTO, 0)})
+                                                     f.btnEliminar.PerformClick()
+                                                     f.Close()
+                                                     Return True
+                                                 End Function))
+            Assert.True(0 = CInt(Valor("SELECT COUNT(*) FROM Noticias WHERE idSeccion = 5000 AND FechaCreacion = '9710001'")), m)
+        Finally
+            Sql("DELETE FROM Noticias WHERE idSeccion = 5000 AND FechaCreacion = '9710001'")
+            Sql("DELETE FROM Conceptos WHERE idTipo = 36 AND idConcepto = 9710001")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub UltimaSerie_DevuelveLaSerieGuardada()
         Menu()
         ' A result of series 3 of an event of its own (9500011), phase 9001 (swimming is of type 1: the phase is HoraCreacion).
