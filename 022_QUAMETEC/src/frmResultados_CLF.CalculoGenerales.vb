@@ -204,7 +204,7 @@ Partial Public Class frmResultados_CLF
         '
         ' ===> Comprobar si esta rellena la Clasificación General de Pilotos
         '
-        If dt.Rows.Count > 0 Then
+        If dt.Rows.Count = 0 Then
             dt = Nothing
             sqlTmp = "SELECT * FROM ClasificacionPruebas"
             sqlTmp += " WHERE idCompe = " & Trim(iCompe_ACTIVA)
