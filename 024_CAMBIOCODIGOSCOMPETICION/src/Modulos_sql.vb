@@ -481,7 +481,7 @@ Module Modulos_sql
         End Try
 
         ' A source with no fixtures inserts nothing here but still goes on to CalendarioPruebas.
-        If dt.Rows.Count > 0 Then
+        For j As Int32 = 0 To dt.Rows.Count - 1
             valores = New List(Of Object)
             sqltmp = "INSERT INTO Calendario("
             sqltmp = sqltmp & "idCompe"
@@ -495,7 +495,7 @@ Module Modulos_sql
             For i = 0 To dt.Columns.Count - 1
                 If dt.Columns(i).ColumnName <> "idCompe" And dt.Columns(i).ColumnName <> "idPartido" Then
                     sqltmp = sqltmp & ",?"
-                    valores.Add(dt.Rows(0)(i))
+                    valores.Add(dt.Rows(j)(i))
                 End If
             Next
             sqltmp = sqltmp & ")"
@@ -512,7 +512,7 @@ Module Modulos_sql
             End Try
 
             cmd = Nothing
-        End If
+        Next
 
         dt = Nothing
 
@@ -528,7 +528,7 @@ Module Modulos_sql
             Exit Sub
         End Try
 
-        If dt.Rows.Count > 0 Then
+        For j As Int32 = 0 To dt.Rows.Count - 1
             valores = New List(Of Object)
             sqltmp = "INSERT INTO  CalendarioPruebas("
             sqltmp = sqltmp & "idCompe"
@@ -544,7 +544,7 @@ Module Modulos_sql
             For i = 0 To dt.Columns.Count - 1
                 If dt.Columns(i).ColumnName <> "idCompe" And dt.Columns(i).ColumnName <> "id" Then
                     sqltmp = sqltmp & ",?"
-                    valores.Add(dt.Rows(0)(i))
+                    valores.Add(dt.Rows(j)(i))
                 End If
             Next
             sqltmp = sqltmp & ")"
@@ -561,7 +561,7 @@ Module Modulos_sql
             End Try
 
             cmd = Nothing
-        End If
+        Next
 
         dt = Nothing
 

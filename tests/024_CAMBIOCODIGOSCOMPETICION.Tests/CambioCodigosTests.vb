@@ -141,6 +141,21 @@ Public Class CambioCodigosTests
     End Sub
 
     <Fact>
+    Public Sub DuplicarUnaCompeticionCopiaTodosSusPartidosYPruebas()
+        Principal()
+        Try
+            Sql("INSERT INTO Calendario (idCompe, idCal, Jornada, nbLoc) VALUES (9920001, 1, 1, 'Atlético'), (9920001, 2, 2, 'Betis')")
+            Sql("INSERT INTO CalendarioPruebas (idCompe, idCal, Jornada, nbPrueba) VALUES (9920001, 1, 1, 'Etapa 1'), (9920001, 2, 2, 'Etapa 2')")
+            Modulos_sql.DuplicarUnaCompe(9920001, 9920002)
+            Assert.Equal(2L, Valor("SELECT COUNT(*) FROM Calendario WHERE idCompe = 9920002 AND nbLoc IN ('Atlético', 'Betis')"))
+            Assert.Equal(2L, Valor("SELECT COUNT(*) FROM CalendarioPruebas WHERE idCompe = 9920002 AND nbPrueba IN ('Etapa 1', 'Etapa 2')"))
+        Finally
+            Sql("DELETE FROM Calendario WHERE idCompe IN (9920001, 9920002)")
+            Sql("DELETE FROM CalendarioPruebas WHERE idCompe IN (9920001, 9920002)")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CreaElCuadroDeEliminatoriasDeUnaCompeticion()
         Principal()
         Dim frm As New frmCuadros
