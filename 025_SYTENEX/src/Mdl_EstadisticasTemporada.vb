@@ -273,7 +273,7 @@ Module Mdl_EstadisticasTemporada
             rstPalmares.Fields("NGCF").Value = rstBE.Fields("NGolesEncontraFuera").Value
             rstPalmares.Fields("NGFP").Value = rstBE.Fields("NGolesAFavorPenalty").Value
             rstPalmares.Fields("NGCP").Value = rstBE.Fields("NGolesEnContraPenalty").Value
-            rstPalmares.Fields("NGCP").Value = rstBE.Fields("NGolesAFavorPropiaPuerta").Value
+            rstPalmares.Fields("NGPP").Value = rstBE.Fields("NGolesAFavorPropiaPuerta").Value
             ' Goals as starter and as substitute are read inside Try, so if the BE file lacks the
             ' column or the read fails, -1 is stored instead of the whole run stopping.
             Try
