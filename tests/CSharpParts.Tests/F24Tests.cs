@@ -157,7 +157,7 @@ namespace CSharpParts.Tests
         }
 
         [Fact]
-        public void Fouls_CardedFoulerGetsTheFouledPlayer_EndOfPeriodBeforeAnyMoveIsSkipped()
+        public void Fouls_CardedFoulerGetsTheFouledPlayer_FoulEndsAtTheFreeKick_EndOfPeriodBeforeAnyMoveIsSkipped()
         {
             // Team 20 holds the ball and its player 202 (shirt 9) fouls 102 (shirt 9 of team 10): the foul is
             // recorded as committed by 202, and his yellow card names the fouled player.
@@ -167,6 +167,9 @@ namespace CSharpParts.Tests
                 Ev(17, 20, 1, 20, 202, q: new[] { "31=", "13=" }), Ev(30, 10, 45, 0));
             var card = p.Bookings.Single();
             Assert.Equal("9 9 Local FC", string.Join(" ", card.ShirtNumber, card.ProvokingShirtNumber, card.ProvokingTeam));
+            // The foul ends where the free kick was won (x 45, y 50).
+            var foul = p.Moves.SelectMany(m => m.Actions).Single(a => a.ActionType.TypeId == 62);  // foul committed
+            Assert.Equal("4455 3240", foul.ResultX + " " + foul.ResultY);
 
             // A feed whose first half has no start event: its end is skipped and the second half is read.
             p = new ElvaNors(Feed("feed.xml", Inicio().Take(2).Concat(new[] { Ev(30, 10, 45, 0),

@@ -66,7 +66,7 @@ namespace Garvalor.Feed.Parsers.EventDetails.Garbeto.Utils
             //the won free kick
             foul.ResultDirectionOfPlay = Pitch.GetGarbetoDirection(freeKickWon.Direction);
             foul.ResultX = Pitch.GetGarbetoXCoordinate(freeKickWon.X, freeKickWon.Direction);
-            foul.ResultY = Pitch.GetGarbetoXCoordinate(freeKickWon.Y, freeKickWon.Direction);
+            foul.ResultY = Pitch.GetGarbetoYCoordinate(freeKickWon.Y, freeKickWon.Direction);
 
             return foul;
         }
