@@ -1757,9 +1757,11 @@ Module Mdl_Ciclismo
         strDatosEnvio.SiglasServicio = Mid(nfich1, 1, 3)
         strDatosEnvio.nbServicio = NombreArchivoXml
         strDatosEnvio.SiglasServicioEnHeader = Mid(nfich1, 1, 3)
-        strDatosEnvio.idCompe = CInt(wRow(0).Item("CodCompeticion"))
-        strDatosEnvio.idCompeUnico = CInt(Trim(wRow(0).Item("idUnico")))
-        strDatosEnvio.idTemp = CInt(Trim(wRow(0).Item("Temporada")))
+        If wRow.Count > 0 Then
+            strDatosEnvio.idCompe = CInt(wRow(0).Item("CodCompeticion"))
+            strDatosEnvio.idCompeUnico = CInt(Trim(wRow(0).Item("idUnico")))
+            strDatosEnvio.idTemp = CInt(Trim(wRow(0).Item("Temporada")))
+        End If
         strDatosEnvio.idDep = CShort(Trim(DeporteElegido))
         strDatosEnvio.idLoc = 0
         strDatosEnvio.idVis = 0
@@ -1768,8 +1770,10 @@ Module Mdl_Ciclismo
         strDatosEnvio.FN = nfich1
         ' The game id is the competition code and the matchday joined with no padding or
         ' separator. Example: 123 and 4 give "1234".
-        strDatosEnvio.ValdeGameId = Trim(wRow(0).Item("CodCompeticion")) & Trim(wRow(0).Item("Jornada"))
-        strDatosEnvio.ValdeMatchDay = Trim(wRow(0).Item("Jornada"))
+        If wRow.Count > 0 Then
+            strDatosEnvio.ValdeGameId = Trim(wRow(0).Item("CodCompeticion")) & Trim(wRow(0).Item("Jornada"))
+            strDatosEnvio.ValdeMatchDay = Trim(wRow(0).Item("Jornada"))
+        End If
 
 
     End Sub

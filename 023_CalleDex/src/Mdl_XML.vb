@@ -207,9 +207,11 @@ Partial Module Mdl_XML
         strDatosEnvio.SiglasServicio = "POB"
         strDatosEnvio.nbServicio = NombreArchivoXml
         strDatosEnvio.SiglasServicioEnHeader = "POB"
-        strDatosEnvio.idCompe = CInt(sRows(0)("CodCompeticion"))
-        strDatosEnvio.idCompeUnico = CInt(Trim(sRows(0)("idUnico")))
-        strDatosEnvio.idTemp = CInt(Trim(sRows(0)("Temporada")))
+        If sRows.Count > 0 Then
+            strDatosEnvio.idCompe = CInt(sRows(0)("CodCompeticion"))
+            strDatosEnvio.idCompeUnico = CInt(Trim(sRows(0)("idUnico")))
+            strDatosEnvio.idTemp = CInt(Trim(sRows(0)("Temporada")))
+        End If
         strDatosEnvio.idDep = CShort(Trim(DeporteElegido))
         strDatosEnvio.idLoc = 0
         strDatosEnvio.idVis = 0
@@ -218,8 +220,10 @@ Partial Module Mdl_XML
         strDatosEnvio.FN = sNombreFN
         ' The two values are joined without padding, for example CodCompeticion 42 and Jornada 3
         ' give 423.
-        strDatosEnvio.ValdeGameId = Trim(sRows(0)("CodCompeticion")) & Trim(sRows(0)("Jornada"))
-        strDatosEnvio.ValdeMatchDay = Trim(sRows(0)("Jornada"))
+        If sRows.Count > 0 Then
+            strDatosEnvio.ValdeGameId = Trim(sRows(0)("CodCompeticion")) & Trim(sRows(0)("Jornada"))
+            strDatosEnvio.ValdeMatchDay = Trim(sRows(0)("Jornada"))
+        End If
     End Sub
 
     

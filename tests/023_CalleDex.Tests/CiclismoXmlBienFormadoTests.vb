@@ -2,7 +2,8 @@ Imports CalleDex
 
 ''' <summary>
 ''' El XML de la etapa de ciclismo (LISTACLF y Peliculas) con nombres que llevan &amp;, comillas o &lt;, con una
-''' clasificación borrada y con un hecho que trae la hora UTC pero no su desfase.
+''' clasificación borrada y con un hecho que trae la hora UTC pero no su desfase; el DG (motor y ciclismo) sin datos
+''' generales.
 ''' </summary>
 Partial Public Class CalleDexTests
 
@@ -49,6 +50,23 @@ Partial Public Class CalleDexTests
         ' Un minuto 60 no es una hora válida.
         Assert.Equal("", CheckSiHoraValida("12:60"))
         Assert.Equal("12:59", CheckSiHoraValida("12:59"))
+    End Sub
+    <Fact>
+    Public Sub DatosGenerales_SinFilaDeDeporteElDGVacioNoCortaElXmlYSeRellenaElEnvio()
+        Menu()
+        Dim fichero = IO.Path.Combine(IO.Path.GetTempPath(), "dg_023_xml.Xml")
+        For Each ciclismo In {False, True}
+            DsBaseDatos.Tables.Clear()
+            If ciclismo Then AnadirTablasCiclismo() Else AnadirTablasMotor()
+            streamWriter = New IO.StreamWriter(fichero, False, Text.Encoding.UTF8)
+            Try
+                If ciclismo Then Xml_Datos_GeneralesCiclismo_s("0") Else Xml_Datos_Generales()
+            Finally
+                streamWriter.Close()
+                streamWriter = Nothing
+            End Try
+            Assert.Equal(CShort(DeporteElegido), strDatosEnvio.idDep)
+        Next
     End Sub
     <Fact>
     Public Sub ClfGeneral_QuienNoPuntuaEnLaCarreraConservaSusPuntosGuardados()
