@@ -1342,6 +1342,7 @@ Public Class frmQuiniela
                 txt_Signo.Text = sSigno
 
             Case True
+                If cb_Orden.SelectedIndex < 0 Then Exit Select
                 Select Case cb_Orden.SelectedItem.indice
                     Case 15                'Partido al 15
 

@@ -154,7 +154,7 @@ Public Class QuinielaTests
         Recargar()
     End Sub
 
-    ''' <summary>The sign rules: 1X2 from the result, the 15th as goals (M for 3 or more), a typed sign checked.</summary>
+    ''' <summary>The sign rules: 1X2 from the result, the 15th as goals (M for 3 or more), a typed sign checked (none to check while no order is chosen).</summary>
     <Fact>
     Public Sub Reglas_del_signo()
         Dim frm = Recargar()
@@ -171,6 +171,10 @@ Public Class QuinielaTests
         Dim bValido As Boolean
         Assert.Contains("'0', '1', '2' o 'M'", Responder(Sub() bValido = frm.Validar_Signo()))
         Assert.False(bValido)
+        frm.Limpiar_Campos()
+        ' No order chosen yet: leaving a result field with the box ticked runs the check without failing.
+        frm.chk_NoActualizar.Checked = True
+        Assert.True(frm.Validar_Signo())
         frm.Limpiar_Campos()
     End Sub
 
