@@ -1022,6 +1022,7 @@ Module Mdl_Funciones_Pelicula
 
         Select Case iParte
             Case 1
+                iSumaMin = iMin
             Case 2
                 iSumaMin = iMin - 45
             Case 3

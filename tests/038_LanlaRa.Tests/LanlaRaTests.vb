@@ -194,6 +194,12 @@ Public Class LanlaRaTests
         Assert.Contains("PA=""1"" MI=""45""", IO.File.ReadAllText("/Drasara/Online/PF5_38001_01_01_38001_38002.Xml"))
     End Sub
 
+    ''' <summary>The seconds from kick-off to an instant of the first part: minute 30 second 15 is 1815.</summary>
+    <Fact>
+    Public Sub Segundos_transcurridos_en_la_primera_parte()
+        Assert.Equal(1815, CalculoSegundosTranscurridos(1, 30, 15))
+    End Sub
+
     ''' <summary>Population of a finished match's (7) base whose away side lines up ten: CheckAcciones' 2 is returned, not 0,
     ''' so the importer does not take the base as good.</summary>
     <Fact>
