@@ -1193,7 +1193,7 @@ Public Class frmWelrodorLio2015_Motor
 
         For Each obj_MR6 In listaCol
             ' Unlike the feed version, fecha is compared with sFechaGrafico as stored, with no
-            ' Formatear_Fechas conversion.
+            ' Formatear_Fechas conversion: Calendario keeps it year-first (yyyymmdd).
             If obj_MR6.fecha <= sFechaGrafico Then
                 Try
                     dgv.Columns("J" & Trim(obj_MR6.gpno)).HeaderText = ""
@@ -1201,7 +1201,7 @@ Public Class frmWelrodorLio2015_Motor
                 End Try
             Else
                 Try
-                    dgv.Columns("J" & Trim(obj_MR6.gpno)).HeaderText = Trim(CShort(Mid(obj_MR6.fecha, 1, 2))) + " de " + LCase(T_MESES(Mid(obj_MR6.fecha, 4, 2)))
+                    dgv.Columns("J" & Trim(obj_MR6.gpno)).HeaderText = Trim(CShort(Mid(obj_MR6.fecha, 7, 2))) + " de " + LCase(T_MESES(Mid(obj_MR6.fecha, 5, 2)))
                 Catch ex As Exception
                 End Try
             End If

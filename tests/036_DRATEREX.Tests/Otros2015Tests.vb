@@ -169,6 +169,22 @@ Public Class Otros2015Tests
         Assert.StartsWith("P. Ebro" & vbCr, Texto(GRAFICOS & "Motor/WelrodorLio_Motor_Motociclismo_Modelo_2_Azul.ai", "RES2_PILOTO"))
     End Sub
 
+    ''' <summary>Formula 1 of 2021 from Garbeto (db 36950, dates year-first): a run race's calendar header is blank,
+    ''' the race still to run shows its day and month.</summary>
+    <Fact>
+    Public Sub Motor_2015_formula_1_cargado_de_garbeto_pone_la_fecha_de_la_proxima_carrera()
+        Dim cab As String() = Nothing
+        Dim textos = Menu2015(#4/20/2021#, Function(m) m.btn_WelrodorLio_ESP_Motor,
+            Paso(Of frmWelrodorLio2015_Motor)(Sub(f)
+                                                  f.cbDep.SelectedIndex = 0
+                                                  f.Btn_Cargar_Garbeto.PerformClick()
+                                                  cab = {f.dgvCAL.Columns("J1").HeaderText, f.dgvCAL.Columns("J3").HeaderText}
+                                                  f.Close()
+                                              End Sub))
+        Assert.Contains("DATOS CARGADOS", textos)
+        Assert.Equal({"", "2 de mayo"}, cab)
+    End Sub
+
     ''' <summary>Cycling: the graphics day's stage picked from the calendar, its stage, general, mountain and points
     ''' classifications; gaps to the leader as times, riders of other countries with their country.</summary>
     <Fact>
