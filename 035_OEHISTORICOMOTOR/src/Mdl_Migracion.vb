@@ -724,7 +724,7 @@ Module Mdl_Migracion
         rs.AddNew()
         rs.Fields("idCompe").Value = idCompe
         rs.Fields("idCal").Value = Jornada
-        rs.Fields("idPrueba").Value = 4 * (Jornada - 1) + 2
+        rs.Fields("idPrueba").Value = 4 * (Jornada - 1) + 3
         rs.Fields("nbPrueba").Value = "General Pilotos"
         rs.Fields("Fecha").Value = Fecha
         rs.Fields("Hora").Value = "0000"
@@ -739,7 +739,7 @@ Module Mdl_Migracion
         rs.AddNew()
         rs.Fields("idCompe").Value = idCompe
         rs.Fields("idCal").Value = Jornada
-        rs.Fields("idPrueba").Value = 4 * (Jornada - 1) + 2
+        rs.Fields("idPrueba").Value = 4 * (Jornada - 1) + 4
         rs.Fields("nbPrueba").Value = "General Marcas"
         rs.Fields("Fecha").Value = Fecha
         rs.Fields("Hora").Value = "0000"
