@@ -297,9 +297,8 @@ Module Modulos_WelrodorLio_2015_Datagrid
             dgv.Columns(i).Visible = False
         Next i
 
-        ' This range runs through GRUPO itself. It therefore overrides the bGrupos setting made
-        ' above, and GRUPO ends hidden.
-        For i = dgv.Columns("SEPARA3").Index To dgv.Columns("GRUPO").Index
+        ' This range stops just before GRUPO, so GRUPO keeps the bGrupos setting made above.
+        For i = dgv.Columns("SEPARA3").Index To dgv.Columns("GRUPO").Index - 1
             dgv.Columns(i).Visible = False
         Next i
 
