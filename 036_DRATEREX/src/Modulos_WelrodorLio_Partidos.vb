@@ -690,11 +690,11 @@ Prox_Reg:
 
             Select Case D
                 Case 0
-                    Modulos_EPS.eps_Crear_Fondo(1, 180, 65, 93, 1, 153, 153, 153, 0.5, 0)
+                    Modulos_EPS.eps_Crear_Fondo(1, 108, 152, 163, 1, 153, 153, 153, 0.5, 0)
                 Case 1
                     Modulos_EPS.eps_Crear_Fondo(1, 255, 255, 255, 1, 153, 153, 153, 0.5, 0)
                 Case 2
-                    Modulos_EPS.eps_Crear_Fondo(1, 108, 152, 163, 1, 153, 153, 153, 0.5, 0)
+                    Modulos_EPS.eps_Crear_Fondo(1, 180, 65, 93, 1, 153, 153, 153, 0.5, 0)
             End Select
         Next
 
