@@ -412,7 +412,7 @@ Module Modulos_sql_Servicios
 
         If dataGrid.ColumnCount > 0 Then
             For c1 = 0 To dataGrid.ColumnCount - 1
-                dataGrid.Columns.Remove("c" & Trim(CStr(c1)))
+                dataGrid.Columns.RemoveAt(0)
             Next c1
         End If
 
