@@ -777,6 +777,11 @@ Public Class FrmPartidosSeleccion
 
             Next
         Catch ex As Exception
+            If iNumPartidosTemp > 0 Then
+                MsgBox("No se ha podido cargar el partido " & fCan & "; no se cargan los siguientes. Err:" & ex.Message, MsgBoxStyle.Critical, "Atención")
+                objCan.Close()
+                Exit Sub
+            End If
         End Try
         If iNumPartidosTemp = 0 Then
             sPathFileCan = DiscoBase & "\DiscoH\Drasara\Partidos\" & _
