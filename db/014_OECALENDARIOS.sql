@@ -48,7 +48,7 @@ ALTER TABLE Maquinas ADD COLUMN IF NOT EXISTS DiscoDat VARCHAR(100) NOT NULL DEF
   ADD COLUMN IF NOT EXISTS Servidor INT NOT NULL DEFAULT 0, ADD COLUMN IF NOT EXISTS Transmisor INT NOT NULL DEFAULT 0;
 
 -- Rows
-INSERT IGNORE INTO Conceptos (idTipo, idConcepto, nbConcepto, abrConcepto) VALUES (4, 1, 'FÚTBOL', 'FUT'), (4, 12, 'TENIS', 'TEN');
+INSERT IGNORE INTO Conceptos (idTipo, idConcepto, nbConcepto, abrConcepto) VALUES (4, 1, 'FÚTBOL', 'FUT'), (4, 12, 'TENIS', 'TEN'), (4, 72, 'PÁDEL', 'PAD');
 INSERT IGNORE INTO ConceptosDeportes (idDeporte, idTipo, idConcepto, nbConcepto) VALUES (0, 8, 0, 'SIN COMENZAR'), (0, 8, 7, 'FINALIZADO'), (0, 8, 9, 'APLAZADO');
 INSERT IGNORE INTO Televisiones (idTV, nbTV, idTipo) VALUES (14001, 'TV CALENDARIO UNO', 1), (14002, 'TV CALENDARIO DOS', 1);
 INSERT IGNORE INTO Maquinas (nbMaquina, DiscoDat, Servidor, Transmisor) VALUES ('TRANSMISOR14', 'c:', 0, 1);

@@ -122,8 +122,8 @@ Partial Public Class frmCalendario
 
         Select Case CodigoDeporte
 
-            ' These sport codes pass the gate, but the update scans only competitions with
-            ' idDeporte 12 or 112.
+            ' These sport codes pass the gate, and the update scans the competitions of tennis
+            ' (12, 112) and of the chosen sport.
             Case 12, 19, 21, 33, 72, 112, 119, 121, 133, 172, 212, 219, 272
                 Call Actualizar_Paises_Tenis()
 
@@ -149,16 +149,17 @@ Partial Public Class frmCalendario
         ' idDeporte is NULL, so this join acts as an inner join.
         sql = sql & " LEFT OUTER JOIN Competiciones  COM  ON COM.idCompe = CAL.idCompe"
 
-        ' Scans every competition with idDeporte 12 or 112 and idEstado 0, not only the active
-        ' one, whatever sport code let the menu through.
+        ' Scans every competition with idDeporte 12, 112 or the chosen sport and idEstado 0, not
+        ' only the active one.
         sql = sql & " WHERE PaisLoc IN('ZZZ', '')"
-        sql = sql & "   AND COM.idDeporte IN(12,112)"
+        sql = sql & "   AND COM.idDeporte IN(12,112,?)"
         sql = sql & "   AND COM.idEstado=0"
         sql = sql & "   AND idLoc > 0"
 
         TbTmp = New DataTable
         Try                          'B.2
             Dim da As New OdbcDataAdapter(sql, odbcMysql)
+            da.SelectCommand.Parameters.AddWithValue("@idDeporte", CodigoDeporte)
             da.Fill(TbTmp)
             da.Dispose()
         Catch ex As Exception
@@ -217,13 +218,14 @@ Partial Public Class frmCalendario
         sql = sql & " LEFT OUTER JOIN Competiciones  COM  ON COM.idCompe = CAL.idCompe"
 
         sql = sql & " WHERE PaisVis IN('','ZZZ','')"
-        sql = sql & "   AND COM.idDeporte IN(12,112)"
+        sql = sql & "   AND COM.idDeporte IN(12,112,?)"
         sql = sql & "   AND COM.idEstado = 0"
         sql = sql & "   AND idVis > 0"
 
         TbTmp = New DataTable
         Try                          'B.2
             Dim da As New OdbcDataAdapter(sql, odbcMysql)
+            da.SelectCommand.Parameters.AddWithValue("@idDeporte", CodigoDeporte)
             da.Fill(TbTmp)
             da.Dispose()
         Catch ex As Exception

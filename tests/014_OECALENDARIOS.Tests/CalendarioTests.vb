@@ -277,6 +277,22 @@ Public Class CalendarioTests
     End Sub
 
     <Fact>
+    Public Sub ActualizaLosPaisesDeUnaCompeticionDePadel()
+        Sql("INSERT INTO Competiciones (idCompe, nbCompe, idDeporte, idEstado, idCompeUnico, idTipoCompe) VALUES (10120001, 'CAL Padel 14', 72, 0, 10120001, 2)")
+        Sql("INSERT INTO Jugadores (idJugador, Pais) VALUES (10120001, 'ARG'), (10120002, 'BRA')")
+        Sql("INSERT INTO Calendario (idCompe, idCal, CodFase, Jornada, idLoc, idVis, PaisLoc, PaisVis) VALUES (10120001, 1, 1, 1, 10120001, 10120002, '', 'ZZZ')")
+        Try
+            Dim frm = Elegir(10120001, 72)
+            Responder(Sub() frm.ActualizarPaiesJugadoresTenisToolStripMenuItem.PerformClick())
+            Assert.Equal("ARG|BRA", Cal("CONCAT(PaisLoc,'|',PaisVis) FROM Calendario WHERE idCompe = 10120001 AND idCal = 1"))
+        Finally
+            Sql("DELETE FROM Calendario WHERE idCompe = 10120001")
+            Sql("DELETE FROM Competiciones WHERE idCompe = 10120001")
+            Sql("DELETE FROM Jugadores WHERE idJugador IN (10120001, 10120002)")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ActualizaLosNombresAunqueUnEquipoInscritoNoEsteEnEquipos()
         Dim frm = Elegir(14001)
         Sql("INSERT IGNORE INTO EquiposTemporadas (idCompe, idEquipo) VALUES (14001, 8510001)")
