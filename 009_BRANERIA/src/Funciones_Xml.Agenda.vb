@@ -101,9 +101,8 @@ Partial Module Funciones_Xml
             sqlTmp = "Fecha, Hora, Deporte, Prueba, idModalidad"
             Dim dtRows() As DataRow
             dtRows = dtTable.Select(expresion, sqlTmp)
-            ' The DIA ID and its dates come from this running count, not from the row's Fecha. The
-            ' n-th distinct date maps to day index n-1, so they line up only while every
-            ' competition day has at least one row.
+            ' The DIA ID is the row's Fecha counted in days from sFechaDesde (day 1), so a day and
+            ' its dates match the same day in DIASCOMPETICION, also when some days have no rows.
             Dim iFechaAnterior As Integer = 0
 
             For iCont = 0 To UBound(dtRows)
@@ -113,14 +112,14 @@ Partial Module Funciones_Xml
                 Try
                     Dim sTipoPrueba As String = Mid(Trim(dtRows(iCont).Item("idAgenda")), 1, 1)
 
-                    ' On the first row UltimaFecha is empty, so day 1 is opened without a closing
+                    ' On the first row UltimaFecha is empty, so its day is opened without a closing
                     ' tag before it.
                     If UltimaFecha <> dtRows(iCont).Item("Fecha") Then
                         If UltimaFecha <> "" Then
                             sLinea = "</DIA>"
                             streamWriter.WriteLine(sLinea)
                         End If
-                        iFechaAnterior = iFechaAnterior + 1
+                        iFechaAnterior = DateDiff(DateInterval.Day, DateSerial(Mid(sFechaDesde, 7, 4), Mid(sFechaDesde, 4, 2), Mid(sFechaDesde, 1, 2)), DateSerial(Mid(dtRows(iCont).Item("Fecha"), 1, 4), Mid(dtRows(iCont).Item("Fecha"), 5, 2), Mid(dtRows(iCont).Item("Fecha"), 7, 2))) + 1
 
                         sLinea = "<DIA ID=""" & Trim(iFechaAnterior) & _
                                  """ MESDIA=""" & GetMesDia(iFechaAnterior - 1) & _
