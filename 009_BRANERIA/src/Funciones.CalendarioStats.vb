@@ -106,7 +106,7 @@ Partial Module Funciones
                     If RRw(0)("Directo") = 1 Then
                         ' Mid(…, 3) drops the "P_" prefix, so the file name carries the numeric
                         ' event id.
-                        RRw(0)("FicheroDirecto") = "JOB_" & sCodCampeonato & "_" & String.Format("{0:000000}", Mid(RRw(0)("idAgenda"), 3))
+                        RRw(0)("FicheroDirecto") = "JOB_" & sCodCampeonato & "_" & String.Format("{0:000000}", CInt(Mid(RRw(0)("idAgenda"), 3)))
                     End If
                     ' Assigning idTV here also overwrites the 1000 tag, which keeps this row from
                     ' being deleted.
@@ -181,7 +181,7 @@ Partial Module Funciones
                     ' Directo is checked after the status is computed. Only live events get a JOB
                     ' file name.
                     If NewRow("Directo") = 1 Then
-                        NewRow("FicheroDirecto") = "JOB_" & sCodCampeonato & "_" & String.Format("{0:000000}", Mid(NewRow("idAgenda"), 3))
+                        NewRow("FicheroDirecto") = "JOB_" & sCodCampeonato & "_" & String.Format("{0:000000}", CInt(Mid(NewRow("idAgenda"), 3)))
                     End If
                     NewRow("idTV") = CInt(Val(GetCampoResultado(sNbPrueba, "idTV")))
                     NewRow("TV") = GetNbTVFromMySql(NewRow("idTV"))

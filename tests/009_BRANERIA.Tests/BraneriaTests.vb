@@ -259,6 +259,23 @@ Public Class BraneriaTests
     End Sub
 
     <Fact>
+    Public Sub AgendaCompleta_ElDirectoRefrescadoLlevaElIdASeisCifras()
+        Menu()
+        ' Event 9001 of db/009 is live; searched again (the refresh), its live code pads the id as the agenda's does.
+        Dim codigo As String = Nothing
+        Dim m = Guion(Sub() Menu().btnAgeCom.PerformClick(),
+                      Paso(Of FrmAgendaCompleta)(Function(f)
+                                                     f.cbFec.SelectedIndex = f.cbFec.Items.Cast(Of Object).ToList().FindIndex(Function(x) CStr(x.indice) = "20200725")
+                                                     f.btnBuscar.PerformClick()
+                                                     f.btnBuscar.PerformClick()
+                                                     codigo = CStr(f.DG1.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(COL_FLEXAGE_IDAGE).Value) = "P_9001").Cells(COL_FLEXAGE_COD_DIRECTO).Value)
+                                                     f.Close()
+                                                     Return True
+                                                 End Function))
+        Assert.True(codigo = "JOB_09001_009001", m & " | " & codigo)
+    End Sub
+
+    <Fact>
     Public Sub Agendas_MuestranLaPruebaSinTelevision()
         Menu()
         ' An agenda row whose nbPrueba names no TV (as row 9701 of db/009): the search shows it, the first time and again.
