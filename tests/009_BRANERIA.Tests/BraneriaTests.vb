@@ -234,8 +234,8 @@ Public Class BraneriaTests
         IO.File.Delete("/Drasara/Doc/JJOO_Agenda_Directos.xls")
         IO.File.Delete("/Drasara/Flash/09001/JOA_09001.Xml")
         ' And an event on 30 July, the 7th day of championship 9001 (from 24 July), after days that have none.
-        Sql("REPLACE INTO CalendarioPruebas (id, idCompe, idCal, idPrueba, session_id_GSM, Jornada, Orden, Fecha, Hora, DesUTC, idEstado, abrPrueba, nbPrueba) " &
-            "VALUES (10160001, 9001, 9001, 9001, '1', 9001, 9001, '20200730', '1030', '1', 0, '9001', '""dto""=""0""##""M""=""0""##""nbPrb""=""100 m libre""')")
+        Sql("INSERT INTO CalendarioPruebas (idCompe, idCal, idPrueba, session_id_GSM, Jornada, Orden, Fecha, Hora, DesUTC, idEstado, abrPrueba, nbPrueba) " &
+            "VALUES (9001, 9001, 9001, '1', 9001, 9001, '20200730', '1030', '1', 0, '9001', '""dto""=""0""##""M""=""0""##""nbPrb""=""100 m libre""')")
         Dim m = Guion(Sub() Menu().btnAgeCom.PerformClick(),
                       Paso(Of FrmAgendaCompleta)(Function(f)
                                                      f.cbFec.SelectedIndex = f.cbFec.Items.Cast(Of Object).ToList().FindIndex(Function(x) CStr(x.indice) = "20200725")
@@ -247,7 +247,7 @@ Public Class BraneriaTests
                                                      f.Close()
                                                      Return True
                                                  End Function), TransmisorLocal())
-        Sql("DELETE FROM CalendarioPruebas WHERE id = 10160001")
+        Sql("DELETE FROM CalendarioPruebas WHERE idCompe = 9001 AND Fecha = '20200730'")
         Assert.Contains("FICHERO GENERADO: c:\Drasara\Doc\JJOO_Agenda_20200725.xls", m)
         Assert.Contains(vbTab & "100 m libre" & vbTab, IO.File.ReadAllText("/Drasara/Doc/JJOO_Agenda_20200725.xls"))
         Assert.True(IO.File.Exists("/Drasara/Doc/JJOO_Agenda_Directos.xls"))
@@ -255,7 +255,7 @@ Public Class BraneriaTests
         Assert.DoesNotContain("No se ha podido copiar", m)
         Assert.Contains("9001", IO.File.ReadAllText("/Drasara/Flash/09001/JOA_09001.Xml"))
         ' Each event is in the day of its date, as DIASCOMPETICION numbers the days.
-        Assert.Matches("<DIA ID=""7"" MESDIA=""07-30"" FECHA=""2020-07-30"">\s*<HORA IDA=""10160001""", IO.File.ReadAllText("/Drasara/Flash/09001/JOA_09001.Xml"))
+        Assert.Matches("<DIA ID=""7"" MESDIA=""07-30"" FECHA=""2020-07-30"">\s*<HORA IDA=""\d+""", IO.File.ReadAllText("/Drasara/Flash/09001/JOA_09001.Xml"))
     End Sub
 
     <Fact>
