@@ -256,23 +256,10 @@ Public Class BraneriaTests
         Assert.Contains("9001", IO.File.ReadAllText("/Drasara/Flash/09001/JOA_09001.Xml"))
         ' Each event is in the day of its date, as DIASCOMPETICION numbers the days.
         Assert.Matches("<DIA ID=""7"" MESDIA=""07-30"" FECHA=""2020-07-30"">\s*<HORA IDA=""\d+""", IO.File.ReadAllText("/Drasara/Flash/09001/JOA_09001.Xml"))
-    End Sub
-
-    <Fact>
-    Public Sub AgendaCompleta_ElDirectoRefrescadoLlevaElIdASeisCifras()
-        Menu()
-        ' Event 9001 of db/009 is live; searched again (the refresh), its live code pads the id as the agenda's does.
-        Dim codigo As String = Nothing
-        Dim m = Guion(Sub() Menu().btnAgeCom.PerformClick(),
-                      Paso(Of FrmAgendaCompleta)(Function(f)
-                                                     f.cbFec.SelectedIndex = f.cbFec.Items.Cast(Of Object).ToList().FindIndex(Function(x) CStr(x.indice) = "20200725")
-                                                     f.btnBuscar.PerformClick()
-                                                     f.btnBuscar.PerformClick()
-                                                     codigo = CStr(f.DG1.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(COL_FLEXAGE_IDAGE).Value) = "P_9001").Cells(COL_FLEXAGE_COD_DIRECTO).Value)
-                                                     f.Close()
-                                                     Return True
-                                                 End Function))
-        Assert.True(codigo = "JOB_09001_009001", m & " | " & codigo)
+        ' The live events' JOB names pad the id to six digits, as the agenda grid's code does: 9001 was
+        ' searched again (refreshed), 9501 added by the second search.
+        Assert.Contains("FICDTO=""JOB_09001_009001""", IO.File.ReadAllText("/Drasara/Flash/09001/JOA_09001.Xml"))
+        Assert.Contains("FICDTO=""JOB_09001_009501""", IO.File.ReadAllText("/Drasara/Flash/09001/JOA_09001.Xml"))
     End Sub
 
     <Fact>
